@@ -88,17 +88,15 @@ Public Class IncomeStatementTrendbyCC
             '****************************************************       
             Dim PeriodStartPosting As Date = mPostingStart
             mARDateRanges = New ArrayList()
-            ' Builds one range per whole month, counting from the posting start. A range is kept
-            ' only if its last day falls before mPostingEnd. For 1/1 to 3/31 the ranges are Jan,
-            ' Feb and Mar, because 3/31 00:00 is earlier than the 3/31 23:59:59 end set in the
-            ' constructor. With an end of 3/15, March is dropped. A span shorter than one month
-            ' gives no ranges at all.
-            While PeriodStartPosting.AddMonths(1).AddDays(-1) < mPostingEnd
+            ' Builds one range per month, counting from the posting start; the last one stops on
+            ' the end date. For 1/1 to 3/31 the ranges are Jan, Feb and Mar. With an end of 3/15,
+            ' the last range is 3/1 to 3/15. A span shorter than one month gives a single range.
+            While PeriodStartPosting <= mPostingEnd
                 ' Each range ends at midnight on the day before the next start, so a start of 1/15
                 ' gives 1/15 to 2/14. AddMonths clamps to the month's last day. A start of 1/31
                 ' therefore gives a first range ending 2/27 in a non-leap year, and every later
                 ' range starts on the 28th.
-                Dim drobj As DateRangeObject = New DateRangeObject(PeriodStartPosting, PeriodStartPosting.AddMonths(1).AddDays(-1))
+                Dim drobj As DateRangeObject = New DateRangeObject(PeriodStartPosting, If(PeriodStartPosting.AddMonths(1).AddDays(-1) < mPostingEnd, PeriodStartPosting.AddMonths(1).AddDays(-1), mPostingEnd.Date))
                 mARDateRanges.Add(drobj)
                 PeriodStartPosting = PeriodStartPosting.AddMonths(1)
             End While
