@@ -93,14 +93,12 @@ Public Class IncomeStatementTrendByPeriod
             mARDateRanges = New ArrayList
 
             ' Builds one range per month, starting on the start day; each ends the day before the
-            ' same day of the next month. A range is added only if its end, at midnight, is
-            ' earlier than mPostingEnd. Start 1 Jan and end 31 Mar give Jan, Feb and Mar, because
-            ' 31 Mar 00:00 is earlier than 31 Mar 23:59:59. End 15 Mar gives only Jan and Feb, so
-            ' the trailing part-month appears only in the YTD figures. A range shorter than one
-            ' month yields no periods.
-            Do While dPostDate.AddMonths(1).AddDays(-1) < mPostingEnd
+            ' same day of the next month, or on the end date when that comes first. Start 1 Jan
+            ' and end 31 Mar give Jan, Feb and Mar. End 15 Mar gives Jan, Feb and 1-15 Mar. A
+            ' range shorter than one month yields a single period.
+            Do While dPostDate <= mPostingEnd
                 adrdate = dPostDate
-                Dim adr As New DateRangeObject(adrdate, dPostDate.AddMonths(1).AddDays(-1))
+                Dim adr As New DateRangeObject(adrdate, If(dPostDate.AddMonths(1).AddDays(-1) < mPostingEnd, dPostDate.AddMonths(1).AddDays(-1), mPostingEnd.Date))
                 mARDateRanges.Add(adr)
                 ' AddMonths clamps to the last day of the month, so a start on the 31st shifts the
                 ' later periods. In a non-leap year, 31 Jan gives 31 Jan-27 Feb, then 28 Feb-27
