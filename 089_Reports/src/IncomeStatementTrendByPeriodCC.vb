@@ -4,7 +4,7 @@ Imports LoggingService
 
 ''' <summary>
 ''' Builds one HTML page per cost center and a last page for ID 0. Each page has a column per
-''' whole month from the posting start and a total column, with income, expense and reserve
+''' month from the posting start and a total column, with income, expense and reserve
 ''' sections and net income lines.
 ''' </summary>
 Public Class IncomeStatementTrendByPeriodCC
@@ -79,14 +79,13 @@ Public Class IncomeStatementTrendByPeriodCC
 
             mARDateRanges = New ArrayList
 
-            ' One range per whole month, counted from the start day. A range is added only
-            ' while its last day falls before mPostingEnd. Example: 1 Jan to 31 Mar gives Jan,
-            ' Feb and Mar, because 31 Mar 00:00 is before 31 Mar 23:59:59. 15 Jan to 31 Mar
-            ' gives 15 Jan-14 Feb and 15 Feb-14 Mar, and the rest of March gets no column. A
-            ' span shorter than one month gives no ranges at all.
-            While PeriodStart.AddMonths(1).AddDays(-1) < mPostingEnd
+            ' One range per month, counted from the start day; the last one stops on the end
+            ' date. Example: 1 Jan to 31 Mar gives Jan, Feb and Mar. 15 Jan to 31 Mar gives
+            ' 15 Jan-14 Feb, 15 Feb-14 Mar and 15 Mar-31 Mar. A span shorter than one month
+            ' gives a single range.
+            While PeriodStart <= mPostingEnd
                 Dim dateStart As DateTime = PeriodStart
-                Dim dateEnd As DateTime = PeriodStart.AddMonths(1).AddDays(-1)
+                Dim dateEnd As DateTime = If(PeriodStart.AddMonths(1).AddDays(-1) < mPostingEnd, PeriodStart.AddMonths(1).AddDays(-1), mPostingEnd.Date)
                 ' The object's position in mARDateRanges is its period index. It names the
                 ' Balances table for the month and is stored as PeriodIndex on each account's
                 ' period amount.
