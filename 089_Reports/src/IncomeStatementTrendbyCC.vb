@@ -452,6 +452,9 @@ Public Class IncomeStatementTrendbyCC
                 ' Handles YTD rows never paired with a monthly row: fiscal-year activity with no
                 ' top-level row in any shown month. These accounts get a YTDTotal and no period
                 ' amounts, so their month cells render as zero.
+                ' A child whose parent has its own YTD row is folded into that parent instead of
+                ' being listed on its own.
+                If mDSBalances.Tables("ytdBalances").Select("AccountID = " & xNullFunctions.iNull(aRow.Item("ParentID"))).Length > 0 Then Continue For
                 Dim aIncome As Decimal
                 Dim iCount As Integer
 
