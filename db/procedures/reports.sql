@@ -1181,15 +1181,15 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM rep_gl_balances(p_clientid, p_fystart, p_periodend, p_fystart, p_cc, COALESCE(p_cc, 0) <= 0) b WHERE NOT b.Inactive;
 $$;
 
--- Income statements and budget comparisons: each account's activity in a range.
+-- Income statements and budget comparisons: each account's activity in a range, with its category's order (SortOrder).
 CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRange(p_clientid integer, p_start timestamp, p_end timestamp)
 RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
                DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
                Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
                REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
-               EndingBalance numeric(19,4), TransactionCount integer)
+               EndingBalance numeric(19,4), TransactionCount integer, SortOrder integer)
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, 0, false);
+  SELECT b.*, COALESCE((SELECT ac.DisplayOrder FROM AccountCategories ac WHERE ac.AcctCategoryID = b.AcctCategoryID), 0) FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, 0, false) b;
 $$;
 
 -- The same for one cost center.
@@ -1198,9 +1198,9 @@ RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, Accou
                DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
                Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
                REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
-               EndingBalance numeric(19,4), TransactionCount integer)
+               EndingBalance numeric(19,4), TransactionCount integer, SortOrder integer)
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, false);
+  SELECT b.*, COALESCE((SELECT ac.DisplayOrder FROM AccountCategories ac WHERE ac.AcctCategoryID = b.AcctCategoryID), 0) FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, false) b;
 $$;
 
 -- IncomeStatement, IncomeStatementTrendByPeriodCC: each account's activity in a range by cost center
@@ -1210,9 +1210,10 @@ RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, Accou
                DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
                Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
                REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
-               EndingBalance numeric(19,4), TransactionCount integer)
+               EndingBalance numeric(19,4), TransactionCount integer, SortOrder integer)
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, true) b WHERE b.TransactionCount > 0;
+  SELECT b.*, COALESCE((SELECT ac.DisplayOrder FROM AccountCategories ac WHERE ac.AcctCategoryID = b.AcctCategoryID), 0)
+  FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, true) b WHERE b.TransactionCount > 0;
 $$;
 
 -- GLTrialBalanceReport: each account's balance at the range start, since the fiscal year start up to
