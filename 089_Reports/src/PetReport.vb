@@ -244,8 +244,21 @@ Public Class PetReport
                     clientRowCount += 1
                     rowCount += 1
                 Next
-                ' After the last row only the tables are closed. Count lines are written only when
-                ' a following client begins.
+                ' After the last row the last client's count line is written and the tables are
+                ' closed.
+                If curClientID <> 0 Then
+                    mText.Append("<tr>")
+                    mText.Append("<td align=""left"" colspan=""")
+                    mText.Append(colSpan.ToString)
+                    mText.Append(""" height=""22"">")
+                    mText.Append(System.Net.WebUtility.HtmlEncode(curClient))
+                    mText.Append(":&nbsp;&nbsp;")
+                    mText.Append(clientRowCount.ToString)
+                    mText.Append(" change")
+                    mText.Append(IIf(clientRowCount = 1, "", "s"))
+                    mText.Append("</td>")
+                    mText.Append("</tr>")
+                End If
                 mText.Append("</td></tr></table>")
                 mText.Append("</table>")
                 mText.Append(vbCrLf)
