@@ -197,11 +197,12 @@ Public Class PELRAVELCustomReportDataGenerator
             Dim FYStartDate As Date = New Date(year, mFYMonth, 1, 0, 0, 0)
             ' FYStartDate falls on day 1 at midnight and mPostingEnd at 23:59:59, so the move back
             ' a year happens only when the fiscal start month lies after the posting end month.
-            ' year keeps the posting end's calendar year either way, and that is the value the
-            ' projected budget call below receives.
+            ' year then follows the fiscal start's year, and that is the value the projected
+            ' budget call below receives.
             If FYStartDate >= mPostingEnd Then
                 FYStartDate = FYStartDate.AddYears(-1)
             End If
+            year = FYStartDate.Year
             FYStartDate.AddMinutes(-1)
             mPostingStart = FYStartDate
 
