@@ -453,12 +453,13 @@ System.Reflection.MethodInfo.GetCurrentMethod(),
 
                     '1 blank line
                     sb.Append("<tr><td>&nbsp;</td></tr>")
-                    ' Each row overwrites the flag, so only the last row in "total" decides the
-                    ' heading. With no rows, the heading is "Unit".
+                    ' The first row in "total" without a unit number makes the heading "Lot". With
+                    ' no rows, the heading is "Unit".
                     Dim blnHasLots As Boolean = False
                     For Each dr As DataRow In mDS.Tables("total").Rows
                         If xNullFunctions.sNull(dr.Item("UnitNumber"), 0, True) = "" Then
                             blnHasLots = True
+                            Exit For
                         Else
                             blnHasLots = False
                         End If
