@@ -491,7 +491,7 @@ Public Class RentRollReportCC : Inherits CommonClasses.ReportBase
                   If bIsDateColumn Then
                     HTML.Append("<td class=""")
                     HTML.Append(lColumnType.ToString)
-                    HTML.Append(""" text-align=""")
+                    HTML.Append(""" align=""")
                     HTML.Append(sTextAlign)
                     HTML.Append("""><div style=""text-align: center;"">")
                     HTML.Append(col.GetColumnValue(drow, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank))
@@ -500,7 +500,7 @@ Public Class RentRollReportCC : Inherits CommonClasses.ReportBase
                   Else
                     HTML.Append("<td class=""")
                     HTML.Append(lColumnType.ToString)
-                    HTML.Append(""" text-align=""")
+                    HTML.Append(""" align=""")
                     HTML.Append(sTextAlign)
                     HTML.Append(""">")
                     HTML.Append(col.GetColumnValue(drow, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank))
