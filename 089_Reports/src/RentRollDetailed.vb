@@ -507,7 +507,7 @@ Public Class RentRollDetailed
                                         hb.Append("</td>")
                                         hb.Append(vbCrLf)
                                     ElseIf isDate Then
-                                        hb.Append("<td class=""" & colType.ToString & """ text-align=""" & align & """>")
+                                        hb.Append("<td class=""" & colType.ToString & """ align=""" & align & """>")
 
                                         hb.Append("<div style=""text-align: center;"">")
                                         hb.Append(HomeownerCol.GetColumnValue(dr, Me.mURD.PriorOwnerField, ColumnTypes.Blank))
@@ -516,7 +516,7 @@ Public Class RentRollDetailed
                                         hb.Append("</td>")
                                         hb.Append(vbCrLf)
                                     Else
-                                        hb.Append("<td class=""" & colType.ToString & """ text-align=""" & align & """>")
+                                        hb.Append("<td class=""" & colType.ToString & """ align=""" & align & """>")
 
                                         hb.Append(HomeownerCol.GetColumnValue(dr, Me.mURD.PriorOwnerField, ColumnTypes.Blank))
                                         hb.Append("</td>")
