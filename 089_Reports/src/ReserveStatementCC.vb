@@ -345,7 +345,7 @@ Public Class ReserveStatementCC
     Private Function GetAddress(ByVal dr As DataRow) As String
         Dim sAdd As String = ""
         If xNullFunctions.sNull(dr("Address1")) <> "" Then sAdd &= xNullFunctions.sNull(dr("Address1"))
-        If xNullFunctions.sNull(dr("Address1")) <> "" Then sAdd &= IIf(sAdd = "", "", " ") & xNullFunctions.sNull(dr("Address1"))
+        If xNullFunctions.sNull(dr("Address2")) <> "" Then sAdd &= IIf(sAdd = "", "", " ") & xNullFunctions.sNull(dr("Address2"))
         Return sAdd
     End Function
 
