@@ -694,8 +694,8 @@ Public Class RentRollReportCC : Inherits CommonClasses.ReportBase
           HTML.Append("</tr>")
         Next
         HTML.Append("<tr><td>&nbsp;</td></tr>")
-        HTML.Append("<tr>")
-        HTML.Append("</td></tr></table>")
+        HTML.Append("</table>")
+        HTML.Append("</td></tr>")
         HTML.Append("</table>")
         HTML.Append(vbCrLf)
 
