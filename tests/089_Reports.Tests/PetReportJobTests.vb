@@ -18,4 +18,14 @@ Public Class PetReportJobTests
         Assert.Contains("Rex", html)
         Assert.Contains("Tom", html)
     End Sub
+
+    ' One client's pets: the report ends with that client's count line.
+    <Fact>
+    Public Sub PetReport_EndsWithTheLastClientsCount()
+        Dim report As New Reports.PetReport(ReportRun.Cp(), 1, "Pet Report")
+        Dim html = ReportRun.Html(report, ReportRun.Table("Pets", Cols,
+            {1, "Oak Hills", "Ann Lee", "12", "12 Oak Ln", "OH-1", "Dog", "Rex", "Lab", "Large", "L-1", ""},
+            {1, "Oak Hills", "Bo Chan", "14", "14 Oak Ln", "OH-2", "Cat", "Tom", "Tabby", "Small", "L-2", ""}))
+        Assert.Contains("Oak Hills:&nbsp;&nbsp;2 changes</td>", html)
+    End Sub
 End Class
