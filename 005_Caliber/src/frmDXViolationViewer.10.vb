@@ -110,7 +110,7 @@ Partial Public Class frmDXViolationViewer
             If bPics Then
                 Dim maxHeight As Decimal = 100 ' pixels
                 Dim ds As New DataSet
-                ' Any failure in the query, download or image handling ends the loop quietly.
+                ' Any failure in the query, download or image handling ends the loop and is logged.
                 ' Images already appended stay in the HTML and are counted in numPics.
                 Try
                     SQL = ("SELECT PicRecID, PicRecType, RefType, RefID, [FileName], Author, [Version] FROM PicsAndRecs WHERE IsDeleted = 0 AND PicRecType = 0 AND RefType = " & Type & " AND RefID = " & xNullFunctions.iNull(ProblemID, 1, True) & " ORDER BY DateCreated")
@@ -125,9 +125,6 @@ Partial Public Class frmDXViolationViewer
                         If BLOB IsNot Nothing Then
                             ms.Write(BLOB, 0, BLOB.Length)
                             bm = New System.Drawing.Bitmap(ms)
-                            ms.Close()
-                            ms.Dispose()
-                            ms = Nothing
                             GCwrap.Collect()
 
                             Dim imgHeight As Decimal
@@ -157,9 +154,15 @@ Partial Public Class frmDXViolationViewer
                             ' GetThumbnailImage requires an abort delegate. ThumbnailCallback
                             ' always returns False, so thumbnail creation is never aborted.
                             Dim myCallBack As Image.GetThumbnailImageAbort = New Image.GetThumbnailImageAbort(AddressOf Me.ThumbnailCallback)
-                            bm_reduced.GetThumbnailImage(CInt(imgWidth), CInt(imgHeight), myCallBack, IntPtr.Zero).Save(Globals.gUserSettingsPath & "PicRecs\" & xNullFunctions.iNull(row("PicRecID"), 0, True) & ".jpg", ImageFormat.Jpeg)
+                            Using thumb As Image = bm_reduced.GetThumbnailImage(CInt(imgWidth), CInt(imgHeight), myCallBack, IntPtr.Zero)
+                                thumb.Save(Globals.gUserSettingsPath & "PicRecs\" & xNullFunctions.iNull(row("PicRecID"), 0, True) & ".jpg", ImageFormat.Jpeg)
+                            End Using
+                            bm_reduced.Dispose()
                             bm.Dispose()
                             bm = Nothing
+                            ms.Close()
+                            ms.Dispose()
+                            ms = Nothing
                             GCwrap.Collect()
                             sb.Append("&nbsp;&nbsp;<img src=""file:///")
                             sb.Append(Globals.gUserSettingsPath.Replace("\", "/"))
@@ -180,6 +183,7 @@ Partial Public Class frmDXViolationViewer
                     Next
                 Catch ex As Exception
                     msg = ex.Message
+                    LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
                 End Try
             End If
             numPics = p
