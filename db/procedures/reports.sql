@@ -3446,16 +3446,29 @@ LANGUAGE sql STABLE AS $$
   FROM Vendors v WHERE NOT v.IsDeleted AND coalesce(v.ACHActive, false) ORDER BY v.VendorName
 $$;
 
--- TimeTrackingReport: "TT_GetTimeTrackingReport" (StartDate, EndDate) -> the time entries of the period by client and worker.
+-- TimeTrackingReport: "TT_GetTimeTrackingReport" (StartDate, EndDate) -> two tables, as the report reads them: each client's
+-- total time in the period, then the time entries of the period by client and worker. Each is handed over as a cursor (the
+-- stand-in reads a procedure's several result sets so). (Its first form returned the entries alone: dropped, as a return
+-- type can't be replaced.)
+DROP FUNCTION IF EXISTS TT_GetTimeTrackingReport(timestamp, timestamp);
 CREATE OR REPLACE FUNCTION TT_GetTimeTrackingReport(p_StartDate timestamp, p_EndDate timestamp)
-RETURNS TABLE (TimeID integer, ClientID integer, ClientName varchar, EntryDate timestamp, WorkUserName varchar, Description varchar, TimeSpent numeric)
-LANGUAGE sql STABLE AS $$
-  SELECT t.TimeID, t.ClientID, c.ClientName::varchar, t.EntryDate,
-         (SELECT trim(concat_ws(' ', e.FirstName, e.LastName)) FROM Employees e WHERE e.EmployeeID = t.WorkUserID)::varchar,
-         t.Description::varchar, t.TimeSpan::numeric
-  FROM TimeEntries t LEFT JOIN Clients c ON c.ClientID = t.ClientID
-  WHERE NOT coalesce(t.IsDeleted, false) AND t.EntryDate BETWEEN $1 AND $2 ORDER BY c.ClientName, t.EntryDate
-$$;
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'tt_gettimetrackingreport_clients') THEN EXECUTE 'CLOSE tt_gettimetrackingreport_clients'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'tt_gettimetrackingreport_entries') THEN EXECUTE 'CLOSE tt_gettimetrackingreport_entries'; END IF;
+  EXECUTE 'DECLARE tt_gettimetrackingreport_clients CURSOR WITH HOLD FOR
+    SELECT t.ClientID, c.ClientName::varchar AS ClientName, sum(t.TimeSpan)::numeric AS TimeSpent
+    FROM TimeEntries t LEFT JOIN Clients c ON c.ClientID = t.ClientID
+    WHERE NOT coalesce(t.IsDeleted, false) AND t.EntryDate BETWEEN $1 AND $2 GROUP BY t.ClientID, c.ClientName ORDER BY c.ClientName' USING $1, $2;
+  EXECUTE 'DECLARE tt_gettimetrackingreport_entries CURSOR WITH HOLD FOR
+    SELECT t.TimeID, t.ClientID, c.ClientName::varchar AS ClientName, t.EntryDate,
+           (SELECT trim(concat_ws('' '', e.FirstName, e.LastName)) FROM Employees e WHERE e.EmployeeID = t.WorkUserID)::varchar AS WorkUserName,
+           t.Description::varchar AS Description, t.TimeSpan::numeric AS TimeSpent
+    FROM TimeEntries t LEFT JOIN Clients c ON c.ClientID = t.ClientID
+    WHERE NOT coalesce(t.IsDeleted, false) AND t.EntryDate BETWEEN $1 AND $2 ORDER BY c.ClientName, t.EntryDate' USING $1, $2;
+  RETURN NEXT 'tt_gettimetrackingreport_clients';
+  RETURN NEXT 'tt_gettimetrackingreport_entries';
+END $$;
 
 -- VacantClosings: "EXEC [GetVacantClosingsReportData] <Start>, <End>" -> the homes whose vacancy changed in the period.
 CREATE OR REPLACE FUNCTION GetVacantClosingsReportData(p_StartDate timestamp, p_EndDate timestamp)
