@@ -286,6 +286,7 @@ Public Class APAgingReport
                                 decTotalTotal += decTotal
 
                                 sb.Append("<tr>")
+                                ct = UserReportDefinition.ColumnTypes.Blank
                                 For Each Col As UserReportDefinition.URDCol In mURD.URDColumns1
                                     If Col.Include Then
                                         If Col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
