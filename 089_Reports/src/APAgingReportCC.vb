@@ -249,6 +249,7 @@ Public Class APAgingReportCC
                             d90day = d90day + d90dayIn
                             dTotal = dTotal + dTotalIn
                             sb.Append("<tr>")
+                            sType2 = UserReportDefinition.ColumnTypes.Blank
                             For Each urdc As UserReportDefinition.URDCol In mURD.URDColumns1
                                 If urdc.Include Then
                                     If urdc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
