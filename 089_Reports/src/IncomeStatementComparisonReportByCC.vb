@@ -420,11 +420,11 @@ Public Class IncomeStatementComparisonReportByCC
 
                 'NOW GET THE CHILDREN'S UNUSED YTD AND PRIOR YTD ROWS
                 For Each drT2 As DataRow In mDSBalances.Tables("Balances").Select("ParentID = " & xNullFunctions.iNull(dr("AccountID"), 0, True))
-                    ' Children's YTD rows not yet marked Used are added to currBalanceT and
+                    ' Children's YTD rows not yet marked Used are added to YTDTotBalance and
                     ' marked. Each such row also adds one to totCount, so the parent is shown.
                     Dim drTempBudgetBalanceYTD As DataRow() = mDSBalances.Tables("YTDBalances").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(drT2!AccountID, 0, True))
                     For Each dr2 As DataRow In drTempBudgetBalanceYTD
-                        currBalanceT += xNullFunctions.decNull(dr2!Balance, 0, True, Nothing)
+                        YTDTotBalance += xNullFunctions.decNull(dr2!Balance, 0, True, Nothing)
                         totCount = totCount + xNullFunctions.iNull(dr2!TransactionCount, 0, True)
                         dr2!Used = 1
                         totCount = totCount + 1
@@ -663,9 +663,9 @@ Public Class IncomeStatementComparisonReportByCC
             'NOW GET THE BUDGET
             Dim drTempAnnualBudget As DataRow() = mDSBalances.Tables("AnnualBudget").Select("AccountID = " & xNullFunctions.iNull(raObj.AccountID, 1, True))
             For Each dr2 As DataRow In drTempAnnualBudget
-                ' Assignment, not a sum: with several budget rows for the account, only the
-                ' last one's amount remains.
-                raObj.AnnualBudget = CDec(xNullFunctions.decNull(dr2("BudgetedAmount"), 0, True, Nothing))
+                ' Summed: with several budget rows for the account, every row's amount is
+                ' included.
+                raObj.AnnualBudget += CDec(xNullFunctions.decNull(dr2("BudgetedAmount"), 0, True, Nothing))
             Next dr2
 
             Return raObj
