@@ -262,10 +262,9 @@ Public Class IncomeStatementComparisonCombinedReport
                         budgetedBal += xNullFunctions.decNull(rowchild2("Balance"))
                         transactionCount += xNullFunctions.iNull(rowchild2("TransactionCount"))
                         rowchild2("Used") = 1
-                        ' This matches the parent's AccountID, not the child's. The Used flag
-                        ' ensures the parent's prior year-to-date rows are counted once, either
-                        ' here or in the parent lookup further down.
-                        Dim rowsInCurrentYTDSelect3 As DataRow() = mDSBalances.Tables("PRIORYTDBalances").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(rowInCurrentYTD1("AccountID")))
+                        ' The child's prior year-to-date rows are added to the parent's and
+                        ' marked Used, so they are counted once.
+                        Dim rowsInCurrentYTDSelect3 As DataRow() = mDSBalances.Tables("PRIORYTDBalances").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(rowchild2("AccountID")))
                         Dim rowInCurrentYTD3 As DataRow
                         For Each rowInCurrentYTD3 In rowsInCurrentYTDSelect3
                             YTDBudgetedBal += xNullFunctions.decNull(rowInCurrentYTD3("Balance"))
@@ -547,9 +546,8 @@ Public Class IncomeStatementComparisonCombinedReport
 
             For Each rowChild In dtChildren
 
-                ' This is an assignment, not a sum. With several budget rows for one AccountID,
-                ' the last row returned by Select is kept. Used is not consulted here.
-                iReportAccount.AnnualBudget = xNullFunctions.decNull(rowChild("BudgetedAmount"))
+                ' Every budget row of the AccountID is summed. Used is not consulted here.
+                iReportAccount.AnnualBudget += xNullFunctions.decNull(rowChild("BudgetedAmount"))
 
             Next
 
