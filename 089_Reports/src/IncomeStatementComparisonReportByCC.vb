@@ -373,10 +373,9 @@ Public Class IncomeStatementComparisonReportByCC
                         totCount = totCount + xNullFunctions.iNull(dr23!TransactionCount, 0, True)
                         dr23!Used = 1
                         'LETS FIND THE PRIOR COLUMN
-                        Dim dr25 As DataRow() = mDSBalances.Tables("PRIORYTDBalances").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(dr2!AccountID, 0, True))
-                        ' The prior-YTD rows matched here belong to the parent account (dr2).
-                        ' Marking them Used keeps the later parent prior-YTD lookup from
-                        ' adding them again.
+                        Dim dr25 As DataRow() = mDSBalances.Tables("PRIORYTDBalances").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(dr23!AccountID, 0, True))
+                        ' The prior-YTD rows matched here belong to the child account (dr23).
+                        ' Marking them Used keeps them from being added again.
                         For Each dr24 As DataRow In dr25
                             PriorYearTotal += xNullFunctions.decNull(dr24!Balance, 0, True, Nothing)
                             totCount = totCount + xNullFunctions.iNull(dr24!TransactionCount, 0, True)
@@ -498,6 +497,8 @@ Public Class IncomeStatementComparisonReportByCC
             Dim drOtherYTD() As DataRow = mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
 
             For Each drYTD As DataRow In drOtherYTD
+                If Not IsDBNull(drYTD("Used")) Then Continue For
+                drYTD("Used") = 1
                 ' In this pass totBalance is the YTD balance plus the direct children's YTD
                 ' balances. It goes to YTDTotal, and the period total is left unset.
                 totBalance = CDec(xNullFunctions.decNull(drYTD("Balance"), 0, True, Nothing))
@@ -509,9 +510,10 @@ Public Class IncomeStatementComparisonReportByCC
                 Dim PriorYearTotal As Decimal = 0
 
                 'CHILDREN ARE UNUSED COLUMNS
-                For Each drT2 As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(drYTD("AccountID"), 0, True))
+                For Each drT2 As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(drYTD("AccountID"), 0, True))
                     totBalance = totBalance + xNullFunctions.decNull(drT2("Balance"), 0, True, Nothing)
                     totCount = totCount + xNullFunctions.iNull(drT2("TransactionCount"), 0, True)
+                    drT2("Used") = 1
                 Next drT2
 
 
