@@ -522,6 +522,8 @@ Public Class IncomeStatementComparisonReport
       arAccounts = mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
 
       For Each rowAccount As DataRow In arAccounts
+        If Not IsDBNull(rowAccount("Used")) Then Continue For
+        rowAccount("Used") = 1
 
         'get ytd balance
         Dim YTDtotBalance As Decimal = xNullFunctions.decNull(rowAccount("Balance"), 0, True, Nothing)
@@ -534,7 +536,7 @@ Public Class IncomeStatementComparisonReport
         Dim PriorBudget As Decimal = 0
 
         'if this item has children
-        Dim rowChildrenAccounts() As DataRow = mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(rowAccount("AccountID"), 0, True))
+        Dim rowChildrenAccounts() As DataRow = mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(rowAccount("AccountID"), 0, True))
 
         For Each rowChild As DataRow In rowChildrenAccounts
           'get ytd balance
@@ -542,6 +544,8 @@ Public Class IncomeStatementComparisonReport
 
           'get transaction count
           iTransCount = iTransCount + xNullFunctions.iNull(rowChild("TransactionCount"), 0, True)
+
+          rowChild("Used") = 1
         Next
 
         Dim arBudgetRows As DataRow() = mDSBalances.Tables("AnnualBudget").Select("AccountID = " & xNullFunctions.iNull(rowAccount("AccountID"), 0, True))
