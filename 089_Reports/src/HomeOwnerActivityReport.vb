@@ -702,9 +702,10 @@ Public Class HomeownerActivityReport
             End If
 
          Catch ex As Exception
-            ' Errors while building the HTML are reported only through erMsg with the full
-            ' exception text. The method still returns True, so callers must check erMsg.
+            ' Errors while building the HTML are reported through erMsg with the full
+            ' exception text, and the method returns False.
             erMsg = ex.ToString()
+            Return False
          End Try
          Return True
       Catch ex As Exception
