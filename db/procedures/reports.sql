@@ -1182,6 +1182,7 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- Income statements and budget comparisons: each account's activity in a range, with its category's order (SortOrder).
+DROP FUNCTION IF EXISTS LoadReportingAccountBalancesByRange(integer, timestamp, timestamp);
 CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRange(p_clientid integer, p_start timestamp, p_end timestamp)
 RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
                DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
@@ -1193,6 +1194,7 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- The same for one cost center.
+DROP FUNCTION IF EXISTS LoadReportingAccountBalancesByRangeCC(integer, timestamp, timestamp, integer);
 CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRangeCC(p_clientid integer, p_start timestamp, p_end timestamp, p_cc integer)
 RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
                DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
@@ -1205,6 +1207,7 @@ $$;
 
 -- IncomeStatement, IncomeStatementTrendByPeriodCC: each account's activity in a range by cost center
 -- (one cost center when given).
+DROP FUNCTION IF EXISTS LoadReportingCCAccountBalancesByRange(integer, timestamp, timestamp, integer);
 CREATE OR REPLACE FUNCTION LoadReportingCCAccountBalancesByRange(p_clientid integer, p_start timestamp, p_end timestamp, p_cc integer DEFAULT 0)
 RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
                DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
