@@ -2741,7 +2741,7 @@ LANGUAGE sql STABLE AS $$
          rpt_activity_type(t.Amount, t.ReversalID), t.Amount
   FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
   WHERE ua.ClientID = $1 AND NOT t.IsDeleted AND t.PostingDate BETWEEN $2 AND $3
-    AND (coalesce($4, 0) = 0 OR t.TAcctID = $4) AND (coalesce($5, 0) = 0 OR t.CostCenterID = $5)
+    AND (coalesce($4, 0) = 0 OR t.TAcctID = $4) AND (coalesce($5, 0) = 0 OR t.CCID = $5)
 $$;
 
 -- Each account of the client: its balance before the period, the period's charges, payments and adjustments (payments and
@@ -2753,7 +2753,7 @@ LANGUAGE sql STABLE AS $$
   WITH prior AS (
     SELECT t.UnitAccountID, sum(t.Amount) AS Amt FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
     WHERE ua.ClientID = $1 AND NOT t.IsDeleted AND t.PostingDate < $2
-      AND (coalesce($4, 0) = 0 OR t.TAcctID = $4) AND (coalesce($5, 0) = 0 OR t.CostCenterID = $5) GROUP BY t.UnitAccountID),
+      AND (coalesce($4, 0) = 0 OR t.TAcctID = $4) AND (coalesce($5, 0) = 0 OR t.CCID = $5) GROUP BY t.UnitAccountID),
   act AS (
     SELECT d.UnitAccountID, sum(d.Amount) FILTER (WHERE d.Type = 0) AS Ch, -sum(d.Amount) FILTER (WHERE d.Type = 1) AS Pm,
            -sum(d.Amount) FILTER (WHERE d.Type = 2) AS ChA, sum(d.Amount) FILTER (WHERE d.Type = 3) AS PmA
