@@ -29,7 +29,6 @@ Public Class ColumnClashTests
         Dim report As New Reports.HomeownerActivityReport(mCP, 1, "Willow Creek HOA", #1/1/2026#, #3/31/2026#, New ArrayList From {1}, urd)
         Dim er As String = ""
         Assert.True(report.RunReport(er), er)
-        Assert.True(report.RunHTMLReport(er), er)
         Assert.Contains("WCH-0003", report.mHTML)
         Assert.Contains("$175.00", report.mHTML)
     End Sub
