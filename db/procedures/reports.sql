@@ -1206,7 +1206,7 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- IncomeStatement, IncomeStatementTrendByPeriodCC: each account's activity in a range by cost center
--- (one cost center when given).
+-- (one cost center; 0, the "Other" or "NONE" cost center, the entries without one), with its category's order (SortOrder).
 DROP FUNCTION IF EXISTS LoadReportingCCAccountBalancesByRange(integer, timestamp, timestamp, integer);
 CREATE OR REPLACE FUNCTION LoadReportingCCAccountBalancesByRange(p_clientid integer, p_start timestamp, p_end timestamp, p_cc integer DEFAULT 0)
 RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
@@ -1216,7 +1216,7 @@ RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, Accou
                EndingBalance numeric(19,4), TransactionCount integer, SortOrder integer)
 LANGUAGE sql STABLE AS $$
   SELECT b.*, COALESCE((SELECT ac.DisplayOrder FROM AccountCategories ac WHERE ac.AcctCategoryID = b.AcctCategoryID), 0)
-  FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, true) b WHERE b.TransactionCount > 0;
+  FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, true) b WHERE b.TransactionCount > 0 AND b.CostCenterID = COALESCE(p_cc, 0);
 $$;
 
 -- GLTrialBalanceReport: each account's balance at the range start, since the fiscal year start up to
