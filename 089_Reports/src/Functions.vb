@@ -62,7 +62,7 @@ Public Module Functions
                          & IIf(rcs.Bold, "font-weight:bold;", "") & vbCrLf _
                          & IIf(rcs.Italic, "font-style:italic;", "") & vbCrLf _
                          & IIf(rcs.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                         & IIf(rcs.Overline, IIf(rcs.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                         & rcs.OverlineStyle & vbCrLf _
                          & IIf(rcs.TextAlignment.Trim.ToLower = "column default", "",
                                "text-align:" & rcs.TextAlignment & ";") & vbCrLf _
                          & "cellpadding:0;cellspacing:0;}" & vbCrLf & vbCrLf
@@ -90,7 +90,7 @@ Public Module Functions
                           & IIf(rcs.Bold, "font-weight:bold;", "") & vbCrLf _
                           & IIf(rcs.Italic, "font-style:italic;", "") & vbCrLf _
                           & IIf(rcs.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                          & IIf(rcs.Overline, IIf(rcs.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                          & rcs.OverlineStyle & vbCrLf _
                           & IIf(rcs.TextAlignment.Trim.ToLower = "column default", "",
                                 "text-align:" & rcs.TextAlignment & ";") & vbCrLf
                 ' A groove with only the bottom width set draws a single 2px rule under each
@@ -147,7 +147,7 @@ Public Module Functions
                         & IIf(rcs.Bold, "font-weight:bold;", "") & vbCrLf _
                         & IIf(rcs.Italic, "font-style:italic;", "") & vbCrLf _
                         & IIf(rcs.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                        & IIf(rcs.Overline, IIf(rcs.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                        & rcs.OverlineStyle & vbCrLf _
                         & IIf(rcs.TextAlignment.Trim.ToLower = "column default", "text-align:left;",
                               "text-align:" & rcs.TextAlignment & ";") & vbCrLf _
                         & "mso-number-format:\@;" & vbCrLf _
@@ -161,7 +161,7 @@ Public Module Functions
                               & IIf(rcs.Bold, "font-weight:bold;", "") & vbCrLf _
                               & IIf(rcs.Italic, "font-style:italic;", "") & vbCrLf _
                               & IIf(rcs.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                              & IIf(rcs.Overline, IIf(rcs.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                              & rcs.OverlineStyle & vbCrLf _
                               & IIf(rcs.TextAlignment.Trim.ToLower = "column default", "text-align:right;",
                                     "text-align:" & rcs.TextAlignment & ";") & vbCrLf _
                               & "cellpadding:0;cellspacing:0;}" & vbCrLf & vbCrLf
@@ -208,7 +208,7 @@ Public Module Functions
                          & IIf(rcs.Bold, "font-weight:bold;", "") & vbCrLf _
                          & IIf(rcs.Italic, "font-style:italic;", "") & vbCrLf _
                          & IIf(rcs.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                         & IIf(rcs.Overline, IIf(rcs.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                         & rcs.OverlineStyle & vbCrLf _
                          & "mso-number-format:\@;" & vbCrLf _
                          & IIf(rcs.TextAlignment.Trim.ToLower = "column default", "",
                                "text-align:" & rcs.TextAlignment & ";") & vbCrLf
@@ -233,7 +233,7 @@ Public Module Functions
                            & IIf(rcs.Bold, "font-weight:bold;", "") & vbCrLf _
                            & IIf(rcs.Italic, "font-style:italic;", "") & vbCrLf _
                            & IIf(rcs.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                           & IIf(rcs.Overline, IIf(rcs.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                           & rcs.OverlineStyle & vbCrLf _
                            & IIf(rcs.TextAlignment.Trim.ToLower = "column default", "",
                                  "text-align:" & rcs.TextAlignment & ";") & vbCrLf
                 sTotalNB &= "cellpadding:0;cellspacing:0;}" & vbCrLf & vbCrLf
@@ -244,7 +244,7 @@ Public Module Functions
                                & IIf(rcs.Bold, "font-weight:bold;", "") & vbCrLf _
                                & IIf(rcs.Italic, "font-style:italic;", "") & vbCrLf _
                                & IIf(rcs.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                               & IIf(rcs.Overline, IIf(rcs.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                               & rcs.OverlineStyle & vbCrLf _
                                & IIf(rcs.TextAlignment.Trim.ToLower = "column default", "text-align:right;",
                                      "text-align:" & rcs.TextAlignment & ";") & vbCrLf
                 If bWithBorders Then
@@ -264,7 +264,7 @@ Public Module Functions
                                  & IIf(rcs.Bold, "font-weight:bold;", "") & vbCrLf _
                                  & IIf(rcs.Italic, "font-style:italic;", "") & vbCrLf _
                                  & IIf(rcs.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                                 & IIf(rcs.Overline, IIf(rcs.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                                 & rcs.OverlineStyle & vbCrLf _
                                  & IIf(rcs.TextAlignment.Trim.ToLower = "column default", "text-align:right;",
                                        "text-align:" & rcs.TextAlignment & ";") & vbCrLf
                 sAmountTotalNB &= "cellpadding:0;cellspacing:0;}" & vbCrLf & vbCrLf
@@ -345,7 +345,7 @@ Public Module Functions
                              & IIf(reportcolumnsettingth.Bold, "font-weight:bold;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Italic, "font-style:italic;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                             & IIf(reportcolumnsettingth.Overline, IIf(reportcolumnsettingth.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                             & reportcolumnsettingth.OverlineStyle & vbCrLf _
                              & IIf(reportcolumnsettingth.TextAlignment.Trim.ToLower = "column default", "",
                                    "text-align:" & reportcolumnsettingth.TextAlignment & ";") & vbCrLf _
                              & "cellpadding:0;cellspacing:0;" & vbCrLf
@@ -388,7 +388,7 @@ Public Module Functions
                              & IIf(reportcolumnsettingth.Bold, "font-weight:bold;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Italic, "font-style:italic;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                             & IIf(reportcolumnsettingth.Overline, IIf(reportcolumnsettingth.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                             & reportcolumnsettingth.OverlineStyle & vbCrLf _
                              & IIf(reportcolumnsettingth.TextAlignment.Trim.ToLower = "column default", "text-align:left;",
                                    "text-align:" & reportcolumnsettingth.TextAlignment & ";") & vbCrLf _
                              & "mso-number-format:\@;" & vbCrLf _
@@ -403,7 +403,7 @@ Public Module Functions
                              & IIf(reportcolumnsettingth.Bold, "font-weight:bold;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Italic, "font-style:italic;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                             & IIf(reportcolumnsettingth.Overline, IIf(reportcolumnsettingth.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                             & reportcolumnsettingth.OverlineStyle & vbCrLf _
                              & IIf(reportcolumnsettingth.TextAlignment.Trim.ToLower = "column default", "text-align:right;",
                                    "text-align:" & reportcolumnsettingth.TextAlignment & ";") & vbCrLf _
                              & "cellpadding:0;cellspacing:0;}" & vbCrLf & vbCrLf
@@ -441,7 +441,7 @@ Public Module Functions
                              & IIf(reportcolumnsettingth.Bold, "font-weight:bold;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Italic, "font-style:italic;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                             & IIf(reportcolumnsettingth.Overline, IIf(reportcolumnsettingth.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                             & reportcolumnsettingth.OverlineStyle & vbCrLf _
                              & IIf(reportcolumnsettingth.TextAlignment.Trim.ToLower = "column default", "text-align:right;",
                                    "text-align:" & reportcolumnsettingth.TextAlignment & ";") & vbCrLf _
                              & "cellpadding:0;cellspacing:0;" & vbCrLf
@@ -464,7 +464,7 @@ Public Module Functions
                              & IIf(reportcolumnsettingth.Bold, "font-weight:bold;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Italic, "font-style:italic;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                             & IIf(reportcolumnsettingth.Overline, IIf(reportcolumnsettingth.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                             & reportcolumnsettingth.OverlineStyle & vbCrLf _
                              & IIf(reportcolumnsettingth.TextAlignment.Trim.ToLower = "column default", "text-align:left;",
                                    "text-align:" & reportcolumnsettingth.TextAlignment & ";") & vbCrLf _
                              & "cellpadding:0;cellspacing:0;}" & vbCrLf & vbCrLf
@@ -476,7 +476,7 @@ Public Module Functions
                              & IIf(reportcolumnsettingth.Bold, "font-weight:bold;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Italic, "font-style:italic;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                             & IIf(reportcolumnsettingth.Overline, IIf(reportcolumnsettingth.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                             & reportcolumnsettingth.OverlineStyle & vbCrLf _
                              & IIf(reportcolumnsettingth.TextAlignment.Trim.ToLower = "column default", "text-align:right;",
                                    "text-align:" & reportcolumnsettingth.TextAlignment & ";") & vbCrLf _
                              & "cellpadding:0;cellspacing:0;" & vbCrLf
@@ -498,7 +498,7 @@ Public Module Functions
                              & IIf(reportcolumnsettingth.Bold, "font-weight:bold;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Italic, "font-style:italic;", "") & vbCrLf _
                              & IIf(reportcolumnsettingth.Underline1, "text-decoration:underline;", "") & vbCrLf _
-                             & IIf(reportcolumnsettingth.Overline, IIf(reportcolumnsettingth.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), "") & vbCrLf _
+                             & reportcolumnsettingth.OverlineStyle & vbCrLf _
                              & IIf(reportcolumnsettingth.TextAlignment.Trim.ToLower = "column default", "text-align:right;",
                                    "text-align:" & reportcolumnsettingth.TextAlignment & ";") & vbCrLf _
                              & "cellpadding:0;cellspacing:0;}" & vbCrLf & vbCrLf

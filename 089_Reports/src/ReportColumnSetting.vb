@@ -128,6 +128,16 @@ Public Class ReportColumnSetting
             mOverline = value
         End Set
     End Property
+    ''' <summary>
+    ''' The overline declaration, "" without Overline. With Underline1 too it names both, as it
+    ''' follows the underline declaration and a later text-decoration replaces an earlier one.
+    ''' </summary>
+    Public ReadOnly Property OverlineStyle As String
+        Get
+            If Not Overline Then Return ""
+            Return If(Underline1, "text-decoration:underline overline;", "text-decoration:overline;")
+        End Get
+    End Property
     Public Property TextAlignment As String
         Get
             Return mTextAlign

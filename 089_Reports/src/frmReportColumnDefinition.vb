@@ -67,7 +67,7 @@ Public Class frmReportColumnDefinition
         ' Both flags write text-decoration; when both are set the later declaration names both,
         ' so the preview shows underline and overline.
         sb.Append(IIf(mCurSection.Underline1, "text-decoration:underline;", ""))
-        sb.Append(IIf(mCurSection.Overline, IIf(mCurSection.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), ""))
+        sb.Append(mCurSection.OverlineStyle)
         sb.Append("text-align:")
         sb.Append(mCurSection.TextAlignment)
         sb.Append(";")

@@ -79,7 +79,7 @@ Public Class frmReportCustomOptions
             sb.Append(IIf(mCurSection.Bold, "font-weight:bold;", ""))
             sb.Append(IIf(mCurSection.Italic, "font-style:italic;", ""))
             sb.Append(IIf(mCurSection.Underline1, "text-decoration:underline;", ""))
-            sb.Append(IIf(mCurSection.Overline, IIf(mCurSection.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), ""))
+            sb.Append(mCurSection.OverlineStyle)
             sb.Append("text-align:")
             sb.Append(mCurSection.TextAlignment)
             sb.Append(";")
