@@ -171,9 +171,8 @@ Public Class WorkFlowAction
                         BuildParam.BuildParam(OleDb.OleDbType.Integer, mGLTransactionID, "@GLTransactionID"),
                         BuildParam.BuildParam(OleDb.OleDbType.Integer, mLineItemID, "@LineItemID"),
                         BuildParam.BuildParam(OleDb.OleDbType.Integer, SharedObjects.Globals.gUsr.RefID, "@UserID"),
-                        BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@NewID")
+                        BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@NewID", ParameterDirection.Output)
                     }.ToArray(GetType(OleDb.OleDbParameter))
-        myParams(myParams.Length - 1).Direction = ParameterDirection.Output
         Return myParams
     End Function
 

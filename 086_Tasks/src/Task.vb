@@ -734,26 +734,18 @@ Public Class Task
                     ' is recreated.
                     If Not mIsDeleted Then
                         ' A list that was never loaded is read before the delete above, so earlier
-                        ' links are written back. Without a list only the current user is linked.
-                        If mLinkedEmployeeIDs IsNot Nothing Then
-                            ' The saving user is always added to the list, so it keeps that ID
-                            ' after the save.
-                            If Not mLinkedEmployeeIDs.Contains(gUsr.RefID) Then
-                                mLinkedEmployeeIDs.Add(gUsr.RefID)
-                            End If
+                        ' links are written back. The saving user is always added to the list, so it
+                        ' keeps that ID after the save.
+                        If Not mLinkedEmployeeIDs.Contains(gUsr.RefID) Then
+                            mLinkedEmployeeIDs.Add(gUsr.RefID)
+                        End If
 
-                            For Each iID In mLinkedEmployeeIDs
-                                sSQL = "EXEC [CreateTaskEmployeeLink] " & iNull(mTaskID, 1) & ", " & iNull(iID, 1)
-                                If Not objData.ExecuteSQL(sSQL, erMsg) Then
-                                    Return False
-                                End If
-                            Next
-                        Else
-                            sSQL = "EXEC [CreateTaskEmployeeLink] " & iNull(mTaskID, 1) & ", " & iNull(gUsr.RefID, 1)
+                        For Each iID In mLinkedEmployeeIDs
+                            sSQL = "EXEC [CreateTaskEmployeeLink] " & iNull(mTaskID, 1) & ", " & iNull(iID, 1)
                             If Not objData.ExecuteSQL(sSQL, erMsg) Then
                                 Return False
                             End If
-                        End If
+                        Next
                     End If
                 End If
             Catch ex As Exception

@@ -85,11 +85,7 @@ Partial Public Class frmTaskViewer
 			Do While minutes Mod 15 <> 0
 				minutes += 1
 			Loop
-			' DateTime rejects minute 60, so a full hour is reset to 0 and the hour is advanced.
-			If minutes = 60 Then
-				minutes = 0
-				h += 1
-			End If
+			' A full hour (minute 60) is carried into the next hour by AddMinutes.
 			' A match needs PosTime to carry this same 1 January 2000 date, because the full date
 			' is compared, not just the time.
 			Dim ts As Date = New DateTime(2000, 1, 1).AddHours(h).AddMinutes(minutes)
