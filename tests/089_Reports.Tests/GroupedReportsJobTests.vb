@@ -32,13 +32,16 @@ Public Class GroupedReportsJobTests
     End Function
 
     ' Client lists by county and by manager (the group column comes as "Manager:  ", trimmed): each association
-    ' under its manager's heading (the county is not set on the sample book's associations).
+    ' under its manager's heading, in rows that leave the manager's column out (the county is not set on the
+    ' sample book's associations).
     <Fact>
     Public Sub ClientLists_GroupTheAssociationsByCountyAndManager()
         Dim prms() As OleDbParameter = {New OleDbParameter("@UserID", OleDbType.Integer) With {.Value = 1}}
         Dim byManager = Run(New Reports.DataGridReportGrouped(mCP, "LoadAllClientsByManager", prms, "Client List by Manager", "Manager", "Manager:  ", "", Nothing, True, True, 0, True, 0))
         Assert.Matches("<b>Maria Lopez</b>[\s\S]*Willow Creek HOA", byManager)
         Assert.Matches("<b>Daniel Kim</b>[\s\S]*Harbor View Rentals", byManager)
+        Assert.Contains(">County</th>", byManager)
+        Assert.DoesNotContain(">Manager</th>", byManager)
         Dim byCounty = Run(New Reports.DataGridReportGrouped(mCP, "LoadAllClientsByCounty", prms, "Client List by County", "County", "County:  ", "", Nothing, True, True, 0, True, 0))
         Assert.Contains("&lt;none specified&gt;", byCounty)
         Assert.Contains("Willow Creek HOA", byCounty)

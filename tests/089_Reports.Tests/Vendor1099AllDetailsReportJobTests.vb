@@ -1,6 +1,3 @@
-Imports System.Globalization
-Imports System.Reflection
-Imports System.Threading
 Imports Xunit
 
 ' The complete vendor activity (1099 all details) reports over rows as their two procedures return
@@ -10,13 +7,10 @@ Public Class Vendor1099AllDetailsReportJobTests
     Const ForwardCols = "ClientID,VendorID,LegalName,ClientName,CompanyName,EIN,PostingDate,Vendor1099Amount"
 
     Private Shared Function Run(report As CommonClasses.ReportBase, details As Object()(), forwards As Object()()) As String
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
         Dim ds As New DataSet
         AddTable(ds, "VendorDetails", DetailCols, details)
         AddTable(ds, "BalanceForwards", ForwardCols, forwards)
-        report.GetType().GetField("mDS", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(report, ds)
-        Dim er As String = ""
-        Assert.True(report.RunHTMLReport(er), er)
+        ReportRun.Html(report, ds)
         ' Both reports write their page to a file as they go (AddHTML).
         Return IO.File.ReadAllText(report.LocalFilePath).Replace(vbCr, "").Replace(vbLf, "")
     End Function
