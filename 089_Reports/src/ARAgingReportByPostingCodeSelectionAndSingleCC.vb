@@ -362,15 +362,12 @@ Public Class ARAgingReportByPostingCodeSelectionAndSingleCC
                                             ' The walk moves left past Blank and hidden columns. If
                                             ' none other lies to the left, totLct falls back to
                                             ' ARAgingTransactionAccount.
-                                            Try
-                                                Dim ij As Integer = 2
-                                                While totLct = UserReportDefinition.ColumnTypes.Blank AndAlso mURD.URDColumns1.IndexOf(urdC) - ij >= 0
-                                                    lc = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - ij), UserReportDefinition.URDCol)
-                                                    totLct = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-                                                    ij += 1
-                                                End While
-                                            Catch ex As Exception
-                                            End Try
+                                            Dim ij As Integer = 2
+                                            While totLct = UserReportDefinition.ColumnTypes.Blank AndAlso mURD.URDColumns1.IndexOf(urdC) - ij >= 0
+                                                lc = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - ij), UserReportDefinition.URDCol)
+                                                totLct = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
+                                                ij += 1
+                                            End While
                                             If totLct = UserReportDefinition.ColumnTypes.Blank Then totLct = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
                                         End If
                                         totalFound = True

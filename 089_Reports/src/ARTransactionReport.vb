@@ -480,9 +480,6 @@ Public Class ARTransactionReport
                             If Not GetPCName(CInt(dTable.TableName), sName, erMsg) Then Return False
                             HTML.Append("<tr><td align=""left""><b><u>" & WebUtility.HtmlEncode(sName) & "</u></b></td></tr>")
                             HTML.Append(vbCrLf)
-                            ' The list is reset at the start of this method and then appended
-                            ' to.
-                            If mSubTotals Is Nothing Then mSubTotals = New ArrayList()
                             Dim subTotal As Decimal = 0
                             For Each dr As DataRow In dTable.Rows
 
@@ -694,9 +691,6 @@ Public Class ARTransactionReport
                             End If
                             html.Append("<tr><td align=""left""><b><u>" & WebUtility.HtmlEncode(sName) & "</u></b></td></tr>")
                             html.Append(vbCrLf)
-                            ' The list is reset at the start of this method and then appended
-                            ' to.
-                            If mSubTotals Is Nothing Then mSubTotals = New ArrayList()
                             Dim subTotal As Decimal = 0
                             For Each rw As DataRow In dr
                                 html.Append("<tr>")

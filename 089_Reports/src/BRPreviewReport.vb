@@ -124,14 +124,6 @@ Public Class BRPreviewReport
                 ' label span 5 columns.
                 Dim iHeadersCount As Integer = 6
 
-                Select Case mBR.CalcType
-                    Case -2
-                        iHeadersCount += 0
-                    Case -1, 0
-                    Case Else
-                        iHeadersCount += 0
-                End Select
-
                 sHTML.Append("<tr><td class=""header"" colspan=""" & iHeadersCount.ToString & """>" & System.Net.WebUtility.HtmlEncode(MyBase.ClientName) & "</td></tr>")
                 sHTML.Append("<tr><td class=""header"" colspan=""" & iHeadersCount.ToString & """>" & System.Net.WebUtility.HtmlEncode(MyBase.ReportTitle) & "</td></tr>")
                 ' ToShortDateString follows the current thread culture, so the date layout depends

@@ -251,7 +251,6 @@ Public Class BankStatementsReport
                         End If
                     Else
                         If errMsg <> "" Then
-                            filePath = ""
                             If mDisplayMessages Then MsgBox(errMsg, MsgBoxStyle.Exclamation, "Bank Statement Error")
                         End If
                     End If

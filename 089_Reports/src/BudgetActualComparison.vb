@@ -515,18 +515,17 @@ Public Class BudgetActualComparison
 
 
 						' All rows in this loop share one AccountType because of the Select
-						' filter, so this branch runs only on the first row of each type. Setting
-						' bCheckSubtotals to False there, as for every other row, lets the next
-						' category change write the subtotal of the category this row is counted in.
+						' filter, so this branch runs only on the first row of each type.
 						If LastAcntType <> sNull(dr!AccountType, 0, True) Then
 							CurrSubtotal = 0
 							PriorSubtotal = 0
 							YTDSubtotal = 0
 							LastAcntType = sNull(dr!AccountType, 0, True)
-							bCheckSubtotals = False
-						Else
-							bCheckSubtotals = False
 						End If
+						' Setting bCheckSubtotals to False on every row, the first of a type too,
+						' lets the next category change write the subtotal of the category this
+						' row is counted in.
+						bCheckSubtotals = False
 						sbHTML.Append("<tr>")
 						sbHTML.Append(vbCrLf)
 						sbHTML.Append("<td>&nbsp;</td>")

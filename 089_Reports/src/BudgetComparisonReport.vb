@@ -129,9 +129,7 @@ Partial Public Class BudgetComparisonReport
                 If iYear = mPostingStart.Year Then
                     If mPostingStart.Month > mFYMonth Then
                         fm = mPostingStart.Month - mFYMonth
-                    ElseIf mPostingStart.Month < mFYMonth Then
-                        fm = 0
-                    ElseIf mPostingStart.Month = mFYMonth Then
+                    Else
                         fm = 0
                     End If
                 Else

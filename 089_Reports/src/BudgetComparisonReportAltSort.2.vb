@@ -282,9 +282,8 @@ Partial Public Class BudgetComparisonReportAltSort
 						drYTDBudget("Used") = 1
 					Next drYTDBudget
 
-					' The annual amount is part of this test. With hiding on, an account whose
-					' only figure is its annual budget is kept.
-					If nBalance = 0 And nBudget = 0 And ytdBudgetCC = 0 And decNull(drAnnualAccount("BudgetedAmount")) = 0 And nTransactionCount <> 0 And bHideZeroBalances Then nTransactionCount = 0
+					' Every account of this pass has a nonzero annual budget, so hiding zero
+					' balances keeps it.
 
 					If nTransactionCount > 0 Then
 

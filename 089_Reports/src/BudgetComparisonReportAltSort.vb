@@ -139,9 +139,7 @@ Partial Public Class BudgetComparisonReportAltSort
             If iFYYear = mPostingStart.Year Then
                 If mPostingStart.Month > mFYMonth Then
                     f = mPostingStart.Month - mFYMonth
-                ElseIf mPostingStart.Month < mFYMonth Then
-                    f = 0
-                ElseIf mPostingStart.Month = mFYMonth Then
+                Else
                     f = 0
                 End If
             Else

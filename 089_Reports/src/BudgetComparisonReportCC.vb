@@ -173,9 +173,7 @@ Partial Public Class BudgetComparisonReportCC
                 If BudgetPostDate = mPostingStart.Year Then
                     If mPostingStart.Month > mFYMonth Then
                         ccBudgetStartMo2 = mPostingStart.Month - mFYMonth
-                    ElseIf mPostingStart.Month < mFYMonth Then
-                        ccBudgetStartMo2 = 0
-                    ElseIf mPostingStart.Month = mFYMonth Then
+                    Else
                         ccBudgetStartMo2 = 0
                     End If
                 Else

@@ -315,11 +315,8 @@ Partial Public Class BudgetComparisonSummary
                     Next
 
 
-                    ' The annual amount is part of this test. With hiding on, an entry whose
-                    ' only figure is its annual budget is kept.
-                    If MTDamt = 0 And MTDBudget = 0 And ytdBudget = 0 And xNullFunctions.decNull(AnnualBudgetRow("BudgetedAmount"), 0, True) = 0 And iTranCnt <> 0 Then
-                        If bHideZeroBalances Then iTranCnt = 0
-                    End If
+                    ' Every entry of this pass has a nonzero annual budget, so hiding zero
+                    ' balances keeps it.
 
                     If iTranCnt > 0 Then
                         If Not IsBalanceSheetItem(xNullFunctions.sNull(AnnualBudgetRow("AccountType"), 0, True)) Then

@@ -132,9 +132,7 @@ Partial Public Class BudgetComparisonSummary
             If iCurrentFYYear = mPostingStart.Year Then
                 If mPostingStart.Month > mFYMonth Then
                     iRet = mPostingStart.Month - mFYMonth
-                ElseIf mPostingStart.Month < mFYMonth Then
-                    iRet = 0
-                ElseIf mPostingStart.Month = mFYMonth Then
+                Else
                     iRet = 0
                 End If
             Else

@@ -68,10 +68,6 @@ Public Class BudgetComparisonTwelveMonths
     Private Function GenerateData(ByRef erMsg As String) As Boolean
         mDSBalances = New DataSet()
         Dim sql As String = ""
-        sql = "SELECT [FYStartMonth] FROM [Clients] WHERE [ClientID] = " & xNullFunctions.iNull(mClientID, 1,)
-        ' The fiscal start month given to the constructor is replaced here by the client's stored
-        ' value, and every range built below uses the stored value.
-        If Not Globals.DT.SelectScalarInteger(sql, mFYMonth, erMsg) Then Return False
         Dim iPriorYear As Integer = mPostingEnd.Year
         Dim iPostingMonth As Int32 = mPostingEnd.Month
         ' A fiscal year that starts in a later month than the report's end month began in the

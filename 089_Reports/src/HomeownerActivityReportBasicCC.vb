@@ -601,9 +601,8 @@ Public Class HomeownerActivityReportBasicCC
 									ctColType = colGUI.ColumnType
 								End If
 								strData = colGUI.GetColumnValue(drCurrent, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank)
-								' A Nothing value is treated the same as an empty one and gets
-								' a placeholder, so every column still gets a visible cell.
-								If strData Is Nothing Then strData = ""
+								' A Nothing value equals "" here and gets a placeholder, so
+								' every column still gets a visible cell.
 								If strData = "" Then
 									strData = "&nbsp;" ' because the renderer will get rid of the cell for blank data
 								Else

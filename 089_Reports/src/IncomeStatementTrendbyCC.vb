@@ -635,21 +635,7 @@ Public Class IncomeStatementTrendbyCC
                         dtReportRows.Columns.Item(dtReportRows.Columns.IndexOf(listReportColumns(Columnindex))).SetOrdinal(Columnindex)
                     Next Columnindex
 
-                    Dim HTML As New StringBuilder("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
-                    HTML.Append("<html xmlns=""http://www.w3.org/1999/xhtml"">")
-                    '**************************************************************************************
-                    HTML.Append("<head><title>")
-                    HTML.Append(ReportTitle)
-                    HTML.Append("</title>")
-                    '***************************
-                    '** The styles for the reports
-                    '***************************
-                    HTML.Append("<script language=""javascript"" type=""text/javascript""> ")
-                    '************************
-
-                    ''**************************************************************
-                    HTML.Append("</script></head><body>")
-                    Dim iBodyStart As Integer = HTML.Length
+                    Dim HTML As New StringBuilder()
 
 
                     HTML.Append(Functions.BuildStyleSection(mURD, True, 0))
@@ -783,9 +769,7 @@ Public Class IncomeStatementTrendbyCC
                     HTML.Append("</td></tr></table>")
                     HTML.Append("</td></tr></table>")
                     HTML.Append(vbNewLine)
-                    Dim iBodyEnd As Integer = HTML.Length
-                    HTML.Append("</body></html>")
-                    mHTML &= HTML.ToString(iBodyStart, iBodyEnd - iBodyStart)
+                    mHTML &= HTML.ToString
                     Return True
 
                 Catch ex As Exception

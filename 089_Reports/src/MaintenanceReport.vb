@@ -927,15 +927,6 @@ Public Class MaintenanceReport
                     b = New System.Drawing.Bitmap(bmp)
 
                     b.Save(AlmeVo.Globals.gUserSettingsPath & "PicRecs\" & xNullFunctions.iNull(dr("PicRecID"), 0, True) & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
-
-                    ' Free the bitmap memory
-                    bmp.Dispose()
-                    bmp = Nothing
-                    b.Dispose()
-                    b = Nothing
-                    objStream.Close()
-                    objStream.Dispose()
-                    objStream = Nothing
                     Finally
                         If b IsNot Nothing Then b.Dispose()
                         If bmp IsNot Nothing Then bmp.Dispose()

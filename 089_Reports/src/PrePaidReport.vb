@@ -411,8 +411,6 @@ Public Class PrePaidReport
                     If sNull(row("UnitNumber")) = "" Then
                         bShowLot = True
                         Exit For
-                    Else
-                        bShowLot = False
                     End If
                 Next
 

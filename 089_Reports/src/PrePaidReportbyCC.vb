@@ -507,8 +507,6 @@ Public Class PrePaidReportbyCC
                     If xNullFunctions.sNull(drLo("UnitNumber")) = "" Then
                         UseLots = True
                         Exit For
-                    Else
-                        UseLots = False
                     End If
                 Next
                 sb.Append("<th align=""left"">")

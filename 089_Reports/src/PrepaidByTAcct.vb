@@ -460,8 +460,6 @@ System.Reflection.MethodInfo.GetCurrentMethod(),
                         If xNullFunctions.sNull(dr.Item("UnitNumber"), 0, True) = "" Then
                             blnHasLots = True
                             Exit For
-                        Else
-                            blnHasLots = False
                         End If
                     Next
 

@@ -305,11 +305,7 @@ Public Class SignInSheet
                                 Exit For
                             End If
                         Next
-                        If Not bMatched Then ar.Add(ou2)
-                    Next
-
-                    For Each ou2 As SignInSheetItem In ar2
-                        If Not ar.Contains(ou2) Then arSignInItems.Remove(ou2)
+                        If bMatched Then arSignInItems.Remove(ou2) Else ar.Add(ou2)
                     Next
 
                 End If
