@@ -83,23 +83,24 @@ Public Class frmReportColumnDefinition
         wbPreview.DocumentText = sb.ToString
     End Sub
     Private Sub SomethingChanged()
-        ' Any exception, such as no font or alignment being selected, ends the update silently;
-        ' fields already assigned keep their new values and no preview is drawn.
+        ' With no font or alignment selected, the stored value is kept. Any exception ends the
+        ' update with a message; fields already assigned keep their new values and no preview is drawn.
         Try
             ' LoadCurrentSettings sets bLoading, so the change events raised while it fills the
             ' editors do not copy half-loaded values back into mCurSection.
             If bLoading Then Exit Sub
             If mCurSection IsNot Nothing Then
-                mCurSection.FontName = cmbFonts.SelectedItem.ToString
+                If cmbFonts.SelectedItem IsNot Nothing Then mCurSection.FontName = cmbFonts.SelectedItem.ToString
                 mCurSection.FontSize = CInt(nudFontSize.Value)
                 mCurSection.Bold = chkBold.Checked
                 mCurSection.Italic = chkItalic.Checked
                 mCurSection.Underline1 = chkUnderline.Checked
                 mCurSection.Overline = chkOverline.Checked
-                mCurSection.TextAlignment = cmbAlign.SelectedItem.ToString
+                If cmbAlign.SelectedItem IsNot Nothing Then mCurSection.TextAlignment = cmbAlign.SelectedItem.ToString
             End If
             PreviewSettings()
         Catch ex As Exception
+            MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
     Private Sub EnableForm(ByVal bEnabled As Boolean)
