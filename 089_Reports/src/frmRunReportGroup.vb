@@ -70,7 +70,6 @@ Public Class frmRunReportGroup
         Dim ds As New DataSet
         If Not DT.SelectFill(sSQL, "RG", ds, sError) Then
             MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
-            Return
         Else
             For Each dRow As DataRow In ds.Tables("RG").Rows
                 Dim RG = New ReportGroup(0)
@@ -114,9 +113,12 @@ Public Class frmRunReportGroup
             Dim ao As Common_Objects.Client
 
             Try
-                ' Reloading drops all ticks. Every row comes back ticked, while bChecked keeps its
-                ' last value.
+                ' Reloading drops all ticks. Every row comes back ticked, so bChecked and the
+                ' header are reset to match.
                 dgMain.Rows.Clear()
+                bChecked = True
+                dgMain.Columns(0).ToolTipText = "Uncheck All"
+                dgMain.Columns(0).HeaderText = "£"
                 For Each ao In arClients
                     ' Inactive clients are never listed.
                     If ao.IsActive Then
