@@ -37,7 +37,9 @@ Partial Public Class Data
                     If TestConnection(conn, True) = True Then
 
                         Dim sqlDal As New SQLData(ConnectionString)
-                        sqlDal.ExecuteXMLSPScalarObject(spName, params, scal, eMsg)
+                        If sqlDal.ExecuteXMLSPScalarObject(spName, params, scal, eMsg) = False Then
+                            Return False
+                        End If
 
                     ElseIf mSettings.ConnectionType = Enums.ConnectionTypes.DirectOrWeb Then
                         tryWS = True
@@ -52,10 +54,13 @@ Partial Public Class Data
                     If TestBinaryConnection() Then
                         Dim dsp = ConvertParametersToDS(params)
                         Dim scalObj As Object = Nothing
-                        bc.ExecuteSPXMLScalarObject(gUsr.WSUsrJson(), spName, dsp, scalObj, eMsg)
+                        Dim success = bc.ExecuteSPXMLScalarObject(gUsr.WSUsrJson(), spName, dsp, scalObj, eMsg)
                         gUsr.BinaryToken = bc.BinaryToken
+                        If success = False Then
+                            Return False
+                        End If
                         scal = New System.Xml.XmlDocument()
-                        scal.LoadXml(scalObj.ToString())
+                        If scalObj IsNot Nothing Then scal.LoadXml(scalObj.ToString())
                     Else
                         _logger.ForContext("Data Access Exception", MethodBase.GetCurrentMethod.Name).Error("Binary service connection unavailable ({BinaryServer}:{BinaryServerPort})",
                                                                                                                         mSettings.BinaryServer, mSettings.BinaryServerPort)
@@ -82,7 +87,7 @@ Partial Public Class Data
                         success = True
                     End If
                     scal = New System.Xml.XmlDocument()
-                    scal.LoadXml(scalObj.ToString())
+                    If success AndAlso scalObj IsNot Nothing Then scal.LoadXml(scalObj.ToString())
                     Try
                         RaiseEvent GotConnectionType(CurrentConnectionTypes.WebService)
                     Catch ex As Exception
@@ -142,7 +147,9 @@ Partial Public Class Data
                     If TestConnection(conn, True) = True Then
 
                         Dim sqlDal As New SQLData(Me.ConnectionString)
-                        sqlDal.ExecuteQueryWithTableInput(dt, paramname, spName, tablename, userid, ds, eMsg)
+                        If sqlDal.ExecuteQueryWithTableInput(dt, paramname, spName, tablename, userid, ds, eMsg) = False Then
+                            Return False
+                        End If
 
                     ElseIf mSettings.ConnectionType = Enums.ConnectionTypes.DirectOrWeb Then
                         tryWS = True
@@ -331,6 +338,8 @@ Partial Public Class Data
                 oOleDbParameter.Value = oRow("Value")
             ElseIf oDataTable.Columns.Contains("ParameterValue") AndAlso Not IsDBNull(oRow("ParameterValue")) Then
                 oOleDbParameter.Value = oRow("ParameterValue")
+            ElseIf oDataTable.Columns.Contains("Value") OrElse oDataTable.Columns.Contains("ParameterValue") Then
+                oOleDbParameter.Value = DBNull.Value
             Else
                 Throw New Exception("Can't find parameter value or value")
             End If
