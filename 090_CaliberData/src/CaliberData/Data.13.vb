@@ -108,9 +108,14 @@ Namespace CaliberData
                                 .ForContext("Data Access Exception", Reflection.MethodBase.GetCurrentMethod().Name) _
                                 .Error(ex, SQL)
                             ' Any failure while reading hands the request over to the web service.
+                            listServerFiles.Clear()
+                            success = False
+                            eMsg = "Unable to get update files from the server"
                             tryWS = True
                         End Try
                     End If
+                    If sAdapter IsNot Nothing Then sAdapter.Dispose()
+                    If sqlConn IsNot Nothing Then sqlConn.Dispose()
                 End If
 
                 ' Dont allow failover in Direct Connection app
