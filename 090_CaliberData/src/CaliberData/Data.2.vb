@@ -87,7 +87,7 @@ Partial Public Class Data : Implements IDisposable
 
 						' The first backslash followed by name.ext is taken. "bin\Caliber.exe"
 						' gives "Caliber.exe", and a path with no backslash is compared whole.
-						Dim regResults As Match = System.Text.RegularExpressions.Regex.Match(fileName, "\\(?<FileName>\w+\.\w+)", RegexOptions.IgnoreCase)
+						Dim regResults As Match = System.Text.RegularExpressions.Regex.Match(fileName, "\\(?<FileName>\w+(?:\.\w+)+)", RegexOptions.IgnoreCase)
 						If regResults.Groups("FileName").Value = "" Then
 							fileName = curFilePath(i).ToString
 						Else
