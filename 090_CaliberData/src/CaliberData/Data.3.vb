@@ -378,6 +378,7 @@ Partial Public Class Data
                         GCwrap.Collect()
                         Return True
                     Catch ex As Exception
+                        eMsg = ex.Message
                         If Not sqlT Is Nothing Then
                             sqlT.Rollback()
                             sqlT.Dispose()
@@ -389,6 +390,9 @@ Partial Public Class Data
                             End If
                         End If
                         Return False
+                    Finally
+                        sqlC.Dispose()
+                        sqlConn.Dispose()
                     End Try
 
                 Else
