@@ -400,8 +400,10 @@ Partial Public Class Data
                     oCon = New OleDbConnection(ConnectionString)
                     oQry = New OleDbDataAdapter("", oCon)
                     If TestConnection(oCon, False) Then
+                        Dim tableCount As Integer
 
                         Try
+                            tableCount = ds.Tables.Count
                             oQry.SelectCommand.CommandTimeout = 800
                             oQry.SelectCommand.CommandText = SQL
                             oQry.SelectCommand.CommandType = CommandType.Text
@@ -429,6 +431,11 @@ Partial Public Class Data
                             ' only a failed connection.
                             If mSettings.ConnectionType = ConnectionTypes.DatabaseThenWebservice Then
                                 isWebservice = True
+                                ' Tables created by the failed Fill are removed so the web service
+                                ' results can be added under the same names.
+                                While ds.Tables.Count > tableCount
+                                    ds.Tables.RemoveAt(ds.Tables.Count - 1)
+                                End While
                             Else
                                 erMsg = "Direct connection failed for the following reason:  " & ex.Message
                                 Return False
