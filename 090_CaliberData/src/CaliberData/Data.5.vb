@@ -39,6 +39,7 @@ Partial Public Class Data
 
                     Dim myConnection As New OleDbConnection(ConnectionString)
                     Dim myCommand As New OleDbCommand("", myConnection)
+                    Try
                     ' On onlyDirect a failed open returns False with a message. On directThenWeb
                     ' it drops to the web service instead.
                     If TestConnection(myConnection, True) Then
@@ -82,6 +83,9 @@ Partial Public Class Data
                         End If
 
                     End If
+                    Finally
+                        If myConnection IsNot Nothing Then myConnection.Dispose()
+                    End Try
                 End If
 
                 If mSettings.ConnectionType = ConnectionTypes.onlyBinary Or mSettings.ConnectionType = ConnectionTypes.binaryThenWeb Then
@@ -208,6 +212,7 @@ tryTheWebService:
 
                     Dim myConnection As New OleDbConnection(ConnectionString)
                     Dim myCommand As New OleDbCommand("", myConnection)
+                    Try
                     If TestConnection(myConnection, True) Then
 
                         myCommand.CommandTimeout = 800
@@ -254,6 +259,9 @@ tryTheWebService:
                             Return False
                         End If
                     End If
+                    Finally
+                        If myConnection IsNot Nothing Then myConnection.Dispose()
+                    End Try
                 End If
 
                 If mSettings.ConnectionType = ConnectionTypes.onlyBinary Or mSettings.ConnectionType = ConnectionTypes.binaryThenWeb Then
@@ -343,6 +351,7 @@ tryTheWebService:
 
                     Dim myConnection As New OleDbConnection(ConnectionString)
                     Dim myCommand As New OleDbCommand("", myConnection)
+                    Try
                     If TestConnection(myConnection, True) Then
 
                         myCommand.CommandTimeout = 800
@@ -378,6 +387,9 @@ tryTheWebService:
                             Return False
                         End If
                     End If
+                    Finally
+                        If myConnection IsNot Nothing Then myConnection.Dispose()
+                    End Try
                 End If
 
 
