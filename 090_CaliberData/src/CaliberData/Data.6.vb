@@ -42,6 +42,7 @@ Partial Public Class Data
                     Dim cn As OleDbConnection = New OleDbConnection(ConnectionString)
                     Dim cm As OleDbCommand = New OleDbCommand("", cn)
 
+                    Try
                     If TestConnection(cn, True) Then
                         ' ADO.NET counts this in seconds, so a slow query may block for up to 800
                         ' seconds.
@@ -93,6 +94,10 @@ Partial Public Class Data
                         erMsg = "Direct connection failed for the following reason:  Unable to open connection."
                         Return False
                     End If
+                    Finally
+                        If cm IsNot Nothing Then cm.Dispose()
+                        If cn IsNot Nothing Then cn.Dispose()
+                    End Try
                 End If
                 ' Remote settings go through bc, and a success is reported as WebService, not
                 ' Direct.
@@ -136,6 +141,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = Enums.ConnectionTypes.RemoteFallback Then
                             bDirectLogic = True
                         Else
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
