@@ -27,6 +27,7 @@ Partial Public Class Data : Implements IDisposable
 					Try
 						Dim cn As New OleDbConnection(ConnectionString)
 						Dim cmd As New OleDbCommand("", cn)
+						Using cnGuard As OleDbConnection = cn, cmdGuard As OleDbCommand = cmd
 
 						If TestConnection(cn, True) Then
 							'set the timeout to 800 seconds 
@@ -54,6 +55,7 @@ Partial Public Class Data : Implements IDisposable
 								Return False
 							End If
 						End If
+						End Using
 					Catch ex As Exception
 						_logger.ForContext("Data Access Exception", MethodInfo.GetCurrentMethod().Name).Error(ex, sql)
 						If mSettings.ConnectionType = Enums.ConnectionTypes.DirectServiceBackup Then
@@ -113,6 +115,7 @@ Partial Public Class Data : Implements IDisposable
 					If ((mSettings.ConnectionType = Enums.ConnectionTypes.DirectOnly) Or (mSettings.ConnectionType = Enums.ConnectionTypes.DirectServiceBackup)) Then
 						Dim cn As New OleDbConnection(ConnectionString)
 						Dim cmd As New OleDbCommand("", cn)
+						Using cnGuard As OleDbConnection = cn, cmdGuard As OleDbCommand = cmd
 						If TestConnection(cn, True) Then
 							'set the timeout to 800 seconds 
 
@@ -166,6 +169,7 @@ Partial Public Class Data : Implements IDisposable
 								Return False
 							End If
 						End If
+						End Using
 					End If
 
 					If ((mSettings.ConnectionType = Enums.ConnectionTypes.BinaryOnly) Or (mSettings.ConnectionType = Enums.ConnectionTypes.BinaryServiceBackup)) Then
@@ -229,6 +233,7 @@ Partial Public Class Data : Implements IDisposable
 					If ((mSettings.ConnectionType = Enums.ConnectionTypes.DirectOnly) Or (mSettings.ConnectionType = Enums.ConnectionTypes.DirectServiceBackup)) Then
 						Dim cn As New OleDbConnection(ConnectionString)
 						Dim cmd As New OleDbCommand("", cn)
+						Using cnGuard As OleDbConnection = cn, cmdGuard As OleDbCommand = cmd
 						If TestConnection(cn, True) Then
 							'set the timeout to 800 seconds 
 							cmd.CommandTimeout = 800
@@ -255,6 +260,7 @@ Partial Public Class Data : Implements IDisposable
 								Return False
 							End If
 						End If
+						End Using
 					End If
 
 					If ((mSettings.ConnectionType = Enums.ConnectionTypes.BinaryOnly) Or (mSettings.ConnectionType = Enums.ConnectionTypes.BinaryServiceBackup)) Then
@@ -309,6 +315,7 @@ Partial Public Class Data : Implements IDisposable
 					If ((mSettings.ConnectionType = Enums.ConnectionTypes.DirectOnly) Or (mSettings.ConnectionType = Enums.ConnectionTypes.DirectServiceBackup)) Then
 						Dim cn As New OleDbConnection(ConnectionString)
 						Dim cmd As New OleDbCommand("", cn)
+						Using cnGuard As OleDbConnection = cn, cmdGuard As OleDbCommand = cmd
 
 						If TestConnection(cn, True) Then
 							'set the timeout to 800 seconds 
@@ -336,6 +343,7 @@ Partial Public Class Data : Implements IDisposable
 								Return False
 							End If
 						End If
+						End Using
 					End If
 
 					If ((mSettings.ConnectionType = Enums.ConnectionTypes.BinaryOnly) Or (mSettings.ConnectionType = Enums.ConnectionTypes.BinaryServiceBackup)) Then
