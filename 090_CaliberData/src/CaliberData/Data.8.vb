@@ -29,7 +29,7 @@ Namespace CaliberData
             LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Data.StoredProcedure", New Object() {spName, params, eMsg}, False)
 
             Dim bFallBack As Boolean
-            Dim oConn As OleDbConnection
+            Dim oConn As OleDbConnection = Nothing
             Dim oComm As OleDbCommand
             Dim oDataSet As DataSet
             Dim oretval As Object
@@ -135,6 +135,10 @@ Namespace CaliberData
                     _logger.ForContext("Data Access Exception", MethodBase.GetCurrentMethod.Name).Error(ex, spName)
                     eMsg = "General Exception: " & ex.Message
                     Return False
+                Finally
+                    If oConn IsNot Nothing AndAlso oConn.State = ConnectionState.Open Then
+                        oConn.Close()
+                    End If
                 End Try
 
                 ' Reached only when ConnectionType matches none of the branches above; nothing is
@@ -217,6 +221,13 @@ Namespace CaliberData
                                     Dim q As OleDbParameter = oParams.FirstOrDefault(Function(p1) p1.ParameterName = p.ParameterName)
                                     q.Value = p.Value
                                 Next
+                            End If
+                        Else
+                            If mSettings.ConnectionType = ConnectionTypes.DirectWithFallbackToWS Then
+                                bFallback = True
+                            Else
+                                sErrMsg = "Direct connection failed for the following reason:  Unable to open connection."
+                                Return False
                             End If
                         End If
                     ElseIf Me.mSettings.ConnectionType = ConnectionTypes.Binary Or Me.mSettings.ConnectionType = ConnectionTypes.BinaryWithFallbackToWS Then
