@@ -55,7 +55,12 @@ Partial Public Class Data
                         objCm.Parameters.AddRange(params)
                         da.SelectCommand.CommandTimeout = 800   ' Raised from 600 secs to 800 secs to accommodate the load on aggregate reports
                         da.SelectCommand = objCm
-                        da.Fill(ds, tName)
+                        Try
+                            da.Fill(ds, tName)
+                        Catch
+                            objCn.Dispose()
+                            Throw
+                        End Try
                         ' The connection is closed only if it is still open. A closed connection
                         ' at this point is not an error.
                         If objCn.State = ConnectionState.Open Then objCn.Close()
@@ -172,7 +177,12 @@ Partial Public Class Data
                         objCm.CommandType = CommandType.StoredProcedure
                         da.SelectCommand.CommandTimeout = 800   ' Raised from 600 secs to 800 secs to accommodate the load on aggregate reports
                         da.SelectCommand = objCm
-                        da.Fill(ds, tName)
+                        Try
+                            da.Fill(ds, tName)
+                        Catch
+                            objCn.Dispose()
+                            Throw
+                        End Try
                         If objCn.State = ConnectionState.Open Then objCn.Close()
                         objCn = Nothing
                         da = Nothing
@@ -273,7 +283,12 @@ Partial Public Class Data
                         End If
                         ' ExecuteScalar gives Nothing when no row comes back. iNull is given 0 as
                         ' its fallback for that case.
-                        scal = iNull(objCm.ExecuteScalar, 0, True)
+                        Try
+                            scal = iNull(objCm.ExecuteScalar, 0, True)
+                        Catch
+                            objCn.Dispose()
+                            Throw
+                        End Try
                         If objCn.State = ConnectionState.Open Then objCn.Close()
                         objCn = Nothing
                         objCm = Nothing
@@ -370,7 +385,12 @@ Partial Public Class Data
                         If params IsNot Nothing Then
                             objCm.Parameters.AddRange(params)
                         End If
-                        scal = objCm.ExecuteScalar
+                        Try
+                            scal = objCm.ExecuteScalar
+                        Catch
+                            objCn.Dispose()
+                            Throw
+                        End Try
                         If objCn.State = ConnectionState.Open Then objCn.Close()
                         objCn = Nothing
                         objCm = Nothing
@@ -426,12 +446,12 @@ Partial Public Class Data
                         Dim dsr As New DataSet()
                         If ws.ExecuteSPFill(gUsr.WSUsrBin, spName, dsp, "RET", dsr, eMsg) Then
                             rtn = True
-                            ' Every row is walked, so the first column of the last row wins. With
-                            ' one row this matches the binary route, which reads only row 0. With
+                            ' The first column of the first row is taken, as on the binary route,
+                            ' which reads only row 0. With
                             ' no rows, scal keeps the value the caller passed in.
-                            For Each dr As DataRow In dsr.Tables(0).Rows
-                                scal = dr(0)
-                            Next
+                            If dsr.Tables(0).Rows.Count > 0 Then
+                                scal = dsr.Tables(0).Rows(0)(0)
+                            End If
                         Else
                             rtn = False
                         End If
