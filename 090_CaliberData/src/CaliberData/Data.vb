@@ -58,6 +58,8 @@ Namespace CaliberData
                     ElseIf mSettings.ConnectionType = ConnectionTypes.DirectOrWebService Then
                         If TestWebServiceConnection() Then
                             mCurrentConnectionType = CurrentConnectionTypes.WebService
+                        Else
+                            mCurrentConnectionType = CurrentConnectionTypes.NoConnection
                         End If
                     Else
                         mCurrentConnectionType = CurrentConnectionTypes.NoConnection
@@ -65,7 +67,7 @@ Namespace CaliberData
                 ElseIf mSettings.ConnectionType = ConnectionTypes.BinaryService Or mSettings.ConnectionType = ConnectionTypes.BinaryServiceOrWebService Then
                     If TestBinaryServiceConnection() Then
                         mCurrentConnectionType = CurrentConnectionTypes.BinaryService
-                    ElseIf TestWebServiceConnection() Then
+                    ElseIf mSettings.ConnectionType = ConnectionTypes.BinaryServiceOrWebService AndAlso TestWebServiceConnection() Then
                         mCurrentConnectionType = CurrentConnectionTypes.WebService
                     Else
                         mCurrentConnectionType = CurrentConnectionTypes.NoConnection
@@ -311,7 +313,7 @@ Namespace CaliberData
                     Dim errstr As String = ""
                     If Not (ExecuteSP("LoadSettingValue", spParams, errstr)) Then
                         MsgBox(errstr, MsgBoxStyle.Exclamation, "Save Error")
-                        Return False
+                        Return ""
                     End If
                     mCompanyName = sNull(spParams(1).Value, 0, True)
                 End If
@@ -418,6 +420,7 @@ Namespace CaliberData
                     Dim Display As New frmNetworkCredentials(mSettings.UserNetworkCredentials)
                     If Display.ShowDialog = Windows.Forms.DialogResult.OK Then
                         mSettings.UserNetworkCredentials = Display.CreatedCredentials
+                        ws.Credentials = mSettings.UserNetworkCredentials
                     End If
                     Display.Dispose()
                     Display = Nothing
@@ -434,6 +437,7 @@ Namespace CaliberData
                     Dim Display As New frmProxyCredentials(mSettings.UserProxySettings, mSettings.UserNetworkCredentials)
                     If Display.ShowDialog = Windows.Forms.DialogResult.OK Then
                         mSettings.UserProxySettings = Display.CreatedCredentials
+                        ws.Proxy = mSettings.UserProxySettings
                     End If
                     Display.Dispose()
                     Display = Nothing
@@ -490,7 +494,10 @@ Namespace CaliberData
             Catch wex As WebException
                 If InStr(wex.Message, "401") > 0 Then
                     Dim Display As New frmNetworkCredentials(mSettings.UserNetworkCredentials)
-                    Display.ShowDialog()
+                    If Display.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                        mSettings.UserNetworkCredentials = Display.CreatedCredentials
+                        ws.Credentials = mSettings.UserNetworkCredentials
+                    End If
                     Display.Close()
                     Display.Dispose()
                     Try
@@ -506,6 +513,25 @@ Namespace CaliberData
                         Return False
                     End Try
                 ElseIf InStr(wex.Message, "407") > 0 Then
+                    Dim Display As New frmProxyCredentials(mSettings.UserProxySettings, mSettings.UserNetworkCredentials)
+                    If Display.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        mSettings.UserProxySettings = Display.CreatedCredentials
+                        ws.Proxy = mSettings.UserProxySettings
+                    End If
+                    Display.Dispose()
+                    Display = Nothing
+                    Try
+                        If ws.Ping Then
+                            ws.Timeout = originalTimeout
+                            Return True
+                        Else
+                            ws.Timeout = originalTimeout
+                            Return False
+                        End If
+                    Catch ex As Exception
+                        ws.Timeout = originalTimeout
+                        Return False
+                    End Try
                 Else
                     ws.Timeout = originalTimeout
                     Return False
