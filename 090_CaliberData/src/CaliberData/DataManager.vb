@@ -49,16 +49,19 @@ Partial Public Class Data
                     ' ExecuteNonQuery needs cn open, so the command runs only after TestConnection
                     ' succeeds.
                     If TestConnection(cn, True) = True Then
-                        ' CommandTimeout is in seconds: 800 s is about 13 minutes before a long
-                        ' statement is aborted.
-                        cmd.CommandTimeout = 800
-                        cmd.CommandType = CommandType.Text
-                        cmd.Parameters.Clear()
-                        cmd.CommandText = sql
-                        ' ExecuteNonQuery returns -1 for statements other than UPDATE, INSERT and
-                        ' DELETE.
-                        RA = cmd.ExecuteNonQuery()
-                        If cn.State = ConnectionState.Open Then cn.Close()
+                        Try
+                            ' CommandTimeout is in seconds: 800 s is about 13 minutes before a long
+                            ' statement is aborted.
+                            cmd.CommandTimeout = 800
+                            cmd.CommandType = CommandType.Text
+                            cmd.Parameters.Clear()
+                            cmd.CommandText = sql
+                            ' ExecuteNonQuery returns -1 for statements other than UPDATE, INSERT and
+                            ' DELETE.
+                            RA = cmd.ExecuteNonQuery()
+                        Finally
+                            If cn.State = ConnectionState.Open Then cn.Close()
+                        End Try
                         cn = Nothing
                         cmd = Nothing
                         Try
@@ -173,12 +176,15 @@ Partial Public Class Data
                     Dim cmd As New OleDb.OleDbCommand("", cn)
 
                     If TestConnection(cn, True) = True Then
-                        cmd.CommandTimeout = 800
-                        cmd.CommandType = CommandType.Text
-                        cmd.Parameters.Clear()
-                        cmd.CommandText = sql
-                        count = cmd.ExecuteNonQuery()
-                        If cn.State = ConnectionState.Open Then cn.Close()
+                        Try
+                            cmd.CommandTimeout = 800
+                            cmd.CommandType = CommandType.Text
+                            cmd.Parameters.Clear()
+                            cmd.CommandText = sql
+                            count = cmd.ExecuteNonQuery()
+                        Finally
+                            If cn.State = ConnectionState.Open Then cn.Close()
+                        End Try
                         cn = Nothing
                         cmd = Nothing
                         Try
@@ -254,26 +260,29 @@ Partial Public Class Data
                         cmd.CommandType = CommandType.Text
                         cmd.Parameters.Clear()
 
-                        ' An empty list sends nothing, yet still returns True and reports the
-                        ' Direct route.
-                        If ar.Count > 0 Then
-                            ' This builds one batch. For ar = {"A","B"} the text is "SET
-                            ' XACT_ABORT ON;", "A", ";", "B", ";" on separate lines. With
-                            ' XACT_ABORT ON, a run-time error stops the batch, so statements after
-                            ' the failing one do not run.
-                            With New StringBuilder
-                                .AppendLine("SET XACT_ABORT ON;")
-                                For Each s As String In ar
-                                    .AppendLine(s)
-                                    .AppendLine(";")
-                                Next
-                                cmd.CommandText = .ToString()
-                            End With
+                        Try
+                            ' An empty list sends nothing, yet still returns True and reports the
+                            ' Direct route.
+                            If ar.Count > 0 Then
+                                ' This builds one batch. For ar = {"A","B"} the text is "SET
+                                ' XACT_ABORT ON;", "A", ";", "B", ";" on separate lines. With
+                                ' XACT_ABORT ON, a run-time error stops the batch, so statements after
+                                ' the failing one do not run.
+                                With New StringBuilder
+                                    .AppendLine("SET XACT_ABORT ON;")
+                                    For Each s As String In ar
+                                        .AppendLine(s)
+                                        .AppendLine(";")
+                                    Next
+                                    cmd.CommandText = .ToString()
+                                End With
 
-                            cmd.ExecuteNonQuery()
-                        End If
+                                cmd.ExecuteNonQuery()
+                            End If
 
-                        If cn.State = ConnectionState.Open Then cn.Close()
+                        Finally
+                            If cn.State = ConnectionState.Open Then cn.Close()
+                        End Try
                         cn = Nothing
                         cmd = Nothing
                         Try
@@ -375,13 +384,14 @@ Partial Public Class Data
                         ' Each statement runs as its own command, in list order and synchronously.
                         ' The first one that throws ends the loop; the ones before it have already
                         ' executed.
-                        For Each s As String In ar
-                            cmd.CommandText = s
-                            cmd.ExecuteNonQuery()
-                        Next
-
-
-                        If cn.State = ConnectionState.Open Then cn.Close()
+                        Try
+                            For Each s As String In ar
+                                cmd.CommandText = s
+                                cmd.ExecuteNonQuery()
+                            Next
+                        Finally
+                            If cn.State = ConnectionState.Open Then cn.Close()
+                        End Try
                         cn = Nothing
                         cmd = Nothing
                         Try
