@@ -97,7 +97,7 @@ Public Class SQLData
 
     Private Function closeConn(ByRef erMsg As String) As Boolean
         Try
-            If mConn Is Nothing AndAlso Not mConn.State = ConnectionState.Closed Then
+            If mConn IsNot Nothing AndAlso Not mConn.State = ConnectionState.Closed Then
                 mConn.Close()
             End If
         Catch ex As SqlException
@@ -129,10 +129,12 @@ Public Class SQLData
             Return False
         Catch e As Exception
             erMsg = e.ToString
+            Return False
         Finally
             ' Runs even after an exception, so the shared command never keeps this call's
             ' parameters.
             If mCMD IsNot Nothing Then mCMD.Parameters.Clear()
+            closeConn(erMsg)
         End Try
         Return True
     End Function
@@ -163,15 +165,21 @@ Public Class SQLData
             ' an XML result.
             Dim xreader As System.Xml.XmlReader = mCMD.ExecuteXmlReader
             xdoc = New System.Xml.XmlDocument
-            xdoc.Load(xreader)
+            Try
+                xdoc.Load(xreader)
+            Finally
+                xreader.Close()
+            End Try
             closeConn(erMsg)
         Catch ex As SqlException
             erMsg = ex.ToString
             Return False
         Catch e As Exception
             erMsg = e.ToString
+            Return False
         Finally
             If mCMD IsNot Nothing Then mCMD.Parameters.Clear()
+            closeConn(erMsg)
         End Try
         Return True
     End Function
@@ -205,12 +213,14 @@ Public Class SQLData
             mCMD.Parameters.AddRange(oTableParams.ToArray)
             ' The scalar parameters are added after the table parameters on the same command.
             mCMD.Parameters.AddRange(oParams)
+            If mConn.State <> ConnectionState.Open Then mConn.Open()
             mCMD.ExecuteNonQuery()
         Catch ex As Exception
             sErrMsg = ex.ToString
             Return False
         Finally
             If mCMD IsNot Nothing Then mCMD.Parameters.Clear()
+            closeConn(sErrMsg)
         End Try
         Return True
     End Function
@@ -252,6 +262,7 @@ Public Class SQLData
             Return False
         Catch e As Exception
             sErrMsg = e.ToString
+            Return False
         Finally
             If mCMD IsNot Nothing Then mCMD.Parameters.Clear()
         End Try
@@ -292,6 +303,7 @@ Public Class SQLData
             Return False
         Catch e As Exception
             ermsg = e.ToString
+            Return False
         Finally
             If mCMD IsNot Nothing Then mCMD.Parameters.Clear()
         End Try
