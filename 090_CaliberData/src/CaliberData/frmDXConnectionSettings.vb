@@ -72,7 +72,7 @@ Public Class frmDXConnectionSettings
     End Sub
 
     Private Sub ParseConnectionString()
-        ' Each entry is split at every '=', and only the piece after the first '=' is read. Keys
+        ' Each entry is split at its first '=', and everything after that '=' is read. Keys
         ' are trimmed and lower-cased, and both short and long synonyms are accepted. A key that
         ' is absent leaves its field at its designer default; a key with no value clears the
         ' field.
@@ -80,7 +80,7 @@ Public Class frmDXConnectionSettings
 
         Dim count As Integer = 0
         Do While count <= (sStrArr.Length - 1)
-            Dim sTempArr() As String = sStrArr(count).Trim.Split("=")
+            Dim sTempArr() As String = sStrArr(count).Trim.Split(New Char() {"="c}, 2)
             If sTempArr.Length > 0 Then
                 Select Case sTempArr(0).Trim.ToLower
                     Case "provider"
@@ -195,7 +195,7 @@ Public Class frmDXConnectionSettings
     Private Function TestDBConnection(ByRef msg As String) As Boolean
         Try
             Dim sConnect As String = ConstructConnectionString()
-            Dim cnnTest As System.Data.OleDb.OleDbConnection = New System.Data.OleDb.OleDbConnection(sConnect)
+            Using cnnTest As System.Data.OleDb.OleDbConnection = New System.Data.OleDb.OleDbConnection(sConnect)
 
             'See if connection can be opened
             cnnTest.Open()
@@ -209,6 +209,7 @@ Public Class frmDXConnectionSettings
                 msg = "Unable to make a direct connection to the " + AlmeVo.Globals.gBrandName + " database with the current connection settings."
                 Return False
             End If
+            End Using
         Catch ex As Exception
             msg = "Unable to make a direct connection to the " + AlmeVo.Globals.gBrandName + " database with the current connection settings."
             Return False
@@ -318,7 +319,7 @@ Public Class frmDXConnectionSettings
             And (txtServer.Text.Trim.ToLower = "sqlhost01.example") Then
             txtServer.Text = "sqlhost.example"
         End If
-        ' Values go in unquoted. A server, user or password containing ';' or '=' will not read
+        ' Values go in unquoted. A server, user or password containing ';' will not read
         ' back the same in ParseConnectionString.
         sString = "Provider=SQLOLEDB;Server=" + txtServer.Text + ";Database=" + txtDatabase.Text
         sString += ";UID=" + txtUsername.Text + ";PWD=" + txtPassword.Text
@@ -410,10 +411,13 @@ Public Class frmDXConnectionSettings
             If connectionSettings.ShowDialog() = DialogResult.OK AndAlso connectionSettings.HasSelection Then
                 mSettings = connectionSettings.SelectedCS
                 Dim junk As String = ""
-                ' The chosen settings are saved right away and the save message is ignored.
+                ' The chosen settings are saved right away and a failed save is reported.
                 ' Reloading the fields then fires the change handlers, which reset the test flags
                 ' and enable Save.
-                mSettings.Save(junk)
+                Dim bSaved As Boolean = mSettings.Save(junk)
+                If Not bSaved Then
+                    MsgBox("An error occurred while attempting to save these settings.  The error was:  " & junk, MsgBoxStyle.Exclamation, "Save Settings Error")
+                End If
 
                 LoadConnectionSetting()
                 LoadWebServiceSetting()
@@ -421,7 +425,7 @@ Public Class frmDXConnectionSettings
 
                 ' The bypass lets btnSave close the form without testing again or saving a second
                 ' time.
-                If connectionSettings.DefaultOrTestingButtonClicked Then  'This means a call to the testing data was made and we don't need to re-test or ask the user if they want to save anything...so just save
+                If bSaved AndAlso connectionSettings.DefaultOrTestingButtonClicked Then  'This means a call to the testing data was made and we don't need to re-test or ask the user if they want to save anything...so just save
                     bByPassTestingAlert = True
                     btnSave.PerformClick()
                 End If
