@@ -49,7 +49,7 @@ Public Class frmWebSSO
             ' An absent key comes back as the text null; the dialog then stays open and waits for
             ' the next page change.
             If accessToken.ToLower() <> "null" Then
-                If Not String.IsNullOrEmpty(accessToken) Then
+                If Not String.IsNullOrEmpty(mToken) Then
                     Me.DialogResult = DialogResult.OK
                 Else
                     Me.DialogResult = DialogResult.Abort
