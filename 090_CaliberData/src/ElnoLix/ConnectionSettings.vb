@@ -71,10 +71,10 @@ Namespace CaliberData
 
                 Dim dbcsb As New DbConnectionStringBuilder
                 dbcsb.ConnectionString = value
-                mIsValidConnectionString = (dbcsb.ContainsKey("Server") AndAlso dbcsb("Server") <> String.Empty AndAlso
-                dbcsb.ContainsKey("Database") AndAlso dbcsb("Database") <> String.Empty AndAlso
-                dbcsb.ContainsKey("UID") AndAlso dbcsb("UID") <> String.Empty AndAlso
-                dbcsb.ContainsKey("PWD") AndAlso dbcsb("PWD") <> String.Empty)
+                mIsValidConnectionString = (CsValue(dbcsb, "Server", "Data Source", "Address", "Addr", "Network Address") <> String.Empty AndAlso
+                CsValue(dbcsb, "Database", "Initial Catalog") <> String.Empty AndAlso
+                CsValue(dbcsb, "UID", "User ID", "User") <> String.Empty AndAlso
+                CsValue(dbcsb, "PWD", "Password") <> String.Empty)
                 mConnString = value
             End Set
         End Property
@@ -84,7 +84,7 @@ Namespace CaliberData
                 Try
                     Dim dbcsb As New DbConnectionStringBuilder
                     dbcsb.ConnectionString = mConnString
-                    Return dbcsb.Item("Database")
+                    Return CsValue(dbcsb, "Database", "Initial Catalog")
                 Catch ex As Exception
                     Return [String].Empty
                 End Try
@@ -96,7 +96,7 @@ Namespace CaliberData
                 Try
                     Dim dbcsb As New DbConnectionStringBuilder
                     dbcsb.ConnectionString = mConnString
-                    Return dbcsb.Item("Server")
+                    Return CsValue(dbcsb, "Server", "Data Source", "Address", "Addr", "Network Address")
                 Catch ex As Exception
                     Return [String].Empty
                 End Try
@@ -226,9 +226,9 @@ Namespace CaliberData
             End Get
             Set(ByVal value As System.Net.NetworkCredential)
                 mNC = value
-                mNCDomain = mNC.Domain
-                mNCUserName = mNC.UserName
-                mNCPassword = mNC.Password
+                mNCDomain = If(mNC Is Nothing, "", mNC.Domain)
+                mNCUserName = If(mNC Is Nothing, "", mNC.UserName)
+                mNCPassword = If(mNC Is Nothing, "", mNC.Password)
             End Set
         End Property
         Public Property UserProxySettings() As System.Net.WebProxy
@@ -279,6 +279,14 @@ Namespace CaliberData
             End Set
         End Property
 
+        Private Shared Function CsValue(ByVal dbcsb As DbConnectionStringBuilder, ByVal ParamArray keys() As String) As String
+            For Each k As String In keys
+                Dim v As Object = Nothing
+                If dbcsb.TryGetValue(k, v) AndAlso v IsNot Nothing AndAlso v.ToString <> String.Empty Then Return v.ToString
+            Next
+            Return String.Empty
+        End Function
+
         Private Sub BuildURL()
             mURL = If(mSecureServer OrElse mServer.EndsWith("cloudhost.example", True, Globalization.CultureInfo.InvariantCulture), "https://", "http://") & mServer & If(mPort.Trim = "", "", ":" & mPort) & If(String.IsNullOrWhiteSpace(mVirtualDir), "", "/" & mVirtualDir) & gASMXFileName
         End Sub
@@ -302,7 +310,7 @@ Namespace CaliberData
                 xmlDoc.InsertBefore(xmlDoc.CreateXmlDeclaration("1.0", "utf-8", String.Empty), xmlDoc.DocumentElement)
 
                 Dim sNode As XmlNode = xmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "DBConnString", "")
-                sNode.InnerXml = Me.ConnectionString
+                sNode.InnerText = Me.ConnectionString
                 settingsNode.AppendChild(sNode)
 
                 sNode = xmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "WSServer", "")
@@ -349,7 +357,7 @@ Namespace CaliberData
                     settingsNode.AppendChild(sNode)
 
                     sNode = xmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "NCPassword", "")
-                    sNode.InnerXml = Me.mNCPassword
+                    sNode.InnerText = Me.mNCPassword
                     settingsNode.AppendChild(sNode)
 
                 End If
@@ -412,7 +420,7 @@ Namespace CaliberData
                     For Each connstring As XmlNode In settingsNode.ChildNodes
                         Select Case connstring.Name.Trim.ToLower
                             Case "dbconnstring"
-                                Me.ConnectionString = sNull(connstring.InnerXml, 0, True)
+                                Me.ConnectionString = sNull(connstring.InnerText, 0, True)
                             Case "wsserver"
                                 mServer = sNull(connstring.InnerXml, 0, True)
                             Case "wsport"
@@ -428,7 +436,7 @@ Namespace CaliberData
                             Case "ncusername"
                                 mNCUserName = sNull(connstring.InnerXml, 0, True)
                             Case "ncpassword"
-                                mNCPassword = sNull(connstring.InnerXml, 0, True)
+                                mNCPassword = sNull(connstring.InnerText, 0, True)
                             Case "displayname"
                                 mDisplayName = sNull(connstring.InnerXml, 0, True)
                             Case "id"
@@ -441,6 +449,7 @@ Namespace CaliberData
                                 mBinaryAutoConfigPrompted = bNull(connstring.InnerXml, 0, True)
                         End Select
                     Next
+                    BuildURL()
                 End If
             Catch ex As Exception
                 erMsg = ex.Message
