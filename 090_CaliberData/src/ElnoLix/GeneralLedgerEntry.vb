@@ -434,6 +434,9 @@ Public Class GeneralLedgerEntry
             Dim SQL As String = ""
             SQL = "UPDATE GeneralLedger SET IsDeleted = 1 WHERE GLID = " & iNull(mGLID, 1)
             DT.Delete(SQL, eMsg, 0)
+            If eMsg <> "" Then
+                MsgBox(eMsg, MsgBoxStyle.Exclamation, "Delete Error")
+            End If
         Catch logEx As Exception
             MethodTimeLogger.Fault(mb, logEx)
             Throw
