@@ -25,18 +25,22 @@ Namespace CaliberData
                     mDSGroupCostCenters = Nothing
                 End If
                 Dim eMsg As String = ""
-                If mDSGroupCostCenters Is Nothing Then
-                    mDSGroupCostCenters = New DataSet
+                Dim ds As DataSet = mDSGroupCostCenters
+                If ds Is Nothing Then
+                    ds = New DataSet
                     Dim SP As String = "EXEC [LoadGroupCostCenters]"
                     ' With no Data passed in, a new Data instance is created just for this load.
                     If localDT Is Nothing Then
                         localDT = New Data
                     End If
                     ' Fills the table "GroupCC", which every lookup below reads by that name.
-                    localDT.SelectFill(SP, "GroupCC", mDSGroupCostCenters, eMsg)
-
+                    localDT.SelectFill(SP, "GroupCC", ds, eMsg)
+                    If ds.Tables("GroupCC") Is Nothing Then
+                        Throw New Exception(eMsg)
+                    End If
+                    mDSGroupCostCenters = ds
                 End If
-                Return mDSGroupCostCenters
+                Return ds
 
 
             End Get
