@@ -303,11 +303,11 @@ Namespace CaliberData
         If dr.Table.Columns.Contains("ApplicationPrecedence") Then
             mApplicationPrecedence = AlmeVo.xNullFunctions.iNull(dr("ApplicationPrecedence"), 0, True)
         End If
-        ' An exception here is swallowed. If the SystemHidden read throws, PaymentPostingCodeID is
-        ' not read either and stays 0.
+        ' An exception here is swallowed. Each of these optional columns is read only when present,
+        ' so a missing SystemHidden column does not keep PaymentPostingCodeID from being read.
         Try
-            mSystemHidden = AlmeVo.xNullFunctions.bNull(dr("SystemHidden"), 0, True)
-            mPaymentPostingCodeID = AlmeVo.xNullFunctions.iNull(dr("PaymentPostingCodeID"), 0, True)
+            If dr.Table.Columns.Contains("SystemHidden") Then mSystemHidden = AlmeVo.xNullFunctions.bNull(dr("SystemHidden"), 0, True)
+            If dr.Table.Columns.Contains("PaymentPostingCodeID") Then mPaymentPostingCodeID = AlmeVo.xNullFunctions.iNull(dr("PaymentPostingCodeID"), 0, True)
         Catch ex As Exception
 
         End Try
