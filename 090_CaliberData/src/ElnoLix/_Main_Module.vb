@@ -83,11 +83,11 @@ Public Class ConnectionSettingsCollection
             xChild.AppendChild(xValue)
 
             xValue = xDoc.CreateNode(Xml.XmlNodeType.Element, "DBConnString", "")
-            xValue.InnerXml = connection.ConnectionString
+            xValue.InnerText = connection.ConnectionString
             xChild.AppendChild(xValue)
 
             xValue = xDoc.CreateNode(Xml.XmlNodeType.Element, "WSServer", "")
-            xValue.InnerXml = connection.WSServer
+            xValue.InnerText = connection.WSServer
             xChild.AppendChild(xValue)
 
             xValue = xDoc.CreateNode(Xml.XmlNodeType.Element, "WSPort", "")
@@ -124,12 +124,12 @@ Public Class ConnectionSettingsCollection
                 xChild.AppendChild(xValue)
 
                 xValue = xDoc.CreateNode(Xml.XmlNodeType.Element, "NCPassword", "")
-                xValue.InnerXml = connection.UserNetworkCredentials.Password
+                xValue.InnerText = connection.UserNetworkCredentials.Password
                 xChild.AppendChild(xValue)
             End If
 
             xValue = xDoc.CreateNode(Xml.XmlNodeType.Element, "BinaryServer", "")
-            xValue.InnerXml = connection.BinaryServer
+            xValue.InnerText = connection.BinaryServer
             xChild.AppendChild(xValue)
             xValue = xDoc.CreateNode(Xml.XmlNodeType.Element, "BinaryServerPort", "")
             xValue.InnerXml = connection.BinaryServerPort
@@ -229,21 +229,23 @@ Public Class ConnectionSettingsCollection
                         Select Case xValue.Name.Trim.ToLower
                             Case "displayname" : cs.DisplayName = xNullFunctions.sNull(xValue.InnerXml, 0, True)
                             Case "id" : cs.ID = xNullFunctions.iNull(xValue.InnerXml, 0, True)
-                            Case "dbconnstring" : cs.ConnectionString = xNullFunctions.sNull(xValue.InnerXml, 0, True)
-                            Case "wsserver" : cs.WSServer = xNullFunctions.sNull(xValue.InnerXml, 0, True)
+                            Case "dbconnstring" : cs.ConnectionString = xNullFunctions.sNull(xValue.InnerText, 0, True)
+                            Case "wsserver" : cs.WSServer = xNullFunctions.sNull(xValue.InnerText, 0, True)
                             Case "wsport" : cs.WSPort = xNullFunctions.sNull(xValue.InnerXml, 0, True)
                             Case "wsvirtualdir" : cs.WSVirtualDir = xNullFunctions.sNull(xValue.InnerXml, 0, True)
                             Case "wssecure" : cs.SecureServer = xNullFunctions.bNull(xValue.InnerXml, 0, True)
-                            Case "binaryserver" : cs.BinaryServer = xNullFunctions.sNull(xValue.InnerXml, 0, True)
+                            Case "binaryserver" : cs.BinaryServer = xNullFunctions.sNull(xValue.InnerText, 0, True)
                             Case "binaryserverport" : cs.BinaryServerPort = xNullFunctions.iNull(xValue.InnerXml, 0, True)
                             Case "connectiontype" : cs.ConnectionType = CType(CInt(xNullFunctions.iNull(xValue.InnerXml, 0, True)), Enums.ConnectionTypes)
-                            Case "ncdomain"
-                            Case "ncusername"
-                            Case "ncpassword"
+                            Case "ncdomain" : NetCredentials(cs).Domain = xNullFunctions.sNull(xValue.InnerXml, 0, True)
+                            Case "ncusername" : NetCredentials(cs).UserName = xNullFunctions.sNull(xValue.InnerXml, 0, True)
+                            Case "ncpassword" : NetCredentials(cs).Password = xNullFunctions.sNull(xValue.InnerText, 0, True)
                             Case "isdefault" : cs.IsDefault = xNullFunctions.bNull(xValue.InnerXml, 0, True)
                             Case "istesting" : cs.IsTesting = xNullFunctions.bNull(xValue.InnerXml, 0, True)
                         End Select
                     Next xValue
+                    ' The setter copies the loaded credentials into the fields that the setting's own Save writes.
+                    If cs.UserNetworkCredentials IsNot Nothing Then cs.UserNetworkCredentials = cs.UserNetworkCredentials
 
                     Add(cs)
                 Next xUserSetting
@@ -297,6 +299,11 @@ Public Class ConnectionSettingsCollection
         End Try
         bIsLoading = False
     End Sub
+
+    Private Function NetCredentials(ByVal cs As ConnectionSettings) As System.Net.NetworkCredential
+        If cs.UserNetworkCredentials Is Nothing Then cs.UserNetworkCredentials = New System.Net.NetworkCredential
+        Return cs.UserNetworkCredentials
+    End Function
 
     Public Sub Sort()
         Dim oSorter As New ConnectionSettingsSorter
