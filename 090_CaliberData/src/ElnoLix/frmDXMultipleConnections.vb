@@ -202,7 +202,7 @@ Public Class frmDXMultipleConnections
             ' The comparison uses the trimmed text, so a name that only gains spaces counts as
             ' unchanged.
             If ((sName.Trim() <> "") And (sName.Trim() <> cs.DisplayName)) Then
-                cs.DisplayName = sName
+                cs.DisplayName = sName.Trim()
 
                 csCollection.Save()
                 csCollection.Sort()
