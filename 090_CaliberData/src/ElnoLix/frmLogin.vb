@@ -297,23 +297,25 @@ Partial Public Class frmLogin
                 Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName)
             End If
 
-            If chkSaveUserID.Checked Then
-                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True).SetValue("SaveUserID", True)
-                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True).SetValue("UserID", txtUserName.Text.Trim)
-            Else
-                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True).SetValue("SaveUserID", False)
-                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True).SetValue("UserID", "")
-            End If
+            Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True)
+                If chkSaveUserID.Checked Then
+                    regKey.SetValue("SaveUserID", True)
+                    regKey.SetValue("UserID", txtUserName.Text.Trim)
+                Else
+                    regKey.SetValue("SaveUserID", False)
+                    regKey.SetValue("UserID", "")
+                End If
 
-            If chkSavePassword.Checked Then
-                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True).SetValue("SavePassword", True)
-                ' The password is stored DPAPI-encrypted for the current Windows user and
-                ' Base64-encoded, so only that same user can read it back.
-                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True).SetValue("Password", ProtectSavedPassword(txtPassword.Text.Trim))
-            Else
-                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True).SetValue("SavePassword", False)
-                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True).SetValue("Password", "")
-            End If
+                If chkSavePassword.Checked Then
+                    regKey.SetValue("SavePassword", True)
+                    ' The password is stored DPAPI-encrypted for the current Windows user and
+                    ' Base64-encoded, so only that same user can read it back.
+                    regKey.SetValue("Password", ProtectSavedPassword(txtPassword.Text.Trim))
+                Else
+                    regKey.SetValue("SavePassword", False)
+                    regKey.SetValue("Password", "")
+                End If
+            End Using
         Catch ex As Exception
         End Try
 
@@ -346,8 +348,8 @@ Partial Public Class frmLogin
             End If
             RaiseEvent GotConnectionType(mDT.CurrentConnectionType)
         Catch ex As System.Net.WebException
-            ' After Close, execution still continues into the error and result handling below.
-            Me.Close()
+            ' The error is passed on to the error and result handling below.
+            sError = ex.Message
         End Try
 
         ' A non-empty error is shown, except for this one stored-procedure message.
@@ -543,7 +545,7 @@ Partial Public Class frmLogin
 
             If Not String.IsNullOrEmpty(Me.mSuiteManagerUrl) Then
                 Try
-                    Dim webView As New Microsoft.Web.WebView2.WinForms.WebView2()
+                    Using webView As New Microsoft.Web.WebView2.WinForms.WebView2()
                     webView.CreationProperties = New Microsoft.Web.WebView2.WinForms.CoreWebView2CreationProperties() With {.UserDataFolder = SharedObjects.Globals.WebView2UserDataFolder()}
 
                     Await webView.EnsureCoreWebView2Async(Nothing)
@@ -574,7 +576,7 @@ Partial Public Class frmLogin
                     Catch
                     End Try
 
-                    webView.Dispose()
+                    End Using
                 Catch
                 End Try
             End If
