@@ -114,20 +114,20 @@ Public Class frmReportCustomOptions
     Private Sub SomethingChanged()
         Try
             ' Skipped during LoadCurrentSettings, which runs the preview once itself after every
-            ' control is set.
+            ' control is set. With no font or alignment selected, the stored value is kept.
             If bLoading Then Exit Sub
             If Not mCurSection Is Nothing Then
-                mCurSection.FontName = Me.cmbFonts.SelectedItem.ToString
+                If Not Me.cmbFonts.SelectedItem Is Nothing Then mCurSection.FontName = Me.cmbFonts.SelectedItem.ToString
                 mCurSection.FontSize = Me.nudFontSize.Value
                 mCurSection.Bold = Me.chkBold.Checked
                 mCurSection.Italic = Me.chkItalic.Checked
                 mCurSection.Underline1 = Me.chkUnderline.Checked
                 mCurSection.Overline = Me.chkOverline.Checked
-                mCurSection.TextAlignment = Me.cmbAlign.SelectedItem.ToString
+                If Not Me.cmbAlign.SelectedItem Is Nothing Then mCurSection.TextAlignment = Me.cmbAlign.SelectedItem.ToString
             End If
             Me.PreviewSettings()
         Catch ex As Exception
-
+            MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
     End Sub
