@@ -138,6 +138,45 @@ Public Class ReportRunnerJobTests
                End Sub)
     End Sub
 
+    ' Define reports' format dialogs (frmReportColumnDefinition, frmReportCustomOptions): on a section whose
+    ' stored font is not in the font list, ticking Bold is kept and the stored font stays.
+    <Fact>
+    Public Sub AFormatEdit_IsKeptWhenTheStoredFontIsNotInTheList()
+        Dim col As New Reports.UserReportDefinition.URDCol("LotNumber", "Lot", 0, True, Reports.UserReportDefinition.ColumnTypes.ARAgingUnitNumber)
+        col.ReportColumnSettings.Add(New Reports.ReportColumnSetting(Reports.ReportColumnSetting.ReportSectionTypes.ColumnHeader) With {.FontName = "Calibri"})
+        Dim urd As New Reports.UserReportDefinition() With {.ReportFormatSettings = New ArrayList From {New Reports.ReportColumnSetting(Reports.ReportColumnSetting.ReportSectionTypes.TitleArea) With {.FontName = "Calibri"}}}
+        RunSta(Sub()
+                   For Each f As Form In {New Reports.frmReportColumnDefinition(col), New Reports.frmReportCustomOptions(urd)}
+                       Using f
+                           f.Show()
+                           Control(f, "chkBold").Checked = True
+                       End Using
+                   Next
+               End Sub)
+        For Each s As Reports.ReportColumnSetting In {col.ReportColumnSettings(0), urd.ReportFormatSettings(0)}
+            Assert.Equal(New Object() {True, "Calibri"}, New Object() {s.Bold, s.FontName})
+        Next
+    End Sub
+
+    ' Run a report group (frmRunReportGroup): after the tick column's header unticked every client, "Load All
+    ' Clients" lists them all ticked again, and the header's next click unticks them all.
+    <Fact>
+    Public Sub RunReportGroup_TheHeaderUnticksTheClientsThatLoadAllClientsTicked()
+        Dim client = Function(id As Integer, name As String) New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = id, .Name = name, .IsActive = True}
+        Dim willow = client(1, "Willow Creek HOA")
+        RunSta(Sub()
+                   Using f As New Reports.frmRunReportGroup(New ArrayList From {willow}, New ArrayList From {willow, client(2, "Harbor View Rentals")}, False)
+                       f.Show()
+                       Dim grid = CType(Control(f, "dgMain"), DataGridView)
+                       Dim clickHeader = Sub() GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New DataGridViewCellMouseEventArgs(0, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})
+                       clickHeader()
+                       Control(f, "cbLoadAllClients").Checked = True
+                       clickHeader()
+                       Assert.Equal({False, False}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CBool(r.Cells(0).Value)))
+                   End Using
+               End Sub)
+    End Sub
+
     ' The program's UI thread is single-threaded apartment: the forms are built on such a thread.
     Private Shared Sub RunSta(body As Action)
         Dim failure As Exception = Nothing
