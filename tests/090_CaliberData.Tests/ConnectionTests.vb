@@ -59,6 +59,17 @@ Public Class ConnectionTests
         End Using
     End Sub
 
+    ' A stored password holding '=' (as a base64 one does) comes into the direct connection's fields whole.
+    <Fact>
+    Public Sub ConnectionForm_ReadsAPasswordThatHoldsEquals()
+        Dim er As String = ""
+        Assert.True(New ConnectionSettings With {.ConnectionType = ConnectionTypes.DirectOnly, .ConnectionString = "Server=db1;Database=hoa;UID=sa;PWD=c2VjcmV0=="}.Save(er), er)
+        Using f As New frmDXConnectionSettings
+            f.Show()
+            Assert.Equal("c2VjcmV0==", f.Controls.Find("txtPassword", True).Single().Text)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData("caliber://sso?token=abc&refreshToken=r1", True, "abc", "r1")>
     <InlineData("caliber://sso?refreshToken=r1&token=", False, "", "r1")>
