@@ -344,7 +344,7 @@ Partial Public Class Data : Implements IDisposable
 						Dim upgFileID As Integer = 0
 						Dim fileName As String = curFilePath(i).ToString
 
-						Dim regResults As Match = System.Text.RegularExpressions.Regex.Match(fileName, "\\(?<FileName>\w+\.\w+)", RegexOptions.IgnoreCase)
+						Dim regResults As Match = System.Text.RegularExpressions.Regex.Match(fileName, "\\(?<FileName>\w+(?:\.\w+)+)", RegexOptions.IgnoreCase)
 						If regResults.Groups("FileName").Value = "" Then
 							fileName = curFilePath(i).ToString
 						Else
