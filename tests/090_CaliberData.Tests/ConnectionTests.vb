@@ -70,6 +70,15 @@ Public Class ConnectionTests
         End Using
     End Sub
 
+    ' Neither the database nor the web service answers: a type that falls back to the web
+    ' service has no connection.
+    <Fact>
+    Public Sub CurrentConnectionType_WithNeitherRouteAnswering_IsNoConnection()
+        If Not LoggingService.LogService.IsInitialized Then LoggingService.LogService.InitSerilog("test", Function(k) Nothing)
+        Dim d As New Data("", "http://127.0.0.1:9/wsCaliber.asmx", ConnectionTypes.DirectFirstThenWebService)
+        Assert.Equal(Data.CurrentConnectionTypes.NoConnection, d.CurrentConnectionType)
+    End Sub
+
     <Theory>
     <InlineData("caliber://sso?token=abc&refreshToken=r1", True, "abc", "r1")>
     <InlineData("caliber://sso?refreshToken=r1&token=", False, "", "r1")>
