@@ -33,4 +33,17 @@ Public Class DirectDataTests
         Assert.False(mData.ExecuteSQL("INSERT INTO no_such_table VALUES (1)", er))
         Assert.StartsWith("Data Exception: ", er)
     End Sub
+
+    ' The desktop upgrade check matches each installed file to the server's row of the same whole
+    ' name: a config file beside the program is not taken for the program itself.
+    <Fact>
+    Public Sub DesktopVersionCheck_MatchesAFileNameWithTwoDots_ToItsOwnRow()
+        Dim er As String = ""
+        Assert.True(mData.ExecuteSQL("DELETE FROM UpgradeFiles", er), er)
+        Assert.True(mData.ExecuteSQL("INSERT INTO UpgradeFiles (FileName, RelativePath, FileDate, FileVersion, FileType) VALUES ('Caliber.exe', '', '2020-01-01', '2.0.0.0', 0), ('Caliber.exe.config', '', '2020-01-01', '1.0.0.0', 0)", er), er)
+        Dim ids() As Integer = Nothing, newFiles() As String = Nothing, upgrades As Boolean
+        Assert.True(mData.CheckDesktopVersion({"C:\Caliber\Caliber.exe", "C:\Caliber\Caliber.exe.config"}, {"2.0.0.0|2020-01-01", "1.0.0.0|2020-01-01"}, ids, newFiles, upgrades, er), er)
+        Assert.False(upgrades)
+        Assert.Null(newFiles)
+    End Sub
 End Class
