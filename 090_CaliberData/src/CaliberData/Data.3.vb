@@ -271,6 +271,7 @@ Partial Public Class Data
                 If mSettings.ConnectionType = Enums.ConnectionTypes.BinaryLog Then
                     gotPsw = True
                 Else
+                    eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                     Return False
                 End If
             End If
@@ -454,6 +455,7 @@ Partial Public Class Data
                     If mSettings.ConnectionType = Enums.ConnectionTypes.BinaryLog Then
                         gotJ = True
                     Else
+                        eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                         Return False
                     End If
                 End If
