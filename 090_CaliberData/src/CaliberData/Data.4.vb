@@ -135,7 +135,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.BinaryThenWebService Then
                             isWebservice = True
                         Else
-                            ' erMsg is not set on this path; the cause is only logged.
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
@@ -316,6 +316,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.BinaryThenWebService Then
                             isWebservice = True
                         Else
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
@@ -480,6 +481,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.BinaryThenWebService Then
                             isWebservice = True
                         Else
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
