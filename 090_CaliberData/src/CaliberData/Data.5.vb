@@ -129,6 +129,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.binaryThenWeb Then
                             GoTo tryTheWebService
                         Else
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
 
@@ -287,6 +288,7 @@ tryTheWebService:
                         If mSettings.ConnectionType = ConnectionTypes.binaryThenWeb Then
                             GoTo tryTheWebService
                         Else
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
 
@@ -422,6 +424,7 @@ tryTheWebService:
                         If mSettings.ConnectionType = ConnectionTypes.binaryThenWeb Then
                             GoTo tryTheWebService
                         Else
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
 
