@@ -46,4 +46,25 @@ Public Class DirectDataTests
         Assert.False(upgrades)
         Assert.Null(newFiles)
     End Sub
+
+    ' A procedure that the database refuses: the table-input and the XML calls come back failed with the reason.
+    <Fact>
+    Public Sub FailingProcedure_ComesBackAsFailure()
+        Dim er As String = "", ds As New DataSet, xml As Xml.XmlDocument = Nothing
+        Dim ids As New DataTable("IDs") : ids.Columns.Add("ID", GetType(Integer)) : ids.Rows.Add(7)
+        Assert.False(mData.ExecuteQueryWithTableInput(ids, "@IDs", "[NoSuchProcedure]", "Result", 1, ds, er))
+        Assert.Contains("nosuchprocedure", er.ToLower())
+        er = ""
+        Assert.False(mData.ExecuteSPXMLScalarObject("[NoSuchProcedure]", {BuildParam.BuildParam(OleDbType.Integer, 7, "@ID")}, xml, er))
+        Assert.Contains("nosuchprocedure", er.ToLower())
+    End Sub
+
+    ' Connection settings that name no database: the table-input procedure call fails saying so, and runs nothing.
+    <Fact>
+    Public Sub TableInputProcedure_OnAConnectionThatCannotOpen_Fails()
+        Dim noDatabase As New CaliberData.Data("Provider=SQLOLEDB;Server=sqlhost.example;UID=caliber;PWD=pw", "http:////wsCaliber.asmx", ConnectionTypes.DirectOnly)
+        Dim er As String = "", pars() As OleDbParameter = {}
+        Assert.False(noDatabase.ExecuteSPWithTableInputs(New Dictionary(Of String, DataTable), pars, "[SaveUserSetting]", er))
+        Assert.StartsWith("Direct connection failed", er)
+    End Sub
 End Class
