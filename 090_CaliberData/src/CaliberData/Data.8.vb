@@ -204,7 +204,7 @@ Namespace CaliberData
                         Dim cn As OleDbConnection = New OleDbConnection(Me.ConnectionString)
                         Dim cmd As OleDbCommand = New OleDbCommand("", cn)
                         Dim da As OleDbDataAdapter = New OleDbDataAdapter("", cn)
-                        If TestConnection(cn, True) Then
+                        If TestConnection(cn, False) Then
                             Dim core As SQLData = New SQLData(Me.ConnectionString)
                             ' A False result is thrown so that the handler below logs it and
                             ' returns False with the same message.
@@ -410,7 +410,7 @@ Namespace CaliberData
                         Dim cn As OleDbConnection = New OleDbConnection(Me.ConnectionString)
                         Dim cmd As OleDbCommand = New OleDbCommand("", cn)
                         Dim da As OleDbDataAdapter = New OleDbDataAdapter("", cn)
-                        If TestConnection(cn, True) Then
+                        If TestConnection(cn, False) Then
                             Dim core As SQLData = New SQLData(Me.ConnectionString())
                             ' "results" is the name that the wrapper overload renames to its own
                             ' table name.
