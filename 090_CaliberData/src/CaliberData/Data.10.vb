@@ -34,7 +34,7 @@ Partial Public Class Data
                     'Upon failure, attempt to connect through web
                     Dim conn As New OleDb.OleDbConnection(ConnectionString)
                     Dim cmd As New OleDb.OleDbCommand("", conn)
-                    If TestConnection(conn, True) = True Then
+                    If TestConnection(conn, False) = True Then
 
                         Dim sqlDal As New SQLData(ConnectionString)
                         If sqlDal.ExecuteXMLSPScalarObject(spName, params, scal, eMsg) = False Then
@@ -144,7 +144,7 @@ Partial Public Class Data
                     'Upon failure, attempt to connect through web
                     Dim conn As New OleDb.OleDbConnection(ConnectionString)
                     Dim cmd As New OleDb.OleDbCommand("", conn)
-                    If TestConnection(conn, True) = True Then
+                    If TestConnection(conn, False) = True Then
 
                         Dim sqlDal As New SQLData(Me.ConnectionString)
                         If sqlDal.ExecuteQueryWithTableInput(dt, paramname, spName, tablename, userid, ds, eMsg) = False Then
