@@ -124,6 +124,7 @@ Partial Public Class Data
                     ' procedure returns.
                     If ExecuteSPScalarInteger("UploadObject", params, ID, erMsg) = False Then
                         _logger.ForContext("Data Access Exception", System.Reflection.MethodBase.GetCurrentMethod.Name).Error($"{erMsg} - {TableName}")
+                        cn.Close()
                         Return False
                     End If
                     If cn.State = ConnectionState.Open Then cn.Close()
@@ -307,6 +308,8 @@ Partial Public Class Data
                     _logger.ForContext("Data Access Exception", System.Reflection.MethodBase.GetCurrentMethod.Name).Error(ex, "EXEC DownloadObject " & xNullFunctions.sNull(BlobColumn, 1, True) & ", " & xNullFunctions.sNull(TableName, 1, True) & ", " & xNullFunctions.sNull(IDCol, 1, True) & ", " & xNullFunctions.iNull(ID, 1, True))
                     erMsg = ex.Message
                     Return False
+                Finally
+                    If cn IsNot Nothing AndAlso cn.State = ConnectionState.Open Then cn.Close()
                 End Try
             Else
                 If mSettings.ConnectionType = ConnectionTypes.FailOverToWS Then
