@@ -67,4 +67,12 @@ Public Class DirectDataTests
         Assert.False(noDatabase.ExecuteSPWithTableInputs(New Dictionary(Of String, DataTable), pars, "[SaveUserSetting]", er))
         Assert.StartsWith("Direct connection failed", er)
     End Sub
+
+    ' A procedure read as XML whose reply is not XML (the SMTP host setting): the call fails with the reason.
+    <Fact>
+    Public Sub XmlCall_OnAReplyThatIsNotXml_Fails()
+        Dim er As String = "", doc As Xml.XmlDocument = Nothing
+        Assert.False(mData.ExecuteSPXMLScalarObject("GetEmailSMTPHost", New OleDbParameter() {}, doc, er))
+        Assert.Contains("Xml", er)
+    End Sub
 End Class
