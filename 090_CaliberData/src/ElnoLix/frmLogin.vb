@@ -138,24 +138,26 @@ Partial Public Class frmLogin
 
         RaiseEvent GotConnectionType(cnType)
 
+        Dim regKey As Microsoft.Win32.RegistryKey = Nothing
         Try
             ' A missing key makes OpenSubKey return Nothing and the exception is swallowed,
             ' leaving both flags False. If the first read throws, EnableSSO is never read.
-            mbSaveUserID = CType(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName).GetValue("SaveUserID"), Boolean)
+            regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName)
+            mbSaveUserID = CType(regKey.GetValue("SaveUserID"), Boolean)
             ' Fixes hidden control during login
-            mbSsoEnabled = CType(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName).GetValue("EnableSSO"), Boolean)
+            mbSsoEnabled = CType(regKey.GetValue("EnableSSO"), Boolean)
         Catch ex As Exception
         End Try
         If mbSaveUserID Then
-            txtUserName.Text = CType(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName).GetValue("UserID"), String)
+            txtUserName.Text = CType(regKey.GetValue("UserID"), String)
             txtPassword.Focus()
 
             chkSaveUserID.Checked = True
 
-            If CType(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName).GetValue("SavePassword"), Boolean) Then
+            If CType(regKey.GetValue("SavePassword"), Boolean) Then
                 ' A stored value that cannot be Base64-decoded or unprotected is returned
                 ' unchanged and placed in the box as it is.
-                txtPassword.Text = UnprotectSavedPassword(CType(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName).GetValue("Password"), String))
+                txtPassword.Text = UnprotectSavedPassword(CType(regKey.GetValue("Password"), String))
                 chkSavePassword.Checked = True
             Else
                 chkSavePassword.Checked = False
@@ -163,6 +165,7 @@ Partial Public Class frmLogin
         Else
             chkSaveUserID.Checked = False
         End If
+        If regKey IsNot Nothing Then regKey.Close()
 
         ' Fixes hidden control during login
         btnLoginSSO.Visible = mbSsoEnabled
@@ -294,7 +297,7 @@ Partial Public Class frmLogin
 
         Try
             If Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ReefPointTechnology\" & AlmeVo.Globals.gBrandName) Is Nothing Then
-                Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName)
+                Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName).Close()
             End If
 
             Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True)
@@ -344,7 +347,9 @@ Partial Public Class frmLogin
                 ' EnableSSO is written from whether Settings holds a non-empty SuiteManagerURL. It
                 ' is read on the next load to decide whether the SSO button is shown.
                 Dim b As Boolean = Not String.IsNullOrEmpty(GetSetting("SuiteManagerURL"))
-                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True).SetValue("EnableSSO", b)
+                Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Reef Point Technology\" & AlmeVo.Globals.gBrandName, True)
+                    regKey.SetValue("EnableSSO", b)
+                End Using
             End If
             RaiseEvent GotConnectionType(mDT.CurrentConnectionType)
         Catch ex As System.Net.WebException
