@@ -40,6 +40,42 @@ Public Class ConnectionTests
         Assert.DoesNotContain("bin.local", IO.File.ReadAllText(file))
     End Sub
 
+    ' The settings form writes Server/Database/UID/PWD; a string in the long form (Data Source, Initial
+    ' Catalog, User ID, Password) serves as well, and a password may hold markup characters.
+    <Theory>
+    <InlineData("Provider=SQLOLEDB;Server=db1;Database=hoa;UID=sa;PWD=p&w<1")>
+    <InlineData("Provider=SQLOLEDB;Data Source=db1;Initial Catalog=hoa;User ID=sa;Password=pw")>
+    Public Sub Settings_SaveThenLoad_KeepsTheConnectionString_AndReadsItsServerAndDatabase(cs As String)
+        Dim er As String = ""
+        Assert.True(New ConnectionSettings With {.ConnectionString = cs}.Save(er), er)
+        Dim l As New ConnectionSettings
+        Assert.True(l.Load(er), er)
+        Assert.Equal(New Object() {cs, True, "db1", "hoa"}, New Object() {l.ConnectionString, l.IsValidConnectionString, l.DatabaseServerName, l.DatabaseName})
+    End Sub
+
+    ' The list of connections (advanced settings): a saved entry comes back with its credentials,
+    ' and the entry picked from it is saved as the current setting with them.
+    <Fact>
+    Public Sub ConnectionList_SaveThenLoad_KeepsCredentials_AndThePickedEntrySavesThem()
+        Dim oldPath As String = AlmeVo.Globals.gUserSettingsPath
+        AlmeVo.Globals.gUserSettingsPath = mHome
+        Try
+            Dim er As String = ""
+            Call New ConnectionSettingsCollection().Add(New ConnectionSettings With {.DisplayName = "Main",
+                .ConnectionString = "Provider=SQLOLEDB;Server=db1;Database=hoa;UID=sa;PWD=p&w",
+                .UserNetworkCredentials = New Net.NetworkCredential("bob", "p&w", "dom")})
+            Dim list As New ConnectionSettingsCollection
+            list.Load()
+            Assert.True(list(0).Save(er), er)
+            Dim cur As New ConnectionSettings
+            Assert.True(cur.Load(er), er)
+            Assert.Equal(New Object() {"Provider=SQLOLEDB;Server=db1;Database=hoa;UID=sa;PWD=p&w", "dom\bob:p&w"},
+                         New Object() {cur.ConnectionString, cur.UserNetworkCredentials.Domain & "\" & cur.UserNetworkCredentials.UserName & ":" & cur.UserNetworkCredentials.Password})
+        Finally
+            AlmeVo.Globals.gUserSettingsPath = oldPath
+        End Try
+    End Sub
+
     ' The form's list index is the enum value: the saved type selects its item and enables the
     ' settings that type uses.
     <Theory>
