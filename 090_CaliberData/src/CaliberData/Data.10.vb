@@ -67,6 +67,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = Enums.ConnectionTypes.DirectOrBinary Then
                             tryWS = True
                         Else
+                            eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
@@ -173,6 +174,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = Enums.ConnectionTypes.DirectOrBinary Then
                             tryWS = True
                         Else
+                            eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
