@@ -132,6 +132,7 @@ Namespace CaliberData
                         If (mSettings.ConnectionType = Enums.ConnectionTypes.BinaryServicePrimary) Then
                             tryWS = True
                         Else
+                            eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
