@@ -80,6 +80,7 @@ Partial Public Class Data : Implements IDisposable
 						If (mSettings.ConnectionType = Enums.ConnectionTypes.BinaryServiceBackup) Then
 							TryWebService = True
 						Else
+							erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
 							Return False
 						End If
 					End If
@@ -183,6 +184,7 @@ Partial Public Class Data : Implements IDisposable
 							If mSettings.ConnectionType = Enums.ConnectionTypes.BinaryServiceBackup Then
 								TryWebService = True
 							Else
+								erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
 								Return False
 							End If
 						End If
@@ -274,6 +276,7 @@ Partial Public Class Data : Implements IDisposable
 							If mSettings.ConnectionType = Enums.ConnectionTypes.BinaryServiceBackup Then
 								TryWebService = True
 							Else
+								erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
 								Return False
 							End If
 						End If
@@ -361,6 +364,7 @@ Partial Public Class Data : Implements IDisposable
 							If (mSettings.ConnectionType = Enums.ConnectionTypes.BinaryServiceBackup) Then
 								TryWebService = True
 							Else
+								erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
 								Return False
 							End If
 						End If
