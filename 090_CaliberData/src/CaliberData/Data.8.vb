@@ -101,8 +101,7 @@ Namespace CaliberData
                             If mSettings.ConnectionType = ConnectionTypes.BinaryWithFallbackToWS Then
                                 bFallBack = True
                             Else
-                                ' eMsg is left as passed in; the cause is recorded only in the
-                                ' log.
+                                eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                                 Return False
                             End If
                         End If
@@ -263,6 +262,7 @@ Namespace CaliberData
                             If mSettings.ConnectionType = ConnectionTypes.BinaryWithFallbackToWS Then
                                 bFallback = True
                             Else
+                                sErrMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                                 Return False
                             End If
                         End If
@@ -444,6 +444,7 @@ Namespace CaliberData
                             If mSettings.ConnectionType = ConnectionTypes.BinaryWithFallbackToWS Then
                                 bFallBack = True
                             Else
+                                sErrMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                                 Return False
                             End If
                         End If
