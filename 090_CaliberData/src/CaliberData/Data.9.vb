@@ -101,12 +101,11 @@ Partial Public Class Data
                         gUsr.BinaryToken = bc.BinaryToken
                         Return rtn
                     Else
-                        ' For plain Binary, an unreachable service returns False without setting
-                        ' eMsg, and the reason appears only in this log entry.
                         _logger.ForContext("Data Access Exception", System.Reflection.MethodBase.GetCurrentMethod.Name).Error("Binary service connection unavailable ({BinaryServer}:{BinaryServerPort})", mSettings.BinaryServer, mSettings.BinaryServerPort)
                         If mSettings.ConnectionType = ConnectionTypes.BinaryFirst Then
                             UseWebService = True
                         Else
+                            eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
@@ -216,6 +215,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.BinaryFirst Then
                             UseWebService = True
                         Else
+                            eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
@@ -323,6 +323,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.BinaryFirst Then
                             UseWebService = True
                         Else
+                            eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
@@ -435,6 +436,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.BinaryFirst Then
                             UseWebService = True
                         Else
+                            eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
                     End If
