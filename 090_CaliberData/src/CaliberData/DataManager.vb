@@ -109,6 +109,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.WebBinWS Then
                             directSB = True
                         Else
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
 
@@ -317,6 +318,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.WebBinWS Then
                             directSB = True
                         Else
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
 
@@ -424,6 +426,7 @@ Partial Public Class Data
                         If mSettings.ConnectionType = ConnectionTypes.WebBinWS Then
                             directSB = True
                         Else
+                            erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                             Return False
                         End If
 
