@@ -183,6 +183,7 @@ Partial Public Class Data
                 If (mSettings.ConnectionType = ConnectionTypes.BinaryServiceWFailOverToWS) Then
                     bFallThroughToWS = True
                 Else
+                    erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                     Return False
                 End If
             End If
@@ -334,6 +335,7 @@ Partial Public Class Data
                 If (mSettings.ConnectionType = ConnectionTypes.BinaryServiceWFailOverToWS) Then
                     bFallThroughToWS = True
                 Else
+                    erMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                     Return False
                 End If
             End If
