@@ -31,9 +31,9 @@ Public Class SQLData
         Dim sPWD As String = ""
         sKeyValPairs = scnstring.Trim.Split(";"c)
         For i As Integer = 0 To sKeyValPairs.Length - 1
-            sKeyVal = sKeyValPairs(i).Split("="c)
-            ' A pair must split into exactly two parts, so an entry with no "=" or with an "="
-            ' inside its value is ignored and that setting stays empty.
+            sKeyVal = sKeyValPairs(i).Split(New Char() {"="c}, 2)
+            ' A pair splits at its first "=", so an entry with no "=" is ignored and that setting
+            ' stays empty.
             If sKeyVal.Length = 2 Then
                 ' Keys are trimmed and matched case-insensitively. If a key repeats, its last
                 ' occurrence wins.
