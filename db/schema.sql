@@ -1218,7 +1218,7 @@ CREATE TABLE IF NOT EXISTS ImportParameters (
 CREATE TABLE IF NOT EXISTS UpgradeFiles (
   ID serial PRIMARY KEY,
   FileName varchar(255), RelativePath varchar(255), FileDate timestamp, FileVersion varchar(50), PackageVersion varchar(50),
-  FileBlob bytea
+  FileType integer NOT NULL DEFAULT 0, FileBlob bytea
 );
 
 CREATE TABLE IF NOT EXISTS TempFiles (
