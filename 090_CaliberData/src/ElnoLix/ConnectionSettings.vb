@@ -314,7 +314,7 @@ Namespace CaliberData
                 settingsNode.AppendChild(sNode)
 
                 sNode = xmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "WSServer", "")
-                sNode.InnerXml = Me.WSServer
+                sNode.InnerText = Me.WSServer
                 settingsNode.AppendChild(sNode)
 
                 sNode = xmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "WSPort", "")
@@ -330,7 +330,7 @@ Namespace CaliberData
                 settingsNode.AppendChild(sNode)
 
                 sNode = xmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "BinaryServer", "")
-                sNode.InnerXml = Me.BinaryServer
+                sNode.InnerText = Me.BinaryServer
                 settingsNode.AppendChild(sNode)
 
                 sNode = xmlDoc.CreateNode(System.Xml.XmlNodeType.Element, "BinaryServerPort", "")
@@ -422,7 +422,7 @@ Namespace CaliberData
                             Case "dbconnstring"
                                 Me.ConnectionString = sNull(connstring.InnerText, 0, True)
                             Case "wsserver"
-                                mServer = sNull(connstring.InnerXml, 0, True)
+                                mServer = sNull(connstring.InnerText, 0, True)
                             Case "wsport"
                                 mPort = sNull(connstring.InnerXml, 0, True)
                             Case "wsvirtualdir"
@@ -442,7 +442,7 @@ Namespace CaliberData
                             Case "id"
                                 mID = iNull(connstring.InnerXml, 0, True)
                             Case "binaryserver"
-                                mBinaryServer = sNull(connstring.InnerXml, 0, True)
+                                mBinaryServer = sNull(connstring.InnerText, 0, True)
                             Case "binaryserverport"
                                 mBinaryServerPort = iNull(connstring.InnerXml, 0, True)
                             Case "binaryautoconfigprompted"
