@@ -994,10 +994,13 @@ LANGUAGE sql AS $$
   UPDATE Languages l SET Available = l.LanguageId = ANY ($1) WHERE l.LanguageId = ANY ($1) OR l.LanguageId = ANY ($2)
 $$;
 
--- Data.GroupCostCenters: "EXEC [LoadGroupCostCenters]" -> GroupID, CostCenterID of each group.
-CREATE OR REPLACE FUNCTION LoadGroupCostCenters() RETURNS TABLE (GroupID integer, CostCenterID integer)
+-- Data.GroupCostCenters: "EXEC [LoadGroupCostCenters]" -> GroupID, CostCenterID of each group, with its cost center's
+-- number and name (GetGroupCostCenterName).
+DROP FUNCTION IF EXISTS LoadGroupCostCenters();
+CREATE OR REPLACE FUNCTION LoadGroupCostCenters() RETURNS TABLE (GroupID integer, CostCenterID integer, CostCenterNumber integer, CostCenterName varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT g.GroupID, g.CostCenterID FROM Groups g WHERE NOT g.IsDeleted ORDER BY g.GroupID
+  SELECT g.GroupID, g.CostCenterID, cc.CostCenterNumber, cc.CostCenterName
+  FROM Groups g LEFT JOIN CostCenters cc ON cc.CostCenterID = g.CostCenterID WHERE NOT g.IsDeleted ORDER BY g.GroupID
 $$;
 
 -- frmMain (lockbox import): "EXEC [LoadUnitAccountDisplayNames] <ClientID>" -> UnitAccountID, DisplayName of the client's
