@@ -123,7 +123,6 @@ Public Class SQLData
             Dim result As Object = Nothing
             result = mCMD.ExecuteScalar
             scalarObject = CType(result, Object)
-            closeConn(erMsg)
         Catch ex As SqlException
             erMsg = ex.ToString
             Return False
@@ -170,7 +169,6 @@ Public Class SQLData
             Finally
                 xreader.Close()
             End Try
-            closeConn(erMsg)
         Catch ex As SqlException
             erMsg = ex.ToString
             Return False
@@ -196,8 +194,6 @@ Public Class SQLData
 
             If Not openConn(sErrMsg) Then Return False
 
-            closeConn(sErrMsg)
-
             Dim oTableParams As New List(Of SqlParameter)
             ' Each dictionary key becomes the name of a table-valued parameter, so keys must match
             ' the procedure's parameter names. Each DataTable's columns must fit that parameter's
@@ -213,7 +209,6 @@ Public Class SQLData
             mCMD.Parameters.AddRange(oTableParams.ToArray)
             ' The scalar parameters are added after the table parameters on the same command.
             mCMD.Parameters.AddRange(oParams)
-            If mConn.State <> ConnectionState.Open Then mConn.Open()
             mCMD.ExecuteNonQuery()
         Catch ex As Exception
             sErrMsg = ex.ToString
