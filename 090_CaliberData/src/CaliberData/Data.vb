@@ -55,12 +55,8 @@ Namespace CaliberData
                 If mSettings.ConnectionType = ConnectionTypes.Direct Or mSettings.ConnectionType = ConnectionTypes.DirectOrWebService Then
                     If TestConnection(testCn, False) Then
                         mCurrentConnectionType = CurrentConnectionTypes.Direct
-                    ElseIf mSettings.ConnectionType = ConnectionTypes.DirectOrWebService Then
-                        If TestWebServiceConnection() Then
-                            mCurrentConnectionType = CurrentConnectionTypes.WebService
-                        Else
-                            mCurrentConnectionType = CurrentConnectionTypes.NoConnection
-                        End If
+                    ElseIf mSettings.ConnectionType = ConnectionTypes.DirectOrWebService AndAlso TestWebServiceConnection() Then
+                        mCurrentConnectionType = CurrentConnectionTypes.WebService
                     Else
                         mCurrentConnectionType = CurrentConnectionTypes.NoConnection
                     End If
