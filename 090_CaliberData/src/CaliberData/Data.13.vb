@@ -86,10 +86,6 @@ Namespace CaliberData
                         Try
                             sAdapter.SelectCommand.CommandText = SQL
                             sAdapter.Fill(FileData, "UpdateFiles")
-                            sAdapter.Dispose()
-                            sqlConn.Dispose()
-                            sAdapter = Nothing
-                            sqlConn = Nothing
 
                             ' A missing or empty table leaves tryWS True, so the web service still
                             ' gets a chance.
@@ -114,8 +110,8 @@ Namespace CaliberData
                             tryWS = True
                         End Try
                     End If
-                    If sAdapter IsNot Nothing Then sAdapter.Dispose()
-                    If sqlConn IsNot Nothing Then sqlConn.Dispose()
+                    sAdapter.Dispose()
+                    sqlConn.Dispose()
                 End If
 
                 ' Dont allow failover in Direct Connection app
