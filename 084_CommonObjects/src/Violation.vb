@@ -1679,6 +1679,7 @@ Public Class Violation
                                         aret = New ARTransaction
                                         tmpProcess = New TransactionProcess(tmpARTrans.CostCenterID)
 
+                                        Dim bPosted As Boolean = False
                                         Try
                                             aret.ARBasis = tmpARTrans.ARBasis
                                             aret.Amount = f1.Amount
@@ -1709,25 +1710,19 @@ Public Class Violation
                                                 .PostingCode = aret.PostingCode
                                                 .PostingDate = Microsoft.VisualBasic.Today
                                                 .Source = GeneralLedgerEntry.GLSources.AR
-                                                If Not .PostAR(dt, 0, eMsg, False) Then
-                                                    ' Answering No ends Duplicate with False, but the
-                                                    ' new violation saved above stays stored. Answering
-                                                    ' Yes goes on and still copies the fine.
-                                                    If MsgBox("Posting the Fine to AR failed. " & vbNewLine & vbNewLine &
-                                                              "The error message is:  " & eMsg & vbNewLine & vbNewLine &
-                                                              "Do you want to continue with the notification process?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Transaction Failed") = MsgBoxResult.No Then
-                                                        Return False
-                                                    End If
-                                                End If
+                                                bPosted = .PostAR(dt, 0, eMsg, False)
                                             End With
                                         Catch ex As Exception
                                             eMsg = ex.Message
-                                            If MsgBox("Posting the Fine to AR failed. " & vbNewLine & vbNewLine &
-                                                      "The error message is:  " & eMsg & vbNewLine & vbNewLine &
-                                                      "Do you want to continue with the notification process?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Transaction Failed") = MsgBoxResult.No Then
-                                                Return False
-                                            End If
                                         End Try
+                                        ' Answering No ends Duplicate with False, but the new
+                                        ' violation saved above stays stored. Answering Yes goes on
+                                        ' and still copies the fine.
+                                        If Not bPosted AndAlso MsgBox("Posting the Fine to AR failed. " & vbNewLine & vbNewLine &
+                                                  "The error message is:  " & eMsg & vbNewLine & vbNewLine &
+                                                  "Do you want to continue with the notification process?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Transaction Failed") = MsgBoxResult.No Then
+                                            Return False
+                                        End If
 
                                         ' FineID 0 makes Save insert a new fine. Only the first
                                         ' row is used.
