@@ -235,7 +235,7 @@ Public Class Category
         End Get
     End Property
     ''' <summary>
-    ''' Like PriorTotal, this uses PriorPeriodTotal, which walks nested child accounts.
+    ''' The same as PriorTotal: PriorPeriodTotal walks nested child accounts.
     ''' </summary>
     ReadOnly Property PriorYTDTotal As Decimal
         Get
@@ -247,10 +247,7 @@ Public Class Category
     End Property
     ReadOnly Property PriorTotal As Decimal
         Get
-            PriorTotal = 0
-            For Each c As ReportAccount In ChildAccounts
-                PriorTotal += c.PriorPeriodTotal
-            Next
+            Return PriorYTDTotal
         End Get
     End Property
 End Class
