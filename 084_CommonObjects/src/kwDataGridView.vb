@@ -25,12 +25,7 @@ Public Class kwDataGridView
             ProcessTabKey(Keys.Tab)
             Return True
         Else
-            Try
-                Return MyBase.ProcessDataGridViewKey(e)
-            Catch ex As Exception
-                ' An exception from the base handling is passed on to the caller.
-                Throw
-            End Try
+            Return MyBase.ProcessDataGridViewKey(e)
         End If
     End Function
 
