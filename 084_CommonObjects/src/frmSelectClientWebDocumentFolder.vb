@@ -162,8 +162,7 @@ Public Class frmSelectClientWebDocumentFolder
     End Sub
 
     Private Sub txtFormat_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFormat.TextChanged, chkDynamic.CheckedChanged
-        Dim n As TreeNode = tvMain.SelectedNode
-        btnSelect.Enabled = n IsNot Nothing AndAlso TypeOf n.Tag Is DataRow AndAlso xNullFunctions.iNull(CType(n.Tag, DataRow).Item("CategoryType"), 0, True) = 1
+        tvMain_AfterSelect(tvMain, New TreeViewEventArgs(tvMain.SelectedNode))
     End Sub
 
     Private Sub pbHelp_Click(sender As Object, e As EventArgs) Handles pbHelp.Click
