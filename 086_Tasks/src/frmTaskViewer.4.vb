@@ -227,7 +227,6 @@ Partial Public Class frmTaskViewer
 
         Try
 
-            Dim br As New SolidBrush(Color.Black)
             Dim brAM As New SolidBrush(Color.DarkBlue)
             Dim pe As New Pen(Brushes.Black, 1)
             ' 2.5 points at the bitmap's 300 dpi is about 10 pixels high.
@@ -249,13 +248,10 @@ Partial Public Class frmTaskViewer
                 g2.FillRectangle(Brushes.White, 0, 0, xb, 4900)
                 g2.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                 For xRow As Integer = 0 To mRowsCount
-                    br.Dispose()
                     pe.Dispose()
                     If minutes <> 0 Then
-                        br = New SolidBrush(Color.Gray)
                         pe = New Pen(Color.Gray)
                     Else
-                        br = New SolidBrush(Color.Black)
                         pe = New Pen(Color.Black, 2)
                     End If
                     g2.DrawLine(pe, xa, ya, xb, yb)
@@ -332,7 +328,6 @@ Partial Public Class frmTaskViewer
                 erMsg = ex.Message
             Finally
                 brAM.Dispose()
-                br.Dispose()
                 pe.Dispose()
                 fnt.Dispose()
             End Try
