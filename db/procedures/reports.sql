@@ -3457,20 +3457,18 @@ DROP FUNCTION IF EXISTS TT_GetTimeTrackingReport(timestamp, timestamp);
 CREATE OR REPLACE FUNCTION TT_GetTimeTrackingReport(p_StartDate timestamp, p_EndDate timestamp)
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
 BEGIN
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'tt_gettimetrackingreport_clients') THEN EXECUTE 'CLOSE tt_gettimetrackingreport_clients'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'tt_gettimetrackingreport_entries') THEN EXECUTE 'CLOSE tt_gettimetrackingreport_entries'; END IF;
-  EXECUTE 'DECLARE tt_gettimetrackingreport_clients CURSOR WITH HOLD FOR
-    SELECT t.ClientID, c.ClientName::varchar AS ClientName, sum(t.TimeSpan)::numeric AS TimeSpent
+  RETURN NEXT tsql_open('tt_gettimetrackingreport_clients',
+    'SELECT t.ClientID, c.ClientName::varchar AS ClientName, sum(t.TimeSpan)::numeric AS TimeSpent
     FROM TimeEntries t LEFT JOIN Clients c ON c.ClientID = t.ClientID
-    WHERE NOT coalesce(t.IsDeleted, false) AND t.EntryDate BETWEEN $1 AND $2 GROUP BY t.ClientID, c.ClientName ORDER BY c.ClientName' USING $1, $2;
-  EXECUTE 'DECLARE tt_gettimetrackingreport_entries CURSOR WITH HOLD FOR
-    SELECT t.TimeID, t.ClientID, c.ClientName::varchar AS ClientName, t.EntryDate,
+    WHERE NOT coalesce(t.IsDeleted, false) AND t.EntryDate BETWEEN $1[1]::timestamp AND $1[2]::timestamp GROUP BY t.ClientID, c.ClientName ORDER BY c.ClientName',
+    p_StartDate::text, p_EndDate::text);
+  RETURN NEXT tsql_open('tt_gettimetrackingreport_entries',
+    'SELECT t.TimeID, t.ClientID, c.ClientName::varchar AS ClientName, t.EntryDate,
            (SELECT trim(concat_ws('' '', e.FirstName, e.LastName)) FROM Employees e WHERE e.EmployeeID = t.WorkUserID)::varchar AS WorkUserName,
            t.Description::varchar AS Description, t.TimeSpan::numeric AS TimeSpent
     FROM TimeEntries t LEFT JOIN Clients c ON c.ClientID = t.ClientID
-    WHERE NOT coalesce(t.IsDeleted, false) AND t.EntryDate BETWEEN $1 AND $2 ORDER BY c.ClientName, t.EntryDate' USING $1, $2;
-  RETURN NEXT 'tt_gettimetrackingreport_clients';
-  RETURN NEXT 'tt_gettimetrackingreport_entries';
+    WHERE NOT coalesce(t.IsDeleted, false) AND t.EntryDate BETWEEN $1[1]::timestamp AND $1[2]::timestamp ORDER BY c.ClientName, t.EntryDate',
+    p_StartDate::text, p_EndDate::text);
 END $$;
 
 -- VacantClosings: "EXEC [GetVacantClosingsReportData] <Start>, <End>" -> the homes whose vacancy changed in the period.
