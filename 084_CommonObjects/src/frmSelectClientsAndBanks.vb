@@ -179,7 +179,7 @@ Public Class frmSelectClientsAndBanks
         'Populate banks grid
         For i As Integer = 0 To gvBanks.RowCount - 1
             Dim row As DataRow = CType(gvBanks.GetRow(i), DataRowView).Row
-            ' The selectList holds client IDs, so it does not decide which banks are ticked.
+            ' With bSelect every bank is ticked; selectList (client IDs) is read only in the Else.
             If bSelect Then
                 gvBanks.SelectRow(i)
             Else
