@@ -277,12 +277,6 @@ Partial Public Class DataGridReport
 
                         ElseIf isSpacer = True Then
                             sb.AppendFormat("<th align=""left"">&nbsp;</th>{0}", vbCrLf)
-                        Else
-                            ' A visible column with no header text and no spacer name is left out
-                            ' of the page, so its share is taken back here unless the DataGridView
-                            ' count above already left it out. The title rows above were already
-                            ' written with the earlier count.
-                            If mFormsDG Is Nothing Then content_ColumnCount = content_ColumnCount - IIf(MyBase.MinimumColumnSpacing > 0, 2, 1)
                         End If
                     End If
                 Next
