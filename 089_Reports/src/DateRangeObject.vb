@@ -11,6 +11,24 @@ Public Class DateRangeObject
         mEndDate = New DateTime(dEndDate.Year, dEndDate.Month, dEndDate.Day, 23, 59, 59)
     End Sub
 
+    ''' <summary>
+    ''' One range per month from dStart while a range's start is not after dEnd. Ranges are
+    ''' anchored to the start day, not to calendar months: each ends the day before the same day
+    ''' of the next month, or on the end date when that comes first. 1 Jan to 31 Mar gives Jan,
+    ''' Feb and Mar; 15 Jan to 31 Mar gives 15 Jan-14 Feb, 15 Feb-14 Mar and 15 Mar-31 Mar; a
+    ''' span shorter than one month gives a single range. AddMonths clamps to month end, so a
+    ''' 31 Jan start gives 31 Jan-27 Feb in a non-leap year, and the next range starts 28 Feb.
+    ''' </summary>
+    Public Shared Function MonthlyRanges(dStart As Date, dEnd As Date) As ArrayList
+        Dim ranges As New ArrayList
+        Dim d As Date = dStart
+        While d <= dEnd
+            ranges.Add(New DateRangeObject(d, If(d.AddMonths(1).AddDays(-1) < dEnd, d.AddMonths(1).AddDays(-1), dEnd.Date)))
+            d = d.AddMonths(1)
+        End While
+        Return ranges
+    End Function
+
     Public ReadOnly Property PostingStart() As Date
         Get
             Return mStartDate

@@ -38,8 +38,8 @@ Public Class IncomeStatementTrend
         ReportTitle = sReportName
         ' Time of day is dropped so the range starts at midnight of the first day.
         mPostingStart = New DateTime(dPostingStart.Year, dPostingStart.Month, dPostingStart.Day, 0, 0, 0)
-        ' The end is pushed to 23:59:59 so the whole last day is included. The month loop at
-        ' 68 stops its last range on this end date.
+        ' The end is pushed to 23:59:59 so the whole last day is included. The month ranges
+        ' built in RunReport stop their last range on this end date.
         mPostingEnd = New DateTime(dPostingEnd.Year, dPostingEnd.Month, dPostingEnd.Day, 23, 59, 59)
         mbShowAccountNumber = bShowAccountNumber
         mNetIncomeLabel = sNetIncomeLabel
@@ -76,19 +76,7 @@ Public Class IncomeStatementTrend
             ' build out an array of date ranges representing each month
 
             mDSBalances = New DataSet
-            Dim mmStart As Date = mPostingStart
-            mARDateRanges = New ArrayList
-            ' Ranges are anchored to the day of mPostingStart, not to calendar months. Each
-            ' range ends the day before the same day next month, at midnight, or on the end
-            ' date when that comes first. Jan 1 to Mar 31 gives three ranges. Jan 15 to Mar 31
-            ' gives Jan 15–Feb 14, Feb 15–Mar 14 and Mar 15–Mar 31. A span shorter than one
-            ' such month gives a single range. AddMonths clamps to month end, so a Jan 31
-            ' start gives Jan 31–Feb 27, and the next range starts Feb 28.
-            Do Until mmStart > mPostingEnd
-                Dim drobj As New DateRangeObject(mmStart, If(mmStart.AddMonths(1).AddDays(-1) < mPostingEnd, mmStart.AddMonths(1).AddDays(-1), mPostingEnd.Date))
-                mARDateRanges.Add(drobj)
-                mmStart = mmStart.AddMonths(1)
-            Loop
+            mARDateRanges = DateRangeObject.MonthlyRanges(mPostingStart, mPostingEnd)
 
             Dim sSQL As String = ""
             sSQL = "SELECT FYStartMonth FROM Clients WHERE ClientID = " & iNull(ClientID, 1, True)

@@ -87,24 +87,8 @@ Public Class IncomeStatementTrendByPeriod
         Try
             mDSBalances = New DataSet
             Dim sSQL As String = ""
-            Dim dPostDate As Date = mPostingStart
-            Dim adrdate As Date
 
-            mARDateRanges = New ArrayList
-
-            ' Builds one range per month, starting on the start day; each ends the day before the
-            ' same day of the next month, or on the end date when that comes first. Start 1 Jan
-            ' and end 31 Mar give Jan, Feb and Mar. End 15 Mar gives Jan, Feb and 1-15 Mar. A
-            ' range shorter than one month yields a single period.
-            Do While dPostDate <= mPostingEnd
-                adrdate = dPostDate
-                Dim adr As New DateRangeObject(adrdate, If(dPostDate.AddMonths(1).AddDays(-1) < mPostingEnd, dPostDate.AddMonths(1).AddDays(-1), mPostingEnd.Date))
-                mARDateRanges.Add(adr)
-                ' AddMonths clamps to the last day of the month, so a start on the 31st shifts the
-                ' later periods. In a non-leap year, 31 Jan gives 31 Jan-27 Feb, then 28 Feb-27
-                ' Mar.
-                dPostDate = dPostDate.AddMonths(1)
-            Loop
+            mARDateRanges = DateRangeObject.MonthlyRanges(mPostingStart, mPostingEnd)
 
             'get YTD Balance figures
             sSQL = "EXEC [LoadReportingAccountBalancesByRange] " & xNullFunctions.iNull(ClientID, 1, True) & "," & _

@@ -74,25 +74,10 @@ Public Class IncomeStatementTrendByPeriodCC
             mDSBalances = New DataSet
 
             Dim sql As String = ""
-            Dim PeriodStart As DateTime = mPostingStart
-            Dim PeriodEnd As DateTime
 
-            mARDateRanges = New ArrayList
-
-            ' One range per month, counted from the start day; the last one stops on the end
-            ' date. Example: 1 Jan to 31 Mar gives Jan, Feb and Mar. 15 Jan to 31 Mar gives
-            ' 15 Jan-14 Feb, 15 Feb-14 Mar and 15 Mar-31 Mar. A span shorter than one month
-            ' gives a single range.
-            While PeriodStart <= mPostingEnd
-                Dim dateStart As DateTime = PeriodStart
-                Dim dateEnd As DateTime = If(PeriodStart.AddMonths(1).AddDays(-1) < mPostingEnd, PeriodStart.AddMonths(1).AddDays(-1), mPostingEnd.Date)
-                ' The object's position in mARDateRanges is its period index. It names the
-                ' Balances table for the month and is stored as PeriodIndex on each account's
-                ' period amount.
-                Dim drers As New DateRangeObject(dateStart, dateEnd)
-                mARDateRanges.Add(drers)
-                PeriodStart = PeriodStart.AddMonths(1)
-            End While
+            ' A range's position in mARDateRanges is its period index. It names the Balances
+            ' table for the month and is stored as PeriodIndex on each account's period amount.
+            mARDateRanges = DateRangeObject.MonthlyRanges(mPostingStart, mPostingEnd)
 
             sql = "EXEC [LoadCostCenters] " & AlmeVo.xNullFunctions.iNull(ClientID, 1)
             If Not Globals.DT.SelectFill(sql, "CCS", mDSBalances, erMsg) Then Return False

@@ -42,8 +42,7 @@ Public Class IncomeStatementTrendbyCC
         ClientName = sClientName
         ReportTitle = sReportName
 
-        ' Start is set to 00:00:00 and end to 23:59:59 so the whole end day counts. The month loop
-        ' in RunReport relies on the end being later than midnight of the last day.
+        ' Start is set to 00:00:00 and end to 23:59:59 so the whole end day counts.
         mPostingStart = New DateTime(dPostingStart.Year, dPostingStart.Month, dPostingStart.Day, 0, 0, 0)
         mPostingEnd = New DateTime(dPostingEnd.Year, dPostingEnd.Month, dPostingEnd.Day, 23, 59, 59)
         mbShowAccountNumber = bShowAccountNumber
@@ -86,20 +85,7 @@ Public Class IncomeStatementTrendbyCC
             '****************************************************
             'NOTE: Fiscal Year Start Month = 1 for Calendar Year.
             '****************************************************       
-            Dim PeriodStartPosting As Date = mPostingStart
-            mARDateRanges = New ArrayList()
-            ' Builds one range per month, counting from the posting start; the last one stops on
-            ' the end date. For 1/1 to 3/31 the ranges are Jan, Feb and Mar. With an end of 3/15,
-            ' the last range is 3/1 to 3/15. A span shorter than one month gives a single range.
-            While PeriodStartPosting <= mPostingEnd
-                ' Each range ends at midnight on the day before the next start, so a start of 1/15
-                ' gives 1/15 to 2/14. AddMonths clamps to the month's last day. A start of 1/31
-                ' therefore gives a first range ending 2/27 in a non-leap year, and every later
-                ' range starts on the 28th.
-                Dim drobj As DateRangeObject = New DateRangeObject(PeriodStartPosting, If(PeriodStartPosting.AddMonths(1).AddDays(-1) < mPostingEnd, PeriodStartPosting.AddMonths(1).AddDays(-1), mPostingEnd.Date))
-                mARDateRanges.Add(drobj)
-                PeriodStartPosting = PeriodStartPosting.AddMonths(1)
-            End While
+            mARDateRanges = DateRangeObject.MonthlyRanges(mPostingStart, mPostingEnd)
 
             '****************************************************
             'Gathering Originating Cost Centers.
