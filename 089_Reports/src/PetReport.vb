@@ -158,19 +158,7 @@ Public Class PetReport
                         ' when opening the first group.
                         If curClientID <> 0 Then
 
-                            mText.Append("<tr>")
-                            mText.Append("<td align=""left"" colspan=""")
-                            mText.Append(colSpan.ToString)
-                            mText.Append(""" height=""22"">")
-                            mText.Append(System.Net.WebUtility.HtmlEncode(curClient))
-                            mText.Append(":&nbsp;&nbsp;")
-                            mText.Append(clientRowCount.ToString)
-                            mText.Append(" change")
-                            ' The count wording is singular only for exactly one row: 1 gives "1
-                            ' change", while 0 or 2 gives "0 changes" or "2 changes".
-                            mText.Append(IIf(clientRowCount = 1, "", "s"))
-                            mText.Append("</td>")
-                            mText.Append("</tr>")
+                            AppendClientCountLine(mText, colSpan, curClient, clientRowCount)
                             mText.Append("</td></tr></table>")
                             mText.Append("</table>")
                             mText.Append(vbCrLf)
@@ -247,17 +235,7 @@ Public Class PetReport
                 ' After the last row the last client's count line is written and the tables are
                 ' closed.
                 If curClientID <> 0 Then
-                    mText.Append("<tr>")
-                    mText.Append("<td align=""left"" colspan=""")
-                    mText.Append(colSpan.ToString)
-                    mText.Append(""" height=""22"">")
-                    mText.Append(System.Net.WebUtility.HtmlEncode(curClient))
-                    mText.Append(":&nbsp;&nbsp;")
-                    mText.Append(clientRowCount.ToString)
-                    mText.Append(" change")
-                    mText.Append(IIf(clientRowCount = 1, "", "s"))
-                    mText.Append("</td>")
-                    mText.Append("</tr>")
+                    AppendClientCountLine(mText, colSpan, curClient, clientRowCount)
                 End If
                 mText.Append("</td></tr></table>")
                 mText.Append("</table>")
@@ -277,6 +255,25 @@ Public Class PetReport
             MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, "Shared.Report Execution")
         End Try
     End Function
+
+    ''' <summary>
+    ''' Writes a client's count line, which closes that client's block.
+    ''' </summary>
+    Private Shared Sub AppendClientCountLine(mText As System.Text.StringBuilder, colSpan As Integer, curClient As String, clientRowCount As Integer)
+        mText.Append("<tr>")
+        mText.Append("<td align=""left"" colspan=""")
+        mText.Append(colSpan.ToString)
+        mText.Append(""" height=""22"">")
+        mText.Append(System.Net.WebUtility.HtmlEncode(curClient))
+        mText.Append(":&nbsp;&nbsp;")
+        mText.Append(clientRowCount.ToString)
+        mText.Append(" change")
+        ' The count wording is singular only for exactly one row: 1 gives "1
+        ' change", while 0 or 2 gives "0 changes" or "2 changes".
+        mText.Append(IIf(clientRowCount = 1, "", "s"))
+        mText.Append("</td>")
+        mText.Append("</tr>")
+    End Sub
 
     Public Overrides Function RunReport(ByRef erMsg As String) As Boolean
         Const MethodName As String = "PetReport.RunReport"
