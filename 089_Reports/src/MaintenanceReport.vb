@@ -783,7 +783,7 @@ Public Class MaintenanceReport
             HTML.AppendLine("      <td align=""right"" valign=""top"" style=""font-size:9pt;"">")
             HTML.AppendLine("         Pictures:&nbsp;&nbsp;")
             HTML.AppendLine("      </td>")
-            HTML.AppendLine("      <td valign=""top"" colspan=""" & IIf(actionRows >= 2, 6, 6) & """>")
+            HTML.AppendLine("      <td valign=""top"" colspan=""6"">")
             HTML.AppendLine("         " & sPics)
             HTML.AppendLine("      </td>")
             HTML.AppendLine("   </tr>")
