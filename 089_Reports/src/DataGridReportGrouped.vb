@@ -659,6 +659,9 @@ Public Class DataGridReportGrouped
             ' an empty new-row entry that the loops below would render as a blank row.
             dtGrid.AllowUserToAddRows = False
             Dim hasFederalTaxId As Boolean = False
+            ' The group column's name after its last ".", trimmed and without trailing ":" or null
+            ' characters.
+            Dim sGroupByName As String = mGroupByColName.Substring(mGroupByColName.LastIndexOf(".") + 1).Trim.TrimEnd(":"c, ControlChars.NullChar)
             For Each col As DataColumn In mDS.Tables("Results").Columns
                 ' Columns before StartingColumn get no grid column and are never shown.
                 If mDS.Tables("Results").Columns.IndexOf(col) >= StartingColumn Then
@@ -676,7 +679,7 @@ Public Class DataGridReportGrouped
                     dc.Tag = col.DataType
                     ' The group column is hidden because its value is printed in each group
                     ' heading.
-                    If col.ColumnName = mGroupByColName.Substring(mGroupByColName.LastIndexOf(".") + 1).Trim.TrimEnd(":"c, ControlChars.NullChar) Then dc.Visible = False
+                    If col.ColumnName = sGroupByName Then dc.Visible = False
                     If col.ColumnName = "Insurance" And mStoredProcName = "LoadVendorReportData" And Not bShowInsurance Then dc.Visible = False
                     dtGrid.Columns.Add(dc)
                     iColCount += 1
