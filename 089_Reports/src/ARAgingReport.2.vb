@@ -209,20 +209,7 @@ Partial Public Class ARAgingReport
 									    urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) Then
 
 										If mURD.URDColumns1.IndexOf(urdC) > 0 Then
-											Dim lc As UserReportDefinition.URDCol = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - 1), UserReportDefinition.URDCol)
-											sumCol = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-											If sumCol = UserReportDefinition.ColumnTypes.Blank Then
-												Try
-													Dim i As Integer = 2
-													While sumCol = UserReportDefinition.ColumnTypes.Blank
-														lc = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - i), UserReportDefinition.URDCol)
-														sumCol = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-														i += 1
-													End While
-												Catch ex As Exception
-													sumCol = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
-												End Try
-											End If
+											sumCol = mURD.IncludedTypeBefore(urdC)
 
 											sumColSet = True
 										End If

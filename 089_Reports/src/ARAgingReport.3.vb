@@ -287,29 +287,13 @@ Partial Public Class ARAgingReport
                                             ' IndexOf is a position in the full URDColumns1 list,
                                             ' excluded columns included, so the backward walk skips
                                             ' excluded and Blank entries. Example: columns Unit,
-                                            ' Blank, Blank, TotalDue give index 3. Index 2 is Blank, so
-                                            ' y=2 reads index 1 (Blank) and y=3 reads index 0, so
-                                            ' lastCType becomes Unit.
+                                            ' Blank, Blank, TotalDue give index 3; indexes 2 and 1
+                                            ' are Blank, so lastCType becomes Unit. If only Blank or
+                                            ' excluded columns precede the amount column, lastCType
+                                            ' is ARAgingTransactionAccount, and lastType is still set
+                                            ' to True below.
                                             If mURD.URDColumns1.IndexOf(c) > 0 Then
-                                                Dim lc As UserReportDefinition.URDCol = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol)
-                                                lastCType = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-                                                If lastCType = UserReportDefinition.ColumnTypes.Blank Then
-                                                    ' If only Blank columns precede the amount column,
-                                                    ' the walk indexes below zero and throws. The
-                                                    ' exception is swallowed, lastCType returns to its
-                                                    ' initial ARAgingTransactionAccount, and
-                                                    ' lastType is still set to True below.
-                                                    Try
-                                                        Dim y As Integer = 2
-                                                        While lastCType = UserReportDefinition.ColumnTypes.Blank
-                                                            lc = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - y), UserReportDefinition.URDCol)
-                                                            lastCType = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-                                                            y += 1
-                                                        End While
-                                                    Catch ex As Exception
-                                                        lastCType = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
-                                                    End Try
-                                                End If
+                                                lastCType = mURD.IncludedTypeBefore(c)
                                                 lastType = True
                                             End If
 

@@ -376,23 +376,9 @@ Public Class ARAgingReportByCCSingle
                                             ' URDColumns1.
                                             If Not bLastGrpLineDone AndAlso (uc.ColumnType = UserReportDefinition.ColumnTypes.ARAging30day Or uc.ColumnType = UserReportDefinition.ColumnTypes.ARAging60day Or uc.ColumnType = UserReportDefinition.ColumnTypes.ARAging90day Or uc.ColumnType = UserReportDefinition.ColumnTypes.ARAgingCurrentDue Or uc.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) Then
                                                 If mURD.URDColumns1.IndexOf(uc) > 0 Then
-                                                    Dim lc As UserReportDefinition.URDCol = DirectCast(mURD.URDColumns1(mURD.URDColumns1.IndexOf(uc) - 1), UserReportDefinition.URDCol)
-                                                    LastTitleGroup = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-                                                    If LastTitleGroup = UserReportDefinition.ColumnTypes.Blank Then
-                                                        ' If every earlier entry is Blank or excluded, the
-                                                        ' index walks below zero and LastTitleGroup returns
-                                                        ' to ARAgingTransactionAccount.
-                                                        Try
-                                                            Dim j As Integer = 2
-                                                            While LastTitleGroup = UserReportDefinition.ColumnTypes.Blank
-                                                                lc = DirectCast(mURD.URDColumns1(mURD.URDColumns1.IndexOf(uc) - j), UserReportDefinition.URDCol)
-                                                                LastTitleGroup = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-                                                                j += 1
-                                                            End While
-                                                        Catch ex As Exception
-                                                            LastTitleGroup = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
-                                                        End Try
-                                                    End If
+                                                    ' If every earlier entry is Blank or excluded,
+                                                    ' LastTitleGroup is ARAgingTransactionAccount.
+                                                    LastTitleGroup = mURD.IncludedTypeBefore(uc)
                                                     bLastGrpLineDone = True
                                                 End If
                                             End If

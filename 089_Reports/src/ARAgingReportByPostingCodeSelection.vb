@@ -348,28 +348,15 @@ Public Class ARAgingReportByPostingCodeSelection
 									' takes the nearest included non-blank column to its left.
 									' That column's type becomes sTACT, the column under which
 									' posting code names appear in the summary rows. If only
-									' blank or hidden columns lie to the left, the index drops
-									' below zero and sTACT returns to ARAgingTransactionAccount.
+									' blank or hidden columns lie to the left, sTACT is
+									' ARAgingTransactionAccount.
 									If bFound = False AndAlso (c.ColumnType = UserReportDefinition.ColumnTypes.ARAging30day _
 										Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAging60day _
 										Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAging90day _
 										Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingCurrentDue _
 										Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) _
 										AndAlso mURD.URDColumns1.IndexOf(c) > 0 Then
-										Dim cLeft As UserReportDefinition.URDCol = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol)
-										sTACT = If(cLeft.Include, cLeft.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-										If sTACT = UserReportDefinition.ColumnTypes.Blank Then
-											Try
-												Dim i As Integer = 2
-												Do While sTACT = UserReportDefinition.ColumnTypes.Blank
-													cLeft = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - i), UserReportDefinition.URDCol)
-													sTACT = If(cLeft.Include, cLeft.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-													i += 1
-												Loop
-											Catch ex As Exception
-												sTACT = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
-											End Try
-										End If
+										sTACT = mURD.IncludedTypeBefore(c)
 
 										bFound = True
 									End If
@@ -1305,20 +1292,7 @@ Public Class ARAgingReportByPostingCodeSelection
 											Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingCurrentDue _
 											Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) _
 											AndAlso mURD.URDColumns1.IndexOf(c) > 0 Then
-											Dim cLeft As UserReportDefinition.URDCol = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol)
-											sTACT = If(cLeft.Include, cLeft.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-											If sTACT = UserReportDefinition.ColumnTypes.Blank Then
-												Try
-													Dim i As Integer = 2
-													Do While sTACT = UserReportDefinition.ColumnTypes.Blank
-														cLeft = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - i), UserReportDefinition.URDCol)
-														sTACT = If(cLeft.Include, cLeft.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-														i += 1
-													Loop
-												Catch ex As Exception
-													sTACT = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
-												End Try
-											End If
+											sTACT = mURD.IncludedTypeBefore(c)
 
 											bFound = True
 										End If

@@ -353,23 +353,10 @@ Public Class ARAgingReportByPostingCodeSelectionAndSingleCC
                                     ' column that is not at index 0. It finds the column whose
                                     ' cell will hold the posting-code label in the subtotal rows.
                                     If Not totalFound AndAlso (urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAging30day Or urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAging60day Or urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAging90day Or urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAgingCurrentDue Or urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) AndAlso mURD.URDColumns1.IndexOf(urdC) > 0 Then
-                                        ' IndexOf counts every column in URDColumns1, including
-                                        ' columns with Include off. Hidden columns are treated as
-                                        ' Blank so the label lands in a visible column.
-                                        Dim lc As UserReportDefinition.URDCol = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - 1), UserReportDefinition.URDCol)
-                                        totLct = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-                                        If totLct = UserReportDefinition.ColumnTypes.Blank Then
-                                            ' The walk moves left past Blank and hidden columns. If
-                                            ' none other lies to the left, totLct falls back to
-                                            ' ARAgingTransactionAccount.
-                                            Dim ij As Integer = 2
-                                            While totLct = UserReportDefinition.ColumnTypes.Blank AndAlso mURD.URDColumns1.IndexOf(urdC) - ij >= 0
-                                                lc = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - ij), UserReportDefinition.URDCol)
-                                                totLct = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
-                                                ij += 1
-                                            End While
-                                            If totLct = UserReportDefinition.ColumnTypes.Blank Then totLct = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
-                                        End If
+                                        ' The walk moves left past Blank and hidden columns, so the
+                                        ' label lands in a visible column. If none other lies to the
+                                        ' left, totLct falls back to ARAgingTransactionAccount.
+                                        totLct = mURD.IncludedTypeBefore(urdC)
                                         totalFound = True
                                     End If
                                     Select Case urdC.ColumnType

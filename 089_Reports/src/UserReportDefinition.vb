@@ -637,6 +637,17 @@ Public Class UserReportDefinition
         tmp.Sort(New URDSorter)
         mURDColumns = tmp
     End Sub
+    ''' <summary>
+    ''' The type of the nearest included non-Blank column before col in URDColumns1, or
+    ''' ARAgingTransactionAccount when there is none.
+    ''' </summary>
+    Public Function IncludedTypeBefore(ByVal col As URDCol) As ColumnTypes
+        For i As Integer = URDColumns1.IndexOf(col) - 1 To 0 Step -1
+            Dim lc As URDCol = CType(URDColumns1(i), URDCol)
+            If lc.Include AndAlso lc.ColumnType <> ColumnTypes.Blank Then Return lc.ColumnType
+        Next
+        Return ColumnTypes.ARAgingTransactionAccount
+    End Function
 
 
     Public Function LoadDGRParams() As Object()
