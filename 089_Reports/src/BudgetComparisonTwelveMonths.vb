@@ -185,7 +185,7 @@ AddBudget:
         Dim sw = Stopwatch.StartNew()
         Try
             ' The client's stored fiscal start month is loaded first, so the approved-budget check
-            ' and the ranges below use the same year as GenerateData.
+            ' uses the same year as GenerateData, which sets mPostingStart and the month ranges.
             Dim fySql As String = "SELECT [FYStartMonth] FROM [Clients] WHERE [ClientID] = " & xNullFunctions.iNull(mClientID, 1,)
             If Not Globals.DT.SelectScalarInteger(fySql, mFYMonth, erMsg) Then Return False
             Dim iPriorYear As Integer = mPostingEnd.Year
@@ -208,21 +208,6 @@ AddBudget:
                 Return True
             End If
             If Not GenerateData(erMsg) Then Return False
-
-            Dim myPriorDate As New DateTime(iPriorYear, mFYMonth, 1, 0, 0, 0)
-            myPriorDate.AddMinutes(-1)
-
-            mPostingStart = myPriorDate
-            Dim start As Date = mPostingStart
-            ' The ranges are rebuilt after GenerateData so they use the client's stored fiscal
-            ' start month. They must come out in the same order as in GenerateData, because table
-            ' names and period indexes are positions in this list.
-            mARDateRanges = New ArrayList
-            For i As Int32 = 0 To 11
-                Dim drObj As New DateRangeObject(start, start.AddMonths(1).AddDays(-1))
-                mARDateRanges.Add(drObj)
-                start = start.AddMonths(1)
-            Next
 
             ' The starting balances must be read before ParseOutData, which copies them into every
             ' month's SummaryObject.
