@@ -332,10 +332,7 @@ Public Class ARAgingReportByCC
 					Next
 					sReport.Append("</tr>")
 				Else
-					sReport.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & mCurrcount.ToString & ")</span>")
-					sReport.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & m30count.ToString & ")</span>")
-					sReport.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & m60count.ToString & ")</span>")
-					sReport.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & m90count.ToString & ")</span>")
+					FillCountSpans(sReport, mCurrcount, m30count, m60count, m90count)
 				End If
 				sReport.Append("<tr><td>&nbsp;</td></tr>")
 				' This block runs only when the definition enables the posting-code summary.
@@ -584,10 +581,7 @@ Public Class ARAgingReportByCC
 					sReport.Append("</tr>")
 
 				Else
-					sReport.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & mCurrcount.ToString & ")</span>")
-					sReport.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & m30count.ToString & ")</span>")
-					sReport.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & m60count.ToString & ")</span>")
-					sReport.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & m90count.ToString & ")</span>")
+					FillCountSpans(sReport, mCurrcount, m30count, m60count, m90count)
 				End If
 				sReport.Append("<tr><td>&nbsp;</td></tr>")
 				' Same slot order as the user-layout summary: 0 = 30-day, 1 = 60-day, 2 =

@@ -427,10 +427,7 @@ Public Class ARAgingReportByPostingCodeSelectionCC
                     Next
                     MySB.Append("</tr>")
                 Else
-                    MySB.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & mCurrcount.ToString & ")</span>")
-                    MySB.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & m30count.ToString & ")</span>")
-                    MySB.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & m60count.ToString & ")</span>")
-                    MySB.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & m90count.ToString & ")</span>")
+                    FillCountSpans(MySB, mCurrcount, m30count, m60count, m90count)
                 End If
                 MySB.Append("<tr><td>&nbsp;</td></tr>")
                 ' TotalsForCC has five slots: 0 = 30 days, 1 = 60 days, 2 = 90 days, 3 =
@@ -747,10 +744,7 @@ Public Class ARAgingReportByPostingCodeSelectionCC
                 MySB.Append("</td>")
                 MySB.Append("</tr>")
             Else
-                MySB.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & mCurrcount.ToString & ")</span>")
-                MySB.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & m30count.ToString & ")</span>")
-                MySB.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & m60count.ToString & ")</span>")
-                MySB.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & m90count.ToString & ")</span>")
+                FillCountSpans(MySB, mCurrcount, m30count, m60count, m90count)
             End If
 
             MySB.Append("<tr><td>&nbsp;</td></tr>")

@@ -294,10 +294,7 @@ Public Class CorporateAccountARAgingReport
 
                         sb.Append("</tr>")
                     Else
-                        sb.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & tempRow("CurrentBalanceCount").ToString & ")</span>")
-                        sb.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & tempRow("30DaysbalanceCount").ToString & ")</span>")
-                        sb.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & tempRow("60DaysbalanceCount").ToString & ")</span>")
-                        sb.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & tempRow("90DaysbalanceCount").ToString & ")</span>")
+                        FillCountSpans(sb, tempRow("CurrentBalanceCount"), tempRow("30DaysbalanceCount"), tempRow("60DaysbalanceCount"), tempRow("90DaysbalanceCount"))
                     End If
                 Next
                 sb.Append("<tr><td>&nbsp;</td></tr>")

@@ -556,4 +556,15 @@ Public Module Functions
 
     End Function
 
+    ''' <summary>
+    ''' Writes the bucket counts into the empty sCur, s30, s60 and s90 header spans, e.g.
+    ''' &lt;span id="s30"&gt; (4)&lt;/span&gt;.
+    ''' </summary>
+    Friend Sub FillCountSpans(sb As System.Text.StringBuilder, cur As Object, d30 As Object, d60 As Object, d90 As Object)
+        sb.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & cur.ToString & ")</span>")
+        sb.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & d30.ToString & ")</span>")
+        sb.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & d60.ToString & ")</span>")
+        sb.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & d90.ToString & ")</span>")
+    End Sub
+
 End Module
