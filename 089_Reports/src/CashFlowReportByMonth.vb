@@ -20,7 +20,6 @@ Public Class CashFlowReportByMonth
     Private mArAccountIDs As ArrayList
     Private mStartDate As Date
     Private mEndDate As Date
-    Private mURD As UserReportDefinition = Nothing
 
     Private mDS As DataSet
 
@@ -57,7 +56,6 @@ Public Class CashFlowReportByMonth
             ByVal urd As UserReportDefinition)
 
         MyBase.New(_cp, AlmeVo.Enums.ReportTypes.BalanceSheetByMonth)
-        mURD = urd
 
         ClientID = iClientID
         mArAccountIDs = arAccountIDS

@@ -20,7 +20,6 @@ Public Class CashFlowStatement
     Private mStartDate As Date
     Private mEndDate As Date
 
-    Private mURD As UserReportDefinition = Nothing
     Private mDS As DataSet
 
     Public Overrides ReadOnly Property ReportName As String
@@ -50,7 +49,6 @@ Public Class CashFlowStatement
                    ByVal dStartDate As DateTime, ByVal dEndDate As DateTime, ByVal sReportName As String, ByVal sClientName As String, ByVal urd As UserReportDefinition)
 
         MyBase.New(_cp, Enums.ReportTypes.CashFlowStatement)
-        mURD = urd
         ClientID = iClientID
         mArAccountIDs = arAccountIDS
 

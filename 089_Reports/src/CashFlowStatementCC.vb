@@ -10,7 +10,6 @@ Public Class CashFlowStatementCC
     Private mEndDate As Date
     Private mCostCenters As List(Of SharedObjects.ComboObj)
     Private mIncludeZero As Boolean = False
-    Private mURD As UserReportDefinition = Nothing
     Private mDS As DataSet
 
 
@@ -38,12 +37,11 @@ Public Class CashFlowStatementCC
         mIncludeZero = bIncludeZero
     End Sub
     ''' <summary>
-    ''' This overload also keeps a UserReportDefinition. RunHTMLReport builds the same page with
-    ''' it.
+    ''' This overload also takes a UserReportDefinition, which is not kept: RunHTMLReport builds
+    ''' the same page without it.
     ''' </summary>
     Public Sub New(ByVal _cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal arAccountIDS As ArrayList, ByVal dStartDate As Date, ByVal dEndDate As Date, ByVal sReportName As String, ByVal sClientName As String, ByVal urd As UserReportDefinition, ByVal lCostCenterIDs As List(Of SharedObjects.ComboObj), ByVal bIncludeZero As Boolean)
         MyBase.New(_cp, AlmeVo.Enums.ReportTypes.CashFlowStatementCC)
-        mURD = urd
         ClientID = iClientID
         mArAccountIDs = arAccountIDS
         mStartDate = dStartDate

@@ -29,12 +29,11 @@ Public Class CashStatement
         mEndDate = New Date(mEndDate.Year, mEndDate.Month, mEndDate.Day, 23, 59, 59)
     End Sub
     ''' <summary>
-    ''' Same as the first constructor, plus a user report definition. RunHTMLReport builds the same
-    ''' page with it.
+    ''' Same as the first constructor, plus a user report definition, which is not kept:
+    ''' RunHTMLReport builds the same page without it.
     ''' </summary>
     Sub New(ByVal _cp As ConnectionParameters, ByVal iClientID As Integer, ByVal arAccountIDS As ArrayList, ByVal araccountnames As ArrayList, ByVal dStartDate As Date, ByVal dEndDate As Date, ByVal sReportName As String, ByVal sClientName As String, ByVal urd As UserReportDefinition)
         MyBase.New(_cp, Enums.ReportTypes.CashStatement)
-        mURD = urd
         ClientID = iClientID
         mARAccountIDS = arAccountIDS
         mARAccountNames = araccountnames
@@ -63,7 +62,6 @@ Public Class CashStatement
     Private mArAccounts As New List(Of GLAccount)
     Private mStartDate As Date
     Private mEndDate As Date
-    Private mURD As UserReportDefinition = Nothing
 #End Region
 #Region "Class Scope Method Declarations"
     ''' <summary>
