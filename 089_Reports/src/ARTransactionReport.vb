@@ -536,35 +536,33 @@ Public Class ARTransactionReport
                             ' handled. So that last table must have a numeric name, or the page is
                             ' left unclosed and has no total.
                             If mDS.Tables.IndexOf(dTable) = mDS.Tables.Count - 1 Then
-                                If Not mSubTotals Is Nothing Then
-                                    If mSubTotals.Count > 0 Then
-                                        Dim grandTotal As Decimal = 0
-                                        Dim subT As Decimal
-                                        ' The grand total is the sum of every entry in mSubTotals,
-                                        ' that is, the tables printed in this run. For example,
-                                        ' subtotals 120.50 and -20.00 give 100.50.
-                                        For Each subT In mSubTotals
-                                            grandTotal = grandTotal + subT
-                                        Next
-                                        HTML.Append("<tr><td>&nbsp;</td></tr>")
-                                        HTML.Append(vbCrLf)
-                                        HTML.Append("<tr>")
-                                        HTML.Append(vbCrLf)
-                                        ' Three empty cells and the label cell put the grand total
-                                        ' in the fifth column, under Amount.
-                                        HTML.Append("<td></td><td></td><td></td>")
-                                        HTML.Append(vbCrLf)
-                                        HTML.Append("<td align=""right""><b>Total:</b></td>")
-                                        HTML.Append(vbCrLf)
-                                        HTML.Append("<td class=""grand"" align=""right"">" & FormatCurrency(grandTotal).ToString() & "</td>")
-                                        HTML.Append(vbCrLf)
-                                        HTML.Append("</table>")
-                                        HTML.Append(vbCrLf)
-                                        HTML.Append("</body>")
-                                        HTML.Append(vbCrLf)
-                                        HTML.Append("</html>")
-                                        HTML.Append(vbCrLf)
-                                    End If
+                                If mSubTotals.Count > 0 Then
+                                    Dim grandTotal As Decimal = 0
+                                    Dim subT As Decimal
+                                    ' The grand total is the sum of every entry in mSubTotals,
+                                    ' that is, the tables printed in this run. For example,
+                                    ' subtotals 120.50 and -20.00 give 100.50.
+                                    For Each subT In mSubTotals
+                                        grandTotal = grandTotal + subT
+                                    Next
+                                    HTML.Append("<tr><td>&nbsp;</td></tr>")
+                                    HTML.Append(vbCrLf)
+                                    HTML.Append("<tr>")
+                                    HTML.Append(vbCrLf)
+                                    ' Three empty cells and the label cell put the grand total
+                                    ' in the fifth column, under Amount.
+                                    HTML.Append("<td></td><td></td><td></td>")
+                                    HTML.Append(vbCrLf)
+                                    HTML.Append("<td align=""right""><b>Total:</b></td>")
+                                    HTML.Append(vbCrLf)
+                                    HTML.Append("<td class=""grand"" align=""right"">" & FormatCurrency(grandTotal).ToString() & "</td>")
+                                    HTML.Append(vbCrLf)
+                                    HTML.Append("</table>")
+                                    HTML.Append(vbCrLf)
+                                    HTML.Append("</body>")
+                                    HTML.Append(vbCrLf)
+                                    HTML.Append("</html>")
+                                    HTML.Append(vbCrLf)
                                 End If
                             End If
                         End If
@@ -772,33 +770,30 @@ Public Class ARTransactionReport
                             ' being handled, so that table must have a numeric name. The wrapper
                             ' tags after the loop are written in every case.
                             If mDS.Tables.IndexOf(dTable) = mDS.Tables.Count - 1 Then
-                                If Not mSubTotals Is Nothing Then
-                                    If mSubTotals.Count > 0 Then
-                                        Dim grandTotal As Decimal = 0
-                                        Dim subT As Decimal
-                                        ' This sums every entry in mSubTotals, all from this run.
-                                        ' For example, subtotals 120.50 and -20.00 give a grand
-                                        ' total of 100.50.
-                                        For Each subT In mSubTotals
-                                            grandTotal = grandTotal + subT
-                                        Next
-                                        html.Append("<tr><td>&nbsp;</td></tr>")
-                                        html.Append(vbCrLf)
-                                        html.Append("<tr>")
-                                        html.Append(vbCrLf)
-                                        ' Same colspan rule as the subtotal row. The "Total:"
-                                        ' label fills the columns before the amount, and at 0 or
-                                        ' -1 the label is left out.
-                                        If iAmountColumn > 0 Then
-                                            html.Append("<td class=""total"" colspan=""" & iAmountColumn.ToString() & """><b>Total:</b></td>")
-                                            html.Append(vbCrLf)
-                                        End If
-                                        html.Append("<td class=""amounttotal"">" & FormatCurrency(grandTotal).ToString() & "</td>")
-                                        html.Append(vbCrLf)
-                                        html.Append("</tr>")
+                                If mSubTotals.Count > 0 Then
+                                    Dim grandTotal As Decimal = 0
+                                    Dim subT As Decimal
+                                    ' This sums every entry in mSubTotals, all from this run.
+                                    ' For example, subtotals 120.50 and -20.00 give a grand
+                                    ' total of 100.50.
+                                    For Each subT In mSubTotals
+                                        grandTotal = grandTotal + subT
+                                    Next
+                                    html.Append("<tr><td>&nbsp;</td></tr>")
+                                    html.Append(vbCrLf)
+                                    html.Append("<tr>")
+                                    html.Append(vbCrLf)
+                                    ' Same colspan rule as the subtotal row. The "Total:"
+                                    ' label fills the columns before the amount, and at 0 or
+                                    ' -1 the label is left out.
+                                    If iAmountColumn > 0 Then
+                                        html.Append("<td class=""total"" colspan=""" & iAmountColumn.ToString() & """><b>Total:</b></td>")
                                         html.Append(vbCrLf)
                                     End If
-
+                                    html.Append("<td class=""amounttotal"">" & FormatCurrency(grandTotal).ToString() & "</td>")
+                                    html.Append(vbCrLf)
+                                    html.Append("</tr>")
+                                    html.Append(vbCrLf)
                                 End If
                             End If
                         End If
