@@ -249,7 +249,7 @@ Partial Public Class BudgetComparisonReportCC
 
                     ' The page break goes before every reported cost center after the first one
                     ' reported, so each one starts on its own page.
-                    If bReportedAny And i < mArCCS.Count Then
+                    If bReportedAny Then
                         mHTML &= "<p class=" & Chr(&H22) & "break" & Chr(&H22) & ">&nbsp;</p>"
                     End If
                     bReportedAny = True
