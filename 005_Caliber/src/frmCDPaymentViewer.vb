@@ -440,36 +440,22 @@ Public Class frmCDPaymentViewer
                         dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM"
                     Case "rdThisMonth"
                         dt_All = False
-                        dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
-                        ' First of next month minus one day gives the month's last day, e.g. 2/1
-                        ' plus a month less a day is 2/28 or 2/29.
-                        dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
+                        SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisMonth, dt_Start, dt_End)
                     Case "rdLastMonth"
                         dt_All = False
-                        ' The string is converted to a Date before a month is subtracted, so in
-                        ' January this gives 12/1 of the previous year.
-                        dt_Start = (DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1))).ToShortDateString
-                        dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
+                        SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastMonth, dt_Start, dt_End)
                     Case "rdThisQuarter"
                         dt_All = False
-                        ' Choose maps months 1 to 12 to the first month of their quarter. August
-                        ' (8) gives 7, so the range is 7/1 to 9/30.
-                        dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1).ToShortDateString
-                        dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
+                        SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisQuarter, dt_Start, dt_End)
                     Case "rdLastQuarter"
                         dt_All = False
-                        ' One quarter before this quarter's first day. In February this is 10/1 of
-                        ' the previous year, ending 12/31.
-                        dt_Start = (DateAdd(DateInterval.Quarter, -1, New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1))).ToShortDateString
-                        dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
+                        SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastQuarter, dt_Start, dt_End)
                     Case "rdThisYear"
                         dt_All = False
-                        dt_Start = New Date(Now.Year, 1, 1).ToShortDateString
-                        dt_End = New Date(Now.Year, 12, 31, 23, 59, 59)
+                        SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisYear, dt_Start, dt_End)
                     Case "rdLastYear"
                         dt_All = False
-                        dt_Start = New Date(Now.Year - 1, 1, 1).ToShortDateString
-                        dt_End = New Date(Now.Year - 1, 12, 31, 23, 59, 59)
+                        SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastYear, dt_Start, dt_End)
                     Case "rdSince"
                         dt_All = False
                         dt_Start = dpSince.Value.ToShortDateString

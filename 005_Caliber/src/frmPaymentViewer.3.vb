@@ -184,46 +184,22 @@ Partial Public Class frmPaymentViewer
                                 dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM")
                             Case "rdThisMonth"
                                 dt_All = False
-                                dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
-                                dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) &
-                                                  " 11:59:59 PM")
+                                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisMonth, dt_Start, dt_End)
                             Case "rdLastMonth"
                                 dt_All = False
-                                ' This is the first of the current month minus one month. For
-                                ' example, in March the range runs from February 1 to February's
-                                ' last day.
-                                dt_Start = DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1)).
-                                    ToShortDateString
-                                dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) &
-                                                  " 11:59:59 PM")
+                                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastMonth, dt_Start, dt_End)
                             Case "rdThisQuarter"
                                 dt_All = False
-                                ' Choose maps months 1-12 to the first month of their quarter. For
-                                ' example, May gives April 1, and dt_End is June 30.
-                                dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1).
-                                    ToShortDateString
-                                dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) &
-                                                  " 11:59:59 PM")
+                                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisQuarter, dt_Start, dt_End)
                             Case "rdLastQuarter"
                                 dt_All = False
-                                ' This steps back one quarter. In May the range runs from January
-                                ' 1 to March 31.
-                                dt_Start = DateAdd(
-                                    DateInterval.Quarter, -1,
-                                    New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).
-                                        ToShortDateString
-                                dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) &
-                                                  " 11:59:59 PM")
+                                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastQuarter, dt_Start, dt_End)
                             Case "rdThisYear"
                                 dt_All = False
-                                dt_Start = New Date(Now.Year, 1, 1).ToShortDateString
-                                dt_End = New Date(Now.Year, 12, 31, 23, 59, 59)
+                                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisYear, dt_Start, dt_End)
                             Case "rdLastYear"
                                 dt_All = False
-                                ' Subtraction binds tighter than &, so the prior year number is
-                                ' concatenated.
-                                dt_Start = New Date(Now.Year - 1, 1, 1).ToShortDateString
-                                dt_End = New Date(Now.Year - 1, 12, 31, 23, 59, 59)
+                                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastYear, dt_Start, dt_End)
                             Case "rdSince"
                                 dt_All = False
                                 dt_Start = dpSince.Value.ToShortDateString
