@@ -120,35 +120,22 @@ Public Class frmDateFilter
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM"
 
             Case Common_Objects.ViewerSettings.DateOptions.ThisMonth
-                dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
-                ' Adding one month and subtracting one day gives the last day of the month. For
-                ' February 2024 that is 3/1 minus one day, so 2/29.
-                dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisMonth, dt_Start, dt_End)
 
             Case Common_Objects.ViewerSettings.DateOptions.LastMonth
-                ' Run in March, this starts on 2/1 and ends on the last day of February.
-                dt_Start = DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1)).ToShortDateString
-                dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastMonth, dt_Start, dt_End)
 
             Case Common_Objects.ViewerSettings.DateOptions.ThisQuarter
-                ' Choose maps months 1 to 12 onto the first month of their quarter. Month 8 gives
-                ' 7/1, and the end is 10/1 minus one day, so 9/30.
-                dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)
-                dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisQuarter, dt_Start, dt_End)
 
             Case Common_Objects.ViewerSettings.DateOptions.LastQuarter
-                ' Run in February, the quarter start is 1/1. Stepping back one quarter gives 10/1
-                ' of the previous year, ending 12/31.
-                dt_Start = DateAdd(DateInterval.Quarter, -1, New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).ToShortDateString
-                dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastQuarter, dt_Start, dt_End)
 
             Case Common_Objects.ViewerSettings.DateOptions.thisYear
-                dt_Start = New Date(Now.Year, 1, 1)
-                dt_End = New Date(Now.Year, 12, 31, 23, 59, 59)
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisYear, dt_Start, dt_End)
 
             Case Common_Objects.ViewerSettings.DateOptions.LastYear
-                dt_Start = New Date(Now.Year - 1, 1, 1)
-                dt_End = New Date(Now.Year - 1, 12, 31, 23, 59, 59)
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastYear, dt_Start, dt_End)
 
             Case Common_Objects.ViewerSettings.DateOptions.Since
                 dt_Start = dpSince.Value.ToShortDateString
