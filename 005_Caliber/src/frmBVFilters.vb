@@ -120,84 +120,29 @@ Public Class frmBVFilters
     End Sub
 
     Private Sub ComputeDates(ByRef dStart As Date, ByRef dEnd As Date)
-        ' Month numbers for quarters, starting with Q1 = 1, Q2 = 4, etc..
-        Dim Q1 As Integer = 1
-        Dim Q2 As Integer = Q1 + 3
-        Dim Q3 As Integer = Q2 + 3
-        Dim Q4 As Integer = Q3 + 3
-
-        ' Get the current quarter's first month, by default this is some month,
-        ' and will be recomputed below once I know which quarter we're in.
-        Dim month As Integer = 1
-
         Select Case cboDateRanges.SelectedIndex
             Case 1
                 ' this month
-                dStart = New Date(Today.Year, Today.Month, 1)
-                ' One second before the next month start gives the last second of this month. For
-                ' example, a start of 3/1 gives an end of 3/31 11:59:59 PM.
-                dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 1, dStart))
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisMonth, dStart, dEnd)
             Case 2
                 ' this quarter
-                month = GetCurrentQuarter(Q1, Q2, Q3, Q4)
-                ' With quarters starting at 1, 4, 7 and 10, month never exceeds 10, so this always
-                ' uses the current year.
-                dStart = New Date(If(month > 10, Today.Year - 1, Today.Year), month, 1)
-                dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 3, dStart))
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisQuarter, dStart, dEnd)
             Case 3
                 ' this year
-                dStart = New Date(Today.Year, 1, 1)
-                dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Year, 1, dStart))
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.ThisYear, dStart, dEnd)
             Case 4
                 ' last month
-                dStart = DateAdd(DateInterval.Month, -1, New Date(Today.Year, Today.Month, 1))
-                dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 1, dStart))
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastMonth, dStart, dEnd)
             Case 5
                 ' last quarter
-                month = GetCurrentQuarter(Q1, Q2, Q3, Q4)
-                month -= 3
-                If month <= 0 Then month += 12
-                ' Only a wrapped month (Q1 minus 3 gives 10) falls in the previous year. For
-                ' example, in February: 1 - 3 + 12 = 10, so the range is 10/1 of last year to
-                ' 12/31 11:59:59 PM.
-                dStart = New Date(If(month >= 10, Today.Year - 1, Today.Year), month, 1)
-                dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 3, dStart))
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastQuarter, dStart, dEnd)
             Case 6
                 ' last year
-                dStart = DateAdd(DateInterval.Year, -1, New Date(Today.Year, 1, 1))
-                dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Year, 1, dStart))
+                SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastYear, dStart, dEnd)
             Case 8
                 dEnd = (Today.ToShortDateString & " 11:59:59 PM")
         End Select
     End Sub
-
-    Private Function GetCurrentQuarter(ByVal q1 As Integer, ByVal q2 As Integer, ByVal q3 As Integer, ByVal q4 As Integer) As Integer
-        ' Get the current month (from Today's date).
-        ' I deal with the modulus 12 (MOD 12) figures here because
-        ' when April 1 comes around, the current_month variable
-        ' gets set to 4, but without scaling the months that follow
-        ' in the first or second quarters, we won't have nice neat
-        ' ranges.  For example, the second quarter would be 4 to 6
-        ' or 13 to 15 if we didn't scale it correctly.  Using MOD 12
-        ' gets it back into the 1 - 12 numbers that we want.
-        Dim current_month As Integer
-
-        current_month = Today.Month
-        If current_month < q1 Then
-            current_month += 12
-        End If
-
-        If current_month >= q1 And current_month < q2 Then
-            ' Returns 1, 4, 7 or 10. For example, May (5) falls in [4, 7) and returns 4.
-            GetCurrentQuarter = q1 Mod 12
-        ElseIf current_month >= q2 And current_month < q3 Then
-            GetCurrentQuarter = q2 Mod 12
-        ElseIf current_month >= q3 And current_month < q4 Then
-            GetCurrentQuarter = q3 Mod 12
-        Else
-            GetCurrentQuarter = q4 Mod 12
-        End If
-    End Function
 
     Private Sub cboBatchTypes_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboBatchTypes.SelectedIndexChanged
         If Not bIsLoading Then
