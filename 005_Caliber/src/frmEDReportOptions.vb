@@ -143,15 +143,11 @@ Public Class frmEDReportOptions
             StartDate = DateAdd(DateInterval.Day, 0 - (7 + Today.DayOfWeek), Today).ToShortDateString
             EndDate = CDate(DateAdd(DateInterval.Day, 6, StartDate).ToShortDateString & " 11:59:59 PM")
         ElseIf rLastMonth.Checked Then
-            StartDate = DateAdd(DateInterval.Month, -1, New Date(Today.Year, Today.Month, 1)).ToShortDateString
-            ' One second before the next month starts, which is the last moment of last month.
-            EndDate = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 1, StartDate))
+            SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastMonth, StartDate, EndDate)
         ElseIf rLastQuarter.Checked Then
-            StartDate = DateAdd(DateInterval.Quarter, -1, New Date(Today.Year, CInt(Choose(Today.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).ToShortDateString
-            EndDate = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Quarter, 1, StartDate))
+            SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastQuarter, StartDate, EndDate)
         ElseIf rLastYear.Checked Then
-            StartDate = New Date(Today.Year - 1, 1, 1).ToShortDateString
-            EndDate = New Date(Today.Year - 1, 12, 31, 23, 59, 59)
+            SharedObjects.Functions.GetDateRangeFromNow(DateRangeTypes.LastYear, StartDate, EndDate)
         ElseIf rSince.Checked Then
             StartDate = CDate(dpSince.Value.ToShortDateString)
             EndDate = CDate(Today.ToShortDateString & " 11:59:59 PM")
