@@ -14,6 +14,7 @@ Public Class frmConfigureInterestProcess
     Private mProc As InterestProcess
     Private mDSPostingCodes As New DataSet
     Private mReadOnly As Boolean = False
+    Private mRunProcessesLoaded As Boolean = False
 
 #End Region
 
@@ -61,8 +62,8 @@ Public Class frmConfigureInterestProcess
             Dim strSQL As String = ""
             Dim strError As String = ""
 
-            strSQL = "SELECT * FROM PostingCodes WHERE IsDeleted = 0 AND SystemHidden = 0 AND ClientID = " + iNull(mClientID)
-            strSQL = "EXEC LoadPostingCodes " + iNull(mClientID)
+            strSQL = "SELECT * FROM PostingCodes WHERE IsDeleted = 0 AND SystemHidden = 0 AND ClientID = " & iNull(mClientID)
+            strSQL = "EXEC LoadPostingCodes " & iNull(mClientID)
             If DT.SelectFill(strSQL, "PostingCodes", mDSPostingCodes, strError) = False Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Return False
@@ -85,9 +86,12 @@ Public Class frmConfigureInterestProcess
             cmbInterestPeriods.Items.Add(New SharedObjects.ComboObj(1, "Day"))
             cmbInterestPeriods.Items.Add(New SharedObjects.ComboObj(2, "Year"))
 
-            strSQL = "EXEC LoadCostCenters " + iNull(mClientID)
-            ' A failure here returns False with no message.
-            If DT.SelectFill(strSQL, "CC", mDSPostingCodes, strError) = False Then Return False
+            strSQL = "EXEC LoadCostCenters " & iNull(mClientID)
+            ' A failure here shows a message and returns False.
+            If DT.SelectFill(strSQL, "CC", mDSPostingCodes, strError) = False Then
+                MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Return False
+            End If
             For Each dr As DataRow In mDSPostingCodes.Tables("CC").Rows
                 Dim CBO As New SharedObjects.ComboObj(CInt(iNull(dr.Item("CostCenterID"))), sNull(dr.Item("CostCenterNumber")) + "-" + sNull(dr.Item("CostCenterName")))
                 cmbCostCenters.Items.Add(CBO)
@@ -97,11 +101,14 @@ Public Class frmConfigureInterestProcess
             Dim ds As New DataSet
             clstRunInterestProcesses.Items.Clear()
             strSQL = "EXEC LoadRunInterestProcesses"
-            ' If this fails, the list stays empty and loading carries on.
+            ' If this fails, a message is shown, the list stays empty and loading carries on.
             If DT.SelectFill(strSQL, "IP", ds, strError) Then
                 For Each dr As DataRow In ds.Tables("IP").Rows
                     clstRunInterestProcesses.Items.Add(New Common_Objects.ListItem(sNull(dr.Item("ProcessName")), iNull(dr.Item("RunProcessID"))))
                 Next dr
+                mRunProcessesLoaded = True
+            Else
+                MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             End If
 
         Catch ex As Exception
@@ -268,11 +275,13 @@ Public Class frmConfigureInterestProcess
         mProc.Interval = CInt(CType(cmbInterestPeriods.SelectedItem, SharedObjects.ComboObj).ID)
         mProc.TargetRunDay = cboRunDays.SelectedIndex
 
-        ' Links are replaced, not merged, with the checked items.
-        mProc.RunInterestProcesses.Clear()
-        For Each item As Common_Objects.ListItem In clstRunInterestProcesses.CheckedItems
-            mProc.RunInterestProcesses.Add(CInt(item.Value))
-        Next
+        ' Links are replaced, not merged, with the checked items, when the list was loaded.
+        If mRunProcessesLoaded Then
+            mProc.RunInterestProcesses.Clear()
+            For Each item As Common_Objects.ListItem In clstRunInterestProcesses.CheckedItems
+                mProc.RunInterestProcesses.Add(CInt(item.Value))
+            Next
+        End If
 
         Dim strErr As String = ""
         If mProc.Save(True, strErr) = False Then
