@@ -85,6 +85,7 @@ Public Class frmDelinquencyFee
     Private Sub btnConfigureTypes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnConfigureTypes.Click
         Dim frm As New frmConfigureDelinquencyFeeTypes
         frm.ShowDialog()
+        frm.Dispose()
         LoadFeeTypes()
     End Sub
 
@@ -153,6 +154,7 @@ Public Class frmDelinquencyFee
             ' Percentage mode keeps the percent in Amount, matching how the constructor reads it
             ' back.
             mDelinquencyFee.Amount = xNullFunctions.decNull(pcnt, 0, True, Nothing)
+            mDelinquencyFee.PercentageAmount = 0
             mDelinquencyFee.Percentage = True
         End If
         mDelinquencyFee.Description = txtDescription.Text.Trim
