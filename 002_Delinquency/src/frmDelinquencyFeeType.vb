@@ -37,19 +37,20 @@ Public Class frmDelinquencyFeeType
 
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
 
-        mFeeType.FeeTypeName = txtFeeName.Text.Trim
-
         If txtFeeName.Text.Trim = "" Then
             MsgBox("You must enter a name for this Delinquency Fee Type.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
             Exit Sub
         End If
 
         ' Save the fee type:
+        Dim oldName As String = mFeeType.FeeTypeName
+        mFeeType.FeeTypeName = txtFeeName.Text.Trim
         Dim msg As String = ""
         ' On failure the dialog stays open and shows the reason Save returned in msg.
         If Not mFeeType.Save(msg) Then
             msg = "Delinquency Fee Type failed for the following reason:" & vbCrLf & msg
             MsgBox(msg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            mFeeType.FeeTypeName = oldName
             Exit Sub
         End If
 
