@@ -166,13 +166,13 @@ Public Class frmDelinquencyOptions
         If chkAssessFees.Checked Then
             '2006.01.05 MR00000306 Cant set the fees to 0 and save
             Dim idr As DataRow
-            ' Only included rows are checked; an amount of exactly 0 stops the close, and the
+            ' Only included rows are checked; an amount of 0 or less stops the close, and the
             ' dialog stays open because DialogResult is not set.
             For k As Integer = 0 To gvFees.RowCount - 1
                 idr = gvFees.GetDataRow(k)
                 For Each dlf As PostableDelinquencyFee In mPostableDelinquencyFees
                     If bNull(idr("Include")) Then ' include
-                        If decNull(idr("Amount")) = 0 Then
+                        If decNull(idr("Amount")) <= 0 Then
                             MsgBox("Included Fees must be an amount greater than $0.00.", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, AlmeVo.Globals.gBrandName)
                             Exit Sub
                         End If
@@ -264,7 +264,7 @@ Public Class frmDelinquencyOptions
     Private Sub mniAddFee_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mniAddFee.Click
         Try
             ' Nothing as the first argument opens the fee dialog for a new fee.
-            Dim dlgAdd As FrmManualDelinquencyFee = New FrmManualDelinquencyFee(Nothing, mDUI.ClientID, mDUI.PostingDate, mDUI.TAcctID)
+            Using dlgAdd As FrmManualDelinquencyFee = New FrmManualDelinquencyFee(Nothing, mDUI.ClientID, mDUI.PostingDate, mDUI.TAcctID)
 
             If dlgAdd.ShowDialog() = DialogResult.OK Then
 
@@ -300,8 +300,10 @@ Public Class frmDelinquencyOptions
                 mDUI.ManuallySetFees = True
 
             End If
+            End Using
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, AlmeVo.Globals.gBrandName)
         End Try
 
     End Sub
@@ -377,9 +379,10 @@ Public Class frmDelinquencyOptions
     End Sub
 
     Private Sub pnlAccountInfo_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlAccountInfo.Paint
-        Dim f As Font = New Font("Tahoma", 8.75F, FontStyle.Bold)
-        e.Graphics.DrawString("Account Number: " + mAccountNumber, f, Brushes.Black, 4, 4)
-        e.Graphics.DrawString("Owner: " + mOwnerName, f, Brushes.Black, 4, 24)
+        Using f As Font = New Font("Tahoma", 8.75F, FontStyle.Bold)
+            e.Graphics.DrawString("Account Number: " + mAccountNumber, f, Brushes.Black, 4, 4)
+            e.Graphics.DrawString("Owner: " + mOwnerName, f, Brushes.Black, 4, 24)
+        End Using
 
     End Sub
 
