@@ -323,6 +323,10 @@ Public Class frmDelinquencyProcess
                             End If
 
                             curProcess.Delete(xErr)
+                            If xErr <> "" Then
+                                MsgBox(xErr, vbExclamation, AlmeVo.Globals.gBrandName)
+                                Return
+                            End If
 
                             ' Unsaved stage edits belonged to the deleted process, so the dirty
                             ' state is reset and Save is disabled. Otherwise BeforeFocusNode and
@@ -334,6 +338,8 @@ Public Class frmDelinquencyProcess
                     End If
                 End If
             Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
+                MsgBox(ex.Message, vbExclamation, AlmeVo.Globals.gBrandName)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -379,6 +385,8 @@ Public Class frmDelinquencyProcess
                     End If
                 End If
             Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
+                MsgBox(ex.Message, vbExclamation, AlmeVo.Globals.gBrandName)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -481,6 +489,7 @@ Public Class frmDelinquencyProcess
                 Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Save Changes")
                     Case MsgBoxResult.Yes
                         btnSave.PerformClick()
+                        If btnSave.Enabled = True Then e.Cancel = True
                     Case MsgBoxResult.No
                         Exit Sub
                     Case MsgBoxResult.Cancel
@@ -528,6 +537,9 @@ Public Class frmDelinquencyProcess
             If State <> ObjectStates.Loaded Then
                 If MsgBox("Do you wish to save your changes?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Save") = MsgBoxResult.Yes Then
                     btnSave.PerformClick()
+                Else
+                    State = ObjectStates.Loaded
+                    btnSave.Enabled = False
                 End If
             End If
         Catch ex As Exception
@@ -984,6 +996,11 @@ Public Class frmDelinquencyProcess
                 ' Saving stops at the first stage that fails. Rows already written stay saved, and
                 ' the remaining rows are not attempted.
                 If d.Save(xErr) = False Then
+                    For Each r As DJDataGridViewRow In dgMain.AllRows
+                        curProcess.Stages.Add(r.Tag)
+                    Next
+                    Me.Cursor = Cursors.Default
+                    Cursor.Show()
                     MsgBox(xErr, vbExclamation, AlmeVo.Globals.gBrandName)
                     Exit Sub
                 End If
@@ -1251,6 +1268,8 @@ Public Class frmDelinquencyProcess
             ' Selects the last child of the root, which has the highest Index after the reload.
             tvMain.SelectedNode = tvMain.Nodes(0).Nodes(tvMain.Nodes(0).Nodes.Count - 1)
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            Enabled = True
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
         Finally
@@ -1296,7 +1315,6 @@ Public Class frmDelinquencyProcess
                     df.StageID = copyDS.StageID
                     df.Save(xErr)
                 Next
-                d.DisplayOrder = dgMain.AllRows.Count
                 dgrNew.Tag = copyDS
                 dgrNew.CreateCells(dgMain, CreateDGRArray(copyDS))
             End If
