@@ -187,10 +187,10 @@ Partial Public Class frmDelinquencyStage
             ' flagged IsDeleted, so it falls back to the stage value.
             If lAmount <> lFee.Amount OrElse lPercentAmount <> lFee.PercentageAmount Then
               Dim lNew As Common_Objects.DelinquencyFeeOverride = Nothing
-              ' An existing override is matched by FeeID alone and updated in place. A new one is
+              ' An existing override is matched by FeeID and ClientID and updated in place. A new one is
               ' created for this client only when none matches.
               For Each lFeeOverride As Common_Objects.DelinquencyFeeOverride In mDS.DelinquencyFeeOverrides
-                If lFeeOverride.FeeID = lFee.FeeID Then
+                If lFeeOverride.FeeID = lFee.FeeID AndAlso lFeeOverride.ClientID = lClientID Then
                   lNew = lFeeOverride
                   Exit For
                 End If
