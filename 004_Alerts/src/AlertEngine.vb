@@ -554,6 +554,9 @@ Public Class AlertEngine
                         Dim apList As New List(Of APHelper)
 
                         For Each typeRow As DataRow In ds.Tables("AlertEventData").Rows
+                            bPayeeMatch = False
+                            bClientMatch = False
+                            dAmount = 0
                             Dim drParams() As DataRow = ds.Tables("AlertParamData").Select("AlertTypeID = " & xNullFunctions.iNull(typeRow("ID"), 1))
                             For Each dr As DataRow In drParams
                                 If xNullFunctions.sNull(dr("AlertParameterName")).Trim.ToLower = "payeeid" Then
@@ -574,10 +577,8 @@ Public Class AlertEngine
                                     alertTypeRow = typeRow
                                 End If
                             Next
-                            ' The payee and client flags are cleared only after a type qualifies.
-                            ' A match found on one type therefore still counts while the next
-                            ' type's rows are read. dAmount keeps the last amount seen, even from
-                            ' an earlier type.
+                            ' The payee and client flags and dAmount are reset for each type, so
+                            ' only that type's own rows decide whether it qualifies.
                             If bPayeeMatch And bClientMatch Then
                                 alertTypeRow = typeRow
                                 Dim typeAmount As Decimal = dAmount
@@ -821,14 +822,14 @@ Public Class AlertEngine
                                             MsgBox(sMsg, MsgBoxStyle.Exclamation)
                                             Return False
                                         End If
+                                    Else
+                                        Dim oParam() As OleDb.OleDbParameter = New ArrayList From {BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(EE.EmployeeID), "@UserID"), BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(alt.AlertID), "@AlertID"), BuildParam.BuildParam(OleDb.OleDbType.Date, alt.DisplayOn, "@DisplayOn")}.ToArray(GetType(OleDb.OleDbParameter))
+                                        If Not mLocalDT.ExecuteSP("[CreateAlertSubscription]", oParam, sMsg) Then
+                                            MsgBox(sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                            Return False
+                                        End If
                                     End If
                                     Continue For
-                                Else
-                                    Dim oParam() As OleDb.OleDbParameter = New ArrayList From {BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(EE.EmployeeID), "@UserID"), BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(alt.AlertID), "@AlertID"), BuildParam.BuildParam(OleDb.OleDbType.Date, alt.DisplayOn, "@DisplayOn")}.ToArray(GetType(OleDb.OleDbParameter))
-                                    If Not mLocalDT.ExecuteSP("[CreateAlertSubscription]", oParam, sMsg) Then
-                                        MsgBox(sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-                                        Return False
-                                    End If
                                 End If
                             Next
                         End If
@@ -872,8 +873,8 @@ Public Class AlertEngine
 
     ''' <summary>
     ''' A DisplayOn at or before the empty date creates the subscriptions with a NULL display date.
-    ''' Anything later is passed as a parameter. Failures show a message box and return without
-    ''' telling the caller.
+    ''' Anything later is passed as a parameter. Failures show a message box and then raise an
+    ''' exception to the caller.
     ''' </summary>
     Private Sub SetAlertSubscriptions(ByRef dDT As CaliberData.Data, ByVal iAlertID As Integer, ByVal iAlertType As Enums.AlertEventTypes, ByVal iClientID As Integer, _
                                       ByVal dDisplayOn As DateTime)
@@ -888,13 +889,13 @@ Public Class AlertEngine
 
                 If Not dDT.ExecuteSQL(sSQL, erMsg) Then
                     MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-                    Exit Sub
+                    Throw New Exception(erMsg)
                 End If
             Else
                 Dim oParam() As OleDb.OleDbParameter = New ArrayList From {BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(iAlertType), "@AlertTypeID"), BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(iAlertID), "@AlertID"), BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(iClientID), "@ClientID"), BuildParam.BuildParam(OleDb.OleDbType.Date, xNullFunctions.dNull(dDisplayOn), "@DisplayOn")}.ToArray(GetType(OleDb.OleDbParameter))
                 If Not dDT.ExecuteSP("[CreateSubscriptions]", oParam, erMsg) Then
                     MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-                    Exit Sub
+                    Throw New Exception(erMsg)
                 End If
             End If
         Catch ex As Exception
@@ -1268,15 +1269,18 @@ Public Class AlertEngine
 
                     ' With no matching subscribers, no worker is started and nothing is sent.
                     If subs.Count > 0 Then
-                        ' Assigning a new worker to a WithEvents field detaches the handlers from
-                        ' the previous worker. A worker still running from an earlier call then no
-                        ' longer reaches the completion handler.
-                        Me.bwSendMail = New System.ComponentModel.BackgroundWorker
-                        Me.bwSendMail.RunWorkerAsync(helper)
+                        ' Each send gets its own worker with its own handlers, so a worker still
+                        ' running from an earlier call keeps reaching its handlers.
+                        Dim mailWorker As New System.ComponentModel.BackgroundWorker
+                        AddHandler mailWorker.DoWork, AddressOf bwSendMail_DoWork
+                        AddHandler mailWorker.RunWorkerCompleted, AddressOf bwSendMail_RunWorkerCompleted
+                        mailWorker.RunWorkerAsync(helper)
                     End If
                 Else
-                    Me.bwSendSingleEmail = New System.ComponentModel.BackgroundWorker
-                    Me.bwSendSingleEmail.RunWorkerAsync(helper)
+                    Dim singleWorker As New System.ComponentModel.BackgroundWorker
+                    AddHandler singleWorker.DoWork, AddressOf bwSendSingleEmail_DoWork
+                    AddHandler singleWorker.RunWorkerCompleted, AddressOf bwSendSingleEmail_RunWorkerCompleted
+                    singleWorker.RunWorkerAsync(helper)
                 End If
             Catch ex As Exception
                 MsgBox(ex.ToString, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
@@ -1413,7 +1417,7 @@ Public Class AlertEngine
     ''' <summary>
     ''' Sends one message per email or phone-email subscriber, through either the library service or
     ''' SMTP depending on IsEmailBeta. Setup problems are collected in helper.ErrorMessages. Any
-    ''' exception escaping the inner blocks is swallowed.
+    ''' exception escaping the inner blocks is added to helper.ErrorMessages.
     ''' </summary>
     Private Sub SendEmails(ByVal helper As AlertMessageHelper)
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod, "Shared.Alert Engine")
@@ -1586,7 +1590,7 @@ Public Class AlertEngine
                                     ' When that save fails, no send is tried for this recipient.
                                     If Not alMessage.Save(msgstr) Then
                                         Dim mame As AlertMessageError = New AlertMessageError(msgstr)
-                                        mame.ReplyToAddress = replyTo.Address
+                                        mame.ReplyToAddress = replyTo?.Address
                                         mame.FromAddress = fromAdd.Address & ";" & IIf(fromAdd.DisplayName <> "", fromAdd.DisplayName, fromAdd.Address)
                                         mame.OutgoingServer = If(isBeta, "SendGrid", em.SMTPServer)
                                         mame.ErrorType = Enums.AlertMessageErrorTypes.Message
@@ -1618,7 +1622,7 @@ Public Class AlertEngine
                                         alMessage.Successful = True
                                         If Not alMessage.Save(msgstr) Then
                                             Dim mame As AlertMessageError = New AlertMessageError(msgstr)
-                                            mame.ReplyToAddress = replyTo.Address
+                                            mame.ReplyToAddress = replyTo?.Address
                                             mame.FromAddress = fromAdd.Address & ";" & IIf(fromAdd.DisplayName <> "", fromAdd.DisplayName, fromAdd.Address)
                                             mame.OutgoingServer = If(isBeta, "SendGrid", em.SMTPServer)
                                             mame.ErrorType = Enums.AlertMessageErrorTypes.Message
@@ -1635,7 +1639,9 @@ Public Class AlertEngine
                     End Try
                 End If
             Catch ex As Exception
-
+                Dim mame As AlertMessageError = New AlertMessageError(ex.ToString)
+                mame.ErrorType = Enums.AlertMessageErrorTypes.General
+                helper.ErrorMessages.Add(mame)
             End Try
 
         Catch ex As Exception
@@ -1811,7 +1817,7 @@ Public Class AlertEngine
 
                             If Not alMessage.Save(msgstr) Then
                                 Dim mame As AlertMessageError = New AlertMessageError(msgstr)
-                                mame.ReplyToAddress = replyTo.Address
+                                mame.ReplyToAddress = replyTo?.Address
                                 mame.FromAddress = fromAdd.Address & ";" & IIf(fromAdd.DisplayName <> "", fromAdd.DisplayName, fromAdd.Address)
                                 mame.OutgoingServer = If(isBeta, "SendGrid", em.SMTPServer)
                                 mame.ErrorType = Enums.AlertMessageErrorTypes.Message
@@ -1845,7 +1851,7 @@ Public Class AlertEngine
                                 alMessage.Successful = True
                                 If Not alMessage.Save(msgstr) Then
                                     Dim mame As AlertMessageError = New AlertMessageError(msgstr)
-                                    mame.ReplyToAddress = replyTo.Address
+                                    mame.ReplyToAddress = replyTo?.Address
                                     mame.FromAddress = fromAdd.Address & ";" & IIf(fromAdd.DisplayName <> "", fromAdd.DisplayName, fromAdd.Address)
                                     mame.OutgoingServer = If(isBeta, "SendGrid", em.SMTPServer)
                                     mame.ErrorType = Enums.AlertMessageErrorTypes.Message
@@ -1860,7 +1866,9 @@ Public Class AlertEngine
                 End Try
 
             Catch ex As Exception
-
+                Dim mame As AlertMessageError = New AlertMessageError(ex.ToString)
+                mame.ErrorType = Enums.AlertMessageErrorTypes.General
+                helper.ErrorMessages.Add(mame)
             End Try
 
         Catch ex As Exception
@@ -1910,9 +1918,9 @@ Public Class AlertEngine
             For Each gs As GatewaySub In lSubs.FindAll(Function(ByVal c As GatewaySub) xNullFunctions.sNull(c.PhoneNumber) <> "")
                 If gs.RefType = Enums.AlertGatewayTypes.Phone Or gs.RefType = Enums.AlertGatewayTypes.PhoneEmail Then
                     If rstr = "" Then
-                        rstr = gs.EmailAddress
+                        rstr = gs.PhoneNumber
                     Else
-                        rstr &= ";" & gs.EmailAddress
+                        rstr &= ";" & gs.PhoneNumber
                     End If
                 End If
             Next
