@@ -15,7 +15,9 @@ Module Globals
 #Region "Properties"
     Public Property DT As CaliberData.Data
         Get
-            gDT = New CaliberData.Data
+            If gDT Is Nothing Then
+                gDT = New CaliberData.Data
+            End If
             Return gDT
         End Get
         Set(ByVal value As CaliberData.Data)
