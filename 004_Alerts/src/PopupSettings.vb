@@ -135,12 +135,13 @@ Imports AlmeVo.Globals
     ''' </summary>
     Public Function Save(ByRef erMsg As String) As Boolean
         Try
-            Dim fs As FileStream = New FileStream(mSavePath, FileMode.OpenOrCreate)
+            Using fs As FileStream = New FileStream(mSavePath, FileMode.Create)
             Dim bf As BinaryFormatter = New BinaryFormatter
             bf.Serialize(fs, Me)
             fs.Flush()
             fs.Close()
             fs.Dispose()
+            End Using
         Catch ex As Exception
             erMsg = ex.Message
             Return False
