@@ -22,11 +22,16 @@ Public Class frmAlertSettings
 
         If IO.File.Exists(mPopupSettingsPath) Then
             Dim _formatter As New BinaryFormatter
-            Dim _stream As New FileStream(mPopupSettingsPath, FileMode.Open)
-            mPopupSettings = _formatter.Deserialize(_stream)
-            _stream.Flush()
-            _stream.Close()
-            _stream.Dispose()
+            Try
+                Using _stream As New FileStream(mPopupSettingsPath, FileMode.Open)
+                    mPopupSettings = _formatter.Deserialize(_stream)
+                    _stream.Flush()
+                    _stream.Close()
+                End Using
+            Catch ex As Exception
+                Log.Warning(ex, "Unable to load alert settings")
+                mPopupSettings = New PopupSettings
+            End Try
         Else
             mPopupSettings = New PopupSettings
         End If
@@ -44,7 +49,7 @@ Public Class frmAlertSettings
             .EnableAlerts = chkEnableAlerts.Checked
             .EnablePopups = chkEnablePopup.Checked
             .AutoHide = False
-            .VisibleLength = CInt(txtDisplayTime.Text) * 1000
+            If IsNumeric(txtDisplayTime.Text) Then .VisibleLength = CInt(txtDisplayTime.Text) * 1000
             .AlertInterval = CInt(txtAlertIntervals.Text) * 1000
             .MaxDisplay = CInt(txtMaxDisplayed.Text)
         End With
