@@ -181,10 +181,11 @@ Partial Public Class frmAlerts
                     End If
                 End If
             Catch ex As Exception
-
+                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
+                XtraMessageBox.Show(ex.Message)
             End Try
             ' Runs after the inner Try, so the cursor is restored even when AlertAction throws;
-            ' the inner Catch swallows that exception.
+            ' the inner Catch logs and reports that exception without rethrowing it.
             Cursor.Current = Cursors.Default
             Me.Cursor = Cursors.Default
             System.Windows.Forms.Application.DoEvents()
@@ -281,7 +282,7 @@ Partial Public Class frmAlerts
         Dim x = System.Diagnostics.Stopwatch.StartNew()
         Try
             RemoveHandler frmHistory.OpenNoteHistory, AddressOf OpenNoteHistory
-            RemoveHandler frmHistory.OpenInvoiceHistory, AddressOf OpenNoteHistory
+            RemoveHandler frmHistory.OpenInvoiceHistory, AddressOf OpenInvoiceHistory
             RemoveHandler frmHistory.OpenARReturnedItemWizardHistory, AddressOf OpenARReturnedItemWizardHistory
             RemoveHandler frmHistory.OpenAccountHistory, AddressOf OpenAccountHistory
             RemoveHandler frmHistory.OpenEntryRequestHistory, AddressOf OpenEntryRequestHistory
