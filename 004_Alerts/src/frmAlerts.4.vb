@@ -87,13 +87,14 @@ Partial Public Class frmAlerts
 		Try
 			If System.IO.File.Exists(mPopupSettingsPath) Then
 				Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-				Dim fs As New System.IO.FileStream(mPopupSettingsPath, System.IO.FileMode.Open)
+				Using fs As New System.IO.FileStream(mPopupSettingsPath, System.IO.FileMode.Open)
 
-				mPopupSettings = CType(bf.Deserialize(fs), PopupSettings)
+					mPopupSettings = CType(bf.Deserialize(fs), PopupSettings)
 
-				fs.Flush()
-				fs.Close()
-				fs.Dispose()
+					fs.Flush()
+					fs.Close()
+					fs.Dispose()
+				End Using
 			Else
 				mPopupSettings = New PopupSettings
 			End If
