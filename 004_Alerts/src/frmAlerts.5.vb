@@ -188,7 +188,7 @@ Partial Public Class frmAlerts
         Try
             Try
 
-                ' With no signed-in user this returns True without filling dsT.
+                ' With no signed-in user this returns False without filling dsT.
                 If SharedObjects.Globals.gUsr IsNot Nothing Then
 
                     Dim sError As String = ""
@@ -204,6 +204,8 @@ Partial Public Class frmAlerts
                         Return False
                     End If
                     If dsT.Tables("Alerts").Rows.Count > 0 Then UpdateLastAlertDate()
+                Else
+                    Return False
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, vbExclamation, gBrandName)
@@ -232,7 +234,7 @@ Partial Public Class frmAlerts
             If ar IsNot Nothing AndAlso ar.Count > 0 Then
                 Dim tmpA As Alert
                 For Each tmpA In ar
-                    Dim sT As New frmCalendarClock
+                    Using sT As New frmCalendarClock
                     If sT.ShowDialog = Windows.Forms.DialogResult.OK Then
                         Dim sErr As String = ""
                         Dim dtR As DateTime = sT.Reminder
@@ -251,6 +253,7 @@ Partial Public Class frmAlerts
                             Next
                         End If
                     End If
+                    End Using
                 Next
             End If
         Catch ex As Exception
@@ -280,7 +283,7 @@ Partial Public Class frmAlerts
                 If dgAlerts.SelectedRows.Count > 0 Then
                     tmpA = dgAlerts.SelectedRows(0).Tag
                     If tmpA IsNot Nothing Then
-                        Dim sT As New frmCalendarClock
+                        Using sT As New frmCalendarClock
                         If sT.ShowDialog = Windows.Forms.DialogResult.OK Then
                             Dim sError As String = ""
                             Dim dtR As DateTime = sT.Reminder
@@ -295,6 +298,7 @@ Partial Public Class frmAlerts
                                 End If
                             Next
                         End If
+                        End Using
                     End If
                 End If
             Catch ex As Exception
