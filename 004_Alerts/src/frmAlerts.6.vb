@@ -104,11 +104,11 @@ Partial Public Class frmAlerts
 
                         For Each adoc As Document In PadDocs
                             If Not Globals.DT.DownloadObject(adoc.Bin, "Documents", "DocumentID", "DocBLOB", adoc.ID, DocID) Then
-                                MsgBox("Error downloading the return notice.", MsgBoxStyle.Exclamation, MsgBoxStyle.OkOnly)
+                                MsgBox("Error downloading the return notice.", MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                                 Exit Sub
                             Else
                                 If Not adoc.Bin Is Nothing Then
-                                    Dim AttachmentPath As String = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "Temp\" & Date.Now.ToString("MMddyyyyhhmmss") & "."
+                                    Dim AttachmentPath As String = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "Temp\" & Date.Now.ToString("MMddyyyyhhmmss") & "_" & Guid.NewGuid().ToString("N") & "."
                                     AttachmentPath &= adoc.Extension.ToLower.Replace(".", "")
                                     Using FlWr As IO.FileStream = IO.File.Create(AttachmentPath)
                                         FlWr.Write(adoc.Bin, 0, adoc.Bin.Length)
@@ -120,6 +120,7 @@ Partial Public Class frmAlerts
                     End If
             End Select
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 
