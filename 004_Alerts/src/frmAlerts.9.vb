@@ -54,7 +54,7 @@ Partial Public Class frmAlerts
                             If IsNothing(oResult) = False Then sClientName = sNull(oResult, 0, True)
                         Catch
                         End Try
-                        If sClientName IsNot "" Then
+                        If sClientName <> "" Then
                             sMessage = "Reminder for client: " + sClientName + "."
                         Else
                             sMessage = defaultMsg
@@ -80,10 +80,10 @@ Partial Public Class frmAlerts
                             ' "12 Main St" and Number "4B" give "Reminder for unit: 12 Main St,
                             ' 4B". A number with no address still falls back to defaultMsg, and
                             ' this text has no trailing period.
-                            If sNumber IsNot "" Then
+                            If sNumber <> "" Then
                                 sNumber = ", " & sNumber
                             End If
-                            If sAddress1 IsNot "" Then
+                            If sAddress1 <> "" Then
                                 sMessage = "Reminder for unit: " + sAddress1 + sNumber
                             Else
                                 sMessage = defaultMsg
@@ -103,7 +103,7 @@ Partial Public Class frmAlerts
                             If IsNothing(oResult) = False Then sViolationNumber = sNull(oResult, 0, True)
                         Catch
                         End Try
-                        If sViolationNumber IsNot "" Then
+                        If sViolationNumber <> "" Then
                             sMessage = "Reminder for violation: " + sViolationNumber + "."
                         Else
                             sMessage = defaultMsg
@@ -123,7 +123,7 @@ Partial Public Class frmAlerts
                             If IsNothing(oResult) = False Then sWorkOrderName = sNull(oResult, 0, True)
                         Catch
                         End Try
-                        If sWorkOrderName IsNot "" Then
+                        If sWorkOrderName <> "" Then
                             sMessage = "Reminder for work order: " + sWorkOrderName + "."
                         Else
                             sMessage = defaultMsg
@@ -143,7 +143,7 @@ Partial Public Class frmAlerts
                             If IsNothing(oResult) = False Then sAccountNumber = sNull(oResult, 0, True)
                         Catch
                         End Try
-                        If sAccountNumber IsNot "" Then
+                        If sAccountNumber <> "" Then
                             sMessage = "Reminder for unit account: " + sAccountNumber + "."
                         Else
                             sMessage = defaultMsg
@@ -163,7 +163,7 @@ Partial Public Class frmAlerts
                             If IsNothing(oResult) = False Then sVendorName = sNull(oResult, 0, True)
                         Catch
                         End Try
-                        If sVendorName IsNot "" Then
+                        If sVendorName <> "" Then
                             sMessage = "Reminder for vendor: " + sVendorName + "."
                         Else
                             sMessage = defaultMsg
@@ -183,7 +183,7 @@ Partial Public Class frmAlerts
                             If IsNothing(oResult) = False Then sInvoiceNumber = sNull(oResult, 0, True)
                         Catch
                         End Try
-                        If sInvoiceNumber IsNot "" Then
+                        If sInvoiceNumber <> "" Then
                             sMessage = "Reminder for invoice: " + sInvoiceNumber + "."
                         Else
                             sMessage = defaultMsg
@@ -202,7 +202,7 @@ Partial Public Class frmAlerts
                             If IsNothing(oResult) = False Then sContactName = sNull(oResult, 0, True)
                         Catch
                         End Try
-                        If sContactName IsNot "" Then
+                        If sContactName <> "" Then
                             sMessage = "Reminder for client contact: " + sContactName + "."
                         Else
                             sMessage = defaultMsg
@@ -224,7 +224,7 @@ Partial Public Class frmAlerts
                             If IsNothing(oResult) = False Then sAccountNumber = sNull(oResult, 0, True)
                         Catch
                         End Try
-                        If sAccountNumber IsNot "" Then
+                        If sAccountNumber <> "" Then
                             sMessage = "Reminder for delinquency: " + sAccountNumber + "."
                         Else
                             sMessage = defaultMsg
@@ -249,11 +249,11 @@ Partial Public Class frmAlerts
                                 Exit For
                             Next
 
-                            If strNumber IsNot "" Then
+                            If strNumber <> "" Then
                                 strNumber = ", " & strNumber
                             End If
 
-                            If strAddress1 IsNot "" Then
+                            If strAddress1 <> "" Then
                                 sMessage = "Reminder for architectural: " & strAddress1 & strNumber
                             Else
                                 sMessage = defaultMsg
@@ -271,6 +271,7 @@ Partial Public Class frmAlerts
                 End Select
             Catch ex As Exception
                 sMessage = ""
+                Throw
             End Try
 
             Return sMessage
@@ -392,6 +393,12 @@ Partial Public Class frmAlerts
 
             ' These handlers pass requests from the history window back to this control so it can
             ' open the matching history screen.
+            RemoveHandler frmHistory.OpenNoteHistory, AddressOf OpenNoteHistory
+            RemoveHandler frmHistory.OpenInvoiceHistory, AddressOf OpenInvoiceHistory
+            RemoveHandler frmHistory.OpenARReturnedItemWizardHistory, AddressOf OpenARReturnedItemWizardHistory
+            RemoveHandler frmHistory.OpenAccountHistory, AddressOf OpenAccountHistory
+            RemoveHandler frmHistory.OpenEntryRequestHistory, AddressOf OpenEntryRequestHistory
+            RemoveHandler frmHistory.AlertHistoryClosing, AddressOf AlertHistoryClosing
             AddHandler frmHistory.OpenNoteHistory, AddressOf OpenNoteHistory
             AddHandler frmHistory.OpenInvoiceHistory, AddressOf OpenInvoiceHistory
             AddHandler frmHistory.OpenARReturnedItemWizardHistory, AddressOf OpenARReturnedItemWizardHistory
