@@ -100,6 +100,7 @@ Partial Public Class frmCreateAlert
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Me.Cursor = Cursors.Default
             Exit Sub
         End Try
         Me.Cursor = Cursors.Default
@@ -390,20 +391,21 @@ Partial Public Class frmCreateAlert
 #Region "Account Payable/Account Receivable (AP/AR)"
 #Region "Clients and Payees"
     Private Sub btnChoose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChoose.Click
-        Dim frm As New frmSelectAPParameters(mDS, mClients, mPayees, chkAllClients.Checked, chkAllPayees.Checked)
-        Dim selectRes As DialogResult = frm.ShowDialog()
-        ' Any result other than Cancel is taken as a confirmation.
-        If selectRes <> System.Windows.Forms.DialogResult.Cancel Then
-            'get selections
-            chkAllClients.Checked = frm.AllClients
-            ' While "All" is checked, the list keeps its single -1 entry and the chooser's
-            ' specific selections are ignored.
-            If Not chkAllClients.Checked Then mClients = frm.Clients
-            chkAllPayees.Checked = frm.AllPayees
-            If Not chkAllPayees.Checked Then mPayees = frm.Payees
-            'display them in the text box
-            FillInvoiceText()
-        End If
+        Using frm As New frmSelectAPParameters(mDS, mClients, mPayees, chkAllClients.Checked, chkAllPayees.Checked)
+            Dim selectRes As DialogResult = frm.ShowDialog()
+            ' Any result other than Cancel is taken as a confirmation.
+            If selectRes <> System.Windows.Forms.DialogResult.Cancel Then
+                'get selections
+                chkAllClients.Checked = frm.AllClients
+                ' While "All" is checked, the list keeps its single -1 entry and the chooser's
+                ' specific selections are ignored.
+                If Not chkAllClients.Checked Then mClients = frm.Clients
+                chkAllPayees.Checked = frm.AllPayees
+                If Not chkAllPayees.Checked Then mPayees = frm.Payees
+                'display them in the text box
+                FillInvoiceText()
+            End If
+        End Using
     End Sub
 
     Private Sub cmAPEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmAPEdit.Click
@@ -703,9 +705,10 @@ Partial Public Class frmCreateAlert
         'get the table of Accounts based on the selected client
         Dim err As String = ""
         Dim sqlStr As String = "EXEC [LoadChartOfAccountsShort] " & iNull(selected.ID, 1, True)
-        ' On a load error the account combo keeps its old items, and Save can still go through
-        ' with an account left over from the previous client.
+        ' On a load error the account combo is emptied, so Save cannot go through with an
+        ' account left over from the previous client.
         If Not Globals.DT.SelectFill(sqlStr, "Accounts", mDS, err) Then
+            cmbBalanceThresholdAccounts.Items.Clear()
             MsgBox(err, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             Exit Sub
         End If
@@ -736,26 +739,27 @@ Partial Public Class frmCreateAlert
     Private Sub btnARFilters_Click(sender As Object, e As EventArgs) Handles btnARFilters.Click
         ' Passes the current lists and the "All" state so the chooser opens with what is already
         ' set.
-        Dim frmXF As New frmSelectARParameters(mDS, mClients, mGroups, mUnitAccount, chkARAllClients.Checked)
-        If frmXF.ShowDialog = DialogResult.OK Then
-            chkARAllClients.Checked = frmXF.AllClients
-            If Not chkARAllClients.Checked Then mClients = frmXF.Clients
-            ' An empty group result is stored as a new empty list, so FillARText and Save never
-            ' see Nothing here.
-            If frmXF.Groups.Count > 0 Then
-                mGroups = frmXF.Groups
-            Else
-                mGroups = New List(Of ComboObj)
+        Using frmXF As New frmSelectARParameters(mDS, mClients, mGroups, mUnitAccount, chkARAllClients.Checked)
+            If frmXF.ShowDialog = DialogResult.OK Then
+                chkARAllClients.Checked = frmXF.AllClients
+                If Not chkARAllClients.Checked Then mClients = frmXF.Clients
+                ' An empty group result is stored as a new empty list, so FillARText and Save never
+                ' see Nothing here.
+                If frmXF.Groups.Count > 0 Then
+                    mGroups = frmXF.Groups
+                Else
+                    mGroups = New List(Of ComboObj)
+                End If
+                ' An account with ID 0 or below is stored as Nothing. The save and display code test
+                ' for both Nothing and ID > 0.
+                If frmXF.UnitAccount.ID > 0 Then
+                    mUnitAccount = frmXF.UnitAccount
+                Else
+                    mUnitAccount = Nothing
+                End If
+                FillARText()
             End If
-            ' An account with ID 0 or below is stored as Nothing. The save and display code test
-            ' for both Nothing and ID > 0.
-            If frmXF.UnitAccount.ID > 0 Then
-                mUnitAccount = frmXF.UnitAccount
-            Else
-                mUnitAccount = Nothing
-            End If
-            FillARText()
-        End If
+        End Using
     End Sub
 #End Region
 
@@ -797,13 +801,14 @@ Partial Public Class frmCreateAlert
 
     Private Function EditClients(ByRef erMsg As String) As Boolean
         Try
-            Dim frmXF As New frmSelectARCParameters(mDS, mClients, chkClients.Checked)
-            ' Cancel is not an error, so it returns True with the selection unchanged.
-            If frmXF.ShowDialog = DialogResult.Cancel Then Return True
-            chkClients.Checked = frmXF.AllClients
-            ' While "All" is checked, the list keeps its -1 entry rather than the chooser's
-            ' specific clients.
-            If Not chkClients.Checked Then mClients = frmXF.Clients
+            Using frmXF As New frmSelectARCParameters(mDS, mClients, chkClients.Checked)
+                ' Cancel is not an error, so it returns True with the selection unchanged.
+                If frmXF.ShowDialog = DialogResult.Cancel Then Return True
+                chkClients.Checked = frmXF.AllClients
+                ' While "All" is checked, the list keeps its -1 entry rather than the chooser's
+                ' specific clients.
+                If Not chkClients.Checked Then mClients = frmXF.Clients
+            End Using
             FillClientsText()
         Catch ex As Exception
             ' ToString keeps the stack trace in the message shown to the user, not just the
