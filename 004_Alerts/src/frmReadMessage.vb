@@ -72,7 +72,7 @@ Public Class frmReadMessage
 
     Private Function DisplayReply(ByVal ddt As CaliberData.Data, ByRef erMsg As String) As Boolean
         ' Alerts of event type None never look up an author, so Reply stays hidden.
-        If mAlert.AlertEventType <> AlmeVo.Enums.AlertEventTypes.None Then
+        If mAlert IsNot Nothing AndAlso mAlert.AlertEventType <> AlmeVo.Enums.AlertEventTypes.None Then
             Try
                 mAuthorID = mAlert(ddt)
                 ' An author ID of zero means there is no one to reply to.
