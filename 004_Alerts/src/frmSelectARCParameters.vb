@@ -102,11 +102,11 @@ Public Class frmSelectARCParameters
                 Next
 
                 If clientsList.Count > 0 Then
+                    ' An ID of -1 stands for the all-clients choice, the same marker Save
+                    ' returns.
+                    If clientsList.Contains(-1) Then mAllClients = True
                     For n As Integer = 0 To clbClients.Items.Count - 1
                         Dim c As SharedObjects.ComboObj = CType(clbClients.Items(n), SharedObjects.ComboObj)
-                        ' An ID of -1 stands for the all-clients choice, the same marker Save
-                        ' returns.
-                        If c.ID = -1 Then mAllClients = True
                         If clientsList.Contains(c.ID) Then clbClients.SetItemChecked(n, True)
                     Next
                 End If
