@@ -140,9 +140,10 @@ Public Class frmSelectARParameters
           Next
 
           If ara.Count > 0 Then
+            ' An ID of -1 stands for the all-clients choice that Save returns.
+            If ara.Contains(-1) Then mAllClients = True
             For iItem As Integer = 0 To clbClients.Items.Count - 1
               Dim co As ComboObj = CType(clbClients.Items(iItem), ComboObj)
-              If co.ID = -1 Then mAllClients = True
               If ara.Contains(co.ID) Then
                 clbClients.SetItemChecked(iItem, True)
               End If
@@ -620,6 +621,8 @@ Public Class frmSelectARParameters
 
   Private Sub btnCheckAllClient_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheckAllClient.Click
     CheckUncheckClients(True)
+    ' Reload the groups for the newly ticked clients, keeping the current group choices.
+    clbClients_MouseUp(clbClients, Nothing)
   End Sub
 
   Private Sub btnUncheckAllClient_Click(sender As Object, e As EventArgs) Handles btnUncheckAllClient.Click
