@@ -431,7 +431,7 @@ Public Class ArchitecturalItem
                mNotes = New ArrayList
                mNotes.Clear()
                sSQL = "EXEC LoadNotes " & xNullFunctions.iNull(Enums.ObjectTypes.NOTE_ARCHITECTURAL, 1, True) & ", " & xNullFunctions.iNull(mID, 1, True) & ", " & xNullFunctions.iNull(Enums.NoteTypes.Architectural, 1, True)
-               DT.SelectFill(sSQL, "N", ds, fEr)
+               If Not DT.SelectFill(sSQL, "N", ds, fEr) Then MsgBox(fEr, MsgBoxStyle.Exclamation, gBrandName) : Exit Sub
                For Each dr As DataRow In ds.Tables("N").Rows
                    ' Each note gets its own connection parameters built from the current DT
                    ' settings and gUsr. They reflect whatever those hold at load time.
