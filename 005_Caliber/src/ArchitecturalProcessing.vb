@@ -190,7 +190,7 @@ Public Class ArchitecturalProcessing
 
             uap.GroupID = CurrentGroup.ID
 
-            uap.NextActionDate = uap.ProcessStartDate.AddDays(startStage.NumberOfDays)
+            uap.NextActionDate = processStartDate.AddDays(startStage.NumberOfDays)
 
             uap.ProcessID = ra.ArchitecturalProcessID
             uap.ProcessName = ra.ArcProcess.ProcessName
@@ -1753,7 +1753,7 @@ Public Class ArchitecturalProcessing
                     fStream.Dispose()
                 Catch ex As Exception
                     dft = tempDir & "tmp.pdf"
-                    File.Copy(tempDir & fileTemp, dft)
+                    File.Copy(filePath, dft)
                     pFileStream = New FileStream(dft, FileMode.Open, FileAccess.Read)
                     ReDim bytH(pFileStream.Length - 1)
                     pFileStream.Read(bytH, 0, pFileStream.Length)
@@ -1815,7 +1815,8 @@ Public Class ArchitecturalProcessing
                         empFrom = xNullFunctions.sNull(prow1("RecipientEmail"), 0, True)
                     End If
 
-                    result = New SendLetterResult
+                    result = New SendLetterResult(Enums.ObjectTypes.AccountContact, tID)
+                    result.Address = empFrom
 
                     emailAttachments = New List(Of String)
                     emailAttachments.Add(filePath)
@@ -1893,7 +1894,8 @@ Public Class ArchitecturalProcessing
                     Else
                         Try
                             Dim sInfo1 As New ProcessStartInfo(filePath)
-                            sInfo1.Arguments = "\""" & mActivePrinter & """\"
+                            sInfo1.Verb = If(mActivePrinter = "", "print", "printto")
+                            sInfo1.Arguments = """" & mActivePrinter & """"
                             ' Printing errors are swallowed. The Printed action below is saved
                             ' either way.
                             Process.Start(sInfo1)
@@ -1986,7 +1988,9 @@ Public Class ArchitecturalProcessing
             uap.Notes.AddRange(stepNotes)
             For Each stepNote As CommonClasses.Note In uap.Notes
                 stepNote.RefID = uap.ID
-                stepNote.Save(erMsg, 0)
+                If stepNote.Save(erMsg, 0) = False Then
+                    Return False
+                End If
             Next
 
             ' Every fee's posting code is checked before anything is posted. One unconfigured fee
