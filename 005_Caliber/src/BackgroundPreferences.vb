@@ -286,8 +286,9 @@ Public Class BackgroundPreferences
     Public Function Save(ByRef eMsg As String) As Boolean
 
         Dim ms As New MemoryStream
-        Dim sFile As New FileStream(Globals.gUserSettingsPath & "BackgroundPrefs.bin", FileMode.Create)
+        Dim sFile As FileStream = Nothing
         Try
+            sFile = New FileStream(Globals.gUserSettingsPath & "BackgroundPrefs.bin", FileMode.Create)
 
             Dim bf As New BinaryFormatter
             bf.Serialize(ms, Me)
@@ -300,9 +301,9 @@ Public Class BackgroundPreferences
             Return False
         Finally
             ms.Close()
-            sFile.Close()
+            If sFile IsNot Nothing Then sFile.Close()
             ms.Dispose()
-            sFile.Dispose()
+            If sFile IsNot Nothing Then sFile.Dispose()
             ms = Nothing
             sFile = Nothing
         End Try
