@@ -131,24 +131,25 @@ Public Class BulkPrintSettings
     Private Function Load(ByRef erMsg As String) As Boolean
         Try
             If System.IO.File.Exists(mFilePath) Then
-                Dim ms As New System.IO.FileStream(mFilePath, IO.FileMode.Open)
-                Dim fact As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                fact.Binder = New SettingsBinder()
-                Dim sm As BulkPrintSettings = DirectCast(fact.Deserialize(ms), BulkPrintSettings)
-                ms.Flush()
-                ms.Close()
-                ms.Dispose()
+                Using ms As New System.IO.FileStream(mFilePath, IO.FileMode.Open)
+                    Dim fact As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                    fact.Binder = New SettingsBinder()
+                    Dim sm As BulkPrintSettings = DirectCast(fact.Deserialize(ms), BulkPrintSettings)
+                    ms.Flush()
+                    ms.Close()
+                    ms.Dispose()
 
-                ' Only these seven values are copied back. SendEmails keeps its default False, and
-                ' ViewerType and FilePath keep the constructor's values rather than the saved
-                ' ones.
-                mSaveToOneDocument = sm.SaveToOneDocument
-                mDocumentType = sm.DocumentType
-                mSaveOnly = sm.SaveOnly
-                mSaveAll = sm.PrintAll
-                mBatchPrint = sm.BatchPrint
-                mEditBeforeSending = sm.EditBeforeSending
-                mPrintLabels = sm.PrintLabels
+                    ' Only these seven values are copied back. SendEmails keeps its default False, and
+                    ' ViewerType and FilePath keep the constructor's values rather than the saved
+                    ' ones.
+                    mSaveToOneDocument = sm.SaveToOneDocument
+                    mDocumentType = sm.DocumentType
+                    mSaveOnly = sm.SaveOnly
+                    mSaveAll = sm.PrintAll
+                    mBatchPrint = sm.BatchPrint
+                    mEditBeforeSending = sm.EditBeforeSending
+                    mPrintLabels = sm.PrintLabels
+                End Using
             End If
 
         Catch ex As Exception
@@ -161,13 +162,14 @@ Public Class BulkPrintSettings
     Public Function Save(ByRef erMsg As String) As Boolean
         Try
             ' FileMode.Create overwrites any existing settings file.
-            Dim ms As New System.IO.FileStream(mFilePath, IO.FileMode.Create)
-            Dim fact As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-            fact.Serialize(ms, Me)
+            Using ms As New System.IO.FileStream(mFilePath, IO.FileMode.Create)
+                Dim fact As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                fact.Serialize(ms, Me)
 
-            ms.Flush()
-            ms.Close()
-            ms.Dispose()
+                ms.Flush()
+                ms.Close()
+                ms.Dispose()
+            End Using
         Catch ex As Exception
             erMsg = ex.Message
             Return False
