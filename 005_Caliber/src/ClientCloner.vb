@@ -157,7 +157,7 @@ Public Class ClientCloner
                     'Clone CostCenters
                     sSQL = "INSERT INTO CostCenters " &
                     "(ClientID, CostCenterName, CostCenterNumber, Description) VALUES (" & iNull(iSuccess) & "," &
-                    sNull(tDR("CostCenterName")) & "," & iNull(tDR("CostCenterNumber")) & "," & iNull(tDR("Description")) & ")"
+                    sNull(tDR("CostCenterName")) & "," & iNull(tDR("CostCenterNumber")) & "," & sNull(tDR("Description")) & ")"
                     Dim iTempSuccess As Integer = 0
                     If Not mData.InsertUnique(sSQL, erMsg, iTempSuccess) Then
                         Return False
@@ -349,7 +349,7 @@ Public Class ClientCloner
                                     contactDR("NewID") = contactTempID
                                 End If
                                 'Clone the unit-contact link
-                                For Each linkTable As DataRow In ds.Tables("LinkContactToUnitAccount").Select("ContactID = " & iNull(contactDR("ContactID")))
+                                For Each linkTable As DataRow In ds.Tables("LinkContactToUnitAccount").Select("ContactID = " & iNull(contactDR("ContactID")) & " AND UnitAccountID = " & iNull(unitAcctDR("UnitAccountID")))
                                     sSQL = "INSERT INTO LinkContactToUnitAccount " &
                                     "(UnitAccountID, ContactID, IsPrimary, IsOwner, IsOccupant, IsRenter, IsPrimaryOccupant, Is3rdParty) " &
                                     "VALUES (" & iNull(unitTempID) & "," & iNull(contactTempID) & "," & bNull(linkTable("IsPrimary")) & "," &
@@ -401,6 +401,9 @@ Public Class ClientCloner
                         row("NewGLReversalTransactionID") = iToken
                     Next
                     sSQL = "UPDATE GLTransactionConfirmations SET Success = 1 WHERE TCID = " & iNull(iToken)
+                    If Not mData.ExecuteSQL(sSQL, erMsg) Then
+                        Return False
+                    End If
                 Next
 
                 ' GL rows are inserted only after the token loop, so they carry the new
