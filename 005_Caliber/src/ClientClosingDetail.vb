@@ -339,6 +339,7 @@ Public Class ClientClosingDetail
                 ' returned.
                 Do While dt < mARClosingDate.AddDays(1)
                     dt = dt.AddMonths(1)
+                    dt = New Date(dt.Year, dt.Month, Math.Min(mClientDefaultClosingDay, Date.DaysInMonth(dt.Year, dt.Month)))
                 Loop
                 Return dt
             End If
@@ -377,6 +378,7 @@ Public Class ClientClosingDetail
                 End If
                 Do While dt < mAPClosingDate.AddDays(1)
                     dt = dt.AddMonths(1)
+                    dt = New Date(dt.Year, dt.Month, Math.Min(mClientDefaultClosingDay, Date.DaysInMonth(dt.Year, dt.Month)))
                 Loop
                 Return dt
             End If
@@ -414,6 +416,7 @@ Public Class ClientClosingDetail
                 End If
                 Do While dt < mGLClosingDate.AddDays(1)
                     dt = dt.AddMonths(1)
+                    dt = New Date(dt.Year, dt.Month, Math.Min(mClientDefaultClosingDay, Date.DaysInMonth(dt.Year, dt.Month)))
                 Loop
                 Return dt
             End If
