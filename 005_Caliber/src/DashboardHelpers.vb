@@ -10,6 +10,8 @@ Public Module DashboardHelpers
         ' after it overlaps it.
         g.DrawString(title, gDashboardTitleFont, gray, 4, titleTop + 1)
         g.DrawString(title, gDashboardTitleFont, fore, 3, titleTop)
+        gray.Dispose()
+        fore.Dispose()
     End Sub
 
     Public Function DrawToolboxHelpText(ByVal g As Graphics, ByVal parentPanel As Control, ByVal textColor As Brush) As Rectangle
@@ -26,9 +28,10 @@ Public Module DashboardHelpers
         ' The text ends 4 pixels from the right edge; a 300-wide panel with 150-wide text
         ' starts at x=146.
         g.DrawString(text, font, textColor, parentPanel.Width - (size.Width + 4), parentPanel.Height - 16)
+        font.Dispose()
 
         'return click area
-        Return New Rectangle(CInt(size.Width - 4), 4, CInt(size.Width), CInt(size.Height))
+        Return New Rectangle(CInt(parentPanel.Width - (size.Width + 4)), parentPanel.Height - 16, CInt(size.Width), CInt(size.Height))
     End Function
 
 End Module
