@@ -76,7 +76,7 @@ Partial Public Class DelinquencyProcessing
             ' ReportProgress throws InvalidOperationException unless bwMerge has
             ' WorkerReportsProgress set. The string passed here is the only UserState that
             ' bwMerge_ProgressChanged displays.
-            bwMerge.ReportProgress(CInt(index / total), "Merging Documents (" & index & " of " & total & ")" & vbCrLf & vbCrLf & "Please wait...")
+            bwMerge.ReportProgress(CInt(index * 100 / total), "Merging Documents (" & index & " of " & total & ")" & vbCrLf & vbCrLf & "Please wait...")
         Catch exFault As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(DelinquencyProcessing).GetMethod("DocumentMerged", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(Int32), GetType(Int32)}, Nothing), exFault)
             Throw
@@ -101,6 +101,7 @@ Partial Public Class DelinquencyProcessing
 
             RemoveHandler Functions.DocumentMerged, AddressOf DocumentMerged
         Catch exFault As Exception
+            RemoveHandler Functions.DocumentMerged, AddressOf DocumentMerged
             LoggingService.MethodTimeLogger.Fault(GetType(DelinquencyProcessing).GetMethod("bwMerge_DoWork", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.ComponentModel.DoWorkEventArgs)}, Nothing), exFault)
             Throw
         Finally
@@ -359,7 +360,7 @@ Partial Public Class DelinquencyProcessing
             ' Errors from the dialog, PDF loading or saving are turned into erMsg here. As a
             ' result, the outer Fault handler does not see them.
             Try
-                Dim fOptions As New frmDelPrintOptions()
+                Using fOptions As New frmDelPrintOptions()
                 fOptions.ShowInTaskbar = True
                 If fOptions.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
                     Return ""
@@ -391,6 +392,7 @@ Partial Public Class DelinquencyProcessing
                 Dim sFullPath As String = fOptions.FolderPath & "\Delinquency_" & DateTime.Now.ToString("yyyyMMdd_HHmmssfff") & ".pdf"
                 mergedDoc.Save(sFullPath)
                 Return sFullPath
+                End Using
             Catch ex As Exception
                 erMsg = "The documents could not be saved locally: " & ex.Message
                 Return ""
