@@ -29,10 +29,12 @@ Partial Public Class DelinquencyProcessing
         Return mManualReasonID
     End Function
 
+    Private mSystemConfigurationManualReasonID As Integer
+
     Private Function GetSystemConfigurationManualReasonID() As Integer
         ' A nonzero cached ID is returned without calling the procedure, the same as the
         ' prior-owner lookup.
-        If mManualReasonID Then Return mManualReasonID
+        If mSystemConfigurationManualReasonID Then Return mSystemConfigurationManualReasonID
 
         Dim oParams As OleDb.OleDbParameter() = New ArrayList From
                                                 {
@@ -42,10 +44,10 @@ Partial Public Class DelinquencyProcessing
                                                 }.ToArray(GetType(OleDb.OleDbParameter))
 
         If DT.ExecuteSP("[GetManualReasonID]", oParams, "") Then
-            mManualReasonID = iNull(oParams(oParams.Length - 1).Value, 0, True)
+            mSystemConfigurationManualReasonID = iNull(oParams(oParams.Length - 1).Value, 0, True)
         End If
 
-        Return mManualReasonID
+        Return mSystemConfigurationManualReasonID
     End Function
 
     ''' <summary>
@@ -93,6 +95,7 @@ Partial Public Class DelinquencyProcessing
 
             For Each df As DelinquencyFee In ds.DelinquencyFees
                 If ds.AssessFine Then
+                    pc = Nothing
                     ' Only the first matching posting code row is used.
                     Dim dra() As DataRow = dsPostingCodes.Tables("PCS").Select("PostingCodeID = " & iNull(df.PostingCodeID, 1, True))
 
