@@ -407,9 +407,9 @@ Partial Public Class DelinquencyProcessing
                             cAP.CostCenterID = xNullFunctions.iNull(dr("CostCenterID"))
                             cAP.bbd.Add(ai)
                         Else
-                            ' A new group starts when the unit account, T-account or cost center
-                            ' changes. Client and posting code are not part of this key.
-                            If cAP.UnitAccountID <> xNullFunctions.iNull(dr("UnitAccountID")) Or cAP.TransAcctID <> xNullFunctions.iNull(dr("TAcctID")) Or cAP.CostCenterID <> xNullFunctions.iNull(dr("CostCenterID")) Then
+                            ' A new group starts when the unit account, T-account, cost center or
+                            ' posting code changes. Client is not part of this key.
+                            If cAP.UnitAccountID <> xNullFunctions.iNull(dr("UnitAccountID")) Or cAP.TransAcctID <> xNullFunctions.iNull(dr("TAcctID")) Or cAP.CostCenterID <> xNullFunctions.iNull(dr("CostCenterID")) Or PrevID <> xNullFunctions.iNull(dr("PostingCodeID")) Then
                                 ' A group whose last row had no posting code is dropped, and its
                                 ' amounts are not posted.
                                 If cAP.PostingCode IsNot Nothing Then ais.Add(cAP)
@@ -483,7 +483,7 @@ Partial Public Class DelinquencyProcessing
                             ' A failure returns at once. Processes posted in earlier iterations
                             ' are not undone by this method.
                             If Not tp.PostAR(DT, 0, erMsg, False) Then
-                                result.AddError(InterestProcessErrorTypes.ARPostingError, aip.ClientID, erMsg, "Post AR Transaction")
+                                result.AddError(InterestProcessErrorTypes.ARPostingError, PrevClientID, erMsg, "Post AR Transaction")
                                 Return False
                             End If
 
