@@ -308,16 +308,16 @@ Partial Public Class DelinquencyProcessing
                                                             ' 500.01 is dropped.
                                                             If amountChargesOnAccount >= cdp.MinimumBalance And (amountChargesOnAccount <= cdp.MaximumBalance Or cdp.MaximumBalance = 0) Then
                                                                 Dim delItems As DelinquencyUnitItems = Nothing
-                                                                ' duItems is searched by UnitAccountID. An entry is
-                                                                ' reused only if its TAcctID also matches; otherwise
+                                                                ' duItems is searched by UnitAccountID and TAcctID. An
+                                                                ' entry is reused only if both match; otherwise
                                                                 ' a separate entry is created for the same unit
                                                                 ' account.
-                                                                If duItems.Contains(prevRow.UnitAccountID) Then
-                                                                    delItems = duItems(duItems.IndexOf(prevRow.UnitAccountID))
-                                                                    If delItems.TAcctID <> prevRow.TAcctID Then
-                                                                        delItems = Nothing
+                                                                For Each existingItems As DelinquencyUnitItems In duItems
+                                                                    If existingItems.UnitAccountID = prevRow.UnitAccountID And existingItems.TAcctID = prevRow.TAcctID Then
+                                                                        delItems = existingItems
+                                                                        Exit For
                                                                     End If
-                                                                End If
+                                                                Next
                                                                 Dim diu As DelinquencyUnitItems
                                                                 If Not delItems Is Nothing Then
                                                                     'Ther delinquency item has already been started
@@ -638,12 +638,12 @@ Partial Public Class DelinquencyProcessing
                                 If amountChargesOnAccount >= cdp.MinimumBalance And (amountChargesOnAccount <= cdp.MaximumBalance Or cdp.MaximumBalance = 0) Then
                                     If prevRow.ProcessID > 0 Then
                                         Dim delItems As DelinquencyUnitItems = Nothing
-                                        If duItems.Contains(prevRow.UnitAccountID) Then
-                                            delItems = duItems(duItems.IndexOf(prevRow.UnitAccountID))
-                                            If delItems.TAcctID <> prevRow.TAcctID Then
-                                                delItems = Nothing
+                                        For Each existingItems As DelinquencyUnitItems In duItems
+                                            If existingItems.UnitAccountID = prevRow.UnitAccountID And existingItems.TAcctID = prevRow.TAcctID Then
+                                                delItems = existingItems
+                                                Exit For
                                             End If
-                                        End If
+                                        Next
                                         Dim diu As DelinquencyUnitItems
                                         If Not delItems Is Nothing Then
                                             'Ther delinquency item has already been started
@@ -715,12 +715,12 @@ Partial Public Class DelinquencyProcessing
                                             Dim edui As New ExistingDelinquencyUnitItem(New ObjectDataRow(tr), cdp, PostingDate, LateFeeDate, bPostOnAssess)
                                             'This must be coming from the prev loop
                                             Dim delItems As DelinquencyUnitItems = Nothing
-                                            If duItems.Contains(xNullFunctions.iNull(edui.UnitAccountID, 0, True)) Then
-                                                delItems = duItems(duItems.IndexOf(xNullFunctions.iNull(edui.UnitAccountID, 0, True)))
-                                                If delItems.TAcctID <> edui.TAcctID Then
-                                                    delItems = Nothing
+                                            For Each existingItems As DelinquencyUnitItems In duItems
+                                                If existingItems.UnitAccountID = xNullFunctions.iNull(edui.UnitAccountID, 0, True) And existingItems.TAcctID = edui.TAcctID Then
+                                                    delItems = existingItems
+                                                    Exit For
                                                 End If
-                                            End If
+                                            Next
                                             Dim diu As DelinquencyUnitItems
                                             If Not delItems Is Nothing Then
                                                 'Ther delinquency item has already been started
@@ -807,7 +807,9 @@ Partial Public Class DelinquencyProcessing
                             iAccounts.Add(intProcess)
                         Next
                         Dim tmpds2 As New DataSet
-                        RunInterestProcess(iAccounts, tmpds2, LateFeeDate, True, DateSerial(2000, 1, 1), True, True, arUnitAccountWithFees, arIncludedTaccts, erMsg)
+                        If Not RunInterestProcess(iAccounts, tmpds2, LateFeeDate, True, DateSerial(2000, 1, 1), True, True, arUnitAccountWithFees, arIncludedTaccts, erMsg) Then
+                            Return False
+                        End If
                         For Each diu As DelinquencyUnitItems In duItems
                             ' Every unit item on the same unit account gets the same interest
                             ' rows.
