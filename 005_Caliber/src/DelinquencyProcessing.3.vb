@@ -154,34 +154,37 @@ Partial Public Class DelinquencyProcessing
                         End Select
                         ' Once the last stage has any rule, the default becomes False, so the
                         ' delinquency is processed only if a branch below sets True.
+                        Dim cAdvMin As Decimal = CDec(de.AdvanceMinimumAmount)
+                        Dim cRepMin As Decimal = CDec(de.RepeatMinimumAmount)
+                        Dim cNoActMin As Decimal = CDec(de.NoActionMinimumAmount)
                         If de.AdvanceIf Or de.RepeatIf Or de.NoActionIf Then
                             ProcessThisExistingDelinquency = False
                             If de.AdvanceIf Then
-                                If de.AdvanceMinimumAmount = -1 Then
+                                If cAdvMin = -1 Then
                                     ' A minimum of -1 stands for this row's NextDuesAmount, with
-                                    ' null read as 0. It is written onto the stage before the
+                                    ' null read as 0. It is held locally for the
                                     ' comparisons below.
-                                    de.AdvanceMinimumAmount = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
+                                    cAdvMin = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
                                 End If
                             End If
                             If de.RepeatIf Then
-                                If de.RepeatMinimumAmount = -1 Then
-                                    de.RepeatMinimumAmount = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
+                                If cRepMin = -1 Then
+                                    cRepMin = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
                                 End If
                             End If
                             If de.NoActionIf Then
-                                If de.NoActionMinimumAmount = -1 Then
-                                    de.NoActionMinimumAmount = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
+                                If cNoActMin = -1 Then
+                                    cNoActMin = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
                                 End If
                             End If
                         End If
                         ' The order sets priority: advance, then repeat, then no action. With an
                         ' advance minimum of 100, a repeat minimum of 50 and a balance of 75, the
                         ' row repeats.
-                        If de.AdvanceIf AndAlso cTotBal >= de.AdvanceMinimumAmount Then
+                        If de.AdvanceIf AndAlso cTotBal >= cAdvMin Then
                             ProcessThisExistingDelinquency = True   'advance if this exists
                             Exit For
-                        ElseIf de.RepeatIf AndAlso cTotBal >= de.RepeatMinimumAmount Then
+                        ElseIf de.RepeatIf AndAlso cTotBal >= cRepMin Then
                             ' Pointing NextStageID back at LastStageID makes the same stage run
                             ' again. edr is changed in place, so the caller sees the new value.
                             edr("NextStageID") = edr("LastStageID")   'if repeat if true
@@ -192,7 +195,7 @@ Partial Public Class DelinquencyProcessing
                             ' No action holds only while the balance is below its minimum. With a
                             ' minimum of 200, a balance of 150 gives False, and 200 or more gives
                             ' True.
-                            If de.NoActionMinimumAmount > cTotBal Then
+                            If cNoActMin > cTotBal Then
                                 ProcessThisExistingDelinquency = False   '#3369
                                 Exit For
                             Else
@@ -206,6 +209,7 @@ Partial Public Class DelinquencyProcessing
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 'should never error here but can in new ar table control load
+                Throw
             End Try 'on error
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
@@ -251,38 +255,41 @@ Partial Public Class DelinquencyProcessing
                                     cTotBal += xNullFunctions.decNull(drow("Balance"), 0, True, Nothing)
                                 Next    'all open balances for this tenant
                         End Select
+                        Dim cAdvMin As Decimal = CDec(de.AdvanceMinimumAmount)
+                        Dim cRepMin As Decimal = CDec(de.RepeatMinimumAmount)
+                        Dim cNoActMin As Decimal = CDec(de.NoActionMinimumAmount)
                         If (de.AdvanceIf Or de.RepeatIf Or de.NoActionIf) Then
                             ProcessThisExistingDelinquencyByCharge = False
                             If de.AdvanceIf = True Or de.RepeatIf = True Or de.NoActionIf = True Then
                                 ProcessThisExistingDelinquencyByCharge = False
                                 If de.AdvanceIf Then
-                                    If de.AdvanceMinimumAmount = -1 Then
-                                        de.AdvanceMinimumAmount = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
+                                    If cAdvMin = -1 Then
+                                        cAdvMin = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
                                     End If
                                 End If
                                 If de.RepeatIf Then
-                                    If de.RepeatMinimumAmount = -1 Then
-                                        de.RepeatMinimumAmount = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
+                                    If cRepMin = -1 Then
+                                        cRepMin = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
                                     End If
                                 End If
                                 If de.NoActionIf Then
-                                    If de.NoActionMinimumAmount = -1 Then
-                                        de.NoActionMinimumAmount = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
+                                    If cNoActMin = -1 Then
+                                        cNoActMin = xNullFunctions.decNull(edr("NextDuesAmount"), 0, True, Nothing)
                                     End If
                                 End If
                             End If
                         End If
-                        If de.AdvanceIf AndAlso cTotBal >= de.AdvanceMinimumAmount Then
+                        If de.AdvanceIf AndAlso cTotBal >= cAdvMin Then
                             ProcessThisExistingDelinquencyByCharge = True   'advance if this exists
                             Exit For
-                        ElseIf de.RepeatIf AndAlso cTotBal >= de.RepeatMinimumAmount Then
+                        ElseIf de.RepeatIf AndAlso cTotBal >= cRepMin Then
                             ' As in the per-account version, the row is set to run its last stage
                             ' again.
                             edr("NextStageID") = edr("LastStageID")   'if repeat if true
                             ProcessThisExistingDelinquencyByCharge = True
                             Exit For
                         ElseIf de.NoActionIf Then
-                            If de.NoActionMinimumAmount > cTotBal Then
+                            If cNoActMin > cTotBal Then
                                 ProcessThisExistingDelinquencyByCharge = False   '#3369
                                 Exit For
                             Else
@@ -296,6 +303,7 @@ Partial Public Class DelinquencyProcessing
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 'should never error here but can in new ar table control load
+                Throw
             End Try 'on error
 
 
