@@ -26,7 +26,7 @@ Partial Public Class DelinquencyProcessing
         LoggingService.MethodTimeLogger.Enter(currentMethod, "Delinquency.Run Delinquency Process", New Object() {arDelinquencyUnits, pMessage}, False)
         Dim timer As Stopwatch = Stopwatch.StartNew()
         Try
-            ' Stays True unless some unit account gets no recipient rows back, so an empty list
+            ' Stays True unless the lookup fails or some unit account gets no recipient rows back, so an empty list
             ' passes.
             Dim videntifyMissingRecipients As Boolean = True
             Dim delinquencyUnits As List(Of IDictionary(Of String, Object)) = New List(Of IDictionary(Of String, Object))
@@ -81,6 +81,8 @@ Partial Public Class DelinquencyProcessing
                         videntifyMissingRecipients = False
                     End If
                 Next
+            Else
+                videntifyMissingRecipients = False
             End If
             Return videntifyMissingRecipients
         Catch ex As Exception
