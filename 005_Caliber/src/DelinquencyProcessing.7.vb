@@ -30,6 +30,8 @@ Partial Public Class DelinquencyProcessing
                                       ByRef erMsg As String, Optional ByVal pValidateRecipients As Boolean = False, Optional ByVal UseLastZeroBalanceDate As Boolean = False) As Boolean
         Using MethodTimeLogger.Enter(MethodBase.GetCurrentMethod, "Delinquency.Run Delinquency Process.Post")
             Dim sw = Stopwatch.StartNew()
+            Dim lLockedClientIDs As DataTable = Nothing
+            Dim lLockedBatchID As Integer = 0
             Try
                 Dim bOkToSendLetters As Boolean = True
 
@@ -113,6 +115,7 @@ Partial Public Class DelinquencyProcessing
                                AlmeVo.Globals.gBrandName)
                         Return False
                     End If
+                    lLockedClientIDs = lClientIDS
                 End If
                 Dim Sql As String = ""
                 Dim DSS As New DataSet
@@ -132,6 +135,7 @@ Partial Public Class DelinquencyProcessing
                 ' Every fee, interest-free action and print item in this run carries this
                 ' BatchID.
                 If Not DT.ExecuteSPScalarInteger("GetNextBatchID", Params, BatchID, erMsg) Then Return False
+                lLockedBatchID = BatchID
 
                 Dim ClientLoop As Integer = 0
                 Dim ClientID As Integer = 0
@@ -877,6 +881,7 @@ Partial Public Class DelinquencyProcessing
                                             End If
                                         End If
                                     Catch ex As Exception
+                                        Errors.Add(ex.Message)
                                     End Try
                                 End If
                             Next
@@ -1075,10 +1080,11 @@ Partial Public Class DelinquencyProcessing
                 If SuperAdvanceSqls.Count > 0 Then
                     If Not DT.ExecuteMultiple(SuperAdvanceSqls, erMsg) Then Return False
                 End If
-                ' The lock taken at the start is released only here, with RunCompleted set and
-                ' BatchID recorded. Any error from the release is swallowed, so a release that
+                ' On a completed run the lock taken at the start is released here, with
+                ' RunCompleted set and BatchID recorded. Any error from the release is swallowed, so a release that
                 ' fails still lets the method return True.
                 Try
+                    lLockedClientIDs = Nothing
                     Dim lBatchEndResult = New DataSet()
                     Dim lBatchEndMessage = ""
                     Dim lEndParameterDTs As New Dictionary(Of String, DataTable)
@@ -1102,6 +1108,21 @@ Partial Public Class DelinquencyProcessing
                 erMsg = ex.Message
                 Return False
             Finally
+                If lLockedClientIDs IsNot Nothing Then
+                    Try
+                        Dim lFailEndResult = New DataSet()
+                        Dim lFailEndMessage = ""
+                        Dim lFailEndParameterDTs As New Dictionary(Of String, DataTable)
+                        lFailEndParameterDTs.Add("@ClientIDs", lLockedClientIDs)
+                        Dim lFailEndParams = {
+                            BuildParam(OleDbType.Integer, DT.GetUsr.RefID, "@UserID"),
+                            BuildParam(OleDbType.Integer, lLockedBatchID, "@BatchID"),
+                            BuildParam(OleDbType.Boolean, False, "@RunCompleted")
+                        }
+                        DT.ExecuteSPFillWithTableInputs(lFailEndParameterDTs, lFailEndParams, "SM_ReleaseDelinquencyRunLock", lFailEndResult, lFailEndMessage)
+                    Catch ex As Exception
+                    End Try
+                End If
                 'Event to set main status message
                 EventFactory.Factory.RaiseSetPBMaximum(100)
                 EventFactory.Factory.RaiseSetPBValue(0)
