@@ -237,7 +237,7 @@ Partial Public Class DelinquencyProcessing
                                 pjj = GetJobItemFromID(CType(iLi, Integer))
 
                                 'The PDF doesn't exist yet and the RTF does.
-                                If Functions.SaveRTFDocumentAs(doc.FilePathRTF, doc.FilePathPDF, 2, erMsg) Then
+                                If Functions.SaveRTFDocumentAs(doc.FilePathRTF, doc.FilePathPDF, 2, erMsg) AndAlso pjj IsNot Nothing Then
                                     Dim fiPDF As New FileInfo(doc.FilePathPDF)
                                     Functions.SaveDocToArchive1(fiPDF.DirectoryName & "\", fiPDF.Name, stId, ObjectTypes.Contact, pjj.ID, ObjectTypes.PrintLetterJobItem, pjj.TemplateID, SavedToRCMSuccess, erMsg)
                                 End If
@@ -277,7 +277,7 @@ Partial Public Class DelinquencyProcessing
                                 ' parse, produces no SendLetterResult.
                                 If deliveryType <> 0 Then
                                     Dim slr As New SendLetterResult(ObjectTypes.Contact, stId)
-                                    If deliveryType = DeliveryMethods.Email Or deliveryType = DeliveryMethods.EmailNotificationOnly Then
+                                    If pjj IsNot Nothing AndAlso (deliveryType = DeliveryMethods.Email Or deliveryType = DeliveryMethods.EmailNotificationOnly) Then
                                         Dim emPDFPath As New List(Of String)
                                         Dim emAddr As String = "", emFName As String = ""
                                         Dim emMngr As String = "", emMngrEmail As String = "", emClntName As String = ""
