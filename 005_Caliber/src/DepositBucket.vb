@@ -165,12 +165,16 @@ Public Class DepositBucket
                     If Globals.DT.SelectScalarInteger(depositQuery, newDepositID, s) Then
                         If newDepositID = 0 Then
 
-                            Dim freg As New frmSelectOpenDepositRegister(gl.ClientID, mBankAccountID, 0)
-                            If freg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                                newDepositID = freg.DepositID
-                            End If
+                            Using freg As New frmSelectOpenDepositRegister(gl.ClientID, mBankAccountID, 0)
+                                If freg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                                    newDepositID = freg.DepositID
+                                End If
+                            End Using
 
                         End If
+                    Else
+                        arErrors.Add(s)
+                        error_occurred = True
                     End If
                 End If
 
@@ -213,7 +217,10 @@ Public Class DepositBucket
                             d.DepositID = newDepositID
                             d.GLTransactionID = mTokenID
                             d.Payer = art.PrimaryOwnerDisplayName
-                            d.Save(s)
+                            If Not d.Save(s) Then
+                                arErrors.Add(s)
+                                error_occurred = True
+                            End If
 
                         End If
                     End If
@@ -222,6 +229,7 @@ Public Class DepositBucket
                 For Each gld As Common_Objects.GLDeposit In mGLDeposits
                     If Not gld.Save(s) Then
                         arErrors.Add(s)
+                        error_occurred = True
                     End If
 
                     If newDepositID > 0 Then
@@ -233,7 +241,10 @@ Public Class DepositBucket
                         d.DepositID = newDepositID
                         d.GLTransactionID = mTokenID
                         d.Payer = gld.Description
-                        d.Save(s)
+                        If Not d.Save(s) Then
+                            arErrors.Add(s)
+                            error_occurred = True
+                        End If
 
                     End If
                 Next
