@@ -206,9 +206,10 @@ Public Class DepositSlipPrinting
     Public Sub DrawDepositSlip(bPrinting As Boolean)
         Dim h As Decimal
         Dim ts As Integer
-        Dim g As Graphics
+        Dim g As Graphics = Nothing
 
         Try
+            If mFont IsNot Nothing Then mFont.Dispose()
             mFont = New Drawing.Font("Arial", 9, FontStyle.Regular)
             mBMPDepositSlip = New Drawing.Bitmap(1050, 2550)
             mBMPDepositSlip.SetResolution(res, res)
@@ -283,6 +284,7 @@ Public Class DepositSlipPrinting
             End While
 
 
+            If mItemFont IsNot Nothing Then mItemFont.Dispose()
             mItemFont = New Drawing.Font("Arial", 8, FontStyle.Regular)
             y = yStart + curHeight
             x = xLeftMargin
@@ -395,11 +397,15 @@ Public Class DepositSlipPrinting
                 g.FillRectangle(Brushes.LightGray, New Rectangle(xLeftMargin, y, BoxWidth + d2Width + cnWidth + AmtWidth, ss.Height + 2))
                 g.DrawRectangle(gridPen, New Rectangle(xLeftMargin, y, BoxWidth + d2Width + cnWidth + AmtWidth, ss.Height + 2))
             End If
+            fGtF.Dispose()
+            gridPen.Dispose()
 
             mBMPDepositSlip.RotateFlip(RotateFlipType.Rotate180FlipNone)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+        Finally
+            If g IsNot Nothing Then g.Dispose()
         End Try
 
     End Sub
@@ -448,10 +454,13 @@ Public Class DepositSlipPrinting
             y += 38
             ' Each glyph is copied and turned a quarter turn to match the slip orientation. The
             ' ImageList must hold at least 15 images, in the order 0-9, A-D, space.
-            Dim mImage38x38 As New Bitmap(imgL.Images(sindex))
-            mImage38x38.SetResolution(Me.res, Me.res)
-            mImage38x38.RotateFlip(RotateFlipType.Rotate90FlipNone)
-            g.DrawImage(mImage38x38, x, y)
+            Using srcImage As Image = imgL.Images(sindex)
+                Dim mImage38x38 As New Bitmap(srcImage)
+                mImage38x38.SetResolution(Me.res, Me.res)
+                mImage38x38.RotateFlip(RotateFlipType.Rotate90FlipNone)
+                g.DrawImage(mImage38x38, x, y)
+                mImage38x38.Dispose()
+            End Using
         Next
 
     End Sub
