@@ -180,7 +180,7 @@ Public Class FrmApplicationTimeline
     Private bFont As Font
     Private mArImportantDates As ArrayList
     Private mARDateItems As ArrayList
-    Private mTimeSpans As ArrayList
+    Private mTimeSpans As New ArrayList
 
     Private mSelectedARTID As Integer = 0
     Public Sub New(art As ARTransaction, wid As Integer, loc As Point)
@@ -261,6 +261,7 @@ Public Class FrmApplicationTimeline
                 mARDateItems.Add(di)
             Next
         Catch exAll As Exception
+            MsgBox(exAll.Message, MsgBoxStyle.Information, gBrandName)
 
         End Try
     End Sub
@@ -311,7 +312,7 @@ Public Class FrmApplicationTimeline
                     For Each apr As DataRow In di.ReversedItems
                         barts.Add(apr)
                     Next
-                    Dim frm As New FrmARTRansactionDetail(di.AppliedItems)
+                    Dim frm As New FrmARTRansactionDetail(barts)
                     ' Choosing a transaction in the detail dialog closes this form with
                     ' DialogResult.Yes and leaves its ID in SelectedARTRansaction. Otherwise the
                     ' ID stays 0.
@@ -345,6 +346,7 @@ Public Class FrmApplicationTimeline
                         p = New Pen(Brushes.Black, 1)
                 End Select
                 e.Graphics.DrawLine(p, ts.StartPoint, ts.EndPoint)
+                If p IsNot Pens.Black Then p.Dispose()
             Next
 
 
@@ -371,6 +373,7 @@ Public Class FrmApplicationTimeline
                 ' only here, so right-clicks do nothing until the panel has painted once.
                 di.MyRectangle = New Rectangle(di.TimelinePoint.X - s1.Height / 2, di.TimelinePoint.Y - s1.Width, s1.Height, s1.Width)
             Next
+            mypen.Dispose()
         Catch exAll As Exception
 
         End Try
@@ -393,7 +396,7 @@ Public Class FrmApplicationTimeline
 
             ' Pixels per day across the baseline. For example, a 788-pixel panel leaves 764 pixels
             ' between the margins, so a charge posted 100 days ago gets 7.64 pixels per day.
-            mDayIncrement = (mEndPoint.X - mStartPoint.X) / DateAndTime.DateDiff(Microsoft.VisualBasic.DateInterval.Day, mStartDate, mEndDate)
+            mDayIncrement = (mEndPoint.X - mStartPoint.X) / Math.Max(1L, DateAndTime.DateDiff(Microsoft.VisualBasic.DateInterval.Day, mStartDate, mEndDate))
 
 
             If mARDateItems IsNot Nothing Then
