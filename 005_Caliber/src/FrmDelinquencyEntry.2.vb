@@ -52,8 +52,11 @@ Partial Public Class FrmDelinquencyEntry
         ' The three result sets share one DataSet under the table names DP, DS and DO. Later
         ' lookups must use these names.
         Globals.DT.SelectFillDataset("EXEC [LoadAllClientDelinquencyProcessess]", "DP", mDSDel, sError)
+        If Not String.IsNullOrEmpty(sError) Then Throw New Exception(sError)
         Globals.DT.SelectFillDataset("EXEC [LoadAllDelinquencyStages]", "DS", mDSDel, sError)
+        If Not String.IsNullOrEmpty(sError) Then Throw New Exception(sError)
         Globals.DT.SelectFillDataset("EXEC [LoadAllClientDelinquencyOverrides]", "DO", mDSDel, sError)
+        If Not String.IsNullOrEmpty(sError) Then Throw New Exception(sError)
 
     End Sub
 
