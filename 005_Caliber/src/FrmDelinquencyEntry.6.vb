@@ -45,6 +45,10 @@ Partial Public Class FrmDelinquencyEntry
                 ' Every entry posted in this run shares the batch id returned here. It stays 0 if
                 ' the procedure sets nothing.
                 DT.ExecuteSPScalarInteger("GetNextBatchID", PARAM_BATCH, iNewBatchID, error_message)
+                If error_message <> "" Then
+                    mARErrors.Add(error_message)
+                    Exit Try
+                End If
 
 
                 For Each dgr As DataGridViewRow In GetDGRows_THREADSAFE(dgMain)
@@ -93,7 +97,7 @@ Partial Public Class FrmDelinquencyEntry
                                 Dim acctIDX As Integer
                                 If GetDGCellByIndex_THREADSAFE(dgMain, dgr, colAccount.Index).Value IsNot Nothing Then
                                     acctIDX = dgcbAcct.Items.IndexOf(GetDGCellByIndex_THREADSAFE(dgMain, dgr, colAccount.Index).Value)
-                                ElseIf colAccount.Visible = True Then
+                                ElseIf colAccount.Visible = True AndAlso Not colOwner.Visible AndAlso Not colAddress.Visible Then
                                     acctIDX = dgcbAcct.Items.IndexOf(GetDGCellByIndex_THREADSAFE(dgMain, dgr, colAccount.Index).Value)
                                 ElseIf colOwner.Visible = True Then
                                     acctIDX = dgcbOwner.Items.IndexOf(GetDGCellByIndex_THREADSAFE(dgMain, dgr, colOwner.Index).Value)
@@ -156,10 +160,14 @@ Partial Public Class FrmDelinquencyEntry
 
                                 newDEL.IsManualProcessOnly = CType(GetDGCellValue_THREADSAFE(dgMain, dgr, colManual.Index), Boolean)
                                 If newDEL.IsManualProcessOnly Then newDEL.ManualProcessReason = 2
-                                ' AsOfDate reads the cell again without the Date.Today fallback or
-                                ' the time truncation, so a date that can't be read throws here
-                                ' and keeps its time of day otherwise.
-                                newDEL.AsOfDate = CDate(GetDGCellValue_THREADSAFE(dgMain, dgr, colDelinquencyDate.Index))
+                                ' AsOfDate reads the cell again without the time truncation, so it
+                                ' keeps its time of day. A date that can't be read takes the
+                                ' fallback date above.
+                                Try
+                                    newDEL.AsOfDate = CDate(GetDGCellValue_THREADSAFE(dgMain, dgr, colDelinquencyDate.Index))
+                                Catch
+                                    newDEL.AsOfDate = dteDelDate
+                                End Try
 
                                 ' Charges gets every transaction in the tag, selected or not. Only
                                 ' the rows flagged Selected are linked to the new case further
