@@ -82,7 +82,7 @@ Partial Public Class FrmDelinquencyEntry
         Try
             ' The dialog receives arColumns for its field list. The font box starts at the grid's
             ' current size.
-            Dim frm As New frmDelinquencyEntryConfiguration(arColumns)
+            Using frm As New frmDelinquencyEntryConfiguration(arColumns)
             frm.nudFont.Value = dgMain.Font.Size
             ' Nothing is applied unless the dialog returns OK.
             If frm.ShowDialog = DialogResult.OK Then
@@ -159,6 +159,7 @@ Partial Public Class FrmDelinquencyEntry
                     dgMain.ColumnHeadersHeight = dgMain.Rows(0).Height
                 End If
             End If
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -283,9 +284,9 @@ Partial Public Class FrmDelinquencyEntry
     End Sub
 
     ''' <summary>
-    ''' This handles the form's Leave event, so the buffer resets when focus leaves the form.
+    ''' This handles the combo box's Leave event, so the buffer resets when focus leaves the combo box.
     ''' </summary>
-    Private Sub cb_Leave(sender As Object, e As System.EventArgs) Handles Me.Leave
+    Private Sub cb_Leave(sender As Object, e As System.EventArgs) Handles cb.Leave
         LoggingService.MethodTimeLogger.Enter(
             System.Reflection.MethodBase.GetCurrentMethod(),
             "Delinquency.Enter Account Delinquencies",
