@@ -106,6 +106,10 @@ Partial Public Class FrmGroupedDelinquency
                 sqlWhere = sqlWhere + ")"
                 Dim fillError As String = ""
                 DT.SelectFill("EXEC [LoadDelinquencySummaryChargesMultiple] " & sNull(sqlWhere, 1, True), "Charges", chargesDS, fillError)
+                If fillError <> "" Then
+                    MsgBox(fillError)
+                    Exit Sub
+                End If
                 dgCharges.DataSource = chargesDS.Tables("Charges")
 
                 For Each col As DevExpress.XtraGrid.Columns.GridColumn In gvCharges.Columns
@@ -308,7 +312,7 @@ Partial Public Class FrmGroupedDelinquency
             ' A date of today or earlier is used as picked.
             If dpNextFollowUpDate.Value > Today Then
                 'use the latest action date, but never a date after today
-                If lastActionDate > Today Then
+                If lastActionDate > Today OrElse lastActionDate = New DateTime(2000, 1, 1) Then
                     actionDate = Today
                 Else
                     actionDate = lastActionDate
