@@ -153,9 +153,8 @@ Partial Public Class FrmGroupedDelinquency
                     End If
 
                     StoredProc = "EXEC LoadClientProcessOverride " & xNullFunctions.iNull(mPrimaryDelinquency.ClientID, 1) & ", " & xNullFunctions.iNull(mPrimaryDelinquency.ProcessID, 1)
-                    ' The result of this call is not checked. Only the last CDP row's option and
-                    ' cost center are kept.
-                    DT.SelectFill(StoredProc, "CDP", ldsICCC, erMsg)
+                    ' Only the last CDP row's option and cost center are kept.
+                    If Not DT.SelectFill(StoredProc, "CDP", ldsICCC, erMsg) Then Return False
                     Dim CostCenterOption As AlmeVo.Enums.DelinquencyFeeCostCenterOption = 0
                     Dim CostCenterID As Integer = 0
                     For Each rIn As DataRow In ldsICCC.Tables("CDP").Rows
