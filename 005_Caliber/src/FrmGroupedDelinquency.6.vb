@@ -13,6 +13,9 @@ Imports System.Reflection
 Partial Public Class FrmGroupedDelinquency
     Inherits DevExpress.XtraEditors.XtraForm
 
+    ' Error text left by the print preparation worker, shown once the status dialog has closed.
+    Private mPrintPrepErrMsg As String = ""
+
 
 
 #Region "Print preparation"
@@ -77,6 +80,8 @@ Partial Public Class FrmGroupedDelinquency
                 ' raised through the UI message loop, so it can only run once ShowDialog is
                 ' pumping messages. By then fStatus is already assigned, and closing it ends the
                 ' wait below.
+                bPrintPrepSuccess = False
+                mPrintPrepErrMsg = ""
                 bwPrepPrinting = New BackgroundWorker
                 bwPrepPrinting.RunWorkerAsync()
 
@@ -315,7 +320,7 @@ Partial Public Class FrmGroupedDelinquency
                         Return False
                     End If
                 Else
-                    MsgBox(ViewErrMsg, MsgBoxStyle.Exclamation, gBrandName)
+                    MsgBox(mPrintPrepErrMsg, MsgBoxStyle.Exclamation, gBrandName)
                     Return False
                 End If
             Else
@@ -377,7 +382,7 @@ Partial Public Class FrmGroupedDelinquency
             Dim JobName As String = String.Empty ' Will be auto-assigned at time of PrintEngine.GenerateDocuments() execution. (GUID string + increment)
             bPrintPrepSuccess = pe.GenerateDocuments(pjItems, ViewErrMsg, JobName)
             If Not bPrintPrepSuccess Then
-                MsgBox(ViewErrMsg, MsgBoxStyle.Exclamation, "Print Preparation Error")
+                mPrintPrepErrMsg = ViewErrMsg
             End If
         Catch ex As Exception
             MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -396,6 +401,10 @@ Partial Public Class FrmGroupedDelinquency
 
             ' RunWorkerCompleted is raised even when DoWork throws, so the status dialog always
             ' closes and PrintThisDelinquency can continue.
+            If e.Error IsNot Nothing Then
+                bPrintPrepSuccess = False
+                mPrintPrepErrMsg = e.Error.Message
+            End If
             fStatus.Close()
         Catch ex As Exception
             MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -484,7 +493,7 @@ Partial Public Class FrmGroupedDelinquency
                     pdfPath = ""
                     strError = ""
 
-                    Dim Action As Common_Objects.DelinquencyAction = New Common_Objects.DelinquencyAction(mPrimaryDelinquency.DelinquencyID)
+                    Dim Action As Common_Objects.DelinquencyAction = da
 
                     Dim stmtDate As Date
                     If Action IsNot Nothing Then
