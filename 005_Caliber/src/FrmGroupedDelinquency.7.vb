@@ -57,6 +57,7 @@ Partial Public Class FrmGroupedDelinquency
                         ' than opened from a stored file. On failure the error text is shown and
                         ' nothing else happens.
                         If aStatement.ReconstitueIndividualStatement(Me.mPrimaryDelinquency.DelinquencyID, ObjectTypes.Delinquency, aStatementPath, aStatementDate, aErrorMessage) Then
+                            Process.Start(New ProcessStartInfo(aStatementPath) With {.UseShellExecute = True})
                         Else
                             MsgBox("Unable to reconstitute the statement." & Chr(13) & Chr(10) & aErrorMessage)
                             Exit Sub
@@ -142,7 +143,7 @@ Partial Public Class FrmGroupedDelinquency
                         ReprintToolStripMenuItem.Enabled = True
                         mniViewDocument.Enabled = True
                         DeleteToolStripMenuItem.Enabled = False
-                    ElseIf (aAction.ActionType = DelinquencyActions.Statement_Generated) Or (aAction.ActionType = DelinquencyActions.Payoff_Statement_Generated) Then
+                    ElseIf (aAction.ActionType = DelinquencyActions.Statement_Generated) Or (aAction.ActionType = DelinquencyActions.Statement_Generated_Lender_Paid) Or (aAction.ActionType = DelinquencyActions.Payoff_Statement_Generated) Then
                         ReprintToolStripMenuItem.Enabled = True
                         mniViewDocument.Enabled = True
                         DeleteToolStripMenuItem.Enabled = False
