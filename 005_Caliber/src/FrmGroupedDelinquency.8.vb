@@ -23,19 +23,23 @@ Partial Public Class FrmGroupedDelinquency
             Dim strError As String
 
             ' Each item is marked Inactive, then saved, one at a time. On the first failed save
-            ' the loop stops: items saved earlier stay closed, later items are not touched, and
-            ' mChanged is not set. An empty list saves nothing but still sets mChanged.
+            ' the loop stops: items saved earlier stay closed, the failed item gets its old status
+            ' back, later items are not touched, and mChanged is set only if an earlier item was
+            ' saved. An empty list saves nothing but still sets mChanged.
             If MsgBox("This action will have the result of closing all attached delinquency items.", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm") = MsgBoxResult.Yes Then
                 ' Each element is cast to Delinquency.Delinquency as it is read, so an element of
                 ' another type throws here and the exception is logged and rethrown.
                 For Each objDelinquency As Delinquency.Delinquency In Me.mARDelinquencies
+                    Dim eOldStatus As DelinquencyStatuses = objDelinquency.Status
                     objDelinquency.Status = DelinquencyStatuses.Inactive
 
                     strError = String.Empty
                     If objDelinquency.Save(strError) = False Then
+                        objDelinquency.Status = eOldStatus
                         MsgBox(strError, MsgBoxStyle.Information, gBrandName)
                         Return
                     End If
+                    Me.mChanged = True
                 Next
                 'If delinquencies are removed, treat as a load to change status
                 Me.mChanged = True
@@ -246,9 +250,9 @@ Partial Public Class FrmGroupedDelinquency
                 ' 60 with vertical lines shown give 20 + 101 + 81 + 61 = 263. A view 400 wide then
                 ' gets auto width; one 250 wide keeps the fitted widths and scrolls.
                 Dim iCurrentVisibleWidth As Integer = iScrollWidth
-                ' Only an explicit True counts the 1-pixel separator; Default and False add
-                ' nothing.
-                Dim iVerticalLineWidth As Integer = If(gv.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.True, 1, 0)
+                ' Only an explicit False skips the 1-pixel separator; Default and True count
+                ' it.
+                Dim iVerticalLineWidth As Integer = If(gv.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.False, 1, 0)
                 For Each gcCol As DevExpress.XtraGrid.Columns.GridColumn In gv.VisibleColumns
                     ' 7/16/2012 Case:28440 Add 1 pixel to the column width (a line that separates the columns)
                     iCurrentVisibleWidth += (gcCol.GetBestWidth() + iVerticalLineWidth)
