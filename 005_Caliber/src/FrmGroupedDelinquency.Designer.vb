@@ -608,13 +608,13 @@ Partial Class FrmGroupedDelinquency
         '
         'btnSendStatement
         '
-        Me.btnSendStatement.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSendStatement.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnSendStatement.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
         Me.btnSendStatement.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnSendStatement.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.btnSendStatement.ImageKey = ""
         Me.btnSendStatement.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
-        Me.btnSendStatement.Location = New System.Drawing.Point(424, 421)
+        Me.btnSendStatement.Location = New System.Drawing.Point(424, 126)
         Me.btnSendStatement.Name = "btnSendStatement"
         Me.btnSendStatement.Size = New System.Drawing.Size(142, 23)
         Me.btnSendStatement.TabIndex = 36
@@ -675,13 +675,13 @@ Partial Class FrmGroupedDelinquency
         '
         'btnSend
         '
-        Me.btnSend.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSend.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnSend.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
         Me.btnSend.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnSend.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.btnSend.ImageKey = ""
         Me.btnSend.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
-        Me.btnSend.Location = New System.Drawing.Point(424, 450)
+        Me.btnSend.Location = New System.Drawing.Point(424, 155)
         Me.btnSend.Name = "btnSend"
         Me.btnSend.Size = New System.Drawing.Size(142, 23)
         Me.btnSend.TabIndex = 29
@@ -740,7 +740,6 @@ Partial Class FrmGroupedDelinquency
         Me.cboStatus.MaxDropDownItems = 7
         Me.cboStatus.Name = "cboStatus"
         Me.cboStatus.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.cboStatus.Properties.Items.AddRange(New Object() {"Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed", "Open", "Closed"})
         Me.cboStatus.Size = New System.Drawing.Size(97, 20)
         Me.cboStatus.Sorted = False
         Me.cboStatus.TabIndex = 24
