@@ -560,7 +560,7 @@ Public Class frmMCBAREntry
         End If
 
         art = Nothing
-        mbLoadingCurrentTransaction = True
+        mbLoadingCurrentTransaction = False
         Exit Sub
 
     End Sub
@@ -827,10 +827,6 @@ Public Class frmMCBAREntry
                 .UnitAccountID = Me.mNegClientID
                 .AppliedPayments.Clear()
                 .RefundInvoiceID = iPCAPInvoiceID
-
-                ' The signed amount is recorded so that NewTransactionAmountValue can total
-                ' everything saved in this session.
-                mARAmounts.Add(.Amount)
             End With
 
             Dim tProc As New Common_Objects.TransactionProcess(mCurTrans.CostCenterID)
@@ -846,12 +842,19 @@ Public Class frmMCBAREntry
                 Return False
             End If
 
+            ' The signed amount is recorded so that NewTransactionAmountValue can total
+            ' everything saved in this session.
+            mARAmounts.Add(mCurTrans.Amount)
+
             ' The link ties the first posted AR transaction to the first AP line item and the
             ' invoice.
             If iPCAPInvoiceID <> 0 Then
                 'save ar transaction line item link
                 Dim sSql As String = "EXEC [MCB_SaveARTLineItemLink] " & CType(tProc.ARTransactions(0), Common_Objects.ARTransaction).ID & "," & CType(newAPInvoice.LineItems(0), APClasses.InvoiceLineItem).LineItemID & "," & newAPInvoice.InvoiceID & "," & 0
-                DT.ExecuteSQL(sSql, eMsg, Nothing)
+                If Not DT.ExecuteSQL(sSql, eMsg, Nothing) Then
+                    MsgBox("The transaction was posted, but linking it to the Client AP invoice failed: " & eMsg, MsgBoxStyle.Exclamation, "Save Error")
+                    Return True
+                End If
             End If
 
             System.Windows.Forms.MessageBox.Show("Transaction Recorded", "Correct", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
@@ -1011,7 +1014,7 @@ Public Class frmMCBAREntry
                 Dim nLevel As Integer = 0
 
                 bIsChanged = False
-                bIsChanged = CInt(CType(cboPaymentType.SelectedItem, Common_Objects.ListItem).Value) <> mCurTrans.PaymentType Or txtRefNumber.Text <> mCurTrans.RefNumber Or txtDescription.Text <> mCurTrans.Description Or txtNotation.Text <> mCurTrans.SupportingText
+                bIsChanged = (cboPaymentType.SelectedItem IsNot Nothing AndAlso CInt(CType(cboPaymentType.SelectedItem, Common_Objects.ListItem).Value) <> mCurTrans.PaymentType) Or txtRefNumber.Text <> mCurTrans.RefNumber Or txtDescription.Text <> mCurTrans.Description Or txtNotation.Text <> mCurTrans.SupportingText
 
                 ' The stored amount is negative for credits, so it is compared through Math.Abs.
                 ' For example, a stored -150 matches 150 in the box. This check compares the full
@@ -1073,7 +1076,7 @@ Public Class frmMCBAREntry
                 If Not CBool(CType(cboPostingCodes.SelectedItem, CaliberData.PostingCode).ID <> mCurTrans.PostingCode.ID Or dtpPostingDate.Value <> New Date(mCurTrans.PostingDate.Year, mCurTrans.PostingDate.Month, mCurTrans.PostingDate.Day, 0, 0, 0) Or xNullFunctions.decNull(txtAmount.Text, 0, True, Nothing) <> System.Math.Abs(mCurTrans.Amount)) Then
 
                     If bIsChanged Then
-                        sSql = "EXEC [UpdateARTransaction] " & xNullFunctions.iNull(mCurTrans.ID, 1, True) & ", " & xNullFunctions.iNull(CType(cboPaymentType.SelectedItem, Common_Objects.ListItem).Value, 1, True) & ", " & xNullFunctions.sNull(txtRefNumber.Text, 1, True) & ", " & xNullFunctions.sNull(txtDescription.Text, 1, True) & ", " & xNullFunctions.iNull(mCurTrans.RefundInvoiceID, 1, True) & ", " & xNullFunctions.bNull(False, 1, True) & ", " & xNullFunctions.iNull(mCurACHDefID, 1, True) & "," & xNullFunctions.bNull(mCurTrans.InDispute, 1, True) & ", " & xNullFunctions.sNull(txtNotation.Text, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
+                        sSql = "EXEC [UpdateARTransaction] " & xNullFunctions.iNull(mCurTrans.ID, 1, True) & ", " & xNullFunctions.iNull(If(cboPaymentType.SelectedItem IsNot Nothing, CInt(CType(cboPaymentType.SelectedItem, Common_Objects.ListItem).Value), CInt(mCurTrans.PaymentType)), 1, True) & ", " & xNullFunctions.sNull(txtRefNumber.Text, 1, True) & ", " & xNullFunctions.sNull(txtDescription.Text, 1, True) & ", " & xNullFunctions.iNull(mCurTrans.RefundInvoiceID, 1, True) & ", " & xNullFunctions.bNull(False, 1, True) & ", " & xNullFunctions.iNull(mCurACHDefID, 1, True) & "," & xNullFunctions.bNull(mCurTrans.InDispute, 1, True) & ", " & xNullFunctions.sNull(txtNotation.Text, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                         If Not DT.ExecuteSQL(sSql, erMsg, Nothing) Then
                             Me.SetCursorThreadSafe(Cursors.Default)
                             Application.DoEvents()
@@ -1118,7 +1121,7 @@ Public Class frmMCBAREntry
 
             Return True
         Catch ex As Exception
-
+            erMsg = ex.Message
             Return False
         Finally
 
