@@ -80,7 +80,11 @@ Public Class FrmPendingCouponQueue
         parray.Add(BuildParam(OleDbType.Integer, intID, "@ItemID", ParameterDirection.Input, 0))
         parray.Add(BuildParam(OleDbType.Integer, gUsr.RefID, "@UserID", ParameterDirection.Input, 0))
 
-        DT.ExecuteSP("RemoveQueuedCoupon", parray.ToArray(GetType(OleDb.OleDbParameter)), "")
+        Dim ms As String = ""
+        If Not DT.ExecuteSP("RemoveQueuedCoupon", parray.ToArray(GetType(OleDb.OleDbParameter)), ms) Then
+            MsgBox(ms, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
+        End If
         dgCoupons.Rows.Remove(dgCoupons.SelectedRows(0))
 
     End Sub
