@@ -21,7 +21,7 @@ Partial Module Functions
 
         ' Since this function is used frequently (after setting view.OptionsView.ShowVerticalLines to true/false),
         ' to preserve performance, add a 1px margin only if VerticalLines are on
-        Dim margin As Integer = If(view.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.True, 1, 0)
+        Dim margin As Integer = If(view.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.False, 1, 0)
 
         ' Try/Catch needed to handle bug during resizing of the Form.
         ' Incoherent NullReferenceException that could not be reproduced occasionally popped up
@@ -66,8 +66,12 @@ Partial Module Functions
 #Region "Microsoft Office check"
 
     Public Function CheckMicrosoftOfficePresence(Optional showWarning As Boolean = True) As Boolean
-        Dim isWordPresent As Boolean = (Registry.ClassesRoot.OpenSubKey("Word.Application\\CurVer") IsNot Nothing)
-        Dim isExcelPresent As Boolean = (Registry.ClassesRoot.OpenSubKey("Excel.Application\\CurVer") IsNot Nothing)
+        Dim wordKey As RegistryKey = Registry.ClassesRoot.OpenSubKey("Word.Application\\CurVer")
+        Dim isWordPresent As Boolean = (wordKey IsNot Nothing)
+        wordKey?.Close()
+        Dim excelKey As RegistryKey = Registry.ClassesRoot.OpenSubKey("Excel.Application\\CurVer")
+        Dim isExcelPresent As Boolean = (excelKey IsNot Nothing)
+        excelKey?.Close()
 
         If isWordPresent AndAlso isExcelPresent Then Return True
 
