@@ -187,8 +187,8 @@ Partial Module Functions
     Dim methodTimer As Stopwatch = Stopwatch.StartNew()
     Try
       Try
-        Dim emlMsg As System.Net.Mail.MailMessage = New System.Net.Mail.MailMessage
-        Dim emlClient As SmtpClient = New SmtpClient
+        Using emlMsg As System.Net.Mail.MailMessage = New System.Net.Mail.MailMessage
+        Using emlClient As SmtpClient = New SmtpClient
         Dim emlDS As New DataSet
         Dim LocalEmailAddress As String = ""
         Dim LocalEmailFromName As String = ""
@@ -304,6 +304,7 @@ Partial Module Functions
             emlMsg.From = New System.Net.Mail.MailAddress(LocalEmailAddress, LocalEmailFromName)
           Catch ex As Exception
             erMsg = "The specified outgoing email address '" & LocalEmailAddress & "' is invalid."
+            Return False
           End Try
 
           If LocalEmailReplyToAddress <> "" Then
@@ -356,6 +357,8 @@ Partial Module Functions
           erMsg = "Email failed for the following reason: " & eSmtp.Message
           Return False
         End Try
+        End Using
+        End Using
       Catch excep As Exception
         erMsg = excep.Message
         Return False
@@ -375,7 +378,7 @@ Partial Module Functions
   End Function
 
   Private Sub AddDocument(ByRef MasterDoc As Microsoft.Office.Interop.Word.Document, ByVal NewDoc As Microsoft.Office.Interop.Word.Document, ByVal firstDocument As Boolean)
-    ' Every failure is caught and ignored. The caller gets no signal, and MasterDoc may hold a
+    ' Every failure is passed on to the caller, and MasterDoc may hold a
     ' partial merge.
     Try
       Dim MasterRange As Microsoft.Office.Interop.Word.Range
@@ -448,13 +451,13 @@ Partial Module Functions
       End Try
 
     Catch ex As Exception
-
+      Throw
     End Try
   End Sub
 
   Public Sub CombineDocuments(ByRef MasterDoc As Microsoft.Office.Interop.Word.Document, ByVal arFilePaths As ArrayList, ByVal MasterFileName As String)
 
-    ' As in AddDocument, any exception is swallowed and the caller gets no signal.
+    ' As in AddDocument, any exception is passed on to the caller.
     Try
       If Not Directory.Exists(Globals.gUserSettingsPath & "temp") Then
         Directory.CreateDirectory(Globals.gUserSettingsPath & "temp")
@@ -479,6 +482,7 @@ Partial Module Functions
           ' separate Word instance that is closed and quit right after, and later files inherit
           ' them.
           Dim ttWordApp As Microsoft.Office.Interop.Word._Application = New Microsoft.Office.Interop.Word.Application()
+          Try
           Dim ttDocs As Microsoft.Office.Interop.Word.Documents = ttWordApp.Documents
           Dim Doc As Microsoft.Office.Interop.Word.Document = ttDocs.Add(FilePath)
 
@@ -489,7 +493,9 @@ Partial Module Functions
 
           MasterRange.ParagraphFormat.LineSpacingRule = Doc.Content.ParagraphFormat.LineSpacingRule
           CType(Doc, Microsoft.Office.Interop.Word._Document).Close()
-          ttWordApp.Quit()
+          Finally
+            ttWordApp.Quit()
+          End Try
         End If
 
         i += 1
@@ -510,7 +516,7 @@ Partial Module Functions
       CType(MasterDoc, Microsoft.Office.Interop.Word._Document).SaveAs(MasterFileName)
 
     Catch ex As Exception
-
+      Throw
     End Try
 
   End Sub
