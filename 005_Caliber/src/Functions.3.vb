@@ -40,7 +40,7 @@ Partial Module Functions
         ' The total line is added only for two or more entries.
         If a.Length > 1 Then
             s = s & vbCrLf & vbCrLf & "Total regular assessments are:  " & FormatCurrency(cAmount, , , , , "$") & "."
-        ElseIf a.Length = 0 Then
+        ElseIf name = "" Then
             s = "[no regular assessments]"
         End If
         Return s
@@ -89,7 +89,7 @@ Partial Module Functions
 
         s = ""
 
-        If nme.Length > 0 Then
+        If name <> "" Then
             For i As Integer = 0 To nme.Length - 1
                 If s = "" Then
                     s = nme(i) & " (" & tp(i) & ")" & vbCrLf & vbTab & cnt(i) & vbCrLf & vbTab & phn(i)
@@ -445,7 +445,7 @@ Partial Module Functions
             Dim stringValue As String = String.Empty
             Dim involkeParser As PdfContentParser = New PdfContentParser(tokeniser)
             Dim pbflist As PdfObject = existingFileReader.GetPdfObject(1)
-            Dim stamper2 = New PdfStamper(existingFileReader, outStream)
+            Dim stamper2 = stamper
 
             ' Create objects used to read through the file
             Dim listS As ArrayList = New ArrayList()
