@@ -27,6 +27,7 @@ Partial Module Functions
             Dim w As Integer = 13
             Dim h As Integer = 13
             Dim redPen As New Pen(Color.Red, IIf(bExplodedView, 1, 2))
+            Dim backBrush As New SolidBrush(Color.LightGoldenrodYellow)
 
             ' The exploded view uses a 5-pixel cross drawn with a 1-pixel pen.
             If bExplodedView Then
@@ -51,13 +52,16 @@ Partial Module Functions
             With g
                 ' With w = 13, CInt(6.5) rounds to 6, so the backing ellipse spans 18 x 17 from
                 ' offsetX - 9, offsetY - 8, and the cross of plus or minus 6 fits inside it.
-                .FillEllipse(New SolidBrush(Color.LightGoldenrodYellow), offsetX - CInt(w / 2) - 3, offsetY - CInt(h / 2) - 2, w + 5, h + 4)
+                .FillEllipse(backBrush, offsetX - CInt(w / 2) - 3, offsetY - CInt(h / 2) - 2, w + 5, h + 4)
                 .DrawLine(redPen, offsetX - CInt(w / 2), offsetY - CInt(h / 2), offsetX + CInt(w / 2), offsetY + CInt(h / 2))
                 .DrawLine(redPen, offsetX - CInt(w / 2), offsetY - CInt(h / 2), offsetX + CInt(w / 2), offsetY + CInt(h / 2))
                 .DrawLine(redPen, offsetX - CInt(w / 2), offsetY + CInt(h / 2), offsetX + CInt(w / 2), offsetY - CInt(h / 2))
                 .DrawLine(redPen, offsetX - CInt(w / 2), offsetY + CInt(h / 2), offsetX + CInt(w / 2), offsetY - CInt(h / 2))
                 .DrawEllipse(redPen, offsetX - CInt(w / 2) - 3, offsetY - CInt(h / 2) - 2, w + 5, h + 4)
             End With
+
+            backBrush.Dispose()
+            redPen.Dispose()
         End If
     End Sub
 
@@ -289,15 +293,20 @@ Partial Module Functions
 
             path = path.Replace(basePath, "") 'folder\subfolder\subfolder
 
-            ' After the base is removed, the path must still contain a backslash, or Substring
-            ' throws when IndexOf returns -1.
-            partialPath = path.Substring(0, path.IndexOf("\")) 'folder
+            ' After the base is removed, a path with no backslash is a single folder and is
+            ' created here directly.
+            If path.IndexOf("\") < 0 Then
+                partialPath = ""
+                If path <> "" AndAlso Not IO.Directory.Exists(basePath & path) Then IO.Directory.CreateDirectory(basePath & path)
+            Else
+                partialPath = path.Substring(0, path.IndexOf("\")) 'folder
+            End If
 
             Do Until partialPath = ""
                 If Not IO.Directory.Exists(basePath & partialPath) Then IO.Directory.CreateDirectory(basePath & partialPath)
 
                 basePath = basePath & partialPath & "\" 'basePath = folder\
-                path = path.Replace(partialPath & "\", "") 'subfolder\subfolder
+                path = path.Substring(partialPath.Length + 1) 'subfolder\subfolder
 
                 If path = "" Then
                     partialPath = ""
