@@ -58,7 +58,7 @@ Partial Module Functions
                 DirectCast(ctl, DJDataGridView).ReadOnly = True
             ElseIf TypeOf ctl Is DJWindowsDataGridView Then
                 DirectCast(ctl, DJWindowsDataGridView).ReadOnly = True
-            ElseIf TypeOf ctl Is BMComboBox Then
+            ElseIf TypeOf ctl Is ComboBox Then
                 ctl.Enabled = False
             ElseIf TypeOf ctl Is BMComboBox Then
                 ctl.Enabled = False
