@@ -61,7 +61,7 @@ Partial Module Functions
 
     ''' <summary>
     ''' Makes officeApplication point to a live Word instance that is minimized but visible. Any
-    ''' failure is swallowed, so officeApplication may still be stale afterwards.
+    ''' failure is logged but not raised, so officeApplication may still be stale afterwards.
     ''' </summary>
     Public Sub Initialize_OfficeApplication()
         Try
@@ -126,6 +126,7 @@ Partial Module Functions
             End If
 
         Catch ex As Exception
+            LogError(ex.Message, "Initialize_OfficeApplication")
         End Try
     End Sub
 
@@ -266,6 +267,8 @@ Partial Module Functions
                             officeApplication.ActiveDocument.SaveAs(FileName:="""" & destFile & """", FileFormat:=Word.WdSaveFormat.wdFormatDocument)
                         Case 2      ' pdf
                             If Not Common_Objects.Globals.ConvertWordDocToPDF(officeApplication.ActiveDocument, destFile) Then
+                                eMsg = "Unable to convert file (" & srcFile & ") to PDF."
+                                officeApplication.ActiveDocument.Close(Word.WdSaveOptions.wdDoNotSaveChanges)
                                 Return False
                             End If
                     End Select
