@@ -20,11 +20,12 @@ Partial Module Functions
 
 #Region "Printing Functions"
     Public Function PrintRTFDocument(file As String, DefaultPrinter As String, ActivePrinter As String, ByRef eMsg As String) As Boolean
+        Dim openedDoc As Microsoft.Office.Interop.Word.Document = Nothing
         Try
             Call Initialize_OfficeApplication()
             officeApplication.Visible = False
 
-            officeApplication.Documents.Open("""" + file + """", False)
+            openedDoc = officeApplication.Documents.Open("""" + file + """", False)
 
             If officeApplication.Documents.Count > 0 Then
 
@@ -55,6 +56,12 @@ Partial Module Functions
 
         Catch ex As Exception
             eMsg = ex.Message
+            Try
+                officeApplication.DisplayAlerts = Microsoft.Office.Interop.Word.WdAlertLevel.wdAlertsAll
+                If openedDoc IsNot Nothing Then openedDoc.Close(Microsoft.Office.Interop.Word.WdSaveOptions.wdDoNotSaveChanges)
+                If Not Globals.gMgmtCO.UseWordPrintDialog Then officeApplication.ActivePrinter = DefaultPrinter
+            Catch
+            End Try
             Return False
         End Try
     End Function
@@ -117,6 +124,8 @@ Partial Module Functions
         Try
             masterPath = Globals.gUserSettingsPath & "temp\" & Guid.NewGuid.ToString & ".rtf"
             masterCERTPath = Globals.gUserSettingsPath & "temp\CERTIFIED" & Guid.NewGuid.ToString & ".rtf"
+            Dim doc As Microsoft.Office.Interop.Word.Document = Nothing
+            Dim docCERT As Microsoft.Office.Interop.Word.Document = Nothing
 
             Try
 
@@ -130,8 +139,6 @@ Partial Module Functions
 
                 Initialize_OfficeApplication()
                 officeApplication.Visible = False
-                Dim doc As Microsoft.Office.Interop.Word.Document = Nothing
-                Dim docCERT As Microsoft.Office.Interop.Word.Document = Nothing
                 Dim docCount As Integer = 0
 
                 'check to see if the temp directory exists on this partitcular user. If not, create it
@@ -221,6 +228,7 @@ Partial Module Functions
                     ' its ByRef path keeps the caller's value.
                     docCERT.SaveAs(masterCERTPath)
                     docCERT.Close(False)
+                    docCERT = Nothing
                     masterCERTdocpath = masterCERTPath
                 End If
                 'Close(and save) the document
@@ -230,6 +238,11 @@ Partial Module Functions
                     masterdocpath = masterPath
                 End If
             Catch ex As Exception
+                Try
+                    If docCERT IsNot Nothing Then docCERT.Close(False)
+                    If doc IsNot Nothing Then doc.Close(False)
+                Catch
+                End Try
                 MsgBox("Path:  " & masterPath & ControlChars.NewLine &
                       "FilePath:  " & filepath & ControlChars.NewLine & ControlChars.NewLine &
                       "Error:  " & ex.Message)
@@ -271,6 +284,7 @@ Partial Module Functions
         '16416
         Dim FCWithIdentifier As String = tfc.Code.Insert(tfc.Code.Length - 1, "\v fc:" & tfc.ID & "\v0")
         Dim findFC As Integer = rtf.IndexOf(FCWithIdentifier)
+        If findFC = -1 Then Return False
         Dim firstCellLocationAfterFC As Integer = rtf.IndexOf("\cell", findFC)
         If firstCellLocationAfterFC = -1 Then firstCellLocationAfterFC = rtf.IndexOf("\nestcell", findFC)
         ' Neither \cell nor \nestcell follows the field code, so it cannot be inside a table.
