@@ -376,7 +376,7 @@ Partial Module Functions
         ' A ClientID of zero or less skips the query and returns an empty string. An empty string
         ' is also returned when no row is found.
         If ClientID > 0 Then
-            sSQL = "SELECT e.FirstName + ' ' + e.LastName AS ManagerName FROM EmployeeAssignments ea INNER JOIN Employees e ON ea.RefID = e.EmployeeID " & _
+            sSQL = "SELECT e.FirstName + ' ' + e.LastName AS ManagerName FROM EmployeeAssignments ea INNER JOIN Employees e ON ea.EmployeeID = e.EmployeeID " & _
                 "WHERE ea.IsDeleted = 0 AND e.IsDeleted = 0 AND ea.AssignmentType = 0 AND ea.RefType = 1 AND ea.RefID = " & xNullFunctions.iNull(ClientID, 1, True)
 
             DT.SelectScalarString(sSQL, mgrName, sErrOut)
