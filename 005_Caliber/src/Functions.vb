@@ -19,6 +19,7 @@ Partial Module Functions
     Private res As Integer = 300
     Private bmpMain As Bitmap
     Private arlos As New ArrayList
+    Private fontMemPointers As New List(Of IntPtr)
     Private mDelinquencyList As frmDelinquencyList
     Public officeApplication As Microsoft.Office.Interop.Word.Application
 
@@ -177,6 +178,7 @@ Partial Module Functions
             ' last byte stays zero.
             Dim FontByteArray(FontStrm.Length) As Byte
             FontStrm.Read(FontByteArray, 0, Int(CInt(FontStrm.Length)))
+            FontStrm.Close()
             Dim fntMemPointer As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(GetType(Byte)) * FontByteArray.Length)
             Marshal.Copy(FontByteArray, 0, fntMemPointer, FontByteArray.Length)
             ' Each font is added both to the shared collection and to GDI. Fonts accumulate across
@@ -187,7 +189,8 @@ Partial Module Functions
                 AddFontMemResourceEx(fntMemPointer, FontByteArray.Length, 0, m_NumFonts)
             Catch ex As TypeLoadException
             End Try
-            Marshal.FreeHGlobal(fntMemPointer)
+            ' The collection reads from this memory while it is in use, so it is kept alive.
+            fontMemPointers.Add(fntMemPointer)
         Next
 
         Return Common_Objects.Globals.pfc
@@ -205,6 +208,7 @@ Partial Module Functions
             Else
                 iBox = DefaultValue
             End If
+            .Dispose()
         End With
     End Function
     Public Declare Auto Function AddFontMemResourceEx Lib "Gdi32.dll" (ByVal pbFont As System.IntPtr, ByVal cbFont As Int32, ByVal pdv As Int32, ByRef pcFonts As Int32) As IntPtr
@@ -234,6 +238,7 @@ Partial Module Functions
             Else
                 Globals.gUseWordX = False
             End If
+            officeKey.Close()
 
         Else
             'Does not exist
@@ -256,6 +261,7 @@ Partial Module Functions
             Else
                 Globals.gUseExcelX = False
             End If
+            officeKey.Close()
         Else
             'Does not exist
             Globals.gExcelVersion = 0
@@ -267,7 +273,7 @@ Partial Module Functions
     End Sub
     Public Function GetScreenRectangle(ByVal frm As Form) As Rectangle
 
-        Dim pnt As Point = frm.PointToScreen(frm.Location)
+        Dim pnt As Point = If(frm.Parent Is Nothing, frm.Location, frm.Parent.PointToScreen(frm.Location))
         GetScreenRectangle = New Rectangle(pnt.X, pnt.Y, frm.Width, frm.Height)
 
     End Function
@@ -305,9 +311,9 @@ Partial Module Functions
             Throw New Exception(strError)
         End If
         For Each r As DataRow In ds.Tables("G").Rows
-            'If ParentType = 1 then ID of the group is int32 in the ParentID column;
-            'If ParentType = 2 then user name
-            If xNullFunctions.iNull(r("ParentType")) > 0 Then
+            'If ParentType = 1 then the client is the parent and ParentID holds its ClientID;
+            'If ParentType = 2 then ParentID holds the ID of the parent group
+            If xNullFunctions.iNull(r("ParentType")) = 2 Then
                 'we have to build hierarchy
                 Return GetHierarchyStringFromGroupID(xNullFunctions.iNull(r("ParentID"))) & " - " & xNullFunctions.sNull(r("GroupName"))
             Else
