@@ -20,7 +20,7 @@ Friend Class IrisValidator
 			' Patterns with a minimum of 1, as in {1,35}, reject an empty value. Patterns with a
 			' minimum of 0, as in {0,40}, accept it. ZIP example: "12309" and "123091234" pass,
 			' while "12309-1234" fails on the dash and 8 digits fail. The state patterns match
-			' upper case only, so "tx" fails. The phone pattern repeats its group {0,15} times, so
+			' upper case only, so "tx" fails. The phone pattern makes its whole group optional, so
 			' an empty phone passes.
 			rules = New List(Of IrisValidationRule) From {
 			 New IrisValidationRule("1099-NEC", CInt(4), "Payer Taxpayer ID Number*", "123-23-1234", "Digits and dashes only. Business TINs (EIN) must be in XX-XXXXXXX format. Caliber does not " &
@@ -54,10 +54,10 @@ Friend Class IrisValidator
 			 New IrisValidationRule("1099-NEC", CInt(17), "Payer ZIP/Postal Code*", "12309", "ZIP/Postal Code must be exactly 5, 9 or 12 digits<br />", "^\d{5}(\d{4})?(\d{3})?$"),
 			 New IrisValidationRule("1099-NEC", CInt(19), "Payer Phone", "2145555555", "•Domestic Phone must be in one of the following formats: 1231231234, 123-123-1234, (123) 123-1234<br />" &
 				"•International Phone must be 15 digits or less and may only include the " & Chr(34) & "+" & Chr(34) & " symbol at the beginning",
-				"^(?:\d{10}|\d{3}-\d{3}-\d{4}|\(\d{3}\) \d{3}-\d{4}){0,15}$"),
+				"^(?:\d{10}|\d{3}-\d{3}-\d{4}|\(\d{3}\) \d{3}-\d{4}|\+?\d{1,15})?$"),
 			 New IrisValidationRule("1099-NEC", CInt(22), "Recipient Taxpayer ID Number", "123-23-1234", "•Business TINs (EIN, QI-EIN) must be in XX-XXXXXXX format<br />" &
 				"•Individual TINs (SSN, ITIN, ATIN) must be in XXX-XX-XXXX format<br />" &
-				"•Undeterminable TINs (UND) must be in XXXXXXXXX format", "^(?:\d{2}-\d{7}|\d{3}-\d{2}-\d{4})$"),
+				"•Undeterminable TINs (UND) must be in XXXXXXXXX format", "^(?:\d{2}-\d{7}|\d{3}-\d{2}-\d{4}|\d{9})$"),
 			 New IrisValidationRule("1099-NEC", CInt(24), "Recipient Business or Entity Name Line 1", "ABC123", "•Required if Name Type = " & Chr(34) & "B" & Chr(34) & " (Business)<br />" &
 				"•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses 0, ampersand (&), and apostrophe (')<br />" &
@@ -140,10 +140,10 @@ Friend Class IrisValidator
 			 New IrisValidationRule("1099-MISC", CInt(17), "Payer ZIP/Postal Code*", "12309", "ZIP/Postal Code must be exactly 5, 9 or 12 digits<br />", "^\d{5}(\d{4})?(\d{3})?$"),
 			 New IrisValidationRule("1099-MISC", CInt(19), "Payer Phone", "2145555555", "•Domestic Phone must be in one of the following formats: 1231231234, 123-123-1234, (123) 123-1234<br />" &
 				"•International Phone must be 15 digits or less and may only include the " & Chr(34) & "+" & Chr(34) & " symbol at the beginning",
-				"^(?:\d{10}|\d{3}-\d{3}-\d{4}|\(\d{3}\) \d{3}-\d{4}){0,15}$"),
+				"^(?:\d{10}|\d{3}-\d{3}-\d{4}|\(\d{3}\) \d{3}-\d{4}|\+?\d{1,15})?$"),
 			 New IrisValidationRule("1099-MISC", CInt(22), "Recipient Taxpayer ID Number", "123-23-1234", "•Business TINs (EIN, QI-EIN) must be in XX-XXXXXXX format<br />" &
 				"•Individual TINs (SSN, ITIN, ATIN) must be in XXX-XX-XXXX format<br />" &
-				"•Undeterminable TINs (UND) must be in XXXXXXXXX format", "^(?:\d{2}-\d{7}|\d{3}-\d{2}-\d{4})$"),
+				"•Undeterminable TINs (UND) must be in XXXXXXXXX format", "^(?:\d{2}-\d{7}|\d{3}-\d{2}-\d{4}|\d{9})$"),
 			 New IrisValidationRule("1099-MISC", CInt(24), "Recipient Business or Entity Name Line 1", "ABC123", "•Required if Name Type = " & Chr(34) & "B" & Chr(34) & " (Business)<br />" &
 				"•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses 0, ampersand (&), and apostrophe (')<br />" &
@@ -226,11 +226,11 @@ Friend Class IrisValidator
 				' returns a new string and leaves rule.RegExp untouched.
 				Dim reg As String = rule.RegExp
 
-				' Index 23 is compared to "B" and "I" to turn an optional field into a required
-				' one. This applies to index 24 when it holds "B", and to indexes 26 and 28 when
-				' it holds "I". Index 23 is only read when a rule exists for the current index, so
-				' shorter rows never reach it.
-				If (columnNumber = 24 AndAlso formColumns(23) = "B") OrElse ({26, 28}.Contains(columnNumber) AndAlso formColumns(23) = "I") Then
+				' Index 22 (rule column 23) is compared to "B" and "I" to turn an optional field into
+				' a required one. This applies to rule column 24 when it holds "B", and to rule
+				' columns 26 and 28 when it holds "I". Index 22 is only read when a rule exists for
+				' the current index, so shorter rows never reach it.
+				If (columnNumber + 1 = 24 AndAlso formColumns(22) = "B") OrElse ({26, 28}.Contains(columnNumber + 1) AndAlso formColumns(22) = "I") Then
 					' Raises the minimum length from 0 to 1 so an empty value fails. For example,
 					' "^[a-zA-Z -]{0,20}$" becomes "^[a-zA-Z -]{1,20}$". Every occurrence of "{0"
 					' is replaced, so a pattern with more than one such quantifier would change in
@@ -241,7 +241,7 @@ Friend Class IrisValidator
 				' All patterns are anchored with ^ and $, so the whole value must match, not just
 				' part of it. In .NET, $ also matches just before a single trailing newline. A
 				' Nothing value throws ArgumentNullException here.
-				If Not System.Text.RegularExpressions.Regex.IsMatch(val, reg) Then
+				If Not System.Text.RegularExpressions.Regex.IsMatch(val, reg) OrElse val.StartsWith(" ") OrElse val.EndsWith(" ") OrElse val.Contains("  ") Then
 					' The value is HTML-encoded because it is user data placed into markup.
 					' FieldName and FormatGuideline are inserted as they are, because they carry
 					' their own <br /> tags. The length is shown so that invisible leading or
