@@ -21,7 +21,8 @@ Imports E = SharedObjects.Enums
 Public Class LockboxValidation
 
     ''' <summary>
-    ''' Returns False with erMsg set when anything inside the inner Try throws or BuildFile fails.
+    ''' Returns False with erMsg set when anything inside the inner Try throws, applying payments
+    ''' fails for a client, or BuildFile fails.
     ''' The outer handler only logs and rethrows.
     ''' </summary>
     Public Function OutputValidation(ByRef erMsg As String, ByVal bnk As Bank, ByRef fp As String, ByRef fpStop As String, ByVal bHideTAcctExtension As Boolean, ByVal bIncludeCurrent As Boolean,
@@ -51,7 +52,10 @@ Public Class LockboxValidation
                         Dim connType = Globals.DT.ConnectionType
                         Dim bAppliedPaymentsRThroughToday As Boolean = SharedObjects.Globals.CCSettings.GetAppliedPaymentRunThroughToday(ccObj.ID)
                         Dim erm = ""
-                        cAppliedPayments.RunAutoApplicationOfPaymentsBatched(iClientId, dclosingDate, iNumPayments, appSortType, ruleFile, sConnTemp, sUrl, connType, bAppliedPaymentsRThroughToday, erm)
+                        If Not cAppliedPayments.RunAutoApplicationOfPaymentsBatched(iClientId, dclosingDate, iNumPayments, appSortType, ruleFile, sConnTemp, sUrl, connType, bAppliedPaymentsRThroughToday, erm) Then
+                            erMsg = erm
+                            Return False
+                        End If
 
                         ' Lets the UI process messages between clients during a long run.
                         Application.DoEvents()
