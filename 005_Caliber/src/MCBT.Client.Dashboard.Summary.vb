@@ -237,8 +237,8 @@ Public Class frmMCBTAccounts
 
     ''' <summary>
     ''' Opens the detail window for the selected row, then reloads the list. Does nothing when no
-    ''' row is selected. Any error after that check is swallowed by the inner catch, so the window
-    ''' may simply not appear.
+    ''' row is selected. Any error after that check is logged and reported to the user by the inner
+    ''' catch.
     ''' </summary>
     Private Sub OpenAccount()
         Using log = LoggingService.MethodTimeLogger.Enter(GetType(frmMCBTAccounts).GetMethod(NameOf(frmMCBTAccounts.OpenAccount), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {}, Nothing), "Corporate Accounting Client Dashboard.Accounting Summary")
@@ -283,10 +283,11 @@ Public Class frmMCBTAccounts
                         LoadUnitTransactionAccounts()
 
                         dgMain.ClearSelection()
-                        ' If the reload returned fewer rows, this lookup throws and the inner
-                        ' catch leaves the grid with no selection.
-                        dgMain.SelectRow(dgMain.AllRows(idx))
+                        ' If the reload returned fewer rows, the grid is left with no selection.
+                        If idx < dgMain.AllRows.Count Then dgMain.SelectRow(dgMain.AllRows(idx))
                     Catch ex As Exception
+                        log.Fault(GetType(frmMCBTAccounts).GetMethod(NameOf(frmMCBTAccounts.OpenAccount), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {}, Nothing), ex)
+                        MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, gBrandName)
                     End Try
                 End If
 
