@@ -185,10 +185,12 @@ AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, mClientComplia
 						Next
 					End If
 				End If
-				' Only the first row is used. With no rows or a failed call every field keeps its
-				' default, so HasFines stays False and no problems are reported.
+				' Only the first row is used. With no rows every field keeps its default, so
+				' HasFines stays False and no problems are reported.
 				Exit For
 			Next
+		Else
+			Throw New System.ApplicationException(sError)
 		End If
 	End Sub
 End Class
