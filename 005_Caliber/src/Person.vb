@@ -70,14 +70,16 @@ Public Class Person
             Me.mSigBin = Nothing
             Me.mSignature = Nothing
         Else
-            Dim ms As New MemoryStream
-            ' A copy is encoded. JPEG is lossy, so mSigBin does not match bmp pixel for pixel.
-            Dim bm As New System.Drawing.Bitmap(bmp)
-            bm.Save(ms, ImageFormat.Jpeg)
-            Me.mSigBin = ms.ToArray
-            ' Stores the caller's own bitmap, not the copy, so later changes to bmp show up here.
-            Me.mSignature = bmp
-            ms.Close()
+            Using ms As New MemoryStream
+                ' A copy is encoded. JPEG is lossy, so mSigBin does not match bmp pixel for pixel.
+                Using bm As New System.Drawing.Bitmap(bmp)
+                    bm.Save(ms, ImageFormat.Jpeg)
+                End Using
+                Me.mSigBin = ms.ToArray
+                ' Stores the caller's own bitmap, not the copy, so later changes to bmp show up here.
+                Me.mSignature = bmp
+                ms.Close()
+            End Using
         End If
         Me.mSignatureChanged = True
     End Sub
