@@ -170,8 +170,10 @@ Public Class RecItem
                 ' X=0 with Width=200 gives a circle spanning X 180 to 194.
                 mXRect = New Rectangle(mRec.X + mRec.Width - 20, mRec.Y + mRec.Height - 20, 14, 14)
                 g.FillEllipse(Brushes.Red, mXRect)
-                g.DrawLine(New Pen(Brushes.White, 2.0), New Point(mXRect.Left + 2, mXRect.Top + 2), New Point(mXRect.Right - 2, mXRect.Bottom - 2))
-                g.DrawLine(New Pen(Brushes.White, 2.0), New Point(mXRect.Right - 2, mXRect.Top + 2), New Point(mXRect.Left + 2, mXRect.Bottom - 2))
+                Using lXPen As New Pen(Brushes.White, 2.0)
+                    g.DrawLine(lXPen, New Point(mXRect.Left + 2, mXRect.Top + 2), New Point(mXRect.Right - 2, mXRect.Bottom - 2))
+                    g.DrawLine(lXPen, New Point(mXRect.Right - 2, mXRect.Top + 2), New Point(mXRect.Left + 2, mXRect.Bottom - 2))
+                End Using
                 g.DrawEllipse(IIf(mSelected, Pens.White, Pens.Navy), mXRect)
             End If
         Catch ex As System.Exception
@@ -188,7 +190,7 @@ Public Class RecItem
 
             lSize = g.MeasureString("Amount: " & Functions.FormatCurrency(mRecItem.CheckAmount, 2, , , , "$"), mFont)
 
-            lWidth = mRec.Left + 2
+            lWidth += (lSize.Width + 2)
             lHeight = lHeight + lSize.Height
 
             lSize = g.MeasureString("Check #: " & mRecItem.CheckNumber, mFont)
