@@ -10,7 +10,7 @@ Public Class RectIntersectStructure
     Private mForm As Object
 
     Sub New(ByVal frm As Object)
-
+        mForm = frm
     End Sub
 
     Private mExploadedRect As Rectangle
@@ -99,7 +99,7 @@ Public Class RectIntersectStructure
             ' Client strips are inset by gRectOffset along their edge so they stay clear of the
             ' outer corner zones. The left strip also starts 2 pixels lower.
             mCLLeft = New Rectangle(mClientRect.X - gRectOffset, mClientRect.Y + gRectOffset + 2, gRectOffset * 2, mClientRect.Height - gRectOffset * 2 - 2)
-            mCLRight = New Rectangle(mClientRect.Right - gRectOffset, mClientRect.Y - gRectOffset, gRectOffset * 2, mClientRect.Height - gRectOffset * 2)
+            mCLRight = New Rectangle(mClientRect.Right - gRectOffset, mClientRect.Y + gRectOffset, gRectOffset * 2, mClientRect.Height - gRectOffset * 2)
             mCLTop = New Rectangle(mClientRect.X + gRectOffset, mClientRect.Y - gRectOffset, mClientRect.Width - gRectOffset * 2, gRectOffset * 2)
             mCLBottom = New Rectangle(mClientRect.X + gRectOffset, mClientRect.Bottom - gRectOffset, mClientRect.Width - gRectOffset * 2, gRectOffset * 2)
         End Set
@@ -160,10 +160,10 @@ Public Class RectIntersectStructure
             ElseIf mRight.Contains(FloatingForm.Left) Or mRight.IntersectsWith(FloatingForm.Left) Then
                 NewX = mFullRect.Right
                 Locked = True
-            ElseIf (mLeft.Contains(FloatingForm.Left) Or mLeft.IntersectsWith(FloatingForm.Left) And FloatingForm.FullRect.Top > mFullRect.Bottom Or FloatingForm.FullRect.Bottom < mFullRect.Top) Then
+            ElseIf (mLeft.Contains(FloatingForm.Left) Or mLeft.IntersectsWith(FloatingForm.Left) And (FloatingForm.FullRect.Top > mFullRect.Bottom Or FloatingForm.FullRect.Bottom < mFullRect.Top)) Then
                 NewX = mFullRect.Left
                 Locked = True
-            ElseIf (mRight.Contains(FloatingForm.Right) Or mRight.IntersectsWith(FloatingForm.Right) And FloatingForm.FullRect.Top > mFullRect.Bottom Or FloatingForm.FullRect.Bottom < mFullRect.Top) Then
+            ElseIf (mRight.Contains(FloatingForm.Right) Or mRight.IntersectsWith(FloatingForm.Right) And (FloatingForm.FullRect.Top > mFullRect.Bottom Or FloatingForm.FullRect.Bottom < mFullRect.Top)) Then
                 NewX = mFullRect.Right - FloatingForm.FullRect.Width()
                 Locked = True
             ElseIf mCLLeft.Contains(FloatingForm.Left) Or mCLLeft.IntersectsWith(FloatingForm.Left) Then
@@ -181,10 +181,10 @@ Public Class RectIntersectStructure
             ElseIf (mBottom.Contains(FloatingForm.Top) Or mBottom.IntersectsWith(FloatingForm.Top)) Then
                 NewY = mFullRect.Bottom
                 Locked = True
-            ElseIf (mTop.Contains(FloatingForm.Top) Or mTop.IntersectsWith(FloatingForm.Top) And FloatingForm.FullRect.Right < mFullRect.Left Or FloatingForm.FullRect.Left > mFullRect.Right) Then
+            ElseIf (mTop.Contains(FloatingForm.Top) Or mTop.IntersectsWith(FloatingForm.Top) And (FloatingForm.FullRect.Right < mFullRect.Left Or FloatingForm.FullRect.Left > mFullRect.Right)) Then
                 NewY = mFullRect.Top
                 Locked = True
-            ElseIf (mBottom.Contains(FloatingForm.Bottom) Or mBottom.IntersectsWith(FloatingForm.Bottom) And FloatingForm.FullRect.Right < mFullRect.Left Or FloatingForm.FullRect.Left > mFullRect.Right) Then
+            ElseIf (mBottom.Contains(FloatingForm.Bottom) Or mBottom.IntersectsWith(FloatingForm.Bottom) And (FloatingForm.FullRect.Right < mFullRect.Left Or FloatingForm.FullRect.Left > mFullRect.Right)) Then
                 NewY = mFullRect.Bottom - FloatingForm.FullRect.Height()
                 Locked = True
             ElseIf mCLTop.Contains(FloatingForm.Top) Or mCLTop.IntersectsWith(FloatingForm.Top) Then
