@@ -158,8 +158,8 @@ Partial Public Class frmRentalUnitTransactionAccount
 		html &= "<html><body style=""font-family: Arial, Helvetica, sans-serif; font-size: large;"">"
 		' A unit number takes priority over Address2. At most one of the two is appended after
 		' Address1.
-		html &= mCurUnitAccount.PrimaryContact.DisplayName & " (" & mCurUnitAccount.AccountNumber & "-" & mCurUnitTransactionAccount.TAcctID & ") " & mCurUnitAccount.Unit.Address1 &
-			IIf(mCurUnitAccount.Unit.UnitNumber <> "", ", " & mCurUnitAccount.Unit.UnitNumber, IIf(mCurUnitAccount.Unit.Address2 <> "", ", " & mCurUnitAccount.Unit.Address2, ""))
+		html &= System.Net.WebUtility.HtmlEncode(mCurUnitAccount.PrimaryContact.DisplayName) & " (" & mCurUnitAccount.AccountNumber & "-" & mCurUnitTransactionAccount.TAcctID & ") " & System.Net.WebUtility.HtmlEncode(mCurUnitAccount.Unit.Address1) &
+			IIf(mCurUnitAccount.Unit.UnitNumber <> "", ", " & System.Net.WebUtility.HtmlEncode(mCurUnitAccount.Unit.UnitNumber), IIf(mCurUnitAccount.Unit.Address2 <> "", ", " & System.Net.WebUtility.HtmlEncode(mCurUnitAccount.Unit.Address2), ""))
 
 		html &= "<table style=""width:100%; font-family: Arial, Helvetica, sans-serif; font-size: small; text-align: left;"" cellspacing=""0"">"
 		html &= "<tr style=""background-color: #003399; color: #FFFFFF""><td>Posting Date</td><td>Posting Code</td><td>Description</td><td>Ref #</td><td style=""text-align: right"">Amount</td><td style=""text-align: right"">Balance</td></tr>"
@@ -167,13 +167,13 @@ Partial Public Class frmRentalUnitTransactionAccount
 			' The running balance starts at zero and adds each transaction in collection order.
 			' For example, 100 then -40 gives balances of 100 and 60.
 			bal += tx.Amount
-			html &= "<tr><td>" & tx.PostingDate.ToShortDateString & "</td><td>" & tx.PostingCode.PostingCode & "</td><td>" & tx.Description & "</td><td>" & tx.RefNumber &
+			html &= "<tr><td>" & tx.PostingDate.ToShortDateString & "</td><td>" & System.Net.WebUtility.HtmlEncode(tx.PostingCode.PostingCode) & "</td><td>" & System.Net.WebUtility.HtmlEncode(tx.Description) & "</td><td>" & System.Net.WebUtility.HtmlEncode(CStr(tx.RefNumber)) &
 				"</td><td style=""text-align: right"">" & FormatCurrency(tx.Amount, -1, , , , "$") &
 				"</td><td style=""text-align: right"">" & FormatCurrency(bal, -1, , , , "$") & "</td></tr>"
 		Next
 		' The last row is the pending entry, which has no reference number. Its balance is bal +
 		' amt, so with bal 60 and amt -20 it shows 40.
-		html &= "<tr><td>" & Today & "</td><td>" & pc.PostingCode & "</td><td>" & desc & "</td><td>" &
+		html &= "<tr><td>" & Today & "</td><td>" & System.Net.WebUtility.HtmlEncode(pc.PostingCode) & "</td><td>" & System.Net.WebUtility.HtmlEncode(desc) & "</td><td>" &
 				"</td><td style=""text-align: right"">" & FormatCurrency(amt, -1, , , , "$") &
 				"</td><td style=""text-align: right"">" & FormatCurrency(bal + amt, -1, , , , "$") & "</td></tr>"
 		html &= "</table></body></html>"
