@@ -118,7 +118,6 @@ Public Class ReportGroupMgmt
                     Dim frmViewer As New PDFViewer.frmPDFReportViewer(sCombinedReportName, Globals.DT, gUsr, "")
                     frmViewer.Show()
                 Catch ex As Exception
-                    MsgBox("Report process has completed successfully.", MsgBoxStyle.Information, gBrandName)
                     System.Diagnostics.Process.Start(sOutputDirectory)
                 End Try
             End If
@@ -236,16 +235,19 @@ Public Class ReportGroupMgmt
                 ' Nothing instead of showing the previous run's results.
                 mEmailResults = Nothing
                 Dim rg As New ReportGenUtility.MassReportGenerator(arClientReportInfo)
-                If Not rg.GenerateReports(sInputDirectory, sReportGroupName, iReportGroupID, iCoverSheetID, bShowTOC, erMsg) Then
+                Try
+                    If Not rg.GenerateReports(sInputDirectory, sReportGroupName, iReportGroupID, iCoverSheetID, bShowTOC, erMsg) Then
+                        Return False
+                    End If
+                    ' Read before Dispose so the results are taken while the generator is still live.
+                    mEmailResults = rg.EmailResults
+                Finally
                     rg.Dispose()
-                    Return False
-                End If
-                ' Read before Dispose so the results are taken while the generator is still live.
-                mEmailResults = rg.EmailResults
-                rg.Dispose()
+                End Try
             Catch ex As Exception
-                ' Any exception here returns False without setting erMsg and without reaching the
+                ' Any exception here returns False with its message in erMsg, without reaching the
                 ' outer fault logger.
+                erMsg = ex.Message
                 Return False
             End Try
 
@@ -391,9 +393,9 @@ Public Class AddressLabelSorter
                     Return 0
                 Case 5
                     ' Numeric order is used only when both lot numbers parse as integers, for
-                    ' example "12" after "9". Otherwise String.Compare orders the values with the
-                    ' current culture, for example "12A" before "9", and an empty value before a
-                    ' non-empty one.
+                    ' example "12" after "9". A lot number that parses sorts before one that does
+                    ' not. Otherwise String.Compare orders the values with the current culture,
+                    ' for example "12A" before "9A", and an empty value before a non-empty one.
                     success = True
                     Try
                         teller = Integer.Parse(mo.LotNumber)
@@ -414,6 +416,10 @@ Public Class AddressLabelSorter
                             Return 0
                         End If
                     Else
+                        Dim moNumeric As Boolean = Integer.TryParse(mo.LotNumber, teller)
+                        Dim ooNumeric As Boolean = Integer.TryParse(oo.LotNumber, noemer)
+                        If moNumeric Then Return -1
+                        If ooNumeric Then Return 1
                         ' Returns 0 when both values are empty.
                         If mo.LotNumber <> "" Or oo.LotNumber <> "" Then
                             Return String.Compare(mo.LotNumber, oo.LotNumber)
@@ -422,7 +428,7 @@ Public Class AddressLabelSorter
                     End If
 
                 Case 6
-                    ' Same rule as case 5, applied to UnitNumber.
+                    ' Numeric order when both UnitNumber values parse, otherwise String.Compare.
                     success = True
                     Try
                         teller = Integer.Parse(mo.UnitNumber)
