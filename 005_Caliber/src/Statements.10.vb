@@ -107,6 +107,7 @@ Partial Public Class Statements
                 Dim dtmPrevDate As Date = prevDate
 
                 Dim TransCount As Integer = 0
+                Dim CombinedAmount As Decimal = 0
 
 
                 ' Adds the marker column so the "Combined IS NULL" filter below can run. The marks
@@ -121,7 +122,7 @@ Partial Public Class Statements
                     Dim beginningBalanceprevDatem As Decimal = 0
 
                     Dim foundEarlierChargeRows() As DataRow
-                    foundEarlierChargeRows = ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1, True) & " AND TAcctID = " & iNull(TAcctID, 1, True) & " AND UnitAccountID = " & iNull(UnitAccountID, 1, True) & " AND SortOrder <> 1", "SortOrder")
+                    foundEarlierChargeRows = ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1, True) & " AND TAcctID = " & iNull(TAcctID, 1, True) & " AND UnitAccountID = " & iNull(UnitAccountID, 1, True) & " AND SortOrder = 1", "SortOrder")
 
                     For Each priorCharge As DataRow In foundEarlierChargeRows
                         beginningBalanceprevDatem = decNull(priorCharge.Item("Amount"), 0, True)
@@ -135,6 +136,7 @@ Partial Public Class Statements
                     foundLaterRows = ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1, True) & " AND TAcctID = " & iNull(TAcctID, 1, True) & " AND UnitAccountID = " & iNull(UnitAccountID, 1, True) & " AND SortOrder = 2", "Date")
                     For Each charge_additional As DataRow In foundLaterRows
                         beginningBalanceprevDatem += decNull(charge_additional.Item("Amount"), 0, True)
+                        CombinedAmount += If(pPrintAsInvoice, decNull(charge_additional.Item("OpenAmount"), 0, True), decNull(charge_additional.Item("Amount"), 0, True))
                         TransCount -= 1
                         charge_additional.Item("Combined") = "X"
                         If dNull(charge_additional.Item("Date"), 0, True) > dtmPrevDate Then
@@ -149,6 +151,7 @@ Partial Public Class Statements
                 Dim BeginningBalancePayments As Decimal = 0
                 Dim amtCharges As Decimal = 0
                 Dim amtCredits As Decimal = 0
+                AmtDue = CombinedAmount
 
                 ' Ordering by SortOrder then Date puts the previous balance first, so each
                 ' RunningBalance adds onto it in date order.
@@ -167,16 +170,16 @@ Partial Public Class Statements
                         Case 1
                             bValid = True
                             ' In invoice mode there is no previous-balance line, so AmtDue starts
-                            ' at 0 and only open amounts are summed.
+                            ' at the combined open amounts and only open amounts are summed.
                             If pPrintAsInvoice = False Then
-                                AmtDue = decNull(dr("Amount"), 0, True)
+                                AmtDue = decNull(dr("Amount"), 0, True) + CombinedAmount
                                 ti = New TransactionItem
                                 ti.TransactionDate = dtmPrevDate
-                                ti.Amount = decNull(dr("Amount"), 0, True)
+                                ti.Amount = AmtDue
                                 ti.Description = "Previous Balance"
                                 ti.LineType = ""
                                 ti.RunningBalance = AmtDue
-                                BeginningBalancePayments = decNull(dr("Amount"), 0, True)
+                                BeginningBalancePayments = AmtDue
                                 arTransactions.Add(ti)
                             End If
                         Case 2
@@ -241,10 +244,9 @@ Partial Public Class Statements
                 ' The QR flag comes from the table's first row, not this account's row. ACH
                 ' accounts never get a QR link.
                 If ds.Tables("TransactionData").Rows(0)!IncludeQRCodeStatements.ToString.ToLower = "true" AndAlso bIsAchAccount = False Then
-                    ' The client and this account number must both be present in qrRequest.
-                    ' Otherwise the member access on a missing entry throws, and the method
-                    ' returns False.
-                    arFileItems.Add(qrRequest.FirstOrDefault(Function(q) q.ClientID = iClientID).Accounts.FirstOrDefault(Function(q) q.AccountNumber = sAcct).QrUrl)
+                    ' With no entry in qrRequest for the client and this account number, the
+                    ' slot stays empty.
+                    arFileItems.Add(qrRequest.FirstOrDefault(Function(q) q.ClientID = iClientID)?.Accounts.FirstOrDefault(Function(q) q.AccountNumber = sAcct)?.QrUrl)
                 Else
                     arFileItems.Add(String.Empty)
                 End If
