@@ -136,7 +136,7 @@ Partial Public Class Statements
 						'Combine the old line items
 						Dim CBalance As Decimal = 0
 
-						Dim dvs() As DataRow = ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1, True) & " AND TAcctID = " & iNull(TAcctID, 1, True) & " AND UnitAccountID = " & iNull(UnitAccountID, 1, True) & " AND SortOrder <> 1", "SortOrder")
+						Dim dvs() As DataRow = ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1, True) & " AND TAcctID = " & iNull(TAcctID, 1, True) & " AND UnitAccountID = " & iNull(UnitAccountID, 1, True) & " AND SortOrder = 1", "SortOrder")
 						For Each dv In dvs
 							CBalance = decNull(dv("Amount"))
 							recCount -= 1
@@ -145,6 +145,7 @@ Partial Public Class Statements
 						Dim dvsFO() As DataRow = ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1, True) & " AND TAcctID = " & iNull(TAcctID, 1, True) & " AND UnitAccountID = " & iNull(UnitAccountID, 1, True) & " AND SortOrder = 2", "Date")
 						For Each dv In dvsFO
 							CBalance += decNull(dv("Amount"))
+							dBalance += IIf(pPrintAsInvoice, decNull(dv("OpenAmount")), decNull(dv("Amount")))
 							recCount -= 1
 							dv("Combined") = "X"
 							If dNull(dv("Date")) > dToDate Then
@@ -173,17 +174,17 @@ Partial Public Class Statements
 						Select Case iNull(ldrFO("SortOrder"))
 							Case 1
 								addThisRow = True
-								' In invoice mode no previous-balance line is listed and dBalance
-								' stays 0, so the balance is only the sum of open amounts.
+								' In invoice mode no previous-balance line is listed, so the
+								' balance is only the sum of open amounts.
 								If Not pPrintAsInvoice Then
-									dBalance = decNull(ldrFO("Amount"))
+									dBalance += decNull(ldrFO("Amount"))
 									dAddItem = New TransactionItem
 									dAddItem.TransactionDate = dToDate
-									dAddItem.Amount = decNull(ldrFO("Amount"))
+									dAddItem.Amount = dBalance
 									dAddItem.Description = "Previous Balance"
 									dAddItem.LineType = ""
 									dAddItem.RunningBalance = dBalance
-									totalImportedCharges = decNull(ldrFO("Amount"))
+									totalImportedCharges = dBalance
 									accountItems.Add(dAddItem)
 								End If
 							Case 2
