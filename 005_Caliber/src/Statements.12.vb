@@ -181,9 +181,10 @@ Partial Public Class Statements
 
                     'If count larger than 20, combine transactions into a previous balance...
                     icount2 = ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1) & " AND SortOrder <> 3", "SortOrder").Length
+                    Dim dCombinedTotal As Decimal = 0
                     If icount2 > 20 Then
                         Dim dPaymentTotal As Decimal = 0
-                        For Each r2 As DataRow In ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1) & " AND SortOrder <> 1", "SortOrder")
+                        For Each r2 As DataRow In ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1) & " AND SortOrder = 1", "SortOrder")
                             dPaymentTotal += xNullFunctions.decNull(r2("Amount"))
                             icount2 -= 1
                         Next
@@ -194,6 +195,7 @@ Partial Public Class Statements
                         For Each r2 As DataRow In ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1) & " AND SortOrder = 2", "Date")
                             dPaymentTotal += xNullFunctions.decNull(r2("Amount"))
                             icount2 -= 1
+                            dCombinedTotal += IIf(pPrintAsInvoice, xNullFunctions.decNull(r2("OpenAmount")), xNullFunctions.decNull(r2("Amount")))
                             r2("Combined") = "X"
 
                             'get the max date...
@@ -202,6 +204,7 @@ Partial Public Class Statements
                             If icount2 <= 20 Then Exit For
                         Next
                     End If
+                    dAmount1 = dCombinedTotal
 
                     Dim PrevBalAmount As Decimal = 0
                     ' SortOrder 1 must sort first because it sets dAmount1 rather than adding to
@@ -214,17 +217,17 @@ Partial Public Class Statements
                             Case 1
                                 bAdd = True
                                 ' In invoice mode no Previous Balance line is built and dAmount1
-                                ' is not seeded. t stays Nothing, so the check before adding skips
-                                ' it.
+                                ' keeps the combined open amounts. t stays Nothing, so the check
+                                ' before adding skips it.
                                 If Not pPrintAsInvoice Then
-                                    dAmount1 = xNullFunctions.decNull(r1("Amount"))
+                                    dAmount1 = xNullFunctions.decNull(r1("Amount")) + dCombinedTotal
                                     t = New TransactionItem
                                     t.TransactionDate = dateLast
-                                    t.Amount = xNullFunctions.decNull(r1("Amount"))
+                                    t.Amount = dAmount1
                                     t.Description = "Previous Balance"
                                     t.LineType = ""
                                     t.RunningBalance = dAmount1
-                                    PrevBalAmount = xNullFunctions.decNull(r1("Amount"))
+                                    PrevBalAmount = dAmount1
                                 End If
                             Case 2
                                 ' Invoice mode lists open amounts. Payments still change the
@@ -255,7 +258,7 @@ Partial Public Class Statements
                     Dim lateAmount As Decimal = 0
 
                     'remove - Was not being set properly unless late percentage was indicated...
-                    If LateAmountFixed = 0 And LateAmountPercentage > 0 Then LateAmountFixed = Math.Round((dAmount1 * (LateAmountPercentage / 100)), 2)
+                    If LateAmountFixed = 0 And LateAmountPercentage > 0 And dAmount1 > 0 Then LateAmountFixed = Math.Round((dAmount1 * (LateAmountPercentage / 100)), 2)
                     lateAmount = LateAmountFixed
 
                     arFileItems.Add(lateAmount)
