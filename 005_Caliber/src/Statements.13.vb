@@ -134,10 +134,9 @@ Partial Public Class Statements
                     If iNumTrans > 20 Then
                         'Do the Rollup
                         Dim ClientPaymentSum As Decimal = Nothing
-                        ' This subtracts every row whose SortOrder is not 1, including SortOrder 3
-                        ' rows that the count above did not include, so iNumTrans can end up at
-                        ' zero or below.
-                        For Each trow As DataRow In ds.Tables("TransactionData").Select("ContactID = " & AlmeVo.xNullFunctions.iNull(ContactID, 1, True) & " AND TAcctID = " & AlmeVo.xNullFunctions.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & AlmeVo.xNullFunctions.iNull(UnitAccountID, 1, True) & " AND SortOrder <> 1", "SortOrder")
+                        ' This takes the SortOrder 1 balance-forward row out of the count, so
+                        ' iNumTrans then counts only the line items.
+                        For Each trow As DataRow In ds.Tables("TransactionData").Select("ContactID = " & AlmeVo.xNullFunctions.iNull(ContactID, 1, True) & " AND TAcctID = " & AlmeVo.xNullFunctions.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & AlmeVo.xNullFunctions.iNull(UnitAccountID, 1, True) & " AND SortOrder = 1", "SortOrder")
                             ClientPaymentSum += AlmeVo.xNullFunctions.decNull(trow.Item("Amount"), 0, True, Nothing)
                             iNumTrans -= 1
                         Next
@@ -147,6 +146,7 @@ Partial Public Class Statements
                         ' date of the latest folded row.
                         For Each trow As DataRow In ds.Tables("TransactionData").Select("ContactID = " & AlmeVo.xNullFunctions.iNull(ContactID, 1, True) & " AND TAcctID = " & AlmeVo.xNullFunctions.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & AlmeVo.xNullFunctions.iNull(UnitAccountID, 1, True) & " AND SortOrder = 2", "Date")
                             ClientPaymentSum += AlmeVo.xNullFunctions.decNull(trow.Item("Amount"), 0, True, Nothing)
+                            dBalanceForwardSum += IIf(pPrintAsInvoice, AlmeVo.xNullFunctions.decNull(trow.Item("OpenAmount"), 0, True, Nothing), AlmeVo.xNullFunctions.decNull(trow.Item("Amount"), 0, True, Nothing))
                             iNumTrans -= 1
                             trow("Combined") = "X"
                             If AlmeVo.xNullFunctions.dNull(trow("Date"), 0, True) > dPreviousBalanceDate Then
@@ -161,8 +161,6 @@ Partial Public Class Statements
                     End If
 
                     Dim dOpenItemsSum As Decimal = Nothing
-                    ' When iNumTrans is negative, no lines are listed, dBalanceForwardSum stays 0
-                    ' and the zero-balance check below drops the statement.
                     If iNumTrans >= 0 Then 'Was causing issues with > 0
                         ' The sort puts the SortOrder 1 row first, which matters because Case 1
                         ' sets the running balance rather than adding to it. The SortOrder 2 rows
@@ -179,18 +177,18 @@ Partial Public Class Statements
                                     bAddTransaction = True
 
                                     ' In invoice mode there is no Previous Balance line, the
-                                    ' running balance starts at 0 and dOpenItemsSum stays 0. The
-                                    ' ttran Is Nothing test below keeps this case out of
-                                    ' arTransactions.
+                                    ' running balance starts at the rolled-up open amounts and
+                                    ' dOpenItemsSum stays 0. The ttran Is Nothing test below keeps
+                                    ' this case out of arTransactions.
                                     If Not pPrintAsInvoice Then
-                                        dBalanceForwardSum = AlmeVo.xNullFunctions.decNull(dr("Amount"), 0, True, Nothing)
+                                        dBalanceForwardSum += AlmeVo.xNullFunctions.decNull(dr("Amount"), 0, True, Nothing)
                                         ttran = New TransactionItem
                                         ttran.TransactionDate = dPreviousBalanceDate
-                                        ttran.Amount = AlmeVo.xNullFunctions.decNull(dr("Amount"), 0, True, Nothing)
+                                        ttran.Amount = dBalanceForwardSum
                                         ttran.Description = "Previous Balance"
                                         ttran.LineType = ""
                                         ttran.RunningBalance = dBalanceForwardSum
-                                        dOpenItemsSum = AlmeVo.xNullFunctions.decNull(dr("Amount"), 0, True, Nothing)
+                                        dOpenItemsSum = dBalanceForwardSum
                                     End If
                                 Case 2
                                     ' Invoice mode shows the unpaid OpenAmount and hides payments.
@@ -225,7 +223,7 @@ Partial Public Class Statements
                     ' The percentage is used only when no fixed fee is given. For example, a
                     ' 250.00 balance at 1.5 percent gives 3.75. Math.Round defaults to banker's
                     ' rounding, so 0.125 becomes 0.12.
-                    If LateAmountFixed = 0 And LateAmountPercentage > 0 Then
+                    If LateAmountFixed = 0 And LateAmountPercentage > 0 And dBalanceForwardSum > 0 Then
                         LateAmountFixed = Math.Round(dBalanceForwardSum * (LateAmountPercentage / 100), 2)
                     End If
                     arFileItems.Add(LateAmountFixed)
@@ -251,9 +249,9 @@ Partial Public Class Statements
                     ' link. If pQRRequests is Nothing, Nothing goes into this slot.
                     If ds.Tables("TransactionData").Rows.Item(0).Item("IncludeQRCodeStatements").ToString.ToLower() = "true" AndAlso Not bIsACHAccount Then
                         arFileItems.Add(pQRRequests?.
-                                             FirstOrDefault(Function(x) x.PayeeId = (If(bIsACHAccount, "0", CurBank.MgmtCoID))).
+                                             FirstOrDefault(Function(x) x.PayeeId = (If(bIsACHAccount, "0", CurBank.MgmtCoID)))?.
                                              Accounts?.
-                                             FirstOrDefault(Function(x) x.Account = AccountNumber).
+                                             FirstOrDefault(Function(x) x.Account = AccountNumber)?.
                                              QrUrl)
                     Else
                         arFileItems.Add(String.Empty)
