@@ -106,12 +106,13 @@ Partial Public Class Statements
                         ' then takes the latest marked date.
                         If (recCount > 23) Then
                             Dim unNamed As Decimal = 0
-                            For Each dataRow As DataRow In ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1) & " AND TAcctID = " & iNull(TAcctID, 1) & " AND UnitAccountID = " & iNull(UnitAccountID, 1) & " AND SortOrder <> 1", "SortOrder")
+                            For Each dataRow As DataRow In ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1) & " AND TAcctID = " & iNull(TAcctID, 1) & " AND UnitAccountID = " & iNull(UnitAccountID, 1) & " AND SortOrder = 1", "SortOrder")
                                 unNamed = decNull(dataRow("Amount"))
                                 recCount = recCount - 1
                             Next
                             For Each dataRow As DataRow In ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1) & " AND TAcctID = " & iNull(TAcctID, 1) & " AND UnitAccountID = " & iNull(UnitAccountID, 1) & " AND SortOrder = 2", "Date")
                                 unNamed += decNull(dataRow("Amount"))
+                                curBalance += IIf(pPrintAsInvoice, decNull(dataRow("OpenAmount")), decNull(dataRow("Amount")))
                                 recCount = recCount - 1
                                 dataRow("Combined") = "X"
                                 If dNull(dataRow("Date")) > newCurDate Then
@@ -135,13 +136,13 @@ Partial Public Class Statements
                                     ' previouis balance
                                     addThis = True
                                     ' In invoice mode there is no Previous Balance line, and
-                                    ' curBalance starts at zero, so the total is the sum of open
-                                    ' amounts only.
+                                    ' curBalance starts at the folded open amounts, so the total
+                                    ' is the sum of open amounts only.
                                     If Not pPrintAsInvoice Then
-                                        curBalance = decNull(drwTD("Amount"))
+                                        curBalance += decNull(drwTD("Amount"))
                                         tempTI = New TransactionItem
                                         tempTI.TransactionDate = newCurDate
-                                        tempTI.Amount = decNull(drwTD("Amount"))
+                                        tempTI.Amount = curBalance
                                         tempTI.Description = "Previous Balance"
                                         tempTI.LineType = ""
                                         tempTI.RunningBalance = curBalance
@@ -200,9 +201,8 @@ Partial Public Class Statements
                             While arFileItems.Count < 21
                                 arFileItems.Add("")
                             End While
-                            ' If no QR entry matches the client or account, this throws; the inner
-                            ' Catch turns that into a False return with eMsg set.
-                            arFileItems.Add(qrRequest.FirstOrDefault(Function(fn) fn.iClientID = iClientID).Accounts.FirstOrDefault(Function(fc) fc.AccNumber = ClientAccountNumber).QrUrl)
+                            ' If no QR entry matches the client or account, the slot stays empty.
+                            arFileItems.Add(qrRequest.FirstOrDefault(Function(fn) fn.iClientID = iClientID)?.Accounts.FirstOrDefault(Function(fc) fc.AccNumber = ClientAccountNumber)?.QrUrl)
                         End If
 
                         ' Pads the detail area to 24 slots. For example, 5 lines get 19 blanks.
