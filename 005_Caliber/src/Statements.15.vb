@@ -136,7 +136,7 @@ Partial Public Class Statements
 
                         If iCurrentTotalRowCount > 23 Then
                             Dim dSum As Decimal = 0
-                            For Each cURRow In ds.Tables("TransactionData").Select("ContactID = " & AlmeVo.iNull(ContactID, 1, True) & " AND TAcctID = " & AlmeVo.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & AlmeVo.iNull(UnitAccountID, 1, True) & " AND SortOrder <> 1", "SortOrder")
+                            For Each cURRow In ds.Tables("TransactionData").Select("ContactID = " & AlmeVo.iNull(ContactID, 1, True) & " AND TAcctID = " & AlmeVo.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & AlmeVo.iNull(UnitAccountID, 1, True) & " AND SortOrder = 1", "SortOrder")
                                 dSum += AlmeVo.decNull(cURRow.Item("Amount"), 0, True, Nothing)
                                 iCurrentTotalRowCount -= 1
                             Next
@@ -146,9 +146,10 @@ Partial Public Class Statements
                             For Each cURRow In ds.Tables("TransactionData").Select("ContactID = " & AlmeVo.iNull(ContactID, 1, True) & " AND TAcctID = " & AlmeVo.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & AlmeVo.iNull(UnitAccountID, 1, True) & " AND SortOrder = 2", "Date")
                                 'As long as we encounter rows that are not... create our new row and keep going.
                                 dSum += AlmeVo.decNull(cURRow.Item("Amount"), 0, True, Nothing)
+                                rbLastRBCalc += IIf(pPrintAsInvoice, AlmeVo.decNull(cURRow.Item("OpenAmount"), 0, True, Nothing), AlmeVo.decNull(cURRow.Item("Amount"), 0, True, Nothing))
                                 iCurrentTotalRowCount -= 1
                                 ' Marked rows are dropped by the "Combined IS NULL" filter below,
-                                ' so they print no line and add nothing to the running balance.
+                                ' so they print no line; their amounts start the running balance.
                                 cURRow("Combined") = "X"
 
                                 If AlmeVo.dNull(cURRow.Item("Date"), 0, True) > tMaxTransDate Then
@@ -180,13 +181,13 @@ Partial Public Class Statements
                             If iRowKey = 1 Then
                                 bValid = True
                                 ' In invoice mode there is no Previous Balance line and the
-                                ' running balance starts at 0.
+                                ' running balance starts at the folded open amounts.
                                 If Not pPrintAsInvoice Then
-                                    rbLastRBCalc = AlmeVo.decNull(cURRow.Item("Amount"), 0, True, Nothing)
+                                    rbLastRBCalc += AlmeVo.decNull(cURRow.Item("Amount"), 0, True, Nothing)
 
                                     tData = New TransactionItem
                                     tData.TransactionDate = tMaxTransDate
-                                    tData.Amount = AlmeVo.decNull(cURRow.Item("Amount"), 0, True, Nothing)
+                                    tData.Amount = rbLastRBCalc
                                     tData.Description = "Previous Balance"
                                     tData.LineType = ""
                                     tData.RunningBalance = rbLastRBCalc
@@ -229,8 +230,8 @@ Partial Public Class Statements
                             End If
                         Next
 
-                        ' The amount due is the last running balance: the previous balance (or 0)
-                        ' plus every unfolded SortOrder 2 amount.
+                        ' The amount due is the last running balance: the previous balance with the
+                        ' folded rows plus every unfolded SortOrder 2 amount.
                         arFileItems.Add(rbLastRBCalc) 'dAmountDue
                         arFileItems.Add(dueDate) ' dDueDate
                         arFileItems.Add("")
@@ -274,9 +275,8 @@ Partial Public Class Statements
                                 arFileItems.Add("")
                             End While
 
-                            ' If no request matches, FirstOrDefault returns Nothing and the member
-                            ' access throws. The Catch below then returns False with the message.
-                            arFileItems.Add(qrRequest.Where(Function(q) q.Account.AccountNumber.Equals(AlmeVo.sNull(UnitRow.Item("AccountNumber")))).FirstOrDefault.Accounts.Where(Function(o) o.Amount.Equals(o.Amount)).FirstOrDefault.QrUrl)
+                            ' If no request matches, the slot stays empty.
+                            arFileItems.Add(qrRequest.Where(Function(q) q.Account.AccountNumber.Equals(AlmeVo.sNull(UnitRow.Item("AccountNumber")))).FirstOrDefault?.Accounts.OrderByDescending(Function(o) o.Amount = rbLastRBCalc).FirstOrDefault?.QrUrl)
                         End If
 
                         'Fill in the unused transaction spaces with spaces.
