@@ -126,7 +126,7 @@ Partial Public Class Statements
                             For Each potentialPayments As System.Data.DataRow In ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID) & " AND " &
                                                                                                                      "TAcctID = " & iNull(TAcctID) & " AND " &
                                                                                                                      "UnitAccountID = " & iNull(UnitAccountID) & " AND " &
-                                                                                                                     "SortOrder <> 1")
+                                                                                                                     "SortOrder = 1")
                                 dCharges += decNull(potentialPayments("Amount"))
                                 iLineCount -= 1
                             Next
@@ -139,6 +139,7 @@ Partial Public Class Statements
                                                                                                                             "UnitAccountID = " & iNull(UnitAccountID) & " AND " &
                                                                                                                             "SortOrder = 2", "Date")
                                 dCharges += decNull(potentialHistoryTranLine("Amount"))
+                                dPrevMonthsBalance += IIf(pPrintAsInvoice, decNull(potentialHistoryTranLine("OpenAmount")), decNull(potentialHistoryTranLine("Amount")))
                                 iLineCount -= 1
                                 potentialHistoryTranLine("Combined") = "X"
                                 If CDate(dNull(potentialHistoryTranLine("Date"))) > dLastDateOfPrevMonth Then
@@ -155,8 +156,8 @@ Partial Public Class Statements
                         ' Data is filtered in the DLL. The client side filtering added extra data.
                         Dim tlProcessList As New ArrayList
 
-                        ' Sorting by SortOrder puts the SortOrder 1 row first. It sets the running
-                        ' balance with "=", and the history rows then add to it in date order.
+                        ' Sorting by SortOrder puts the SortOrder 1 row first. It adds to the folded
+                        ' rows' sum, and the history rows then add to it in date order.
                         For Each OpenItemRow As System.Data.DataRow In ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID) & " AND " &
                                  "TAcctID = " & iNull(TAcctID) & " AND " &
                                  "UnitAccountID = " & iNull(UnitAccountID) & " AND " &
@@ -173,10 +174,10 @@ Partial Public Class Statements
                                     ' An invoice has no Previous Balance line. clA stays Nothing,
                                     ' so the check below adds no line.
                                     If pPrintAsInvoice = False Then
-                                        dPrevMonthsBalance = decNull(OpenItemRow("Amount"))
+                                        dPrevMonthsBalance += decNull(OpenItemRow("Amount"))
                                         clA = New TransactionItem
                                         clA.TransactionDate = dLastDateOfPrevMonth
-                                        clA.Amount = decNull(OpenItemRow("Amount"))
+                                        clA.Amount = dPrevMonthsBalance
                                         clA.Description = "Previous Balance"
                                         clA.LineType = ""
                                         clA.RunningBalance = dPrevMonthsBalance
@@ -275,12 +276,11 @@ Partial Public Class Statements
                             End While
 
 
-                            ' A client or unit account missing from qrRequest throws here. The
-                            ' catch below turns that into eMsg and a False result.
+                            ' A client or unit account missing from qrRequest leaves the slot empty.
                             Dim qrCodeContent As String = qrRequest _
     .FirstOrDefault(Function(req) req.ClientId = ClientCode) _
-    .Accounts.Find(Function(x) x.UnitAccntId = UnitAccountID) _
-    .QrUrl
+    ?.Accounts.Find(Function(x) x.UnitAccntId = UnitAccountID) _
+    ?.QrUrl
 
 
                             arFileItems.Add(qrCodeContent)
