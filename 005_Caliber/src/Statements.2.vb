@@ -394,6 +394,7 @@ Partial Public Class Statements
                 pdfCopyGlobal.Close()
                 fs.Close()
             Catch ex As Exception
+                If fs IsNot Nothing Then fs.Close()
                 Return False
             End Try
 
