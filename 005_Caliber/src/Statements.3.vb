@@ -182,6 +182,20 @@ Partial Public Class Statements
 
                     Return Nothing
                 End If
+                ' Rows for other contacts are dropped by rebuilding the table from a schema
+                ' clone. This happens before the balance is summed, so the zero-balance check
+                ' covers only this contact.
+                If dtAccts.Tables("TransactionData").Select("ContactID <> " & xNullFunctions.iNull(ContactID, , True)).Length > 0 Then
+                    Dim dtRem As DataTable = dtAccts.Tables("TransactionData").Clone
+                    Dim arrdr() As DataRow = dtAccts.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, , True))
+                    For Each dr As DataRow In arrdr
+                        dtRem.Rows.Add(dr.ItemArray)
+                    Next
+                    dtAccts.Tables.Remove("TransactionData")
+                    dtRem.TableName = "TransactionData"
+                    dtAccts.Tables.Add(dtRem)
+
+                End If
                 If dtAccts.Tables("TransactionData").Rows.Count = 0 Then
                     'Add a dummy row so this unit still prints but with zero transactions
                     Dim dr As DataRow = dtAccts.Tables("TransactionData").NewRow
@@ -271,21 +285,6 @@ Partial Public Class Statements
                     End If
 
                 Next
-
-                ' Rows for other contacts are dropped by rebuilding the table from a schema
-                ' clone. This happens before the balance is summed, so the zero-balance check
-                ' covers only this contact.
-                If dtAccts.Tables("TransactionData").Select("ContactID <> " & xNullFunctions.iNull(ContactID, , True)).Length > 0 Then
-                    Dim dtRem As DataTable = dtAccts.Tables("TransactionData").Clone
-                    Dim arrdr() As DataRow = dtAccts.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, , True))
-                    For Each dr As DataRow In arrdr
-                        dtRem.Rows.Add(dr.ItemArray)
-                    Next
-                    dtAccts.Tables.Remove("TransactionData")
-                    dtRem.TableName = "TransactionData"
-                    dtAccts.Tables.Add(dtRem)
-
-                End If
 
 
                 If tAcctIDS IsNot Nothing Then
