@@ -270,6 +270,8 @@ Partial Public Class Statements
 							.Columns.Add("ClientName", GetType(String))
 
 							.Columns.Add("r_DisplayName", GetType(String))	'Add the new column to the DataTable.
+							.Columns.Add("r_LastName", GetType(String))	'Add the new column to the DataTable.
+							.Columns.Add("r_FirstName", GetType(String))	'Add the new column to the DataTable.
 							.Columns.Add("r_InCareOf", GetType(String))	'Add the new column to the DataTable.
 							.Columns.Add("r_Address1", GetType(String))	'Add the new column to the DataTable.
 							.Columns.Add("r_Address2", GetType(String))	'Add the new column to the DataTable.
@@ -1086,12 +1088,13 @@ Partial Public Class Statements
 
 						' A percentage late fee is used only when no fixed amount is given. For
 						' example, 2.5% of a 240.00 balance is 6.00. A zero or credit balance
-						' carries no late fee. The parameter itself is overwritten, so the value
-						' here carries into later accounts in this loop.
+						' carries no late fee. The fee is kept per account, so each account's
+						' balance sets its own fee.
+						Dim dLateFee As Decimal = LateFeeFixedAmount
 						If LateFeeFixedAmount = 0 And LateFeePercentage > 0 Then
-							LateFeeFixedAmount = Math.Round(dGrandTotal * (LateFeePercentage / 100), 2)
+							dLateFee = Math.Round(dGrandTotal * (LateFeePercentage / 100), 2)
 						End If
-						If dGrandTotal <= 0 Then LateFeeFixedAmount = 0
+						If dGrandTotal <= 0 Then dLateFee = 0
 
 						Dim b2xEntity As String = ""
 						' r_Entity is read inside a Try because the source table may lack that
@@ -1109,7 +1112,7 @@ Partial Public Class Statements
 						sOCRLine = BuildOCRLine(CurBank.MgmtCoID,
 											   ClientCode, iGroupAcctID, xAccountNumber, CStr(CType(IIf(xNullFunctions.sNull(dr("r_LastName")) = "" And xNullFunctions.sNull(dr("r_FirstName")) = "" _
 														   And xNullFunctions.sNull(dr("r_DisplayName")) <> "", xNullFunctions.sNull(dr("r_DisplayName")), xNullFunctions.sNull(dr("r_LastName"))), String)),
-											   xNullFunctions.sNull(dr("r_FirstName")), b2xEntity, dGrandTotal, LateFeeFixedAmount,
+											   xNullFunctions.sNull(dr("r_FirstName")), b2xEntity, dGrandTotal, dLateFee,
 											   ddueDate, dLateDate, CurBank.ScanLineType)
 
 						' The coupon setting is cached on the instance and rebuilt only when
@@ -1152,7 +1155,7 @@ Partial Public Class Statements
 						Dim couponImg As iTextSharp.text.Image
 						couponImg = iTextSharp.text.Image.GetInstance(mCouponSetting.GetCouponImageBytes(xAccountNumber, FormatCurrency(dGrandTotal, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$").ToString,
 						CStr(IIf(ddueDate < #1/1/2001#, "Upon Receipt", ddueDate.ToShortDateString)),
-						 FormatCurrency(LateFeeFixedAmount + dGrandTotal, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"),
+						 FormatCurrency(dLateFee + dGrandTotal, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"),
 						dDueDateString,
 						 RemitTo, m_ClientAddress, m_OwnerAddress, iGroupAcctID, PayableTo, sOCRLine, xNullFunctions.sNull(dr("r_DisplayName")),
 						  PadValueLeft((iCount + 1).ToString, 4), PropAddress1, HideFeeSelection, LeftRightAdj, UpDownCouponAdj, PayableTo, CouponNote, CurBank.ScanLineType))
@@ -1185,7 +1188,7 @@ Partial Public Class Statements
 				myDoc.Close()
 				' The PDF bytes are complete only after myDoc.Close, so the buffer is read after
 				' that call.
-				pdfBin = ms.GetBuffer()
+				pdfBin = ms.ToArray()
 				writer.Close()
 				ms.Close()
 				ms.Dispose()
