@@ -216,8 +216,8 @@ Partial Public Class Statements
                             Dim tDay, tMonth As Integer
                             tDay = DaysLateForFeeCharge Mod 30
                             tMonth = Math.Floor(DaysLateForFeeCharge / 30)
-                            If Date.DaysInMonth(ddueDate.Year, ddueDate.AddMonths(tMonth).Month) < tDay Then
-                                FeeDate = New Date(ddueDate.AddMonths(tMonth).Year, ddueDate.AddMonths(tMonth).Month, Date.DaysInMonth(ddueDate.Year, ddueDate.AddMonths(tMonth).Month))
+                            If Date.DaysInMonth(ddueDate.AddMonths(tMonth).Year, ddueDate.AddMonths(tMonth).Month) < tDay Then
+                                FeeDate = New Date(ddueDate.AddMonths(tMonth).Year, ddueDate.AddMonths(tMonth).Month, Date.DaysInMonth(ddueDate.AddMonths(tMonth).Year, ddueDate.AddMonths(tMonth).Month))
                             Else
                                 FeeDate = New Date(ddueDate.AddMonths(tMonth).Year, ddueDate.AddMonths(tMonth).Month, Math.Max(tDay, 1))
                             End If
@@ -1052,12 +1052,13 @@ Partial Public Class Statements
                         Dim sAcct As String = GetAccountNumber(iClientID, CurBank, sAcctNum, iid, False)
 
                         'Create Coupon portion
+                        Dim dLateFee As Decimal = LateFeeFixedAmount
                         If LateFeeFixedAmount = 0 And LateFeePercentage > 0 Then
                             ' A fixed fee wins. The percentage applies only when the fixed amount
                             ' is zero and is rounded to cents on this page's dBal. Example: dBal
                             ' 250.00 at 1.5 gives 3.75, and the coupon then shows 253.75 as the
                             ' late amount.
-                            LateFeeFixedAmount = Math.Round(dBal * (LateFeePercentage / 100), 2)
+                            dLateFee = Math.Round(dBal * (LateFeePercentage / 100), 2)
                         End If
 
                         Dim tName As String = ""
@@ -1073,7 +1074,7 @@ Partial Public Class Statements
 
                         End Try
 
-                        sBarCode = SharedObjects.Functions.BuildOCRLine(CurBank.MgmtCoID, ClientCode, sDiv, sAcct, AlmeVo.xNullFunctions.sNull(acctDR("r_LastName")), AlmeVo.xNullFunctions.sNull(acctDR("r_FirstName")), tName, dBal, LateFeeFixedAmount, ddueDate, FeeDate, CurBank.ScanLineType)
+                        sBarCode = SharedObjects.Functions.BuildOCRLine(CurBank.MgmtCoID, ClientCode, sDiv, sAcct, AlmeVo.xNullFunctions.sNull(acctDR("r_LastName")), AlmeVo.xNullFunctions.sNull(acctDR("r_FirstName")), tName, dBal, dLateFee, ddueDate, FeeDate, CurBank.ScanLineType)
                         'Create Coupons
                         Dim c1 As New Common_Objects.CouponSetting(CoupDR, True)
                         Dim sFeeDate As String = ""
@@ -1107,14 +1108,14 @@ Partial Public Class Statements
                         Dim CouponImg As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(c1.GetCouponImageBytes(sAcct, _
                                 Functions.FormatCurrency(dBal, 2, , , , "$").ToString, _
                                 IIf(ddueDate < #1/1/2001#, "Upon Receipt", ddueDate.ToShortDateString), _
-                                 Functions.FormatCurrency(LateFeeFixedAmount + dBal, 2, , , , "$"), _
+                                 Functions.FormatCurrency(dLateFee + dBal, 2, , , , "$"), _
                                   sFeeDate, RemitTo, _
                                 RRname, u_CityStateZip, sDiv, PayableTo, sBarCode, xNullFunctions.sNull(acctDR("r_DisplayName")), SharedObjects.Functions.PadValueLeft((iCount + 1).ToString, 4), u_CityStateZip, HideFeeSelection, LeftRightAdj, UpDownCouponAdj, PayableTo, CouponNote, CurBank.ScanLineType))
 
                         CouponImg.ScalePercent(24)
                         Select Case c1.CouponDimensions
                             Case AlmeVo.Enums.CouponSizes.ThreeSeven
-                                CouponImg.SetAbsolutePosition(myDoc.PageSize.Width - (CouponImg.Width / 3.125) + (Convert.ToSingle(LeftRightAdj)) * 1.25F, (0) + ((Convert.ToSingle(UpDownCouponAdj) + 1.25F)))
+                                CouponImg.SetAbsolutePosition(myDoc.PageSize.Width - (CouponImg.Width / 3.125) + (Convert.ToSingle(LeftRightAdj)) * 1.25F, (0) + ((Convert.ToSingle(UpDownCouponAdj) * 1.25F)))
 
                             Case AlmeVo.Enums.CouponSizes.FourSeven
                                 CouponImg.SetAbsolutePosition(myDoc.PageSize.Width - 61 - (CouponImg.Width / 3.125) + (Convert.ToSingle(LeftRightAdj)) * 1.25F, (3) + (Convert.ToSingle(UpDownCouponAdj) * 1.25F))
@@ -1137,7 +1138,7 @@ Partial Public Class Statements
             Try
                 myDoc.Close()
                 ' pdfBin is read only after myDoc.Close has finished writing the PDF into maInv.
-                pdfBin = maInv.GetBuffer
+                pdfBin = maInv.ToArray
                 MyWriter.Close()
                 maInv.Close()
                 maInv.Dispose()
