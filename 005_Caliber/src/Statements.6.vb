@@ -21,8 +21,8 @@ Partial Public Class Statements
                                               New Object() {CouponBytes, AdjUpDown, AdjLeftRight, csd, FileName, erMsg}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
+            Dim doc As Document = Nothing
             Try
-                Dim doc As Document = Nothing
                 Dim ms As New MemoryStream
                 Dim cb As PdfContentByte = Nothing
 
@@ -71,15 +71,24 @@ Partial Public Class Statements
                 cb.AddImage(Img)
 
                 doc.SetMargins(LeftMargin, RightMargin, TopMargin, BottomMargin)
-                ' A failure while closing returns False without setting erMsg.
+                ' A failure while closing sets erMsg, closes the file stream and returns False.
                 Try
                     doc.Close()
                     fs.Close()
                 Catch ex As Exception
+                    erMsg = ex.Message
+                    fs.Close()
                     Return False
                 End Try
             Catch ex As Exception
                 erMsg = ex.Message
+                If doc IsNot Nothing AndAlso doc.IsOpen() Then
+                    Try
+                        doc.Close()
+                    Catch
+                    End Try
+                End If
+                If fs IsNot Nothing Then fs.Close()
                 Return False
             End Try
             Return True
