@@ -175,6 +175,7 @@ Partial Public Class Statements
                     arFileItems.Add(CurBank.MgmtCoID) 'pass mgmtcoID for effective date lookup use (52)
 
                     Dim decAmount As Decimal = 0
+                    Dim decFoldedTotal As Decimal = 0
                     arTransactions = New ArrayList
 
                     Dim datMostRecent As Date = prevDate
@@ -195,7 +196,6 @@ Partial Public Class Statements
                         Dim rowDebits As DataRow() = ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1) & " AND SortOrder <> 1", "SortOrder")
                         For Each trow As DataRow In rowDebits
                             decCreditTotal += xNullFunctions.decNull(trow("Amount"))
-                            iTransactionCount -= 1
                         Next
 
                         Dim rowFinanceCharges As DataRow() = ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1) & " AND SortOrder = 2", "Date")
@@ -203,6 +203,7 @@ Partial Public Class Statements
                         ' so the first SortOrder 2 row is always folded once this loop runs.
                         For Each trow As DataRow In rowFinanceCharges
                             decCreditTotal += xNullFunctions.decNull(trow("Amount"))
+                            decFoldedTotal += IIf(pPrintAsInvoice, xNullFunctions.decNull(trow("OpenAmount")), xNullFunctions.decNull(trow("Amount")))
                             iTransactionCount -= 1
 
                             trow("Combined") = "X"
@@ -221,6 +222,7 @@ Partial Public Class Statements
                         Next
 
                     End If
+                    decAmount = decFoldedTotal
                     Dim decBalance As Decimal = 0
                     Dim datBeginningBalance As Date = datMostRecent 'set for X dates earlier now. track 6261
 
@@ -238,10 +240,11 @@ Partial Public Class Statements
                                 'track 5249
                                 If Not pPrintAsInvoice Then
                                     ' This assigns rather than adds, so the previous balance
-                                    ' starts the running total. In invoice mode it is ignored
-                                    ' and the total starts at zero.
-                                    decAmount = xNullFunctions.decNull(Row("Amount"))
-                                    decBalance = xNullFunctions.decNull(Row("Amount"))
+                                    ' plus any folded amounts starts the running total. In
+                                    ' invoice mode it is ignored and the total starts at the
+                                    ' folded amounts.
+                                    decAmount = xNullFunctions.decNull(Row("Amount")) + decFoldedTotal
+                                    decBalance = xNullFunctions.decNull(Row("Amount")) + decFoldedTotal
                                     datBeginningBalance = datMostRecent
                                 End If
 
@@ -370,9 +373,9 @@ Partial Public Class Statements
 
                     ' The percentage applies only when no positive fixed fee is given.
                     ' Math.Round on Decimal rounds half to even. For example, 250.00 at 1.5%
-                    ' gives 3.75, and 8.25 at 1.5% (0.12375) gives 0.12. A credit total yields
-                    ' a negative fee. The parameter is ByVal, so the change stays local.
-                    If LateAmountFixed <= 0 And LateAmountPercentage > 0 Then
+                    ' gives 3.75, and 8.25 at 1.5% (0.12375) gives 0.12. A zero or credit total
+                    ' gets no percentage fee. The parameter is ByVal, so the change stays local.
+                    If LateAmountFixed <= 0 And LateAmountPercentage > 0 And decAmount > 0 Then
                         LateAmountFixed = Math.Round(decAmount * (LateAmountPercentage / 100), 2)
 
                     End If
