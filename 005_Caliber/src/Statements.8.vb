@@ -232,7 +232,7 @@ Partial Public Class Statements
                     ' A percentage fee applies only when no positive fixed fee is given. It is
                     ' taken from runningTotal and rounded with Math.Round's default to-even rule.
                     ' Example: 250.00 at 1.5% gives 3.75.
-                    If LateAmountFixed <= 0 And LateAmountPercentage > 0 Then
+                    If LateAmountFixed <= 0 And LateAmountPercentage > 0 And runningTotal > 0 Then
                         LateAmountFixed = Math.Round(runningTotal * (LateAmountPercentage / 100), 2)
                     End If
 
@@ -311,11 +311,10 @@ Partial Public Class Statements
                     arFileItems.Add(couponNoteText)                                                                                                 'arfileitems39
 
                     ' The flag is compared as text, so only a value reading "true" (any case)
-                    ' turns the link on. Accounts paying by ACH never get one. qrRequest must hold
-                    ' an entry for this client and account number, otherwise the lookup throws and
-                    ' the method returns False with eMsg set.
+                    ' turns the link on. Accounts paying by ACH never get one. With no entry in
+                    ' qrRequest for this client and account number, the slot stays empty.
                     If AlmeVo.xNullFunctions.sNull(drContactInfo.Item("IncludeQRCodeStatements"), 0, True).ToLower = "true" AndAlso Not bIsACHAccount Then
-                        arFileItems.Add(qrRequest.FirstOrDefault(Function(w) w.Ctid = iclientid).Accounts.FirstOrDefault(Function(w2) w2.AccountNumber = AccountNumber).QrUrl)   'arfileitems40
+                        arFileItems.Add(qrRequest.FirstOrDefault(Function(w) w.Ctid = iclientid)?.Accounts.FirstOrDefault(Function(w2) w2.AccountNumber = AccountNumber)?.QrUrl)   'arfileitems40
                     Else
                         arFileItems.Add(String.Empty)
                     End If
