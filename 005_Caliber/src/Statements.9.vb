@@ -120,24 +120,23 @@ Partial Public Class Statements
                             Dim dr As DataRow
                             dr = drRows(i)
                             dCreditAdj = decNull(dr("Amount"), 0, True)
-                            Cnt = Cnt - 1
                         Next
+                        dCreditAdj = 0
 
-                        ' Folds the oldest SortOrder 2 rows first. Cnt was already lowered once
-                        ' per non-SortOrder-1 row above, so 1 SortOrder 1 row and 29 SortOrder 2
-                        ' rows give Cnt 30, then 1, and only the oldest row is folded. The test
-                        ' sits after the mark, so at least one row is folded whenever this loop
-                        ' runs.
+                        ' Folds the oldest SortOrder 2 rows first until Cnt is 24 or less, so
+                        ' 1 SortOrder 1 row and 29 SortOrder 2 rows give Cnt 30 and the 6 oldest
+                        ' rows are folded. The test sits after the mark, so at least one row is
+                        ' folded whenever this loop runs.
                         Dim drRows1() As Data.DataRow = ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1, True) & " AND TAcctID = " & iNull(TAcctID, 1, True) & " AND UnitAccountID = " & iNull(UnitAccountID, 1, True) & " AND SortOrder = 2", "Date")
                         For i As Integer = 0 To drRows1.Length - 1
                             Dim dr As DataRow
                             dr = drRows1(i)
-                            dCreditAdj = dCreditAdj + decNull(dr("Amount"), 0, True)
+                            dCreditAdj = dCreditAdj + CDec(IIf(pPrintAsInvoice, decNull(dr("OpenAmount"), 0, True), decNull(dr("Amount"), 0, True)))
                             Cnt = Cnt - 1
                             ' The "X" mark keeps the row out of the line query below, which
-                            ' filters on Combined IS NULL, so a folded row's amount reaches no
-                            ' line, total or running balance. The mark stays on the shared DataSet
-                            ' after this call.
+                            ' filters on Combined IS NULL, so a folded row gets no line of its
+                            ' own; its amount is carried in dCreditAdj. The mark stays on the
+                            ' shared DataSet after this call.
                             dr("Combined") = "X"
                             If dNull(dr("Date"), , True) > PreviousDate Then
                                 ' The Previous Balance line takes the latest folded date instead
@@ -151,6 +150,7 @@ Partial Public Class Statements
 
                     End If
                     Dim TotalAmount As Decimal = 0, TotalCharges As Decimal = 0, TotalPayments As Decimal = 0
+                    dPayments = dCreditAdj
                     ' Sorting by SortOrder puts any SortOrder 1 row first, so the running balance
                     ' starts from it. SortOrder 3 rows are fetched but match neither branch and
                     ' are not printed.
@@ -165,19 +165,19 @@ Partial Public Class Statements
                         'FIRST ROW PRINTED IS THE LAST PAYMENT - NO AMOUNT
                         If sortOrder = 1 Then
                             addLineItem = True
-                            ' In invoice mode no previous balance line is made, so dPayments and
-                            ' TotalAmount stay 0 from here.
+                            ' In invoice mode no previous balance line is made, so TotalAmount
+                            ' stays 0 and dPayments holds only the folded amounts from here.
                             if pPrintAsInvoice=false then
-                            ' This is an assignment, not an addition, so it resets the running
-                            ' balance to this row's amount.
-                            dPayments = decNull(dr("Amount"), 0, True)
+                            ' The folded amounts already in dPayments are added to this row's
+                            ' amount to give the previous balance.
+                            dPayments = dPayments + decNull(dr("Amount"), 0, True)
                             pLineItem = New TransactionItem
                             pLineItem.TransactionDate = PreviousDate
-                            pLineItem.Amount = decNull(dr("Amount"), 0, True)
+                            pLineItem.Amount = dPayments
                             pLineItem.Description = "Previous Balance"
                             pLineItem.LineType = ""
                             pLineItem.RunningBalance = dPayments
-                            TotalAmount = decNull(dr("Amount"), 0, True)
+                            TotalAmount = dPayments
                             alBankLineItems.Add(pLineItem)
                             end if
                         ElseIf sortOrder = 2 Then
