@@ -121,6 +121,7 @@ Partial Public Class Statements
                     Dim arThisUnit As New ArrayList
                     Dim dtLastDate As Date = prevDate
                     Dim iNumTransactions As Integer = 0
+                    Dim dCombinedAmount As Decimal = 0
                     ' The column is added to the caller's shared table and stays there after
                     ' this call. Rows marked "X" are left out of the listing query below.
                     If (Not ds.Tables("TransactionData").Columns.Contains("Combined")) Then
@@ -133,7 +134,7 @@ Partial Public Class Statements
                     If iNumTransactions > 24 Then
                         Dim dAdjustments As Decimal = 0
                         Dim aRows() As DataRow
-                        aRows = ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1, True) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1, True) & " AND SortOrder <> 1", "SortOrder")
+                        aRows = ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1, True) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1, True) & " AND SortOrder = 1", "SortOrder")
                         Dim iCounter As Integer
                         For iCounter = 0 To aRows.Length - 1
                             dAdjustments = xNullFunctions.decNull(aRows(iCounter)("Amount"))
@@ -146,6 +147,7 @@ Partial Public Class Statements
                         For iCounter = 0 To aRows.Length - 1
                             Dim drRow As DataRow = aRows(iCounter)
                             dAdjustments += xNullFunctions.decNull(drRow("Amount"))
+                            dCombinedAmount += IIf(pPrintAsInvoice, xNullFunctions.decNull(drRow("OpenAmount")), xNullFunctions.decNull(drRow("Amount")))
                             iNumTransactions -= 1
                             drRow("Combined") = "X"
                             If xNullFunctions.dNull(drRow("Date")) > dtLastDate Then dtLastDate = xNullFunctions.dNull(drRow("Date"))
@@ -155,6 +157,7 @@ Partial Public Class Statements
                     End If
 
                     Dim dAmountDue As Decimal = 0
+                    dNewBalance = dCombinedAmount
                     Dim dCharges As Decimal = 0
                     Dim dCredits As Decimal = 0
 
@@ -174,18 +177,18 @@ Partial Public Class Statements
 
                         Select Case xNullFunctions.iNull(trThisRow("SortOrder"))
                             ' In invoice mode nothing is listed here, and the balance starts
-                            ' from zero instead of the previous balance.
+                            ' from the combined open amounts instead of the previous balance.
                             Case 1 'Previous balance
                                 bAddThisLine = True
                                 If Not pPrintAsInvoice Then
-                                    dNewBalance = xNullFunctions.decNull(trThisRow("Amount"))
+                                    dNewBalance = xNullFunctions.decNull(trThisRow("Amount")) + dCombinedAmount
                                     trThisTrans = New TransactionItem
                                     trThisTrans.TransactionDate = dtLastDate
-                                    trThisTrans.Amount = xNullFunctions.decNull(trThisRow("Amount"))
+                                    trThisTrans.Amount = dNewBalance
                                     trThisTrans.Description = "Previous Balance"
                                     trThisTrans.LineType = ""
                                     trThisTrans.RunningBalance = dNewBalance
-                                    dAmountDue = xNullFunctions.decNull(trThisRow("Amount"))
+                                    dAmountDue = dNewBalance
                                     arThisUnit.Add(trThisTrans)
                                 End If
                             Case 2 'All other transactions
