@@ -92,7 +92,7 @@ Partial Public Class Statements
                     ' PreviousBalanceDate moves to the latest marked date.
                     If iCount2 > 23 Then
                         Dim dDiff As Decimal = 0
-                        For Each row2 As DataRow In ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1) & " AND TAcctID = " & iNull(TAcctID, 1) & " AND UnitAccountID = " & iNull(UnitAccountID, 1) & " AND SortOrder <> 1", "SortOrder")
+                        For Each row2 As DataRow In ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1) & " AND TAcctID = " & iNull(TAcctID, 1) & " AND UnitAccountID = " & iNull(UnitAccountID, 1) & " AND SortOrder = 1", "SortOrder")
                             dDiff = decNull(row2("Amount"))
                             iCount2 -= 1
                         Next
@@ -100,6 +100,7 @@ Partial Public Class Statements
 
                         For Each row2 As DataRow In ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1) & " AND TAcctID = " & iNull(TAcctID, 1) & " AND UnitAccountID = " & iNull(UnitAccountID, 1) & " AND SortOrder = 2", "Date")
                             dDiff += decNull(row2("Amount"))
+                            PreviousBalance += IIf(pPrintAsInvoice, decNull(row2("OpenAmount")), decNull(row2("Amount")))
                             iCount2 -= 1
                             row2("Combined") = "X"
                             If dNull(row2("Date")) > PreviousBalanceDate Then
@@ -121,13 +122,13 @@ Partial Public Class Statements
                                 ' populate the previous balance field
                                 bIncludeInList = True
                                 ' In invoice mode the previous-balance row is not printed and the
-                                ' running balance starts at 0.
+                                ' running balance starts at the combined open amounts.
                                 If Not pPrintAsInvoice Then
-                                    PreviousBalance = decNull(row2("Amount"))
+                                    PreviousBalance += decNull(row2("Amount"))
 
                                     ti = New TransactionItem
                                     ti.TransactionDate = PreviousBalanceDate
-                                    ti.Amount = decNull(row2("Amount"))
+                                    ti.Amount = PreviousBalance
                                     ti.Description = "Previous Balance"
                                     ti.LineType = ""
                                     ti.RunningBalance = PreviousBalance
@@ -183,13 +184,13 @@ Partial Public Class Statements
                     ' left this one as is as no additional properties were used when returning QRCode url vs the dist class with account exclusions and limited property/dept/entity lvls
                     If sNull(row("IncludeQRCodeStatements")).ToLower = "true" AndAlso Not bIsACHAccount Then
                         ' Pads to 21 items so the URL lands in field 22, which only happens when
-                        ' there are fewer than two transaction lines. Both lookups must find a
-                        ' match, or the access throws and the catch returns False.
+                        ' there are fewer than two transaction lines. Without a matching request
+                        ' or account the slot stays empty.
                         Do While arFileItems.Count < 21
                             arFileItems.Add("")
                         Loop
 
-                        arFileItems.Add(qrRequest.FirstOrDefault(Function(dist) dist.ClientID = iClientID).Accounts.FirstOrDefault(Function(pAccount) pAccount.AccountNumber = AcctNum).QrUrl)
+                        arFileItems.Add(qrRequest.FirstOrDefault(Function(dist) dist.ClientID = iClientID)?.Accounts.FirstOrDefault(Function(pAccount) pAccount.AccountNumber = AcctNum)?.QrUrl)
                     End If
 
                     ' Adds 24 - Idx blanks. For example, 5 lines give 19 blanks, for 43 items
