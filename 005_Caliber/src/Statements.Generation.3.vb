@@ -94,13 +94,14 @@ Partial Public Class Statements
                     'If no earlier charges...Limit to 24
 
                     Dim iCountCL As Integer = 0
+                    Dim dCombinedAmount As Decimal = 0
                     ' Added once to the shared DataSet. Rows marked "X" stay marked for any
                     ' later call that reads this table.
                     If Not ds.Tables("TransactionData").Columns.Contains("Combined") Then ds.Tables("TransactionData").Columns.Add("Combined", GetType(String))
                     iCountCL = ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1, True) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1, True) & " AND SortOrder <> 3", "SortOrder").Length
                     If iCountCL > 23 Then
                         Dim dOpeningBalanceDifference As Decimal = 0
-                        For Each rowDelete As DataRow In ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1, True) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1, True) & " AND SortOrder <> 1", "SortOrder")
+                        For Each rowDelete As DataRow In ds.Tables("TransactionData").Select("ContactID = " & xNullFunctions.iNull(ContactID, 1, True) & " AND TAcctID = " & xNullFunctions.iNull(TAcctID, 1, True) & " AND UnitAccountID = " & xNullFunctions.iNull(UnitAccountID, 1, True) & " AND SortOrder = 1", "SortOrder")
                             dOpeningBalanceDifference = dOpeningBalanceDifference + xNullFunctions.decNull(rowDelete("Amount"), 0, True, Nothing)
                             iCountCL = iCountCL - 1
                         Next
@@ -111,11 +112,13 @@ Partial Public Class Statements
                             dOpeningBalanceDifference = dOpeningBalanceDifference + xNullFunctions.decNull(row1("Amount"), 0, True, Nothing)
                             iCountCL = iCountCL - 1
                             row1("Combined") = "X"
+                            dCombinedAmount = dCombinedAmount + IIf(pPrintAsInvoice, xNullFunctions.decNull(row1("OpenAmount"), 0, True, Nothing), xNullFunctions.decNull(row1("Amount"), 0, True, Nothing))
                             If xNullFunctions.dNull(row1("Date"), 0, True) > dPrevDate Then dPrevDate = xNullFunctions.dNull(row1("Date"), 0, True)
                             If iCountCL <= 23 Then Exit For
                         Next
                     End If
 
+                    dTotalAmount = dCombinedAmount
                     Dim arAL As New ArrayList
                     ' Sorted so the Previous Balance row (SortOrder 1) comes first, then
                     ' activity by date. Rows with any other SortOrder match no Case, so they
@@ -130,10 +133,10 @@ Partial Public Class Statements
                                     ' Assigns rather than adds, so the running balance starts
                                     ' from the previous balance. In invoice mode t stays
                                     ' Nothing, so this row is neither listed nor counted.
-                                    dTotalAmount = xNullFunctions.decNull(row("Amount"), 0, True, Nothing)
+                                    dTotalAmount = xNullFunctions.decNull(row("Amount"), 0, True, Nothing) + dCombinedAmount
                                     t = New TransactionItem
                                     t.TransactionDate = dPrevDate
-                                    t.Amount = xNullFunctions.decNull(row("Amount"), 0, True, Nothing)
+                                    t.Amount = dTotalAmount
                                     t.Description = "Previous Balance"
                                     t.LineType = ""
                                     t.RunningBalance = dTotalAmount
@@ -205,10 +208,8 @@ Partial Public Class Statements
                             arFileItems.Add("")
                         Loop
 
-                        ' A missing request or account match makes FirstOrDefault return
-                        ' Nothing, and the member access throws. The catch below turns that
-                        ' into a False return with eMsg set.
-                        arFileItems.Add(qrRequest.FirstOrDefault(Function(x) x.RequestGuid = rClientData("RequestGuid")).Accounts.FirstOrDefault(Function(y) y.AccountNumber = sAcctNumber).QrUrl)  'Position 22
+                        ' A missing request or account match leaves the slot empty.
+                        arFileItems.Add(qrRequest.FirstOrDefault(Function(x) x.RequestGuid = rClientData("RequestGuid"))?.Accounts.FirstOrDefault(Function(y) y.AccountNumber = sAcctNumber)?.QrUrl)  'Position 22
 
                     End If
 
