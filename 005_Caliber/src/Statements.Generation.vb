@@ -82,6 +82,7 @@ Partial Public Class Statements
                 Dim transactionList As New ArrayList
                 Dim zBeginDate As Date = prevDate
                 Dim rowCnt As Integer = 0
+                Dim foldedAmount As Decimal = 0.0
 
                 ' The Select below filters on Combined, and filtering on a column that does not
                 ' exist throws. The column stays on the shared DataSet, so later calls skip adding
@@ -97,7 +98,7 @@ Partial Public Class Statements
 
                     Dim DueAmount As Decimal = 0.0
 
-                    Dim drRowsEnd() As DataRow = ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1) & " AND TAcctID = " & iNull(TAcctID, 1) & " AND UnitAccountID = " & iNull(UnitAccountID, 1) & " AND SortOrder <> 1", "SortOrder")
+                    Dim drRowsEnd() As DataRow = ds.Tables("TransactionData").Select("ContactID = " & iNull(ContactID, 1) & " AND TAcctID = " & iNull(TAcctID, 1) & " AND UnitAccountID = " & iNull(UnitAccountID, 1) & " AND SortOrder = 1", "SortOrder")
 
                     For Each drRowEnd As DataRow In drRowsEnd
                         DueAmount = decNull(drRowEnd("Amount"))
@@ -110,6 +111,7 @@ Partial Public Class Statements
 
                     For Each drRow As DataRow In rowsDue
                         DueAmount += decNull(drRow("Amount"))
+                        foldedAmount += IIf(pPrintAsInvoice, decNull(drRow("OpenAmount")), decNull(drRow("Amount")))
                         rowCnt -= 1
                         drRow("Combined") = "X"
 
@@ -122,6 +124,7 @@ Partial Public Class Statements
 
                 'do the rest here
                 Dim beginBalance As Decimal = 0.0
+                runningTotal = foldedAmount
                 Dim currentDebits As Decimal = 0.0
                 Dim currentCredits As Decimal = 0.0
                 Dim iamount As Decimal
@@ -138,17 +141,17 @@ Partial Public Class Statements
                             ' In invoice mode there is no opening line. beginBalance stays 0, and
                             ' the total is built from open amounts alone.
                             If pPrintAsInvoice = False Then
-                                runningTotal = decNull(dr("Amount"))
+                                runningTotal = decNull(dr("Amount")) + foldedAmount
                                 Dim prevLine As New TransactionItem
                                 prevLine.TransactionDate = zBeginDate
-                                prevLine.Amount = decNull(dr("Amount"))
+                                prevLine.Amount = decNull(dr("Amount")) + foldedAmount
                                 prevLine.Description = "Previous Balance"
                                 prevLine.LineType = ""
                                 prevLine.RunningBalance = runningTotal
                                 If dr.Table.Columns.Contains("RefNumber") = True Then
                                     prevLine.RefNum = sNull(dr("RefNumber"))
                                 End If
-                                beginBalance = decNull(dr("Amount"))
+                                beginBalance = decNull(dr("Amount")) + foldedAmount
 
                                 transactionList.Add(prevLine)
                             End If
