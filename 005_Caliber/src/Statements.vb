@@ -36,7 +36,7 @@ Partial Public Class Statements
             If ds.Tables("TransactionData").Rows.Count > 0 AndAlso ds.Tables("TransactionData").Rows(0)("IncludeQRCodeStatements").ToString.ToLower = "true" Then
                 Dim qrAccount As QRAccounts = Nothing
                 If pQRRequest.Count > 0 Then
-                    qrAccount = pQRRequest.FirstOrDefault(Function(x) x.ClientId = lQR.lClientId).Accounts.FirstOrDefault(Function(x) x.ClientAccountNumber = lQR.lAcctNum)
+                    qrAccount = pQRRequest.FirstOrDefault(Function(x) x.ClientId = lQR.lClientId)?.Accounts.FirstOrDefault(Function(x) x.ClientAccountNumber = lQR.lAcctNum)
                 End If
                 ' If no request list was given or the account is not in it, fall back to the
                 ' DefaultQRCodeURL setting followed by the customer ID.
@@ -162,7 +162,7 @@ Partial Public Class Statements
                 ' match.
                 stmntdate = New Date(stmntdate.Year, stmntdate.Month, stmntdate.Day, 0, 0, 0)
                 For Each mtch As DataRow In dsTemp.Tables("ST").Rows
-                    stmntid = xNullFunctions.iNull(mtch("StatementID"), 0, True)
+                    stmntid = 0
                     Dim df As Date = xNullFunctions.dNull(mtch("StatementDate"), 0, True)
                     df = New Date(df.Year, df.Month, df.Day, 0, 0, 0)
                     If df = stmntdate Then
@@ -182,12 +182,13 @@ Partial Public Class Statements
                 filename = GetNextFileName(False)
 
                 ' FileMode.Create overwrites any existing file at this path.
-                Dim fs As System.IO.FileStream = New System.IO.FileStream(filename, System.IO.FileMode.Create, IO.FileAccess.Write)
+                Using fs As System.IO.FileStream = New System.IO.FileStream(filename, System.IO.FileMode.Create, IO.FileAccess.Write)
 
                 fs.Write(byteFile, 0, byteFile.Length)
                 fs.Flush()
                 fs.Close()
                 fs.Dispose()
+                End Using
 
             Catch ex As Exception
                 erMsg = ex.Message
