@@ -41,9 +41,9 @@ Public Class StoredVersionManager
 
         Try
             Dim serializer = New XmlSerializer(GetType(StoredVersion))
-            Dim stream As Stream = File.OpenRead(_filePath)
-            _storedVersion = DirectCast(serializer.Deserialize(XmlReader.Create(stream)), StoredVersion)
-            stream.Close()
+            Using stream As Stream = File.OpenRead(_filePath)
+                _storedVersion = DirectCast(serializer.Deserialize(XmlReader.Create(stream)), StoredVersion)
+            End Using
         Catch ex As Exception
             _storedVersion.Version = String.Empty
             _storedVersion.DoNotShowAgain = False
@@ -61,9 +61,9 @@ Public Class StoredVersionManager
             End If
 
             Dim serializer = New XmlSerializer(GetType(StoredVersion))
-            Dim stream As Stream = File.Create(_filePath)
-            serializer.Serialize(stream, _storedVersion)
-            stream.Close()
+            Using stream As Stream = File.Create(_filePath)
+                serializer.Serialize(stream, _storedVersion)
+            End Using
         Catch ex As Exception
             Dim msg = ex.Message
         End Try
