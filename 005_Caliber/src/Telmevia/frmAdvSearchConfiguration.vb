@@ -162,6 +162,7 @@ Public Class frmAdvSearchConfiguration
     End Sub
 
     Private Sub AddSearchTextboxToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddSearchTextboxToolStripMenuItem.Click
+        If clstTabs.SelectedItem Is Nothing Then Exit Sub
         ' InputBox returns an empty string on Cancel, so Cancel and a blank name both add nothing.
         Dim sNewTextName As String = InputBox("Please enter the name for this new textbox:", "Search Textbox Name")
         If sNewTextName <> "" Then
