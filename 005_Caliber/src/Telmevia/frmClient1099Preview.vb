@@ -696,7 +696,9 @@ Public Class frmClient1099Preview
                     strWriterNec.Dispose()
                     encoding1.Dispose()
                 Catch ex As System.IO.IOException
+                    Throw
                 Catch ex As Exception
+                    Throw
                 End Try
 
                 'Delete if needed
@@ -718,7 +720,9 @@ Public Class frmClient1099Preview
                     strWriterMisc.Dispose()
                     encoding2.Dispose()
                 Catch ex As System.IO.IOException
+                    Throw
                 Catch ex As Exception
+                    Throw
                 End Try
 
                 'Delete if needed
@@ -974,7 +978,9 @@ Public Class frmClient1099Preview
                     strWriter.Dispose()
                     encoding.Dispose()
                 Catch ex As System.IO.IOException
+                    Throw
                 Catch ex As Exception
+                    Throw
                 End Try
 
                 MsgBox("The file generation has completed successfully.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
