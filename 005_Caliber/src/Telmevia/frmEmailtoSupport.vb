@@ -115,6 +115,7 @@ Public Class frmEmailtoSupport
                 txtFrom.Focus()
                 Exit Sub
             End Try
+            mFromEmailAddress = txtFrom.Text
         End If
         If txtSubject.Text = "" Then
             MsgBox("You must enter something in the 'SUBJ' field. Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
