@@ -170,6 +170,7 @@ Partial Public Class frmMain
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod, ex)
             Throw
         Finally
+            Me.Cursor = Cursors.Default
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(MethodInfo.GetCurrentMethod, sw.ElapsedMilliseconds, "ACH.Generate ACH File.One-time")
         End Try
@@ -311,7 +312,15 @@ Partial Public Class frmMain
 
                 ' Existing items are cleared first so that re-opening does not add the banks
                 ' again.
+                Dim oldItems As New List(Of DevExpress.XtraBars.BarItem)
+                For Each lnk As DevExpress.XtraBars.BarItemLink In tsbCreateValidation.ItemLinks
+                    If TypeOf lnk.Item.Tag Is DataRow Then oldItems.Add(lnk.Item)
+                Next
                 tsbCreateValidation.ItemLinks.Clear()
+                For Each oldItem As DevExpress.XtraBars.BarItem In oldItems
+                    RemoveHandler oldItem.ItemClick, AddressOf ValidationMenuItemClick
+                    BarManager1.Items.Remove(oldItem)
+                Next
                 tsbCreateValidation.DropDownItems.Clear()
                 For Each dr As DataRow In mDTValidationTypes.Select("", "Name, Branch")
                     ' The caption is "Name (Branch)", or just Name when Branch is empty.
