@@ -187,6 +187,8 @@ Partial Public Class frmMain
                 Application.DoEvents()
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Finally
+                Me.Cursor = System.Windows.Forms.Cursors.Default
             End Try
         Catch exTimed As Exception
             LoggingService.MethodTimeLogger.Fault(timedMethod, exTimed)
@@ -213,6 +215,7 @@ Partial Public Class frmMain
 
         If Not xls.GetDataSet(ds, sMessage) Then
             MsgBox(sMessage)
+            Exit Sub
         End If
 
         Dim dsCurrent As New DataSet
@@ -257,7 +260,10 @@ Partial Public Class frmMain
 
         Next
 
-        Globals.DT.ExecuteMultiple(sqlList, sMessage)
+        If Not Globals.DT.ExecuteMultiple(sqlList, sMessage) Then
+            MsgBox(sMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
 
         Try
             For Each dr As DataRow In ds.Tables(0).Rows
@@ -268,18 +274,20 @@ Partial Public Class frmMain
 
             'write to csv from dataset using streamwriter
 
-            Dim writer As New StreamWriter("C:\Users\jsmith\Desktop\CLIENT DOCUMENTS\Gartador\AV Import Result.csv", True)
+            Using writer As New StreamWriter("C:\Users\jsmith\Desktop\CLIENT DOCUMENTS\Gartador\AV Import Result.csv", True)
             For Each dr As DataRow In ds.Tables(0).Rows
                 Dim line As String = ""
                 For i As Integer = 0 To ds.Tables(0).Columns.Count - 1
-                    line &= """" & xNullFunctions.sNull(dr(i), 0, True) & ""","
+                    line &= """" & xNullFunctions.sNull(dr(i), 0, True).Replace("""", """""") & ""","
                 Next
                 writer.WriteLine(line.TrimEnd(","c))
             Next
             writer.Flush()
             writer.Close()
             writer.Dispose()
+            End Using
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
         End Try
     End Sub
@@ -369,8 +377,11 @@ Partial Public Class frmMain
             fACHStatus = Nothing
         End If
 
-        ' On failure the running flag was already cleared in DoWork.
-        If mACHError Then
+        ' When the build returns False the running flag was already cleared in DoWork.
+        If e.Error IsNot Nothing Then
+            Globals.RecurringACHRunning = False
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+        ElseIf mACHError Then
             MsgBox(mACHErrorMessage, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
         Else
             Globals.RecurringACHRunning = False
