@@ -318,7 +318,7 @@ Partial Public Class frmMain
             dateYr = DateAdd(intervalForDate, intervalBetween, dateTest).Year
             ' Any seven consecutive days hold exactly one Friday, so this range always finds one.
             For day As Integer = 20 To 26
-                Dim testdt As Date = dateMth & "/" & day & "/" & dateYr
+                Dim testdt As Date = New Date(dateYr, dateMth, day)
                 If testdt.DayOfWeek = System.DayOfWeek.Friday Then
                     If testdt < Today Then
                         Exit For 'Since we'll have covered the Friday on a day later in the month that is already past.
