@@ -615,6 +615,7 @@ Partial Public Class frmMain
         ' target compares equal, so RemoveHandler finds the attached one.
         RemoveHandler bwLoadClients.DoWork, New System.ComponentModel.DoWorkEventHandler(AddressOf bwLoadClients_DoWork)
         RemoveHandler bwLoadClients.RunWorkerCompleted, New System.ComponentModel.RunWorkerCompletedEventHandler(AddressOf bwLoadClients_RunWorkderCompleted)
+        If e.Error IsNot Nothing Then MessageBox.Show("The clients could not be loaded.  " & e.Error.Message, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
     ''' <summary>
@@ -638,6 +639,7 @@ Partial Public Class frmMain
     Private Sub bwLoadAccounts_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
         RemoveHandler bwLoadAccounts.DoWork, New System.ComponentModel.DoWorkEventHandler(AddressOf bwLoadAccounts_DoWork)
         RemoveHandler bwLoadAccounts.RunWorkerCompleted, New System.ComponentModel.RunWorkerCompletedEventHandler(AddressOf bwLoadAccounts_RunWorkerCompleted)
+        If e.Error IsNot Nothing Then MessageBox.Show("The GL accounts could not be loaded.  " & e.Error.Message, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
     ''' <summary>
     ''' Same pattern as bwLoadClients_DoWork, for cost centers.
@@ -660,6 +662,7 @@ Partial Public Class frmMain
     Private Sub bwLoadCostCenters_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
         RemoveHandler bwLoadCostCenters.DoWork, New System.ComponentModel.DoWorkEventHandler(AddressOf bwLoadCostCenters_DoWork)
         RemoveHandler bwLoadCostCenters.RunWorkerCompleted, New System.ComponentModel.RunWorkerCompletedEventHandler(AddressOf bwLoadCostCenters_RunWorkerCompleted)
+        If e.Error IsNot Nothing Then MessageBox.Show("The cost centers could not be loaded.  " & e.Error.Message, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 End Class
 End Namespace
