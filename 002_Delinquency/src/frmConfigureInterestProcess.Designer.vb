@@ -484,7 +484,6 @@ Partial Class frmConfigureInterestProcess
         Me.cboRunDays.MaxDropDownItems = 7
         Me.cboRunDays.Name = "cboRunDays"
         Me.cboRunDays.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(CType(-5, DevExpress.XtraEditors.Controls.ButtonPredefines))})
-        Me.cboRunDays.Properties.Items.AddRange(New Object() {"Never", "1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "12", "13", "14", "15", "16", "17", "18", "19", "20", "21", "22", "23", "24", "25", "26", "27", "28", "29", "30", "31", "Last", "Never", "1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "12", "13", "14", "15", "16", "17", "18", "19", "20", "21", "22", "23", "24", "25", "26", "27", "28", "29", "30", "31", "Last"})
         Me.cboRunDays.Size = New System.Drawing.Size(70, 20)
         Me.cboRunDays.Sorted = False
         Me.cboRunDays.TabIndex = 39
