@@ -67,7 +67,7 @@ Partial Public Class frmAlerts
                             Catch
                             End Try
 
-                            If sClientName IsNot "" Then
+                            If sClientName <> "" Then
                                 sText = String.Format("A client note has been added to: {0}.", sClientName)
                             Else
                                 sText = "A note has been added to a client."
@@ -135,7 +135,7 @@ Partial Public Class frmAlerts
                             Catch
                             End Try
 
-                            If sViolationNumber IsNot "" Then
+                            If sViolationNumber <> "" Then
                                 sText = String.Format("A violation note has been added to: {0}.", sViolationNumber)
                             Else
                                 sText = "A note has been added to a violation."
@@ -164,7 +164,7 @@ Partial Public Class frmAlerts
                             Catch
                             End Try
 
-                            If sWorkOrderNumber IsNot "" Then
+                            If sWorkOrderNumber <> "" Then
                                 sText = String.Format("A maintenance note has been added to: {0}.", sWorkOrderNumber)
                             Else
                                 sText = "A note has been added to a work order."
@@ -192,7 +192,7 @@ Partial Public Class frmAlerts
                             Catch
                             End Try
 
-                            If sAccountNumber IsNot "" Then
+                            If sAccountNumber <> "" Then
                                 sText = String.Format("A unit account note has been added to: {0}.", sAccountNumber)
                             Else
                                 sText = "A note has been added to a unit account."
@@ -221,7 +221,7 @@ Partial Public Class frmAlerts
                             Catch
                             End Try
 
-                            If sVendorName IsNot "" Then
+                            If sVendorName <> "" Then
                                 sText = String.Format("A vendor note has been added to: {0}.", sVendorName)
                             Else
                                 sText = "A note has been added to a vendor."
@@ -248,7 +248,7 @@ Partial Public Class frmAlerts
                             Catch
                             End Try
 
-                            If sInvoiceNumber IsNot "" Then
+                            If sInvoiceNumber <> "" Then
                                 sText = String.Format("An invoice note has been added to: {0}.", sInvoiceNumber)
                             Else
                                 sText = "A note has been added to an invoice."
@@ -277,7 +277,7 @@ Partial Public Class frmAlerts
                             Catch
                             End Try
 
-                            If sContactName IsNot "" Then
+                            If sContactName <> "" Then
                                 sText = String.Format("A client contact note has been added to: {0}.", sContactName)
                             Else
                                 sText = "A note has been added to a client contact."
@@ -305,7 +305,7 @@ Partial Public Class frmAlerts
                             Catch
                             End Try
 
-                            If sAccountNumber IsNot "" Then
+                            If sAccountNumber <> "" Then
                                 sText = String.Format("A delinquency note has been added to: {0}.", sAccountNumber)
                             Else
                                 sText = "A note has been added to a delinquency item."
