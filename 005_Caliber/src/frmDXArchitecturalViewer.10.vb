@@ -91,7 +91,7 @@ Partial Public Class frmDXArchitecturalViewer
     Private Sub AdjustColumnBestFit()
         Dim totalColWidth As Integer = 0
         ' Each visible column adds one pixel when vertical grid lines are drawn.
-        Dim sepVert As Integer = If(gvMain.OptionsView.ShowVerticalLines = DefaultBoolean.True, 1, 0)
+        Dim sepVert As Integer = If(gvMain.OptionsView.ShowVerticalLines <> DefaultBoolean.False, 1, 0)
         For Each col As GridColumn In gvMain.VisibleColumns
             totalColWidth += col.GetBestWidth + sepVert
         Next

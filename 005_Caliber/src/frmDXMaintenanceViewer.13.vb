@@ -282,7 +282,7 @@ Partial Public Class frmDXMaintenanceViewer
             Dim Width As Integer = 0
             ' When vertical lines are shown, each column takes one extra pixel. For best widths
             ' 80, 120 and 60 with lines on, the total is 263.
-            Dim extraWidth As Integer = If(gvMain.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.True, 1, 0)
+            Dim extraWidth As Integer = If(gvMain.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.False, 1, 0)
             For Each rowGridColumn As DevExpress.XtraGrid.Columns.GridColumn In gvMain.VisibleColumns
                 Width += rowGridColumn.GetBestWidth + extraWidth
             Next

@@ -179,7 +179,7 @@ Partial Public Class frmDXViolationViewer
         sw = Stopwatch.StartNew()
         Try
             Dim totalW As Integer = 0
-            Dim separatorW As Integer = If(gvMain.OptionsView.ShowVerticalLines = DefaultBoolean.True, 1, 0)
+            Dim separatorW As Integer = If(gvMain.OptionsView.ShowVerticalLines <> DefaultBoolean.False, 1, 0)
             For Each column As GridColumn In gvMain.VisibleColumns
                 totalW += column.GetBestWidth() + separatorW
             Next

@@ -85,7 +85,7 @@ Public Class BMDataGridView
 
                 Dim TotalWidth As Integer = RowIndexWidth
                 ' Adds 1 pixel per column for vertical grid lines.
-                Dim nSizes As Integer = If(gv.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.True, 1, 0)
+                Dim nSizes As Integer = If(gv.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.False, 1, 0)
                 For Each dc As DevExpress.XtraGrid.Columns.GridColumn In gv.VisibleColumns
                     ' Only this overload caps Boolean columns at 32, before their width is summed.
                     If dc.ColumnType Is GetType(Boolean) Then dc.MaxWidth = 32
@@ -140,7 +140,7 @@ Public Class BMDataGridView
             End Try
 
             Dim TotalWidth As Integer = RowIndexWidth
-            Dim nSizes As Integer = If(gv.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.True, 1, 0)
+            Dim nSizes As Integer = If(gv.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.False, 1, 0)
             For Each dc As DevExpress.XtraGrid.Columns.GridColumn In gv.VisibleColumns
                 TotalWidth = TotalWidth + dc.GetBestWidth + nSizes
             Next
@@ -175,7 +175,7 @@ Public Class BMDataGridView
             End Try
 
             Dim TotalWidth As Integer = RowIndexWidth
-            Dim nSizes As Integer = If(gv.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.True, 1, 0)
+            Dim nSizes As Integer = If(gv.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.False, 1, 0)
             For Each dc As DevExpress.XtraGrid.Columns.GridColumn In gv.VisibleColumns
                 TotalWidth = TotalWidth + dc.GetBestWidth + nSizes
             Next

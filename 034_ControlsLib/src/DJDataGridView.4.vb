@@ -229,7 +229,7 @@ Partial Public Class DJDataGridView
             ' lines gives 263. A view 400 wide then switches to fill mode so the columns
             ' stretch to the edge.
             Dim newwidth As Integer = rowheaderwidth
-            Dim colborderwidth As Integer = If(gv.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.[True], 1, 0)
+            Dim colborderwidth As Integer = If(gv.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.[False], 1, 0)
             Try
                 For Each dc As DevExpress.XtraGrid.Columns.GridColumn In gv.VisibleColumns
                     newwidth += GetDGColBestWidthThreadSafe(Me, gv, dc) + colborderwidth

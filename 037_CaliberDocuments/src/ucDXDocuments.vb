@@ -1035,8 +1035,8 @@ Public Class ucDXDocuments
     Private Sub AdjustColumnBestFit(ByRef view As DevExpress.XtraGrid.Views.Grid.GridView)
 
         Dim usedWidth As Integer = 0
-        ' Only an explicit True adds a pixel per column; Default counts as 0.
-        Dim vertLinesWidth As Integer = If(view.OptionsView.ShowVerticalLines = DefaultBoolean.True, 1, 0)
+        ' Only an explicit False skips the pixel per column; Default and True add it.
+        Dim vertLinesWidth As Integer = If(view.OptionsView.ShowVerticalLines <> DefaultBoolean.False, 1, 0)
 
         For Each column As GridColumn In view.VisibleColumns
             usedWidth += column.GetBestWidth() + vertLinesWidth

@@ -242,7 +242,7 @@ Public Class ucNotes
 
     Private Sub AdjustColumnBestFit(ByRef view As GridView)
         Dim minWidth As Integer = 0
-        Dim fudge As Integer = If(view.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.True, 1, 0)
+        Dim fudge As Integer = If(view.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.False, 1, 0)
 
         For Each col As GridColumn In view.VisibleColumns
             minWidth += col.GetBestWidth + fudge

@@ -719,13 +719,13 @@ Public Class frmPrintJobs
 
     ''' <summary>
     ''' This sums each visible column's best width, plus 1 pixel per column when vertical lines are
-    ''' explicitly on. Auto width is turned on only if the view is wider than that sum. For example,
+    ''' not turned off. Auto width is turned on only if the view is wider than that sum. For example,
     ''' widths 120 + 80 + 200 with lines give 403, so a 784-pixel view stretches the columns;
     ''' otherwise best-fit widths are kept and the grid scrolls horizontally.
     ''' </summary>
     Private Sub AdjustColumnBestFit(ByRef view As DevExpress.XtraGrid.Views.Grid.GridView)
         Dim ColumnWidth As Int32 = 0
-        Dim iBorderWidth As Integer = If(view.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.[True], 1, 0)
+        Dim iBorderWidth As Integer = If(view.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.[False], 1, 0)
 
         For Each c As DevExpress.XtraGrid.Columns.GridColumn In view.VisibleColumns
             ColumnWidth = ColumnWidth + (c.GetBestWidth() + iBorderWidth)

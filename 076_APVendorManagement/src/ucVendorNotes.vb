@@ -150,7 +150,7 @@ Public Class ucVendorNotes
     Private Sub AdjustColumnBestFit(ByRef view As GridView)
         Dim viewableWidth As Integer = 0
         ' Allows one extra pixel per column for the vertical grid line when lines are drawn.
-        Dim PaddingOffset As Integer = If(view.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.True, 1, 0)
+        Dim PaddingOffset As Integer = If(view.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.False, 1, 0)
 
         For Each col As GridColumn In view.VisibleColumns
             viewableWidth += col.GetBestWidth() + PaddingOffset
