@@ -26,6 +26,7 @@ Partial Public Class frmCheckLayout
             ' and this line throws.
             Dim aFontData() As Byte = New Byte(CInt(resourceStream.Length)) {}
             resourceStream.Read(aFontData, 0, Int(CInt(resourceStream.Length)))
+            resourceStream.Close()
 
             ' SizeOf(Byte) is 1, so the unmanaged block is exactly aFontData.Length bytes.
             Dim FontMemPointer As IntPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal(Marshal.SizeOf(GetType(Byte)) * aFontData.Length)
@@ -39,7 +40,7 @@ Partial Public Class frmCheckLayout
             Catch ex As TypeLoadException
             End Try
 
-            System.Runtime.InteropServices.Marshal.FreeHGlobal(FontMemPointer)
+            ' The collection reads from this memory while it is in use, so it is not freed here.
         Next
 
         Return fonts

@@ -130,6 +130,7 @@ Public Class CheckPrinting
                 ' trailing zero byte is copied and passed with the font.
                 Dim btFont As Byte() = New Byte(stmFont.Length) {}
                 stmFont.Read(btFont, 0, Int(CInt(stmFont.Length)))
+                stmFont.Close()
                 Dim pbFont As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(GetType(Byte)) * btFont.Length)
 
                 Marshal.Copy(btFont, 0, pbFont, btFont.Length)

@@ -107,6 +107,7 @@ Public Class CheckPrinting
             ' VB array bounds are inclusive, so this buffer is one byte longer than the stream.
             Dim fontData(CInt(font.Length)) As Byte
             font.Read(fontData, 0, Int(CInt(font.Length)))
+            font.Close()
 
             Dim fontPtr As System.IntPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal(System.Runtime.InteropServices.Marshal.SizeOf(GetType(Byte)) * fontData.Length)
             System.Runtime.InteropServices.Marshal.Copy(fontData, 0, fontPtr, fontData.Length)
