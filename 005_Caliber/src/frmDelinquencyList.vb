@@ -1127,7 +1127,7 @@ Partial Public Class frmDelinquencyList
 
 
                 pdfDocument.Close()
-                fileBytes = fileStream.GetBuffer
+                fileBytes = fileStream.ToArray
                 pdfWriter.Close()
 
                 fileStream.Close()

@@ -489,7 +489,7 @@ Partial Public Class ClientCouponOutput
                                 ' The document must be closed before its bytes are read, so the
                                 ' PDF is complete.
                                 doc.Close()
-                                Dim pdfBytes As Byte() = stream.GetBuffer()
+                                Dim pdfBytes As Byte() = stream.ToArray()
                                 writer.Close()
                                 ' The millisecond timestamp keeps names apart for the same account
                                 ' within one second. hh is a 12-hour clock.
