@@ -59,6 +59,7 @@ Partial Public Class frmMain
         ' worker later does not make each one fire twice.
         RemoveHandler bwLoadPayees.DoWork, AddressOf bwLoadPayees_DoWork
         RemoveHandler bwLoadPayees.RunWorkerCompleted, AddressOf bwLoadPayees_RunWorkerCompleted
+        If e.Error IsNot Nothing Then MessageBox.Show("The payees could not be loaded.  " & e.Error.Message, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
     Private Sub TestAllianceAutoRecViaAutomatedBankIntegration()

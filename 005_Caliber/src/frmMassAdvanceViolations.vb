@@ -120,6 +120,7 @@ Public Class frmMassAdvanceViolations
 
     Private Sub bwLoadForm_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadForm.RunWorkerCompleted
         fStatus.Close()
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, Globals.gBrandName)
         gcMain.DataSource = mDT
     End Sub
 
