@@ -246,7 +246,7 @@ Partial Public Class Statements
 						End Select
 					Next
 
-					If LateAmountFixed = 0 And LateAmountPercentage > 0 Then
+					If LateAmountFixed = 0 And LateAmountPercentage > 0 And decTransRunningTotal > 0 Then
 						' A percentage fee applies only when no fixed fee is set. For example,
 						' 1250.00 at 5 percent gives 62.50. Math.Round defaults to banker's
 						' rounding, so 0.125 becomes 0.12.
