@@ -182,7 +182,7 @@ Partial Public Class frmTransactionAccount
         HTML &= "<html><body style=""font-family: Arial, Helvetica, sans-serif; font-size: large;"">"
         ' The unit number is preferred; Address2 is appended only when there is no unit number,
         ' and never both. For example, "12 Oak St, 4B".
-        HTML &= mCurUnitAccount.PrimaryContact.DisplayName & " (" & mCurUnitAccount.AccountNumber & "-" & mCurUnitTransactionAccount.TAcctID & ") " & mCurUnitAccount.Unit.Address1 & IIf(mCurUnitAccount.Unit.UnitNumber <> "", ", " & mCurUnitAccount.Unit.UnitNumber, IIf(mCurUnitAccount.Unit.Address2 <> "", ", " & mCurUnitAccount.Unit.Address2, ""))
+        HTML &= System.Net.WebUtility.HtmlEncode(mCurUnitAccount.PrimaryContact.DisplayName) & " (" & mCurUnitAccount.AccountNumber & "-" & mCurUnitTransactionAccount.TAcctID & ") " & System.Net.WebUtility.HtmlEncode(mCurUnitAccount.Unit.Address1) & IIf(mCurUnitAccount.Unit.UnitNumber <> "", ", " & System.Net.WebUtility.HtmlEncode(mCurUnitAccount.Unit.UnitNumber), IIf(mCurUnitAccount.Unit.Address2 <> "", ", " & System.Net.WebUtility.HtmlEncode(mCurUnitAccount.Unit.Address2), ""))
 
         ' BEGIN TABLE
         HTML &= "<table style=""width:100%; font-family: Arial, Helvetica, sans-serif; font-size: small; text-align: left;"" cellspacing=""0"">"
@@ -192,12 +192,12 @@ Partial Public Class frmTransactionAccount
         ' balances 100 and 60.
         For Each art As ARTransaction In ARTCollection
             Bal += art.Amount
-            HTML &= "<tr><td>" & art.PostingDate.ToShortDateString & "</td><td>" & art.PostingCode.PostingCode & "</td><td>" & art.Description & "</td><td>" & art.RefNumber & "</td><td style=""text-align: right"">" & FormatCurrency(art.Amount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$") & "</td><td style=""text-align: right"">" & FormatCurrency(Bal, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$") & "</td></tr>"
+            HTML &= "<tr><td>" & art.PostingDate.ToShortDateString & "</td><td>" & System.Net.WebUtility.HtmlEncode(art.PostingCode.PostingCode) & "</td><td>" & System.Net.WebUtility.HtmlEncode(art.Description) & "</td><td>" & System.Net.WebUtility.HtmlEncode(art.RefNumber) & "</td><td style=""text-align: right"">" & FormatCurrency(art.Amount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$") & "</td><td style=""text-align: right"">" & FormatCurrency(Bal, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$") & "</td></tr>"
         Next
 
         ' The last row is the pending entry, dated today with no ref number. Continuing the
         ' example, an amt of -60 shows a balance of 0.
-        HTML &= "<tr><td>" & Today & "</td><td>" & pc.PostingCode & "</td><td>" & desc & "</td><td>" & "" & "</td><td style=""text-align: right"">" & FormatCurrency(amt, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$") & "</td><td style=""text-align: right"">" & FormatCurrency(Bal + amt, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$") & "</td></tr>"
+        HTML &= "<tr><td>" & Today & "</td><td>" & System.Net.WebUtility.HtmlEncode(pc.PostingCode) & "</td><td>" & System.Net.WebUtility.HtmlEncode(desc) & "</td><td>" & "" & "</td><td style=""text-align: right"">" & FormatCurrency(amt, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$") & "</td><td style=""text-align: right"">" & FormatCurrency(Bal + amt, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$") & "</td></tr>"
 
         ' CLOSE DOC
         HTML &= "</table></body></html>"
