@@ -345,10 +345,10 @@ Partial Public Class ClientCouponOutput
                                 Else
                                     Dim actualDay As Integer = dueDay Mod 30
                                     Dim actualMonth As Integer = Math.Floor(dueDay / 30)
-                                    If Date.DaysInMonth(dueDate.Year, dueDate.AddMonths(actualMonth).Month) < actualDay Then
-                                        dueDateStr = New DateTime(dueDate.Year, dueDate.AddMonths(actualMonth).Month, Date.DaysInMonth(dueDate.Year, dueDate.AddMonths(actualMonth).Month))
+                                    If Date.DaysInMonth(dueDate.AddMonths(actualMonth).Year, dueDate.AddMonths(actualMonth).Month) < actualDay Then
+                                        dueDateStr = New DateTime(dueDate.AddMonths(actualMonth).Year, dueDate.AddMonths(actualMonth).Month, Date.DaysInMonth(dueDate.AddMonths(actualMonth).Year, dueDate.AddMonths(actualMonth).Month))
                                     Else
-                                        dueDateStr = New DateTime(dueDate.Year, dueDate.AddMonths(actualMonth).Month, Math.Max(actualDay, 1))
+                                        dueDateStr = New DateTime(dueDate.AddMonths(actualMonth).Year, dueDate.AddMonths(actualMonth).Month, Math.Max(actualDay, 1))
                                     End If
                                 End If
                             Else
