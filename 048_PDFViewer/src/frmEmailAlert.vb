@@ -432,6 +432,7 @@ Public Class frmEmailAlert
     Function iBox(ByVal Message As String, ByVal Title As String, Optional ByVal DefaultValue As String = "") As String
         fIBox = New kwInputBox
         With fIBox
+            Try
             .lblMessage.Text = Message
             .Text = Title
             .txtValue.Text = DefaultValue
@@ -440,6 +441,9 @@ Public Class frmEmailAlert
             Else
                 Return DefaultValue
             End If
+            Finally
+                .Dispose()
+            End Try
         End With
     End Function
 
