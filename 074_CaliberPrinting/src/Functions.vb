@@ -814,6 +814,7 @@ Public Module Functions
                         eml.From = New System.Net.Mail.MailAddress(sFrom, sFromName)
                     Catch ex As Exception
                         erMsg = "The specified outgoing email address '" & sFrom & "' is invalid."
+                        Return False
                     End Try
                     'only set reply to if a specified email address was specified
                     If sReplyTo <> "" Then
