@@ -363,12 +363,13 @@ Module WordFunctions
     End Function
 
     Public Function PrintRTFDocument(ByVal [file] As String, ByVal DefaultPrinter As String, ByVal ActivePrinter As String, ByVal UseWordPrintDialog As Boolean, ByRef eMsg As String) As Boolean
+        Dim openedDoc As Microsoft.Office.Interop.Word.Document = Nothing
         Try
             Initialize_OfficeApplication()
             officeApplication.Visible = False
 
             Dim doc As Microsoft.Office.Interop.Word.Documents = officeApplication.Documents
-            doc.Open("""" & [file] & """", False)
+            openedDoc = doc.Open("""" & [file] & """", False)
 
             If officeApplication.Documents.Count > 0 Then
                 If Not UseWordPrintDialog Then
@@ -407,6 +408,12 @@ Module WordFunctions
             End If
         Catch ex As Exception
             eMsg = ex.Message
+            Try
+                officeApplication.DisplayAlerts = Microsoft.Office.Interop.Word.WdAlertLevel.wdAlertsAll
+                If openedDoc IsNot Nothing Then openedDoc.Close(Microsoft.Office.Interop.Word.WdSaveOptions.wdDoNotSaveChanges)
+                If Not UseWordPrintDialog Then officeApplication.ActivePrinter = DefaultPrinter
+            Catch
+            End Try
             Return False
         End Try
     End Function
