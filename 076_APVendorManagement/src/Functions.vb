@@ -22,8 +22,8 @@ Module Functions
         End If
 
         For Each TR As DataRow In GroupHierDS.Tables("G").Rows
-            ' A ParentType above zero means the group has a parent to prefix.
-            If iNull(TR("ParentType")) > 0 Then
+            ' A ParentType of 2 means the parent is a group to prefix; with 1 it is the client.
+            If iNull(TR("ParentType")) = 2 Then
                 Return GetHierarchyStringFromGroupID(iNull(TR("ParentID"))) & " - " & sNull(TR("GroupName"))
             Else
                 Return sNull(TR("GroupName"))
