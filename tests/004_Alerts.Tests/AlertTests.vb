@@ -36,3 +36,26 @@ Public Class AlertRuleTests
         Assert.Null(a.GetAlertParameterValue("Amount"))
     End Sub
 End Class
+
+Public Class AlertSettingsTests
+    ' Alert Settings with popup notifications off: Save with the display time left empty keeps the
+    ' stored display time and saves the alert interval.
+    <Fact>
+    Public Sub SaveWithPopupsOffAndNoDisplayTime_KeepsTheDisplayTime()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "alert-settings-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(dir)
+        AlmeVo.Globals.gUserSettingsPath = dir
+        Using f As New Alerts.frmAlertSettings
+            f.Show()
+            CType(f.Controls.Find("chkEnablePopup", True)(0), DevExpress.XtraEditors.CheckEdit).Checked = False
+            f.Controls.Find("txtDisplayTime", True)(0).Text = ""
+            f.Controls.Find("txtAlertIntervals", True)(0).Text = "45"
+            CType(f.Controls.Find("btnSave", True)(0), DevExpress.XtraEditors.SimpleButton).PerformClick()
+        End Using
+        Using fs As New IO.FileStream(dir & "alertsettings.bin", IO.FileMode.Open)
+            Dim saved = CType(New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(fs), Alerts.PopupSettings)
+            Assert.Equal({20000, 45000}, {saved.VisibleLength, saved.AlertInterval})
+        End Using
+        IO.Directory.Delete(dir, True)
+    End Sub
+End Class
