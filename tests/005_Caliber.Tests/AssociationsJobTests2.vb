@@ -82,4 +82,16 @@ Public Class AssociationsJobTests2
         Assert.Equal("V-26-0001|2|2026-02-03|Trash cans left at the curb", back.ViolationNumber & "|" & back.UnitAccountID & "|" & back.ViolationDate.ToString("yyyy-MM-dd") & "|" & back.Description)
         Assert.Equal("Maria Lopez", CStr(row("Inspector")))
     End Sub
+
+    ' Address labels sorted by lot number (frmDXMainTreeView's BuildAddressLabels sorts with AddressLabelSorter, index 5):
+    ' numeric lot numbers come first in number order, then the others.
+    <Fact>
+    Public Sub AddressLabels_ByLotNumber_NumbersFirstThenTheOthers()
+        Dim labels As New ArrayList
+        For Each lot In {"12A", "10", "9", "2B", "3"}
+            labels.Add(New Common_Objects.AddLabelInfo With {.LotNumber = lot})
+        Next
+        labels.Sort(New Caliber.AddressLabelSorter(5))
+        Assert.Equal({"3", "9", "10", "12A", "2B"}, labels.Cast(Of Common_Objects.AddLabelInfo)().Select(Function(l) l.LotNumber).ToArray())
+    End Sub
 End Class

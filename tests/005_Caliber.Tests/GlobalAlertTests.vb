@@ -27,4 +27,15 @@ Public Class GlobalAlertTests
             Assert.Single(ds.Tables("Alerts").Rows.Cast(Of DataRow)(), Function(r) CInt(r("AlertID")) = alt.AlertID)
         Next
     End Sub
+
+    ' A global message dated ahead reaches each employee's Alerts toolbox from that day on.
+    <Fact>
+    Public Sub GlobalAlertForALaterDay_ReachesEveryEmployeeThen()
+        Dim engine As New Alerts.AlertEngine(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType)
+        Dim alt As New Alerts.Alert With {.AlertDate = Now, .DisplayOn = Today.AddDays(3), .AlertText = "Pool opens Friday", .AlertEventType = AlmeVo.Enums.AlertEventTypes.ev_SystemMessage}
+        Assert.True(engine.ProcessAlertNonThreaded(alt, False))
+        Dim links = mDB.Read("SELECT count(*) FROM AlertLinks l JOIN Employees e ON e.EmployeeID = l.UserID WHERE l.AlertID = ? AND l.DisplayOn = ? AND e.Email IN (?, ?, ?)",
+                             alt.AlertID, Today.AddDays(3), "maria.lopez@example.com", "daniel.kim@example.com", "grace.hill@example.com")
+        Assert.Equal(3, CInt(links.Rows(0)(0)))
+    End Sub
 End Class

@@ -76,4 +76,16 @@ Public Class HomeAccountLedgerTests
                 End Sub)
         Assert.Equal({"Quarterly Assessment 150 red", "Payment -150 green"}, shown)
     End Sub
+
+    ' A charge's record, Application Timeline: the timeline of a charge posted today opens.
+    <Fact>
+    Public Sub ApplicationTimeline_OfAChargePostedToday_Opens()
+        Dim charge As New Common_Objects.ARTransaction() With {.ID = 1, .PostingDate = Today, .Amount = 150D}
+        Sta.Run(Sub()
+                    Using f As New Caliber.FrmApplicationTimeline(charge, 800, Drawing.Point.Empty)
+                        f.Show()
+                        Assert.True(f.Visible)
+                    End Using
+                End Sub)
+    End Sub
 End Class

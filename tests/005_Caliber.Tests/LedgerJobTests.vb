@@ -36,6 +36,24 @@ Public Class LedgerJobTests
                 End Sub)
     End Sub
 
+    ' Closing periods with month-end closings: an AR ledger closed at the end of last month is next closed at the end of
+    ' this month, whatever the length of last month.
+    <Fact>
+    Public Sub ARClosedAtLastMonthsEnd_IsNextClosedAtThisMonthsEnd()
+        Dim er As String = ""
+        Dim lastMonthEnd As Date = Today.AddDays(-Today.Day)
+        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM ClientClosings", er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmClientClosing()
+                        Dim detail As Caliber.ClientClosingDetail = LoadedDetail(f, 1)
+                        detail.NewARClose = True
+                        detail.NewARCloseDate = lastMonthEnd
+                        Assert.True(detail.SaveNewClosingDates(er), er)
+                        Assert.Equal(Today.AddDays(1 - Today.Day).AddMonths(1).AddDays(-1), LoadedDetail(f, 1).NextCalcARClosingDate)
+                    End Using
+                End Sub)
+    End Sub
+
     ' Budgeting (Select Budget, then frmBudgeting's Save through Budget.Save): Willow Creek's 2027 budget, chosen as the
     ' select dialog offers it, with two amounts changed is saved, and reading it again gives the same lines with the new amounts.
     <Fact>

@@ -91,6 +91,26 @@ Public Class MainWindowTests
         Assert.ThrowsAny(Of Exception)(Function() New Caliber.AutoUpdaterWrapper(New Uri(IO.Path.Combine(IO.Path.GetTempPath(), "no-such-feed.xml")).AbsoluteUri))
     End Sub
 
+    ' Help > Update Schedule on a day-first culture (en-GB): the next six updates are listed, each a
+    ' Friday from the 20th to the 26th.
+    <Fact>
+    Public Sub UpdateSchedule_ListsSixFridays_OnADayFirstCulture()
+        Dim shown As New List(Of String)
+        Sta.Run(Sub()
+                    Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+                    Using answerer = Answer(Sub(m)
+                                                shown.Add(CStr(Member(m, "msgbox_text")))
+                                                m.Close()
+                                            End Sub), main As New Caliber.frmMain()
+                        Click(main, "CaliberUpdateScheduleToolStripMenuItem")
+                    End Using
+                End Sub)
+        Dim days = shown.Single().Split({vbCrLf}, StringSplitOptions.None).Where(Function(l) l.Contains("•")).
+            Select(Function(l) Date.ParseExact(l.Trim(" "c, "•"c), "MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture)).ToArray()
+        Assert.Equal(6, days.Length)
+        Assert.All(days, Sub(d) Assert.True(d.DayOfWeek = DayOfWeek.Friday AndAlso d.Day >= 20 AndAlso d.Day <= 26 AndAlso d >= Today))
+    End Sub
+
     ' The update feed as 005_Caliber/start.sh writes it.
     Private Shared Function WriteFeed(version As String) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "caliber-feed-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -196,4 +196,23 @@ Public Class PayablesCheckAndVendorTests
                     End Using
                 End Sub)
     End Sub
+
+    ' 1099 IRIS file's warnings (IrisValidator.ValidateRow on a row laid out as OutputIris1099File writes it, name type
+    ' at index 22): a business recipient with no business name is warned about; a nine-digit recipient TIN is not.
+    Private Shared Function IrisWarnings(index As Integer, value As String) As String
+        Dim row As New List(Of String)(Enumerable.Repeat("", 40))
+        row(0) = "1099-NEC"
+        row(index) = value
+        Return CStr(GetType(Caliber.frmMain).Assembly.GetType("Caliber.IrisValidator").GetMethod("ValidateRow").Invoke(Nothing, {row}))
+    End Function
+
+    <Fact>
+    Public Sub Iris1099Warnings_BusinessRecipientWithoutName_IsWarned()
+        Assert.Contains("<b>Recipient Business or Entity Name Line 1</b>", IrisWarnings(22, "B"))
+    End Sub
+
+    <Fact>
+    Public Sub Iris1099Warnings_NineDigitRecipientTin_IsAccepted()
+        Assert.DoesNotContain("<b>Recipient Taxpayer ID Number</b>", IrisWarnings(21, "123456789"))
+    End Sub
 End Class

@@ -176,6 +176,32 @@ Public Class PaymentsJobTests
         Assert.Equal({"WCH-0001", "WCH-0002", "WCH-0003"}, run(New Date(2026, 7, 1)))
     End Sub
 
+    ' Interest posting (frmInterest, Post): a home's interest under two posting codes of the same
+    ' transaction account and cost center is posted as one charge a code, each under its own code.
+    <Fact>
+    Public Sub InterestPosting_TwoPostingCodesOfAHome_ChargesEachUnderItsOwnCode()
+        Dim t As New DataTable("Interest"), ds As New DataSet, er As String = ""
+        For Each c In {"UnitAccountID", "ClientID", "TAcctID", "PostingCodeID", "CostCenterID", "AccountingBasis", "SourceARTransactionID"}
+            t.Columns.Add(c, GetType(Integer))
+        Next
+        t.Columns.Add("Amount", GetType(Decimal)) : t.Columns.Add("LastInterestPostDate", GetType(String))
+        t.Rows.Add(1, 1, 1, 1, 1, 0, 1, 4D, "2026-03-02") : t.Rows.Add(1, 1, 1, 2, 1, 0, 1, 1D, "2026-03-02")
+        ds.Tables.Add(t)
+        Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).PostInterestCharges(ds, New Date(2026, 3, 2), "Standard Interest Process", Nothing, er), er)
+        Dim posted As String = CStr(Scalar("SELECT string_agg(PostingCodeID || ':' || Amount::numeric(9,2), ',' ORDER BY PostingCodeID) FROM ARTransactions WHERE BatchID = (SELECT max(BatchID) FROM Batch)"))
+        Exec("DELETE FROM AppliedInterest; DELETE FROM ARTransactions WHERE ClientID = 1 AND ARTransactionID > 9")
+        Assert.Equal("1:4.00,2:1.00", posted)
+    End Sub
+
+    ' Delinquency posting: in one run, a prior owner's case and then a manual-only stage's case each
+    ' get their own manual reason ("Prior Owner", "System Configuration").
+    <Fact>
+    Public Sub DelinquencyPosting_PriorOwnerThenManualStage_EachGetsItsOwnManualReason()
+        Dim proc As New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr)
+        Dim reason = Function(name As String) Scalar("SELECT ReasonText FROM ManualProcessReasons WHERE ID = " & CInt(GetType(Caliber.DelinquencyProcessing).GetMethod(name, Any).Invoke(proc, Nothing)))
+        Assert.Equal("Prior Owner|System Configuration", reason("GetPriorOwnerManualReasonID") & "|" & reason("GetSystemConfigurationManualReasonID"))
+    End Sub
+
     ' Deposits: a closed register reopened from its items form (Reopen) is open again, without its
     ' deposit date, and the deposits viewer's open-only list holds it.
     <Fact>

@@ -59,4 +59,17 @@ Public Class SendLetterTests
                 End Sub)
         Return doc
     End Function
+
+    ' A misc letter's email settings take the association's manager (Functions.GetManagerName): Harbor View Rentals
+    ' (association 2) managed by Daniel Kim.
+    <Fact>
+    Public Sub MiscLetterEmail_ManagerName_IsTheAssociationsManager()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO EmployeeAssignments (AssignmentType, RefType, RefID, EmployeeID) VALUES (0, 1, 2, 3)", er), er)
+        Try
+            Assert.Equal("Daniel Kim", CStr(GetType(Caliber.frmMain).Assembly.GetType("Caliber.Functions").GetMethod("GetManagerName").Invoke(Nothing, {2})))
+        Finally
+            Assert.True(mDB.Data.ExecuteSQL("DELETE FROM EmployeeAssignments WHERE RefType = 1 AND RefID = 2 AND EmployeeID = 3", er), er)
+        End Try
+    End Sub
 End Class

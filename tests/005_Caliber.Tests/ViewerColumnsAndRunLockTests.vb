@@ -27,6 +27,8 @@ Public Class ViewerColumnsAndRunLockTests
         Try
             ' The alerts part reads its data object from the saved connection settings, kept in a folder of the test's own.
             Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString, .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+            ' The alerts part keeps its data object until a logout clears it, as frmMain's logout does here.
+            Dim logout As New Alerts.KillDT()
             Sta.Run(Sub()
                         Using f As New Alerts.frmAltHistory()
                             f.Show()

@@ -47,6 +47,33 @@ Public Class WorkQueueJobTests2
         Assert.DoesNotContain(sent(1), ids)
     End Sub
 
+    ' Alerts (AlertEngine): of two alert kinds of one event, one set up for the alert's payee but
+    ' another association and one for its association but another payee, neither hands the alert
+    ' to the subscriber; an alert of the first kind's payee and association does.
+    <Fact>
+    Public Sub AnAlertMatchingNoKindWhole_ReachesNoSubscriber()
+        Dim er As String = ""
+        Const kind = AlmeVo.Enums.AlertEventTypes.ProviderNotesEntered
+        For Each setting In {(5, 2), (6, 1)}
+            Dim typeID = Scalar("EXEC SaveAlertType 0, ?, 'Provider notes', 1, 'Notes'", CInt(kind))
+            For Each p In {("PayeeID", setting.Item1), ("ClientID", setting.Item2)}
+                Assert.True(mDB.Data.ExecuteSP("SaveAlertParameter", {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, typeID, "@AlertTypeID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@ParameterID"),
+                    AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, p.Item1, "@ParameterName"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, CStr(p.Item2), "@ParameterValue"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Boolean, True, "@Active"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@UserID")}, er), er)
+            Next
+            Assert.True(mDB.Data.ExecuteSP("SaveAlertSubscription", {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, typeID, "@AlertTypeID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 3, "@UserID"),
+                AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Boolean, True, "@Active"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@CreatedBy")}, er), er)
+        Next
+        Dim engine As New Alerts.AlertEngine(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType)
+        Dim reached As New List(Of Integer)
+        For Each client In {1, 2}
+            Dim alt As New Alerts.Alert With {.AlertEventType = kind, .AlertText = "Provider note " & client, .AlertDate = Now, .ClientID = client,
+                .AlertParameters = New ArrayList From {New Alerts.AlertExecuteParameter("PayeeID", 5), New Alerts.AlertExecuteParameter("ClientID", client)}}
+            Assert.True(engine.ProcessAlertNonThreaded(alt, False))
+            reached.Add(Scalar("SELECT count(*) FROM AlertLinks l JOIN Alerts a ON a.AlertID = l.AlertID WHERE a.AlertText = ? AND l.UserID = 3", alt.AlertText))
+        Next
+        Assert.Equal({0, 1}, reached.ToArray())
+    End Sub
+
     Private Function LoadArcProcess(name As String, clientID As Integer, typeID As Integer) As ArcClasses.ArchitecturalProcess
         Dim er As String = "", ds As New DataSet
         Assert.True(mDB.Data.SelectFill("EXEC LoadNotificationProcesses 2", "NP", ds, er), er)
