@@ -761,6 +761,7 @@ CREATE TABLE IF NOT EXISTS PostingCodes (
   RentalMgmtFeeCalculation boolean DEFAULT false,
   RentsReceivedType boolean DEFAULT false,
   AvoidApTransactions boolean DEFAULT false,
+  InterestFlag boolean DEFAULT false,
   CreatedBy integer,
   LastModified timestamp,
   ModifiedBy integer,
