@@ -32,6 +32,7 @@ Partial Public Class DelinquencyProcessing
             Dim sw = Stopwatch.StartNew()
             Dim lLockedClientIDs As DataTable = Nothing
             Dim lLockedBatchID As Integer = 0
+            Dim lRunCompleted As Boolean = False
             Try
                 Dim bOkToSendLetters As Boolean = True
 
@@ -1080,26 +1081,9 @@ Partial Public Class DelinquencyProcessing
                 If SuperAdvanceSqls.Count > 0 Then
                     If Not DT.ExecuteMultiple(SuperAdvanceSqls, erMsg) Then Return False
                 End If
-                ' On a completed run the lock taken at the start is released here, with
-                ' RunCompleted set and BatchID recorded. Any error from the release is swallowed, so a release that
-                ' fails still lets the method return True.
-                Try
-                    lLockedClientIDs = Nothing
-                    Dim lBatchEndResult = New DataSet()
-                    Dim lBatchEndMessage = ""
-                    Dim lEndParameterDTs As New Dictionary(Of String, DataTable)
-                    lEndParameterDTs.Add("@ClientIDs", lClientIDS)
-                    Dim lEndParams = {
-                        BuildParam(OleDbType.Integer, DT.GetUsr.RefID, "@UserID"),
-                        BuildParam(OleDbType.Integer, BatchID, "@BatchID"),
-                        BuildParam(OleDbType.Boolean, True, "@RunCompleted")
-                    }
-
-                    DT.ExecuteSPFillWithTableInputs(lEndParameterDTs, lEndParams, "SM_ReleaseDelinquencyRunLock", lBatchEndResult, lBatchEndMessage)
-
-                Catch ex As Exception
-
-                End Try
+                ' The run is complete: the Finally block releases the lock taken at the start with
+                ' RunCompleted set and BatchID recorded.
+                lRunCompleted = True
 
 
             Catch ex As Exception
@@ -1108,18 +1092,21 @@ Partial Public Class DelinquencyProcessing
                 erMsg = ex.Message
                 Return False
             Finally
+                ' A lock taken at the start is released however the run ends, with RunCompleted
+                ' telling a completed run from a failed one. Any error from the release is
+                ' swallowed, so a release that fails still lets a completed run return True.
                 If lLockedClientIDs IsNot Nothing Then
                     Try
-                        Dim lFailEndResult = New DataSet()
-                        Dim lFailEndMessage = ""
-                        Dim lFailEndParameterDTs As New Dictionary(Of String, DataTable)
-                        lFailEndParameterDTs.Add("@ClientIDs", lLockedClientIDs)
-                        Dim lFailEndParams = {
+                        Dim lBatchEndResult = New DataSet()
+                        Dim lBatchEndMessage = ""
+                        Dim lEndParameterDTs As New Dictionary(Of String, DataTable)
+                        lEndParameterDTs.Add("@ClientIDs", lLockedClientIDs)
+                        Dim lEndParams = {
                             BuildParam(OleDbType.Integer, DT.GetUsr.RefID, "@UserID"),
                             BuildParam(OleDbType.Integer, lLockedBatchID, "@BatchID"),
-                            BuildParam(OleDbType.Boolean, False, "@RunCompleted")
+                            BuildParam(OleDbType.Boolean, lRunCompleted, "@RunCompleted")
                         }
-                        DT.ExecuteSPFillWithTableInputs(lFailEndParameterDTs, lFailEndParams, "SM_ReleaseDelinquencyRunLock", lFailEndResult, lFailEndMessage)
+                        DT.ExecuteSPFillWithTableInputs(lEndParameterDTs, lEndParams, "SM_ReleaseDelinquencyRunLock", lBatchEndResult, lBatchEndMessage)
                     Catch ex As Exception
                     End Try
                 End If
