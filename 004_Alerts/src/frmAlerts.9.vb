@@ -392,13 +392,9 @@ Partial Public Class frmAlerts
             End If
 
             ' These handlers pass requests from the history window back to this control so it can
-            ' open the matching history screen.
-            RemoveHandler frmHistory.OpenNoteHistory, AddressOf OpenNoteHistory
-            RemoveHandler frmHistory.OpenInvoiceHistory, AddressOf OpenInvoiceHistory
-            RemoveHandler frmHistory.OpenARReturnedItemWizardHistory, AddressOf OpenARReturnedItemWizardHistory
-            RemoveHandler frmHistory.OpenAccountHistory, AddressOf OpenAccountHistory
-            RemoveHandler frmHistory.OpenEntryRequestHistory, AddressOf OpenEntryRequestHistory
-            RemoveHandler frmHistory.AlertHistoryClosing, AddressOf AlertHistoryClosing
+            ' open the matching history screen. Those of an earlier opening are detached first, as the
+            ' window's closing does, so each request opens one screen.
+            AlertHistoryClosing()
             AddHandler frmHistory.OpenNoteHistory, AddressOf OpenNoteHistory
             AddHandler frmHistory.OpenInvoiceHistory, AddressOf OpenInvoiceHistory
             AddHandler frmHistory.OpenARReturnedItemWizardHistory, AddressOf OpenARReturnedItemWizardHistory
