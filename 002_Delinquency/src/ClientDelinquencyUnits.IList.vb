@@ -16,6 +16,17 @@ Partial Public Class ClientDelinquencyUnits
         Return mARUnitIds.IndexOf(CInt(value))
     End Function
 
+    ''' <summary>
+    ''' The items of a unit account on one transaction account, or Nothing: a unit account's items on
+    ''' another transaction account are a separate entry.
+    ''' </summary>
+    Public Function Find(ByVal unitAccountID As Integer, ByVal tAcctID As Integer) As DelinquencyUnitItems
+        For Each items As DelinquencyUnitItems In mDelinquencyUnits
+            If items.UnitAccountID = unitAccountID AndAlso items.TAcctID = tAcctID Then Return items
+        Next
+        Return Nothing
+    End Function
+
     Public Sub Insert(ByVal index As Integer, ByVal value As Object) Implements IList.Insert
         mDelinquencyUnits.Insert(index, value)
         mARUnitIds.Insert(index, DirectCast(value, DelinquencyUnitItems).UnitAccountID)

@@ -307,17 +307,11 @@ Partial Public Class DelinquencyProcessing
                                                             ' 50.00 is kept. With MaximumBalance 500, a total of
                                                             ' 500.01 is dropped.
                                                             If amountChargesOnAccount >= cdp.MinimumBalance And (amountChargesOnAccount <= cdp.MaximumBalance Or cdp.MaximumBalance = 0) Then
-                                                                Dim delItems As DelinquencyUnitItems = Nothing
                                                                 ' duItems is searched by UnitAccountID and TAcctID. An
                                                                 ' entry is reused only if both match; otherwise
                                                                 ' a separate entry is created for the same unit
                                                                 ' account.
-                                                                For Each existingItems As DelinquencyUnitItems In duItems
-                                                                    If existingItems.UnitAccountID = prevRow.UnitAccountID And existingItems.TAcctID = prevRow.TAcctID Then
-                                                                        delItems = existingItems
-                                                                        Exit For
-                                                                    End If
-                                                                Next
+                                                                Dim delItems As DelinquencyUnitItems = duItems.Find(prevRow.UnitAccountID, prevRow.TAcctID)
                                                                 Dim diu As DelinquencyUnitItems
                                                                 If Not delItems Is Nothing Then
                                                                     'Ther delinquency item has already been started
@@ -637,13 +631,7 @@ Partial Public Class DelinquencyProcessing
                             If Not prevRow Is Nothing Then
                                 If amountChargesOnAccount >= cdp.MinimumBalance And (amountChargesOnAccount <= cdp.MaximumBalance Or cdp.MaximumBalance = 0) Then
                                     If prevRow.ProcessID > 0 Then
-                                        Dim delItems As DelinquencyUnitItems = Nothing
-                                        For Each existingItems As DelinquencyUnitItems In duItems
-                                            If existingItems.UnitAccountID = prevRow.UnitAccountID And existingItems.TAcctID = prevRow.TAcctID Then
-                                                delItems = existingItems
-                                                Exit For
-                                            End If
-                                        Next
+                                        Dim delItems As DelinquencyUnitItems = duItems.Find(prevRow.UnitAccountID, prevRow.TAcctID)
                                         Dim diu As DelinquencyUnitItems
                                         If Not delItems Is Nothing Then
                                             'Ther delinquency item has already been started
@@ -714,13 +702,7 @@ Partial Public Class DelinquencyProcessing
                                         If ProcessThisExistingDelinquency(tr, cdp, dsClient, xNullFunctions.iNull(tr("UnitAccountID"), 0, True), xNullFunctions.iNull(tr("DelinquencyID"), 0, True), arClientPostingCodeIDs, bPostOnAssess) Then
                                             Dim edui As New ExistingDelinquencyUnitItem(New ObjectDataRow(tr), cdp, PostingDate, LateFeeDate, bPostOnAssess)
                                             'This must be coming from the prev loop
-                                            Dim delItems As DelinquencyUnitItems = Nothing
-                                            For Each existingItems As DelinquencyUnitItems In duItems
-                                                If existingItems.UnitAccountID = xNullFunctions.iNull(edui.UnitAccountID, 0, True) And existingItems.TAcctID = edui.TAcctID Then
-                                                    delItems = existingItems
-                                                    Exit For
-                                                End If
-                                            Next
+                                            Dim delItems As DelinquencyUnitItems = duItems.Find(xNullFunctions.iNull(edui.UnitAccountID, 0, True), edui.TAcctID)
                                             Dim diu As DelinquencyUnitItems
                                             If Not delItems Is Nothing Then
                                                 'Ther delinquency item has already been started
