@@ -8,6 +8,8 @@ Imports Xunit
 ' build its windows run on such a thread.
 Public Module Sta
     Public Sub Run(body As Action)
+        ' The user's settings folder, which the main window's start makes (frmMain's temp folder), for the windows that save into it.
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
         Dim failure As Exception = Nothing
         Dim t As New Threading.Thread(Sub()
                                           Try
