@@ -43,9 +43,8 @@ Partial Public Class frmManagementCompanySettings
 			.DefaultStatementLateDay = cmbDefaultStatementLateDay.SelectedIndex + 1
 			If rdoFixedLateFee.Checked Then
 				.LateFeeType = Client.LateFeeTypes.Fixed
-				' The fee box must hold text that parses as a decimal. The other fee type is
-				' stored as 0.
-				.DefaultStatementFixedLateFee = CDec(txtDefaultStatmentFixedLateFee.Text)
+				' An empty fee box is stored as 0, and so is the other fee type.
+				.DefaultStatementFixedLateFee = CDec(decNull(txtDefaultStatmentFixedLateFee.Text,,, Nothing))
 				.DefaultStatementPercentageLateFee = 0
 			Else
 				.LateFeeType = Client.LateFeeTypes.Percentage
@@ -58,7 +57,7 @@ Partial Public Class frmManagementCompanySettings
 			.PeriodClosingType = rgClosingProcess.SelectedIndex
 
 			.MaintenanceCompany = chkMaintCo.Checked
-			.DefaultSalesTaxOnLabor = chkMaintCo.Checked
+			.DefaultSalesTaxOnLabor = chkDefaultSalesTax.Checked
 			.UsePaylease = chkPayleaseEnable.Checked
 			.PayleaseMgmtCoID = txtMgmtCoID.Text
 			.PostingLimitDays = CInt(nudNumberofDays.Value)
@@ -407,6 +406,7 @@ Partial Public Class frmManagementCompanySettings
 						Else
 							imageLoaded = True
 						End If
+						bm.Dispose()
 					End If
 				Else
 					bCancel = True
@@ -453,6 +453,7 @@ Partial Public Class frmManagementCompanySettings
 			End If
 		End If
 		'Set back to default logo
+		pbHeader.ImageLocation = Nothing
 		pbHeader.BackgroundImage = pbHeader.InitialImage
 	End Sub
 
