@@ -185,7 +185,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                 End If
 
                 ' Cancel leaves before the wait cursor is set, so nothing needs restoring.
-                Dim dlg As New SharedObjects.frmSelStatementDates(Today, True, False)
+                Using dlg As New SharedObjects.frmSelStatementDates(Today, True, False)
                 If dlg.ShowDialog = DialogResult.Cancel Then Exit Sub
 
                 Dim ds1 As New DataSet
@@ -278,7 +278,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                                 For Each tmpWarning As String In warnings
                                     MessageToDisplay = MessageToDisplay & tmpWarning & vbCrLf
                                 Next
-                                MessageToDisplay.TrimEnd(vbCrLf)
+                                MessageToDisplay = MessageToDisplay.TrimEnd(vbCrLf.ToCharArray())
                                 MsgBox(MessageToDisplay, MsgBoxStyle.Exclamation, gBrandName)
                             End If
 
@@ -300,13 +300,19 @@ Partial Public Class frmRentalUnitTransactionAccount
                     Next
                     Cursor = Cursors.Default
                     Application.DoEvents()
+                Else
+                    Cursor = Cursors.Default
+                    Application.DoEvents()
+                    MsgBox(MessageToDisplay, MsgBoxStyle.Exclamation, gBrandName)
                 End If
+                End Using
             Catch ex As Exception
-                ' Any exception from the statement work ends here. The cursor is restored and the
-                ' error swallowed, so the outer handler never logs it and the user gets no
-                ' message.
+                ' Any exception from the statement work ends here. The cursor is restored, the
+                ' error is logged and the user is shown its message.
                 Cursor = Cursors.Default
                 Application.DoEvents()
+                LoggingService.MethodTimeLogger.Fault(GetType(frmRentalUnitTransactionAccount).GetMethod("tsbPreviewStatement_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(Object), GetType(EventArgs)}, Nothing), ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             End Try
 
         Catch ex As Exception
