@@ -212,10 +212,11 @@ Public Class frmTaskAgentJobs
                 Dim frm As Form = New frmTaskAgentJobHistory(Me._taskAgent, job.ScheduledJobId)
                 frm.StartPosition = FormStartPosition.CenterParent
                 frm.ShowDialog()
+                frm.Dispose()
             End If
         ElseIf hitInfo.InRow Then
             Dim job As ScheduledJob = Me.JobsGridView.GetFocusedRow()
-            If (job.ScheduledJobId > 0) Then
+            If job IsNot Nothing AndAlso (job.ScheduledJobId > 0) Then
                 Me.tsbResetTask.Enabled = job.AllowRunImmediately
             End If
         End If
@@ -383,7 +384,7 @@ Public Class frmTaskAgentJobs
     ''' Asks for a start date, then sets StartDate and RunImmediately on the grid's own row object
     ''' before saving it. Cancelling the input box returns Nothing and leaves the job unchanged.
     ''' </summary>
-    Private Sub ResetTask(ByVal job As ScheduledJob)
+    Private Async Sub ResetTask(ByVal job As ScheduledJob)
         Try
             Dim args As DevExpress.XtraEditors.XtraInputBoxArgs = New DevExpress.XtraEditors.XtraInputBoxArgs()
             args.Caption = "Run task immediately"
@@ -400,7 +401,7 @@ Public Class frmTaskAgentJobs
             If result IsNot Nothing Then
                 job.StartDate = CType(result, Date)
                 job.RunImmediately = True
-                Me._taskAgent.SaveScheduledJobAsync(job)
+                Await Me._taskAgent.SaveScheduledJobAsync(job)
                 DevExpress.XtraEditors.XtraMessageBox.Show("The task has been re-queued and will run in the next 30 minutes.", "Task Queued Successfully", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As System.Exception
@@ -487,10 +488,14 @@ Public Class frmTaskAgentJobs
             form.StartPosition = FormStartPosition.CenterParent
             ' The list is reloaded only when the dialog returns OK; a cancelled dialog leaves the
             ' grid as it was.
-            If form.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                JobsGridControl.DataSource = GetScheduledJobs()
-                JobsGridControl.RefreshDataSource()
-            End If
+            Try
+                If form.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    JobsGridControl.DataSource = GetScheduledJobs()
+                    JobsGridControl.RefreshDataSource()
+                End If
+            Finally
+                form.Dispose()
+            End Try
         End If
 
     End Sub
