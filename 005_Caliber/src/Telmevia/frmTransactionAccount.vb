@@ -35,11 +35,11 @@ Partial Public Class frmTransactionAccount
             tsbReverse.Enabled = gvmain.SelectedRowsCount > 0 And Not bReadOnly
 
             ' Disable Reverse and Edit if the selected entry is reversed
-            If gvmain.SelectedRowsCount > 0 Then
+            If gvmain.SelectedRowsCount > 0 AndAlso gvmain.IsDataRow(gvmain.GetSelectedRows(0)) Then
 
-                ' Only the first selected row decides Edit and Reverse. Its row handle is used
-                ' directly as the index into ARTCollection.
-                Dim t As Common_Objects.ARTransaction = ARTCollection(gvmain.GetSelectedRows(0))
+                ' Only the first selected row decides Edit and Reverse. Its row handle is mapped
+                ' to its data source index in ARTCollection.
+                Dim t As Common_Objects.ARTransaction = ARTCollection(gvmain.GetDataSourceRowIndex(gvmain.GetSelectedRows(0)))
 
 
                 If t.Reversed = True Then
@@ -240,6 +240,9 @@ Partial Public Class frmTransactionAccount
                 Dim DS As DataSet = New DataSet
                 Qry = "EXEC GetStatementDetails " & xNullFunctions.iNull(mCurUnitAccount.ID, 1, True)
                 If Not DT.SelectFill(Qry, "Data", DS, TmpMsg) Then
+                    Cursor = Cursors.Default
+                    Application.DoEvents()
+                    MsgBox(TmpMsg, MsgBoxStyle.Exclamation, gBrandName)
                     Exit Sub
                 End If
 
@@ -316,7 +319,7 @@ Partial Public Class frmTransactionAccount
                             For Each itm As String In EmailList
                                 TmpMsg &= itm & vbNewLine
                             Next
-                            TmpMsg.TrimEnd(vbNewLine)
+                            TmpMsg = TmpMsg.TrimEnd(vbNewLine.ToCharArray())
                             MsgBox(TmpMsg, MsgBoxStyle.Exclamation, gBrandName)
                         End If
 
@@ -340,10 +343,12 @@ Partial Public Class frmTransactionAccount
                 Application.DoEvents()
 
             Catch ex As Exception
-                ' Errors inside the inner block only reset the cursor. They never reach the outer
-                ' Fault log or rethrow.
+                ' Errors inside the inner block reset the cursor, are logged and are shown to
+                ' the user.
                 Cursor = Cursors.Default
                 Application.DoEvents()
+                LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             End Try
 
         Catch ex As Exception
