@@ -212,12 +212,18 @@ Partial Public Class ucDXContact
                 Dim vsError As String = ""
                 Globals.DT.ExecuteSPFill("GetContactMailMatrixDefaults", "MM", _MMDS, vsError)
                 Globals.DT.ExecuteSPFill("GetDefaultMailMatrix", "MMDefault", _MMDS, vsError)
+                If vsError <> "" OrElse _MMDS.Tables("MM") Is Nothing OrElse _MMDS.Tables("MMDefault") Is Nothing Then
+                    _MMDS = Nothing
+                    _OwnerOccChanging = False
+                    MsgBox("The mailing matrix defaults could not be loaded: " & vsError, MsgBoxStyle.Exclamation, "Mailing Matrix Defaults")
+                    Exit Sub
+                End If
             End If
 
             For Each oMM As MailingMatrixSetting In _Contact.MailingMatrices
                 Dim nCorrespondenceTypeID As Integer = 0
                 Dim oDefault As Common_Objects.MailMatrixDefaultByType = Nothing
-                Dim oDefaultContact As Common_Objects.MailingMatrixDefault
+                Dim oDefaultContact As Common_Objects.MailingMatrixDefault = Nothing
                 For Each dr As DataRow In _MMDS.Tables("MMDefault").Select("Correspondence = " & xNullFunctions.sNull(oMM.Correspondence, 1, True))
                     oDefaultContact = New Common_Objects.MailingMatrixDefault(dr)
                     ' If no general default row matches, the ID stays 0, and the role lookup below
@@ -324,14 +330,18 @@ Partial Public Class ucDXContact
                 ' Anything other than pb1 is treated as pb2.
                 If CType(CType(sender, ToolStripMenuItem).Owner, ContextMenuStrip).SourceControl Is pb1 Then
                     _Photo1Changed = True
-                    pb1.Image = New Bitmap(ofdSig.FileName)
+                    Using oSrc1 As New Bitmap(ofdSig.FileName)
+                        pb1.Image = New Bitmap(oSrc1)
+                    End Using
                     ResizePhoto(pb1.Image, pb1)
 
                     _IsImage1NotFound = False
                     pb1.Refresh()
                 Else
                     _Photo2Changed = True
-                    pb2.Image = New Bitmap(ofdSig.FileName)
+                    Using oSrc2 As New Bitmap(ofdSig.FileName)
+                        pb2.Image = New Bitmap(oSrc2)
+                    End Using
                     ResizePhoto(pb2.Image, pb2)
 
                     _IsImage2NotFound = False
@@ -522,16 +532,23 @@ Partial Public Class ucDXContact
                 ' The value in vsSalt is what goes to the database as @Password. The plain
                 ' vsPassword is only shown in the text box.
                 Globals.DT.ExecuteSPScalarInteger("SetContactLogin", oParams, _Contact.LoginID1, vsErr)
+                If vsErr <> "" Then
+                    MsgBox("Saving the login failed for the following reason: " & vsErr, MsgBoxStyle.Exclamation, "Login Not Saved")
+                    Exit Sub
+                End If
 
                 txtOwnerUserID.Text = vsUserName
                 txtOwnerPassword.Text = vsPassword
+                btnGenUIDPWD1.Text = "CLEAR"
             End If
-            btnGenUIDPWD1.Text = "CLEAR"
         Else
             ' Clearing removes the login through ClearContactLogin and zeroes LoginID1 so the
             ' in-memory contact matches.
             vsSQL = "EXEC ClearContactLogin " & xNullFunctions.iNull(_Contact.ContactID, 0, True)
-            Globals.DT.ExecuteSQL(vsSQL, vsErr, Nothing)
+            If Not Globals.DT.ExecuteSQL(vsSQL, vsErr, Nothing) Then
+                MsgBox("Clearing the login failed for the following reason: " & vsErr, MsgBoxStyle.Exclamation, "Login Not Cleared")
+                Exit Sub
+            End If
             _Contact.LoginID1 = 0
             txtOwnerUserID.Text = ""
             txtOwnerPassword.Text = ""
@@ -551,7 +568,7 @@ Partial Public Class ucDXContact
         Dim vsSQL As String = ""
 
         If btnGenUIDPWD2.Text = "GENERATE" Then
-            If _Contact.ContactID = 0 Then
+            If _Contact.ContactID <= 0 Then
                 MsgBox("You must save this new contact before you can generate a password.", MsgBoxStyle.Exclamation, "Must Save First")
                 Exit Sub
             End If
@@ -567,8 +584,8 @@ Partial Public Class ucDXContact
 
                 txtUserID2.Text = vsUserName
                 txtPassword2.Text = vsPassword
+                btnGenUIDPWD2.Text = "CLEAR"
             End If
-            btnGenUIDPWD2.Text = "CLEAR"
         Else
             vsSQL = "EXEC ClearContactLogin2 " & xNullFunctions.iNull(_Contact.ContactID, 0, True)
             Globals.DT.ExecuteSQL(vsSQL, vsErr, Nothing)
