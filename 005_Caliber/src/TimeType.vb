@@ -35,7 +35,7 @@ Public Class TimeType
 
         mTimeTypeID = iNull(dr("TimeTypeID"))
         mName = sNull(dr("Name"))
-        mRate = iNull(dr("Rate"))
+        mRate = If(IsDBNull(dr("Rate")), 0D, CDec(dr("Rate")))
         mDescription = sNull(dr("Description"))
         mBillable = bNull(dr("Billable"))
     End Sub
