@@ -102,8 +102,8 @@ Public Class User
             ' change, even if the lookup then fails.
             arAllowedRoleProperties.Clear()
             Dim ds As New DataSet, cT As String = "", eMsg As String = ""
-            ' Each assignment runs a database query. Any exception silently ends the loop, leaving
-            ' the list empty or partly filled, and the caller gets no error.
+            ' Each assignment runs a database query. Any exception empties the list and is passed
+            ' on to the caller.
             Try
                 cT = "SELECT rp.RolePropertyName FROM RoleProperties rp INNER JOIN RoleToRolePropertiesLookup rpl ON rp.RolePropertyID = rpl.RolePropertyID " &
                 " WHERE rpl.RoleID = " & xNullFunctions.iNull(Value)
@@ -113,7 +113,8 @@ Public Class User
                     arAllowedRoleProperties.Add(xNullFunctions.sNull(dr("RolePropertyName")))
                 Next
             Catch ex As Exception
-
+                arAllowedRoleProperties.Clear()
+                Throw New ApplicationException(If(eMsg <> "", eMsg, ex.Message), ex)
             End Try
         End Set
     End Property
