@@ -140,6 +140,7 @@ Partial Public Class frmDelinquency
                         Dim sError As String = ""
                         If DT.DownloadObject(dbB, "Statements", "StatementID", "StatementBlob", tdoc.ID, sError) = False Then
                             MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                            Exit Sub
                         End If
 
                         Dim sFile As String = ""
@@ -147,13 +148,14 @@ Partial Public Class frmDelinquency
                         sFile = (New Statements).GetNextFileName(False)
 
                         ' FileMode.Create replaces any existing file of that name.
-                        Dim f As New IO.FileStream(sFile, IO.FileMode.Create, IO.FileAccess.Write)
+                        Using f As New IO.FileStream(sFile, IO.FileMode.Create, IO.FileAccess.Write)
                         f.Write(dbB, 0, dbB.Length)
                         f.Flush()
                         ' The stream is closed before Process.Start so the whole blob is on disk
                         ' and the handle is released before the file is opened.
                         f.Close()
                         f.Dispose()
+                        End Using
 
                         Process.Start(sFile)
                     Catch ex As Exception
