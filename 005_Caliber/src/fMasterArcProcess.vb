@@ -373,14 +373,17 @@ Public Class fMasterArcProcess
     ''' row order can be written as DisplayOrder.
     ''' </summary>
     Private Sub DeleteMainStage()
-        If dgMain.SelectedRows.Count > 0 Then
+        If Not mCurProcess Is Nothing AndAlso dgMain.SelectedRows.Count > 0 Then
             If MsgBox("Are you sure you want to delete this stage?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm Delete") = MsgBoxResult.Yes Then
                 Dim dg As DataGridViewRow = dgMain.SelectedRows(0)
                 Dim cSS As ArcClasses.ArchitecturalStage = dg.Tag
                 Dim erMsg As String = ""
+                If Not cSS.Delete(erMsg) Then
+                    MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                End If
                 mCurProcess.Stages.Remove(cSS)
                 mCurProcess.ReorderStages()
-                cSS.Delete(erMsg)
                 dgMain.RemoveRow(dg)
                 btnSave.Enabled = True
                 State = AlmeVo.Enums.ObjectStates.Modified
@@ -420,7 +423,7 @@ Public Class fMasterArcProcess
                     MsgBox(sID, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                     Exit Sub
                 End If
-                AppendNode(onp.ProcessName, tnPar.Id, onp)
+                tnSel = AppendNode(onp.ProcessName, tnPar.Id, onp)
                 tvMain.FocusedNode = tnSel
 
             End If
@@ -477,7 +480,10 @@ Public Class fMasterArcProcess
             If Not tvMain.SelectedNode Is Nothing AndAlso TypeOf (tvMain.SelectedNode.Tag) Is ArcClasses.ArchitecturalProcess Then
                 If MsgBox("Are you sure you want to delete this Architectural Process?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm Delete") = MsgBoxResult.Yes Then
                     Dim msg As String = ""
-                    mCurProcess.Delete(msg)
+                    If Not mCurProcess.Delete(msg) Then
+                        MsgBox(msg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
                     tvMain.DeleteNode(tvMain.SelectedNode)
                 End If
             End If
@@ -667,7 +673,7 @@ Public Class fMasterArcProcess
         Dim iIndex As Integer = dgMain.AllRows.IndexOf(dgMain.SelectedRows(0))
 
         If iIndex = 0 Then btnUp.Enabled = False
-        If iIndex = 0 And dgMain.RowCount > 1 And bCanEdit Then btnDown.Enabled = True
+        If iIndex < dgMain.RowCount - 1 And bCanEdit Then btnDown.Enabled = True
         If iIndex < dgMain.RowCount And iIndex > 0 And bCanEdit Then btnUp.Enabled = True
 
     End Sub
