@@ -43,7 +43,7 @@ Public Class frm1096Options
                 End If
 
             Else
-                sPhone = tb.Text & e.KeyChar
+                sPhone = tb.Text.Remove(tb.SelectionStart, tb.SelectionLength) & e.KeyChar
             End If
 
             If sPhone.Length = 3 Then
