@@ -39,6 +39,7 @@ Public Class frmACH
         cboNames.Items.Clear()
         strSQL = "EXEC LoadAllOwnerNamePossibilities " & xNullFunctions.iNull(mCurUnitAccountID, 1, True)
         Globals.DT.SelectFill(strSQL, "Own", ds, strError)
+        If strError <> "" Then MsgBox(strError, MsgBoxStyle.Exclamation, "Error") : Exit Sub
         For Each dr As DataRow In ds.Tables("Own").Rows
             ' Rows with a blank or null name are skipped.
             If xNullFunctions.sNull(dr("Name"), 0, True).Trim <> "" Then
@@ -219,8 +220,10 @@ Public Class frmACH
                     .IsActive = chkActive.Checked
                     .Name = xNullFunctions.sNull(CType(cboNames.SelectedItem, ListItem).Text, 0, True)
                     .RoutingNumber = txtRoutingNumber.Text
+                    strError = ""
                     .Save(strError)
                 End With
+                If strError <> "" Then MsgBox(strError, MsgBoxStyle.Exclamation, "Save Error") : Exit Sub
                 Me.DialogResult = DialogResult.OK
             Else
                 MsgBox(strError, MsgBoxStyle.Exclamation, "Validation Error")
@@ -285,7 +288,7 @@ Public Class frmACH
                 ' The plan stays in PaymentPlans marked Deleted; only its grid row is removed.
                 CType(dgMain.SelectedRows(0).Tag, ACHPaymentPlan).State = ObjectStates.Deleted
                 dgMain.Rows.Remove(dgMain.SelectedRows(0))
-                mCurACHDef.State = ObjectStates.Update
+                If mCurACHDef.State = ObjectStates.Clean Then mCurACHDef.State = ObjectStates.Update
             End If
         End If
     End Sub
