@@ -99,7 +99,7 @@ Public Class frmACHBatchDetails
         Dim swTimer As Stopwatch = Stopwatch.StartNew()
         Try
             ' RowIndex -1 means the column header was clicked.
-            If e.RowIndex = -1 AndAlso Not mBUseTaskedJob Then
+            If e.RowIndex = -1 AndAlso e.ColumnIndex = colInclude.Index AndAlso Not mBUseTaskedJob Then
                 bSelected = Not bSelected
                 For Each nRow As DataGridViewRow In dgACH.Rows
                     nRow.Cells(colInclude.Index).Value = bSelected
