@@ -26,6 +26,7 @@ Partial Class frmACHDefinitions
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmACHDefinitions))
 		Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
 		Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+		Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
 		Me.dgMain = New ControlsLib.DJDataGridView()
 		Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
 		Me.Column3 = New System.Windows.Forms.DataGridViewCheckBoxColumn()
@@ -129,9 +130,8 @@ Partial Class frmACHDefinitions
 		'LastModifiedBy
 		'
 		Me.LastModifiedBy.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
-		DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
-		DataGridViewCellStyle2.Font = New System.Drawing.Font("Wingdings", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
-		Me.LastModifiedBy.DefaultCellStyle = DataGridViewCellStyle2
+		DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+		Me.LastModifiedBy.DefaultCellStyle = DataGridViewCellStyle3
 		Me.LastModifiedBy.HeaderText = "Last Modified By"
 		Me.LastModifiedBy.Name = "LastModifiedBy"
 		Me.LastModifiedBy.ReadOnly = True
