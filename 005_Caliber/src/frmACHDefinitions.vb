@@ -55,6 +55,10 @@ Public Class frmACHDefinitions
             sSQL = "EXEC LoadACHDefinitions " & xNullFunctions.iNull(lUnitAcctID, 1, True)
             ' The table name "ACH" must match the name read in the loop below.
             DT.SelectFill(sSQL, "ACH", DS, sError)
+            If sError <> "" Then
+                MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
             ' The grid is cleared before refilling, so a reload after a save does not duplicate
             ' rows.
             dgMain.ClearDG()
@@ -177,6 +181,8 @@ Public Class frmACHDefinitions
                     End If
                 End If
             End If
+            fNew.Dispose()
+            fFrm.Dispose()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -198,6 +204,7 @@ Public Class frmACHDefinitions
                 fFrm.LoadForm(ACH, gCore.CurrentUnitAccount.ID, gCore.CurrentUnitAccount.ClientID, "", 0D, False)
                 DR.Tag = ACH
                 fFrm.ShowDialog()
+                fFrm.Dispose()
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
@@ -228,6 +235,7 @@ Public Class frmACHDefinitions
                         If Not Globals.fMain.uAdmin.uAcct.fC Is Nothing Then Globals.fMain.uAdmin.uAcct.fC.SelectUnitAccount()
                     End If
                 End If
+                fFrm.Dispose()
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
@@ -249,6 +257,10 @@ Public Class frmACHDefinitions
                     ' The delete sends the definition ID and the current user's RefID.
                     sSQL = "EXEC DeleteACHDefinition " & xNullFunctions.iNull(CType(dgMain.SelectedRows(0).Tag, Common_Objects.ACHDefinition).ID, 1, True) & ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
                     DT.ExecuteSQL(sSQL, sError, Nothing)
+                    If sError <> "" Then
+                        MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
                     ' The row is removed locally rather than by reloading, and the dashboard is
                     ' not refreshed after a delete.
                     dgMain.Rows.Remove(dgMain.SelectedRows(0))
