@@ -172,6 +172,7 @@ Public Class frmACHPaymentPlanx
 		Me.chkOneTime.Enabled = Me.chkOneTime.Enabled And Not bReadOnly
 
 		txtOneTimeAmount.ReadOnly = bReadOnly
+		cmbOneTimeTAcct.Enabled = Not bReadOnly
 		txtName.ReadOnly = bReadOnly
 		chkActive.Enabled = Not bReadOnly
 
@@ -201,8 +202,9 @@ Public Class frmACHPaymentPlanx
 								ByVal e As System.EventArgs) _
 								Handles txtManualAmount.Leave, txtOneTimeAmount.Leave
 
-		If IsNumeric(txtManualAmount.Text) Then
-			txtManualAmount.Text = FormatCurrency(txtManualAmount.Text)
+		Dim tb As TextBox = CType(sender, TextBox)
+		If IsNumeric(tb.Text) Then
+			tb.Text = FormatCurrency(tb.Text)
 		End If
 
 	End Sub
@@ -246,6 +248,18 @@ Public Class frmACHPaymentPlanx
 	Private Sub btnSave_Click(ByVal sender As System.Object, _
 							  ByVal e As System.EventArgs) Handles btnSave.Click
 		If mPPlan.State = Enums.ObjectStates.IsNew Or mPPlan.State = Enums.ObjectStates.Changed Then
+			' A one-time plan always has exactly one account, so this prompt only fires for
+			' recurring manual plans. Answering No keeps the dialog open before the plan fields
+			' are overwritten.
+			If (Not chkOneTime.Checked AndAlso rManual.Checked AndAlso (clbTransactionAccounts.CheckedItems.Count = 0 _
+				Or clbTransactionAccounts.CheckedItems.Count > 1)) Then
+				Dim ans As MsgBoxResult = MsgBox("For manual ACH amounts it is recommended that a specific transaction account is selected, if no transaction account is selected or more than one transaction account is " _
+									  & "selected the ACH payment will post to the default transaction account." & vbCrLf _
+									  & "Do you wish to continue with the current configuration?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm")
+				If ans = MsgBoxResult.No Then
+					Exit Sub
+				End If
+			End If
 			' fill in the payment plan
 			With mPPlan
 				.Name = txtName.Text
@@ -302,18 +316,6 @@ Public Class frmACHPaymentPlanx
 					Next
 				End If
 
-				' A one-time plan always has exactly one account, so this prompt only fires for
-				' recurring manual plans. Answering No keeps the dialog open, but the plan fields
-				' above are already overwritten.
-				If (rManual.Checked AndAlso (.TAcctIDS.Count = 0 _
-					Or .TAcctIDS.Count > 1)) Then
-					Dim ans As MsgBoxResult = MsgBox("For manual ACH amounts it is recommended that a specific transaction account is selected, if no transaction account is selected or more than one transaction account is " _
-										  & "selected the ACH payment will post to the default transaction account." & vbCrLf _
-										  & "Do you wish to continue with the current configuration?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm")
-					If ans = MsgBoxResult.No Then
-						Exit Sub
-					End If
-				End If
 			End With
 		End If
 
