@@ -69,18 +69,20 @@ Partial Public Class frmAPAutomation
                     Dim batch = DirectCast(selectedRow, APClasses.VeltalixBatch)
                     ' OpenInvoiceDetailForm is passed in so the details form can open invoices
                     ' through this form.
-                    Dim detailsForm As New Global.AP.frmAPAutomationBatchDetails(batch, AddressOf OpenInvoiceDetailForm)
+                    Using detailsForm As New Global.AP.frmAPAutomationBatchDetails(batch, AddressOf OpenInvoiceDetailForm)
                     detailsForm.Owner = Me
                     detailsForm.StartPosition = FormStartPosition.CenterParent
                     ' Modal with this form as owner, so the grid cannot change until the details
                     ' form closes.
                     detailsForm.ShowDialog(Me)
+                    End Using
                 ElseIf TypeOf selectedRow Is APClasses.VeltalixBatchPayments Then
                     Dim paymentDetail = DirectCast(selectedRow, APClasses.VeltalixBatchPayments)
-                    Dim detailsForm As New Global.AP.frmAPAutomationPaymentDetails(paymentDetail, AddressOf OpenInvoiceDetailForm)
+                    Using detailsForm As New Global.AP.frmAPAutomationPaymentDetails(paymentDetail, AddressOf OpenInvoiceDetailForm)
                     detailsForm.Owner = Me
                     detailsForm.StartPosition = FormStartPosition.CenterParent
                     detailsForm.ShowDialog(Me)
+                    End Using
                 End If
 
             Catch ex As Exception
