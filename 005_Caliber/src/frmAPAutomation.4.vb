@@ -357,19 +357,21 @@ Partial Public Class frmAPAutomation
                     ' Owner together with CenterParent centers the dialog over this form. The
                     ' invoice callback lets the detail form open invoice details through this
                     ' form.
-                    Dim batchDetailForm As New Global.AP.frmAPAutomationBatchDetails(selectedBatchRow, AddressOf OpenInvoiceDetailForm) With {
+                    Using batchDetailForm As New Global.AP.frmAPAutomationBatchDetails(selectedBatchRow, AddressOf OpenInvoiceDetailForm) With {
                         .Owner = Me,
                         .StartPosition = FormStartPosition.CenterParent
                     }
-                    batchDetailForm.ShowDialog(Me)
+                        batchDetailForm.ShowDialog(Me)
+                    End Using
 
                 ElseIf TypeOf selectedRow Is AvidBatchPayments Then
                     Dim selectedPaymentRow As AvidBatchPayments = DirectCast(selectedRow, AvidBatchPayments)
-                    Dim selectedPaymentDetailForm As New Global.AP.frmAPAutomationPaymentDetails(selectedPaymentRow, AddressOf OpenInvoiceDetailForm) With {
+                    Using selectedPaymentDetailForm As New Global.AP.frmAPAutomationPaymentDetails(selectedPaymentRow, AddressOf OpenInvoiceDetailForm) With {
                         .Owner = Me,
                         .StartPosition = FormStartPosition.CenterParent
                     }
-                    selectedPaymentDetailForm.ShowDialog(Me)
+                        selectedPaymentDetailForm.ShowDialog(Me)
+                    End Using
                 End If
             Catch ex As Exception
                 _logger.Error(ex, "Error opening details from Avid context menu")
