@@ -229,6 +229,7 @@ Partial Public Class frmAPAutomation
                     End If
                 Next
 
+                Try
                 dataControl.DataSource = filteredRows
                 dataControl.RefreshDataSource()
 
@@ -241,11 +242,13 @@ Partial Public Class frmAPAutomation
                 Else
                     ReportGenUtility.Functions.ShowReportViewer(report, False)
                 End If
+                Finally
 
                 ' The original source is restored after RunReport and the viewer call. Without
                 ' this, the grid stays bound to the printed snapshot list.
                 dataControl.DataSource = originalDataSource
                 dataControl.RefreshDataSource()
+                End Try
             Catch ex As Exception
                 _logger.Error(ex, "Error printing AP Automation report")
                 MsgBox("Error generating report: " & ex.Message, vbExclamation, AlmeVo.Globals.gBrandName)
