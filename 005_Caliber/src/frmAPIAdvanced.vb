@@ -88,13 +88,19 @@ Public Class frmAPIAdvanced
         Dim strsql As String = ""
         'first delete all links to the apiuser
         strsql = "EXEC DeleteLinksToAPIUser " & xNullFunctions.iNull(apiuserid, 1, True)
-        Globals.DT.ExecuteSQL(strsql, strResults, Nothing)
+        If Globals.DT.ExecuteSQL(strsql, strResults, Nothing) = False Then
+            MsgBox("The changes could not be saved. " & strResults, MsgBoxStyle.Critical, "Save Changes")
+            Exit Sub
+        End If
 
         'next, save all checked items
         For i As Integer = 0 To clstDenied.Items.Count - 1
             If clstDenied.GetItemChecked(i) = True Then
                 strsql = "EXEC SetLinkToAPIUser " & xNullFunctions.iNull(apiuserid, 1, True) & ", " & xNullFunctions.iNull(CType(clstDenied.Items(i), APIMethod).APIMethodID, 1, True)
-                Globals.DT.ExecuteSQL(strsql, strResults, Nothing)
+                If Globals.DT.ExecuteSQL(strsql, strResults, Nothing) = False Then
+                    MsgBox("The changes could not be saved. " & strResults, MsgBoxStyle.Critical, "Save Changes")
+                    Exit Sub
+                End If
             End If
         Next
         'reset the close button
