@@ -21,6 +21,7 @@ Public Class frmAPIAdvanced2
     Private mAreasAll As Integer = -1
     Private mClientsAll As Integer = -1
     Private mReadOnly As Boolean = False
+    Private mSaveError As String = ""
     Private parentForRootNodes As TreeListNode = Nothing
 #End Region
 
@@ -222,17 +223,21 @@ Public Class frmAPIAdvanced2
         ' The flags are written first, whichever mode is chosen. The link rows below are then
         ' written to match that mode.
         Globals.DT.ExecuteSQL(sSql, sError, Nothing)
+        If sError <> "" Then XtraMessageBox.Show("Settings could not be saved." & vbCrLf & sError) : Exit Sub
 
         ' API areas
         If rgAPI.SelectedIndex = 1 Then
             ' Every node is written, unchecked ones too, so each link in the tree is set to its
             ' current check state.
+            mSaveError = ""
             SaveAreas(tvMain.Nodes)
+            sError = mSaveError
         Else
             ' reset areas back to 0 bc doing equality based disallow stuff
             sSql = "DELETE FROM LinkAPIUserToAPIArea WHERE APIUserID = " & xNullFunctions.iNull(mAPIUserID, 1, True)
             Globals.DT.ExecuteSQL(sSql, sError, Nothing)
         End If
+        If sError <> "" Then XtraMessageBox.Show("Settings could not be saved." & vbCrLf & sError) : Exit Sub
 
         ' clients 
         If rgClients.SelectedIndex = 1 Then
@@ -243,11 +248,13 @@ Public Class frmAPIAdvanced2
                 sSql = "EXEC SetAPIUserToClientLinks " & xNullFunctions.iNull(mAPIUserID, 1, True) & ", " & xNullFunctions.iNull(li.Value, 1, True) & _
                             ", " & xNullFunctions.bNull(Me.clstMain.GetItemChecked(ii), 1, True)
                 Globals.DT.ExecuteSQL(sSql, sError, Nothing)
+                If sError <> "" Then XtraMessageBox.Show("Settings could not be saved." & vbCrLf & sError) : Exit Sub
             Next
         Else
             ' reset clients back to 0 bc doing equality based disallow stuff
             sSql = "DELETE FROM LinkAPIUserToClient WHERE APIUserID = " & xNullFunctions.iNull(mAPIUserID, 1, True)
             Globals.DT.ExecuteSQL(sSql, sError, Nothing)
+            If sError <> "" Then XtraMessageBox.Show("Settings could not be saved." & vbCrLf & sError) : Exit Sub
         End If
 
         DialogResult = DialogResult.OK
@@ -267,6 +274,7 @@ Public Class frmAPIAdvanced2
             sSql = "EXEC SetAPIUserToAreaLinks " & xNullFunctions.iNull(mAPIUserID, 1, True) & ", " & xNullFunctions.iNull(CType(nd.Tag, DataRow).Item("APIAreaID"), 1, True) & _
                 ", " & xNullFunctions.bNull(nd.Checked, 1, True)
             Globals.DT.ExecuteSQL(sSql, sError, Nothing)
+            If sError <> "" Then mSaveError = sError
             ' recurse through children
             SaveAreas(nd.Nodes)
         Next
