@@ -116,6 +116,11 @@ Public Class frmAPIConfig
                             xNullFunctions.sNull(txtContactPhone.Text, 1)
         Globals.DT.ExecuteSQL(sSQL, sError)
 
+        If sError <> "" Then
+            MsgBox(sError, MsgBoxStyle.Exclamation, "Save Failed")
+            Return False
+        End If
+
         bIsNew = False
 
         dgMain.Enabled = True
@@ -261,6 +266,11 @@ Public Class frmAPIConfig
                 sSQL = "EXEC DeleteAPIUser " & xNullFunctions.iNull(CType(vRow.Tag, DataRow)("APIUserID"), 1) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1)
                 Globals.DT.ExecuteSQL(sSQL, sError)
 
+                If sError <> "" Then
+                    MsgBox(sError, MsgBoxStyle.Exclamation, "Delete Failed")
+                    Exit Sub
+                End If
+
                 dgMain.Rows.Remove(vRow)
             End If
         End If
@@ -343,10 +353,10 @@ Public Class frmAPIConfig
         Else
 
             Try
-                'Replace newline characters with break points
-                body = body.Replace(Environment.NewLine, "%0D%0A")
+                'Encode subject and body, with newline characters as break points
+                body = Uri.EscapeDataString(body.Replace("%0D%0A", vbCrLf))
 
-                Process.Start("mailto:" + sendTo + "?subject=" + subject + "&body=" + body)
+                Process.Start("mailto:" + sendTo + "?subject=" + Uri.EscapeDataString(subject) + "&body=" + body)
             Catch ex As Exception
                 MsgBox("Email client failed to start.", MsgBoxStyle.Information, gBrandName)
             End Try
@@ -445,10 +455,12 @@ Public Class frmAPIConfig
             myWebRequest.ContentLength = 0
             myWebRequest.ContentType = "text/plain"
             myWebRequest.Headers.Add("Authorization", "basic " + ApiKey)
-            Dim myWebResponse As HttpWebResponse = myWebRequest.GetResponse()
-            Dim myWebSource As New StreamReader(myWebResponse.GetResponseStream)
-            result = myWebSource.ReadToEnd()
-            result = result.Replace("""", "")
+            Using myWebResponse As HttpWebResponse = myWebRequest.GetResponse()
+                Using myWebSource As New StreamReader(myWebResponse.GetResponseStream)
+                    result = myWebSource.ReadToEnd()
+                    result = result.Replace("""", "")
+                End Using
+            End Using
         Catch ex As Exception
 
         End Try
