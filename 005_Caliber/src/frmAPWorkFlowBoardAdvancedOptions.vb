@@ -102,6 +102,10 @@ Public Class frmAPWorkFlowBoardAdvancedOptions
     End With
 
     curBAO.Save(strError)
+    If strError <> "" Then
+      MessageBox.Show(strError, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+      Exit Sub
+    End If
     Me.DialogResult = DialogResult.OK
 
   End Sub
@@ -112,7 +116,9 @@ Public Class frmAPWorkFlowBoardAdvancedOptions
 
   Private Sub txtThresholdAmount_Leave(sender As Object, e As System.EventArgs) Handles txtThresholdAmount.Leave
     ' Reformats the typed amount, e.g. 1500 becomes $1,500.00 in a US culture.
-    txtThresholdAmount.Text = FormatCurrency(txtThresholdAmount.Text)
+    If IsNumeric(txtThresholdAmount.Text) Then
+      txtThresholdAmount.Text = FormatCurrency(txtThresholdAmount.Text)
+    End If
   End Sub
 
   Private Sub frmAPWorkFlowBoardAdvancedOptions_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
