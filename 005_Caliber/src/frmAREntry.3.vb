@@ -310,7 +310,7 @@ Partial Public Class frmAREntry
                 appliedAmount += decNull(dgMain.Rows(idx).Cells(5).Value)
             Next
             SetLabelText_THREADSAFE(lblBalance, FormatCurrency((decNull(txtAmount.Text) - appliedAmount)))
-            mbLoadingCurrentTransaction = True
+            mbLoadingCurrentTransaction = False
         End With
     End Sub
 
@@ -320,13 +320,22 @@ Partial Public Class frmAREntry
         Dim sql As String = ""
 
         sql = "EXEC LoadAppliedAndOpenCharges " & iNull(mCurTransAccount.TAcctID) & ", " & iNull(mCurUnitAccount.ID) & ", " & iNull(mCurTrans.ID)
-        DT.SelectFill(sql, "LOC", ds, msg)
+        If Not DT.SelectFill(sql, "LOC", ds, msg) Then
+            MsgBox(msg, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
+        End If
 
         sql = "EXEC [LoadAppliedPaymentsByPaymentTransaction] " & iNull(mCurTrans.ID)
-        DT.SelectFill(sql, "APDetail", ds, msg)
+        If Not DT.SelectFill(sql, "APDetail", ds, msg) Then
+            MsgBox(msg, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
+        End If
 
         sql = "EXEC [LoadOpenChargeApplications] " & iNull(mCurTransAccount.TAcctID) & ", " & iNull(mCurUnitAccount.ID)
-        DT.SelectFill(sql, "AP", ds, msg)
+        If Not DT.SelectFill(sql, "AP", ds, msg) Then
+            MsgBox(msg, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
+        End If
 
         dgMain.Rows.Clear()
         ' Starts a new list on each load, so original applications from an earlier load never
