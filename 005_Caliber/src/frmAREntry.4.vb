@@ -17,7 +17,7 @@ Partial Public Class frmAREntry
 #End Region
 
 #Region "Methods"
-  Private Function CreateTransaction(ByVal eMsg As String) As Boolean
+  Private Function CreateTransaction(ByRef eMsg As String) As Boolean
     Try
       Dim passPostingDate As Date = dtpPostingDate.Value
       ' In a closed period the user may confirm to post anyway; declining cancels before anything
@@ -118,6 +118,7 @@ Partial Public Class frmAREntry
                                   .Source = CaliberData.GeneralLedgerEntry.GLSources.AR}
       If Not pc.PostAR(Globals.DT, 0, eMsg) Then
         MsgBox("Post Failed: " & eMsg)
+        Return False
       Else
         MsgBox("Transaction Recorded")
       End If
