@@ -117,7 +117,7 @@ Partial Public Class frmAREntry
                     Do While (bSelectCorrectDate)
                         Cursor = Cursors.Default
                         Application.DoEvents()
-                        Dim selectApplyToDate As New SharedObjects.frmSelectDate("Select Posting Date for Applied Payment Changes.")
+                        Using selectApplyToDate As New SharedObjects.frmSelectDate("Select Posting Date for Applied Payment Changes.")
                         selectApplyToDate.SelectedDate = dAppliedPaymentPostingDate
 
                         If selectApplyToDate.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -127,10 +127,11 @@ Partial Public Class frmAREntry
                             ' erMsg unset.
                             Return False
                         End If
+                        End Using
 
                         ' Applied changes cannot be dated before the latest changed charge. For
                         ' example, a charge posted 10 May rejects 9 May.
-                        If dAppliedPaymentPostingDate < dFirstPostingDate Then
+                        If dAppliedPaymentPostingDate < dFirstPostingDate.Date Then
                             MsgBox("You cannot use this posting date because it is prior to the charges to which payments are being applied, please try again.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                             Return False
                         End If
@@ -437,10 +438,11 @@ Partial Public Class frmAREntry
                     ' 0 means no open deposit was found, so the user picks one. Cancelling leaves
                     ' the payment outside any deposit.
                     If iOpenDepositID = 0 Then
-                        Dim frmOpenDepositSelect As New frmSelectOpenDepositRegister(mCurUnitAccount.ClientID, CType(cboPostingCodes.SelectedItem, CaliberData.PostingCode).DebitGLAcctID, 0)
+                        Using frmOpenDepositSelect As New frmSelectOpenDepositRegister(mCurUnitAccount.ClientID, CType(cboPostingCodes.SelectedItem, CaliberData.PostingCode).DebitGLAcctID, 0)
                         If frmOpenDepositSelect.ShowDialog() = Windows.Forms.DialogResult.OK Then
                             iOpenDepositID = frmOpenDepositSelect.DepositID
                         End If
+                        End Using
                     End If
 
                     If iOpenDepositID > 0 Then
@@ -454,7 +456,11 @@ Partial Public Class frmAREntry
                             .CheckNumber = mCurTrans.RefNumber
                             .GLTransactionID = mCurTrans.GLTransactionID
                             .Payer = mCurUnitAccount.PrimaryContact.DisplayName
-                            .Save(erMsg)
+                            If Not .Save(erMsg) Then
+                                Cursor = Cursors.Default
+                                Application.DoEvents()
+                                MsgBox("Payment could not be added to the deposit: " & erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                            End If
                         End With
                     End If
                 End If
@@ -499,8 +505,8 @@ Partial Public Class frmAREntry
                 End If
             Next
 
-            ' Exceptions from the rental step are swallowed. A False result from
-            ' BuildRentalOwnerARTransactions still fails the save.
+            ' An exception from the rental step or a False result from
+            ' BuildRentalOwnerARTransactions fails the save.
             Try
 
                 If Globals.gMgmtCO.UseRental And mRentalUnitAccount Then
@@ -511,6 +517,8 @@ Partial Public Class frmAREntry
                 End If
             Catch ex As Exception
                 'This function did not process like expected.
+                erMsg = ex.Message
+                Return False
             End Try
             ' Will process the rental fees for an Owner Unit if this is a rental unit. 
 
@@ -519,8 +527,9 @@ Partial Public Class frmAREntry
             Return True
 
         Catch ex As Exception
-            ' Any unexpected exception returns False without setting erMsg. Finally restores the
+            ' Any unexpected exception returns False with its message in erMsg. Finally restores the
             ' cursor on every path, including the early returns.
+            erMsg = ex.Message
             Return False
         Finally
             Cursor = Cursors.Default
