@@ -223,7 +223,7 @@ Partial Public Class frmAREntry
 					decCurrentApplication = Math.Min(decApplyAmount, ar.Amount - ar.TotalAppliedPayments)
 					decApplyAmount -= decCurrentApplication 'Take it away from our remaining amount
 					'Add it to the total of all payments
-					decApplied += ar.TotalAppliedPayments
+					decApplied += decCurrentApplication
 				End If
 
 				dgr.Tag = ar
@@ -356,7 +356,7 @@ Partial Public Class frmAREntry
 				mDocBMP.SetResolution(300.0F, 300.0F)
 
 				' The confirmation is drawn once into mDocBMP before Print is called.
-				Dim gr As Graphics = Graphics.FromImage(mDocBMP)
+				Using gr As Graphics = Graphics.FromImage(mDocBMP)
 
 
 				If PrintOutConfirmation(art, gr, erMsg) = False Then
@@ -367,6 +367,7 @@ Partial Public Class frmAREntry
 					doc = Nothing
 					Return False
 				End If
+				End Using
 
 				doc.Print()
 				RemoveHandler doc.PrintPage, AddressOf doc_PrintPage
