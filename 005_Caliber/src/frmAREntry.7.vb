@@ -27,19 +27,22 @@ Partial Public Class frmAREntry
                                       ByRef erMsg As String) As Boolean
 
         Dim cy As Integer
+        Dim PrintFont As Font = Nothing
+        Dim headerfont As Font = Nothing
+        Dim blackBrush As SolidBrush = Nothing
         Try
             Dim lBottomMostLine As Integer = 0
             Dim rect As Rectangle
             Dim fColor As Color = Color.White 'color
-            Dim PrintFont As New Font("Arial", 10.25, FontStyle.Regular)
-            Dim headerfont As New Font("Arial", 10.25, FontStyle.Regular)
+            PrintFont = New Font("Arial", 10.25, FontStyle.Regular)
+            headerfont = New Font("Arial", 10.25, FontStyle.Regular)
 
             Dim lCurrColumnX As Integer
             Dim lCurrColumnY As Integer
             Dim txtPostingDate As String = dtpPostingDate.Value.ToShortDateString
             rect = New Rectangle(10, 10, 730, 380)
 
-            Dim blackBrush As New SolidBrush(Color.Black)
+            blackBrush = New SolidBrush(Color.Black)
 
             Dim PrimaryContactName As String = ""
             If mCurUnitAccount.PrimaryContact Is Nothing Then
@@ -225,12 +228,14 @@ Partial Public Class frmAREntry
 
             If art.RefNumber <> "" Then
                 g.DrawString(art.RefNumber, PrintFont, blackBrush, lCurrColumnX, cy)
-                lCurrColumnX = lCurrColumnX + g.MeasureString(art.RefNumber, PrintFont).Width + 8
+                lCurrColumnX = lCurrColumnX +
+                               Math.Max(g.MeasureString(art.RefNumber, headerfont).Width,
+                                                 g.MeasureString("Ref#", headerfont).Width) + 8
             End If
 
             ' The description box spans from its column start to just left of the amount and is
             ' eight lines tall, so longer text wraps within eight lines.
-            Dim rF As New RectangleF(lCurrColumnX, cy, 2400 - g.MeasureString(Functions.FormatCurrency(art.Amount, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"), headerfont).Width - 2 - nLeftMargin - (g.MeasureString(sType, headerfont).Width + 8) - (g.MeasureString(art.PostingCode.PostingCode, headerfont).Width + 8) - 22, charHeight.Height * 8)
+            Dim rF As New RectangleF(lCurrColumnX, cy, 2400 - g.MeasureString(Functions.FormatCurrency(art.Amount, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"), headerfont).Width - 2 - lCurrColumnX - 22, charHeight.Height * 8)
 
             g.DrawString(art.Description, PrintFont, blackBrush, rF)
 
@@ -241,6 +246,10 @@ Partial Public Class frmAREntry
         Catch ex As Exception
             erMsg = ex.Message
             Return False
+        Finally
+            If PrintFont IsNot Nothing Then PrintFont.Dispose()
+            If headerfont IsNot Nothing Then headerfont.Dispose()
+            If blackBrush IsNot Nothing Then blackBrush.Dispose()
         End Try
         Return True
     End Function
@@ -453,8 +462,9 @@ Partial Public Class frmAREntry
                 rAuto.Enabled = bPayment
                 rManual.Enabled = bPayment
                 btnShowDetails.Enabled = bPayment
-                If Not (bPayment) And btnShowDetails.Text = "<< Hide Details" Then
-                    btnShowDetails.Text = "Show Details >>"
+                If Not (bPayment) And btnShowDetails.Text = " Hide Details" Then
+                    btnShowDetails.Text = " Show Details"
+                    btnShowDetails.ImageIndex = 5
                     lblApplicationOfPayment.Visible = False
                     dgMain.Visible = False
                     tallHeight = Me.Height
