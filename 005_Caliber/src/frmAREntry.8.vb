@@ -55,13 +55,14 @@ Partial Public Class frmAREntry
         Else
           ' A dialog result other than OK or Cancel leaves the box checked and mCurACHDefID
           ' unchanged.
-          Dim frm As New frmACHSelector(mACHDefinitions, mCurACHDefID)
+          Using frm As New frmACHSelector(mACHDefinitions, mCurACHDefID)
           Dim dlgResult As DialogResult = frm.ShowDialog()
           If dlgResult = Windows.Forms.DialogResult.Cancel Then
             chkACH.Checked = False
           ElseIf dlgResult = Windows.Forms.DialogResult.OK Then
             mCurACHDefID = frm.SelectedItem.ID
           End If
+          End Using
         End If
       End If
     Else
@@ -92,7 +93,7 @@ Partial Public Class frmAREntry
     Try
       ' Resetting to None keeps this modal form open after the button click.
       Me.DialogResult = DialogResult.None
-      Dim f As New SharedObjects.frmApplicationReversalOptions(mCurTrans.ClientID)
+      Using f As New SharedObjects.frmApplicationReversalOptions(mCurTrans.ClientID)
       If f.ShowDialog() = DialogResult.OK Then
         Dim iOption As AlmeVo.Enums.MassApplicationReversalOptions = f.OptionSelected
         Dim dReversalDate As Date
@@ -116,9 +117,9 @@ Partial Public Class frmAREntry
             Case AlmeVo.Enums.MassApplicationReversalOptions.ClosingDate
               Dim dCPost As Date = app.PostingDate
               ' Reversals may not land in a closed period: a 3/15 posting with books closed
-              ' through 3/31 is reversed on 4/1. A posting on the closing date itself is kept,
-              ' since the test is strict.
-              If dCPost < dLast Then
+              ' through 3/31 is reversed on 4/1. A posting on the closing date itself is also
+              ' moved, since the test compares whole days inclusively.
+              If dCPost.Date <= dLast.Date Then
                 dCPost = dLast.AddDays(1)
               End If
               sSql.Add("EXEC [ClearAppliedPaymentByAppliedPaymentID] " & xNullFunctions.iNull(app.AppliedPaymentID) & "," & xNullFunctions.dNull(dCPost) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID))
@@ -147,6 +148,7 @@ Partial Public Class frmAREntry
         Cursor.Current = Cursors.Default
         Application.DoEvents()
       End If
+      End Using
     Catch ex As Exception
       Cursor.Current = Cursors.Default
       Application.DoEvents()
