@@ -575,7 +575,7 @@ Partial Class frmAREntry
         '
         Me.btnUnapplyAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnUnapplyAll.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btnUnapplyAll.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnUnapplyAll.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnUnapplyAll.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnUnapplyAll.ImageAlign = System.Drawing.ContentAlignment.TopCenter
         Me.btnUnapplyAll.ImageKey = ""
