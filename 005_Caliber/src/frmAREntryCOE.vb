@@ -112,13 +112,15 @@ Public Class frmAREntryCOE
         Dim SQL As String = ""
 
         SQL = "EXEC LoadPostingCodes " & iNull(mClientID, 1, True)
-        DT.SelectFill(SQL, "PC", ds, eMsg)
-
         cboPostingCodes.Items.Clear()
-        For Each dr As DataRow In ds.Tables("PC").Rows
-            Dim p As New PostingCode(dr)
-            cboPostingCodes.Items.Add(p)
-        Next
+        If Not DT.SelectFill(SQL, "PC", ds, eMsg) Then
+            MsgBox(eMsg, MsgBoxStyle.Exclamation, gBrandName)
+        Else
+            For Each dr As DataRow In ds.Tables("PC").Rows
+                Dim p As New PostingCode(dr)
+                cboPostingCodes.Items.Add(p)
+            Next
+        End If
 
         SQL = "EXEC LoadCostCenters " & iNull(mClientID, 1, True)
         If Not DT.SelectFill(SQL, "CC", ds, eMsg) Then
@@ -166,6 +168,7 @@ Public Class frmAREntryCOE
 
             txtRefNumber.Text = .RefNumber
             txtDescription.Text = .Description
+            mCurACHDefID = .ACHDefinitionID
             chkACH.Checked = .ACH
 
             If .PostingCode.Type = PostingCodeTypes.Payment Then
@@ -318,12 +321,12 @@ Public Class frmAREntryCOE
             Dim bIsPayment As Boolean = CType(cboPostingCodes.SelectedItem, PostingCode).Type = PostingCodeTypes.Payment
             cboPaymentType.Enabled = bIsPayment
 
-            rAuto.Enabled = False
-            rManual.Enabled = False
-            btnShowDetails.Enabled = False
+            rAuto.Enabled = bIsPayment
+            rManual.Enabled = bIsPayment
+            btnShowDetails.Enabled = bIsPayment
 
-            If Not bIsPayment And btnShowDetails.Text = "<< Hide Details" Then
-                btnShowDetails.Text = "Show Details >>"
+            If Not bIsPayment And btnShowDetails.Text = " Hide Details" Then
+                btnShowDetails.Text = " Show Details"
                 lblApplicationOfPayment.Visible = False
                 dgMain.Visible = False
                 Me.Height = 190
@@ -517,6 +520,7 @@ Public Class frmAREntryCOE
                     ElseIf dr = Windows.Forms.DialogResult.OK Then
                         mCurACHDefID = frm.SelectedItem.ID
                     End If
+                    frm.Dispose()
                 End If
             End If
         Else
