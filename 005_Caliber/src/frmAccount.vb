@@ -372,7 +372,11 @@ Public Class frmAccount
         oACTItem.Value = 0
         cboAccountTypes.Items.Add(oACTItem)
         sSQL = "EXEC LoadAccountTypes"
-        DT.SelectFill(sSQL, "AT", dsAccountTypes, sError)
+        If DT.SelectFill(sSQL, "AT", dsAccountTypes, sError) = False Then
+            MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+            cboAccountTypes.SelectedIndex = 0
+            Exit Sub
+        End If
         For Each dRow As DataRow In dsAccountTypes.Tables("AT").Rows
             Dim oAT As New AccountType(dRow)
             oACTItem = New Common_Objects.ListItem
@@ -559,7 +563,7 @@ Public Class frmAccount
     ''' </summary>
     Private Function IsValidated() As Boolean
         Dim iCift As Integer, iBift As Integer, sErr As String = "", i As Integer = 0
-        If txtAccountName.Text = "" Then
+        If txtAccountName.Text.Trim() = "" Then
             MsgBox("You must first enter an Account Name.  Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
             txtAccountName.Focus()
             Return False
@@ -584,7 +588,10 @@ Public Class frmAccount
 
             ' Reset before the call; only a positive count blocks the save.
             i = 0
-            DT.ExecuteSPScalarInteger("[CheckForGLDuplications]", aps, i)
+            If DT.ExecuteSPScalarInteger("[CheckForGLDuplications]", aps, i) = False Then
+                MsgBox("The Account Number could not be checked for duplicates.  Please try again.", MsgBoxStyle.Exclamation, gBrandName)
+                Return False
+            End If
             If i > 0 Then
                 MsgBox("The specified Account Number already exists, duplicate account numbers are not acceptable.", MsgBoxStyle.Information, gBrandName)
                 Return False
@@ -663,7 +670,10 @@ Public Class frmAccount
                             "APGLAccountID = " & iNull(mCurAccount.AccountID) & ""
 
                     iCift = 0
-                    DT.SelectScalarInteger(sSQL, iCift)
+                    If DT.SelectScalarInteger(sSQL, iCift, sErr) = False Then
+                        MsgBox(sErr, MsgBoxStyle.Exclamation, gBrandName)
+                        Return False
+                    End If
 
                     ' The posting-code message takes precedence over the default AP account
                     ' message. Either way Active is re-checked before returning.
@@ -786,7 +796,7 @@ Public Class frmAccount
         Else : lblAccountID.Text = ""
         End If
 
-        Me.btnChangeStartingCheckNumber.Enabled = True
+        Me.btnChangeStartingCheckNumber.Enabled = Not bReadOnly
 
 
         ' Users with this role never see the reserve options.
@@ -831,6 +841,7 @@ Public Class frmAccount
             grpCheckOptions.Visible = (mCurBank IsNot Nothing) And (mCurClientID > 0)
             DisplayBankInfo()
         End If
+        bForm.Dispose()
 
     End Sub
 
@@ -894,6 +905,7 @@ Public Class frmAccount
                     Else : cboCategories.SelectedIndex = 0
                     End If
                 End If
+                bForm.Dispose()
             End If
 
             AC = Nothing
@@ -936,7 +948,10 @@ Public Class frmAccount
                 sErr = ""
 
                 sSQL = "EXEC DeleteAccountCategory " & iNull(CType(cboCategories.SelectedItem, AccountCategory).AcctCategoryID) & ", " & iNull(gUsr.RefID)
-                DT.ExecuteSQL(sSQL, sErr)
+                If DT.ExecuteSQL(sSQL, sErr) = False Then
+                    MsgBox(sErr, MsgBoxStyle.Exclamation, gBrandName)
+                    Exit Sub
+                End If
                 cboCategories.Items.Remove(cboCategories.SelectedItem)
             End If
         End If
