@@ -193,7 +193,8 @@ Public Class frmAccountCategories
                       "This change will affect all clients using this category throughout" + vbCrLf +
                       "the system." + vbCrLf +
                       "Do you wish to continue?"
-                        Exit Sub
+                    Else
+                        strMsg = "Are you sure you wish to delete the category '" & ac.CategoryName & "'?"
                     End If
                 Else
                     strMsg = "Are you sure you wish to delete the category '" & ac.CategoryName & "'?"
