@@ -404,9 +404,12 @@ Public Class frmAccountDocuments
                     If bSuccess = True Then
                         ' FileMode.Create overwrites any existing file at this path.
                         Dim ub As New System.IO.FileStream(strDoc, IO.FileMode.Create)
-                        ub.Write(file, 0, file.Length)
-                        ub.Close()
-                        ub.Dispose()
+                        Try
+                            ub.Write(file, 0, file.Length)
+                        Finally
+                            ub.Close()
+                            ub.Dispose()
+                        End Try
                         ' UseShellExecute opens the file with whatever program is associated with
                         ' its extension.
                         Process.Start(New ProcessStartInfo(strDoc) With {.UseShellExecute = True})
@@ -613,7 +616,7 @@ Public Class frmAccountDocuments
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "Dashboard Toolboxes.Documents", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
-            ' Any failure inside this block is swallowed, so the cursor reset after it still runs.
+            ' Any failure inside this block is reported and caught, so the cursor reset after it still runs.
             Try
                 Me.Cursor = Cursors.WaitCursor
                 ' Lets the wait cursor paint before the download blocks the UI thread.
@@ -678,7 +681,7 @@ Public Class frmAccountDocuments
                             Dim iCtr As Integer = 1
                             ' Tries names until one opens, catching only IOException. Example:
                             ' Doc_42_tmp.pdf, then Doc_42(1)_tmp.pdf, then Doc_42(2)_tmp.pdf. Any
-                            ' other exception ends the copy through the empty catch.
+                            ' other exception ends the copy through the outer catch, which reports it.
                             While ub Is Nothing
                                 Try
                                     ub = New System.IO.FileStream(strDocTmp, IO.FileMode.Create)
@@ -711,7 +714,8 @@ Public Class frmAccountDocuments
                     End If
                 End If
             Catch ex As Exception
-
+                Me.Cursor = Cursors.Default
+                MsgBox("An error occurred while accessing this document.  The error was:  " & ex.Message, MsgBoxStyle.Exclamation, "Document Error")
             End Try
 
             Me.Cursor = Cursors.Default
