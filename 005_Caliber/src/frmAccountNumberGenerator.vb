@@ -7,6 +7,7 @@ Imports SharedObjects
 
 Public Class frmAccountNumberGenerator
     Dim bChecked As Boolean = True
+    Private fntStrikeout As Drawing.Font
     Public Sub New(ByRef arClients As ArrayList, bSelectCurrentClientOnly As Boolean)
         InitializeComponent()
         Icon = SharedObjects.Globals.Favicon
@@ -170,8 +171,14 @@ Public Class frmAccountNumberGenerator
         If e.RowHandle >= 0 Then
             Dim drClient = DirectCast(gvMain.GetRow(e.RowHandle), Common_Objects.Client)
             If drClient.AccountNumbersRun Then
-                e.Appearance.Font = New Drawing.Font(e.Appearance.Font, Drawing.FontStyle.Strikeout)
+                If fntStrikeout Is Nothing Then fntStrikeout = New Drawing.Font(e.Appearance.Font, Drawing.FontStyle.Strikeout)
+                e.Appearance.Font = fntStrikeout
             End If
         End If
+    End Sub
+
+    Private Sub frmAccountNumberGenerator_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If fntStrikeout IsNot Nothing Then fntStrikeout.Dispose()
+        fntStrikeout = Nothing
     End Sub
 End Class
