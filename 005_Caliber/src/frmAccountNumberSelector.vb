@@ -45,7 +45,7 @@ Public Class frmAccountNumberSelector
             Next
             If Me.cmbAccountNumbers.Items.Count > 0 Then Me.cmbAccountNumbers.SelectedIndex = 0
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
 
     End Sub
