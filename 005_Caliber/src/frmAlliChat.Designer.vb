@@ -3,6 +3,9 @@ Partial Class frmAlliChat
     Inherits System.Windows.Forms.Form
 
     Private components As System.ComponentModel.IContainer
+    Private alliIconHandle As IntPtr
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -12,6 +15,10 @@ Partial Class frmAlliChat
             End If
         Finally
             MyBase.Dispose(disposing)
+            If alliIconHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then
+                DestroyIcon(alliIconHandle)
+                alliIconHandle = IntPtr.Zero
+            End If
         End Try
     End Sub
 
@@ -21,7 +28,8 @@ Partial Class frmAlliChat
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(600, 850)
         Me.Text = "Chat with ALLi"
-        Me.Icon = System.Drawing.Icon.FromHandle(My.Resources.alli_icon.GetHicon())
+        alliIconHandle = My.Resources.alli_icon.GetHicon()
+        Me.Icon = System.Drawing.Icon.FromHandle(alliIconHandle)
 
         Me.wvMain = New Microsoft.Web.WebView2.WinForms.WebView2()
         CType(Me.wvMain, System.ComponentModel.ISupportInitialize).BeginInit()
