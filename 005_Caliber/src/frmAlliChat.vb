@@ -143,6 +143,32 @@ Public Class frmAlliChat
         Return sb.ToString()
     End Function
 
+    ''' <summary>
+    ''' Escapes a string value for use inside a double-quoted JSON string.
+    ''' </summary>
+    Private Shared Function EscapeForJson(ByVal value As String) As String
+        If value Is Nothing Then Return String.Empty
+
+        Dim sb As New StringBuilder(value.Length)
+
+        For Each c As Char In value
+            Select Case c
+                Case """"c
+                    sb.Append("\""")
+                Case "\"c
+                    sb.Append("\\")
+                Case Else
+                    If AscW(c) < &H20 Then
+                        sb.Append("\u").Append(AscW(c).ToString("x4"))
+                    Else
+                        sb.Append(c)
+                    End If
+            End Select
+        Next
+
+        Return sb.ToString()
+    End Function
+
     Private Sub CoreWebView2_WebMessageReceived(sender As Object, e As CoreWebView2WebMessageReceivedEventArgs)
         ' Keep handlers wired but ignore outbound-only messaging until the bi-directional flow returns.
         If Not _isInitialized Then Return
@@ -233,7 +259,7 @@ Public Class frmAlliChat
             ' Send error message to web app so user sees it
             Dim errorMessageJson As String =
                 "{""topic"": ""homie-caliber-communication"", ""type"": ""SCREENSHOT_ERROR"", ""payload"": {""message"": """ &
-                EscapeForJavaScript(ex.Message) & """}}"
+                EscapeForJson(ex.Message) & """}}"
 
             wvMain.CoreWebView2.PostWebMessageAsJson(errorMessageJson)
         End Try
