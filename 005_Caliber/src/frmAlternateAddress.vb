@@ -84,8 +84,9 @@ Public Class frmAlternateAddress
                     cboEndDay.SelectedIndex = -1
                 End If
             End If
-            ' The range counts as in use when either month is selected.
-            chkUseMonthDayRange.Checked = cboStartMonth.SelectedIndex >= 0 Or cboEndMonth.SelectedIndex >= 0
+            ' The range counts as in use when either month is selected, unless both ends hold the
+            ' "0|0" that Save stores for no range.
+            chkUseMonthDayRange.Checked = (cboStartMonth.SelectedIndex >= 0 Or cboEndMonth.SelectedIndex >= 0) And Not (.MonthDayStart = "0|0" And .MonthDayEnd = "0|0")
         End With
         ' Cleared only after all fields are filled, so loading neither enables Save nor raises the
         ' default prompt.
