@@ -189,7 +189,10 @@ Public Class frmAppliedPaymentsBatchViewer
             Dim qryStr As String = ""
 
             qryStr = "EXEC LoadUnitAccount " & xNullFunctions.iNull(xNullFunctions.iNull(dr("UnitAccountID"), 1), 0)
-            DT.SelectFill(qryStr, "UA", ds, erMsg)
+            If Not DT.SelectFill(qryStr, "UA", ds, erMsg) Then
+                MsgBox("Error loading account: " & erMsg, MsgBoxStyle.Exclamation, gBrandName)
+                Exit Sub
+            End If
 
             ' Only the first returned account row is used.
             For Each drRow As DataRow In ds.Tables("UA").Rows
@@ -213,9 +216,11 @@ Public Class frmAppliedPaymentsBatchViewer
                     fTA.LoadForm(ua, art, True)
                     fTA.Hide()
                     fTA.ShowDialog()
+                    fTA.Dispose()
                     ' The grid is rebuilt from the database after the dialog, so changes made
                     ' there show here.
                     ReloadData()
+                    RecomputeTotals()
                 End If
             End If
         End If
@@ -226,7 +231,11 @@ Public Class frmAppliedPaymentsBatchViewer
             If MsgBox("Are you sure you want to " & ActionWord & " this applied payment entry?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Confirm Action") = MsgBoxResult.Yes Then
 
                 Dim dgr As DataGridViewRow = dgMain.SelectedRows(0)
-                ReverseItem(dgr, Today(), "")
+                If ReverseItem(dgr, Today(), "") Then
+                    dgr.DefaultCellStyle.BackColor = Color.FromArgb(251, 248, 139)
+                    dgMain.SetCustomColor(dgr, Color.FromArgb(251, 248, 139))
+                    dgMain.SetCellReadonly(dgr, True)
+                End If
                 RecomputeTotals()
             End If
         End If
@@ -238,11 +247,12 @@ Public Class frmAppliedPaymentsBatchViewer
 
                 For Each dgr As DataGridViewRow In dgMain.AllRows
                     If xNullFunctions.bNull(dgMain.GetCellValue(dgr, colCheck.Index), 0) Then
-                        ReverseItem(dgr, Date.Today, "")
-                        ' The yellow color moves this row out of the net total, and the read-only
-                        ' flag makes Check All skip it.
-                        dgMain.SetCustomColor(dgr, Color.FromArgb(251, 248, 139))
-                        dgMain.SetCellReadonly(dgr, True)
+                        If ReverseItem(dgr, Date.Today, "") Then
+                            ' The yellow color moves this row out of the net total, and the read-only
+                            ' flag makes Check All skip it.
+                            dgMain.SetCustomColor(dgr, Color.FromArgb(251, 248, 139))
+                            dgMain.SetCellReadonly(dgr, True)
+                        End If
                         ' Unchecking raises CellValueChanged, which disables the Reverse Checked
                         ' button once no checked rows remain.
                         dgMain.SetCellValue(dgr, colCheck.Index, False)
@@ -288,6 +298,10 @@ Public Class frmAppliedPaymentsBatchViewer
         Dim res As String = ""
         Dim erMsg As String = ""
         res = BuildSupportingTextFromDG(erMsg)
+        If erMsg <> "" Then
+            MsgBox("Error building report: " & erMsg, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
+        End If
 
         ' One viewer is reused across clicks. The Disposed handler clears mSRV so that a closed
         ' viewer is created again.
