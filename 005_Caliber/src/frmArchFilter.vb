@@ -95,7 +95,7 @@ Public Class frmArchFilter
             cboArchitecturalProcess.SelectedItem = gSelRow
             For i As Integer = 0 To clbStages.Items.Count - 1
                 With CType(clbStages.Items(i), Common_Objects.ListItem)
-                    If S.ArchStages.Contains(.Value) Then clbStages.SetItemChecked(i, True)
+                    clbStages.SetItemChecked(i, S.ArchStages.Contains(.Value))
                 End With
             Next
         End If
