@@ -64,6 +64,9 @@ Partial Public Class frmArchitectural
                 ' This runs even when the dialog is cancelled, so the grid is always reloaded.
                 LoadSteps()
             Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex)
+                MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                LoadSteps()
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex)
@@ -89,8 +92,9 @@ Partial Public Class frmArchitectural
                     stp = (CType(gvSteps.DataSource(gvSteps.GetDataSourceRowIndex(gvSteps.FocusedRowHandle)), GridFriendlyArcStep)).ArcStep
                     stp.IsDeleted = True
                     ' The step moves from Steps to DeletedSteps and is flagged deleted before the
-                    ' save. If the save fails, the step stays out of Steps and the grid is not
+                    ' save. If the save fails, the step is put back in Steps and the grid is
                     ' rebound.
+                    Dim idx As Integer = mCurStage.Steps.IndexOf(stp)
                     mCurStage.Steps.Remove(stp)
                     mCurStage.DeletedSteps.Add(stp)
                     ' Clearing GFSteps drops the cached grid rows, which still hold the removed
@@ -99,6 +103,10 @@ Partial Public Class frmArchitectural
                     stp.ArcItemID = mArcItem.ID    'just in case the deleted item is not saved.
                     Dim errmsg As String = ""
                     If Not stp.Save(curClient.ClientID, errmsg) Then
+                        stp.IsDeleted = False
+                        mCurStage.DeletedSteps.Remove(stp)
+                        If idx >= 0 Then mCurStage.Steps.Insert(idx, stp)
+                        SetStepDataSource()
                         MsgBox(errmsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                         Exit Sub
                     End If
