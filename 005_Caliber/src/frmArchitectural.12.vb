@@ -46,6 +46,8 @@ Partial Public Class frmArchitectural
 						Shell("explorer.exe """ + path + """", AppWinStyle.NormalFocus, False, -1)
 					End If
 				End If
+			Else
+				MsgBox(lErrorMessage, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
 			End If
 			Exit Sub
 		Catch ex As Exception
