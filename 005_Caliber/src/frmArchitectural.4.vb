@@ -155,7 +155,7 @@ Partial Public Class frmArchitectural
                 Me.bActionsLoaded = True
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             Finally
                 Me.bLoadingActions = False
             End Try
@@ -241,7 +241,9 @@ Partial Public Class frmArchitectural
                 ' Only new actions (ID zero or less) and AddNote actions are written. Existing
                 ' actions of other types are left as they are.
                 If act.ArchitecturalActionID <= 0 Or act.ActionType = Enums.ArchitecturalActions.AddNote Then
-                    act.Save(strMessage)
+                    If Not act.Save(strMessage) Then
+                        MsgBox(strMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    End If
                 End If
             Next
 
