@@ -132,11 +132,12 @@ Partial Public Class frmArchitectural
                         End If
                     Next
                 Catch ex As Exception
-
+                    MsgBox(ex.Message, vbExclamation + vbOKOnly, gBrandName)
+                    Exit Sub
                 End Try
 
-                ' Any error while loading stages is caught above, so the process button is
-                ' still set.
+                ' Any error while loading stages is reported above, and the process button is
+                ' then left as it was.
                 SetProcessButton()
 
 
@@ -426,8 +427,9 @@ Partial Public Class frmArchitectural
                     ' Only the first selected row is opened. Its Tag holds the Note set in
                     ' LoadNotes.
                     Dim lN As Note = dgNotes.SelectedRows(0).Tag
-                    Dim fN As New Notes.frmNote(lN, False, NoteTypes.ArchitecturalRequest, IsRentalClient)
-                    fN.ShowDialog()
+                    Using fN As New Notes.frmNote(lN, False, NoteTypes.ArchitecturalRequest, IsRentalClient)
+                        fN.ShowDialog()
+                    End Using
                 End If
 
             Catch ex As Exception
