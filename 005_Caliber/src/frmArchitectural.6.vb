@@ -433,7 +433,7 @@ Partial Public Class frmArchitectural
 
             ReportGenUtility.Functions.ShowReportViewer(r)
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 
