@@ -32,12 +32,12 @@ Public Class frmArchitecturalFeeType
     End Property
 
     Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
-        mFeeType.FeeTypeName = txtFeeName.Text.Trim
         ' A whitespace-only name counts as empty, and the dialog stays open.
         If txtFeeName.Text.Trim = "" Then
             MsgBox("You must enter a name for this Architectural Fee Type.", MsgBoxStyle.Information, gBrandName)
             Exit Sub
         End If
+        mFeeType.FeeTypeName = txtFeeName.Text.Trim
         Dim e2 As String = ""
         If Not mFeeType.Save(e2) Then
             e2 = "Architectural Fee Type failed for the following reason:" & vbCrLf & e2
