@@ -32,14 +32,16 @@ Public Class frmArchitecturalType
     End Property
 
     Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
-        mArcType.ArcTypeName = txtTypeName.Text.Trim
         ' Spaces alone count as no name, and the dialog remains open.
         If txtTypeName.Text.Trim = "" Then
             MsgBox("You must enter a name for this Architectural Type.", MsgBoxStyle.Information, gBrandName)
             Exit Sub
         End If
         Dim e2 As String = ""
+        Dim oldName As String = mArcType.ArcTypeName
+        mArcType.ArcTypeName = txtTypeName.Text.Trim
         If Not mArcType.Save(e2) Then
+            mArcType.ArcTypeName = oldName
             e2 = "Architectural Type failed for the following reason:" & vbCrLf & e2
             MsgBox(e2, MsgBoxStyle.Exclamation, gBrandName)
         Else
