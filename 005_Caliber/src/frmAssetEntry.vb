@@ -270,6 +270,9 @@ Public Class frmAssetEntry
                             allocationtype.Location = New Point(CInt(((pnlInput.Width - rightmargin) - ctl.Location.X) / 3 + 4), curlocY)
                             allocationtype.TabIndex = ControlTabIndex
                             ControlTabIndex += 1
+                            If mReadOnly Then
+                                allocationtype.Enabled = False
+                            End If
                         Case AlmeVo.Enums.AssetFieldTypes.MaterialQuantity
                             ctl = New ControlsLib.IntegerTextBox
                         Case AlmeVo.Enums.AssetFieldTypes.Description
@@ -333,9 +336,11 @@ Public Class frmAssetEntry
             dsGLAccounts = New DataSet
             params.Add(AlmeVo.BuildParam.BuildParam(OleDbType.Integer, mClientID, "@ClientID", ParameterDirection.Input, 0))
             If Not Globals.DT.ExecuteSPFill("LoadChartOfAccountsShort", params.ToArray(GetType(OleDbParameter)), "Accounts", dsGLAccounts, erMsg) Then
+                dsGLAccounts = Nothing
                 Return False
             End If
         Catch ex As Exception
+            dsGLAccounts = Nothing
             erMsg = ex.Message
             Return False
         End Try
@@ -352,9 +357,11 @@ Public Class frmAssetEntry
             dsClientUnits = New DataSet
             params.Add(AlmeVo.BuildParam.BuildParam(OleDbType.Integer, mClientID, "@ClientID", ParameterDirection.Input, 0))
             If Not Globals.DT.ExecuteSPFill("[LoadDisplayUnits]", params.ToArray(GetType(OleDbParameter)), "Units", dsClientUnits, erMsg) Then
+                dsClientUnits = Nothing
                 Return False
             End If
         Catch ex As Exception
+            dsClientUnits = Nothing
             erMsg = ex.Message
             Return False
         End Try
@@ -396,7 +403,7 @@ Public Class frmAssetEntry
     ''' and saved. Any failure message comes back through erMsg.
     ''' </summary>
     Private Function Save(ByRef erMsg As String) As Boolean
-        If cboAssetType.SelectedItem Is Nothing Then
+        If cboAssetType.SelectedItem Is Nothing OrElse CType(cboAssetType.SelectedItem, PrimaryAssetType).ID = -1 Then
             MsgBox("You must select a type for this item, before saving.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, AlmeVo.Globals.gBrandName)
             cboAssetType.Focus()
             Return False
