@@ -15,6 +15,7 @@ Public Class frmAssignedUsers
     Private streamToPrint As StreamReader
     Private mLocked As Boolean = False
     Private mDivision As Division
+    Private mHeaderPending As Boolean = True
 
     Public Overrides Sub LoadInitial()
 
@@ -99,6 +100,7 @@ Public Class frmAssignedUsers
             streamToPrint = New StreamReader(ps)
             If streamToPrint.BaseStream.Length > 0 Then
                 If PrintDialog1.ShowDialog = DialogResult.OK Then
+                    mHeaderPending = True
                     pd.Print()
                 End If
             End If
@@ -121,7 +123,7 @@ Public Class frmAssignedUsers
         Dim printMargins As Decimal = New Decimal(ev.MarginBounds.Left)
         Dim topMargins As Decimal = New Decimal(ev.MarginBounds.Top)
         Dim line As String = Nothing
-        Dim bFirstLine As Boolean = True
+        Dim bFirstLine As Boolean = mHeaderPending
         ' The phone and email columns are fixed offsets from the left margin in hundredths of an
         ' inch. With a left margin of 100, phone starts at 250 and email at 350.
         Dim iPhone As Integer = Convert.ToInt32(printMargins + 150)
@@ -137,9 +139,12 @@ Public Class frmAssignedUsers
             ypos = New Decimal(topMargins + (linecount * printFont.GetHeight(ev.Graphics)))
             If bFirstLine Then
                 bFirstLine = False
-                ev.Graphics.DrawString(arLineItem(0), New Font(printFont, FontStyle.Underline), Brushes.Black, Convert.ToSingle(printMargins), Convert.ToSingle(ypos), New StringFormat())
-                ev.Graphics.DrawString(arLineItem(1), New Font(printFont, FontStyle.Underline), Brushes.Black, iPhone, Convert.ToSingle(ypos), New StringFormat())
-                ev.Graphics.DrawString(arLineItem(2), New Font(printFont, FontStyle.Underline), Brushes.Black, iEmail, Convert.ToSingle(ypos), New StringFormat())
+                mHeaderPending = False
+                Using headerFont As New Font(printFont, FontStyle.Underline)
+                    ev.Graphics.DrawString(arLineItem(0), headerFont, Brushes.Black, Convert.ToSingle(printMargins), Convert.ToSingle(ypos), New StringFormat())
+                    ev.Graphics.DrawString(arLineItem(1), headerFont, Brushes.Black, iPhone, Convert.ToSingle(ypos), New StringFormat())
+                    ev.Graphics.DrawString(arLineItem(2), headerFont, Brushes.Black, iEmail, Convert.ToSingle(ypos), New StringFormat())
+                End Using
             Else
                 ev.Graphics.DrawString(arLineItem(0), printFont, Brushes.Black, Convert.ToSingle(printMargins), Convert.ToSingle(ypos), New StringFormat())
                 ev.Graphics.DrawString(arLineItem(1), printFont, Brushes.Black, iPhone, Convert.ToSingle(ypos), New StringFormat())
@@ -148,9 +153,9 @@ Public Class frmAssignedUsers
             linecount += 1
 
         End While
-        ' A non-null line means the loop stopped because the page was full, not because the data
-        ' ran out, so another page is requested.
-        If Not line Is Nothing Then
+        ' A non-null line means the loop stopped because the page was full; another page is
+        ' requested only if the reader still has data left.
+        If Not line Is Nothing AndAlso streamToPrint.Peek() >= 0 Then
             ev.HasMorePages = True
         Else
             ev.HasMorePages = False
