@@ -12,7 +12,7 @@ Public Class frmAttributeDataSetup
     Private SelectedObjectType As AlmeVo.Enums.ObjectTypes = AlmeVo.Enums.ObjectTypes.Loan
     Private newNodeCount As Integer = 0
 	''' <summary>
-	''' Set when a blank cell value is entered. Once True, CellValueChanged stops saving.
+	''' Set when a blank cell value is entered, so that change is not saved.
 	''' </summary>
 	Private bCancelThisChange As Boolean = False
     Private prevValue As String = ""
@@ -116,6 +116,10 @@ Public Class frmAttributeDataSetup
             ac.ObjectType = SelectedObjectType
 			ac.ParentID = pID
 			ac.Save(err)
+			If err <> "" Then
+				MsgBox(err, MsgBoxStyle.Exclamation, "Save Error")
+				Exit Sub
+			End If
 
             For Each n2 As DevExpress.XtraTreeList.Nodes.TreeListNode In n.Nodes
                 SaveCategory(n2, ac.CategoryID)
@@ -127,13 +131,17 @@ Public Class frmAttributeDataSetup
             ac.ObjectType = SelectedObjectType
             ac.ParentID = pID
             ac.Save(err)
+            If err <> "" Then
+                MsgBox(err, MsgBoxStyle.Exclamation, "Save Error")
+                Exit Sub
+            End If
 
             For Each n2 As DevExpress.XtraTreeList.Nodes.TreeListNode In n.Nodes
                 SaveCategory(n2, ac.CategoryID)
             Next
         End If
-        ' Runs at the end of every call, including recursive ones, so the counter is 0 again after
-        ' any Save.
+        ' Runs at the end of every call whose save succeeds, including recursive ones, so the counter
+        ' is 0 again after any Save that succeeds.
         newNodeCount = 0
 
 	End Sub
@@ -151,7 +159,7 @@ Public Class frmAttributeDataSetup
 
         oneName = InputBox("Please enter the name of the new category:", "New Category")
         If Not oneName.Trim = "" Then
-            Dim n2 As DevExpress.XtraTreeList.Nodes.TreeListNode = tvMain.AppendNode(oneName, 0)
+            Dim n2 As DevExpress.XtraTreeList.Nodes.TreeListNode = tvMain.AppendNode(oneName, n.Id)
             n2.SetValue(0, oneName)
             ' The Tag is an Integer rather than a DataRow, so SaveCategory takes the new-category
             ' branch.
@@ -159,9 +167,10 @@ Public Class frmAttributeDataSetup
             newNodeCount += 1
 
             tvMain.SelectedNode = n2
-            ' The new category is stored at once. Its Tag stays an Integer because the tree is not
-            ' rebuilt.
+            ' The new category is stored at once, and the tree is then rebuilt so its node carries
+            ' a DataRow Tag.
             Save()
+            LoadAttributeData()
         End If
 	End Sub
 
@@ -199,8 +208,8 @@ Public Class frmAttributeDataSetup
             If MsgBox("Are you sure you want to delete this category" & IIf(tvMain.SelectedNode.Nodes.Count > 0, " and all of its subcategories", "") & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Confirm Delete") = MsgBoxResult.Yes Then
 				Dim n As DevExpress.XtraTreeList.Nodes.TreeListNode = tvMain.SelectedNode
 
-				' Removed from the tree first so the Save that follows does not write it back.
-				tvMain.Nodes.Remove(n)
+				' A node not yet stored is removed from the tree first so the Save that follows does not write it back.
+				If Not TypeOf n.Tag Is DataRow Then n.ParentNode.Nodes.Remove(n)
 				DeleteCategory(n)
                 Save()
 			End If
@@ -216,8 +225,8 @@ Public Class frmAttributeDataSetup
 			Dim ac As New Common_Objects.AttributeCategory(CType(n.Tag, DataRow))
 			ac.Delete(err)
 
-            For Each n2 As DevExpress.XtraTreeList.Nodes.TreeListNode In n.Nodes
-                DeleteCategory(n2)
+            For i As Integer = n.Nodes.Count - 1 To 0 Step -1
+                DeleteCategory(n.Nodes(i))
             Next
 
 			n.ParentNode.Nodes.Remove(n)
@@ -363,6 +372,7 @@ Public Class frmAttributeDataSetup
 
     Private Sub gvMain_CellValueChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs) Handles gvMain.CellValueChanged
         ' Runs for any changed cell, including DataType, and saves the whole row each time.
+        bCancelThisChange = False
         If Not e.Value Is Nothing And Not bCancelThisChange Then
 
             If e.Value.ToString.Trim = "" Then
@@ -523,6 +533,9 @@ Public Class frmAttributeDataSetup
             Dim err As String = ""
 
             attr.Save(err)
+            If err <> "" Then
+                MsgBox(err, MsgBoxStyle.Exclamation, "Save Error")
+            End If
             ' Reloads from the database and rebinds the grid, then reselects the node so the tree
             ' selection stays on the same category.
             UpdateAttributeData()
