@@ -31,7 +31,7 @@ Public Class frmAutoRecItems
     ''' </summary>
     Private riSelected As RecItem = Nothing
     ''' <summary>
-    ''' True from a left mouse-down until a mouse-up. Drag tracking and the drag line depend on it.
+    ''' True from a left mouse-down on an item until a mouse-up. Drag tracking and the drag line depend on it.
     ''' </summary>
     Private mbMouseDown As Boolean = False
 
@@ -150,6 +150,7 @@ l1:
                         pnlMatchRightInner.Invalidate(pnlMatchRightInner.ClientRectangle)
                         pnlMatchLeftInner.Refresh()
                         pnlMatchRightInner.Refresh()
+                        pnlMatchedCenter.Invalidate(pnlMatchedCenter.ClientRectangle)
                         ' Leave at once. mARMatchedAutoRecItems, which the outer For Each is going
                         ' through, was just changed, so the loop cannot go on. This exit also
                         ' skips setting mbMouseDown.
@@ -161,8 +162,7 @@ l1:
                             For Each glid1 As Integer In riRight.GLIDS
                                 ' Right rows sharing the item's GLID are highlighted and the
                                 ' others are cleared. The GoTo skips the rest of a row already
-                                ' highlighted for this GLID, and the scan ends once one highlight
-                                ' has been cleared and one set.
+                                ' highlighted for this GLID.
                                 If riRight.Highlight And Not glid1 = ri.GLID Then
                                     riRight.Highlight = False
                                     pnlMatchRightInner.Invalidate(riRight.Rec)
@@ -176,7 +176,6 @@ l1:
                                 End If
                             Next
 l10:
-                            If changedOne And changedTwo Then Exit For
                         Next
                     End If
 
@@ -195,6 +194,7 @@ l10:
                                 pnlUnmatchedRightInner.Invalidate(riRight.Rec)
                                 ch = True
                             End If
+                            If ri.PotentialGLIDs.Contains(glid) Then Exit For
                         Next
                     Next
                     If ch Then
@@ -204,7 +204,7 @@ l10:
             End If
         Next
         sender.Update()
-        mbMouseDown = True
+        mbMouseDown = Not riSelected Is Nothing
         If Not riSelected Is Nothing And rit = RecItem.MatchTypes.Unmatched Then
             ' Start of the drag line, in pnlBack coordinates: the right edge of the left list at
             ' the middle of the selected row. AutoScrollPosition.Y is zero or negative, so
@@ -245,6 +245,7 @@ l10:
                                 ' moves on to the next left item, so every linked item gets a
                                 ' click and the last one stays selected.
                                 pnlMatchLeftInner_MouseDown(pnlMatchLeftInner, New MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, ri.Rec.X + 4, ri.Rec.Y + 4, 0))
+                                mbMouseDown = False
                                 Application.DoEvents()
                                 b = True
                                 GoTo ll1
@@ -302,7 +303,9 @@ ll1:
         ' The panel is at least 38 high even when empty, so a panel this short may not be covered
         ' by its rows, and the background is filled first.
         If sender.Height < 40 Then
-            e.Graphics.FillRectangle(New SolidBrush(sender.BackColor), sender.ClientRectangle)
+            Using backBrush As New SolidBrush(sender.BackColor)
+                e.Graphics.FillRectangle(backBrush, sender.ClientRectangle)
+            End Using
         End If
         Dim width As Integer = 0
         Dim height As Integer = 0
@@ -394,7 +397,9 @@ ll1:
     Private Sub PaintOnePageRight(ByVal sender As Panel, ByVal e As PaintEventArgs, ByVal mType As RecItem.MatchTypes)
 
         If sender.Height < 40 Then
-            e.Graphics.FillRectangle(New SolidBrush(sender.BackColor), sender.ClientRectangle)
+            Using backBrush As New SolidBrush(sender.BackColor)
+                e.Graphics.FillRectangle(backBrush, sender.ClientRectangle)
+            End Using
         End If
         Dim width As Integer = 0
         Dim height As Integer = 0
@@ -554,7 +559,7 @@ ll1:
 
                 For Each ri As ReconciliationItem In mARUnmatchedRecItems
                     Dim selected As Boolean = ri.Selected
-                    r1 = New Rectangle(pnlUnmatchedRightOuter.Location.X, pnlUnmatchedRightOuter.Location.Y + ri.Rec.Top - pnlUnmatchedLeftInner.AutoScrollPosition.Y - panelY, ri.Rec.Width, ri.Rec.Height)
+                    r1 = New Rectangle(pnlUnmatchedRightOuter.Location.X, pnlUnmatchedRightOuter.Location.Y + ri.Rec.Top + pnlUnmatchedRightOuter.AutoScrollPosition.Y - panelY, ri.Rec.Width, ri.Rec.Height)
                     If r1.Contains(e.X, e.Y) Then
                         ' The line end snaps to the left edge of the right list at the middle of
                         ' the hovered row.
@@ -651,13 +656,13 @@ ll1:
                 Dim p2 As Point = Point.Empty
                 ' This is the middle of the row at the left edge, corrected for the left list's
                 ' scroll offset.
-                p1 = New Point(0, pnlMatchLeftInner.Location.Y + ri.Rec.Top - pnlMatchedLeftOuter.AutoScrollPosition.Y + ri.Rec.Height / 2)
+                p1 = New Point(0, pnlMatchLeftInner.Location.Y + ri.Rec.Top + ri.Rec.Height / 2)
                 For Each rir As ReconciliationItem In mARMatchedRecItems
                     ' A left item is joined to the right row whose first GLID equals its own, and
                     ' the row's other GLIDs are not compared. With no such row, p2 stays
                     ' Point.Empty and the line ends at the panel's top-left corner.
                     If ri.GLID = rir.GLIDS(0) Then
-                        p2 = New Point(pnlMatchedCenter.Width, pnlMatchRightInner.Location.Y + rir.Rec.Top + rir.Rec.Height / 2 - pnlMatchedRightOuter.AutoScrollPosition.Y)
+                        p2 = New Point(pnlMatchedCenter.Width, pnlMatchRightInner.Location.Y + rir.Rec.Top + rir.Rec.Height / 2)
                     End If
                 Next
 
