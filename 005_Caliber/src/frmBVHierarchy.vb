@@ -119,7 +119,10 @@ Public Class frmBVHierarchy
         tvMain.OptionsBehavior.Editable = False
 
         strSQL = "EXEC LoadClientsBatch " & iNull(gUsr.RefID, 1, True) & ", 0"
-        DT.SelectFill(strSQL, "Clients", ds, strError)
+        If Not DT.SelectFill(strSQL, "Clients", ds, strError) Then
+            MsgBox(strError, MsgBoxStyle.Exclamation, "Load Error")
+            Exit Sub
+        End If
 
         mdsClients = New DataSet
         mdsClients.Tables.Add(ds.Tables("Clients").Copy)
@@ -214,7 +217,7 @@ Public Class frmBVHierarchy
             ' Arguments are level (0 home, 1 division, 2 client), ID, batch type, date type,
             ' start, end, and the corporate accounting flag as 1 or 0. For example, a focused
             ' client 57 sends level 2 and ID 57.
-            SQL = "EXEC [LoadBatchJobs] " & iNull(curLevel, 1, True) & ", " & iNull(curID, 1, True) & ", " & mselType & ", " & mselDType & ", '" & mselStart & "', '" & mselEnd & "', " & iNull(AllowCorpAcctgSetting, 0, True)
+            SQL = "EXEC [LoadBatchJobs] " & iNull(curLevel, 1, True) & ", " & iNull(curID, 1, True) & ", " & mselType & ", " & mselDType & ", '" & mselStart.ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', '" & mselEnd.ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', " & iNull(AllowCorpAcctgSetting, 0, True)
 
             If Not DT.SelectFill(SQL, "B", ds, strError) Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
@@ -299,6 +302,7 @@ Public Class frmBVHierarchy
                     SQL = "EXEC LoadDivisions " & iNull(gUsr.RefID, 1, True) & ", " & iNull(theID, 1, True)
                     If Not DT.SelectFill(SQL, "Divisions", LoadDs, strError) Then
                         MsgBox(strError, MsgBoxStyle.Exclamation, "Load Error")
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     Else
                         If LoadDs.Tables("Divisions") IsNot Nothing Then
@@ -321,14 +325,15 @@ Public Class frmBVHierarchy
                             If e.Node.ParentNode Is Nothing Then
                             Else
                                 parNode = e.Node.ParentNode
-                                ' Walks up the ancestors until one is a Division with this
-                                ' DivisionID or the home node is reached, and either one allows
-                                ' the client list. Only those two tag types move or stop the walk,
+                                ' Walks up the ancestors until one is a Division with the user's
+                                ' DivisionID, which allows the client list, or the home node is
+                                ' reached, which allows it only for users without a division.
+                                ' Only those two tag types move or stop the walk,
                                 ' so every ancestor is expected to be an expanded Division or the
                                 ' home node.
                                 Do Until parNode Is Nothing
                                     If TypeOf parNode.Tag Is Division Then
-                                        If CType(parNode.Tag, Division).DivisionID = theID Then
+                                        If CType(parNode.Tag, Division).DivisionID = gUsr.DivisionID Then
                                             bAllow = True
                                             parNode = Nothing
                                         Else
@@ -336,7 +341,7 @@ Public Class frmBVHierarchy
                                         End If
                                     ElseIf TypeOf parNode.Tag Is CompanyHomeObject Then
                                         parNode = Nothing
-                                        bAllow = True
+                                        bAllow = (gUsr.DivisionID <= 0)
                                     End If
                                 Loop
                             End If
