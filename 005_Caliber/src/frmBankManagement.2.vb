@@ -97,6 +97,7 @@ Partial Public Class frmBankManagement
     Private Sub LoadACHICDCodes()
         ' The blank entry with id -1 sits at index 0 and stands for no code chosen, which is what
         ' SelectedIndex = 0 picks.
+        cmbACHICDCodes.Items.Clear()
         cmbACHICDCodes.Items.Add(New ComboObj(-1, " "))
         cmbACHICDCodes.Items.Add(New ComboObj(0, "0"))
         cmbACHICDCodes.Items.Add(New ComboObj(1, "1 -EIN (standard)"))
