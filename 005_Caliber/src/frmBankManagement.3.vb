@@ -68,6 +68,7 @@ Partial Public Class frmBankManagement
     End Sub
 
     Private Sub tsbNew_ItemClick(sender As Object, e As ItemClickEventArgs) Handles tsbNew.ItemClick
+        If CheckForChanges() = False Then Exit Sub
         ClearForm()
         pnlMain.Enabled = True
         txtName.Focus()
@@ -116,7 +117,15 @@ Partial Public Class frmBankManagement
         pnlMain.Enabled = False
 
         chkRemoveTAcctExtension.Checked = False
+        chkNoPositivePay.Checked = False
+        chkUnbalanced.Checked = False
+        chkAlternate.Checked = False
+        txtAlternateRtNumber.Text = ""
+        chkUseNachaWebHeader.Checked = False
+        chkCheckAltIntegration.Checked = False
 
+        cmbCoupon.SelectedIndex = -1
+        cmbACHICDCodes.SelectedIndex = -1
         cmbLockbox.SelectedIndex = -1
         cmbPositivePayOutput.SelectedIndex = -1
         ' Scan line resets to its first entry, while the other lists reset to no selection.
