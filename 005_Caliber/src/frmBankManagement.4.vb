@@ -114,7 +114,10 @@ Partial Public Class frmBankManagement
                 End If
 
                 .UseNachaWebHeader = chkUseNachaWebHeader.Checked
-                .Save(eMsg)
+                If Not .Save(eMsg) Then
+                    MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                End If
             End With
             Dim bInserted As Boolean = False
             ' bIsLoading stays True from here until all grid rows are inserted, removed and
@@ -268,6 +271,8 @@ Partial Public Class frmBankManagement
                 If mCurBank.Delete(eMsg) Then
                     ' The grid row is removed only when the database delete reports success.
                     dgMain.Rows.Remove(dgMain.SelectedRows(0))
+                Else
+                    MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 End If
             End If
         ElseIf mState = ObjectStates.eNewMode Then
@@ -299,7 +304,7 @@ Partial Public Class frmBankManagement
                 Exit Sub
             End Try
 
-            Dim frm As New frmTaskAgentLockboxImport(mCurBank.ManualLockboxTaskAgentJobID, clsDef)
+            Using frm As New frmTaskAgentLockboxImport(mCurBank.ManualLockboxTaskAgentJobID, clsDef)
             If frm.ShowDialog = DialogResult.OK Then
                 'Assign any new ID back to where it should live
                 mCurBank.ManualLockboxTaskAgentJobID = frm.ScheduledJobID
@@ -307,6 +312,7 @@ Partial Public Class frmBankManagement
                 'It's OK to leave everything else as is in this case because it is just setting one variable
                 mState = ObjectStates.eEditMode
             End If
+            End Using
         End If
     End Sub
 
@@ -315,7 +321,11 @@ Partial Public Class frmBankManagement
         Dim objThisBank As Common_Objects.Bank = mCurBank
 
         'show validation screen
-        mCurBank.LockboxType = CType(CType(cmbLockbox.SelectedItem, ComboObj).ID, LockboxOutputTypes)
+        If cmbLockbox.SelectedItem IsNot Nothing Then
+            mCurBank.LockboxType = CType(CType(cmbLockbox.SelectedItem, ComboObj).ID, LockboxOutputTypes)
+        Else
+            mCurBank.LockboxType = 0
+        End If
         mCurBank.RemoveTAcctExtensionFromCoupons = chkRemoveTAcctExtension.Checked
 
         Dim strSQL As String = ""
@@ -357,7 +367,7 @@ Partial Public Class frmBankManagement
             If sfd.ShowDialog = DialogResult.OK Then
                 strFilePath = sfd.FileName
                 ' The last argument is True only when BankID is -1.
-                Dim frm As New frmValidationOptions(objThisBank.RemoveTAcctExtensionFromCoupons, objThisBank.LockboxType, objThisBank.CustomFileID, CBool(IIf(objThisBank.BankID = -1, True, False)))
+                Using frm As New frmValidationOptions(objThisBank.RemoveTAcctExtensionFromCoupons, objThisBank.LockboxType, objThisBank.CustomFileID, CBool(IIf(objThisBank.BankID = -1, True, False)))
 
                 If frm.ShowDialog() <> DialogResult.Cancel Then
                     bHideTaxAcct = frm.HideTAcct
@@ -374,6 +384,7 @@ Partial Public Class frmBankManagement
                 Else
                     Exit Sub
                 End If
+                End Using
             Else
                 Me.Cursor = Cursors.Default
                 Application.DoEvents()
