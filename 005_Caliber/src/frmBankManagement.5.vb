@@ -107,11 +107,10 @@ Partial Public Class frmBankManagement
             Dim lClientID As Integer = xNullFunctions.iNull(r("ClientID"), 0, True)
             ' Each client starts without the previous client's balances table.
             If ldata.Tables.Contains("UnitBalances") Then ldata.Tables.Remove("UnitBalances")
-            ' Each ClientID is handled only once. If Clients lists the same client again, for
-            ' example with the other FromWeb value, that later row is skipped and only the first
-            ' row's units are written.
-            If Not LClientList.Contains(lClientID) Then
-                LClientList.Add(lClientID)
+            ' Each ClientID and FromWeb pair is handled only once. If Clients lists the same pair
+            ' again, that later row is skipped and only the first row's units are written.
+            If Not LClientList.Contains(lClientID & "|" & lFromWeb) Then
+                LClientList.Add(lClientID & "|" & lFromWeb)
                 If xNullFunctions.iNull(r("ACHCount"), 0, True) > 0 Then
                     ' This is set as soon as a client reports ACHCount > 0, even if no PPUnits row
                     ' then matches, so the check below can pass with no entries written.
@@ -282,8 +281,8 @@ Partial Public Class frmBankManagement
             lCurGroup = Nothing
             Dim lClientID As Integer = xNullFunctions.iNull(r("ClientID"), 0, True)
             If ldata.Tables.Contains("UnitBalances") Then ldata.Tables.Remove("UnitBalances")
-            If Not LClientList.Contains(lClientID) Then
-                LClientList.Add(lClientID)
+            If Not LClientList.Contains(lClientID & "|" & lFromWeb) Then
+                LClientList.Add(lClientID & "|" & lFromWeb)
                 If xNullFunctions.iNull(r("ACHCount"), 0, True) > 0 Then
                     lACHExists = True
                     lsql = "EXEC GetACHOpenBalancesByClient " & xNullFunctions.iNull(lClientID, 1, True) & "," & xNullFunctions.dNull(New Date(2100, 1, 1), 1, True)
