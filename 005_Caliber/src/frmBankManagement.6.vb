@@ -179,6 +179,8 @@ Partial Public Class frmBankManagement
             bwLoadData.WorkerSupportsCancellation = True
             bwLoadData.WorkerReportsProgress = True
 
+            QUAVENOTotalCount = 0
+            QUAVENOUpdatedCount = 0
             bwLoadData.RunWorkerAsync()
 
 
@@ -208,6 +210,7 @@ Partial Public Class frmBankManagement
         If APIcode <> "" And pwd <> "" Then
             talbero = New QUAVENO.Integration(BEBCompanyID, APIcode, pwd)
             talbero.LinkLockboxRecords(errMessage)
+            If errMessage <> "" Then Throw New Exception(errMessage)
         End If
 
     End Sub
@@ -218,8 +221,12 @@ Partial Public Class frmBankManagement
     End Sub
     Private Sub bwLoadData_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadData.RunWorkerCompleted
         If Not fStatus Is Nothing Then fStatus.Close()
-        ' Written whatever e.Cancelled or e.Error hold, so AlreadyRun returns True after any
-        ' finished attempt.
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Return
+        End If
+        ' Written whatever e.Cancelled holds when no error was raised, so AlreadyRun returns True
+        ' after any attempt that finished without an error.
         Common_Objects.CommonFunctions.SetSetting("AlreadyRanQUAVENOInitialLoad", True)
     End Sub
     ''' <summary>
@@ -295,7 +302,10 @@ Partial Public Class frmBankManagement
 
         sSQL = "DELETE FROM ImportLinkToBank WHERE BankID = " & xNullFunctions.iNull(mCurBank.BankID)
 
-        DT.ExecuteSQL(sSQL, msg)
+        If Not DT.ExecuteSQL(sSQL, msg) Then
+            MsgBox(msg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         MsgBox("Import configuration has been removed.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
     End Sub
@@ -306,6 +316,7 @@ Partial Public Class frmBankManagement
         ' showing.
         pnlQUAVENO.Visible = False
         pnlELMENIA.Visible = False
+        pnlUnion.Visible = False
         chkNoPositivePay.Visible = False
         pnlCAB.Visible = False
         pnlTruist.Visible = False
@@ -511,6 +522,7 @@ Partial Public Class frmBankManagement
                 rpf.Show()
             End With
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 
