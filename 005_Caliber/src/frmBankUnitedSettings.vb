@@ -126,7 +126,7 @@ Public Class frmBankUnitedSettings
     Private Sub wvMain_NavigationStarting(sender As Object, e As Microsoft.Web.WebView2.Core.CoreWebView2NavigationStartingEventArgs)
         ' Navigation to the redirect URI is always cancelled below, so the callback page never
         ' loads; only its query string is read.
-        If e.Uri.StartsWith(_redirectUri) Then
+        If _redirectUri IsNot Nothing AndAlso e.Uri.StartsWith(_redirectUri) Then
             Dim uri = e.Uri
             Dim parts = uri.Split("?"c)
             If parts.Length > 1 Then
