@@ -399,6 +399,9 @@ Partial Public Class frmBatchViewer
             ElseIf TypeOf obj Is APClasses.Payment Then
                 Dim P As APClasses.Payment = DirectCast(obj, APClasses.Payment)
                 P.Void(Today, mTokenID, "", sErr)
+                If Not String.IsNullOrEmpty(sErr) Then
+                    Throw New Exception(sErr)
+                End If
                 Dim mcbTransaction As MCBClasses.MCBArTransaction = New MCBClasses.MCBArTransaction(DT, P.ClientID, gUsr)
                 ' The payment is voided with today's date, while its related entries are reversed
                 ' with the posting date passed in, so the two can post on different days.
