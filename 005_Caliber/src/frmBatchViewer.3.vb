@@ -116,15 +116,18 @@ Partial Public Class frmBatchViewer
 
             DT.DownloadObject(ImageBytes, "Payments", "PaymentID", "CheckImage", curPayment.PaymentID, Msg)
             If ImageBytes Is Nothing = False Then
-                Dim str As New IO.MemoryStream(ImageBytes.Length - 1)
+                Dim str As New IO.MemoryStream(ImageBytes.Length)
                 str.Write(ImageBytes, 0, ImageBytes.Length)
                 str.Position = 0
-                ' If the bytes do not decode, bmpCheck keeps whatever bitmap it held before and no
-                ' placeholder is made. Only a missing value leads to CreateMissingCheckImage.
+                ' If the bytes do not decode, CreateMissingCheckImage makes a placeholder, as it
+                ' does for a missing value.
                 Try
-                    bmpCheck = New Bitmap(str)
+                    Using tmp As New Bitmap(str)
+                        bmpCheck = New Bitmap(tmp)
+                    End Using
                     bmpCheck.SetResolution(res, res)
                 Catch ex As Exception
+                    CreateMissingCheckImage()
                 End Try
                 str.Close()
             Else
@@ -136,14 +139,17 @@ Partial Public Class frmBatchViewer
             ImageBytes = Nothing
             DT.DownloadObject(ImageBytes, "Payments", "PaymentID", "StubImage", curPayment.PaymentID, Msg)
             If ImageBytes Is Nothing = False Then
-                Dim str As New IO.MemoryStream(ImageBytes.Length - 1)
+                Dim str As New IO.MemoryStream(ImageBytes.Length)
                 str.Write(ImageBytes, 0, ImageBytes.Length)
                 str.Position = 0
-                ' Same rule as the check image: a decode failure keeps the previous bmpStub.
+                ' Same rule as the check image: a decode failure makes the stub placeholder.
                 Try
-                    bmpStub = New Bitmap(str)
+                    Using tmp As New Bitmap(str)
+                        bmpStub = New Bitmap(tmp)
+                    End Using
                     bmpStub.SetResolution(res, res)
                 Catch ex As Exception
+                    CreateMissingStubImage()
                 End Try
                 str.Close()
             Else
