@@ -114,7 +114,7 @@ Partial Public Class frmBatchViewer
                 s.Append("</tr>")
                 s.Append("</thead>")
 
-                Dim curClient As Integer, cClient As Integer
+                Dim curClient As Integer = -1, cClient As Integer
                 ' Rows are read from the bound data source in its own order, not from the grid's
                 ' current view. Every item must be a BatchDetail, or the cast fails and the method
                 ' returns "" with the error in eMsg.
@@ -129,9 +129,9 @@ Partial Public Class frmBatchViewer
                     End If
                     ' Subtotals follow runs of consecutive rows, so the order of the data source
                     ' decides the grouping. A client whose rows appear in two separate runs gets
-                    ' two sections. curClient = 0 means no section is open yet, so the first row
+                    ' two sections. curClient = -1 means no section is open yet, so the first row
                     ' only records its client.
-                    If curClient > 0 And curClient <> cClient Then
+                    If curClient <> -1 And curClient <> cClient Then
                         'show total
                         s.Append("<tr>")
                         ' The label spans the first numCol - 1 (6) cells and the figure takes the
@@ -189,7 +189,7 @@ Partial Public Class frmBatchViewer
                         s.Append("</tr>")
                         s.Append("</thead>")
                         curClient = cClient
-                    ElseIf curClient = 0 Then
+                    ElseIf curClient = -1 Then
                         curClient = cClient
                     End If
                     s.Append("<tr>")
@@ -209,7 +209,7 @@ Partial Public Class frmBatchViewer
                             s.Append("<td>[REVERSED] ")
                             s.Append(bd.Description)
                             s.Append("</td>")
-                        ElseIf c.Caption.ToLower <> "selection" Then
+                        ElseIf c.Caption <> "" And c.Caption.ToLower <> "selection" Then
                             Dim sVal As String = ""
                             Select Case c.FieldName.ToLower
                                 Case "description"
