@@ -42,6 +42,8 @@ Partial Public Class frmBatchViewer
 
             sSQL = "EXEC LoadBatchDetails " & xNullFunctions.iNull(b.BatchID, 1, True) & ", " & xNullFunctions.iNull(b.BatchTypeID, 1, True)
             If Not Globals.DT.SelectFill(sSQL, "BD", ds, err) Then
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                sbMain.Text = ""
                 MsgBox(err, vbExclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
             End If
@@ -328,7 +330,10 @@ Partial Public Class frmBatchViewer
                 ' the corporate transaction form below.
                 If Not IsCorporateAccountingBatch() Then
                     sSQL = "EXEC LoadUnitAccount " & xNullFunctions.iNull(oART.UnitAccountID, 1, True)
-                    Globals.DT.SelectFill(sSQL, "UA", ds, err)
+                    If Not Globals.DT.SelectFill(sSQL, "UA", ds, err) Then
+                        MsgBox(err, vbExclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
                     ' Only the first unit account row is used. With no rows, UA stays Nothing and
                     ' no form opens.
                     For Each r As DataRow In ds.Tables("UA").Rows
@@ -342,6 +347,7 @@ Partial Public Class frmBatchViewer
                         oFrm.LoadForm(UA, oART, True)
                         oFrm.Hide()
                         oFrm.ShowDialog()
+                        oFrm.Dispose()
                         ' ShowDialog blocks until the transaction form closes, so this reload
                         ' picks up any reversal or void done there. Reloading replaces the grid's
                         ' data source, which is why the focused row handle is saved first and
