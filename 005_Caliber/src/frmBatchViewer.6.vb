@@ -99,6 +99,7 @@ Partial Public Class frmBatchViewer
                             ' payment date.
                             If startDate < trnOriginalPostingDate Then
                                 MsgBox("The minimum date that can be used to reverse this transaction is '" & trnOriginalPostingDate.ToShortDateString & "'.", MsgBoxStyle.Information, Globals.gBrandName)
+                                Continue While
                             Else
                                 finished = True
                             End If
@@ -197,6 +198,7 @@ Partial Public Class frmBatchViewer
 
                             If pd < minimumReversalDate Then
                                 MsgBox("The minimum date that can be used to reverse these transactions is '" & minimumReversalDate.ToShortDateString & "'.", MsgBoxStyle.Information, Globals.gBrandName)
+                                Continue Do
                             Else
                                 finished = True
                             End If
@@ -423,7 +425,7 @@ Partial Public Class frmBatchViewer
 
                 ' The item's position in the bound list is used as the grid row handle, so this
                 ' unselects the right row only while handles follow list order.
-                gvMain.UnselectRow(CType(gcMain.DataSource, List(Of BatchDetail)).IndexOf(bd))
+                Me.Invoke(New Action(Sub() gvMain.UnselectRow(CType(gcMain.DataSource, List(Of BatchDetail)).IndexOf(bd))))
 
                 ' In a corporate accounting batch every selected Tag was cast to ARTransaction
                 ' when rows were collected, so artran is set here.
