@@ -66,7 +66,8 @@ Partial Public Class frmBatchViewer
                 ReverseBatchItem(pmt, ar, pd, reason)
                 pmt.Voided = True
                 transactionsToPost.AddRange(ar)
-                ' The position in the grid's data source list is passed to UnselectRow later.
+                ' The position in the grid's data source list is converted to a row handle for
+                ' UnselectRow later.
                 ' IndexOf returns -1 when the detail is not in that list.
                 rowIndexes.Add(CType(gcMain.DataSource, List(Of BatchDetail)).IndexOf(bd))
             Next
@@ -103,8 +104,8 @@ Partial Public Class frmBatchViewer
                         If batchReversalErrors.ContainsKey(ar.ID) Then
                             reversalErrors(ar.ID) = batchReversalErrors(ar.ID)
                         Else
-                            ' Reversed is set before the corporate void runs and stays set
-                            ' whatever the void returns.
+                            ' Reversed is set before the corporate void runs and is cleared
+                            ' if the void fails.
                             ar.Reversed = True
                             If IsCorporateAccountingBatch() Then
                                 ' Corporate accounting batches retry the single void up to three
@@ -115,13 +116,15 @@ Partial Public Class frmBatchViewer
                                     'retry the single void if getting multiple deadlock errors for corporate accounting batches
                                     Dim sErrorText As String = ""
                                     If Not mcbReversalHandler.VoidInvoiceByARTransactionEnhanced(ar, pd, reason, sErrorText) Then
-                                        If IsDeadlockMessage(sErrorText) Then
+                                        If IsDeadlockMessage(sErrorText) AndAlso retryCount < 3 Then
                                             ' The random pause of 100 to 399 ms spreads out
                                             ' retries from competing sessions so they are less
                                             ' likely to deadlock again on the same rows.
                                             Thread.Sleep(rand.Next(100, 400))
                                         Else
                                             'its not a deadlock exception, do not retry
+                                            reversalErrors(ar.ID) = sErrorText
+                                            ar.Reversed = False
                                             Exit Do
                                         End If
                                     Else
@@ -152,7 +155,7 @@ Partial Public Class frmBatchViewer
             End If
 
             For Each rowIndex In rowIndexes
-                gvMain.UnselectRow(rowIndex)
+                gvMain.UnselectRow(gvMain.GetRowHandle(rowIndex))
             Next
 
             ' Every collected entry must be an ARTransaction, or this loop throws
@@ -201,6 +204,7 @@ Partial Public Class frmBatchViewer
             Dim sError As String = ""
             ' The same-day reversal cleanup runs only after every process has posted.
             DT.ExecuteSQL("EXEC CleanUpSameDayReversalApplications", sError, Nothing)
+            If sError <> "" Then MsgBox(sError, 48, gBrandName)
 
             UpdateCountsAndAmounts()
         Catch ex As Exception
@@ -345,6 +349,10 @@ Partial Public Class frmBatchViewer
 
             cc = "SELECT DocumentID FROM LinkARTransactionToLockboxDocument WHERE ARTransactionID = " & AlmeVo.xNullFunctions.iNull(ar.ID, 1, True) & " AND DocType = 0 AND IsDeleted = 0"
             DT.SelectScalarInteger(cc, lbxDocID, checkNum)
+            If checkNum <> "" OrElse lbxDocID = 0 Then
+                DevExpress.XtraEditors.XtraMessageBox.Show(String.Format("Error getting check image for check number {0}.", ar.RefNumber), "Error Downloading Check Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
+            End If
 
             'get ext banking id
             Dim lr = Common_Objects.CommonFunctions.GetLockboxRecordByExternalID(lbxDocID, ar.PostingDate, DT)
