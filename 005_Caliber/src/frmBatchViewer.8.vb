@@ -25,9 +25,9 @@ Partial Public Class frmBatchViewer
         Dim sw As Stopwatch = Stopwatch.StartNew
         Try
             Dim s As String = GetTempFileName(".pdf")
-            Dim f As New FileStream(gUserSettingsPath & "\temp\" & s, FileMode.Create)
             ' Invalid base64 throws FormatException here, which is logged and rethrown below.
             Dim pdfdata As Byte() = Convert.FromBase64String(pdf)
+            Dim f As New FileStream(gUserSettingsPath & "\temp\" & s, FileMode.Create)
             f.Write(pdfdata, 0, pdfdata.Length)
             f.Flush()
             ' The stream is flushed and released before Process.Start so the viewer opens a
@@ -216,7 +216,9 @@ Partial Public Class frmBatchViewer
 
             ' The QUAVENO and ELMENIA workers never set Result and show the image through their own API
             ' calls, so for them this step is skipped.
-            If Not e.Result Is Nothing Then
+            If Not e.Error Is Nothing Then
+                MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, "Image Not Found")
+            ElseIf Not e.Result Is Nothing Then
                 Dim c As Integrations.Banking.CheckImage = DirectCast(e.Result, Integrations.Banking.CheckImage)
                 Dim fCheck As New frmCheck(New Integrations.Banking.CheckImage() {c})
                 fCheck.ShowDialog()
