@@ -127,6 +127,7 @@ Partial Public Class frmBilling
                         gvmain.GetRow(gvmain.FocusedRowHandle)("Owner Name") = e.Value
                         gvmain.GetRow(gvmain.FocusedRowHandle)("Address") = e.Value
                         gvmain.GetRow(gvmain.FocusedRowHandle)("Account #") = e.Value
+                        gvmain.GetRow(gvmain.FocusedRowHandle)("Unit Number") = e.Value
                     ElseIf gvmain.FocusedColumn.Name = "colGroupName" Then
                         gvmain.GetRow(gvmain.FocusedRowHandle)("Group Code") = e.Value
 
@@ -215,7 +216,7 @@ Partial Public Class frmBilling
                         End If
                         ' group code
                         If gvmain.Columns("Group Code").ColumnEdit Is Nothing Then
-                            gvmain.Columns("Group Code").ColumnEdit = BuildRepositoryLookupItem(mDSClients.Tables("GRP"), "GroupCode", "GroupID", "Group Name")
+                            gvmain.Columns("Group Code").ColumnEdit = BuildRepositoryLookupItem(mDSClients.Tables("GRP"), "GroupCode", "GroupID", "Group Code")
 
                         End If
                         Try
