@@ -77,11 +77,11 @@ Partial Public Class frmBilling
     End Function
     Private Sub EditorValueChanged(ByVal sender As Object, ByVal e As EventArgs)
         If gvmain.FocusedColumn.Name = "colClientName" Then
-            ' Both columns hold the same value, so copying whichever one was edited into the other
-            ' keeps name and code pointing at the same client.
-            gvmain.GetRow(gvmain.FocusedRowHandle)("Client Code") = gvmain.GetRow(gvmain.FocusedRowHandle)("Client Name")
+            ' Both columns hold the same value, so copying the editor's new value into the other
+            ' column keeps name and code pointing at the same client.
+            gvmain.GetRow(gvmain.FocusedRowHandle)("Client Code") = CType(sender, BaseEdit).EditValue
         ElseIf gvmain.FocusedColumn.Name = "colClientCode" Then
-            gvmain.GetRow(gvmain.FocusedRowHandle)("Client Name") = gvmain.GetRow(gvmain.FocusedRowHandle)("Client Code")
+            gvmain.GetRow(gvmain.FocusedRowHandle)("Client Name") = CType(sender, BaseEdit).EditValue
         End If
     End Sub
     Private Sub LoadClients()
@@ -231,13 +231,13 @@ Partial Public Class frmBilling
                 Dim postCode As PostingCode = Me.GetPostingCode(xNullFunctions.iNull(gvmain.GetRow(e.RowHandle)("Posting Code")))
 
                 If postCode Is Nothing Then
-                    ' Writing False to the bound row undoes the tick before the edit is committed.
-                    gvmain.GetRow(e.RowHandle)(e.Column.FieldName) = False
+                    ' Writing False to the active editor undoes the tick before the edit is committed.
+                    gvmain.EditingValue = False
                     Exit Sub
                 End If
 
                 If postCode.Type = AlmeVo.Enums.PostingCodeTypes.Charge Then
-                    gvmain.GetRow(e.RowHandle)(e.Column.FieldName) = False
+                    gvmain.EditingValue = False
                     Exit Sub
                 End If
             End If

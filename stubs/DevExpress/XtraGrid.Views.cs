@@ -570,6 +570,17 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool IsEditing => GridControl != null && GridControl.Grid.IsCurrentCellInEditMode;
         /// <summary>The editor open in the focused cell (the grid's editing control), Nothing when no cell is being edited.</summary>
         public object ActiveEditor => IsEditing ? GridControl.Grid.EditingControl : null;
+        /// <summary>The value in the focused cell's editor, before it is posted; setting it changes what the editor posts.</summary>
+        public object EditingValue
+        {
+            get => GridControl?.Grid.CurrentCell?.EditedFormattedValue;
+            set
+            {
+                var g = GridControl?.Grid;
+                if (g?.EditingControl is IDataGridViewEditingControl ec) ec.EditingControlFormattedValue = value;
+                else if (g?.CurrentCell is IDataGridViewEditingCell c) c.EditingCellFormattedValue = value;
+            }
+        }
 
         // ---- showing it ----
         internal bool syncing;
