@@ -40,13 +40,8 @@ Partial Public Class frmBilling
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Billing Entry", New Object() {sender, e}, False)
         Dim stpw As Stopwatch = Stopwatch.StartNew()
         Try
-            ' The new-item row has no DataRow yet, and the client and group reads below index into
-            ' GetRow. This commits any pending edit and adds a real row first.
-            If gvmain.GetRow(gvmain.FocusedRowHandle) Is Nothing Then
-                gvmain.UpdateCurrentRow()
-                gvmain.AddNewRow()
-                gvmain.ShowEditForm()
-            End If
+            ' The new-item row may have no DataRow yet, so the client and group reads below use
+            ' the cell values of the focused row handle rather than GetRow.
 
             With CType(sender, DevExpress.XtraGrid.Views.Base.ColumnView)
                 ' The client columns pick the client, so they are not filtered by it.
@@ -56,9 +51,9 @@ Partial Public Class frmBilling
                     Dim iClientID As Integer = New Integer
                     ' The "Client Name" and "Group Name" cells hold integer IDs, since they are
                     ' cast with CInt and used in numeric filters.
-                    iClientID = CInt(iNull(gvmain.GetRow(gvmain.FocusedRowHandle)("Client Name"), 0, True))
+                    iClientID = CInt(iNull(gvmain.GetRowCellValue(gvmain.FocusedRowHandle, "Client Name"), 0, True))
                     Dim iGroupID As Integer = New Integer
-                    iGroupID = CInt(iNull(gvmain.GetRow(gvmain.FocusedRowHandle)("Group Name"), 0, True))
+                    iGroupID = CInt(iNull(gvmain.GetRowCellValue(gvmain.FocusedRowHandle, "Group Name"), 0, True))
 
                     If .FocusedColumn.Name = "colAccount#" Or .FocusedColumn.Name = "colAddress" Or .FocusedColumn.Name = "colUnitNumber" Or .FocusedColumn.Name = "colOwnerName" Or .FocusedColumn.Name = "colPriorAccount#" Then
                         ' Each call builds its own DataView, so this filter never changes the
