@@ -30,6 +30,11 @@ Partial Public Class frmBilling
             gotBatchID = BelteLin.Globals.GetNextBatchID(5, "Billing", Now, "", DT, BatchID, strMsg)
             If gotBatchID = False Then
                 MsgBox(strMsg, MsgBoxStyle.Information, gBrandName)
+                ' Nothing is posted, so every row is kept for the grid to show again.
+                For z As Integer = 0 To gvmain.RowCount - 1
+                    If gvmain.GetDataRow(z) IsNot Nothing Then mARNotPostedDRS.Add(gvmain.GetDataRow(z))
+                Next
+                Exit Sub
             End If
 
             'Loop through every DR in the data grid.  If it is valid add it to a transaction...
@@ -183,7 +188,9 @@ Partial Public Class frmBilling
                                                 ' token as their GL transaction link.
                                                 dItem.GLTransactionID = tp.TokenID
                                                 dItem.Payer = transaction.PrimaryOwnerDisplayName
-                                                dItem.Save(strMsg)
+                                                If Not dItem.Save(strMsg) Then
+                                                    MsgBox(strMsg, MsgBoxStyle.Exclamation, gBrandName)
+                                                End If
                                             End If
                                         Next
                                     End If
@@ -264,7 +271,9 @@ Partial Public Class frmBilling
                                         dItem.DepositID = depositId
                                         dItem.GLTransactionID = tp.TokenID
                                         dItem.Payer = transaction.PrimaryOwnerDisplayName
-                                        dItem.Save(strMsg)
+                                        If Not dItem.Save(strMsg) Then
+                                            MsgBox(strMsg, MsgBoxStyle.Exclamation, gBrandName)
+                                        End If
                                     End If
                                 Next
                             End If
