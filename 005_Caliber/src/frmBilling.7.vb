@@ -82,7 +82,7 @@ Partial Public Class frmBilling
                                 ValidateInput = False
                                 Exit Function
                             End If
-                            Dim lAmount As Decimal = CDec(lDataRow("Amount"))
+                            Dim lAmount As Decimal = xNullFunctions.decNull(lDataRow("Amount"), 0, True)
                             If lAmount = 0 Then
                                 MsgBox("All entries must have an amount specified, transactions will not be posted.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                                 gvmain.FocusedRowHandle = gvmain.GetRowHandle(lDataRow.Table.Rows.IndexOf(lDataRow))
@@ -304,8 +304,6 @@ Partial Public Class frmBilling
                 lOFD.Filter = "caliber billing files (*.clbrbill)|*.clbrbill"
                 lOFD.CheckFileExists = True
                 If lOFD.ShowDialog() = DialogResult.OK Then
-                    ' Existing rows are cleared before the file is read.
-                    mDSClients.Tables("Master").Rows.Clear()
                     Dim lDS As DataSet = New DataSet()
                     Dim lReaderSettings As XmlReaderSettings = New XmlReaderSettings()
                     ' The file is chosen by the user, so DTDs are refused and external resources
@@ -315,6 +313,8 @@ Partial Public Class frmBilling
                     Using lReader As XmlReader = XmlReader.Create(lOFD.FileName, lReaderSettings)
                         lDS.ReadXml(lReader, XmlReadMode.ReadSchema)
                     End Using
+                    ' Existing rows are cleared only after the file has been read.
+                    mDSClients.Tables("Master").Rows.Clear()
                     ' Rows are imported into the existing Master table so the grid binding and
                     ' column setup stay in place.
                     For Each lRow As DataRow In lDS.Tables("Master").Rows
