@@ -274,7 +274,7 @@ Partial Public Class frmBilling
                 afs.SaveFormSettings(afs)
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbExclamation + vbOKOnly, gBrandName)
         End Try
     End Sub
 
