@@ -118,6 +118,10 @@ Partial Public Class frmBillingEntry
         Dim strSQL As String = ""
         strSQL = "EXEC LoadAllClients"
         DT.SelectFill(strSQL, "C", ds, strError)
+        If strError <> "" OrElse Not ds.Tables.Contains("C") Then
+            If strError <> "" Then MessageBox.Show(strError)
+            Exit Sub
+        End If
         For Each dr As DataRow In ds.Tables("C").Rows
             Dim oClient As New Common_Objects.Client(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
             oClient.ClientID = iNull(dr("ClientID"))
