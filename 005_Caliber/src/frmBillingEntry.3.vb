@@ -35,11 +35,18 @@ Partial Public Class frmBillingEntry
             Dim clientIndex As Integer = -1
             Dim dRoot As ClientSpecificRowSettings = Nothing
             Dim dcSettings As ClientSpecificRowSettings
-            ' dRoot is picked before the Select runs, so the client cases below still see the
-            ' settings of the previous client. It stays Nothing when no settings entry has
-            ' mCurClientID.
+            ' dRoot is picked before the Select runs, from the client whose code is on this row,
+            ' or mCurClientID when no client has that code. It stays Nothing when no settings
+            ' entry has that client.
+            Dim rowClient As Client = Nothing
+            For Each oClient As Object In arClients
+                If DirectCast(oClient, Client).Code = dgMain.Rows(e.RowIndex).Cells(colClientCode.Index).Value Then
+                    rowClient = DirectCast(oClient, Client)
+                    Exit For
+                End If
+            Next
             For Each dcSettings In mARClientSettings
-                If dcSettings.ClientID = mCurClientID Then
+                If (rowClient Is Nothing AndAlso dcSettings.ClientID = mCurClientID) OrElse (rowClient IsNot Nothing AndAlso dcSettings.ClientID = rowClient.ClientID) Then
                     dRoot = dcSettings
                     Exit For
                 End If
@@ -51,8 +58,8 @@ Partial Public Class frmBillingEntry
                     ' clients in the same order as arClients.
                     For i As Integer = 0 To ComboBoxClientName.Items.Count - 1
                         If ComboBoxClientName.Items.Item(i).ToString = dgMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Value Then
-                            ' mCurClientID is one value for the whole form, so later edits on any
-                            ' row use the client last chosen here.
+                            ' mCurClientID is one value for the whole form. Later edits use the
+                            ' row's own client code and fall back to the client last chosen here.
                             mCurClientID = DirectCast(arClients.Item(i), Client).ClientID
                             dgMain.Rows(e.RowIndex).Cells(colClientCode.Index).Value = DirectCast(arClients.Item(i), Client).Code
                             clientIndex = i
@@ -309,7 +316,7 @@ Partial Public Class frmBillingEntry
                     ' rather than the raw entry.
                     dgMain.Rows(e.RowIndex).Cells(colAmount.Index).Value = Functions.FormatCurrency(dgMain.Rows(e.RowIndex).Cells(colAmount.Index).Value, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$")
                 Case colPostingDate.Index
-                    Dim sPostingDate As String = dgMain.Rows(e.RowIndex).Cells(colPostingDate.Index).Value
+                    Dim sPostingDate As String = xNullFunctions.sNull(dgMain.Rows(e.RowIndex).Cells(colPostingDate.Index).Value, 0, True)
                     ' Only slash-free, all-numeric entries of 6 or 8 characters are expanded. The
                     ' first two digits go first, then the next two, and a 6-digit entry gets "20"
                     ' before its last two digits. For example, six digits AABBCC become
