@@ -22,6 +22,7 @@ Partial Public Class frmBillingEntry
 
             CellTransAcct.Items.Clear()
             CellPostCode.Items.Clear()
+            CellCostCenter.Items.Clear()
 
             Dim CSI As ClientSpecificRowSettings = Nothing
             For Each settings As ClientSpecificRowSettings In mARClientSettings
@@ -164,13 +165,17 @@ Partial Public Class frmBillingEntry
                     For Each groupObj As ComboObj In CSI.GroupNames
                         CellGroupNames.Items.Add(groupObj.ToString)
                     Next
-                    ' If the client has no groups, itm is still Nothing here. The Catch then skips
-                    ' the rest of this block.
-                    CellGroupCodes.Value = itm.ToString
-                    ' Runs the grid's end-edit handler for the group code cell as if the user had
-                    ' just chosen the default group.
-                    dgMain_CellEndEdit(Me, New DataGridViewCellEventArgs(colGroupCode.Index, row))
-                    Application.DoEvents()
+                    ' If the client has no groups, itm is still Nothing here, and every account
+                    ' for the client is listed.
+                    If itm IsNot Nothing Then
+                        CellGroupCodes.Value = itm.ToString
+                        ' Runs the grid's end-edit handler for the group code cell as if the user had
+                        ' just chosen the default group.
+                        dgMain_CellEndEdit(Me, New DataGridViewCellEventArgs(colGroupCode.Index, row))
+                        Application.DoEvents()
+                    Else
+                        LoadGroupBasedCombos(0, CSI, row, True)
+                    End If
                 Else
                     ' With the group columns hidden, every account for the client is listed.
                     LoadGroupBasedCombos(0, CSI, row, True)
