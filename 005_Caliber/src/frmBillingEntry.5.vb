@@ -281,7 +281,9 @@ Partial Public Class frmBillingEntry
 
                         ' When source is 1 the form closes with OK. Otherwise the ticked rows that
                         ' were just posted are removed and the unticked rows stay in the grid.
-                        If source = 1 Then
+                        If fStat.DialogResult <> DialogResult.OK Then
+                            ' Posting did not complete and its message was shown, so the grid is left as it is.
+                        ElseIf source = 1 Then
                             DialogResult = DialogResult.OK
                         Else
                             ' Rows are gathered first and removed afterwards, because removing
@@ -325,7 +327,7 @@ Partial Public Class frmBillingEntry
     ''' PostFinished closes it.
     ''' </summary>
     Private Sub PostEntriesGrouped(ByVal bRunAutoApplications As Boolean)
-        mRunAutoApplication = True
+        mRunAutoApplication = bRunAutoApplications
         Dim mtSave As New ComponentModel.BackgroundWorker
         AddHandler mtSave.DoWork, AddressOf PostEntriesGroupedThreaded
         AddHandler mtSave.RunWorkerCompleted, AddressOf PostFinished
@@ -341,7 +343,11 @@ Partial Public Class frmBillingEntry
     Private Sub PostFinished(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
         ' Setting DialogResult on a modal form ends its ShowDialog call, which lets
         ' PostEntriesGrouped return.
-        fStat.DialogResult = DialogResult.OK
+        If e.Error IsNot Nothing Then
+            fStat.DialogResult = DialogResult.Abort
+        Else
+            fStat.DialogResult = DialogResult.OK
+        End If
         fStat.Hide()
 
         ' Exceptions thrown in the worker arrive here in e.Error. They never reach the Catch in
