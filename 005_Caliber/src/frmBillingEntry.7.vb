@@ -386,7 +386,7 @@ Partial Public Class frmBillingEntry
                         Dim idx As Integer = 0
                         If colClientName.Visible Then
                             idx = DirectCast(dgr.Cells(colClientName.Index), DataGridViewComboBoxCell).Items.IndexOf(dgr.Cells(colClientName.Index).Value)
-                        ElseIf colClientCode.Visible Then
+                        Else
                             idx = DirectCast(dgr.Cells(colClientCode.Index), DataGridViewComboBoxCell).Items.IndexOf(dgr.Cells(colClientCode.Index).Value)
                         End If
                         Dim cl As Common_Objects.Client = Nothing
@@ -505,7 +505,7 @@ Partial Public Class frmBillingEntry
         End If	'Filter out ctrl-c 
     End Sub
 
-    Private Sub cb_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub cb_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cb.Leave
         theString = ""
     End Sub
 
