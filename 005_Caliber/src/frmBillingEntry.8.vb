@@ -284,7 +284,7 @@ Partial Public Class frmBillingEntry
 
     ''' <summary>
     ''' Recomputes the batch total and record count from the checked rows only, then repaints the
-    ''' totals panel. If anything throws, the exception is dropped: mTotal and mTotalCount keep
+    ''' totals panel. If anything throws, the error message is shown: mTotal and mTotalCount keep
     ''' their previous values and the panel is not redrawn.
     ''' </summary>
     Private Sub CalculateTotals()
@@ -321,7 +321,7 @@ Partial Public Class frmBillingEntry
             Me.pnlTotals.Invalidate()
             Me.pnlTotals.Update()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
 
     End Sub
@@ -380,6 +380,7 @@ Partial Public Class frmBillingEntry
 		'==========================================================
 		'select or unselect all checkboxes
 		'==========================================================
+		If e.ColumnIndex <> colCheck.Index Then Exit Sub
 		If dgMain.Columns(colCheck.Index).ToolTipText = "Check All" Then
 			For c As Integer = 0 To dgMain.Rows.Count - 1
 				dgMain.Rows(c).Cells(colCheck.Index).Value = True
@@ -408,7 +409,7 @@ Partial Public Class frmBillingEntry
 	End Sub
 
 	Private Sub pbSort_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbSort.Click
-		Dim frmSort As New frmBESort(Me.mSortType)
+		Using frmSort As New frmBESort(Me.mSortType)
 		If frmSort.ShowDialog() = DialogResult.OK Then
             mSortType = frmSort.SortType
             ' The sort choice is saved before the rows are reloaded, so the combos reload under
@@ -448,6 +449,7 @@ Partial Public Class frmBillingEntry
             End If
             LoadClientBasedCombos(dgMain.Rows.Count - 1, index)
         End If
+		End Using
 	End Sub
 
 	Private Sub dgMain_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgMain.CellFormatting
@@ -585,12 +587,13 @@ Partial Public Class frmBillingEntry
             Dim d As New DEL_SelectOpenDepositRegister(AddressOf SelectOpenDepositRegister_THREADSAFE)
             Return Me.Invoke(d, New Object() {clientID, bankAccountID})
         Else
-            Dim frmODR As New frmSelectOpenDepositRegister(clientID, bankAccountID, 0)
-            If frmODR.ShowDialog() = DialogResult.OK Then
-                Return frmODR.DepositID
-            Else
-                Return 0
-            End If
+            Using frmODR As New frmSelectOpenDepositRegister(clientID, bankAccountID, 0)
+                If frmODR.ShowDialog() = DialogResult.OK Then
+                    Return frmODR.DepositID
+                Else
+                    Return 0
+                End If
+            End Using
         End If
     End Function
 
