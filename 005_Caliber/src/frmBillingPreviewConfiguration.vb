@@ -142,7 +142,7 @@ Public Class frmBillingPreviewConfiguration
             If chkAccountNum.Checked = False And chkOwner.Checked = False And chkAddress.Checked = False Then
                 MsgBox("You must check at least one of the following checkboxes:  Account #, Owner, Address", MsgBoxStyle.Exclamation,
                        "Validation Error")
-                chkClientName.Focus()
+                chkAccountNum.Focus()
                 Return False
             End If
             Dim fileName As String = ""
@@ -199,7 +199,8 @@ Public Class frmBillingPreviewConfiguration
             SW1 = Nothing
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Save Error")
+            Return False
         End Try
         Return True
     End Function
@@ -209,6 +210,7 @@ Public Class frmBillingPreviewConfiguration
     ''' </summary>
     Private Sub LoadSettings()
 
+        Dim SR1 As IO.StreamReader = Nothing
         Try
             Dim fileName As String = ""
             Select Case mBCT
@@ -224,7 +226,7 @@ Public Class frmBillingPreviewConfiguration
                 Exit Sub
             End If
 
-            Dim SR1 As New IO.StreamReader(Globals.gUserSettingsPath & fileName, False)
+            SR1 = New IO.StreamReader(Globals.gUserSettingsPath & fileName, False)
             Do While SR1.EndOfStream = False
                 ' A line holding more than one "=" splits into three or more parts and is skipped
                 ' by the length check below, as is a blank line.
@@ -272,6 +274,8 @@ Public Class frmBillingPreviewConfiguration
             SR1.Dispose()
             SR1 = Nothing
         Catch ex As Exception
+        Finally
+            If SR1 IsNot Nothing Then SR1.Dispose()
         End Try
     End Sub
 
@@ -436,7 +440,7 @@ Public Class frmBillingPreviewConfiguration
         Cursor.Show()
         Me.Enabled = False
         Application.DoEvents()
-        If lstFields.SelectedIndex < lstFields.Items.Count - 1 Then
+        If lstFields.SelectedIndex >= 0 AndAlso lstFields.SelectedIndex < lstFields.Items.Count - 1 Then
             Dim index As Integer = lstFields.SelectedIndex
             Dim li As Common_Objects.ListItem = DirectCast(lstFields.SelectedItem, Common_Objects.ListItem)
             lstFields.Items.RemoveAt(index)
