@@ -37,8 +37,7 @@ Partial Public Class frmBillingPreviewDX
         End If
         If fStatus.InvokeRequired Then
             Dim fCustDel As New DEL_GetFRMStatus(AddressOf GetFRMStatus_THREADSAFE)
-            Me.Invoke(fCustDel)
-            Return Nothing
+            Return CType(Me.Invoke(fCustDel), frmStatus)
         Else
             Return fStatus
         End If
