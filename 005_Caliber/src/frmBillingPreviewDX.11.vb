@@ -57,7 +57,10 @@ Partial Public Class frmBillingPreviewDX
             'Clients
             sSQL = "EXEC LoadClientsNew 0, 0, " & xNullFunctions.iNull(gUsr.RefID, 1, True)
 
-            DT.SelectFill(sSQL, "Clients", ds, sErrMsg)
+            If Not DT.SelectFill(sSQL, "Clients", ds, sErrMsg) Then
+                MsgBox(sErrMsg, MsgBoxStyle.Exclamation, "Load Error")
+                Return
+            End If
             mdsClients = New DataSet
             ' A DataTable can belong to only one DataSet, so each result is copied out of ds.
             mdsClients.Tables.Add(ds.Tables.Item("Clients").Copy)
