@@ -182,7 +182,9 @@ Partial Public Class frmBillingPreviewDX
                     Exit Sub
                 End If
                 'We have total amount and total value, get amount per value
-                dAmountPerValue = dTotalAmount / iValue
+                If iValue <> 0 Then
+                    dAmountPerValue = dTotalAmount / iValue
+                End If
             End If
 
             For i As Integer = 0 To bBillingRecord.Items.Count - 1
