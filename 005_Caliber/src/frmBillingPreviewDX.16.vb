@@ -334,7 +334,7 @@ Partial Public Class frmBillingPreviewDX
 
             End If
         Catch ex As Exception
-            'do nothing
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 
         End Try
 
