@@ -353,7 +353,7 @@ Partial Public Class frmBillingPreviewDX
         Try
 
 
-            mRunAutoApplication = True
+            mRunAutoApplication = bRunAutoApplications
             ' mSource is stored in a field because PostFinished reads it later instead of
             ' receiving a parameter.
             mSource = source
