@@ -170,7 +170,7 @@ Partial Public Class frmBillingPreviewDX
         Dim sw As Stopwatch = Stopwatch.StartNew()
 
         Try
-            mRunAutoApplication = True
+            mRunAutoApplication = bRunAutoApplications
             mSource = source
 
             ' Nothing and -1 never match a real stage and percent, so the first throttled call of
