@@ -37,13 +37,11 @@ Partial Public Class frmBillingPreviewDX
 
     Private Sub fBST_RemoveSpecificRows(ByVal ar As System.Collections.ArrayList) Handles Me.RemoveSpecificRows
         If ar IsNot Nothing Then
-            ' Walks backwards so that a removal does not shift the indexes of rows still to be
-            ' visited.
-            For i As Integer = dgMain.AllRows.Count - 1 To 0 Step -1
-                Dim r As DataGridViewRow = dgMain.Rows(i)
+            ' AllRows is a copy, so a removal does not change the list being walked.
+            For Each r As DataGridViewRow In dgMain.AllRows
                 ' Matches the row's Tag object itself against the list, not its SourceID.
                 If r.Tag IsNot Nothing AndAlso ar.Contains(r.Tag) Then
-                    dgMain.Rows.Remove(r)
+                    dgMain.RemoveRow(r)
                 End If
             Next
         End If
@@ -111,9 +109,9 @@ Partial Public Class frmBillingPreviewDX
     End Sub
 
     ''' <summary>
-    ''' Runs on the form's Leave event and resets the search buffer.
+    ''' Runs on the combo box's Leave event and resets the search buffer.
     ''' </summary>
-    Private Sub cb_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub cb_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cb.Leave
         theString = ""
     End Sub
 
