@@ -49,6 +49,7 @@ Partial Public Class frmBillingRecord
             If frmPreview.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Me.lblNextPostingDate.Text = GetNextPostingDateString()
             End If
+            frmPreview.Dispose()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
             Throw
@@ -119,7 +120,10 @@ Partial Public Class frmBillingRecord
             End Select
 
             If SQL <> "" Then
-                Globals.DT.SelectFill(SQL, "U", ds, BRIF)
+                If Not Globals.DT.SelectFill(SQL, "U", ds, BRIF) Then
+                    MsgBox(BRIF, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                End If
 
                 SQL = "EXEC [LoadUnitBillingRecordItemFields] " & xNullFunctions.iNull(mCurClient.ClientID, 1, True)
                 If Not Globals.DT.SelectFill(SQL, "BRIF", ds, BRIF) Then
@@ -293,7 +297,7 @@ Partial Public Class frmBillingRecord
                     ' groups it never loaded stay in the grid unchanged.
                     If grps.Contains(grp.ID) Then
                         If mRentalClient And rdoRentalGroups.Checked Then
-                            Dim RentalGroupUnitAccount As Common_Objects.RentalGroupUnitAccount
+                            Dim RentalGroupUnitAccount As Common_Objects.RentalGroupUnitAccount = Nothing
 
                             If Not grp.RentalGroupUnitAccount Is Nothing Then
                                 RentalGroupUnitAccount = grp.RentalGroupUnitAccount
@@ -301,7 +305,7 @@ Partial Public Class frmBillingRecord
 
                             ' In rental mode each selected group becomes one row showing only the
                             ' group name. Its tag has zero SQFT and zero amounts.
-                            If RentalGroupUnitAccount.Selected Then
+                            If RentalGroupUnitAccount IsNot Nothing AndAlso RentalGroupUnitAccount.Selected Then
                                 If Not oUnitIDList.Contains(RentalGroupUnitAccount.UnitAccountID) Then
                                     Dim tmplist As New ArrayList
                                     tmplist.Add(grp.Name)
@@ -313,7 +317,7 @@ Partial Public Class frmBillingRecord
                                     dgr.CreateCells(Me.dgMain, oArray)
                                     Me.dgMain.Rows.Add(dgr)
                                 End If
-                            Else
+                            ElseIf RentalGroupUnitAccount IsNot Nothing Then
                                 ' A deselected item produces a deletion only if it was already in
                                 ' the grid.
                                 If oUnitIDList.Contains(RentalGroupUnitAccount.UnitAccountID) Then
