@@ -24,7 +24,7 @@ Partial Public Class frmBillingRecord
 
         Try
 
-            Dim fd As New SharedObjects.frmSelectDate
+            Using fd As New SharedObjects.frmSelectDate
             If fd.ShowDialog() = DialogResult.OK Then
                 Dim NewDate As Date = fd.SelectedDate
                 ' Sets the time to 12:00 so the equality test below compares like with like. For
@@ -53,6 +53,7 @@ Partial Public Class frmBillingRecord
                 ' value closes it.
                 Me.DialogResult = DialogResult.None
             End If
+            End Using
 
         Catch ex As Exception
             ' Throw without an argument keeps the original stack trace after the fault is logged.
