@@ -202,7 +202,7 @@ Partial Class frmBillingRecordImportOptions
         'btnBrowse
         '
         Me.btnBrowse.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnBrowse.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnBrowse.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnBrowse.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnBrowse.Location = New System.Drawing.Point(361, 23)
         Me.btnBrowse.Name = "btnBrowse"

@@ -283,8 +283,7 @@ Public Class frmBillingRecordImportOptions
             fileDialog.Multiselect = False
             If fileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 txtExcelPath.Text = fileDialog.FileName
-                ' btnBrowse has DialogResult Cancel in the designer, so clicking it would close
-                ' this form. Resetting to None on both branches keeps the form open.
+                ' Resetting to None on both branches keeps the form open.
                 Me.DialogResult = Windows.Forms.DialogResult.None
             Else
                 Me.DialogResult = Windows.Forms.DialogResult.None
