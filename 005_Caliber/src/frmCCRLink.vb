@@ -69,6 +69,10 @@ Public Class frmCCRLink
 
         sSQL = "EXEC LoadCCRs " & xNullFunctions.iNull(Me.ClientID, 1, True)
         DT.SelectFill(sSQL, "CCR", ds, strError)
+        If strError <> "" OrElse Not ds.Tables.Contains("CCR") Then
+            MessageBox.Show(strError, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
 
         For Each row As DataRow In ds.Tables("CCR").Rows
             Dim ctg As New CCR(row)
@@ -109,11 +113,15 @@ Public Class frmCCRLink
         If CCRID > 0 Then
             sSQL = String.Format("EXEC SaveCCRAssignment {0}, {1}, {2}", xNullFunctions.iNull(CCRID, 1, True), xNullFunctions.iNull(Me.ClientID, 1, True), xNullFunctions.iNull(Me.curKBItem.KBItemID, 1, True))
             If Not DT.ExecuteSQL(sSQL, strError, Nothing) Then
-
+                MessageBox.Show(strError, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End If
         Else
             sSQL = String.Format("EXEC DeleteCCRAssignment {0}, {1}", xNullFunctions.iNull(Me.ClientID, 1, True), xNullFunctions.iNull(Me.curKBItem.KBItemID, 1, True))
-            DT.ExecuteSQL(sSQL, strError, Nothing)
+            If Not DT.ExecuteSQL(sSQL, strError, Nothing) Then
+                MessageBox.Show(strError, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
         End If
 
         Me.DialogResult = DialogResult.OK
