@@ -184,6 +184,10 @@ Public Class frmCCRLinkNew
                             xNullFunctions.iNull(Me.ClientID, 1, True),
                             xNullFunctions.iNull(curKBItem.KBItemID, 1, True))
         DT.ExecuteSQL(sql, strError, Nothing)
+        If strError <> "" Then
+            MessageBox.Show(strError)
+            Exit Sub
+        End If
         For Each row As DataGridViewRow In dgMain.AllRows
             If CBool(dgMain.GetCellValue(dgMain.AllRows.IndexOf(row), 0)) Then
                 Dim oCCR As CCR = row.Tag
@@ -192,6 +196,10 @@ Public Class frmCCRLinkNew
                                     xNullFunctions.iNull(Me.ClientID, 1, True),
                                     xNullFunctions.iNull(Me.curKBItem.KBItemID, 1, True))
                 DT.ExecuteSQL(sql, strError, Nothing)
+                If strError <> "" Then
+                    MessageBox.Show(strError)
+                    Exit Sub
+                End If
             End If
         Next
         ' Setting DialogResult closes this modal dialog with OK.
