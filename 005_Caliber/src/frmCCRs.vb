@@ -17,7 +17,7 @@ Public Class frmCCRs
         Dim iIndex As Integer
 
         Try
-            If Not dgMain.SelectedRows(0) Is Nothing Then
+            If dgMain.SelectedRows.Count > 0 Then
                 iIndex = dgMain.AllRows.IndexOf(dgMain.SelectedRows(0))
             Else
                 iIndex = -1
@@ -172,7 +172,7 @@ Public Class frmCCRs
                 End If
 
             ElseIf sExt = "xlsx" Then
-                myConnection = New OleDb.OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Me.ofd.FileName & ";Extended Properties=""Excel 8.0;HDR=Yes;IMEX=1;""")
+                myConnection = New OleDb.OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Me.ofd.FileName & ";Extended Properties=""Excel 12.0 Xml;HDR=Yes;IMEX=1;""")
             Else
                 Globals.fMain.StatusText = ""
                 Globals.fMain.StatusBarValue = 0
@@ -233,7 +233,7 @@ Public Class frmCCRs
 
                         Application.DoEvents()
 
-                        Dim iCCR = New Common_Objects.CCR, sComment As String = ""
+                        Dim iCCR = New Common_Objects.CCR, sComment As String = "", bSaved As Boolean = False
 
                         ' Column D is read in its own Try, so a sheet with only three columns
                         ' still imports with an empty comment.
@@ -259,15 +259,15 @@ Public Class frmCCRs
                                 MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                                 Exit Sub
                             Else
-                                ' A failed save only shows a message. The loop goes on, and the
-                                ' category and item linking for this row still runs with whatever
-                                ' CCRID holds.
-                                If Not iCCR.Save(sError) Then MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                ' A failed save only shows a message. The loop goes on, but the
+                                ' category and item linking for this row is skipped.
+                                bSaved = iCCR.Save(sError)
+                                If Not bSaved Then MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                             End If
 
                             ' Columns E to G are read only when the sheet has more than six
                             ' columns. A sheet that stops at column F links nothing.
-                            If dsExcel.Tables("ExcelData").Columns.Count > 6 Then
+                            If bSaved AndAlso dsExcel.Tables("ExcelData").Columns.Count > 6 Then
                                 Dim lCatID As Integer = 0, lItemID As Integer = 0
 
                                 sCatName = AlmeVo.xNullFunctions.sNull(dr(4), 0, True)
@@ -324,11 +324,17 @@ Public Class frmCCRs
                                                     ' sheet twice adds no duplicate assignments.
                                                     sCMD = "SELECT COUNT(*) FROM CCRAssignments WHERE CCRID = " & AlmeVo.xNullFunctions.iNull(iCCR.CCRID, 1, True) & " AND ClientID = " & AlmeVo.xNullFunctions.iNull(iCCR.ClientID, 1, True) & " AND KBItemID = " & AlmeVo.xNullFunctions.iNull(lItemID, 1, True)
 
-                                                    Globals.DT.SelectScalarInteger(sCMD, lItemAssID, sError)
+                                                    If Not Globals.DT.SelectScalarInteger(sCMD, lItemAssID, sError) Then
+                                                        MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                                        Exit Sub
+                                                    End If
 
                                                     If lItemAssID = 0 Then
                                                         sCMD = "INSERT INTO CCRAssignments (CCRID, ClientID, KBItemID) VALUES (" & AlmeVo.xNullFunctions.iNull(iCCR.CCRID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(iCCR.ClientID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(lItemID, 1, True) & ")"
-                                                        Globals.DT.Insert(sCMD, sError)
+                                                        If Not Globals.DT.Insert(sCMD, sError) Then
+                                                            MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                                            Exit Sub
+                                                        End If
                                                     End If
                                                 End If
                                             End If
@@ -353,15 +359,15 @@ Public Class frmCCRs
                 Cursor.Show()
 
                 MsgBox("An error occurred while attempting to open this spreadsheet. Please make sure the spreadsheet is in the correct format.", MsgBoxStyle.Critical, "Spreadsheet Format Error")
+            Finally
+                myConnection.Close()
+
+                Globals.fMain.StatusText = ""
+                Globals.fMain.StatusBarValue = 0
+
+                Cursor.Current = Cursors.Default
+                Cursor.Show()
             End Try
-
-            myConnection.Close()
-
-            Globals.fMain.StatusText = ""
-            Globals.fMain.StatusBarValue = 0
-
-            Cursor.Current = Cursors.Default
-            Cursor.Show()
 
             ' Reloads the grid so imported and updated CCRs appear.
             Me.LoadForm()
@@ -455,6 +461,10 @@ Public Class frmCCRs
             Me.LoadPermissions()
 
             lblProgress.Visible = False
+
+            If Not e.Error Is Nothing Then
+                MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            End If
 
         Catch ex As Exception
             Throw
@@ -553,7 +563,10 @@ Public Class frmCCRs
                     iCCR = dgMain.SelectedRows(0).Tag
                     sErr = ""
 
-                    iCCR.Delete(sErr)
+                    If Not iCCR.Delete(sErr) Then
+                        MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
 
                     ' The row is removed from the grid directly rather than by reloading the list.
                     dgMain.RemoveRow(dgMain.SelectedRows(0))
