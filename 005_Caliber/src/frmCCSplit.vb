@@ -42,7 +42,7 @@ Public Class frmCCSplit
                 End With
             Next X
             bLoadingRows = False
-        Else
+        ElseIf mARCostCenters IsNot Nothing Then
             ' With no saved split, the first cost center takes the whole total and the rest get 0.
             ' Example: 100 over three centers gives 100, 0, 0.
             Dim curAmt As Decimal = mTotalAmount
