@@ -215,12 +215,14 @@ Public Class frmCDPaymentViewer
                         SetDGColumnAutoSizeMode_THREADSAFE(dgMain, dgc, DataGridViewAutoSizeColumnMode.Fill)
                     End If
                 Next
+            Else
+                MessageBox.Show(msg)
             End If
             ' Selects the last row so Select, or Enter through AcceptButton, acts on it without a
             ' click.
             ScrollToLastDGRow_THREADSAFE(dgMain)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -277,6 +279,7 @@ Public Class frmCDPaymentViewer
             If mNeedReload = False Then
                 mNeedReload = frm.NeedReload
             End If
+            frm.Dispose()
         End If
 
     End Sub
@@ -571,12 +574,12 @@ Public Class frmCDPaymentViewer
             Next
         Else
             colVoided.Visible = False
+            ' The grid will not hide the row holding the current cell, so selection and the
+            ' current cell are cleared before any row is hidden.
+            dgMain.ClearSelection()
+            dgMain.CurrentCell = Nothing
             For Each dgRow As DataGridViewRow In Me.dgMain.Rows
                 Dim p As APClasses.Payment = DirectCast(dgRow.Tag, APClasses.Payment)
-                ' The grid will not hide the row holding the current cell, so selection and the
-                ' current cell are cleared before any row is hidden.
-                dgMain.ClearSelection()
-                dgMain.CurrentCell = Nothing
                 If CBool(dgRow.Cells(colVoided.Index).Value) Then
                     dgRow.Visible = False
                 Else
@@ -586,10 +589,13 @@ Public Class frmCDPaymentViewer
                     mRecordCount = mRecordCount + 1
                 End If
             Next
+            Dim lastVisible As Integer = dgMain.Rows.GetLastRow(DataGridViewElementStates.Visible)
+            If lastVisible >= 0 Then dgMain.Rows(lastVisible).Selected = True
         End If
         ' Counts visible rows only. With 5 rows, 2 of them voided and voids hidden, this gives "3
         ' records"; a count of 1 drops the "s".
         lblRecordCount.Text = mRecordCount & " record" & IIf(mRecordCount = 1, "", "s")
+        If sender Is chkShowVoids Then SaveFormSettings()
     End Sub
 
     Private Sub frmCDPaymentViewer_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
