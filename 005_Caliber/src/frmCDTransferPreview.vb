@@ -25,6 +25,7 @@ Public Class frmCDTransferPreview
         Me.Icon = SharedObjects.Globals.Favicon
         mHiddenExpenseGLAccountID = iHiddenExpenseGLAccountID
         BuildDataset(ds)
+        mDS = ds
 
         Dim CDTransSettingValue As String
         Dim SQLString As String = "EXEC LoadSetting 'CDAcha'"
@@ -360,8 +361,8 @@ Public Class frmCDTransferPreview
                 ' Date.Today has no time part, so the hhmmss digits are always 120000. Two saves
                 ' on the same day propose the same name.
                 sfd.FileName = "CDACHA" & Date.Today.ToString("MMddyyyyhhmmss") & ".txt"
-                ' The ACH file is dated today, not with the picker's date.
-                mTransferDate = Date.Today
+                ' The ACH file is dated with the picker's date.
+                mTransferDate = dtpTransferDate.Value.Date
                 If sfd.ShowDialog = DialogResult.OK Then
                     S = sfd.FileName
                     ' On failure, S is cleared so the file is not opened after the report.
