@@ -346,7 +346,7 @@ Public Class frmCDVendorClientAccountNumbers
             Dim alSaves As New ArrayList
 
             For Each dr As DataRow In mDS.Tables("Links").Rows
-                If xNullFunctions.sNull(dr("AccountNumber")) <> xNullFunctions.sNull(dr("NewAccountNumber")) Then
+                If Not IsDBNull(dr("NewAccountNumber")) AndAlso xNullFunctions.sNull(dr("AccountNumber")) <> xNullFunctions.sNull(dr("NewAccountNumber")) Then
                     alSaves.Add("EXEC [SaveCDVendorLinks] " & xNullFunctions.iNull(dr("VendorID")) & ", " & xNullFunctions.iNull(dr("OPID")) & "," & xNullFunctions.iNull(dr("ClientID")) & ", " & xNullFunctions.sNull(dr("NewAccountNumber"), 1))
                 End If
             Next
