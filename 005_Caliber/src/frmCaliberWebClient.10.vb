@@ -24,6 +24,7 @@ Partial Public Class frmCaliberWebClient
 
         sSQL = "EXEC GetContactsWithoutUIDPWDs " & xNullFunctions.iNull(gCore.CurrentClient.ClientID, 1, True)
         If DT.SelectFill(sSQL, "Contacts", ds, sError) Then
+            Dim sFailures As String = ""
             For Each contact As DataRow In ds.Tables("Contacts").Rows
                 Dim encryptedPW As String = ""
                 ' The password returned for each contact is encrypted before it is stored through
@@ -32,14 +33,20 @@ Partial Public Class frmCaliberWebClient
                 sSQL = "EXEC SetContactLogin " & xNullFunctions.iNull(contact("ContactID"), 0, True) & ", " &
                         xNullFunctions.sNull(xNullFunctions.sNull(contact("Username"), 0, True), 1, True) & ", " &
                         xNullFunctions.sNull(encryptedPW, 1, True)
+                sError = ""
                 DT.ExecuteSQL(sSQL, sError, Nothing)
+                If sError <> "" Then sFailures &= vbCrLf & xNullFunctions.sNull(contact("Username"), 0, True) & ":  " & sError
             Next
 
             ' The cursor is restored before the modal message box, so the wait cursor is not left
             ' showing behind it.
             Me.Cursor = Cursors.Default
             Cursor.Show()
-            MsgBox("Usernames and passwords have been generated.", MsgBoxStyle.Information, "Success")
+            If sFailures <> "" Then
+                MsgBox("Some usernames and passwords could not be generated:" & sFailures, MsgBoxStyle.Exclamation, "Failure")
+            Else
+                MsgBox("Usernames and passwords have been generated.", MsgBoxStyle.Information, "Success")
+            End If
         Else
             Me.Cursor = Cursors.Default
             Cursor.Show()
@@ -63,6 +70,7 @@ Partial Public Class frmCaliberWebClient
             End If
 
             If DT.SelectFill(sSQL, "P", ds, sError) Then
+                Dim nUpdated As Integer = 0, sFailures As String = ""
                 For Each p As DataRow In ds.Tables("P").Rows
                     Dim nLoginID As Integer = xNullFunctions.iNull(p("LoginID"), 0, True)
                     ' Whatever value the procedure returns in Password is encrypted and written
@@ -72,11 +80,15 @@ Partial Public Class frmCaliberWebClient
                     sSQL = "UPDATE Logins" &
                             " SET Password = " & xNullFunctions.sNull(sEncryptedPW, 1, True) &
                             " WHERE LoginID = " & xNullFunctions.iNull(nLoginID, 1, True)
+                    sError = ""
                     DT.ExecuteSQL(sSQL, sError, Nothing)
+                    If sError = "" Then nUpdated += 1 Else sFailures &= vbCrLf & "LoginID " & nLoginID & ":  " & sError
                 Next
-            End If
 
-            MsgBox("Password update is completed.  " & ds.Tables("P").Rows.Count & " record" & IIf(ds.Tables("P").Rows.Count = 1, "", "s") & " updated.", MsgBoxStyle.Information, "Passwords Updated")
+                MsgBox("Password update is completed.  " & nUpdated & " record" & IIf(nUpdated = 1, "", "s") & " updated." & IIf(sFailures = "", "", vbCrLf & vbCrLf & "The following updates failed:" & sFailures), MsgBoxStyle.Information, "Passwords Updated")
+            Else
+                MsgBox("Password update failed for the following reason:  " & sError, MsgBoxStyle.Exclamation, "Failure")
+            End If
         End If
     End Sub
 #End Region
@@ -96,6 +108,7 @@ Partial Public Class frmCaliberWebClient
             If frm.ShowDialog() = DialogResult.OK Then
                 If Not bReadOnly Then
                     ccSettings.Save(sError)
+                    If sError <> "" Then MsgBox("Saving the invoice settings failed for the following reason:  " & sError, MsgBoxStyle.Exclamation, "Failure")
                 End If
             End If
         End With
