@@ -219,7 +219,7 @@ Partial Public Class frmCaliberWebClient
     Private Sub tsbViewClientContactDirectory_ItemClick(sender As Object, e As ItemClickEventArgs) Handles tsbViewClientContactDirectory.ItemClick
         Dim sSQL As String = ""
         ' The report is only offered when client contacts are allowed and a group is chosen. If
-        ' the fill or the run fails, nothing is shown.
+        ' the fill or the run fails, the error is shown.
         If chkDLCC.Checked Then
             If cboDLContactGroups.SelectedItem IsNot Nothing Then
                 Dim err As String = ""
@@ -232,8 +232,12 @@ Partial Public Class frmCaliberWebClient
                         Dim rpt As Reports.DataTableReport = New Reports.DataTableReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), ds.Tables("DL"), CType(cboDLContactGroups.SelectedItem, ListItem).Text & " Directory Listing")
                         If rpt.RunReport(err) Then
                             ReportGenUtility.Functions.ShowReportViewer(rpt, False)
+                        Else
+                            MsgBox("An error occurred while running the directory listing report.  The error was: " & err, MsgBoxStyle.Exclamation, "Report Failed")
                         End If
                     End If
+                Else
+                    MsgBox("An error occurred while retrieving the directory listing.  The error was: " & err, MsgBoxStyle.Exclamation, "Report Failed")
                 End If
             Else
                 MsgBox("You must first select a Client Contact Group, then try again.", MsgBoxStyle.Exclamation, "No Client Contact Group Selected")
@@ -254,8 +258,12 @@ Partial Public Class frmCaliberWebClient
                     Dim rpt As Reports.DataTableReport = New Reports.DataTableReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), ds.Tables("DL"), "Contact Directory Listing")
                     If rpt.RunReport(err) Then
                         ReportGenUtility.Functions.ShowReportViewer(rpt, False)
+                    Else
+                        MsgBox("An error occurred while running the directory listing report.  The error was: " & err, MsgBoxStyle.Exclamation, "Report Failed")
                     End If
                 End If
+            Else
+                MsgBox("An error occurred while retrieving the directory listing.  The error was: " & err, MsgBoxStyle.Exclamation, "Report Failed")
             End If
         Else
             MsgBox("You must first check the Allow Contacts checkbox, then try again.", MsgBoxStyle.Exclamation, "Allow Contacts Checkbox Not Checked")
