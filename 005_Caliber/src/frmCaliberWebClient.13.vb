@@ -147,8 +147,8 @@ CheckForLink:
                 e.Effect = DragDropEffects.None
             End If
         ElseIf args.Node Is Nothing And args.TargetNode IsNot Nothing Then
-            Dim iCat As Integer = DirectCast(args.TargetNode.Tag, DataRow).Item("CategoryType")
-            If args.TargetNode IsNot tlDocs.FocusedNode And iCat = 1 And args.DragInsertPosition = DevExpress.XtraTreeList.DragInsertPosition.AsChild Then
+            Dim iCat As Integer = If(TypeOf args.TargetNode.Tag Is DataRow, CInt(DirectCast(args.TargetNode.Tag, DataRow).Item("CategoryType")), 0)
+            If args.TargetNode IsNot tlLinks.FocusedNode And iCat = 1 And args.DragInsertPosition = DevExpress.XtraTreeList.DragInsertPosition.AsChild Then
                 e.Effect = e.AllowedEffect
             Else
                 e.Effect = DragDropEffects.None
@@ -192,7 +192,7 @@ CheckForLink:
                 ' only to global nodes.
                 If Not bNull(drNode.Item("Show"), 0) Then
                     e.Appearance.Font =
-                        New Font(e.Appearance.Font, FontStyle.Strikeout)
+                        GetStrikeoutFont(e.Appearance.Font)
                 End If
             End If
         End If
@@ -212,12 +212,21 @@ CheckForLink:
                 End If
                 If Not bNull(drNode.Item("Show"), 0) Then
                     e.Appearance.Font =
-                        New Font(e.Appearance.Font, FontStyle.Strikeout)
+                        GetStrikeoutFont(e.Appearance.Font)
                 End If
             End If
         End If
 
     End Sub
+
+    Private mStrikeoutFont As Font
+
+    Private Function GetStrikeoutFont(ByVal baseFont As Font) As Font
+        If mStrikeoutFont Is Nothing OrElse Not mStrikeoutFont.FontFamily.Equals(baseFont.FontFamily) OrElse mStrikeoutFont.Size <> baseFont.Size OrElse mStrikeoutFont.Unit <> baseFont.Unit Then
+            mStrikeoutFont = New Font(baseFont, FontStyle.Strikeout)
+        End If
+        Return mStrikeoutFont
+    End Function
 
 #End Region
 
@@ -338,6 +347,7 @@ CheckForLink:
                 mfrmConfigDirectorySettings = New UtilityForms.frmConfigDirectorySettings(UtilityClasses.Directory.DirectorySettingsLevel.Client, SharedObjects.Globals.gUsr.RefID, mDirectoryCaliberProperties, curClient.ClientID)
             End If
             mfrmConfigDirectorySettings.ShowDialog()
+            mfrmConfigDirectorySettings.Dispose()
         Catch ex As Exception
             ' The full exception text, including the stack trace, is shown to the user.
             sMsg = ex.ToString()
@@ -356,6 +366,7 @@ CheckForLink:
     Private Sub btnOpenWizard_Click(sender As Object, e As EventArgs) Handles btnOpenWizard.Click
         Dim newForm As New frmCaliberWebClientWizard(curClient)
         newForm.ShowDialog()
+        newForm.Dispose()
 
 
     End Sub
