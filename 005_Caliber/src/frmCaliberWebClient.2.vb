@@ -176,7 +176,7 @@ Partial Public Class frmCaliberWebClient : Inherits DevExpress.XtraEditors.XtraF
             mAllPaymentProviders = New List(Of Integer)
             mDefaultPaymentProviders = New List(Of Integer)
             sSQL = "SELECT ProviderName, ProviderID, IsDefault FROM CaliberWebPaymentProviders " & sWhere & " ORDER BY DisplayOrder"
-            ' If the query fails, sError is not shown, no checkboxes are added and both lists stay
+            ' If the query fails, sError is shown, no checkboxes are added and both lists stay
             ' empty.
             If DT.SelectFill(sSQL, "PP", dsPaymentProviders, sError) Then
                 For Each r As DataRow In dsPaymentProviders.Tables("PP").Rows
@@ -209,6 +209,8 @@ Partial Public Class frmCaliberWebClient : Inherits DevExpress.XtraEditors.XtraF
 
                     iCount += 1
                 Next
+            Else
+                MsgBox(sError, MsgBoxStyle.Exclamation, "Client Caliber Portal Payment Provider Error")
             End If
         End If
     End Sub
