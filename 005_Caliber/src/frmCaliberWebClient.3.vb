@@ -261,7 +261,10 @@ Partial Public Class frmCaliberWebClient
 
                             ' Copying stops at the first failed insert. Rows already inserted stay
                             ' in place.
-                            If Not DT.Insert(sql, err) Then Exit Sub
+                            If Not DT.Insert(sql, err) Then
+                                tlDocs.EndUnboundLoad()
+                                Exit Sub
+                            End If
 
                         Next
                         ' The reload runs inside this call's BeginUnboundLoad, so load calls nest
