@@ -19,6 +19,7 @@ Partial Public Class frmCaliberWebClient
     ''' </summary>
     Private Sub MoveDocNode(ByVal sn As DevExpress.XtraTreeList.Nodes.TreeListNode, ByVal iMod As Integer)
 
+        Dim bMoved As Boolean = False
         Try
             Dim sQuery As String = ""
 
@@ -35,6 +36,7 @@ Partial Public Class frmCaliberWebClient
                 Dim bIsSingular2 As Boolean = xNullFunctions.bNull(DirectCast(sni.Tag, DataRow)("IsGlobal"), 0, True)
 
                 tlDocs.SetNodeIndex(sn, i + iMod)
+                bMoved = True
 
                 tlDocs.FocusedNode = sn
 
@@ -48,6 +50,7 @@ Partial Public Class frmCaliberWebClient
                 End If
 
                 Globals.DT.Update(sQuery, sl)
+                If sl <> "" Then Throw New Exception(sl)
 
 
                 ' The displaced neighbour takes sn's old index i. Example: moving index 2 up gives
@@ -59,9 +62,11 @@ Partial Public Class frmCaliberWebClient
                 End If
 
                 Globals.DT.Update(sQuery, sl)
+                If sl <> "" Then Throw New Exception(sl)
             End If
 
         Catch ex As Exception
+            If bMoved Then MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
 
     End Sub
@@ -214,6 +219,10 @@ Partial Public Class frmCaliberWebClient
                                 cDoc.State = AlmeVo.Enums.ObjectStates.NewObject
 
                                 cDoc.Save(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), sl)
+                                If sl <> "" Then
+                                    MsgBox(sl, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                    Continue For
+                                End If
 
 
                                 ' link the new document to the web doc record
