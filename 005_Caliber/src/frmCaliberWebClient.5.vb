@@ -70,6 +70,8 @@ Partial Public Class frmCaliberWebClient
                         gvDocs.BestFitColumns()
 
                         AdjustColumnBestFit(gvDocs)
+                    Else
+                        MsgBox(errMsg, vbExclamation, gIS.gBrandName)
                     End If
                 End If
             End If
@@ -153,6 +155,7 @@ Partial Public Class frmCaliberWebClient
                                   "VALUES (" & iNull(r("CategoryID"), True) & ", " & iNull(curClient.ClientID, True) & ", " & iNull(r("DisplayOrder"), True) & ", 1, " & iNull(r("AuthType"), True) & ")"
 
                             If DT.Insert(qry, errMsg) = False Then
+                                tlLinks.EndUnboundLoad()
                                 Exit Sub
                             End If
                         Next
@@ -214,7 +217,10 @@ Partial Public Class frmCaliberWebClient
 
             qry = "EXEC CaliberWeb_LoadWebLinks " & iNull(curClient.ClientID, True) & ", " & iNull(catID, True)
 
-            DT.SelectFill(qry, "Links", ds, errMsg)
+            If Not DT.SelectFill(qry, "Links", ds, errMsg) Then
+                MsgBox(errMsg, vbExclamation, gIS.gBrandName)
+                Exit Sub
+            End If
             ds.Tables("Links").Columns.Add(New DataColumn("Type", GetType(String)))
             ds.Tables("Links").Columns.Add(New DataColumn("Link", GetType(String)))
             ds.AcceptChanges()
@@ -381,6 +387,9 @@ Partial Public Class frmCaliberWebClient
 
                     pNode.Expanded = True
                     tlDocs.FocusedNode = newNode
+                Else
+                    tlDocs.DeleteNode(newNode)
+                    MsgBox(ret, vbExclamation, gIS.gBrandName)
                 End If
             End If
         Catch ex As Exception
@@ -425,7 +434,11 @@ Partial Public Class frmCaliberWebClient
                     End If
                 End If
 
-                DT.Update(qry, errMsg)
+                If Not DT.Update(qry, errMsg) Then
+                    n.ImageIndex = 1 - n.ImageIndex
+                    n.StateImageIndex = n.ImageIndex
+                    MsgBox(errMsg, vbExclamation, gIS.gBrandName)
+                End If
             End If
         End If
     End Sub
