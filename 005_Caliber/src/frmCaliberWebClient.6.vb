@@ -124,6 +124,7 @@ Partial Public Class frmCaliberWebClient
 
             If intCopyId <> Nothing Then
                 tnCopy = tlDocs.FindNodeByID(CInt(intCopyId))
+                If tnCopy Is Nothing Then Exit Sub
                 ' The clone is taken before a cut removes the original, and the clone is what gets
                 ' pasted. tnCopy keeps its Tag row so it can still be read for the database call
                 ' below.
@@ -293,9 +294,9 @@ Partial Public Class frmCaliberWebClient
 
             Dim sDo As String = ""
             sSQL = "UPDATE WebDocs SET Web = " & xNullFunctions.bNull(bNewValue, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(iWebDocID, 1, True)
-            Globals.DT.Update(sSQL, sDo)
-
-            dr.Item("Web") = bNewValue
+            If Globals.DT.Update(sSQL, sDo) Then
+                dr.Item("Web") = bNewValue
+            End If
 
             gvDocs.RefreshData()
             gvDocs.BestFitColumns()
@@ -313,9 +314,9 @@ Partial Public Class frmCaliberWebClient
 
             Dim sDo As String = ""
             sSQL = "UPDATE WebDocs SET Resale = " & xNullFunctions.bNull(bNewValue, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(iWebDocID, 1, True)
-            Globals.DT.Update(sSQL, sDo)
-
-            dr.Item("Resale") = bNewValue
+            If Globals.DT.Update(sSQL, sDo) Then
+                dr.Item("Resale") = bNewValue
+            End If
 
             gvDocs.RefreshData()
             gvDocs.BestFitColumns()
@@ -442,6 +443,8 @@ Partial Public Class frmCaliberWebClient
                 tnNew.StateImageIndex = ImageIndex
                 tn.Expanded = True
                 tlLinks.FocusedNode = tnNew
+            Else
+                tn.Nodes.Remove(tnNew)
             End If
         End If
     End Sub
