@@ -66,6 +66,7 @@ Partial Public Class frmCaliberWebClient
                         Functions.AdjustColumnBestFit(gvLinks)
                     End If
                 End If
+                frm.Dispose()
             End If
         End If
     End Sub
@@ -149,19 +150,20 @@ Partial Public Class frmCaliberWebClient
             Dim FromNode As TreeListNode = Nothing
             Dim ToNode As TreeListNode = Nothing
             Dim oParent As TreeListNode = Nothing
-            Dim hBuffer As New IntPtr
+            Dim hBuffer As Object = Nothing
             Dim sMsg As String = ""
             ' Copy is checked first and cut only when no copy is present. Copy and cut each clear
             ' the clipboard, so at most one is there.
             hBuffer = Windows.Forms.Clipboard.GetData("CopyLink:TreeNode")
-            If hBuffer = Nothing Then
+            If hBuffer Is Nothing Then
                 hBuffer = Windows.Forms.Clipboard.GetData("CutLink:TreeNode")
-                If hBuffer <> Nothing Then
+                If hBuffer IsNot Nothing Then
                     bCut = True
                 End If
             End If
-            If hBuffer <> Nothing Then
-                FromNode = tlLinks.FindNodeByID(hBuffer)
+            If hBuffer IsNot Nothing Then
+                FromNode = tlLinks.FindNodeByID(CInt(hBuffer))
+                If FromNode Is Nothing Then Exit Sub
                 ' The clone is taken before a cut removes the original, so the pasted node keeps
                 ' the original's values and Tag row.
                 ToNode = CType(FromNode.Clone, TreeListNode)
@@ -270,7 +272,7 @@ Partial Public Class frmCaliberWebClient
         ' below.
         ViewLinkToolStripMenuItem.Enabled = gvLinks.FocusedRowHandle >= 0
         EditLinkToolStripMenuItem.Enabled = gvLinks.FocusedRowHandle >= 0 And Not bReadOnly
-        DeleteLinkToolStripMenuItem.Enabled = gvLinks.FocusedRowHandle >= 0 And Not bReadOnly
+        DeleteLink.Enabled = gvLinks.FocusedRowHandle >= 0 And Not bReadOnly
         MoveURLUpToolStripMenuItem.Enabled = False
         MoveURLDownToolStripMenuItem.Enabled = False
         If gvLinks.FocusedRowHandle >= 0 And Not bReadOnly Then
@@ -286,6 +288,7 @@ Partial Public Class frmCaliberWebClient
             Dim wl As New Common_Objects.WebLink(dr)
             Dim frm As New frmWebLink(wl, True)
             frm.ShowDialog()
+            frm.Dispose()
         End If
     End Sub
 
@@ -315,6 +318,7 @@ Partial Public Class frmCaliberWebClient
                     ' After an edit the whole list is reloaded rather than patching the grid row.
                     LoadLinks()
                 End If
+                frm.Dispose()
             End If
         End If
     End Sub
@@ -360,9 +364,13 @@ Partial Public Class frmCaliberWebClient
             ' Display orders follow the 0-based row position. Moving row 3 up gives this link 2
             ' and the link above it 3.
             wl.DisplayOrder = iRow - 1
-            wl.Save(sMsg)
+            Dim bSaved As Boolean = wl.Save(sMsg)
             wl2.DisplayOrder = iRow
-            wl2.Save(sMsg)
+            bSaved = wl2.Save(sMsg) And bSaved
+            If Not bSaved Then
+                LoadLinks()
+                Exit Sub
+            End If
             gvLinks.FocusedRowHandle = iRow - 1
             gvLinks.RefreshData()
             gvLinks.BestFitColumns()
@@ -388,9 +396,13 @@ Partial Public Class frmCaliberWebClient
                 dt.AcceptChanges()
                 ' Mirror of move up. Moving row 1 down gives this link 2 and the link below it 1.
                 wl.DisplayOrder = iRow + 1
-                wl.Save(sMsg)
+                Dim bSaved As Boolean = wl.Save(sMsg)
                 wl2.DisplayOrder = iRow
-                wl2.Save(sMsg)
+                bSaved = wl2.Save(sMsg) And bSaved
+                If Not bSaved Then
+                    LoadLinks()
+                    Exit Sub
+                End If
                 gvLinks.FocusedRowHandle = iRow + 1
                 gvLinks.RefreshData()
                 gvLinks.BestFitColumns()
