@@ -180,6 +180,7 @@ Partial Public Class frmCaliberWebClient
         chkCCDocuments.Checked = False
         chkCCInvoices.Checked = False
         chkCCMaintenance.Checked = False
+        chkCCNotifications.Checked = False
         chkCCServiceRequest.Checked = False
         chkCCProfile.Checked = False
         chkCCWebLinks.Checked = False
@@ -217,7 +218,7 @@ Partial Public Class frmCaliberWebClient
         End If
 
         If IsInvalidDropBecauseOfSecurityMismatch(ars) Then
-            Dim sParentName As String = ars.TargetNode.GetDisplayText(0)
+            Dim sParentName As String = If(ars.DragInsertPosition = DragInsertPosition.AsChild, ars.TargetNode, ars.TargetNode.ParentNode).GetDisplayText(0)
             Dim sChildName As String = ars.Node.GetDisplayText(0)
             MessageBox.Show("You cannot drop this folder (" & sChildName.ToUpper & ") at this location because the parent folder (" & sParentName.ToUpper & ") does not have compatible folder security settings. Please change the folder security settings first and then try again.", "Folder Security Mismatch", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
@@ -379,11 +380,11 @@ Partial Public Class frmCaliberWebClient
     Private Function ValidateParentNodeSecurity(ByRef _parent As DevExpress.XtraTreeList.Nodes.TreeListNode, ByVal _authType As Integer) As DevExpress.XtraTreeList.Nodes.TreeListNode
         If _parent.ParentNode IsNot Nothing Then
             Dim _cc As Boolean = (_authType >= 4)
-            Dim _ow As Boolean = (_authType = 2 Or _authType = 6)
+            Dim _ow As Boolean = (_authType = 2 Or _authType = 6 Or _authType = 7)
             If _parent.Tag IsNot Nothing Then
                 Dim _parentAT As Integer = CType(_parent.Tag, DataRow)("AuthType")
                 Dim _foundCC As Boolean = (_parentAT >= 4)
-                Dim _foundOw As Boolean = (_parentAT = 2 Or _parentAT = 3 Or _parentAT = 6)
+                Dim _foundOw As Boolean = (_parentAT = 2 Or _parentAT = 3 Or _parentAT = 6 Or _parentAT = 7)
                 If (_cc And Not _foundCC) Or (_ow And Not _foundOw) Then
                     Return _parent
                 Else
@@ -405,11 +406,11 @@ Partial Public Class frmCaliberWebClient
             If _parent.Tag Is Nothing Then Return True
             If _child.Tag IsNot Nothing Then
                 Dim _parentAT As Integer = CType(_parent.Tag, DataRow)("AuthType")
-                Dim _foundParentOw As Boolean = (_parentAT = 2 Or _parentAT = 3 Or _parentAT = 6)
+                Dim _foundParentOw As Boolean = (_parentAT = 2 Or _parentAT = 3 Or _parentAT = 6 Or _parentAT = 7)
                 Dim _foundParentCC As Boolean = (_parentAT >= 4)
                 Dim _childAT As Integer = CType(_child.Tag, DataRow)("AuthType")
                 Dim _foundChildCC As Boolean = (_childAT >= 4)
-                Dim _foundChildOw As Boolean = (_childAT = 2 Or _childAT = 3 Or _childAT = 6)
+                Dim _foundChildOw As Boolean = (_childAT = 2 Or _childAT = 3 Or _childAT = 6 Or _childAT = 7)
                 If (_foundChildCC = True And _foundChildOw = True And _foundParentCC = True And _foundParentOw = True) Or (_foundChildCC = True And _foundChildOw = False And _foundParentCC = True) Or (_foundChildCC = False And _foundChildOw = True And _foundParentOw = True) Then
                     Return True
                 End If
