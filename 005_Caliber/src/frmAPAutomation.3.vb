@@ -43,10 +43,11 @@ Partial Public Class frmAPAutomation
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "AP.AP Automation", New Object() {invoiceId}, False)
         Dim timer = Stopwatch.StartNew
         Try
-            Dim frmInvoiceEntry As New AP___Invoice_Entry.frmInvoiceEntry(0, 0, invoiceId, gUsr, False, Nothing)
-            ' ShowDialog blocks until the invoice form is closed, so the grid takes no further
-            ' clicks while it is open.
-            frmInvoiceEntry.ShowDialog()
+            Using frmInvoiceEntry As New AP___Invoice_Entry.frmInvoiceEntry(0, 0, invoiceId, gUsr, False, Nothing)
+                ' ShowDialog blocks until the invoice form is closed, so the grid takes no further
+                ' clicks while it is open.
+                frmInvoiceEntry.ShowDialog()
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
             Throw
