@@ -65,8 +65,9 @@ Public Class frmBVFilters
         cboBatchTypes.Items.Add(li)
 
         sProc = "EXEC LoadBatchTypes"
-        DT.SelectFill(sProc, "BT", ds, sError)
-        If ds.Tables IsNot Nothing Then
+        If Not DT.SelectFill(sProc, "BT", ds, sError) Then
+            MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+        Else
             For Each dr As DataRow In ds.Tables("BT").Rows
                 li = New Common_Objects.ListItem(xNullFunctions.sNull(dr("BatchType"), 0, True), xNullFunctions.iNull(dr("BatchTypeID"), 0, True))
                 cboBatchTypes.Items.Add(li)
