@@ -223,7 +223,7 @@ Public Class frmAlliChat
                 Try
                     Dim errorMessageJson As String =
                         "{""topic"": ""homie-caliber-communication"", ""type"": ""SCREENSHOT_ERROR"", ""payload"": {""message"": """ &
-                        EscapeForJavaScript(ex.Message) & """}}"
+                        EscapeForJson(ex.Message) & """}}"
 
                     If wvMain?.CoreWebView2 IsNot Nothing Then
                         wvMain.CoreWebView2.PostWebMessageAsJson(errorMessageJson)
