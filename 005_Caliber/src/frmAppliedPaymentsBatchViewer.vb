@@ -203,7 +203,10 @@ Public Class frmAppliedPaymentsBatchViewer
             Next
             If ua IsNot Nothing Then
                 qryStr = "EXEC LoadARTransactionDetail " & xNullFunctions.iNull(dr("PaymentTransactionID"), 1)
-                DT.SelectFill(qryStr, "ART", ds, erMsg)
+                If Not DT.SelectFill(qryStr, "ART", ds, erMsg) Then
+                    MsgBox("Error loading transaction: " & erMsg, MsgBoxStyle.Exclamation, gBrandName)
+                    Exit Sub
+                End If
 
                 ' Only the first returned transaction row is used.
                 For Each drRow As DataRow In ds.Tables("ART").Rows
