@@ -253,6 +253,7 @@ Public Class frmAppliedPaymentsBatchViewer
                         If ReverseItem(dgr, Date.Today, "") Then
                             ' The yellow color moves this row out of the net total, and the read-only
                             ' flag makes Check All skip it.
+                            dgr.DefaultCellStyle.BackColor = Color.FromArgb(251, 248, 139)
                             dgMain.SetCustomColor(dgr, Color.FromArgb(251, 248, 139))
                             dgMain.SetCellReadonly(dgr, True)
                         End If
