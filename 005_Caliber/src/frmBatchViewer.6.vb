@@ -423,9 +423,8 @@ Partial Public Class frmBatchViewer
                     payment.Voided = True
                 End If
 
-                ' The item's position in the bound list is used as the grid row handle, so this
-                ' unselects the right row only while handles follow list order.
-                Me.Invoke(New Action(Sub() gvMain.UnselectRow(CType(gcMain.DataSource, List(Of BatchDetail)).IndexOf(bd))))
+                ' The item's position in the bound list is converted to its grid row handle.
+                Me.Invoke(New Action(Sub() gvMain.UnselectRow(gvMain.GetRowHandle(CType(gcMain.DataSource, List(Of BatchDetail)).IndexOf(bd)))))
 
                 ' In a corporate accounting batch every selected Tag was cast to ARTransaction
                 ' when rows were collected, so artran is set here.
