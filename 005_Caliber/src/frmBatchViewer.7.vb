@@ -155,7 +155,7 @@ Partial Public Class frmBatchViewer
             End If
 
             For Each rowIndex In rowIndexes
-                gvMain.UnselectRow(gvMain.GetRowHandle(rowIndex))
+                Me.Invoke(New Action(Sub() gvMain.UnselectRow(gvMain.GetRowHandle(rowIndex))))
             Next
 
             ' Every collected entry must be an ARTransaction, or this loop throws
