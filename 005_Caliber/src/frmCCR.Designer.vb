@@ -37,7 +37,7 @@ Partial Class frmCCR
         Me.btnLeft = New ControlsLib.DJButton()
         Me.txtText = New DevExpress.XtraEditors.MemoEdit()
         Me.txtComment = New DevExpress.XtraEditors.MemoEdit()
-        Me.spMain = New DevExpress.XtraSpellChecker.SpellChecker()
+        Me.spMain = New DevExpress.XtraSpellChecker.SpellChecker(Me.components)
         CType(Me.txtCode.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.txtPageNumber.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.txtText.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
