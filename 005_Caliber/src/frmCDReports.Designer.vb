@@ -218,7 +218,7 @@ Partial Class frmCDReports
         '
         'btnReload
         '
-        Me.btnReload.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnReload.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnReload.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
         Me.btnReload.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnReload.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
