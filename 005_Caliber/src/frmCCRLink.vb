@@ -88,7 +88,10 @@ Public Class frmCCRLink
         Dim sSQL As String = ""
 
         sSQL = String.Format("EXEC GetCCRForKBItem {0}, {1}", xNullFunctions.iNull(Me.ClientID, 1, True), xNullFunctions.iNull(Me.curKBItem.KBItemID, 1, True))
-        DT.SelectFill(sSQL, "CCR", ds, strError)
+        If Not DT.SelectFill(sSQL, "CCR", ds, strError) Then
+            MessageBox.Show(strError, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
 
         ' Only the first returned row is used, so an item shows at most one linked section.
         For Each row As DataRow In ds.Tables("CCR").Rows
