@@ -43,7 +43,10 @@ Public Class frmCCRLinkNew
 
         dgMain.ClearDG()
         sql = "EXEC LoadCCRs " & xNullFunctions.iNull(Me.ClientID, 1, True)
-        DT.SelectFill(sql, "CCR", out, strError)
+        If Not DT.SelectFill(sql, "CCR", out, strError) Then
+            MessageBox.Show(strError)
+            Exit Sub
+        End If
         For Each row As DataRow In out.Tables("CCR").Rows
             Dim oCCR As New CCR(row)
             Dim r As New DJDataGridViewRow
@@ -61,7 +64,10 @@ Public Class frmCCRLinkNew
         sql = String.Format("EXEC GetCCRForKBItem {0}, {1}",
                             xNullFunctions.iNull(Me.ClientID, 1, True),
                             xNullFunctions.iNull(curKBItem.KBItemID, 1, True))
-        DT.SelectFill(sql, "CCR", out, strError)
+        If Not DT.SelectFill(sql, "CCR", out, strError) Then
+            MessageBox.Show(strError)
+            Exit Sub
+        End If
 
         ' All ticks are cleared first, so the grid shows only the links returned by this query.
         For Each r As DataGridViewRow In dgMain.AllRows
