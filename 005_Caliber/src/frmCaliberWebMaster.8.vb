@@ -242,7 +242,7 @@ Partial Public Class frmCaliberWebMaster
         Dim gbat As Boolean = (_authType >= 4)
         ' A child value of 3 does not count as owners here, though a parent value of 3 does below.
         ' Example: child 6 against parent 4 conflicts on the owners flag.
-        Dim gba As Boolean = (_authType = 2 Or _authType = 6)
+        Dim gba As Boolean = (_authType = 2 Or _authType = 6 Or _authType = 7)
 
         ' The node with no parent is never compared. An untagged node ends the walk without
         ' looking any higher.
@@ -250,7 +250,7 @@ Partial Public Class frmCaliberWebMaster
             If Not (_parent.Tag Is Nothing) Then
                 Dim TagAuthType As Integer = CType(CType(_parent.Tag, DataRow).Item("AuthType"), Integer)
                 Dim patp As Boolean = (TagAuthType >= 4)
-                Dim pa As Boolean = (TagAuthType = 2 Or TagAuthType = 3 Or TagAuthType = 6)
+                Dim pa As Boolean = (TagAuthType = 2 Or TagAuthType = 3 Or TagAuthType = 6 Or TagAuthType = 7)
 
                 If (gbat And Not (patp)) Or (gba And Not (pa)) Then
                     'Indicate there was a conflict
@@ -277,12 +277,12 @@ Partial Public Class frmCaliberWebMaster
                 'Parent conditions
                 Dim patp As Integer = CType(CType(_parent.Tag, DataRow).Item("AuthType"), Integer)
                 Dim gbat As Boolean = (patp >= 4)
-                Dim gba As Boolean = (patp = 2 Or patp = 3 Or patp = 6)
+                Dim gba As Boolean = (patp = 2 Or patp = 3 Or patp = 6 Or patp = 7)
 
                 'Child conditions
                 Dim atp As Integer = CType(CType(_child.Tag, DataRow).Item("AuthType"), Integer)
                 Dim at As Boolean = (atp >= 4)
-                Dim a As Boolean = (atp = 2 Or atp = 3 Or atp = 6)
+                Dim a As Boolean = (atp = 2 Or atp = 3 Or atp = 6 Or atp = 7)
 
                 ' Returns True only for these three combinations. Child with both flags needs a
                 ' parent with both; child with client contacts only needs parent client contacts;
