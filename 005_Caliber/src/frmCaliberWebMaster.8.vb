@@ -46,7 +46,7 @@ Partial Public Class frmCaliberWebMaster
 
         If IsInvalidDropBecauseOfSecurityMismatch(ars) Then
             'We found that this is an invalid drop because the children folders are less restricted than the parent folders
-            Dim ParentName As String = ars.TargetNode.GetDisplayText(0)
+            Dim ParentName As String = If(ars.DragInsertPosition = DevExpress.XtraTreeList.DragInsertPosition.AsChild, ars.TargetNode, ars.TargetNode.ParentNode).GetDisplayText(0)
             Dim NodeName As String = ars.Node.GetDisplayText(0)
             System.Windows.Forms.MessageBox.Show("You cannot drop this folder (" & NodeName.ToUpper & ") at this location because the parent folder (" & ParentName.ToUpper & ") does not have " &
                                                  "compatible folder security settings. Please change the folder security settings first and then try again.", "Folder Security Mismatch",
