@@ -115,6 +115,7 @@ Partial Public Class frmCaliberWebClientWizard
             End If
             If lngID <> Nothing Then
                 mSour = tlDocs.FindNodeByID(lngID)
+                If mSour Is Nothing Then Exit Sub
                 ' The clone is what gets added. On a cut the original is detached from its old
                 ' parent before the clone goes under the focused node.
                 mDest = mSour.Clone
