@@ -3421,17 +3421,18 @@ $$;
 
 -- ===== Web document folders =====
 
--- frmSelectClientWebDocumentFolder: "EXEC CaliberWeb_LoadDocNodes <ClientID>" -> the web site's document folders as
--- the client shows them (its own order and showing); with 0, the folders as every client starts with them.
+-- frmSelectClientWebDocumentFolder, frmCaliberWebClient: "EXEC CaliberWeb_LoadDocNodes <ClientID>" -> the web site's document
+-- folders (HierarchyType 0) as the client shows them (its own order and showing; IsGlobal for the master folders); with 0, the
+-- folders as every client starts with them.
 CREATE OR REPLACE FUNCTION CaliberWeb_LoadDocNodes(p_ClientID integer) RETURNS TABLE (CategoryID integer, ParentID integer, CategoryName varchar,
-  CategoryType integer, DisplayOrder integer, Show boolean, AuthType integer)
+  CategoryType integer, DisplayOrder integer, Show boolean, AuthType integer, IsGlobal boolean)
 LANGUAGE sql STABLE AS $$
-  SELECT h.CategoryID, h.ParentID, h.CategoryName::varchar, h.CategoryType, e.DisplayOrder, e.Show, e.AuthType
+  SELECT h.CategoryID, h.ParentID, h.CategoryName::varchar, h.CategoryType, e.DisplayOrder, e.Show, e.AuthType, h.ClientID = 0
   FROM CaliberWebHierarchy_ClientExceptions e JOIN CaliberWebHierarchy h ON h.CategoryID = e.CategoryID
-  WHERE $1 <> 0 AND e.ClientID = $1
+  WHERE $1 <> 0 AND e.ClientID = $1 AND h.HierarchyType = 0
   UNION ALL
-  SELECT h.CategoryID, h.ParentID, h.CategoryName::varchar, h.CategoryType, h.DisplayOrder, h.Show, h.AuthType
-  FROM CaliberWebHierarchy h WHERE $1 = 0
+  SELECT h.CategoryID, h.ParentID, h.CategoryName::varchar, h.CategoryType, h.DisplayOrder, h.Show, h.AuthType, h.ClientID = 0
+  FROM CaliberWebHierarchy h WHERE $1 = 0 AND h.HierarchyType = 0
   ORDER BY 5, 1
 $$;
 
