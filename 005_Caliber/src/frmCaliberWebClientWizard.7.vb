@@ -53,10 +53,19 @@ Partial Public Class frmCaliberWebClientWizard
 
                 ' A shared category this client has hidden is struck through rather than removed,
                 ' so staff can still find it and show it again.
-                If Not bNull(dr("Show"), 0, True) Then e.Appearance.Font = New Font(e.Appearance.Font, FontStyle.Strikeout)
+                If Not bNull(dr("Show"), 0, True) Then e.Appearance.Font = GetStrikeoutFont(e.Appearance.Font)
             End If
         End If
     End Sub
+
+    Private mStrikeoutFont As Font
+
+    Private Function GetStrikeoutFont(ByVal baseFont As Font) As Font
+        If mStrikeoutFont Is Nothing OrElse Not mStrikeoutFont.FontFamily.Equals(baseFont.FontFamily) OrElse mStrikeoutFont.Size <> baseFont.Size OrElse mStrikeoutFont.Unit <> baseFont.Unit Then
+            mStrikeoutFont = New Font(baseFont, FontStyle.Strikeout)
+        End If
+        Return mStrikeoutFont
+    End Function
 
 
     Private Sub barBtnDocsAddFolder_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles barBtnDocsAddFolder.ItemClick
