@@ -343,7 +343,10 @@ Partial Public Class frmCaliberWebClientWizard
                         " VALUES (" & iNull(dr("CategoryID"), 1) & ", " & iNull(mCurClient.ClientID, 1) &
                         ", " & iNull(dr("DisplayOrder"), 1) & ", 1, " & iNull(dr("AuthType"), 1) & ")"
 
-                        If Not DT.Insert(sql, strError) Then Exit Sub
+                        If Not DT.Insert(sql, strError) Then
+                            tlDocs.EndUnboundLoad()
+                            Exit Sub
+                        End If
                     Next
 
                     LoadDocNodes()
