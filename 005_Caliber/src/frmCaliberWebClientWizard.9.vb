@@ -173,8 +173,7 @@ Partial Public Class frmCaliberWebClientWizard
             sMsg = ""
             ' The time and the current user are saved with every flag change.
             sExec = "UPDATE WebDocs SET Web = " & xNullFunctions.bNull(bIsChecked, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(id, 1, True)
-            Globals.DT.Update(sExec, sMsg)
-            dr.Item("Web") = bIsChecked
+            If Globals.DT.Update(sExec, sMsg) Then dr.Item("Web") = bIsChecked
             gvDocs.RefreshData()
             gvDocs.BestFitColumns()
             Functions.AdjustColumnBestFit(gvDocs)

@@ -390,8 +390,7 @@ Partial Public Class frmCaliberWebMaster
 
             sCmd = "UPDATE WebDocs SET Web = " & bNull(bNewVal, 1) & ", LastModified = GETDATE(), ModifiedBy = " & iNull(gUsr.RefID, 1) & " WHERE WebDocID = " & iNull(nWebDocID, 1)
 
-            DT.Update(sCmd, sCaller)
-            dr.Item("Web") = bNewVal
+            If DT.Update(sCmd, sCaller) Then dr.Item("Web") = bNewVal
             gvDocs.RefreshData()
             gvDocs.BestFitColumns()
             AdjustColumnBestFit(gvDocs)
