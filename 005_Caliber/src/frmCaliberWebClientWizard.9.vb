@@ -190,8 +190,7 @@ Partial Public Class frmCaliberWebClientWizard
 
             sMsg = ""
             sExec = "UPDATE WebDocs SET Resale = " & xNullFunctions.bNull(bIsChecked, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(id, 1, True)
-            Globals.DT.Update(sExec, sMsg)
-            dr.Item("Resale") = bIsChecked
+            If Globals.DT.Update(sExec, sMsg) Then dr.Item("Resale") = bIsChecked
             gvDocs.RefreshData()
             gvDocs.BestFitColumns()
             Functions.AdjustColumnBestFit(gvDocs)

@@ -410,8 +410,7 @@ Partial Public Class frmCaliberWebMaster
 
             sCmd = "UPDATE WebDocs SET Resale = " & bNull(bNewVal, 1) & ", LastModified = GETDATE(), ModifiedBy = " & iNull(gUsr.RefID, 1) & " WHERE WebDocID = " & iNull(nWebDocID, 1)
 
-            DT.Update(sCmd, sCaller)
-            dr.Item("Resale") = bNewVal
+            If DT.Update(sCmd, sCaller) Then dr.Item("Resale") = bNewVal
             gvDocs.RefreshData()
             gvDocs.BestFitColumns()
             AdjustColumnBestFit(gvDocs)
