@@ -349,9 +349,13 @@ Partial Public Class frmCaliberWebMaster
             ' link and 2 for its former upper neighbour. This relies on each link's DisplayOrder
             ' matching its row handle.
             wl.DisplayOrder = cRow - 1
-            wl.Save(Msg)
+            Dim bSaved As Boolean = wl.Save(Msg)
             wl2.DisplayOrder = cRow
-            wl2.Save(Msg)
+            bSaved = wl2.Save(Msg) And bSaved
+            If Not bSaved Then
+                LoadLinks()
+                Exit Sub
+            End If
             gvLinks.FocusedRowHandle = cRow - 1
             gvLinks.RefreshData()
             gvLinks.BestFitColumns()
@@ -375,9 +379,13 @@ Partial Public Class frmCaliberWebMaster
             ' Mirror of the move up. Moving handle 1 down saves 2 for this link and 1 for its
             ' former lower neighbour.
             wl.DisplayOrder = cRow + 1
-            wl.Save(Msg)
+            Dim bSaved As Boolean = wl.Save(Msg)
             wl2.DisplayOrder = cRow
-            wl2.Save(Msg)
+            bSaved = wl2.Save(Msg) And bSaved
+            If Not bSaved Then
+                LoadLinks()
+                Exit Sub
+            End If
             gvLinks.FocusedRowHandle = cRow + 1
             gvLinks.RefreshData()
             gvLinks.BestFitColumns()
