@@ -27,8 +27,9 @@ Partial Public Class frmCaliberWebClientWizard
 			mPaymentProvidersForGlobal.Clear()
 
 			sql = "SELECT * FROM CaliberWebPaymentProviders WHERE Active = 1 ORDER BY DisplayOrder"
-			' If the query fails, loading stops silently with the provider list already cleared.
+			' If the query fails, loading stops with the error shown and the provider list already cleared.
 			If Not Globals.DT.SelectFill(sql, "Providers", ds, message) Then
+				MsgBox(message, MsgBoxStyle.Exclamation, "Client Caliber Portal Payment Provider Error")
 				Exit Sub
 			End If
 
