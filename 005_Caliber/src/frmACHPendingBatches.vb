@@ -167,12 +167,13 @@ Public Class frmACHPendingBatches
                 If MsgBox("Clearing this process will clear all pending bank transactions in the previously generated NACHA file.  Are you sure that you wish to clear this ACH process?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Confirm") = MsgBoxResult.Yes Then
                     Dim iBatchID As Integer = CInt(CType(dgACHBatches.SelectedRows(0).Tag, DataRow).Item("ACHBatchID"))
                     ' Payment batches are soft deleted, the batch first and then its items. The
-                    ' items update still runs when the batch update fails, and the grid row is
-                    ' removed only when the items update succeeds.
+                    ' items stay when the batch update fails, and the grid row is removed only
+                    ' when the items update succeeds.
                     SQL = "UPDATE PaymentACHBatch SET IsDeleted = 1 WHERE ACHBatchID = " & AlmeVo.xNullFunctions.iNull(iBatchID, 1, True)
                     Dim sMsg = ""
                     If Not DT.ExecuteSQL(SQL, sMsg, Nothing) Then
                         MsgBox(sMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                        Exit Sub
                     End If
                     SQL = "UPDATE PaymentACHBatchItems SET IsDeleted = 1 WHERE ACHBatchID = " & AlmeVo.xNullFunctions.iNull(iBatchID, 1, True)
                     If Not DT.ExecuteSQL(SQL, sMsg, Nothing) Then
@@ -429,6 +430,7 @@ Public Class frmACHPendingBatches
                     Dim sMsg As String = ""
                     If Not DT.ExecuteSQL(SQL, sMsg, Nothing) Then
                         MsgBox(sMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                        Exit Sub
                     End If
                     SQL = "UPDATE PaymentACHBatchItems SET Committed = 1 WHERE ACHBatchID = " & AlmeVo.xNullFunctions.iNull(iBatchID, 1, True)
                     sMsg = ""
