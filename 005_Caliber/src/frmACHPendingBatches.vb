@@ -401,6 +401,7 @@ Public Class frmACHPendingBatches
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 
