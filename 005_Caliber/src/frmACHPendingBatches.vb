@@ -455,7 +455,7 @@ Public Class frmACHPendingBatches
                         'Get ACHBatchID and get items from ACHBatchItems
                         mdr = dgACHBatches.SelectedRows(0).Tag
                         Dim sMsg As String = ""
-                        If Not BelteLin.Globals.GetNextBatchID(4, "ACH Batch Post", Now, "", DT, miBatchID, sMsg) Then MsgBox(sMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                        If Not BelteLin.Globals.GetNextBatchID(4, "ACH Batch Post", Now, "", DT, miBatchID, sMsg) Then MsgBox(sMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName) : Exit Sub
 
                         ' These fields must be set before RunWorkerAsync and left unchanged while
                         ' the worker runs.
