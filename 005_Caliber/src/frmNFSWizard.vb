@@ -909,7 +909,7 @@ Public Class frmNFSWizard
 
                                         Next
 
-                                        eMsg.TrimEnd(ControlChars.Cr)
+                                        eMsg = eMsg.TrimEnd(vbNewLine.ToCharArray())
                                         MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 
                                     End If
