@@ -581,6 +581,10 @@ Partial Public Class ucDXContact
                 BuildParam.BuildParam(OleDb.OleDbType.VarChar, vsSalt, "@Password", ParameterDirection.Input, 50)
             }.ToArray(GetType(OleDb.OleDbParameter)))
                 Globals.DT.ExecuteSPScalarInteger("SetContactLogin2", oParams, _Contact.LoginID2, vsErr)
+                If vsErr <> "" Then
+                    MsgBox("Saving the login failed for the following reason: " & vsErr, MsgBoxStyle.Exclamation, "Login Not Saved")
+                    Exit Sub
+                End If
 
                 txtUserID2.Text = vsUserName
                 txtPassword2.Text = vsPassword
