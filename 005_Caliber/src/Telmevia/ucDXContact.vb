@@ -592,7 +592,10 @@ Partial Public Class ucDXContact
             End If
         Else
             vsSQL = "EXEC ClearContactLogin2 " & xNullFunctions.iNull(_Contact.ContactID, 0, True)
-            Globals.DT.ExecuteSQL(vsSQL, vsErr, Nothing)
+            If Not Globals.DT.ExecuteSQL(vsSQL, vsErr, Nothing) Then
+                MsgBox("Clearing the login failed for the following reason: " & vsErr, MsgBoxStyle.Exclamation, "Login Not Cleared")
+                Exit Sub
+            End If
             _Contact.LoginID2 = 0
             txtUserID2.Text = ""
             txtPassword2.Text = ""
