@@ -49,7 +49,7 @@ Partial Public Class frmManagementCompanySettings
 			Else
 				.LateFeeType = Client.LateFeeTypes.Percentage
 				.DefaultStatementFixedLateFee = 0
-				.DefaultStatementPercentageLateFee = CDec(txtPercentLateFee.Text)
+				.DefaultStatementPercentageLateFee = CDec(decNull(txtPercentLateFee.Text,,, Nothing))
 			End If
 			.StatementZeroBalance = chkZeroBalance.Checked
 			.StatementACH = chkACHStatements.Checked
