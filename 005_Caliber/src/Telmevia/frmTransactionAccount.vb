@@ -189,7 +189,7 @@ Partial Public Class frmTransactionAccount
                     Exit Sub
                 End If
 
-                Dim StatementDateSetupFrm As frmSelStatementDates = New frmSelStatementDates(Date.Today, True, False)
+                Using StatementDateSetupFrm As frmSelStatementDates = New frmSelStatementDates(Date.Today, True, False)
                 ' Only Cancel stops here. Any other dialog result continues with the dates chosen
                 ' in the dialog.
                 If StatementDateSetupFrm.ShowDialog() = DialogResult.Cancel Then Exit Sub
@@ -341,6 +341,7 @@ Partial Public Class frmTransactionAccount
 
                 Cursor = Cursors.Default
                 Application.DoEvents()
+                End Using
 
             Catch ex As Exception
                 ' Errors inside the inner block reset the cursor, are logged and are shown to
