@@ -257,6 +257,7 @@ Public Class frmACH
             Dim frm As New frmDXACHPaymentPlan
             frm.LoadForm(dgMain.SelectedRows(0).Tag, mCurACHDef.ID, mCurUnitAccountID, mClientID, False)
             frm.ShowDialog()
+            frm.Dispose()
         End If
     End Sub
     Private Sub tsbNew_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbNew.Click
@@ -271,6 +272,7 @@ Public Class frmACH
             If mCurACHDef.State = ObjectStates.Clean Then mCurACHDef.State = ObjectStates.Update
             Call LoadPaymentPlans()
         End If
+        frm.Dispose()
     End Sub
     Private Sub tsbEdit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbEdit.Click
         If dgMain.SelectedRows.Count > 0 And Not bReadOnly Then
@@ -280,6 +282,7 @@ Public Class frmACH
                 If mCurACHDef.State = ObjectStates.Clean Then mCurACHDef.State = ObjectStates.Update
                 Call LoadPaymentPlans()
             End If
+            frm.Dispose()
         End If
     End Sub
     Private Sub tsbDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbDelete.Click
