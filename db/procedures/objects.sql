@@ -2133,12 +2133,13 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM NotificationProcessDetail p WHERE p.ProcessType = $1 AND NOT p.IsDeleted ORDER BY p.ProcessName
 $$;
 
--- The architectural report options: "EXEC LoadAllArchitecturalStages" -> ProcessID, ProcessName of the
--- architectural processes (ProcessType 2) and their stages.
-CREATE OR REPLACE FUNCTION LoadAllArchitecturalStages() RETURNS TABLE (ProcessID integer, ProcessName varchar, StageID integer, DisplayOrder integer, TemplateID integer)
+-- The architectural report options and the architectural viewer's filters: "EXEC LoadAllArchitecturalStages" -> ProcessID,
+-- ProcessName of the architectural processes (ProcessType 2) and their stages (ArchitecturalStages: StageID, StageCode, StageName).
+CREATE OR REPLACE FUNCTION LoadAllArchitecturalStages() RETURNS TABLE (ProcessID integer, ProcessName varchar, StageID integer, StageCode varchar,
+  StageName varchar, DisplayOrder integer)
 LANGUAGE sql STABLE AS $$
-  SELECT p.ProcessID, p.ProcessName::varchar, s.StageID, s.DisplayOrder, s.TemplateID
-  FROM NotificationProcesses p LEFT JOIN NotificationStages s ON s.ProcessID = p.ProcessID AND NOT s.IsDeleted
+  SELECT p.ProcessID, p.ProcessName::varchar, s.ID, s.StageCode::varchar, s.StageName::varchar, s.DisplayOrder
+  FROM NotificationProcesses p LEFT JOIN ArchitecturalStages s ON s.ProcessID = p.ProcessID AND NOT s.IsDeleted
   WHERE p.ProcessType = 2 AND NOT p.IsDeleted ORDER BY p.ProcessName, s.DisplayOrder
 $$;
 
