@@ -113,7 +113,7 @@ Partial Public Class frmAREntry
         For Each app As AppliedPaymentDetail In mOriginalAppliedPayments
           Select Case iOption
             Case AlmeVo.Enums.MassApplicationReversalOptions.PostedDate
-              sSql.Add("EXEC [ClearAppliedPaymentByAppliedPaymentID] " & xNullFunctions.iNull(app.AppliedPaymentID) & "," & xNullFunctions.dNull(app.PostingDate) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID))
+              sSql.Add("EXEC [ClearAppliedPaymentByAppliedPaymentID] " & xNullFunctions.iNull(app.AppliedPaymentID) & "," & xNullFunctions.dNull(app.PostingDate, 1) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID))
             Case AlmeVo.Enums.MassApplicationReversalOptions.ClosingDate
               Dim dCPost As Date = app.PostingDate
               ' Reversals may not land in a closed period: a 3/15 posting with books closed
@@ -122,7 +122,7 @@ Partial Public Class frmAREntry
               If dCPost.Date <= dLast.Date Then
                 dCPost = dLast.AddDays(1)
               End If
-              sSql.Add("EXEC [ClearAppliedPaymentByAppliedPaymentID] " & xNullFunctions.iNull(app.AppliedPaymentID) & "," & xNullFunctions.dNull(dCPost) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID))
+              sSql.Add("EXEC [ClearAppliedPaymentByAppliedPaymentID] " & xNullFunctions.iNull(app.AppliedPaymentID) & "," & xNullFunctions.dNull(dCPost, 1) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID))
             Case AlmeVo.Enums.MassApplicationReversalOptions.ChooseDate
               Dim dCPost As Date = app.PostingDate
               ' The chosen date is used only when it is later than the posting date, so a reversal
@@ -130,7 +130,7 @@ Partial Public Class frmAREntry
               If dReversalDate > dCPost Then
                 dCPost = dReversalDate
               End If
-              sSql.Add("EXEC [ClearAppliedPaymentByAppliedPaymentID] " & xNullFunctions.iNull(app.AppliedPaymentID) & "," & xNullFunctions.dNull(dCPost) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID))
+              sSql.Add("EXEC [ClearAppliedPaymentByAppliedPaymentID] " & xNullFunctions.iNull(app.AppliedPaymentID) & "," & xNullFunctions.dNull(dCPost, 1) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID))
           End Select
         Next
         Dim sError As String = ""
