@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ' A homeowner's account: the ledger dialog opened for one of the home's
-' transaction accounts shows that account, behind the edition check.
+' transaction accounts shows that account, and its entries are edited from it, behind the edition check.
 Public Class HomeAccountLedgerTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -87,5 +87,59 @@ Public Class HomeAccountLedgerTests
                         Assert.True(f.Visible)
                     End Using
                 End Sub)
+    End Sub
+
+    ' WCH-0001's payment, applied to its assessment by the auto-application, opened from its Assessments ledger with
+    ' Edit Entry (frmAREntry): Unapply All on the original posting dates reverses the payment's applications.
+    <Fact>
+    Public Sub LedgerEditEntry_UnapplyAll_ReversesThePaymentsApplications()
+        Dim er As String = "", applied As Integer
+        Dim payment = CInt(mDB.Read("SELECT ARTransactionID FROM LoadUnitAccountPayments(1)").Rows(0)(0))
+        Assert.True(New BelteLin.ARAutomation(SharedObjects.Globals.gUsr).RunAutoApplicationOfPaymentsByPaymentID(1, New ArrayList From {payment}, New Date(2000, 1, 1), applied, Nothing, mDB.Data, True, er), er)
+        Dim reversed = Function() mDB.Read("SELECT Reversed FROM AppliedPayments WHERE ARTransPaymentID = ?", payment).Rows.Cast(Of DataRow)().Select(Function(r) CBool(r(0))).ToArray()
+        Assert.NotEmpty(reversed())
+        Assert.DoesNotContain(True, reversed())
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 1))
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(1)
+                    Dim stage As Integer = 0
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                          closer As New Timer With {.Interval = 500, .Enabled = True}
+                        AddHandler closer.Tick, Sub()
+                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                    Dim entry = Application.OpenForms.OfType(Of Caliber.frmAREntry)().FirstOrDefault(Function(f) f.Visible)
+                                                    Dim options = Application.OpenForms.OfType(Of SharedObjects.frmApplicationReversalOptions)().FirstOrDefault(Function(f) f.Visible)
+                                                    Dim others = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.Modal AndAlso Not {d, entry, options}.Contains(f)).ToArray()
+                                                    If others.Any() Then
+                                                        Array.ForEach(others, Sub(f) f.Close())
+                                                    ElseIf stage = 0 AndAlso d IsNot Nothing AndAlso Not CType(Member(d, "bwLoadTransactions"), System.ComponentModel.BackgroundWorker).IsBusy Then
+                                                        stage = 1
+                                                        Dim arts = CType(Member(d, "ARTCollection"), ArrayList), gv = CType(Member(d, "gvmain"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                        gv.ClearSelection()
+                                                        gv.SelectRow(Enumerable.Range(0, arts.Count).Single(Function(i) CType(arts(i), Common_Objects.ARTransaction).ID = payment))
+                                                        d.BeginInvoke(New Action(Sub() Click(d, "EditEntryToolStripMenuItem")))
+                                                    ElseIf stage = 1 AndAlso entry IsNot Nothing Then
+                                                        stage = 2
+                                                        entry.BeginInvoke(New Action(Sub() Click(entry, "btnUnapplyAll")))
+                                                    ElseIf stage = 2 AndAlso options IsNot Nothing Then
+                                                        stage = 3
+                                                        options.AcceptButton.PerformClick()
+                                                    ElseIf stage >= 3 AndAlso options Is Nothing AndAlso entry IsNot Nothing Then
+                                                        stage = 4
+                                                        entry.Close()
+                                                    ElseIf stage = 4 AndAlso d IsNot Nothing Then
+                                                        d.Close()
+                                                    End If
+                                                End Sub
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        summary.OpenAccount(1)
+                    End Using
+                    Assert.Equal(4, stage)
+                End Sub)
+        Assert.DoesNotContain(False, reversed())
     End Sub
 End Class
