@@ -35,7 +35,7 @@ Public Class TimeType
 
         mTimeTypeID = iNull(dr("TimeTypeID"))
         mName = sNull(dr("Name"))
-        mRate = If(IsDBNull(dr("Rate")), 0D, CDec(dr("Rate")))
+        mRate = decNull(dr("Rate"))
         mDescription = sNull(dr("Description"))
         mBillable = bNull(dr("Billable"))
     End Sub
