@@ -151,10 +151,8 @@ Partial Public Class frmDelinquency
                         Using f As New IO.FileStream(sFile, IO.FileMode.Create, IO.FileAccess.Write)
                         f.Write(dbB, 0, dbB.Length)
                         f.Flush()
-                        ' The stream is closed before Process.Start so the whole blob is on disk
-                        ' and the handle is released before the file is opened.
-                        f.Close()
-                        f.Dispose()
+                        ' End Using closes the stream before Process.Start, so the whole blob is on
+                        ' disk and the handle is released before the file is opened.
                         End Using
 
                         Process.Start(sFile)
