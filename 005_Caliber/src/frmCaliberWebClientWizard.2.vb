@@ -50,7 +50,7 @@ Partial Public Class frmCaliberWebClientWizard
 
     Private Sub initialLoad()
         ' Global settings must load first. In client view, LoadSettings falls back to
-        ' mGlobalSettings when the client has no saved row.
+        ' the global values when the client has no saved row.
         LoadGlobalSettings()
         LoadSettings()
         ' The links page and completion page are removed in both views, so the aceLinks case below
@@ -126,9 +126,12 @@ Partial Public Class frmCaliberWebClientWizard
                 mCurrClientSettings = New CaliberWebSettings
                 mCurrClientSettings.LoadSettings(mCurClient.ClientID)
                 ' A SettingID of 0 means the client has no saved settings. The client then starts
-                ' from the global values, stamped with its own ClientID.
+                ' from the global values, stamped with its own ClientID and no SettingID, so its first
+                ' save adds its own row.
                 If mCurrClientSettings.SettingID = 0 Then
-                    mCurrClientSettings = mGlobalSettings
+                    mCurrClientSettings = New CaliberWebSettings
+                    mCurrClientSettings.LoadSettings(0)
+                    mCurrClientSettings.SettingID = 0
                     mCurrClientSettings.ClientID = mCurClient.ClientID
                 End If
                 stG = mCurrClientSettings
