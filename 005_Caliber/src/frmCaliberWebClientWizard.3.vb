@@ -237,7 +237,6 @@ Partial Public Class frmCaliberWebClientWizard
                 dgClients.ClearSelection()
                 Dim SQLList As New ArrayList
                 For Each curRow As DataGridViewRow In dgClients.AllRows
-                    curRow.Cells(0).Value = mClientListSelect
                     Dim s As String = "EXEC [SaveCaliberWebSetting] " & iNull(TryCast(curRow.Tag, Client).ClientID, 1, True) & ", " & bNull(mClientListSelect, 1, True) & "," & iNull(gUsr.RefID, 1, True)
                     SQLList.Add(s)
 
@@ -246,6 +245,14 @@ Partial Public Class frmCaliberWebClientWizard
                 If SQLList.Count > 0 Then
                     DT.ExecuteMultiple(SQLList, sError)
                 End If
+                If sError <> "" Then
+                    mClientGlobalCheck = False
+                    XtraMessageBox.Show(sError, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
+                End If
+                For Each curRow As DataGridViewRow In dgClients.AllRows
+                    curRow.Cells(0).Value = mClientListSelect
+                Next
 
                 ' The flag now holds what the next header click will do. The header text and
                 ' tooltip below are set to match it.
@@ -292,6 +299,10 @@ Partial Public Class frmCaliberWebClientWizard
         End If
         Dim SQL As String = "EXEC [SaveCaliberWebSetting] " & iNull(mCurClient.ClientID, 1, True) & ", " & iTurnOnOffClientPortal & "," & iNull(gUsr.RefID, 1, True)
         DT.ExecuteSQL(SQL, sError, Nothing)
+        If sError <> "" Then
+            XtraMessageBox.Show(sError, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
         ' The in-memory flag is updated here so the next click toggles from the new state.
         mCurClient.UseCaliberWeb2 = iTurnOnOffClientPortal
 
