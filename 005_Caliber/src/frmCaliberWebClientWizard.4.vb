@@ -428,11 +428,13 @@ Partial Public Class frmCaliberWebClientWizard
                         ' Only positive IDs are added, so a missing or zero Tag is left out.
                         Dim lProvider As Integer = iNull(lControl.Tag, 0, True)
                         'check to save
-                        If lProvider > 0 Then
-                            ' IDs are added every time a specific-provider option is selected.
-                            ' Nothing is removed here.
+                        If lProvider > 0 AndAlso Not mCurrClientSettings.SelectedPaymentProviders.Contains(lProvider) Then
+                            ' An ID already in the list is not added again.
                             mCurrClientSettings.SelectedPaymentProviders.Add(lProvider)
                         End If
+                    Else
+                        ' Unchecked providers are taken out of the list.
+                        mCurrClientSettings.SelectedPaymentProviders.Remove(iNull(lControl.Tag, 0, True))
                     End If
                     'if the aggregated options are checked, enable the sync buttons
                     If lCheckEdit.Text.Contains("CalPay") Then
