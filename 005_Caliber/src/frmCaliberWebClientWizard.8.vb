@@ -24,12 +24,12 @@ Partial Public Class frmCaliberWebClientWizard
                     MsgBox("You cannot switch a global folder or library from the client dashboard.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Cannot Switch Global Categories")
                 Else
                     Dim mSql As String
+                    Dim iNew As Integer
                     ' ImageIndex 0 is treated as a library and anything else as a folder, as in
                     ' the rename prompt. CategoryType is written with the same value as the new
                     ' image index.
                     If mNode.ImageIndex = 0 Then
-                        mNode.ImageIndex = 1
-                        mNode.StateImageIndex = 1
+                        iNew = 1
                         mSql = "UPDATE CaliberWebHierarchy SET CategoryType = 1 WHERE CategoryID = " & xNullFunctions.iNull(CType(mNode.Tag, DataRow)!CategoryID, 1, True)
                     Else
                         ' The grid's row count stands in for the folder's document count, so the
@@ -38,12 +38,16 @@ Partial Public Class frmCaliberWebClientWizard
                             MsgBox("You cannot switch a Folder to a Library if there are documents already in the folder.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Switch Action Failure")
                             Exit Sub
                         Else
-                            mNode.ImageIndex = 0
-                            mNode.StateImageIndex = 0
+                            iNew = 0
                             mSql = "UPDATE CaliberWebHierarchy SET CategoryType = 0 WHERE CategoryID = " & xNullFunctions.iNull(CType(mNode.Tag, DataRow)!CategoryID, 1, True)
                         End If
                     End If
-                    Globals.DT.Update(mSql, sTmp)
+                    If Globals.DT.Update(mSql, sTmp) Then
+                        mNode.ImageIndex = iNew
+                        mNode.StateImageIndex = iNew
+                    ElseIf sTmp <> "" Then
+                        MsgBox("An error occurred while switching this category.  The error was:  " & sTmp, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Switch Action Failure")
+                    End If
                 End If
             End If
         End If
@@ -145,7 +149,7 @@ Partial Public Class frmCaliberWebClientWizard
 
     Private Sub RenameToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RenameToolStripMenuItem.Click
         If Not tlDocs.FocusedNode Is Nothing Then
-            If xNullFunctions.bNull(CType(tlDocs.FocusedNode.Tag, DataRow)!IsGlobal, 0, True) Then
+            If Not tlDocs.FocusedNode.ParentNode Is Nothing AndAlso xNullFunctions.bNull(CType(tlDocs.FocusedNode.Tag, DataRow)!IsGlobal, 0, True) Then
                 MsgBox("You cannot rename a global category.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Cannot Rename Global Category")
             Else
                 If Not tlDocs.FocusedNode.ParentNode Is Nothing Then
