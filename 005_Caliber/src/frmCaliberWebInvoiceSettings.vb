@@ -3,6 +3,7 @@ Imports Common_Objects
 Public Class frmCaliberWebInvoiceSettings
     Private curInvoiceSettings As CaliberWebInvoiceSettings
     Private bReadOnly As Boolean = True
+    Private bNoteLoadFailed As Boolean = False
 
     Public Sub New(ByRef cwis As CaliberWebInvoiceSettings, [readOnly] As Boolean)
         InitializeComponent()
@@ -113,21 +114,22 @@ Public Class frmCaliberWebInvoiceSettings
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         With curInvoiceSettings
             .ViewAllInvoices = rAll.Checked
-            ' The day counts and image flags are written only for the stage option. With rAll
-            ' checked they keep their previous values.
+            ' The day counts and image flags are written for either view option.
             If rStage.Checked Then
-                ' This needs an item selected in cboInvoiceStatuses.
-                .ViewInvoiceStatus = CType(CType(cboInvoiceStatuses.SelectedItem, ListItem).Value, AlmeVo.Enums.InvoiceStatuses)
-                .CurrentPastDays = CInt(nudCurrent.Value)
-                .PaidPastDays = CInt(nudPaid.Value)
-                .RejectedPastDays = CInt(nudRejected.Value)
-                .ProvideCheckImage1 = chkCheck.Checked
-                .ProvideStubImage1 = chkStub.Checked
+                ' With no item selected in cboInvoiceStatuses, the stage keeps its previous value.
+                If cboInvoiceStatuses.SelectedItem IsNot Nothing Then
+                    .ViewInvoiceStatus = CType(CType(cboInvoiceStatuses.SelectedItem, ListItem).Value, AlmeVo.Enums.InvoiceStatuses)
+                End If
             End If
+            .CurrentPastDays = CInt(nudCurrent.Value)
+            .PaidPastDays = CInt(nudPaid.Value)
+            .RejectedPastDays = CInt(nudRejected.Value)
+            .ProvideCheckImage1 = chkCheck.Checked
+            .ProvideStubImage1 = chkStub.Checked
         End With
         ' The note is saved under either view option. A failed save shows a message, but the
         ' dialog still returns OK.
-        SaveCustomNote()
+        If Not bNoteLoadFailed Then SaveCustomNote()
 
         Me.DialogResult = DialogResult.OK
     End Sub
@@ -143,6 +145,11 @@ Public Class frmCaliberWebInvoiceSettings
         Dim finError As String = ""
         ' @Type 0 must match the type that SaveCustomNote writes.
         Globals.DT.ExecuteSPScalarObject("LoadCustomNote", _params, result, finError)
+        If Not String.IsNullOrEmpty(finError) Then
+            bNoteLoadFailed = True
+            MemoEdit1.Enabled = False
+            MsgBox(finError)
+        End If
         result = CType(result, String)
         ' A missing note loads as an empty memo.
         If result Is Nothing Then result = ""
