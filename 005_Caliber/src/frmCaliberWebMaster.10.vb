@@ -248,6 +248,7 @@ Partial Public Class frmCaliberWebMaster
                 End If
             End If
         End If
+        If sErrMsg <> "" Then MessageBox.Show(sErrMsg)
         ' The flag is cleared whatever the outcome of the drop.
         bIsAlreadyDragging = False
     End Sub
@@ -266,7 +267,7 @@ Partial Public Class frmCaliberWebMaster
                             Return False
                         Else
                             If node.Nodes.Count > 0 Then
-                                Return CheckChildNodes(node, tgtNode)
+                                If Not CheckChildNodes(node, tgtNode) Then Return False
                             End If
                         End If
                     Next
@@ -333,7 +334,8 @@ Partial Public Class frmCaliberWebMaster
                 e.Effect = DragDropEffects.None
             End If
         ElseIf (dxDragEventArgs.Node Is Nothing) And (Not dxDragEventArgs.TargetNode Is Nothing) Then
-            Dim targetCategoryType As Integer = DirectCast(dxDragEventArgs.TargetNode.Tag, DataRow).Item("CategoryType")
+            Dim targetCategoryType As Integer = 0
+            If TypeOf dxDragEventArgs.TargetNode.Tag Is DataRow Then targetCategoryType = DirectCast(dxDragEventArgs.TargetNode.Tag, DataRow).Item("CategoryType")
             ' Such a document may land only as a child of a type 1 node other than the focused
             ' one.
             If dxDragEventArgs.TargetNode IsNot tlDocs.FocusedNode And targetCategoryType = 1 And dxDragEventArgs.DragInsertPosition = DragInsertPosition.AsChild Then
