@@ -118,9 +118,9 @@ Partial Public Class frmCaliberWebMaster
             End If
         ElseIf DragInfo.Node Is Nothing And DragInfo.TargetNode IsNot Nothing Then
             ' Outside drags may only land as a child of a type 1 category, and not on the node
-            ' focused in tlDocs.
-            Dim targetCategoryType As Integer = CType(DragInfo.TargetNode.Tag, DataRow)("CategoryType")
-            If (Not DragInfo.TargetNode Is tlDocs.FocusedNode) And targetCategoryType = 1 And DragInfo.DragInsertPosition = DragInsertPosition.AsChild Then
+            ' focused in tlLinks.
+            Dim targetCategoryType As Integer = If(TypeOf (DragInfo.TargetNode.Tag) Is DataRow, CType(DragInfo.TargetNode.Tag, DataRow)("CategoryType"), 0)
+            If (Not DragInfo.TargetNode Is tlLinks.FocusedNode) And targetCategoryType = 1 And DragInfo.DragInsertPosition = DragInsertPosition.AsChild Then
                 e.Effect = e.AllowedEffect
             Else
                 e.Effect = DragDropEffects.None
@@ -216,12 +216,17 @@ Partial Public Class frmCaliberWebMaster
                     ' The 0 call must run first for each client, so the new providers replace
                     ' rather than add to what was there.
                     sSql = "EXEC SetClientCaliberWebProvider 0, " & xNullFunctions.iNull(clientID, 1, True) ' Initialize the client setting by removing any existing records.
+                    sErr = ""
                     Call DT.ExecuteSQL(sSql, sErr, Nothing)
                     For Each provider As Common_Objects.CaliberWebPaymentProvider In SelectedPaymentProviders
                         CurrentProviderID = provider.ProviderID
                         sSql = "EXEC SetClientCaliberWebProvider " & xNullFunctions.iNull(CurrentProviderID, 1, True) & ", " & xNullFunctions.iNull(clientID, 1, True)
                         Call DT.ExecuteSQL(sSql, sErr, Nothing)
                     Next
+                    If sErr <> "" Then
+                        MsgBox(sErr, MsgBoxStyle.Exclamation, "Caliber")
+                        Exit Sub
+                    End If
                 Next
                 MsgBox("Payment Provider settings propagated to the specified clients.", MsgBoxStyle.Information, "Propagation Successful")
             End If
@@ -314,9 +319,10 @@ Partial Public Class frmCaliberWebMaster
                 SaveCustomNote()
                 ' Once the note is saved, the setting is blanked so it no longer feeds the
                 ' fallback above.
-                DT.SetSetting("PortalFailedRegistrationMessage", "", sErr)
+                If mCustomNoteSaved Then DT.SetSetting("PortalFailedRegistrationMessage", "", sErr)
             End If
         Catch ex As Exception
+            MsgBox(ex.ToString, MsgBoxStyle.Exclamation, "Caliber")
         End Try
     End Sub
 
@@ -337,6 +343,8 @@ Partial Public Class frmCaliberWebMaster
         End If
     End Sub
 
+    Private mCustomNoteSaved As Boolean = False
+
     Private Sub SaveCustomNote()
         Dim oArray As New ArrayList
         Dim sNote As String = mFailureMessage
@@ -352,7 +360,8 @@ Partial Public Class frmCaliberWebMaster
         Dim Params() As System.Data.OleDb.OleDbParameter = oArray.ToArray(GetType(System.Data.OleDb.OleDbParameter))
         Dim sErr As String = ""
 
-        If DT.ExecuteSP("SaveCustomNote", Params, sErr) = False Then
+        mCustomNoteSaved = DT.ExecuteSP("SaveCustomNote", Params, sErr)
+        If mCustomNoteSaved = False Then
             MsgBox(sErr)
         End If
     End Sub
