@@ -179,6 +179,7 @@ Partial Public Class frmCaliberWebMaster
             Dim lCommandLines As New ArrayList
             For Each dgr As DataGridViewRow In dgClients.AllRows
                 dgr.Cells(0).Value = bSelect
+                DirectCast(dgr.Tag, Common_Objects.Client).UseCaliberWeb2 = bSelect
 
                 sSQLD = "EXEC [SaveCaliberWebSetting] " & sqr(DirectCast(dgr.Tag, Common_Objects.Client).ClientID, 1) & "," & sqr(bSelect, 1) & "," & sqr(gUsr.RefID, 1)
                 lCommandLines.Add(sSQLD)
