@@ -99,7 +99,7 @@ Partial Public Class frmCaliberWebMaster
 
             xPosField += lnkInfo.Width + 8
 
-            ' maxX tracks the right edge of the widest header row and becomes the panel width.
+            ' maxX tracks the right edge of the widest row and becomes the panel width.
             maxX = Math.Max(maxX, lnkInfo.Right + 8)
 
             ' Each provider takes a 24-pixel header row. Its fields panel starts directly below
@@ -132,6 +132,8 @@ Partial Public Class frmCaliberWebMaster
             End With
 
             pProviderFields.Controls.Add(chk10DigitAcctNums)
+            pProviderFields.Size = New Size(chk10DigitAcctNums.Right + 4, chk10DigitAcctNums.Bottom + 1)
+            pProviderFields.Enabled = chkProvider.Checked
 
             AddHandler chk10DigitAcctNums.CheckedChanged, AddressOf CheckBox_CheckedChanged
 
@@ -198,6 +200,8 @@ Partial Public Class frmCaliberWebMaster
             Next
 
             pnlProviders.Controls.Add(pProviderFields)
+
+            maxX = Math.Max(maxX, pProviderFields.Right + 4)
 
             yPos += pProviderFields.Height + 24
 
@@ -357,6 +361,10 @@ Partial Public Class frmCaliberWebMaster
 
                             D.State = Enums.ObjectStates.Active
                             D.Save(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), err)
+                            If err <> "" Then
+                                MsgBox(err, MsgBoxStyle.Exclamation, gBrandName)
+                                Continue For
+                            End If
                             SQL = "UPDATE WebDocs SET DocID = " & iNull(D.ID) & " WHERE WebDocID = " & iNull(newWebDocID)
                             DT.Update(SQL, err)
 
@@ -424,8 +432,9 @@ Partial Public Class frmCaliberWebMaster
 
                     ' The remaining siblings are renumbered 0..n-1 to close the gap. Deleting
                     ' index 1 of four leaves orders 0, 1, 2.
-                    For Each node As TreeListNode In ParentNode.Nodes
-                        SQL = "UPDATE CaliberWebHierarchy SET DisplayOrder = " & iNull(ParentNode.Nodes.IndexOf(node)) & " WHERE CategoryID = " & iNull(CType(node.Tag, DataRow)("CategoryID"))
+                    Dim siblings As TreeListNodes = If(ParentNode IsNot Nothing, ParentNode.Nodes, tlDocs.Nodes)
+                    For Each node As TreeListNode In siblings
+                        SQL = "UPDATE CaliberWebHierarchy SET DisplayOrder = " & iNull(siblings.IndexOf(node)) & " WHERE CategoryID = " & iNull(CType(node.Tag, DataRow)("CategoryID"))
                         DT.Update(SQL, err)
                     Next
                 End If
