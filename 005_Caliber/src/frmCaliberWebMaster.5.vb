@@ -156,6 +156,8 @@ Partial Public Class frmCaliberWebMaster
 					gvDocs.RefreshData()
 					gvDocs.BestFitColumns()
 					Functions.AdjustColumnBestFit(gvDocs)
+				Else
+					MsgBox("An error occurred while renaming this document.  The error was:  " & sError, MsgBoxStyle.Exclamation, "Document Error")
 				End If
 
 			End If
@@ -189,6 +191,8 @@ Partial Public Class frmCaliberWebMaster
 					gvDocs.RefreshData()
 					gvDocs.BestFitColumns()
 					Functions.AdjustColumnBestFit(gvDocs)
+				Else
+					MsgBox("An error occurred while deleting this document.  The error was:  " & sError, MsgBoxStyle.Exclamation, "Document Error")
 				End If
 
 			End If
@@ -233,9 +237,14 @@ Partial Public Class frmCaliberWebMaster
 			' in table order. Example: moving handle 3 with iMod -1 writes 2 to the moved row and
 			' 3 to its neighbour.
 			sSQL = "UPDATE WebDocs SET DisplayOrder = " & xNullFunctions.iNull(iCurDisplayRow + iMod, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(iWebDocID1, 1, True)
-			DT.Update(sSQL, sError)
+			Dim bOK As Boolean = DT.Update(sSQL, sError)
 			sSQL = "UPDATE WebDocs SET DisplayOrder = " & xNullFunctions.iNull(iCurDisplayRow, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(iWebDocID2, 1, True)
-			DT.Update(sSQL, sError)
+			If bOK Then bOK = DT.Update(sSQL, sError)
+			If Not bOK Then
+				MsgBox("An error occurred while saving the document order.  The error was:  " & sError, MsgBoxStyle.Exclamation, "Document Error")
+				LoadFiles()
+				Exit Sub
+			End If
 
 			gvDocs.FocusedRowHandle = iCurDisplayRow + iMod
 			gvDocs.RefreshData()
@@ -317,7 +326,10 @@ Partial Public Class frmCaliberWebMaster
 			ShowSecurityStatus(iTreatment, True)
 
 			sSQL = "EXEC CaliberWeb_LoadDocs 0, " & xNullFunctions.iNull(iCategoryID, 1, True)
-			DT.SelectFill(sSQL, "Docs", ds, sError)
+			If Not DT.SelectFill(sSQL, "Docs", ds, sError) Then
+				MsgBox("An error occurred while loading the documents.  The error was:  " & sError, MsgBoxStyle.Exclamation, "Document Error")
+				Exit Sub
+			End If
 			Dim newColumn As New DataColumn("Type", GetType(String))
 			ds.Tables("Docs").Columns.Add(newColumn)
 			ds.AcceptChanges()
