@@ -65,6 +65,8 @@ Partial Public Class frmCaliberWebMaster
                 pn.Expanded = True
                 tlLinks.FocusedNode = newNode
                 UpdateClients()
+            Else
+                pn.Nodes.Remove(newNode)
             End If
         End If
 
@@ -153,7 +155,10 @@ Partial Public Class frmCaliberWebMaster
                         strSQL = "UPDATE CaliberWebHierarchy SET CategoryType = 0 WHERE CategoryID = " & iNull(DirectCast(pn.Tag, DataRow).Item("CategoryID"), 1, True)
                     End If
                 End If
-                DT.Update(strSQL, Msg)
+                If Not DT.Update(strSQL, Msg) Then
+                    pn.ImageIndex = 1 - pn.ImageIndex
+                    pn.StateImageIndex = pn.ImageIndex
+                End If
             End If
         End If
 
@@ -209,7 +214,7 @@ Partial Public Class frmCaliberWebMaster
 
         Dim strSQL As String = ""
 
-        If tlLinks.FocusedNode IsNot Nothing Then
+        If tlLinks.FocusedNode IsNot Nothing AndAlso tlLinks.FocusedNode.ParentNode IsNot Nothing Then
             Dim node As TreeListNode = tlLinks.FocusedNode
             Dim Msg As String = ""
             Dim pn As TreeListNode = node.ParentNode
@@ -257,7 +262,7 @@ Partial Public Class frmCaliberWebMaster
         ' Negative row handles are not data rows, so each action needs a handle of 0 or more.
         ViewLinkToolStripMenuItem.Enabled = gvLinks.FocusedRowHandle >= 0
         EditLinkToolStripMenuItem.Enabled = gvLinks.FocusedRowHandle >= 0
-        DeleteLinkToolStripMenuItem.Enabled = (gvLinks.FocusedRowHandle >= 0)
+        DeleteLink.Enabled = (gvLinks.FocusedRowHandle >= 0)
 
         MoveURLUpToolStripMenuItem.Enabled = False
         MoveURLDownToolStripMenuItem.Enabled = False
