@@ -73,23 +73,25 @@ Partial Public Class frmCaliberWebMaster
             '(Dev Express sets the "parentnode" as the parent of the parent which produces the wrong results)
 
             If Not (ars.TargetNode.Tag Is Nothing) Then
-                If Not (ars.TargetNode.ParentNode.Tag Is Nothing) Then
+                If Not (ars.TargetNode.ParentNode Is Nothing) AndAlso Not (ars.TargetNode.ParentNode.Tag Is Nothing) Then
                     NewParentID = CType(CType(ars.TargetNode.ParentNode.Tag, DataRow).Item("CategoryID"), Integer)
                 End If
 
                 NewParent = ars.TargetNode.ParentNode
                 bHorizontalMove = True
+                Dim Siblings As DevExpress.XtraTreeList.Nodes.TreeListNodes = If(NewParent Is Nothing, ars.TargetNode.TreeList.Nodes, NewParent.Nodes)
                 If ars.DragInsertPosition = DevExpress.XtraTreeList.DragInsertPosition.Before Then
-                    InsertIndex = NewParent.Nodes.IndexOf(ars.TargetNode)
+                    InsertIndex = Siblings.IndexOf(ars.TargetNode)
                 Else
                     ' Example: dropping after the sibling at index 2 gives index 3; dropping
                     ' before it gives 2.
-                    InsertIndex = NewParent.Nodes.IndexOf(ars.TargetNode) + 1
+                    InsertIndex = Siblings.IndexOf(ars.TargetNode) + 1
                 End If
             End If
         End If
 
         'We must now assign the new ParentID back to the node being moved/copied
+        Dim OldParentID As Object = CType(ars.Node.Tag, DataRow).Item("ParentID")
         CType(ars.Node.Tag, DataRow).Item("ParentID") = NewParentID
 
 
@@ -99,7 +101,10 @@ Partial Public Class frmCaliberWebMaster
             'For a cut/drop, we set the parent ID of the item being moved and resort all items under the same parent
             sSQL = "EXEC CaliberWebHierarchy_AdjustDisplayOrder " & iNull(NewParentID, , True) & ", " & iNull(CType(ars.Node.Tag, DataRow).Item("CategoryID"), , True) _
                 & ", " & iNull(InsertIndex, , True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, , True)
-            DT.Update(sSQL, sMsg)
+            If Not DT.Update(sSQL, sMsg) Then
+                CType(ars.Node.Tag, DataRow).Item("ParentID") = OldParentID
+                MsgBox(sMsg, MsgBoxStyle.Exclamation, "Move Folder")
+            End If
         Else
             'For a copy/drop, we save the entire row out to the database (which adds a new record)
             Dim NewNode As DevExpress.XtraTreeList.Nodes.TreeListNode = ars.Node
@@ -374,6 +379,9 @@ Partial Public Class frmCaliberWebMaster
                         True)
                     DT.Update(sSQL, sMsg)
                 End If
+            Else
+                MsgBox(sMsg, MsgBoxStyle.Exclamation, "Security Update")
+                Exit Sub
             End If
 
             'And finally, change the value in the current treenode so it will display the new security changes when re-selected.
