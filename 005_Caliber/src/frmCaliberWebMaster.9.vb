@@ -247,6 +247,7 @@ Partial Public Class frmCaliberWebMaster
         With curWebSettings
             Dim ws As New frmCaliberWebInvoiceSettings(.CaliberWebInvoiceSettings, False)
             dr = ws.ShowDialog
+            ws.Dispose()
             ' Settings are saved only when the invoice dialog returns OK.
             If dr = Windows.Forms.DialogResult.OK Then
                 curWebSettings.SaveSettings(curWebSettings.AllPaymentProviders)
