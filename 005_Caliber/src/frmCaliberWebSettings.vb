@@ -82,6 +82,7 @@ Public Class frmCaliberWebSettings
 
         Dim client As Common_Objects.Client = Globals.gCore.CurrentClient
         If Not Globals.gCaliberExpress Then
+            If client.ContactWebSetting IsNot Nothing Then
             With client.ContactWebSetting
                 .AllowUpdateAcctInfo = chkAllowUpdateAcctInfo.Checked
                 .DoNotAllowMailingAddress = chkDoNotAllowMailingAddr.Checked
@@ -107,11 +108,13 @@ Public Class frmCaliberWebSettings
                     Exit Sub
                 End If
             End With
+            End If
 
             With client.VendorWebSetting
             End With
 
 
+            If client.BoardWebSetting IsNot Nothing Then
             With client.BoardWebSetting
                 .AllowUpdateAcctInfo = chkBAllowUpdateAcctInfo.Checked
                 .Alerts = chkBAlerts.Checked
@@ -126,6 +129,7 @@ Public Class frmCaliberWebSettings
                     Exit Sub
                 End If
             End With
+            End If
 
         End If
         client = Nothing
@@ -170,21 +174,26 @@ Public Class frmCaliberWebSettings
 
         sSQL = "EXEC GetContactsWithoutUIDPWDs " & xNullFunctions.iNull(gCore.CurrentClient.ClientID, 1)
 
-        If DT.SelectFill(sSQL, "Contacts", ds, erMsg) Then
+        Dim bOK As Boolean = DT.SelectFill(sSQL, "Contacts", ds, erMsg)
+        If bOK Then
             For Each dr As DataRow In ds.Tables("Contacts").Rows
                 Dim encryptedPWD As String = ""
                 ' The stored procedure returns each password unencrypted. It is passed through
                 ' ENCRYPT64 before SetContactLogin writes it.
                 encryptedPWD = SharedObjects.Functions.ENCRYPT64(sNull(dr("Password")))
                 sSQL = "EXEC SetContactLogin " & iNull(dr("ContactID")) & ", " & sNull(sNull(dr("Username")), 1) & ", " & sNull(encryptedPWD, 1)
-                DT.ExecuteSQL(sSQL, erMsg)
+                If Not DT.ExecuteSQL(sSQL, erMsg) Then bOK = False
             Next
         End If
 
         Me.Cursor = Cursors.Default
         System.Windows.Forms.Cursor.Show()
 
-        MsgBox("Usernames and passwords have been generated.", vbInformation, "Success")
+        If bOK Then
+            MsgBox("Usernames and passwords have been generated.", vbInformation, "Success")
+        Else
+            MsgBox(erMsg, vbExclamation, gBrandName)
+        End If
 
     End Sub
 
@@ -211,6 +220,7 @@ Public Class frmCaliberWebSettings
         Else
             Exit Sub
         End If
+        Dim iUpdated As Integer = 0
         If DT.SelectFill(sSQL, "P", ds, erMsg) Then
             For Each dr As DataRow In ds.Tables("P").Rows
                 Dim loginid As Integer = iNull(dr("LoginID"))
@@ -218,12 +228,20 @@ Public Class frmCaliberWebSettings
                 ' at a time.
                 Dim encryptedPWD As String = SharedObjects.Functions.ENCRYPT64(sNull(dr("Password")))
                 sSQL = "UPDATE Logins" & " SET Password = " & sNull(encryptedPWD, 1) & " WHERE LoginID = " & iNull(loginid, 1)
-                DT.ExecuteSQL(sSQL, erMsg)
+                If DT.ExecuteSQL(sSQL, erMsg) Then
+                    iUpdated += 1
+                End If
             Next
+        Else
+            MsgBox(erMsg, vbExclamation, gBrandName)
+            Exit Sub
+        End If
+        If iUpdated < ds.Tables("P").Rows.Count Then
+            MsgBox(erMsg, vbExclamation, gBrandName)
         End If
 
         ' Pluralises the count: 1 row gives "1 record", 3 rows give "3 records".
-        MsgBox("Password update is completed.  " & ds.Tables("P").Rows.Count & " record" & IIf(ds.Tables("P").Rows.Count = 1, "", "s") & " updated.", vbInformation, "Passwords Updated")
+        MsgBox("Password update is completed.  " & iUpdated & " record" & IIf(iUpdated = 1, "", "s") & " updated.", vbInformation, "Passwords Updated")
 
     End Sub
 
