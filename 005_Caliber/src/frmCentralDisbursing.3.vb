@@ -226,6 +226,10 @@ Partial Public Class frmCentralDisbursing
                         ' preview returned at least one parent object.
                         Dim parms As OleDbParameter() = {BuildParam.BuildParam(OleDbType.LongVarChar, frm.ReportHTML, "@CDReportHTML", ParameterDirection.Input), BuildParam.BuildParam(OleDbType.Date, DateTime.Now, "@CDReportDate", ParameterDirection.Input)}
                         Globals.DT.ExecuteSP("[SaveCDReport]", parms, Error_String)
+                        If Error_String <> "" Then
+                            MsgBox(Error_String, vbExclamation, gBrandName)
+                            Exit Sub
+                        End If
                     End If
 
                     For Each ParentTP As ParentTransferObject In ParentObjects
@@ -330,7 +334,13 @@ Partial Public Class frmCentralDisbursing
                         ' for the same token, then stop without reloading the accounts.
                         If Not Globals.DT.ValidateAndConfirmToken(iTokenID, False, Err_Str) Then
                             sSQL = "EXEC RollbackGLTransactions " & xNullFunctions.iNull(iTokenID)
+                            Err_Str = ""
                             Globals.DT.ExecuteSQL(sSQL, Err_Str)
+                            If Err_Str <> "" Then
+                                MsgBox("There was an error validating this transaction and it could not be rolled back.  " & Err_Str,
+                           vbExclamation, gBrandName)
+                                Exit Sub
+                            End If
                             MsgBox("There was an error validating this transaction and it has been rolled back.  The process will be aborted.",
                            vbInformation, gBrandName)
                             Exit Sub
