@@ -195,7 +195,7 @@ Partial Public Class frmCentralDisbursing
                         If DT.ValidateAndConfirmToken(transId, False, errMsg) = False Then MsgBox(errMsg, MsgBoxStyle.Exclamation, gBrandName) : Exit Sub
 
                         p.GLTransactionID = transId
-                        p.Save(DT, errMsg)
+                        If p.Save(DT, errMsg) = False Then MsgBox(errMsg, MsgBoxStyle.Exclamation, gBrandName) : Exit Sub
 
                         sql = "EXEC [UpdateCDInvoice] " & xNullFunctions.iNull(Acc1000Collection.CDInvoiceID, 1, True) & "," & xNullFunctions.iNull(gUsr.RefID, 0, True)
 
@@ -224,7 +224,7 @@ Partial Public Class frmCentralDisbursing
                                         Dim cr As New frmCheckReprints(alPayments, alAccounts, alClientAccounts)
                                         If cr.ShowDialog() = DialogResult.OK Then
                                             alNewIndexes = cr.SelectedIndeces
-                                            pd.ShowDialog()
+                                            If pd.ShowDialog() = DialogResult.Cancel Then needsToReprint = False : answer = False
                                         Else : needsToReprint = False : answer = False
                                         End If
                                     Case MsgBoxResult.No : needsToReprint = False : answer = False
@@ -237,7 +237,7 @@ Partial Public Class frmCentralDisbursing
                                     ' alNewIndexes must hold one Boolean per payment, in the same
                                     ' order as alPayments.
                                     If CBool(alNewIndexes.Item(i)) Then
-                                        cp.PrintCheck(alPayments.Item(i), alAccounts.Item(i), alClientAccounts.Item(i), False, "", Nothing)
+                                        cp.PrintCheck(alPayments.Item(i), alAccounts.Item(i), alClientAccounts.Item(i), False, "", pd)
                                     End If
                                 Next
                             End If
