@@ -59,6 +59,10 @@ Partial Public Class frmCentralDisbursing
                         ' and roll back as their own group.
                         SQL = "EXEC GetTransactionConfirmationToken"
                         Globals.DT.SelectScalarInteger(SQL, TID, sError)
+                        If TID = 0 Then
+                            MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+                            GoTo Outahere
+                        End If
                         'A GL Entry has an Account ID, Description, Debit, and Amount
                         'We also reverse the GL entry that reconciles the AP account.
 
@@ -100,9 +104,9 @@ Partial Public Class frmCentralDisbursing
 
                         Next
 
-                        ' With no GL rows at all, nothing is posted and the invoice is not rolled
-                        ' back for this payment.
-                        If pGeNewGLE IsNot Nothing Or pGeNewGLE_reverse IsNot Nothing Then '' A GL needs to be reversed
+                        ' With no GL row that has a null Debit, nothing is posted and the invoice
+                        ' is not rolled back for this payment.
+                        If pGeNewGLE_reverse IsNot Nothing Then '' A GL needs to be reversed
                             Dim GLList As New ArrayList
                             Dim gl As New GeneralLedgerEntry
                             ' The debit gives back what the transfer credited: the account of its credit line (the
