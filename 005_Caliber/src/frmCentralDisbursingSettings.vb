@@ -52,6 +52,10 @@ Public Class frmCentralDisbursingSettings
         cboCheckSettings.Items.Clear()
         strSQL = "EXEC LoadCheckSettings"
         DT.SelectFill(strSQL, "CS", ds, strErrMsg)
+        If ds.Tables("CS") Is Nothing Then
+            MsgBox(strErrMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            ds.Tables.Add("CS")
+        End If
         For Each datarow As DataRow In ds.Tables("CS").Rows
             Dim mCheckSetting As New Common_Objects.CheckSetting(datarow, DT)
             cboCheckSettings.Items.Add(mCheckSetting)
@@ -73,7 +77,7 @@ Public Class frmCentralDisbursingSettings
 
     Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
         Try
-            ' Length is measured after trimming, so " NY " passes, but the untrimmed text is what
+            ' Length is measured after trimming, so " NY " passes, and the trimmed text is what
             ' gets stored.
             If txtOfficialState.Text.Trim.Length > 2 Then
                 ' Only 2 chars allowed for state entry
@@ -90,7 +94,7 @@ Public Class frmCentralDisbursingSettings
             Globals.CentralDisbursingSettings.CheckName = txtCheckName.Text
             Globals.CentralDisbursingSettings.City = txtOfficialCity.Text
             Globals.CentralDisbursingSettings.Country = txtOfficialCountry.Text
-            Globals.CentralDisbursingSettings.State = txtOfficialState.Text
+            Globals.CentralDisbursingSettings.State = txtOfficialState.Text.Trim
             Globals.CentralDisbursingSettings.Zip = txtOfficialZip.Text
             Globals.CentralDisbursingSettings.UseDefaultCheckLayout = rMaster.Checked
             Globals.CentralDisbursingSettings.TaxIDNumber = txtTaxIDNumber.Text
@@ -167,7 +171,7 @@ Public Class frmCentralDisbursingSettings
                 cmbSecondSigner.Properties.Items.Add(obj)
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 End Class
