@@ -139,7 +139,10 @@ Partial Public Class frmChangeClientDetailsInfo
         cboNPCompliance.Items.Clear()
 
         sSQL = "EXEC LoadNotificationProcesses " & iNull(NotificationProcess.NotificationProcessTypes.GeneralProcess)
-        Globals.DT.SelectFill(sSQL, "LNP", ds, err)
+        If Not Globals.DT.SelectFill(sSQL, "LNP", ds, err) Then
+            MsgBox(err, MsgBoxStyle.Exclamation, "Load Notification Processes")
+            Exit Sub
+        End If
 
         For Each dr As System.Data.DataRow In ds.Tables("LNP").Rows
             Dim lc As New NotificationProcess(dr)
@@ -421,14 +424,22 @@ Partial Public Class frmChangeClientDetailsInfo
                 'this is a sign to the ext sync agent to update the brand logo.
                 If bLogoChanged Then
                     sSql = "DELETE FROM Settings WHERE SettingName = 'LogoChanged'"
-                    Globals.DT.ExecuteSQL(sSql, err)
-                    sSql = "INSERT INTO Settings (SettingName, SettingValue) VALUES ('LogoChanged', '1')"
-                    Globals.DT.ExecuteSQL(sSql, err)
+                    If Not Globals.DT.ExecuteSQL(sSql, err) Then
+                        MsgBox(err, MsgBoxStyle.Exclamation, "Save Logo Setting")
+                    Else
+                        sSql = "INSERT INTO Settings (SettingName, SettingValue) VALUES ('LogoChanged', '1')"
+                        If Not Globals.DT.ExecuteSQL(sSql, err) Then
+                            MsgBox(err, MsgBoxStyle.Exclamation, "Save Logo Setting")
+                        End If
+                    End If
                 End If
+            Else
+                MsgBox(err, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Me.DialogResult = DialogResult.None
+                Exit Sub
             End If
 
-            ' These steps run whether or not cli.Save succeeded, and err from that call is
-            ' replaced by later calls without being shown.
+            ' These steps run only after cli.Save succeeded.
             savePortalSettings()
             SaveCustomFields()
 
@@ -441,10 +452,13 @@ Partial Public Class frmChangeClientDetailsInfo
                         & sNull(cli.OfficialZip) & ", " _
                         & sNull(cli.OfficialCountry) & ", " _
                         & iNull(SharedObjects.Globals.gUsr.RefID)
-                Globals.DT.ExecuteSQL(sSql, err)
-                ' Cached child units are cleared so they reload with the new city/state/zip
-                ' instead of showing the old values.
-                Globals.gCore.CurrentClient.ClearChildUnitsRecursive()
+                If Not Globals.DT.ExecuteSQL(sSql, err) Then
+                    MsgBox(err, MsgBoxStyle.Exclamation, "Update Unit Addresses")
+                Else
+                    ' Cached child units are cleared so they reload with the new city/state/zip
+                    ' instead of showing the old values.
+                    Globals.gCore.CurrentClient.ClearChildUnitsRecursive()
+                End If
             End If
 
             ' Turning email off clears the manager, other and address settings, so none of them
