@@ -83,7 +83,7 @@ Partial Public Class frmChangeClientDetailsInfo
             If dlgResult <> 0 Then
                 Dim p As String = ofd.FileName
                 If IO.File.Exists(ofd.FileName) Then
-                    Dim fs As New FileStream(ofd.FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                    Using fs As New FileStream(ofd.FileName, IO.FileMode.Open, IO.FileAccess.Read)
                     ' A zero-length file gives an array with upper bound -1, which is an empty
                     ' array.
                     Dim imgLength As Integer = CInt(fs.Length)
@@ -99,12 +99,16 @@ Partial Public Class frmChangeClientDetailsInfo
                         ' The Read above left the stream at its end, so Bitmap would see no data
                         ' without this rewind.
                         fs.Position = 0
-                        Dim logo As New Bitmap(fs)
+                        Dim logo As Bitmap
+                        Using img As Image = Image.FromStream(fs)
+                            logo = New Bitmap(img)
+                        End Using
                         pbClientLogo.BackgroundImage = logo
                         ' The picture box takes the logo's native pixel size.
                         pbClientLogo.Size = New Size(logo.Width, logo.Height)
                         bLogoChanged = True
                     End If
+                    End Using
                 End If
             End If
         Catch ex As Exception
@@ -342,6 +346,7 @@ Partial Public Class frmChangeClientDetailsInfo
                         Else
                             sImagePath = True
                         End If
+                        newPic.Dispose()
                     End If
                 Else
                     bCancel = True
@@ -435,7 +440,11 @@ Partial Public Class frmChangeClientDetailsInfo
         mob.nudM = CInt(nudM.Value)
         mob.MDateRange = cboMDateRanges.SelectedIndex
 
-        mob.Save(erm)
+        ' Save shows its own error message.
+        If Not mob.Save(erm) Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Me.Cursor = Cursors.Default
         Cursor.Show()
