@@ -32,7 +32,7 @@ Partial Public Class frmChangeClientDetailsInfo
         If chkAllowRecs.Checked = True Then
             rNoRecDownload.Enabled = True
             rRecDownload.Enabled = True
-            chkDeleteRec.Enabled = True
+            chkDeleteRec.Enabled = rNoRecDownload.Checked
         Else
             rNoRecDownload.Enabled = False
             rRecDownload.Enabled = False
