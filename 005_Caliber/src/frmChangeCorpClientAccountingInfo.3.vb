@@ -90,6 +90,7 @@ Partial Public Class frmChangeCorpClientAccountingInfo
             ' enabled and whether it reads View.
             btnEditEIN.Enabled = False
             LoadPermissions()
+            If IsReadOnly Then bReadOnly = True
 
             bIsLoading = False
 
@@ -247,8 +248,8 @@ Partial Public Class frmChangeCorpClientAccountingInfo
             End If
         End With
 
-        ' bReadOnly here holds what LoadPermissions set, which replaces the IsReadOnly argument
-        ' stored at the top of this method.
+        ' bReadOnly here holds what LoadPermissions set, or True when the IsReadOnly argument
+        ' requested read-only mode.
         If bReadOnly = True Then
             'set form to read only
             Call RecurseReadonlyControlsDX(Me, btnCancel)
@@ -357,7 +358,10 @@ Partial Public Class frmChangeCorpClientAccountingInfo
 
         'pull all vendors at AP select form 
         keyWordSearchSQL = "EXEC [LoadVendors]"
-        DT.SelectFill(keyWordSearchSQL, "V", KwL, errMsg)
+        If Not DT.SelectFill(keyWordSearchSQL, "V", KwL, errMsg) OrElse KwL.Tables("V") Is Nothing Then
+            MsgBox(errMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
         For Each r As DataRow In KwL.Tables("V").Rows
             mVendor = New APClasses.Vendor(r, DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
             If mVendor.IsActive = True Then
@@ -368,11 +372,11 @@ Partial Public Class frmChangeCorpClientAccountingInfo
         ' The combo starts with no selection; an item is selected only if the payee lookup below
         ' finds a match.
         cboCorpAccountingPayee.SelectedIndex = -1
-        ' The second active vendor is used only to look up the corporate accounting payee ID. With
-        ' one or no active vendor, no lookup happens and mCurCorpAccountingPayee is left
+        ' The first active vendor is used only to look up the corporate accounting payee ID. With
+        ' no active vendor, no lookup happens and mCurCorpAccountingPayee is left
         ' unchanged.
-        If cboCorpAccountingPayee.Items.Count > 1 Then
-            mVendor = cboCorpAccountingPayee.Items.Item(1)
+        If cboCorpAccountingPayee.Items.Count > 0 Then
+            mVendor = cboCorpAccountingPayee.Items.Item(0)
         Else
             mVendor = Nothing
         End If
@@ -458,7 +462,10 @@ Partial Public Class frmChangeCorpClientAccountingInfo
         cboAPAccounts.Items.Clear()
 
         sql = "EXEC LoadAPAccounts " & xNullFunctions.iNull(gCore.CurrentClientFull.ClientID, 1, True)
-        DT.SelectFill(sql, "A", tmpDS, errMsg)
+        If Not DT.SelectFill(sql, "A", tmpDS, errMsg) OrElse tmpDS.Tables("A") Is Nothing Then
+            MsgBox(errMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         For Each r As DataRow In tmpDS.Tables("A").Rows
             Dim li As New ListItem(xNullFunctions.sNull(r("DisplayName"), 0, True), xNullFunctions.iNull(r("AccountID"), 0, True))
@@ -483,11 +490,16 @@ Partial Public Class frmChangeCorpClientAccountingInfo
         cboReserveREGLAccount.Items.Clear()
 
         sql = "EXEC LoadAllAccounts " & xNullFunctions.iNull(gCore.CurrentClientFull.ClientID, 1, True)
-        DT.SelectFill(sql, "A", tmpDS, errMsg)
+        Dim loaded As Boolean = DT.SelectFill(sql, "A", tmpDS, errMsg) AndAlso tmpDS.Tables("A") IsNot Nothing
 
         'Add [NONE] listItem to each combobox
         cboOperatingREGLAccount.Items.Add(New ListItem("[NONE]", 0))
         cboReserveREGLAccount.Items.Add(New ListItem("[NONE]", 0))
+
+        If Not loaded Then
+            MsgBox(errMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         For Each r As DataRow In tmpDS.Tables("A").Rows
             Dim li As New ListItem(xNullFunctions.sNull(r("DisplayName"), 0, True), xNullFunctions.iNull(r("AccountID"), 0, True))
@@ -510,7 +522,10 @@ Partial Public Class frmChangeCorpClientAccountingInfo
         cboCheckSettings.Items.Clear()
 
         sql = "EXEC LoadCheckSettings"
-        DT.SelectFill(sql, "CS", CS, errMsg)
+        If Not DT.SelectFill(sql, "CS", CS, errMsg) OrElse CS.Tables("CS") Is Nothing Then
+            MsgBox(errMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         For Each r As DataRow In CS.Tables("CS").Rows
             castRow = New CheckSetting(r, DT)
