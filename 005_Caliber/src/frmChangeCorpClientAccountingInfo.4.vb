@@ -34,10 +34,10 @@ Partial Public Class frmChangeCorpClientAccountingInfo
         Dim rows As Integer = 0
         Dim sql As String = ""
         'Get Sigcount
-        If cboCheckSettings.SelectedItem Is Nothing Then Return 0
-        ' The master option sends 0 in place of a CheckSetting ID; with no selection at all the
-        ' function has already returned 0.
-        sql = "EXEC GetSigCount " & xNullFunctions.iNull(IIf(rMaster.Checked, 0, DirectCast(cboCheckSettings.SelectedItem, CheckSetting).CheckSettingID), 1, True)
+        If Not rMaster.Checked AndAlso cboCheckSettings.SelectedItem Is Nothing Then Return 0
+        ' The master option sends 0 in place of a CheckSetting ID; with no selection under the
+        ' select option the function has already returned 0.
+        sql = "EXEC GetSigCount " & xNullFunctions.iNull(If(rMaster.Checked, 0, DirectCast(cboCheckSettings.SelectedItem, CheckSetting).CheckSettingID), 1, True)
         If DT.SelectScalarInteger(sql, rows, error_desc) Then
             ' The first signer panel shows for any count above 0, the second only when the count
             ' is exactly 2.
@@ -319,9 +319,15 @@ Partial Public Class frmChangeCorpClientAccountingInfo
 
             .NSFFee = -1
 
-            ' The payee update and the settings below run whether or not this Save fills
-            ' error_desc.
+            ' The payee update and the settings below run only when this Save leaves
+            ' error_desc empty.
+            error_desc = ""
             .Save(error_desc)
+            If error_desc <> "" Then
+                MsgBox(error_desc, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Me.DialogResult = System.Windows.Forms.DialogResult.None
+                Exit Sub
+            End If
             UpdateCorporateAccountingPayee()
 
             CCSettings.SetForceCostCenters(.ClientID, .ForceCostCenters)
@@ -345,8 +351,8 @@ Partial Public Class frmChangeCorpClientAccountingInfo
 
         End With
 
-        ' This is reached on every path past validation, so the dialog closes with OK even when a
-        ' Save above reported an error.
+        ' This is reached on every path past validation and the client save, so the dialog closes
+        ' with OK even when the remit address save above reported an error.
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -369,8 +375,9 @@ Partial Public Class frmChangeCorpClientAccountingInfo
         End If
     End Sub
     Private Sub btnCollectionPolicy_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim frm As New frmCollectionPolicy(gCore.CurrentClientFull.ClientID)
-        frm.ShowDialog()
+        Using frm As New frmCollectionPolicy(gCore.CurrentClientFull.ClientID)
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub CheckLayoutChanged(sender As Object, e As EventArgs) Handles rMaster.CheckedChanged, rSelect.CheckedChanged, cboCheckSettings.SelectedIndexChanged
@@ -380,7 +387,7 @@ Partial Public Class frmChangeCorpClientAccountingInfo
     End Sub
 
     Private Sub btnCashAPGLPostingSettings_Click(sender As Object, e As EventArgs)
-        Dim cashSettingsFrm As New frmAPGLPostingSettings(gCore.CurrentClientFull.APGLSetting, gCore.CurrentClientFull.ClientID)
+        Using cashSettingsFrm As New frmAPGLPostingSettings(gCore.CurrentClientFull.APGLSetting, gCore.CurrentClientFull.ClientID)
 
         If cashSettingsFrm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             gCore.CurrentClientFull.APGLSetting = cashSettingsFrm.APGLSetting
@@ -388,6 +395,7 @@ Partial Public Class frmChangeCorpClientAccountingInfo
             ' company's cash AP GL setting.
             If gCore.CurrentClientFull.APGLSetting.ClientID = 0 Then gCore.CurrentClientFull.APGLSetting = gMgmtCO.CashAPGLDescriptionSetting.Clone()
         End If
+        End Using
     End Sub
 
     Private Sub frmChangeClientAccountingInfo_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
@@ -504,6 +512,10 @@ Partial Public Class frmChangeCorpClientAccountingInfo
                 curCorpAccountingPayee.CorporateAccountingPayee = True
                 If (Not curCorpAccountingPayee.Save(err_desc)) Then
                     MsgBox(err_desc)
+                    If (mCurCorpAccountingPayee.VendorID > 0) Then
+                        mCurCorpAccountingPayee.CorporateAccountingPayee = True
+                        mCurCorpAccountingPayee.Save(err_desc)
+                    End If
                     Exit Sub
                 Else
                     ' The tracked payee changes only after the new payee's save succeeds.
