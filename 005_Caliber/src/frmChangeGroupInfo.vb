@@ -30,6 +30,7 @@ Public Class frmChangeGroupInfo
 
 #Region "Constructors"
     Public Sub New(ByVal gGroup As Common_Objects.Group)
+        InitializeComponent()
         mGroup = gGroup
     End Sub
 
@@ -183,7 +184,10 @@ Public Class frmChangeGroupInfo
         cboGroupTypes.Items.Clear()
 
         strSQL = "EXEC LoadGroupTypes"
-        Globals.DT.SelectFill(strSQL, "GroupTypes", ds, sError)
+        If Not Globals.DT.SelectFill(strSQL, "GroupTypes", ds, sError) Then
+            MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Return
+        End If
 
         For Each thisDataRow In ds.Tables("GroupTypes").Rows
             li = New Common_Objects.ListItem
@@ -286,7 +290,11 @@ Public Class frmChangeGroupInfo
                     param(2).OleDbType = OleDb.OleDbType.Integer
                     param(2).Direction = ParameterDirection.Output
                     param(2).ParameterName = "@NewID"
-                    Globals.DT.ExecuteSP("InsertGroupType", param, results)
+                    If Not Globals.DT.ExecuteSP("InsertGroupType", param, results) Then
+                        MsgBox(results, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        cboGroupTypes.SelectedIndex = -1
+                        Exit Sub
+                    End If
                     li.Value = iNull(param(2).Value)
                     ' This inserts the new type before the first existing type whose text compares
                     ' greater, so an already sorted list stays in order. If none compares greater,
@@ -341,7 +349,10 @@ Public Class frmChangeGroupInfo
         If li.Text <> "<Add New>" Then
             If MsgBox("Are you sure you want to delete '" & CType(cboGroupTypes.SelectedItem, Common_Objects.ListItem).Text & "' from this list?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm Delete") = MsgBoxResult.Yes Then
                 sSQL = "EXEC CountGroupsWithGroupType " & iNull(li.Value, 1)
-                Globals.DT.SelectScalarInteger(sSQL, i, retStr)
+                If Not Globals.DT.SelectScalarInteger(sSQL, i, retStr) Then
+                    MsgBox(retStr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                End If
                 If i > 0 Then
                     Dim msgdlg As MsgBoxResult
                     msgdlg = MsgBox("There are 1 or more groups in the system with this group type. If you continue, you can reassign these groups to a different group type or reassign them later." & vbCrLf & vbCrLf & "Do you want to reassign existing groups with the '" & li.Text & "' group type?",
@@ -413,10 +424,10 @@ Public Class frmChangeGroupInfo
                 sSQL = "SELECT COUNT(*) FROM Groups WHERE CostCenterID = " & iNull(costCenterID) & " AND Isdeleted = 0 AND GroupID <> " & iNull(mGroupID)
                 Dim iCount As Integer = 0
                 Dim sError As String = ""
-                ' If the count query fails, only the error is shown and the dialog still closes
-                ' with OK.
+                ' If the count query fails, the error is shown and the dialog stays open.
                 If Not Globals.DT.SelectScalarInteger(sSQL, iCount, sError) Then
                     MsgBox(sError)
+                    Exit Sub
 
                 ElseIf iCount > 0 Then
                     MsgBox("Rental groups require a unique cost center to be selected, the currently selected cost center is in use elsewhere in the system.  Please make a different cost center selection before proceeding.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
