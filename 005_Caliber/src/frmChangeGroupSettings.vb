@@ -94,7 +94,7 @@ Public Class frmChangeGroupSettings
             If cboUnitNamesPlural.SelectedItem.ToString = "<Add New>" Then
                 Dim frm As New frmPlural
 
-                If frm.ShowDialog <> Windows.Forms.DialogResult.None Then
+                If frm.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
                     Dim sp(3) As OleDbParameter
 
                     sp(0) = New OleDbParameter
@@ -150,6 +150,9 @@ Public Class frmChangeGroupSettings
                     ' singular list for the new plural.
                     cboUnitNamesPlural.SelectedItem = frm.txtPlural.Text
                     strNewSingularValue = frm.SingularText
+                    If strNewSingularValue <> "" And cboUnitNamesSingular.Items.Contains(strNewSingularValue) Then
+                        cboUnitNamesSingular.SelectedItem = strNewSingularValue
+                    End If
                 Else
                     ' Clearing the selection raises this handler with no item, which empties the
                     ' singular list.
@@ -385,7 +388,7 @@ Public Class frmChangeGroupSettings
 
 
     Private Sub cboUnitNamesSingular_DropDownClosed(sender As Object, e As System.EventArgs) Handles cboUnitNamesSingular.DropDownClosed
-        If bCTRLPressed And Not cboUnitNamesPlural.SelectedItem Is Nothing Then
+        If bCTRLPressed And Not cboUnitNamesSingular.SelectedItem Is Nothing And Not cboUnitNamesPlural.SelectedItem Is Nothing Then
             DeleteSingularListItem()
         End If
     End Sub
