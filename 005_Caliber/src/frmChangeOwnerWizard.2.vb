@@ -40,6 +40,7 @@ Partial Public Class frmChangeOwnerWizard
         ' Add any initialization after the InitializeComponent() call.
         Me.Icon = SharedObjects.Globals.Favicon
         bloading = True
+        curPanel = pnlContacts
 
         ' The form subscribes to the shared ViolationSaved event as soon as it is built.
         AddHandler EventFactory.Factory.ViolationSaved, AddressOf ViolationSaved
@@ -60,6 +61,7 @@ Partial Public Class frmChangeOwnerWizard
         ' Add any initialization after the InitializeComponent() call.
         Me.Icon = SharedObjects.Globals.Favicon
         bloading = True
+        curPanel = pnlContacts
 
         AddHandler EventFactory.Factory.ViolationSaved, AddressOf ViolationSaved
         oldUnitAccount = ua
