@@ -164,10 +164,8 @@ Partial Public Class frmChangeOwnerWizard
         If curTAcctTransactions Is Nothing Then
 
             curTAcctTransactions = New TAcctTransactions(liTAcctID)
-            ' The entry is cached before either query runs, so if a query fails and the method
-            ' returns, this account keeps an empty entry and later selections show it without
-            ' querying again.
-            mARTAcctTransactions.Add(curTAcctTransactions)
+            ' The entry is cached only after both queries succeed, so if a query fails and the
+            ' method returns, a later selection of this account queries again.
             dgOldTransactions.Rows.Clear()
 
             liTAcctID = curTAcct.TAcctID
@@ -193,6 +191,7 @@ Partial Public Class frmChangeOwnerWizard
                 MsgBox(lsError, MsgBoxStyle.Exclamation, gBrandName)
                 Return
             End If
+            mARTAcctTransactions.Add(curTAcctTransactions)
             For Each loDatarow In loDataSet.Tables("Det").Rows
                 Dim loARTrans As New ARTransaction(loDatarow, 1)
                 Dim loDGVRow As New DataGridViewRow
@@ -359,8 +358,8 @@ Partial Public Class frmChangeOwnerWizard
                         End If
 
 
-                        loDGVREOwRow.CreateCells(dgOldTransactions, loTrans.PostingDate.ToShortDateString, loTrans.PostingCode, loTrans.Description, loTrans.RefNumber, FormatCurrency(loTrans.Amount), FormatCurrency(loTrans.OpenAmount), FormatCurrency(ldBalance))
-                        dgOldTransactions.Rows.Add(loDGVREOwRow)
+                        loDGVREOwRow.CreateCells(dgNewTransactions, loTrans.PostingDate.ToShortDateString, loTrans.PostingCode, loTrans.Description, loTrans.RefNumber, FormatCurrency(loTrans.Amount), FormatCurrency(loTrans.OpenAmount), FormatCurrency(ldBalance))
+                        dgNewTransactions.Rows.Add(loDGVREOwRow)
                     End If
                 ElseIf TypeOf (curTAcctTransactions.NewTAcctTransactions(i)) Is TransferTransaction Then
                     Dim loTran As TransferTransaction = CType(curTAcctTransactions.NewTAcctTransactions(i), TransferTransaction)
@@ -371,7 +370,12 @@ Partial Public Class frmChangeOwnerWizard
                     loDGVREOwRow.Tag = loTran
                     loDGVREOwRow.CreateCells(dgNewTransactions, loTran.PostingDate.ToShortDateString, loTran.ARTransaction.PostingCode, loTran.ARTransaction.Description, FormatCurrency(loTran.ARTransaction.OpenAmount), FormatCurrency(loTran.Amount))
                     dgNewTransactions.Rows.Add(loDGVREOwRow)
-                    dgOldTransactions.SelectedRows(0).Cells(4).Value = FormatCurrency(loTranARtran.Amount)
+                    For Each loOldRow As DataGridViewRow In dgOldTransactions.Rows
+                        If loOldRow.Tag Is loTranARtran Then
+                            loOldRow.Cells(4).Value = FormatCurrency(loTranARtran.Amount)
+                            Exit For
+                        End If
+                    Next
                     ReCalcBalances()
                 End If
             Next
