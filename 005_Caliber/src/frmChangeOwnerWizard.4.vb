@@ -16,7 +16,7 @@ Partial Public Class frmChangeOwnerWizard
         ' list; the last one passes the current user's RefID.
         sSQL = "EXEC LoadProblemsCOW " & iNull(3, 1, True) & ", " & iNull(oldUnitAccount.UnitID, 1, True) & ", " & iNull(0, 1, True) & ", " & iNull(0, 1, True) & ", " & iNull(0, 1, True) & ", " & bNull(False, 1, True) & ", " & bNull(False, 1, True) & ", " & bNull(True, 1, True) & ", " & bNull(True, 1, True) & ", " & bNull(True, 1, True) & ", " & bNull(True, 1, True) & ", " & bNull(False, 1, True) & ", " & bNull(True, 1, True) & ", " & dNull(dNull(Nothing, 0, True), 1, False) & ", " & dNull(dNull(Nothing, 0, True), 1, False) & ", " & iNull(0, 1, True) & ", " & iNull(0, 1, True) & ", " & iNull(0, 1, True) & ", " & iNull(-1, 1, True) & ", 0, 0, 0, " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
 
-        DT.SelectFill(sSQL, "M", ds, s)
+        If Not DT.SelectFill(sSQL, "M", ds, s) Then Exit Sub
 
         Dim problemsToMove As New ArrayList
         For Each row As DataRow In ds.Tables("M").Rows
