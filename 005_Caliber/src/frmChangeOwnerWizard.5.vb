@@ -130,7 +130,7 @@ Partial Public Class frmChangeOwnerWizard
         Dim fs As New FileStream(xFile, FileMode.Create)
         Dim sw As New StreamWriter(fs)
 
-        Dim xLines() As String = ReviewText.Split(vbNewLine)
+        Dim xLines() As String = ReviewText.Split(New String() {vbNewLine}, StringSplitOptions.None)
 
         For x As Integer = 0 To xLines.Length - 1
             sw.WriteLine(xLines(x))
