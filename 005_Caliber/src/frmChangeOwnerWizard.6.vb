@@ -329,6 +329,7 @@ Partial Public Class frmChangeOwnerWizard
             cnts.uCnt.chkOwner.Checked = nuCnt.IsOwner
             cnts.uCnt.chkPrimaryOwner.Checked = nuCnt.IsPrimary
             cnts.uCnt.chkOccupant.Checked = nuCnt.IsOccupant
+            cnts.uCnt.chkPrimaryOccupant.Checked = nuCnt.IsPrimaryOccupant
 
             If cnts.ShowDialog = DialogResult.OK Then
                 nCnt = cnts.CurrentContact
@@ -336,6 +337,7 @@ Partial Public Class frmChangeOwnerWizard
                 nuCnt.IsOwner = cnts.uCnt.chkOwner.Checked
                 nuCnt.IsPrimary = cnts.uCnt.chkPrimaryOwner.Checked
                 nuCnt.IsOccupant = cnts.uCnt.chkOccupant.Checked
+                nuCnt.IsPrimaryOccupant = cnts.uCnt.chkPrimaryOccupant.Checked
                 curRow.Cells(0).Value = nCnt.DisplayName
                 curRow.Cells(1).Value = IIf(nuCnt.IsOwner, "ü", "")
                 curRow.Cells(2).Value = IIf(nuCnt.IsPrimary, "ü", "")
@@ -390,7 +392,8 @@ Partial Public Class frmChangeOwnerWizard
     Private Sub TransferToNewOwnerToolStripMenuItem2_Click(sender As Object, e As System.EventArgs) Handles TransferToNewOwnerToolStripMenuItem2.Click
         Dim sql As String = ""
         If dgOldTransactions.SelectedRows.Count > 0 Then
-            Dim curTran As ARTransaction = CType(dgOldTransactions.SelectedRows(0).Tag, ARTransaction)
+            Dim curTran As ARTransaction = TryCast(dgOldTransactions.SelectedRows(0).Tag, ARTransaction)
+            If curTran Is Nothing Then Exit Sub
             Dim erMsg As String = ""
             ' A negative amount is a payment or credit. One that is applied to a refund is refused
             ' before any dialog opens.
