@@ -41,9 +41,9 @@ Partial Public Class frmChangeOwnerWizard
                             ' A prorated transfer posts on two dates, so both the reversal date
                             ' and the posting date must be in open AR periods.
                             bPeriodClosed = (Not SharedObjects.Globals.CCSettings.AllowPostingToThisPeriod(iClientID, AlmeVo.Enums.ClosingTypes.ARClosing, curTrans.ReversalDate) OrElse Not SharedObjects.Globals.CCSettings.AllowPostingToThisPeriod(iClientID, AlmeVo.Enums.ClosingTypes.ARClosing, curTrans.PostingDate))
-                        Case TransferTransaction.TransferTypes.Reversal
-                            ' A reversal only posts on its posting date. Any other transfer type
-                            ' is not checked here.
+                        Case TransferTransaction.TransferTypes.Reversal, TransferTransaction.TransferTypes.NewTransactionOld, TransferTransaction.TransferTypes.NewTransactionNew
+                            ' A reversal or new entry only posts on its posting date. A refund is
+                            ' not posted by the wizard, so it is not checked here.
                             bPeriodClosed = Not SharedObjects.Globals.CCSettings.AllowPostingToThisPeriod(iClientID, AlmeVo.Enums.ClosingTypes.ARClosing, curTrans.PostingDate)
                     End Select
 
@@ -136,7 +136,7 @@ getOut:
         If dgOldTransactions.SelectedRows.Count > 0 Then
             Dim curTTrans As New TransferTransaction
             Dim curRow As DataGridViewRow = dgOldTransactions.SelectedRows(0)
-            Dim curATrans As ARTransaction = CType(curRow.Tag, ARTransaction)
+            Dim curATrans As ARTransaction = If(TypeOf curRow.Tag Is TransferTransaction, CType(curRow.Tag, TransferTransaction).ARTransaction, CType(curRow.Tag, ARTransaction))
             Dim errMsg As String = ""
 
             If curATrans.Amount < 0 Then
@@ -345,8 +345,9 @@ getOut:
                 ' same date stay ahead of it. This keeps the grid in date order for the running
                 ' balance.
                 For CPCount As Integer = 0 To dgOldTransactions.Rows.Count - 1
-                    ' This cast assumes every old-grid row is tagged with an ARTransaction.
-                    If CType(dgOldTransactions.Rows(CPCount).Tag, ARTransaction).PostingDate > curTTrans.PostingDate Then
+                    ' Old-grid rows are tagged with either an ARTransaction or a TransferTransaction.
+                    Dim rowDate As Date = If(TypeOf dgOldTransactions.Rows(CPCount).Tag Is TransferTransaction, CType(dgOldTransactions.Rows(CPCount).Tag, TransferTransaction).PostingDate, CType(dgOldTransactions.Rows(CPCount).Tag, ARTransaction).PostingDate)
+                    If rowDate > curTTrans.PostingDate Then
                         dgOldTransactions.Rows.Insert(CPCount, curRow)
                         bInserted = True
                         Exit For
