@@ -34,7 +34,7 @@ Partial Public Class frmChangeOwnerWizard
                     Select Case .Type
                         Case TransferTransaction.TransferTypes.Prorated
                             For Each dgr As DataGridViewRow In dgNewTransactions.Rows
-                                If DirectCast(dgr.Tag, TransferTransaction) Is tt Then
+                                If dgr.Tag Is tt Then
                                     Dim amt As Decimal = 0
                                     ' The transfer goes back with the sign of the original charge.
                                     ' For example, with an old row at 200, a positive charge and a
@@ -46,7 +46,7 @@ Partial Public Class frmChangeOwnerWizard
                                         amt = -.Amount
                                     End If
                                     For i As Integer = 0 To dgOldTransactions.Rows.Count - 1
-                                        If DirectCast(dgOldTransactions.Rows(i).Tag, ARTransaction) Is .ARTransaction Then
+                                        If dgOldTransactions.Rows(i).Tag Is .ARTransaction Then
                                             DirectCast(dgOldTransactions.Rows(i).Tag, ARTransaction).Amount += amt
                                             dgOldTransactions.Rows(i).Cells(4).Value = FormatCurrency(CType(dgOldTransactions.Rows(i).Tag, ARTransaction).Amount, , , , , "$")
                                             ' Balances are recalculated after each amount change
@@ -72,14 +72,16 @@ Partial Public Class frmChangeOwnerWizard
                             ' A reversal took its row out of the old grid and kept it in
                             ' arReversedRows. The row is matched back by ARTransaction ID.
                             For Each dgr As DataGridViewRow In arReversedRows
-                                If DirectCast(dgr.Tag, ARTransaction).ID = .ARTransaction.ID Then
+                                ' A reversed row is tagged with either an ARTransaction or a TransferTransaction.
+                                Dim dgrTran As ARTransaction = If(TypeOf dgr.Tag Is TransferTransaction, DirectCast(dgr.Tag, TransferTransaction).ARTransaction, DirectCast(dgr.Tag, ARTransaction))
+                                If dgrTran.ID = .ARTransaction.ID Then
                                     Dim inserted As Boolean = False
                                     For i As Integer = 0 To dgOldTransactions.Rows.Count - 1
                                         ' The row goes in before the first row with a later
                                         ' posting date, which keeps the grid in date order.
                                         ' Because the test is strictly later, a row with an equal
                                         ' date goes after the existing ones.
-                                        If DirectCast(dgOldTransactions.Rows(i).Tag, ARTransaction).PostingDate > DirectCast(dgr.Tag, ARTransaction).PostingDate Then
+                                        If TypeOf dgOldTransactions.Rows(i).Tag Is ARTransaction AndAlso DirectCast(dgOldTransactions.Rows(i).Tag, ARTransaction).PostingDate > dgrTran.PostingDate Then
                                             dgOldTransactions.Rows.Insert(i, dgr)
                                             inserted = True
                                             Exit For
@@ -103,7 +105,7 @@ Partial Public Class frmChangeOwnerWizard
                                 ' 0, the Refund flag and an equal amount. If two unsaved refunds
                                 ' have the same amount, only the first one in grid order is
                                 ' removed.
-                                If DirectCast(dgr.Tag, ARTransaction).ID = 0 And DirectCast(dgr.Tag, ARTransaction).Refund = True And .Amount = DirectCast(dgr.Tag, ARTransaction).Amount Then
+                                If TypeOf dgr.Tag Is ARTransaction AndAlso DirectCast(dgr.Tag, ARTransaction).ID = 0 And DirectCast(dgr.Tag, ARTransaction).Refund = True And .Amount = DirectCast(dgr.Tag, ARTransaction).Amount Then
                                     dgOldTransactions.Rows.Remove(dgr)
                                     ReCalcBalances()
                                     For Each tat As TAcctTransactions In mARTAcctTransactions
@@ -138,6 +140,7 @@ Partial Public Class frmChangeOwnerWizard
                                             If tat.TAcctID = tt.ARTransaction.TAcctID Then
                                                 tat.OldTAcctTransactions.Remove(tt)
                                                 dgOldTransactions.Rows.Remove(dgr)
+                                                ReCalcBalances()
                                                 Exit For
                                             End If
                                         Next
