@@ -53,7 +53,7 @@ Partial Public Class frmChangeOwnerWizard
         If Globals.gCore.CurrentUnit.Vacant Then
             tmpDailyReview = tmpDailyReview & bullet & "Unit is no longer Vacant/Builder-Owned" & vbNewLine
         End If
-        tmpDailyReview = tmpDailyReview & bullet & "Unit is " & IIf(chkIsRental.Checked, "", "not") & " a rental unit"
+        tmpDailyReview = tmpDailyReview & bullet & "Unit is " & IIf(chkIsRental.Checked, "", "not") & " a rental unit" & vbNewLine
 
         'Alignment
         For i As Integer = 0 To (bullet & "Add Contact:  ").Length - 1
@@ -378,10 +378,10 @@ Partial Public Class frmChangeOwnerWizard
             fV.Unit = mExistingUnit
             fV.UnitAccountID = oldUnitAccount.ID
             fV.Show()
-
-            Cursor = Cursors.Default
-            Application.DoEvents()
         End If
+
+        Cursor = Cursors.Default
+        Application.DoEvents()
     End Sub
 
     Private Sub ViolationSaved(ar As ArrayList)
@@ -403,6 +403,7 @@ Partial Public Class frmChangeOwnerWizard
             ' The dialog is modal, so the grid is reloaded only after the problem form closes,
             ' whether or not anything was saved.
             fP.ShowDialog()
+            fP.Dispose()
             LoadMaintenance()
         End If
     End Sub
