@@ -17,7 +17,7 @@ Public Class frmChangePassword
 
         Dim sError As String = ""
 
-        If Not DT.ChangePassword(Me.txtNewPassword.Text.Trim, sError) Then
+        If Not DT.ChangePassword(Me.txtNewPassword.Text, sError) Then
             MsgBox("Unable to save password changes: " & sError, MsgBoxStyle.Exclamation, gBrandName)
             Exit Sub
         End If
