@@ -147,6 +147,9 @@ Public Class frmChangeUnitInformation
                             Exit Sub
                         End If
                     Next
+                Else
+                    MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+                    Exit Sub
                 End If
             End If
         End If
@@ -189,7 +192,12 @@ Public Class frmChangeUnitInformation
         Dim bWasInactive As Boolean = uUnit.Inactive
         uUnit.Inactive = Not chkActive.Checked
         uUnit.IsHOARental = chkIsRental.Checked
+        sError = ""
         uUnit.Save(sError)
+        If sError <> "" Then
+            MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
+        End If
 
         'update group.units or client.units.aiunitloader collection with Unit.Inactive status
         If uUnit.Inactive <> bWasInactive Then
@@ -268,7 +276,9 @@ Public Class frmChangeUnitInformation
         Me.DialogResult = DialogResult.Cancel
     End Sub
     Public Sub ReloadUnit()
+        bIsLoading = True
         LoadUnit()
+        bIsLoading = False
     End Sub
 
     Private Sub pnlLoad_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlLoad.MouseClick
@@ -287,14 +297,20 @@ Public Class frmChangeUnitInformation
                     Exit Sub
                 Case MsgBoxResult.Yes
                     sVer = "EXEC UpdateAllUnitsWithClientAddress " & xNullFunctions.iNull(gCore.CurrentUnit.GroupID, 1)
-                    DT.ExecuteSQL(sVer, sError)
+                    If Not DT.ExecuteSQL(sVer, sError) Then
+                        MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+                        Exit Sub
+                    End If
                     If gCore.CurrentUnit.UnitID > 0 Then
                         RaiseEvent UnitUpdated()
                     End If
                 Case MsgBoxResult.No
                     If gCore.CurrentUnit.UnitID > 0 Then
                         sVer = "EXEC UpdateThisUnitWithClientAddress " & xNullFunctions.iNull(gCore.CurrentUnit.UnitID, 1)
-                        DT.ExecuteSQL(sVer, sError)
+                        If Not DT.ExecuteSQL(sVer, sError) Then
+                            MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+                            Exit Sub
+                        End If
                         RaiseEvent UnitUpdated()
                     End If
             End Select
@@ -368,6 +384,12 @@ Public Class frmChangeUnitInformation
                 .DrawLine(gPen, y2, y11, y2, y14)
                 .DrawString(strText, fontDisplay, brushDisplay, rectLoad.Left + 2, rectLoad.Top + 2)
             End With
+            gPen.Dispose()
+            fontDisplay.Dispose()
+            brushDisplay.Dispose()
+        Else
+            rectLoad = Nothing
+            pnlLoad.Cursor = Cursors.Default
         End If
     End Sub
 
