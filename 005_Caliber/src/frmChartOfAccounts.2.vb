@@ -135,10 +135,11 @@ Partial Public Class frmChartofAccounts
 
         Try
             Try
-                Dim fs As New IO.FileStream(Globals.gUserSettingsPath & "coatoolbox.ini", IO.FileMode.Create)
-                Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                bf.Serialize(fs, mSettings)
-                fs.Close()
+                Using fs As New IO.FileStream(Globals.gUserSettingsPath & "coatoolbox.ini", IO.FileMode.Create)
+                    Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                    bf.Serialize(fs, mSettings)
+                    fs.Close()
+                End Using
             Catch ex As Exception
 
             End Try
