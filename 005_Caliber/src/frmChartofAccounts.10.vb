@@ -152,11 +152,11 @@ Partial Public Class frmChartofAccounts
                                 Dim bytes() As Byte = Convert.FromBase64String(fileResponse.FileContents)
                                 fs.Write(bytes, 0, bytes.Length)
                                 fs.Flush()
-
-                                ' The viewer starts inside the Using, after Flush, so the bytes
-                                ' are already on disk while the stream is still open.
-                                Process.Start(tempFile)
                             End Using
+
+                            ' The viewer starts after the Using has closed the stream, so the
+                            ' bytes are on disk and the file is no longer held open.
+                            Process.Start(tempFile)
 
                         End If
                     End If
