@@ -146,7 +146,7 @@ Partial Public Class frmChartofAccounts
                                     End If
                                 End If
                             Catch ex As Exception
-                                MsgBox(strErr, vbInformation, gBrandName)
+                                MsgBox(ex.Message, vbInformation, gBrandName)
                             End Try
                     End Select
 
@@ -209,13 +209,13 @@ Partial Public Class frmChartofAccounts
         End Try
     End Sub
 
-    Private Async Sub bwLoad_DoWork(sender As Object, e As DoWorkEventArgs) Handles bwLoad.DoWork
+    Private Sub bwLoad_DoWork(sender As Object, e As DoWorkEventArgs) Handles bwLoad.DoWork
 
         ClearDGRows_THREADSAFE(dgMain)
         LoadAccounts()
         LoadPermissions()
 
-        Await PrefetchStatementV2Integration(_prefetchingAccounts)
+        PrefetchStatementV2Integration(_prefetchingAccounts).GetAwaiter().GetResult()
 
     End Sub
 
