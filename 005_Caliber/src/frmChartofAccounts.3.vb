@@ -25,7 +25,7 @@ Partial Public Class frmChartofAccounts
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub frmChartofAccounts_Activated(sender As Object, e As EventArgs) Handles Me.GotFocus
+    Private Sub frmChartofAccounts_Activated(sender As Object, e As EventArgs) Handles Me.Enter
         ' Selection is cleared only on the first focus after the flag is set.
         If bIsFirst Then
             gvCOA.ClearSelection()
@@ -34,7 +34,6 @@ Partial Public Class frmChartofAccounts
     End Sub
 
     Public Sub LoadForm(ByRef clnt As Client)
-        CreateDataSource()
         mCurrClient = clnt
         mCurrClientID = clnt.ClientID
 
@@ -48,6 +47,7 @@ Partial Public Class frmChartofAccounts
                 Application.DoEvents()
             Loop
         End If
+        CreateDataSource()
 
         ' The progress label is sized over the grid to cover it until RunWorkerCompleted hides it.
         With lblProgress
@@ -233,6 +233,8 @@ Partial Public Class frmChartofAccounts
             Next
             dgMain.SetProperties()
         Catch ex As Exception
+            Log.Error(ex, "Chart of accounts load failed")
+            MessageBox.Show("The chart of accounts could not be loaded completely.", "Chart of Accounts", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
