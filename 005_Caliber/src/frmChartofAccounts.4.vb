@@ -125,12 +125,12 @@ Partial Public Class frmChartofAccounts
                     End If
 
                     ' The new account is not in the grid yet, so the identity test never matches
-                    ' and every listed account has its ACH flag cleared in memory. None of them is
-                    ' saved here.
+                    ' and every listed account flagged as ACH has its flag cleared and is saved.
                     If .ACHAccount Then
                         For i As Integer = 0 To gvCOA.RowCount - 1
-                            If gvCOA.GetDataRow(i).Item("TAG") IsNot a Then
+                            If CType(gvCOA.GetDataRow(i).Item("TAG"), Common_Objects.Account).ACHAccount = True AndAlso gvCOA.GetDataRow(i).Item("TAG") IsNot a Then
                                 CType(gvCOA.GetDataRow(i).Item("TAG"), Common_Objects.Account).ACHAccount = False
+                                CType(gvCOA.GetDataRow(i).Item("TAG"), Common_Objects.Account).Save("")
                             End If
                         Next
                     End If
@@ -238,7 +238,7 @@ Partial Public Class frmChartofAccounts
                         End If
                         ' The reload flag is only raised here, never lowered, so it stays True
                         ' once an earlier check has set it.
-                        If bLoadAccounts = False And .AccountID <> CInt(f.Active) Then
+                        If bLoadAccounts = False And .Active <> f.Active Then
                             bLoadAccounts = True
                         End If
 
@@ -432,7 +432,12 @@ Partial Public Class frmChartofAccounts
                             ' matched, and rows already deleted keep their original LastModified
                             ' and ModifiedBy.
                             sSQL = "UPDATE Accounts SET IsDeleted = 1, LastModified = getdate(), ModifiedBy = " & gUsr.RefID & " WHERE IsDeleted = 0 AND (AccountID = " & iNull(a.AccountID, 1, True) & " OR ParentID = " & iNull(a.AccountID, 1, True) & ")"
+                            strError = ""
                             Globals.DT.Update(sSQL, strError)
+                            If Not String.IsNullOrEmpty(strError) Then
+                                MsgBox(strError, vbExclamation, AlmeVo.Globals.gBrandName)
+                                Exit Sub
+                            End If
 
                             ' After removing a sub-account, the parent's HasSubAccounts flag is
                             ' cleared only when no undeleted children remain. If the count query
