@@ -240,7 +240,7 @@ Partial Public Class frmChartofAccounts
                 If fileExtension = "xls" Then
                     excelConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=""" + file + """;Extended Properties=""Excel 8.0;HDR=Yes;IMEX=1;""")
                 ElseIf fileExtension = "xlsx" Then
-                    excelConnection = New OleDb.OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=""" + file + """;Extended Properties=""Excel 8.0;HDR=Yes;IMEX=1;""")
+                    excelConnection = New OleDb.OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=""" + file + """;Extended Properties=""Excel 12.0 Xml;HDR=Yes;IMEX=1;""")
                 Else
                     Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     Windows.Forms.Cursor.Show()
@@ -290,35 +290,40 @@ Partial Public Class frmChartofAccounts
                         'and load it up
                         arrGL = GL.Split(CType(":", Char))
                         account_num = arrGL(0).Trim
-                        account_name = arrGL(1).Trim
+                        account_name = If(arrGL.Length > 1, arrGL(1).Trim, "")
                         account_category = Name
                         account_type = Category
                         Dim clientID As Integer = 0
                         clientID = mCurrClientID
                         'does the account_id exist?
-                        If account_num > 0 Then
+                        If IsNumeric(account_num) AndAlso CDbl(account_num) > 0 Then
                             sSql = "SELECT AccountID FROM Accounts WHERE IsDeleted = 0 AND (ParentID = 0 OR ParentID IS NULL) AND ClientID = " & iNull(clientID) & " AND AccountNumber = " & sNull(account_num)
                         Else
                             sSql = "SELECT AccountID FROM Accounts WHERE IsDeleted = 0 AND (ParentID = 0 OR ParentID IS NULL) AND ClientID = " & iNull(clientID) & " AND AccountName = " & sNull(account_name)
                         End If
                         DT.SelectScalarInteger(sSql, intAccount, err)
+                        If err <> "" Then Throw New Exception(err)
                         'does the category exist?
                         sSql = "SELECT AcctCategoryID FROM AccountCategories WHERE CategoryName = " & sNull(account_category) & " AND ClientID = " & iNull(clientID)
                         DT.SelectScalarInteger(sSql, intCategory, err)
+                        If err <> "" Then Throw New Exception(err)
 
                         If intCategory = 0 Then
                             'we need to add it 
                             sSql = "INSERT INTO AccountCategories (CategoryName, ClientID) VALUES (" & sNull(account_category) & ", " & iNull(clientID) & ")"
                             DT.InsertUnique(sSql, err, intCategory)
+                            If err <> "" Then Throw New Exception(err)
                         End If
                         'does the type of account exist?
                         sSql = "SELECT AccountTypeID FROM AccountTypes WHERE AccountType = " & sNull(account_type)
                         DT.SelectScalarInteger(sSql, intType, err)
+                        If err <> "" Then Throw New Exception(err)
 
                         If intAccount = 0 Then
                             'on to the account name
                             sSql = "INSERT INTO Accounts (AccountNumber, AccountName, AccountTypeID, ClientID) VALUES (" & sNull(account_num) & ", " & sNull(account_name) & ", " & iNull(intType) & ", " & iNull(clientID) & ")"
                             DT.InsertUnique(sSql, err, intAccount)
+                            If err <> "" Then Throw New Exception(err)
                         End If
 
                         'at this point we have the three pieces now lets pass some data
@@ -326,6 +331,7 @@ Partial Public Class frmChartofAccounts
                             'link the category and the account
                             sSql = "INSERT INTO LinkAccountToAccountCategory (AccountID, AcctCategoryID) VALUES (" & iNull(intAccount) & ", " & iNull(intCategory) & ")"
                             DT.Insert(sSql, err)
+                            If err <> "" Then Throw New Exception(err)
                         End If
                     Next
                     excelConnection.Close()
