@@ -19,7 +19,7 @@ Partial Public Class frmChartofAccounts
                     Cursor.Current = Cursors.WaitCursor
                     ' This lets the wait cursor paint before the viewer is built.
                     System.Windows.Forms.Application.DoEvents()
-                    Dim f As New frmGLViewer(_invoiceEntry)
+                    Using f As New frmGLViewer(_invoiceEntry)
                     ' The form can close while DoEvents runs or while the dialog is open. The grid
                     ' is checked before every later access.
                     If dgMain.IsDisposed Then Exit Sub
@@ -47,6 +47,7 @@ Partial Public Class frmChartofAccounts
                             End If
                         Next
                     End If
+                    End Using
                 End If
             Else
                 MsgBox("The current user lacks sufficient permissions to access this area.", MsgBoxStyle.Information, gBrandName)
@@ -386,7 +387,7 @@ Partial Public Class frmChartofAccounts
             Try
                 Dim tmpRow As DataRow = Me.gvCOA.GetDataRow(Me.gvCOA.GetSelectedRows().GetValue(0))
                 Dim account As Common_Objects.Account = tmpRow("Tag")
-                Dim f As New SharedObjects.frmCRReportOptions(False)
+                Using f As New SharedObjects.frmCRReportOptions(False)
                 ' On Cancel, Exit Sub still runs the Finally blocks.
                 If f.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
@@ -400,6 +401,7 @@ Partial Public Class frmChartofAccounts
                 Else
                     ShowReportViewer(cr, False)
                 End If
+                End Using
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             End Try
