@@ -30,7 +30,7 @@ Partial Public Class frmChartofAccounts
                     Title = mCurrClient.Name & " Chart of Accounts List"
                 End If
 
-                Dim report As New Reports.DataGridReport(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr), dgMain, Title, "", 2, mCurrClient.ClientID)
+                Dim report As New Reports.DataGridReport(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr), dgMain, Title, "", 2, mCurrClientID)
 
                 msg = ""
                 result = report.RunReport(msg)
@@ -135,11 +135,11 @@ Partial Public Class frmChartofAccounts
                 gvCOA.RefreshData()
                 SaveSettings()
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
+            Finally
+                Cursor = Cursors.Default
+                Application.DoEvents()
             End Try
-
-            Cursor = Cursors.Default
-            Application.DoEvents()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -219,7 +219,9 @@ Partial Public Class frmChartofAccounts
                 ' The stored procedure takes the target client, the account ID and the current
                 ' user's RefID, in that order. It runs once per account per client.
                 sql = "EXEC PropagateAccount " & iNull(ClientID, 1, True) & ", " & sNull(iAcctId, 1, True) & ", " & iNull(gUsr.RefID, 1, True)
+                errmsg = ""
                 Globals.DT.ExecuteSQL(sql, errmsg, Nothing)
+                If errmsg <> "" Then Throw New ApplicationException(errmsg)
             Next
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
