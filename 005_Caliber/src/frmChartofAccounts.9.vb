@@ -66,7 +66,7 @@ Partial Public Class frmChartofAccounts
 
 
                 Dim username As String = ""
-                Dim statementList As List(Of QUAVENOStatementInfo) = talbero.GetAvailableStatementList(BA.BankAccountNumber, username)
+                Dim statementList As List(Of QUAVENOStatementInfo) = If(talbero Is Nothing, Nothing, talbero.GetAvailableStatementList(BA.BankAccountNumber, username))
 
                 For Each mnu As ToolStripMenuItem In ViewBankStatementToolStripMenuItem.DropDownItems
                     RemoveHandler mnu.Click, AddressOf GetQUAVENOStatement
@@ -82,9 +82,9 @@ Partial Public Class frmChartofAccounts
                         Dim StatementDisplayText = dte.ToShortDateString & If(statement.StatementType.ToLower.Contains("ics"), " - ICS",
                                             If(statement.StatementType.ToLower.Contains("cdars"), " - CDARS", ""))
                         Dim itm As New ToolStripMenuItem(StatementDisplayText)
-                        ' The second Tag element is the display text, which may include the
-                        ' suffix, not the bare date.
-                        itm.Tag = {BA.BankAccountNumber, StatementDisplayText}
+                        ' The second Tag element is the bare date, not the display text, which
+                        ' may include the suffix.
+                        itm.Tag = {BA.BankAccountNumber, dte}
                         AddHandler itm.Click, AddressOf GetQUAVENOStatement
                         ViewBankStatementToolStripMenuItem.DropDownItems.Add(itm)
                     Next
@@ -113,7 +113,7 @@ Partial Public Class frmChartofAccounts
                 Dim statementList As New List(Of String)
                 ' The list is rebuilt only when GetStatementDates returns True. Otherwise the menu
                 ' stays empty from the earlier clear.
-                If elmenia.GetStatementDates(AccountTypes.BankAccount, BA.BankAccountNumber, statementList, errMsg) Then
+                If elmenia IsNot Nothing AndAlso elmenia.GetStatementDates(AccountTypes.BankAccount, BA.BankAccountNumber, statementList, errMsg) Then
 
                     For Each mnu As ToolStripMenuItem In ViewBankStatementToolStripMenuItem.DropDownItems
                         RemoveHandler mnu.Click, AddressOf GetELMENIAStatement
@@ -348,6 +348,7 @@ Partial Public Class frmChartofAccounts
         Catch ex As Exception
             ' Faults are logged and rethrown. The Finally block records the elapsed time on every
             ' path, including the early Exit Try cases.
+            Me.Cursor = System.Windows.Forms.Cursors.Default
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodBase.GetCurrentMethod(), ex)
             Throw
         Finally
