@@ -5,6 +5,7 @@ Partial Public Class frmCheckLayout
 
 #Region "Procedures"
     Private Sub DrawCheck(ByVal bPrinting As Boolean)
+        Dim oldBmp As Image = bmpCheck
         ' - Sets up the dimensions of the canvas based on the selected check size
         If cboDimensions.SelectedIndex = 0 Then
             ' Pixel sizes are fixed at 300 per inch, giving 2550 x 1050 for 8.5 x 3.5 inches.
@@ -300,9 +301,12 @@ Partial Public Class frmCheckLayout
 
             End If
 
+            g.Dispose()
+
             ' The picture box shows the new bitmap, and the panels are refreshed so they repaint
             ' around it.
             pbCheck.Image = bmpCheck
+            If oldBmp IsNot Nothing AndAlso oldBmp IsNot bmpCheck Then oldBmp.Dispose()
             pnlTop.Refresh()
             pnlMiddle.Refresh()
             pnlBottom.Refresh()
