@@ -80,8 +80,10 @@ Partial Class frmCheckLayout
 					' whether that text was its heading or a sample value.
 					iLeft += deltaX
 
-					iMaxWidth = Math.Max(iMaxWidth, (gStub.MeasureString(clstColumns.Items(source).ToString, New Font(fntRows, FontStyle.Underline), 2550)).Width)
-					gStub.DrawString(clstColumns.Items(source).ToString, New Font(fntRows, FontStyle.Underline), Brushes.Black, iLeft, iTop)
+					Using fntUnderline As New Font(fntRows, FontStyle.Underline)
+						iMaxWidth = Math.Max(iMaxWidth, (gStub.MeasureString(clstColumns.Items(source).ToString, fntUnderline, 2550)).Width)
+						gStub.DrawString(clstColumns.Items(source).ToString, fntUnderline, Brushes.Black, iLeft, iTop)
+					End Using
 
 					' Amount columns are right-aligned. Every sample value's right edge lands at
 					' the width of the widest sample amount, measured over all five rows first.
@@ -123,6 +125,7 @@ Partial Class frmCheckLayout
 
 			End If
 
+			gStub.Dispose()
 			pbStub.Image = bmpStub
 
 			pnlTopStub1.Refresh()
