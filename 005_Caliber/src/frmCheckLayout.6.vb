@@ -171,6 +171,7 @@ Partial Public Class frmCheckLayout
             doc.Print()
 
             DrawCheck(False)
+            DrawStub(False)
         End If
     End Sub
 
@@ -223,12 +224,14 @@ Partial Public Class frmCheckLayout
     Private Sub btnSaveAdjustments_Click(sender As System.Object, e As System.EventArgs) Handles btnSaveAdjustments.Click
         Dim sSQL As String = ""
         ' With no printer selected nothing is saved and no message is shown. The success message
-        ' appears only when ExecuteSQL returns True.
+        ' appears only when ExecuteSQL returns True; otherwise the error is shown.
         If cboPrinters.SelectedItem IsNot Nothing Then
             Dim sErr As String = ""
             sSQL = "EXEC SavePrinterAdjustments " & Enums.PrinterSettingsDocTypes.Check & ", " & sNull(cboPrinters.SelectedItem.ToString, 1, True) & ", " & iNull(nudUpDown.Value, 1, True) & ", " & iNull(nudRightLeft.Value, 1, True) & ", " & iNull(nudMICRSkew.Value, 1, True) & ", " & iNull(gUsr.RefID, 1, True)
             If DT.ExecuteSQL(sSQL, sErr, Nothing) Then
                 MsgBox("Your adjustments for this printer have been saved.", MsgBoxStyle.Information, "Settings Saved")
+            Else
+                MsgBox("An error occurred while trying to save these printer adjustments.  The error was:  " & sErr, MsgBoxStyle.Exclamation, "Settings Save Error")
             End If
         End If
     End Sub
