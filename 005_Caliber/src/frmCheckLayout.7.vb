@@ -249,6 +249,10 @@ Partial Public Class frmCheckLayout
             ' Deletion happens only after the user answers Yes.
             If MsgBox("Are you sure you want to delete this check setting?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm Delete") = MsgBoxResult.Yes Then
                 DirectCast(cboCheckSettings.SelectedItem, Common_Objects.CheckSetting).Delete(DT, sErr)
+                If sErr <> "" Then
+                    MsgBox(sErr, MsgBoxStyle.Exclamation, "Confirm Delete")
+                    Return
+                End If
                 cboCheckSettings.Items.Remove(cboCheckSettings.SelectedItem)
                 ResetForm()
             End If
@@ -409,11 +413,12 @@ Partial Public Class frmCheckLayout
 
     Private Sub btnVoidText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVoidText.Click
         ' The current void text seeds the input box, and Cancel leaves it unchanged.
-        Dim ftc As New frmInputBoxImproved(mVoidAfterText)
-        If ftc.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            mVoidAfterText = ftc.TextResult
-            DrawCheck(False)
-        End If
+        Using ftc As New frmInputBoxImproved(mVoidAfterText)
+            If ftc.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                mVoidAfterText = ftc.TextResult
+                DrawCheck(False)
+            End If
+        End Using
     End Sub
 
 End Class
