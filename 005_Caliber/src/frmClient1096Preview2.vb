@@ -185,6 +185,7 @@ Public Class frmClient1096Preview2
 
             End If
         End If
+        f1096.Dispose()
     End Sub
 
 
