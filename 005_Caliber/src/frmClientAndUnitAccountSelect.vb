@@ -27,6 +27,7 @@ Public Class frmClientAndUnitAccountSelect
     Private _overlayHandle As IOverlaySplashScreenHandle = Nothing
     Private mAutoChecking As Boolean = False
     Private mRecurseParents As Boolean = False
+    Private _loadFailed As Boolean = False
 
     Private Sub ShowLoadingOverlay()
 
@@ -187,6 +188,7 @@ Public Class frmClientAndUnitAccountSelect
                 Dim tempDS As New DataSet
                 If Not _DT.SelectFill(sql, "PPUnits", tempDS, msg) Then
                     XtraMessageBox.Show(msg, "Error Loading Units", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    _loadFailed = True
                     Exit Sub
                 End If
 
@@ -309,6 +311,7 @@ Public Class frmClientAndUnitAccountSelect
                 Dim tempDS As New DataSet
                 If Not _DT.SelectFill(sql, "PPUnits", tempDS, msg) Then
                     XtraMessageBox.Show(msg, "Error Loading Units", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    _loadFailed = True
                     Exit Sub
                 End If
 
@@ -529,6 +532,7 @@ Public Class frmClientAndUnitAccountSelect
                 sender, e)
 
             Try
+                _loadFailed = False
                 ShowLoadingOverlay()
                 tvMain.BeginUpdate()
                 mbLoading = True
@@ -580,6 +584,7 @@ Public Class frmClientAndUnitAccountSelect
                     mbLoading = False
                     HideLoadingOverlay()
                 End Try
+                If _loadFailed Then Exit Sub
 
                 ' The lists are rebuilt on each OK so results never carry entries from an earlier
                 ' attempt. They stay empty until OK succeeds.
