@@ -94,6 +94,9 @@ Public Class frmClientAndpaymentSelect
     Private Sub CheckAll(checked As Boolean)
         For Each node As DevExpress.XtraTreeList.Nodes.TreeListNode In tvMain.Nodes
             node.Checked = checked
+            For Each childNode As DevExpress.XtraTreeList.Nodes.TreeListNode In node.Nodes
+                childNode.Checked = checked
+            Next
         Next
     End Sub
 
