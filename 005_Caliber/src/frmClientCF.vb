@@ -218,9 +218,8 @@ Public Class frmClientCF
                 Return False
             End If
 
-            ' Walks the trimmed length but indexes the untrimmed text: for " AB" positions 0 and 1
-            ' are checked and the leading space fails; for "AB " only "A" and "B" are checked.
-            For i As Integer = 0 To txtTemplateFCName.Text.Trim.Length - 1
+            ' Walks every character of the untrimmed text, so a leading or trailing space fails.
+            For i As Integer = 0 To txtTemplateFCName.Text.Length - 1
                 If Not System.Text.RegularExpressions.Regex.IsMatch(txtTemplateFCName.Text.Chars(i), "[a-zA-Z0-9]") Then
                     MsgBox("Template field code must contain only numbers and letters, no spaces or special characters.  Please enter a different value.", vbInformation + vbOKOnly, AlmeVo.Globals.gBrandName)
                     Return False
