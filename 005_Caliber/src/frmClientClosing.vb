@@ -178,6 +178,11 @@ Public Class frmClientClosing
                 ' and the grid is left empty.
                 If Not Globals.DT.SelectFill("EXEC [LoadClientClosingSettings] " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True), "ClientClosings", mDS, errorMessage) Then
                     MsgBox(errorMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    dgCC.ResumeLayout()
+                    bLoading = False
+                    dgCC_ColumnWidthChanged(Me, New DataGridViewColumnEventArgs(dgCC.Columns(0)))
+                    Me.Invalidate(Me.ClientRectangle)
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
 
@@ -358,7 +363,7 @@ Public Class frmClientClosing
             ' Right-clicking inside a painted band sets one date for that ledger on every client.
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 If arrf.Contains(e.X, e.Y) Then
-                    Dim frmSelectDate As New SharedObjects.frmSelectDate("Select a date for ALL AR closings.")
+                    Using frmSelectDate As New SharedObjects.frmSelectDate("Select a date for ALL AR closings.")
                     If frmSelectDate.ShowDialog() = DialogResult.OK Then
                         Dim newDate As Date = frmSelectDate.SelectedDate
                         For Each row As DataGridViewRow In dgCC.Rows
@@ -396,8 +401,9 @@ Public Class frmClientClosing
                             row.Cells(colARCloseDate.Index).Value = newDate
                         Next
                     End If
+                    End Using
                 ElseIf apRF.Contains(e.X, e.Y) Then
-                    Dim frmSelectDate As New SharedObjects.frmSelectDate("Select a date for ALL AP closings.")
+                    Using frmSelectDate As New SharedObjects.frmSelectDate("Select a date for ALL AP closings.")
                     If frmSelectDate.ShowDialog() = DialogResult.OK Then
                         Dim newDate As Date = frmSelectDate.SelectedDate
                         For Each row As DataGridViewRow In dgCC.Rows
@@ -435,8 +441,9 @@ Public Class frmClientClosing
                             row.Cells(colCloseAPDate.Index).Value = newDate
                         Next
                     End If
+                    End Using
                 ElseIf glRF.Contains(e.X, e.Y) Then
-                    Dim frmSelectDate As New SharedObjects.frmSelectDate("Select a date for ALL GL closings.")
+                    Using frmSelectDate As New SharedObjects.frmSelectDate("Select a date for ALL GL closings.")
                     If frmSelectDate.ShowDialog() = DialogResult.OK Then
                         Dim newDate As Date = frmSelectDate.SelectedDate
                         For Each row As DataGridViewRow In dgCC.Rows
@@ -474,6 +481,7 @@ Public Class frmClientClosing
                             row.Cells(colCloseGLDate.Index).Value = newDate
                         Next
                     End If
+                    End Using
                 End If
             End If
         Catch ex As Exception
@@ -492,7 +500,9 @@ Public Class frmClientClosing
             ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
             If Not bLoading Then
                 ' The hint is drawn at mARLeft, so it moves with the AR band.
-                e.Graphics.DrawString("Right click for date options after selecting your clients.", Me.Font, New SolidBrush(mPaintColor), New Point(mARLeft, 1))
+                Using hintBrush As New SolidBrush(mPaintColor)
+                    e.Graphics.DrawString("Right click for date options after selecting your clients.", Me.Font, hintBrush, New Point(mARLeft, 1))
+                End Using
 
                 Dim prRect As Rectangle = New Rectangle(mPRLeft, mLineTop, mPRRight - mPRLeft, dgCC.Top - mLineTop)
 
@@ -828,8 +838,8 @@ Public Class frmClientClosing
                 Dim ccd As ClientClosingDetail = CType(row.Tag, ClientClosingDetail)
                 ' CBool treats an unset checkbox as False.
                 If CBool(row.Cells(closeARChkIndex).Value) Then
-                    ' An exception while reading the date is swallowed, and this ledger then adds
-                    ' nothing to the save for the row.
+                    ' An exception while reading the date or applying payments is shown, and this
+                    ' ledger then adds nothing to the save for the row.
                     Try
                         ccd.NewARCloseDate = CDate(AlmeVo.xNullFunctions.dNull(row.Cells(closeARChkIndex + 1).Value, 0, True))
                         ' Payments are applied here, before either validation below. They are
@@ -844,6 +854,8 @@ Public Class frmClientClosing
                         ccd.NewARClose = True
                         save = True
                     Catch ex As Exception
+                        ccd.NewARClose = False
+                        MsgBox(ccd.ClientName & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                     End Try
                 Else
                     ccd.NewARClose = False
@@ -891,10 +903,12 @@ Public Class frmClientClosing
                         Exit Sub
                     End If
                 End If
-                ' Only the list is renewed here. ErrorText set by the future-date check stays on
-                ' the details, and the any-date checks in ValidateInput skip a client whose
-                ' ErrorText is already filled.
+                ' The list is renewed and ErrorText set by the future-date check is cleared, so
+                ' the any-date checks in ValidateInput test every client.
                 arErrors = New ArrayList
+                For Each ccd As ClientClosingDetail In coll
+                    ccd.ErrorText = ""
+                Next
                 If Not ValidateInput(coll, arErrors) Then
                     Me.Cursor = Cursors.Default
                     Application.DoEvents()
@@ -1140,7 +1154,7 @@ Public Class frmClientClosing
                     ' combo is edited for such a client, because LastARClosingDate stays <NA>
                     ' until a save and reload.
                     If ccd.LastARClosingDate = "<NA>" Then
-                        Dim frmSelectDate As New SharedObjects.frmSelectDate("Enter an initial closing date.")
+                        Using frmSelectDate As New SharedObjects.frmSelectDate("Enter an initial closing date.")
                         ' Any result other than Cancel accepts the chosen date.
                         If frmSelectDate.ShowDialog <> DialogResult.Cancel Then
                             Dim al As ArrayList = CType(ccd.GetMonthArray(AlmeVo.Enums.ClosingTypes.AR), ArrayList)
@@ -1162,11 +1176,12 @@ Public Class frmClientClosing
                             dgCC.EndEdit()
                             mCurrCell.ReadOnly = False
                         End If
+                        End Using
                     End If
                 ElseIf row.Cells.IndexOf(mCurrCell) = colCloseAPDate.Index Then
                     ' Same prompt for a client whose AP was never closed.
                     If ccd.LastAPClosingDate = "<NA>" Then
-                        Dim frmSelectDate As New SharedObjects.frmSelectDate("Enter an initial closing date.")
+                        Using frmSelectDate As New SharedObjects.frmSelectDate("Enter an initial closing date.")
                         If frmSelectDate.ShowDialog <> DialogResult.Cancel Then
                             Dim al As ArrayList = CType(ccd.GetMonthArray(AlmeVo.Enums.ClosingTypes.AP), ArrayList)
                             al.Insert(0, New ListItem(frmSelectDate.SelectedDate, frmSelectDate.SelectedDate))
@@ -1185,11 +1200,12 @@ Public Class frmClientClosing
                             dgCC.EndEdit()
                             mCurrCell.ReadOnly = False
                         End If
+                        End Using
                     End If
                 ElseIf row.Cells.IndexOf(mCurrCell) = colCloseGLDate.Index Then
                     ' Same prompt for a client whose GL was never closed.
                     If ccd.LastGLClosingDate = "<NA>" Then
-                        Dim frmSelectDate As New SharedObjects.frmSelectDate("Enter an initial closing date.")
+                        Using frmSelectDate As New SharedObjects.frmSelectDate("Enter an initial closing date.")
                         If frmSelectDate.ShowDialog <> DialogResult.Cancel Then
                             Dim al As ArrayList = CType(ccd.GetMonthArray(AlmeVo.Enums.ClosingTypes.GL), ArrayList)
                             al.Insert(0, New ListItem(frmSelectDate.SelectedDate, frmSelectDate.SelectedDate))
@@ -1208,6 +1224,7 @@ Public Class frmClientClosing
                             dgCC.EndEdit()
                             mCurrCell.ReadOnly = False
                         End If
+                        End Using
                     End If
                 End If
             End If
