@@ -15,6 +15,7 @@ Public Class frmClientContactsReportOptions
 #Region " Class Variables"
     Private arGroups As New List(Of ListItem)
     Private arContacts As New List(Of ClientContact)
+    Private iChangingGroup As Integer = -1
 #End Region
 
     ''' <summary>
@@ -173,7 +174,7 @@ Public Class frmClientContactsReportOptions
     ''' <summary>
     ''' Rebuilds the titles list from scratch and keeps earlier checks by text. It runs from
     ''' ItemCheck, before the clicked group's state changes, so GetItemChecked still reports the old
-    ''' state for that group. The selected index stands in for the changing item, and newValue is
+    ''' state for that group. The index from ItemCheck marks the changing item, and newValue is
     ''' used for it instead. Titles from every contact in arContacts are listed only when at least
     ''' one group counts as checked, with each distinct text listed once. An empty title and a
     ''' contact in no group both show as "[Blank Title]". A title checked before the rebuild stays
@@ -198,7 +199,7 @@ Public Class frmClientContactsReportOptions
         ' Loop through list box items
         For c As Integer = 0 To clstGroups.Items.Count - 1
             ' Check if item is selected
-            If ((clstGroups.GetItemChecked(c) = True) And (clstGroups.SelectedIndex <> c)) Or ((clstGroups.SelectedIndex = c) And (newValue = True)) Then
+            If ((clstGroups.GetItemChecked(c) = True) And (iChangingGroup <> c)) Or ((iChangingGroup = c) And (newValue = True)) Then
                 ' Loop through contacts
                 For Each mContact In arContacts
                     ' loop through groups
@@ -243,6 +244,7 @@ Public Class frmClientContactsReportOptions
     Private Sub clstGroups_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles clstGroups.ItemCheck
         ' Refresh titles list removing any unchecked items
         ' and adding any newly checked groups
+        iChangingGroup = e.Index
         LoadTitles(CBool(e.NewValue))
     End Sub
 
@@ -561,8 +563,8 @@ Public Class frmClientContactsReportOptions
                         If CType(clstGroups.Items.Item(b), ListItem).Text = clientContactSettings.Groups.Item(a).ToString Then
                             ' Select and check item
                             clstGroups.SelectedIndex = b
-                            ' SelectedIndex is set to b first so LoadTitles treats this item as
-                            ' the changing one and reads its new value rather than its stale
+                            ' The ItemCheck raised here passes index b, so LoadTitles treats this
+                            ' item as the changing one and reads its new value rather than its stale
                             ' state. Groups are matched by Text, and saved names with no matching
                             ' item are ignored. Groups must be restored before titles, because the
                             ' titles list is only filled by these rebuilds.
