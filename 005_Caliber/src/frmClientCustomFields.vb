@@ -42,9 +42,9 @@ Public Class frmClientCustomFields
 
             If Not Global.Caliber.Globals.DT.SelectFill(sSelect, "CCFS", oSelectDS, sMessage) Then
                 MsgBox(sMessage, MsgBoxStyle.Exclamation, Global.AlmeVo.Globals.gBrandName)
-                ' Leaving here also skips the system-wide load, so that grid stays empty when the
-                ' client fields fail to load.
-                Exit Sub
+                ' Leaving the Try here still lets the system-wide load run when the client fields
+                ' fail to load.
+                Exit Try
             End If
 
             For Each oRow As DataRow In oSelectDS.Tables("CCFS").Rows
