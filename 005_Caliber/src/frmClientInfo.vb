@@ -305,6 +305,12 @@ Public Class frmClientInfo
                 Math.Max(pnlBack.ClientRectangle.Width, x),
                 Math.Max(pnlBack.ClientRectangle.Height, y + 30)
             )
+            f1.Dispose()
+            f2.Dispose()
+            f3.Dispose()
+            f4.Dispose()
+            drawBrush.Dispose()
+            heading.Dispose()
 
         Catch ex As System.Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmClientInfo).GetMethod("pnlmain_Paint", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.PaintEventArgs)}, Nothing), ex)
@@ -524,9 +530,9 @@ Public Class frmClientInfo
             rec = "There must be at least one account of type 'Bank' listed in the Chart of Accounts in order to write checks, make deposits, etc."
             BuildHTML(html, fa, b, rule, reqd, rec, bShowAll, bSuppressOptional)
 
-            ' Both the Accounts Payable and the Accounts Receivable rules are included only when
-            ' APBasis is Accrual; ARBasis is not consulted here. Under any other AP basis these
-            ' two rules are omitted from the report entirely, even when all rules are requested.
+            ' The Accounts Payable rule is included only when APBasis is Accrual, and the Accounts
+            ' Receivable rule only when ARBasis is Accrual. Under any other basis the matching
+            ' rule is omitted from the report entirely, even when all rules are requested.
             If CurrentClient.APBasis = AlmeVo.Enums.AccountingBasis.Accrual Then
                 fa = "Accounting - Chart of Accounts"
                 b = sr.HasAPIfAccrual
@@ -534,6 +540,9 @@ Public Class frmClientInfo
                 reqd = True
                 rec = "There must be an Accounts Payable account for posting invoices."
                 BuildHTML(html, fa, b, rule, reqd, rec, bShowAll, bSuppressOptional)
+            End If
+
+            If CurrentClient.ARBasis = AlmeVo.Enums.AccountingBasis.Accrual Then
 
                 fa = "Accounting - Chart of Accounts"
                 b = sr.HasARIfAccrual
