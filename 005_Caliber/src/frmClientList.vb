@@ -170,10 +170,9 @@ Public Class frmClientList
                             mManagerNode.SetValue(0, xNullFunctions.sNull(row("Manager"), 0, True))
                             mManagerNode.Tag = Color.Blue
                         Else
-                            ' A new manager node is started only when the manager name differs
-                            ' from the previous row's manager name. The division is not part of
-                            ' this check.
-                            If mManagerNode.GetValue(0) <> xNullFunctions.sNull(row("Manager"), 0, True) Then
+                            ' A new manager node is started when the manager name differs from the
+                            ' previous row's manager name, or when the division node has changed.
+                            If mManagerNode.GetValue(0) <> xNullFunctions.sNull(row("Manager"), 0, True) OrElse mManagerNode.ParentNode IsNot mDivisionNode Then
                                 mManagerNode = tcMain.AppendNode(xNullFunctions.sNull(row("Manager"), 0, True), mDivisionNode.Id)
                                 mManagerNode.SetValue(0, xNullFunctions.sNull(row("Manager"), 0, True))
                                 mManagerNode.Tag = Color.Blue
@@ -409,8 +408,9 @@ Public Class frmClientList
             End While
 
             ' line holds the last value read. If it is not Nothing, the loop stopped because the
-            ' page was full rather than because the text ran out, so another page is requested.
-            If line IsNot Nothing Then
+            ' page was full rather than because the text ran out, so another page is requested
+            ' when more text remains in the stream.
+            If line IsNot Nothing AndAlso streamToPrint.Peek() <> -1 Then
                 ev.HasMorePages = True
             Else
                 ev.HasMorePages = False
