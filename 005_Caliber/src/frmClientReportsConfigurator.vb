@@ -86,7 +86,7 @@ Public Class frmClientReportsConfigurator
             i += 1
         Next
 
-        ' Any exception during propagation is discarded, and the dialog still closes with OK.
+        ' Any exception during propagation is reported, and the dialog stays open.
         Try
 
             If mClientID = 0 And bPropogate Then
@@ -96,7 +96,7 @@ Public Class frmClientReportsConfigurator
                 ' The dialog is shown only when the procedure returns exactly two tables and both
                 ' have rows.
                 If ds.Tables.Count = 2 AndAlso (ds.Tables(0).Rows.Count > 0 And ds.Tables(1).Rows.Count > 0) Then
-                    Dim frmAffect As New Common_Objects.frmReportChangesAffected(ds)
+                    Using frmAffect As New Common_Objects.frmReportChangesAffected(ds)
                     Dim res = frmAffect.ShowDialog()
                     If res = Windows.Forms.DialogResult.OK Then
                         Dim affectedSQL = New ArrayList
@@ -119,10 +119,12 @@ Public Class frmClientReportsConfigurator
                             End If
                         End If
                     End If
+                    End Using
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox("Failed to Propogate: " & ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+            Exit Sub
         End Try
 
 
