@@ -296,6 +296,9 @@ Public Class frmClientTransactionAccounts
             ' Applied after the load so the read-only state is in place once the rows are visible.
             LoadPermissions()
             lblProgress.Visible = False
+            If e.Error IsNot Nothing Then
+                MsgBox("The transaction accounts could not be loaded." & vbCrLf & e.Error.Message, vbOKOnly + vbExclamation, AlmeVo.Globals.gBrandName)
+            End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
             Throw
@@ -344,6 +347,10 @@ Public Class frmClientTransactionAccounts
                     xNullFunctions.iNull(t_acct.TAcctID, 1, True) & ", " & xNullFunctions.bNull(t_acct.IsDefault, 1, True) & ", " &
                     xNullFunctions.bNull(t_acct.IsLinked, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                 Globals.DT.ExecuteSQL(sql, estr, Nothing)
+                If estr <> "" Then
+                    MsgBox("The changes could not be saved." & vbCrLf & estr, vbOKOnly + vbExclamation, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                End If
 
             Next
 
@@ -357,15 +364,15 @@ Public Class frmClientTransactionAccounts
     End Sub
 
     ''' <summary>
-    ''' Reloads from the database on the UI thread, discarding unsaved edits. LoadAccounts reads
-    ''' bwLoad.CancellationPending, so a LoadForm overload must have run first or bwLoad is Nothing.
+    ''' Reloads from the database in the background, discarding unsaved edits. A load that is
+    ''' still running is cancelled and awaited first.
     ''' </summary>
     Private Sub tsbCancel_Click(sender As System.Object, e As System.EventArgs) Handles tsbCancel.Click
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodInfo.GetCurrentMethod(), "Client Dashboard.Transaction Accounts", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
 
         Try
-            LoadAccounts()
+            LoadThisForm()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
             Throw
