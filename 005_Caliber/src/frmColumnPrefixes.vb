@@ -29,9 +29,11 @@ Public Class frmColumnPrefixes
 
             ' The first pass finds the widest caption plus bold name, so every row's Prefix label
             ' starts at the same x.
+            Using boldFont As New Font(pnlMain.Font, FontStyle.Bold)
             For Each cp In cps
-                lblW = Math.Max(lblW, g.MeasureString("Column Name:  ", pnlMain.Font).Width + g.MeasureString(cp.ColumnName, New Font(pnlMain.Font, FontStyle.Bold)).Width)
+                lblW = Math.Max(lblW, g.MeasureString("Column Name:  ", pnlMain.Font).Width + g.MeasureString(cp.ColumnName, boldFont).Width)
             Next
+            End Using
             lblW += 16
 
             ' All five controls in a row share the same ColumnPrefix as Tag; that is the only link
@@ -76,6 +78,7 @@ Public Class frmColumnPrefixes
                 ' narrowed.
                 w = Math.Max(w, lblW + 4 + lblPrefix.Width + txtPrefix.Width + 8 + chk.Width + 40)
             Next
+            g.Dispose()
             Me.Width = w
         End If
     End Sub
