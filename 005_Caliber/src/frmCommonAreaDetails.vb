@@ -81,7 +81,11 @@ Public Class frmCommonAreaDetails
             End If
 
             .Save(sErrorMessage)
-            Me.DialogResult = DialogResult.OK
+            If String.IsNullOrEmpty(sErrorMessage) Then
+                Me.DialogResult = DialogResult.OK
+            Else
+                MessageBox.Show(sErrorMessage)
+            End If
         End With
     End Sub
 
