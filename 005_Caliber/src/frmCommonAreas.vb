@@ -808,6 +808,10 @@ Public Class frmCommonAreas
             Dim rpt As New Reports.DataGridReport(New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dgMain, "Common Area List", "", 1, iClientID)
             Dim sErr As String = ""
             rpt.RunReport(sErr)
+            If sErr <> "" Then
+                MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
             ReportGenUtility.Functions.ShowReportViewer(rpt, False)
 
 
