@@ -295,8 +295,14 @@ Public Class frmConfigArchitecturalStageOverride
                 af.OverrideID = -1
             End If
             ' The edit form may return a different object, so the old object (still in dgr.Tag) is
-            ' looked up in the list and replaced before the Tag is reassigned.
-            mClientArcStageOverride.Fees(mClientArcStageOverride.Fees.IndexOf(dgr.Tag)) = af
+            ' looked up in the list and replaced, or added when it is not in the list, before the
+            ' Tag is reassigned.
+            Dim iFeeIndex As Integer = mClientArcStageOverride.Fees.IndexOf(dgr.Tag)
+            If iFeeIndex < 0 Then
+                mClientArcStageOverride.Fees.Add(af)
+            Else
+                mClientArcStageOverride.Fees(iFeeIndex) = af
+            End If
             dgr.Tag = af
             dgFees.SetCellValue(dgr, 0, Not af.Excluded)
             dgFees.SetCellValue(dgr, 1, af.FeeTypeName)
