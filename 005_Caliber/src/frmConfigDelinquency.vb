@@ -296,7 +296,7 @@ Public Class frmConfigDelinquency
         Dim postingCodesSelected As New List(Of DelinquencyPostingCodeAudit.PostingCodeInfo)
         'Posting codes
 
-        mDP.PostingCodeIDs = New ArrayList
+        Dim newPostingCodeIDs As New ArrayList
         ' All link rows for this client and process are deleted, then one insert is added per
         ' checked code, and the whole list runs as one batch. With nothing checked, only the
         ' delete runs.
@@ -305,7 +305,7 @@ Public Class frmConfigDelinquency
             If clbPostingCodes.GetItemChecked(i) = True Then
                 Dim p As PostingCode = DirectCast(clbPostingCodes.Items(i), PostingCode)
                 al.Add("INSERT INTO LinkClientPCtoDelinquencyProcess (DelinquencyProcessID,ClientID,PostingCodeID) VALUES (" & iNull(mDP.DelinquencyProcessID) & "," & iNull(mClientID) & "," & iNull(p.ID) & ")")
-                mDP.PostingCodeIDs.Add(p.ID)
+                newPostingCodeIDs.Add(p.ID)
                 postingCodesSelected.Add(New DelinquencyPostingCodeAudit.PostingCodeInfo With {.Id = p.ID,
                                                                                            .Code = p.PostingCode,
                                                                                            .Description = p.LineItemDescription})
@@ -324,6 +324,7 @@ Public Class frmConfigDelinquency
             Exit Sub
         Else
             LogPostingCodeSave(postingCodesOriginal, postingCodesSelected, Nothing)
+            mDP.PostingCodeIDs = newPostingCodeIDs
         End If
 
         Dim bCC As Boolean = False
