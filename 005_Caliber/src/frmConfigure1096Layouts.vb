@@ -243,6 +243,11 @@ Public Class frmConfigure1096Layouts
             nudUpDown.Value = 0
             nudRightLeft.Value = 0
 
+            If msg <> "" OrElse ds.Tables("PS") Is Nothing Then
+                MsgBox(msg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
+
             Dim dr As DataRow
             For Each dr In ds.Tables("PS").Rows
                 nudUpDown.Value = AlmeVo.xNullFunctions.iNull(dr("AdjUpDown"), 0, True)
