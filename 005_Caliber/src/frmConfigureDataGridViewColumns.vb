@@ -20,7 +20,7 @@ Public Class frmConfigureDataGridViewColumns
     Private Sub frmConfigureDataGridViewColumns_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         clstColumns.Items.Clear()
 
-        For Each column As DataGridViewColumn In dgMain.Columns
+        For Each column As DataGridViewColumn In If(dgDJMain IsNot Nothing, dgDJMain.Columns, dgMain.Columns)
             listColumns.Add(column)
         Next
 
