@@ -124,11 +124,11 @@ Public Class frmConfigureOwnerSearch
             End If
         Next
 
-        If mSettings.SearchBoxList.Count = 0 Then
+        If lstSearchBoxes.Count = 0 Then
             MsgBox("You must select at least one search box. Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
             Me.clstSearchBoxes.Focus()
             validationOK = False
-        ElseIf mSettings.ColumnList.Count = 0 Then
+        ElseIf lstResultsColumns.Count = 0 Then
             MsgBox("You must select at least one result column. Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
             Me.clstResultsColumns.Focus()
             validationOK = False
