@@ -118,6 +118,8 @@ Public Class frmConfigureRunInterestProcesses
 
         End If
 
+        frmInterest.Dispose()
+
     End Sub
     Private Sub tsbEdit_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbEdit.ItemClick
 
@@ -164,6 +166,8 @@ Public Class frmConfigureRunInterestProcesses
                 LoadData()
 
             End If
+
+            frmInterest.Dispose()
 
         End If
 
