@@ -35,7 +35,7 @@ Public Class frmContact
     Private Sub frmContact_Activated(sender As System.Object, e As System.EventArgs) Handles Me.Activated
         ' Runs only on the first activation, so later reactivations keep the tab the user chose.
         If bIsFirst Then
-            Me.uCnt.tabMain.SelectedTabPage = Me.uCnt.pNames
+            If Not bIsFamilyMember Then Me.uCnt.tabMain.SelectedTabPage = Me.uCnt.pNames
             bIsFirst = False
         End If
     End Sub
@@ -278,9 +278,12 @@ Public Class frmContact
                         If MsgBox("You are setting this contact as a renter but the unit is not listed as a rental property.  Would you like to flag this unit as a rental property?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Rental Property") = MsgBoxResult.Yes Then
                             If Not gCore.CurrentUnit.IsFullyLoaded Then gCore.CurrentUnit.LoadFull("")
                             gCore.CurrentUnit.IsHOARental = True
-                            ' The unit is saved here, before the contact; if the contact save then
-                            ' fails, the rental flag stays set.
-                            gCore.CurrentUnit.Save(strErrorMessage)
+                            ' The unit is saved here, before the contact. A failed unit save (Save shows
+                            ' why) stops the contact save; if the contact save fails, the flag stays set.
+                            If Not gCore.CurrentUnit.Save(strErrorMessage) Then
+                                gCore.CurrentUnit.IsHOARental = False
+                                Exit Sub
+                            End If
                         End If
                     End If
                 End If
