@@ -151,7 +151,11 @@ Public Class frmContactList
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Group Dashboard.Contact List", New Object() {sender, e}, False)
         Dim sw As Stopwatch = System.Diagnostics.Stopwatch.StartNew()
         Try
-            If IsLoading Then e.Graphics.DrawString("Loading Contact List." & "  Please wait...", New Font("Microsoft Sans Serif", 9, FontStyle.Regular), Brushes.DarkBlue, 4.0!, 21.0!)
+            If IsLoading Then
+                Using fLoading As New Font("Microsoft Sans Serif", 9, FontStyle.Regular)
+                    e.Graphics.DrawString("Loading Contact List." & "  Please wait...", fLoading, Brushes.DarkBlue, 4.0!, 21.0!)
+                End Using
+            End If
         Catch exc As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), exc)
             Throw
@@ -189,6 +193,7 @@ Public Class frmContactList
             'Fill ds with the contents of the Contacts table
             sSQL = "EXEC LoadContactListForGroup " & xNullFunctions.iNull(GroupID, 1, True) & ", " & xNullFunctions.bNull(tsbShowFamilyMembers.Checked, 1, True)
             DT.SelectFill(sSQL, "Con", ds, sError)
+            If sError <> "" Then MessageBox.Show(sError, "Contact List", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             mContactSource = New DataTable
             With mContactSource.Columns
@@ -392,7 +397,7 @@ Public Class frmContactList
                 ' Every contact row for the incoming unit is selected, since one unit can have
                 ' several contacts. Only the first match is scrolled into view. GetRowHandle(i)
                 ' maps the row's index in mContactSource to its grid handle.
-                If CType(mContactSource.Rows(i)("Tag"), DataRow)("UnitID") = mIncomingUnitID Then
+                If xNullFunctions.iNull(CType(mContactSource.Rows(i)("Tag"), DataRow)("UnitID"), 0, True) = mIncomingUnitID Then
                     If Not bFirstDone Then
                         bFirstDone = True
                         gvMain.MakeRowVisible(gvMain.GetRowHandle(i))
@@ -446,7 +451,8 @@ Public Class frmContactList
                     frmV.Unit = u
 
                     ' The account is the first row GetUnitAccountFromUnitID returns for this unit.
-                    frmV.UnitAccountID = GetUnitAccountFromUnitID(unitid).ID
+                    Dim acctForViolation As UnitAccount = GetUnitAccountFromUnitID(unitid)
+                    If Not acctForViolation Is Nothing Then frmV.UnitAccountID = acctForViolation.ID
 
                     frmV.Group = gCore.CurrentGroup
                     frmV.Client = gCore.CurrentClient
@@ -593,11 +599,14 @@ Public Class frmContactList
             'Create the report
             Dim rep As Reports.DataGridReport = New Reports.DataGridReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), dgMain, "Contact List", "", 2, iClientID)
             Dim sError As String = ""
-            ' The error text from RunReport is not used. The viewer is opened after it in every
-            ' case.
+            ' The viewer is opened only when RunReport returns no error text.
             rep.RunReport(sError)
 
-            ReportGenUtility.Functions.ShowReportViewer(rep, False)
+            If sError <> "" Then
+                MessageBox.Show(sError, "Contact List", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Else
+                ReportGenUtility.Functions.ShowReportViewer(rep, False)
+            End If
         Catch exc As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), exc)
             Throw
@@ -621,6 +630,7 @@ Public Class frmContactList
 
                     ' The account's unit is loaded when it is missing, so AddNewArchitectural
                     ' receives a unit object.
+                    If UnitAcct Is Nothing Then Exit Sub
                     If UnitAcct.Unit Is Nothing Then UnitAcct.LoadUnit("")
 
                     ' The client comes from gCore.CurrentClient, while the unit and account come
