@@ -167,6 +167,7 @@ Public Class frmContacts
                 frmCont.uCnt.chkPrimaryOccupant.Tag = True
             End If
             frmCont.uCnt.chk3rdParty.Checked = UnitAcctCont.Is3rdParty
+            frmCont.uCnt.chkRenter.Checked = UnitAcctCont.IsRenter
             ' On OK the flags are written back into the existing Tag object and saved. The reload
             ' that follows then replaces every row.
             If frmCont.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -180,9 +181,13 @@ Public Class frmContacts
                 UnitAcctCont.IsPrimaryOccupant = frmCont.uCnt.chkPrimaryOccupant.Checked
                 UnitAcctCont.Is3rdParty = frmCont.uCnt.chk3rdParty.Checked
                 UnitAcctCont.IsRenter = frmCont.uCnt.chkRenter.Checked
-                UnitAcctCont.Save(str)
-                LoadContacts()
-                RaiseEvent RecordChanged(con)
+                If UnitAcctCont.Save(str) Then
+                    LoadContacts()
+                    RaiseEvent RecordChanged(con)
+                Else
+                    MsgBox(str, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    LoadContacts()
+                End If
             End If
 
             frmCont.Dispose()
@@ -245,9 +250,12 @@ Public Class frmContacts
             newUnitAcctCont.IsPrimaryOccupant = frmCont.uCnt.chkPrimaryOccupant.Checked
             newUnitAcctCont.Is3rdParty = frmCont.uCnt.chk3rdParty.Checked
             newUnitAcctCont.IsRenter = frmCont.uCnt.chkRenter.Checked
-            newUnitAcctCont.Save(str)
-            LoadContacts()
-            RaiseEvent RecordChanged(con)
+            If newUnitAcctCont.Save(str) Then
+                LoadContacts()
+                RaiseEvent RecordChanged(con)
+            Else
+                MsgBox(str, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            End If
         End If
         frmCont.Dispose()
         frmCont.Close()
@@ -368,6 +376,7 @@ Public Class frmContacts
                     Me.Cursor = Cursors.Default
                     Application.DoEvents()
                     MsgBox(str, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                    Exit Sub
                 End If
                 Me.Cursor = Cursors.Default
                 Application.DoEvents()
