@@ -137,6 +137,10 @@ Public Class frmCostCenters
 
             lblProgress.Visible = False
 
+            If e.Error IsNot Nothing Then
+                MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            End If
+
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
             Throw
@@ -166,7 +170,7 @@ Public Class frmCostCenters
                 Dim sErr As String = ""
 
                 sSQL = "EXEC LoadCostCenters " & AlmeVo.xNullFunctions.iNull(mClientID, 1, True)
-                Globals.DT.SelectFill(sSQL, "CC", ds, sErr)
+                If Not Globals.DT.SelectFill(sSQL, "CC", ds, sErr) Then Throw New Exception(sErr)
 
                 Dim drRow As DataRow
                 For Each drRow In ds.Tables("CC").Rows
@@ -362,6 +366,10 @@ CleanUp:
                 lstParams.Add(New System.Data.OleDb.OleDbParameter("@Description", AlmeVo.xNullFunctions.sNull(cc.Description, 0, True)))
 
                 Globals.DT.ExecuteSQL(sSQL, sErr, lstParams)
+                If sErr <> "" Then
+                    MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                End If
 
                 ' Reload before updating the closing settings, because that update reads the
                 ' grid's row count.
@@ -409,6 +417,10 @@ CleanUp:
                         lstParams.Add(New System.Data.OleDb.OleDbParameter("@Description", AlmeVo.xNullFunctions.sNull(cc.Description, 0, True)))
 
                         Globals.DT.ExecuteSQL(sSQL, sErr, lstParams)
+                        If sErr <> "" Then
+                            MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                            Exit Sub
+                        End If
 
                         ' Same order as for a new cost center: reload first, so the row count used
                         ' by the closing settings is current.
@@ -455,7 +467,12 @@ CleanUp:
 
                     sSQL = "EXEC DeleteCostCenter " & AlmeVo.xNullFunctions.iNull(iCCID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
 
+                    sErr = ""
                     Globals.DT.ExecuteSQL(sSQL, sErr, Nothing)
+                    If sErr <> "" Then
+                        MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
 
                     ' The row is removed locally instead of reloading. It must go before
                     ' UpdateClientClosingSettingsObject, which counts the remaining rows.
@@ -553,6 +570,8 @@ CleanUp:
                 ReportGenUtility.Functions.ShowReportViewer(report, False)
 
             Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             End Try
 
         Catch ex As Exception
