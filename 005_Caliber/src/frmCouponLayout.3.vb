@@ -45,6 +45,7 @@ Partial Public Class frmCouponLayout
         End Select
 
 
+        Dim bmpOld As Image = bmpCoupon
         bmpCoupon = New Bitmap(nCouponWidth, nCouponHeight)
         ' Point-sized fonts are scaled by the bitmap's resolution when drawn. Text size in pixels
         ' therefore follows res, while item positions are in pixels.
@@ -218,7 +219,7 @@ Partial Public Class frmCouponLayout
             ' Stores the bounds computed here on the item. This runs before the blue highlight
             ' below, so the highlight for the OCR line follows this placement.
             liOCRLine.SetRectangle(x0, yData, w, h)
-            g.DrawString(liOCRLine.LabelText, liOCRLine.LabelFont, Brushes.Black, liOCRLine.LabelTextPoint(nStartX))
+            g.DrawString(liOCRLine.LabelText, liOCRLine.LabelFont, Brushes.Black, x0, yLabel)
             g.DrawString(liOCRLine.DataText, liOCRLine.DataFont, Brushes.Black, x0, yData)
         End If
 
@@ -226,10 +227,18 @@ Partial Public Class frmCouponLayout
         ' Drawn last so it sits over the text. It becomes part of bmpCoupon, which the PDF test
         ' also uses.
         If curLI IsNot Nothing Then
-            g.DrawRectangle(New Pen(Color.Blue, 3), curLI.Rectangle)
+            Using pnSel As New Pen(Color.Blue, 3)
+                g.DrawRectangle(pnSel, curLI.Rectangle)
+            End Using
         End If
 
         pbCoupon.Image = bmpCoupon
+        g.Dispose()
+        f_Small.Dispose()
+        f_Header.Dispose()
+        f_Large.Dispose()
+        oCR.Dispose()
+        If bmpOld IsNot Nothing Then bmpOld.Dispose()
 
     End Sub
 
@@ -251,6 +260,10 @@ Partial Public Class frmCouponLayout
                 Dim st As New Statements
                 Dim fn As String = ""
                 Dim err As String = ""
+                If cboCoupDimensions.SelectedItem Is Nothing Then
+                    MsgBox("Please select a coupon size.", MsgBoxStyle.Information, gBrandName)
+                    Exit Sub
+                End If
                 DrawCoupon(True)
                 Dim ms As New MemoryStream
                 ' The coupon image goes to PrintCouponStatementTest as BMP bytes, together with
@@ -260,10 +273,6 @@ Partial Public Class frmCouponLayout
                 ms.Flush()
                 ms.Close()
                 ms.Dispose()
-                If cboCoupDimensions.SelectedItem Is Nothing Then
-                    MsgBox("Please select a coupon size.", MsgBoxStyle.Information, gBrandName)
-                    Exit Sub
-                End If
                 Dim nCoupType As Enums.CouponSizes = CType(CType(cboCoupDimensions.SelectedItem, ComboObj).ID, Enums.CouponSizes)
                 If Not st.PrintCouponStatementTest(ba, nudUpDown.Value, nudRightLeft.Value, nCoupType, fn, err) Then
                     MsgBox(err, MsgBoxStyle.Exclamation, gBrandName)
@@ -314,8 +323,12 @@ Partial Public Class frmCouponLayout
                 Dim newError As String = ""
                 ' This local res hides the field res for the rest of this block. Both offsets are
                 ' taken as pixels and converted to twips through this form's graphics.
-                Dim res As Integer = UtilityClasses.PixelConverter.ConvertPixelsToXTwips(CreateGraphics, CInt(nudRightLeft.Value))
-                Dim resH As Integer = UtilityClasses.PixelConverter.ConvertPixelsToYTwips(CreateGraphics, CInt(nudUpDown.Value))
+                Dim res As Integer
+                Dim resH As Integer
+                Using gForm As Graphics = CreateGraphics()
+                    res = UtilityClasses.PixelConverter.ConvertPixelsToXTwips(gForm, CInt(nudRightLeft.Value))
+                    resH = UtilityClasses.PixelConverter.ConvertPixelsToYTwips(gForm, CInt(nudUpDown.Value))
+                End Using
                 If Not pe.GenerateDocuments(josPlijis, newError, False, res <> 0, resH, 0) Then
                     MsgBox(newError, MsgBoxStyle.Information, gBrandName)
                     Exit Sub
