@@ -193,6 +193,7 @@ Partial Public Class frmCouponLayout
                             ' source rectangle is in the image's own pixel units, and the
                             ' destination is scaled to screen size.
                             g.DrawImage(pbCoupon.Image, New Rectangle(0, 0, movPanel.Width - 1, movPanel.Height - 1), curLI.Rectangle(i), GraphicsUnit.Pixel)
+                            g.Dispose()
 
                             movPanel.Refresh()
                             pbCoupon.Controls.Add(movPanel)
@@ -281,6 +282,11 @@ Partial Public Class frmCouponLayout
             curLI.CalculateRectangleHiRes(mPnl, mGraphics)
             DrawCoupon(False)
 
+            movPanel.Dispose()
+            If curLI.Bmp IsNot Nothing Then
+                curLI.Bmp.Dispose()
+                curLI.Bmp = Nothing
+            End If
             movPanel = Nothing
         End If
         bMouseIsDown = False
@@ -434,7 +440,7 @@ Partial Public Class frmCouponLayout
 
         ' This shifts by the same width difference as cboDimensions_SelectedIndexChanged but in
         ' the opposite direction. Items go back to the offsets of curCoupon's stored size before
-        ' another layout is loaded. All items are shifted here, including stub items.
+        ' another layout is loaded. Stub items are not shifted here, matching that handler.
         If Not cboCoupDimensions.SelectedItem Is Nothing AndAlso Not curCoupon Is Nothing _
         AndAlso curCoupon.CouponDimensions <> CType(cboCoupDimensions.SelectedItem, ComboObj).ID Then
             i = 0
@@ -442,15 +448,19 @@ Partial Public Class frmCouponLayout
             'adjust the location of the various folds
             If CType(cboCoupDimensions.SelectedItem, ComboObj).ID = AlmeVo.Enums.CouponSizes.SmallWithStub Then
                 For Each oLI As Common_Objects.LayoutItem In curCoupon.LayoutItems
-                    oLI.Location = New Point(oLI.Location.X - i, oLI.Location.Y)
-                    oLI.SetRectangle(oLI.Rectangle.X - i, oLI.Rectangle.Y, oLI.Rectangle.Width, oLI.Rectangle.Height)
-                    oLI.CalculateRectangleHiRes(mPnl, mGraphics)
+                    If oLI.IsStubItem = False Then
+                        oLI.Location = New Point(oLI.Location.X - i, oLI.Location.Y)
+                        oLI.SetRectangle(oLI.Rectangle.X - i, oLI.Rectangle.Y, oLI.Rectangle.Width, oLI.Rectangle.Height)
+                        oLI.CalculateRectangleHiRes(mPnl, mGraphics)
+                    End If
                 Next oLI
             ElseIf curCoupon.CouponDimensions = AlmeVo.Enums.CouponSizes.SmallWithStub Then
                 For Each oLI As Common_Objects.LayoutItem In curCoupon.LayoutItems
-                    oLI.Location = New Point(oLI.Location.X + i, oLI.Location.Y)
-                    oLI.SetRectangle(oLI.Rectangle.X + i, oLI.Rectangle.Y, oLI.Rectangle.Width, oLI.Rectangle.Height)
-                    oLI.CalculateRectangleHiRes(mPnl, mGraphics)
+                    If oLI.IsStubItem = False Then
+                        oLI.Location = New Point(oLI.Location.X + i, oLI.Location.Y)
+                        oLI.SetRectangle(oLI.Rectangle.X + i, oLI.Rectangle.Y, oLI.Rectangle.Width, oLI.Rectangle.Height)
+                        oLI.CalculateRectangleHiRes(mPnl, mGraphics)
+                    End If
                 Next oLI
             End If
         End If
@@ -475,6 +485,7 @@ Partial Public Class frmCouponLayout
                     Dim errMsg As String = ""
                     If Not curCoupon.Save(errMsg) Then
                         MsgBox(errMsg, MsgBoxStyle.Exclamation, Methods.gBrandName)
+                        bIsLoading = False
                         Return
                     End If
                     ResetForm()
