@@ -230,6 +230,7 @@ Partial Public Class frmCouponLayout
 
                     ' Each li field is the item object picked up in LoadThisSetting. The checkbox
                     ' state reaches the saved layout only through these objects.
+                    .LayoutItems.Clear()
                     .LayoutItems.Add(liAccountNumber)
                     .LayoutItems.Add(liLockboxAccountNumber)
                     .LayoutItems.Add(liAmountDue)
