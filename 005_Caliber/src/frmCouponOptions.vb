@@ -317,9 +317,9 @@ Public Class frmCouponOptions
 
 
     Private Sub txtNote_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtNote.KeyPress
-        ' Further keypresses are ignored once the text is longer than 40 characters, in line with
-        ' the on-screen limit.
-        If txtNote.Text.Length > 40 Then
+        ' Further keypresses other than Backspace are ignored once the text is longer than 40
+        ' characters, in line with the on-screen limit.
+        If txtNote.Text.Length > 40 AndAlso e.KeyChar <> ControlChars.Back Then
             e.Handled = True
         End If
     End Sub
