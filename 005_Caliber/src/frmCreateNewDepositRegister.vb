@@ -23,7 +23,10 @@ Public Class frmCreateNewDepositRegister
         Dim sErrorMsg As String = ""
         Dim sSQL As String = ""
         sSQL = "EXEC LoadAllAssignedClients " & iNull(gUsr.RefID, 1, True)
-        DT.SelectFill(sSQL, "Clients", ds, sErrorMsg)
+        If Not DT.SelectFill(sSQL, "Clients", ds, sErrorMsg) Then
+            MsgBox("Clients Failed to Load." & vbNewLine & sErrorMsg, vbExclamation, gBrandName)
+            Exit Sub
+        End If
         With Me.cboClients
             .Items.Clear()
             For Each row As DataRow In ds.Tables("Clients").Rows
