@@ -37,7 +37,8 @@ Partial Class frmCustomFieldCodeEntry
         Me.txtDefaultValue = New ControlsLib.DJTextBox
         Me.Label7 = New System.Windows.Forms.Label
         Me.Label8 = New System.Windows.Forms.Label
-        Me.ImageList1 = New System.Windows.Forms.ImageList
+        Me.components = New System.ComponentModel.Container
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton
         Me.btnCancel = New ControlsLib.DJButton
         Me.txtLabel = New ControlsLib.DJTextBox
