@@ -3,6 +3,8 @@ Imports AlmeVo
 Public Class frmCustomFieldCodeEntry
 
     Dim curCFC As Common_Objects.CustomFieldCode
+    Dim blnTemplatesLoaded As Boolean = False
+    Dim blnLinksLoaded As Boolean = False
 
     Public ReadOnly Property CFC As Common_Objects.CustomFieldCode
         Get
@@ -74,10 +76,13 @@ Public Class frmCustomFieldCodeEntry
         strSQL = "EXEC LoadTemplates " & xNullFunctions.iNull(Common_Objects.Template.TemplateTypes.CustomField, 1, True)
 
         If DT.SelectFill(strSQL, "T", ds, strError) Then
+            blnTemplatesLoaded = True
             For Each row As DataRow In ds.Tables("T").Rows
                 Dim li As New Common_Objects.ListItem(xNullFunctions.sNull(row("Name"), 0, True), xNullFunctions.iNull(row("TemplateID"), 0, True))
                 clstTemplates.Items.Add(li)
             Next
+        Else
+            MsgBox(strError, MsgBoxStyle.Exclamation, "Load Failed")
         End If
     End Sub
 
@@ -94,6 +99,7 @@ Public Class frmCustomFieldCodeEntry
         LnkType = cboLinkTypes.SelectedIndex
 
         cboLinks.Items.Clear()
+        blnLinksLoaded = False
 
         Select Case LnkType
             Case Common_Objects.CustomFieldCode.LinkTypes.FactSheetItem
@@ -104,6 +110,7 @@ Public Class frmCustomFieldCodeEntry
         End Select
 
         If DT.SelectFill(strSQL, "LI", ds, strError) Then
+            blnLinksLoaded = True
             For Each row As DataRow In ds.Tables("LI").Rows
                 Dim l As New Common_Objects.ListItem
                 If LnkType = Common_Objects.CustomFieldCode.LinkTypes.FactSheetItem Then
@@ -116,6 +123,8 @@ Public Class frmCustomFieldCodeEntry
 
                 cboLinks.Items.Add(l)
             Next
+        Else
+            MsgBox(strError, MsgBoxStyle.Exclamation, "Load Failed")
         End If
     End Sub
 
@@ -134,11 +143,13 @@ Public Class frmCustomFieldCodeEntry
             .Label = txtLabel.Text
             .FieldCodeType = cboTypes.SelectedIndex
             If .FieldCodeType = Common_Objects.CustomFieldCode.FieldCodeTypes.Link Then
-                .LinkType = cboLinkTypes.SelectedIndex
-                If cboLinks.SelectedItem IsNot Nothing Then
-                    .LinkID = CType(cboLinks.SelectedItem, Common_Objects.ListItem).Value
-                Else
-                    .LinkID = 0
+                If blnLinksLoaded Then
+                    .LinkType = cboLinkTypes.SelectedIndex
+                    If cboLinks.SelectedItem IsNot Nothing Then
+                        .LinkID = CType(cboLinks.SelectedItem, Common_Objects.ListItem).Value
+                    Else
+                        .LinkID = 0
+                    End If
                 End If
             Else
                 ' Non-link types store -1 and 0 so old link settings do not remain.
@@ -147,13 +158,15 @@ Public Class frmCustomFieldCodeEntry
             End If
 
             ' The list is rebuilt from the checked items, so unchecking removes a template.
-            .Templates.Clear()
-            For i = 0 To clstTemplates.Items.Count - 1
-                If clstTemplates.GetItemChecked(i) Then
-                    Dim li As Common_Objects.ListItem = clstTemplates.Items(i)
-                    .Templates.Add(li.Value)
-                End If
-            Next
+            If blnTemplatesLoaded Then
+                .Templates.Clear()
+                For i = 0 To clstTemplates.Items.Count - 1
+                    If clstTemplates.GetItemChecked(i) Then
+                        Dim li As Common_Objects.ListItem = clstTemplates.Items(i)
+                        .Templates.Add(li.Value)
+                    End If
+                Next
+            End If
 
 
             .Description = txtDescription.Text
