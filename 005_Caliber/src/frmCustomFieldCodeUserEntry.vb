@@ -32,6 +32,7 @@ Public Class frmCustomFieldCodeUserEntry
             dgMain.AutoResizeColumns()
             If dgMain.Rows.Count > 0 Then
                 ' Cell 1 is the Value column, so editing starts on the first value.
+                dgMain.CurrentCell = dgMain.Rows(0).Cells(1)
                 dgMain.Rows(0).Cells(1).Selected = True
                 dgMain.BeginEdit(True)
             End If
