@@ -118,9 +118,10 @@ Public Class frmCustomFields
         ' saved.
         mCF.Name = txtName.Text
         Dim display As New frmCFDisplay(mCF)
-        If display.ShowDialog <> DialogResult.None Then
+        If display.ShowDialog = DialogResult.OK Then
             mCF = display.CustomField
         End If
+        display.Dispose()
     End Sub
 
     Private Sub frmCustomFields_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
