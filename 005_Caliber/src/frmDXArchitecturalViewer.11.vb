@@ -78,7 +78,7 @@ Try
             'get collection of items
             For r = 0 To gvMain.RowCount - 1
                 Dim dr = DirectCast(gvMain.GetRow(r), DataRowView).Row
-                If xNullFunctions.bNull(dr("colPrint"), 0, True) Then
+                If xNullFunctions.bNull(dr("colPrint"), 0, True) And (xNullFunctions.bNull(dr("CanPrint"), 0, True) = True) Then
                     drList.Add(dr)
                 End If
             Next
@@ -371,6 +371,10 @@ Try
         ' Closing the status form ends the modal ShowDialog in RunBulkPrint and lets it continue
         ' with the generated documents.
         fStatus.Close()
+        If e.Error IsNot Nothing Then
+            bPrintPrepSuccess = False
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, "Print Preparation Error")
+        End If
     End Sub
 #End Region
 
