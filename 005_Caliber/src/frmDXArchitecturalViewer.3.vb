@@ -81,6 +81,7 @@ Partial Public Class frmDXArchitecturalViewer
             ' ShowDialog is modal, so nothing below runs until the status dialog closes. The
             ' DataSet is read and bLoadCancelled is checked only after it returns.
             fStatus.ShowDialog()
+            fStatus.Dispose()
 
             If Not bLoadCancelled Then
 
@@ -256,7 +257,7 @@ Partial Public Class frmDXArchitecturalViewer
                         col.OptionsColumn.ShowInCustomizationForm = False
                         col.OptionsFilter.AllowFilter = False
 
-                    ElseIf col.FieldName = "colAttentionRequired" Then
+                    ElseIf col.FieldName = "AttentionRequired" Then
                         col.AppearanceHeader.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Center
                         col.Caption = " "
                         col.ToolTip = "Attention"
@@ -323,6 +324,13 @@ Partial Public Class frmDXArchitecturalViewer
             Dim xRepImg As RepositoryItemImageComboBox
             Dim MyImageCollection As New ImageCollection
 
+            Dim oldAttCol As GridColumn = gvMain.Columns("AttentionRequired")
+            If oldAttCol IsNot Nothing AndAlso TypeOf oldAttCol.ColumnEdit Is RepositoryItemImageComboBox Then
+                Dim oldRep As RepositoryItem = oldAttCol.ColumnEdit
+                oldAttCol.ColumnEdit = Nothing
+                gcMain.RepositoryItems.Remove(oldRep)
+                oldRep.Dispose()
+            End If
             xRepImg = TryCast(gcMain.RepositoryItems.Add("ImageComboBoxEdit"), RepositoryItemImageComboBox)
             MyImageCollection.ImageSize = New Size(12, 12)
             xRepImg.SmallImages = ImageCollection1
