@@ -43,13 +43,19 @@ Partial Public Class frmDXArchitecturalViewer
 				End If
 				' Handlers are attached before the form is shown, so its updates and closing reach
 				' this viewer.
-				AddHandler fa.ItemUpdated, AddressOf ItemUpdated
-				AddHandler fa.FormClosing, AddressOf ArcItemClosing
+				AddHandler fa.ItemUpdated, AddressOf ItemUpdatedHandler
+				AddHandler fa.FormClosing, AddressOf ArcItemClosingHandler
 				mARFAList.Add(fa)
 			Catch ex As Exception
 				Throw
 			End Try
 		End Using
+	End Sub
+	Private Sub ItemUpdatedHandler(rr As DataRow)
+		ItemUpdated(rr)
+	End Sub
+	Private Sub ArcItemClosingHandler(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+		ArcItemClosing(sender, e)
 	End Sub
 	Private Function ItemUpdated(rr As DataRow)
 		Using MethodLogger = New LoggingService.MethodTimeLogger(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Architectural Viewer", rr)
@@ -72,7 +78,7 @@ Partial Public Class frmDXArchitecturalViewer
 					End If
 				Next
 			Catch ex As Exception
-
+				MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Update Failed")
 			End Try
 		End Using
 	End Function
@@ -87,8 +93,8 @@ Partial Public Class frmDXArchitecturalViewer
 						If f Is fa Then
 							' Detach both handlers so a closed form no longer calls back into this
 							' viewer.
-							RemoveHandler f.ItemUpdated, AddressOf ItemUpdated
-							RemoveHandler f.FormClosing, AddressOf ArcItemClosing
+							RemoveHandler f.ItemUpdated, AddressOf ItemUpdatedHandler
+							RemoveHandler f.FormClosing, AddressOf ArcItemClosingHandler
 							mARFAList.Remove(f)
 							Exit For
 						End If
@@ -161,7 +167,7 @@ Partial Public Class frmDXArchitecturalViewer
 					If gCore.CurrentClient IsNot Nothing Then ClientID = gCore.CurrentClient.ClientID
 					If gCore.CurrentDivision IsNot Nothing Then DivisionID = gCore.CurrentDivision.DivisionID
 
-					Dim fViewerLogOptions As New frmViewerLogOptions(AlmeVo.Enums.ReportTypes.ArchitecturalLog)
+					Using fViewerLogOptions As New frmViewerLogOptions(AlmeVo.Enums.ReportTypes.ArchitecturalLog)
 					If fViewerLogOptions.ShowDialog <> DialogResult.Cancel Then
 						' Copied before the worker starts so the background work sees the chosen
 						' option.
@@ -175,6 +181,7 @@ Partial Public Class frmDXArchitecturalViewer
 						bwLog.RunWorkerAsync()
 						fStatus = New Common_Objects.frmStatus("Preparing Architectural Log.", True, True, False)
 						fStatus.ShowDialog()
+						fStatus.Dispose()
 						If bLoadCancelled = False Then
 							' The report opens only when the log produced non-empty content.
 							If Not (mh = "") Then
@@ -184,6 +191,7 @@ Partial Public Class frmDXArchitecturalViewer
 						' Cleared so a cancelled run does not suppress the next print.
 						bLoadCancelled = False
 					End If
+					End Using
 				End If
 
 			Catch ex As Exception
@@ -279,7 +287,7 @@ Partial Public Class frmDXArchitecturalViewer
 		Using MethodLogger = New LoggingService.MethodTimeLogger(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Architectural Viewer", sender, e)
 
 			Try
-				Dim fDates As New frmDateFilter(vs)
+				Using fDates As New frmDateFilter(vs)
 				' The reload hint is shown only when auto-load is off, because otherwise the list
 				' reloads itself.
 				fDates.lblReload.Visible = Not tsbAutoLoad.Down
@@ -293,6 +301,7 @@ Partial Public Class frmDXArchitecturalViewer
 					' PerformClick runs the same reload path as a user click on Reload.
 					If tsbAutoLoad.Down Then tsbReload.PerformClick()
 				End If
+				End Using
 			Catch ex As Exception
 				Throw
 			End Try
@@ -304,7 +313,7 @@ Partial Public Class frmDXArchitecturalViewer
 
 			Try
 				BarManager1.CloseMenus()
-				Dim uf As New frmArchFilter(vs)
+				Using uf As New frmArchFilter(vs)
 				uf.lblReload.Visible = Not tsbAutoLoad.Down
 				' Settings change only on OK; Cancel leaves every filter as it was.
 				If uf.ShowDialog = DialogResult.OK Then
@@ -317,6 +326,7 @@ Partial Public Class frmDXArchitecturalViewer
 					vs.Save()
 					If tsbAutoLoad.Down Then tsbReload.PerformClick()
 				End If
+				End Using
 			Catch ex As Exception
 				Throw
 			End Try
