@@ -13,7 +13,7 @@ Partial Public Class frmDXArchitecturalViewer
         Try
             BarManager1.CloseMenus()
 
-            Dim fDisplay As New frmDisplayColumnsFilter(vs)
+            Using fDisplay As New frmDisplayColumnsFilter(vs)
 
             ' The reload hint is shown only when auto-load is off, because then the new columns
             ' appear only after a manual reload.
@@ -23,6 +23,7 @@ Partial Public Class frmDXArchitecturalViewer
                 vs.Save()
                 If tsbAutoLoad.Down Then tsbReload.PerformClick()
             End If
+            End Using
 
         Catch ex As System.Exception
             LoggingService.MethodTimeLogger.Fault(CType(Reflection.MethodInfo.GetCurrentMethod(), Reflection.MethodInfo), ex)
@@ -43,7 +44,7 @@ Partial Public Class frmDXArchitecturalViewer
             If gvMain.RowCount = 0 Then
                 MsgBox("There is nothing to print. Try adjusting filters and clicking the 'Reload' button to display data, then try printing again.", MsgBoxStyle.Exclamation, "Nothing To Print")
             Else
-                Dim fReportFilter As New frmReportFilter(vs)
+                Using fReportFilter As New frmReportFilter(vs)
                 If fReportFilter.ShowDialog = Windows.Forms.DialogResult.OK Then
                     vs.ReportTitle = fReportFilter.txtTitle.Text
                     vs.ReportShowTitle = fReportFilter.chkTitle.Checked
@@ -66,6 +67,7 @@ Partial Public Class frmDXArchitecturalViewer
                     Me.fStatus.ShowDialog()
 
                 End If
+                End Using
             End If
         Catch ex As System.Exception
             LoggingService.MethodTimeLogger.Fault(CType(Reflection.MethodInfo.GetCurrentMethod(), Reflection.MethodInfo), ex)
@@ -256,7 +258,7 @@ Partial Public Class frmDXArchitecturalViewer
                 End With
             End If
 
-            For icol = 2 To gvMain.Columns.Count - 1
+            For icol = lStartCol To iColCount
                 objWorksheet.Columns(icol).EntireColumn.AutoFit()
             Next
 
