@@ -141,16 +141,16 @@ Partial Public Class frmDXArchitecturalViewer
                             mh &= "      <td valign=""top"" colspan=""2"">" & vbCrLf
                             ' The heading cells span 2+4+3+4, which is 13 columns. The first cell
                             ' shows UnitNumber or LotNumber depending on bShowUnitNumber.
-                            mh &= "         " & (xNullFunctions.sNull(drwUnit.Item(IIf(bShowUnitNumber, "UnitNumber", "LotNumber")))) & vbCrLf
+                            mh &= "         " & System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(drwUnit.Item(IIf(bShowUnitNumber, "UnitNumber", "LotNumber")))) & vbCrLf
                             mh &= "      </td>" & vbCrLf
                             mh &= "      <td valign=""top"" colspan=""4"">" & vbCrLf
-                            mh &= "         " & xNullFunctions.sNull(drwUnit("Address"))
+                            mh &= "         " & System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(drwUnit("Address")))
                             mh &= "      </td>" & vbCrLf
                             mh &= "      <td valign=""top"" colspan=""3"">" & vbCrLf
-                            mh &= "         " & xNullFunctions.sNull(drwUnit("DisplayName"))
+                            mh &= "         " & System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(drwUnit("DisplayName")))
                             mh &= "      </td>" & vbCrLf
                             mh &= "      <td valign=""top"" colspan=""4"">" & vbCrLf
-                            mh &= "         " & xNullFunctions.sNull(drwUnit("GroupName"))
+                            mh &= "         " & System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(drwUnit("GroupName")))
                             mh &= "      </td>" & vbCrLf
                             mh &= "   </tr>" & vbCrLf
                             '
@@ -164,11 +164,11 @@ Partial Public Class frmDXArchitecturalViewer
                         ' which is 9 of the 13 columns.
                         mh &= "   <tr style=""height: 16px; font-size:9pt; color:#8B0000; background-color:" & IIf(((EntryCount Mod 2) = 0), "#F0F8FF", "#FFFFFF") & """ > " & vbCrLf
                         mh &= "      <td valign=""top"" colspan=""2"">" & vbCrLf
-                        mh &= "         " & xNullFunctions.sNull(drwUnit("ApplicationNumber")) & vbCrLf
+                        mh &= "         " & System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(drwUnit("ApplicationNumber"))) & vbCrLf
                         mh &= "      </td>" & vbCrLf
 
                         mh &= "      <td valign=""top"" colspan=""2"">" & vbCrLf
-                        mh &= "         " & xNullFunctions.sNull(drwUnit("StatusText")) & vbCrLf
+                        mh &= "         " & System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(drwUnit("StatusText"))) & vbCrLf
                         mh &= "      </td>" & vbCrLf
 
                         mh &= "      <td valign=""top"" align=""center"">" & vbCrLf
@@ -182,7 +182,7 @@ Partial Public Class frmDXArchitecturalViewer
                         mh &= "      </td>" & vbCrLf
 
                         mh &= "      <td valign=""top"" colspan=""2"">" & vbCrLf
-                        mh &= "         " & xNullFunctions.sNull(drwUnit("RequestType")) & vbCrLf
+                        mh &= "         " & System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(drwUnit("RequestType"))) & vbCrLf
                         mh &= "      </td>" & vbCrLf
 
 
@@ -196,9 +196,11 @@ Partial Public Class frmDXArchitecturalViewer
                     Application.DoEvents()
 
                 Catch exp As Exception
-                    ' Errors while building are shown to the user and not rethrown. The outer
-                    ' Catch never sees them, and mh may hold a partial table.
+                    ' Errors while building are logged, shown to the user and not rethrown. The
+                    ' partial table is dropped, so no report opens.
+                    LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, exp)
                     MsgBox(exp.Message, MsgBoxStyle.Exclamation, "Violation Log Error")
+                    mh = ""
                 End Try
             Catch ex As Exception
                 LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
