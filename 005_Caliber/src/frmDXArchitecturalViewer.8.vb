@@ -60,7 +60,9 @@ Partial Public Class frmDXArchitecturalViewer
 						' counted.
 						If b IsNot Nothing Then
 							s.Write(b, 0, b.Length)
-							photo = New Bitmap(s)
+							Using tmp As New Bitmap(s)
+								photo = New Bitmap(tmp)
+							End Using
 							s.Close()
 							s.Dispose()
 							s = Nothing
@@ -86,7 +88,10 @@ Partial Public Class frmDXArchitecturalViewer
 							' The img tags point at these local files, so each photo must be saved
 							' before its tag is used. A file with the same PicRecID name is
 							' overwritten on every call.
-							Call New Bitmap(photo).Save(gUserSettingsPath & "PicRecs\" & xNullFunctions.iNull(r("PicRecID"), 0, True) & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+							Using copy As New Bitmap(photo)
+								copy.Save(gUserSettingsPath & "PicRecs\" & xNullFunctions.iNull(r("PicRecID"), 0, True) & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+							End Using
+							photo.Dispose()
 
 							sMain &= "&nbsp;&nbsp;<img src=""file://" & gUserSettingsPath & "PicRecs\" & xNullFunctions.iNull(r("PicRecID"), 0, True) & ".jpg"" style=""border: 1px solid #777777;"" height=""" & iHeight & """ width=""" & iWidth & """ id=""pic" & picCount & """>"
 
