@@ -38,9 +38,9 @@ Partial Public Class frmDXArchitecturalViewer
                     ' Lot and unit numbers sort by a companion column, e.g. LotNumber reads
                     ' LotNumberSort, so that column's text order is the display order.
                     sFldName = e.Column.FieldName & "Sort"
-                    ' Flipping the sign for Descending keeps the grid's own direction; the Address
-                    ' branch below returns its result without this flip.
-                    e.Result = String.Compare(CType(e.RowObject1, DataRowView).Row(sFldName), CType(e.RowObject2, DataRowView).Row(sFldName)) * IIf(e.SortOrder = ColumnSortOrder.Descending, -1, 1)
+                    ' The result is given in ascending terms and the grid reverses it for
+                    ' Descending, as with the Address branch below.
+                    e.Result = String.Compare(CType(e.RowObject1, DataRowView).Row(sFldName), CType(e.RowObject2, DataRowView).Row(sFldName))
                     e.Handled = True
                     Exit Sub
                 Case "Address"
@@ -56,8 +56,8 @@ Partial Public Class frmDXArchitecturalViewer
                     Dim sFullStreet As String = ""
                     Dim sFullStreetSort As String = ""
 
-                    sFullStreet = DirectCast(e.RowObject1, DataRowView).Row(sFldName)
-                    sFullStreetSort = DirectCast(e.RowObject2, DataRowView).Row(sFldName)
+                    sFullStreet = DirectCast(e.RowObject1, DataRowView).Row(sFldName).ToString()
+                    sFullStreetSort = DirectCast(e.RowObject2, DataRowView).Row(sFldName).ToString()
 
                     ' Tries number, optional direction, then name; the second pattern is used only
                     ' when the first finds nothing on a non-empty value.
@@ -156,7 +156,7 @@ Partial Public Class frmDXArchitecturalViewer
                 Else
                     i3Result = 0
                 End If
-                e.Result = i3Result * IIf(e.SortOrder = ColumnSortOrder.Descending, -1, 1)
+                e.Result = i3Result
             Catch ex As Exception
                 e.Result = 0
             End Try
@@ -251,7 +251,7 @@ Partial Public Class frmDXArchitecturalViewer
             If e.Button = MouseButtons.Left Then
 
                 ' A left click on the colPrint header toggles every row at once.
-                If ghi.InColumnPanel AndAlso ghi.Column.FieldName = "colPrint" Then
+                If ghi.InColumnPanel AndAlso ghi.Column IsNot Nothing AndAlso ghi.Column.FieldName = "colPrint" Then
                     Me.Cursor = Cursors.WaitCursor
                     ' Lets the wait cursor paint before a long loop.
                     Application.DoEvents()
