@@ -412,7 +412,8 @@ Partial Public Class frmDXClientContact
             clstGroups.SetItemChecked(i, False)
         Next
 
-        chkSync.Checked = True
+        ' Sync comes back on only where it may be used; vendor and other contacts keep it off.
+        chkSync.Checked = chkSync.Enabled
     End Sub
 
     Private Sub rOwner_CheckedChanged(sender As Object, e As EventArgs) Handles rOwner.CheckedChanged
