@@ -261,8 +261,8 @@ Partial Public Class frmDXClientContact
         End If
 
         If sync Then
-            ClearForm()
             If (rOwner.Checked) Or (rOccupant.Checked) Then
+                ClearForm()
                 Dim c As CommonClasses.Contact = CType(cboNames.SelectedItem, CommonClasses.Contact)
                 txtUnitNumber.Text = c.UnitNumber
                 txtAddress1.Text = c.Address1
