@@ -373,19 +373,19 @@ Public Class frmDXClientContacts
 
             dsC = New DataSet
             dsCG = New DataSet
-            shortClientContacts.Clear()
             ' The grid is unbound while the list is refilled and bound again only after every row
             ' is added.
             SetGridControlDataSource_THREADSAFE(gcMain, Nothing)
+            shortClientContacts.Clear()
 
             sl = "EXEC LoadClientContacts " & iNull(mClientID, 1, True) & ", " & iNull(curCGID, 1, True)
-            DT.SelectFill(sl, "C", dsC, sError)
+            If Not DT.SelectFill(sl, "C", dsC, sError) Then Throw New Exception(sError)
 
             sl = "EXEC LoadClientContactMembership " & iNull(mClientID, 1, True)
-            DT.SelectFill(sl, "GM", dsCG, sError)
+            If Not DT.SelectFill(sl, "GM", dsCG, sError) Then Throw New Exception(sError)
 
-            ' The SelectFill results are not checked here. If table "C" is missing, the grid stays
-            ' unbound and empty.
+            ' A failed SelectFill raises an error that is shown when the worker completes. If
+            ' table "C" is missing, the grid stays unbound and empty.
             If dsC.Tables("C") Is Nothing Then
                 Exit Sub
             End If
@@ -463,6 +463,7 @@ Public Class frmDXClientContacts
             gvMain.ClearSelection()
 
             lblProgress.Visible = False
+            If e.Error IsNot Nothing Then MsgBox(e.Error.Message, vbExclamation, "Loading Error")
         Catch ex As Exception
             MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
             Throw
@@ -679,7 +680,7 @@ Public Class frmDXClientContacts
                         Dim cg As Common_Objects.ContactGroup
                         Dim liNew As Common_Objects.ListItem
 
-                        For i As Integer = 2 To cboContactGroups.Items.Count - 1
+                        For i As Integer = 1 To cboContactGroups.Items.Count - 1
                             ' Group names are compared without regard to case.
                             If DirectCast(cboContactGroups.Items(i), Common_Objects.ListItem).Text.ToLower = sName.ToLower Then
                                 MsgBox("This Contact Group already exists.  Please try again.", MsgBoxStyle.Exclamation, "Duplicate Entry")
@@ -1042,15 +1043,18 @@ Public Class frmDXClientContacts
             For Each ccShort As ClientContactShort In shortClientContacts
                 If ccShort.FullClientContact.ClientContactID = ccID Then
                     selTabIndex = 1
-                    ' This uses the list index as the row handle. The two match only while the
-                    ' grid is not sorted or filtered.
-                    gvMain.FocusedRowHandle = shortClientContacts.IndexOf(ccShort)
+                    ' The list index is mapped to the grid's row handle, which differs once the
+                    ' grid is sorted or filtered.
+                    Dim iRowHandle As Integer = gvMain.GetRowHandle(shortClientContacts.IndexOf(ccShort))
+                    If iRowHandle < 0 Then Exit For
+                    gvMain.FocusedRowHandle = iRowHandle
 
                     If bReadOnly Then
                         tsbView.PerformClick()
                     Else
                         tsbEdit.PerformClick()
                     End If
+                    Exit For
                 End If
             Next
         Catch ex As Exception
