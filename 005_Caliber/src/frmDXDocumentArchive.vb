@@ -71,10 +71,10 @@ Public Class frmDXDocumentArchive
         ' "\\" or any other non-letter start is treated as a non-local path.
         Select Case txtArchivePath.Text.Substring(0, 1).ToLower()
           Case "a" To "z"
-            ' IndexOf finds the first back-slash, so the folder sent for checking is only the
-            ' drive root. For example, "C:\Caliber Document Archive" is checked as "C:\". A value
+            ' LastIndexOf finds the last back-slash, so the folder sent for checking is the parent
+            ' folder. For example, "C:\Caliber Document Archive" is checked as "C:\". A value
             ' of 0 or -1 means there is no text before a back-slash.
-            Dim iLastSlash As Integer = txtArchivePath.Text.IndexOf("\")
+            Dim iLastSlash As Integer = txtArchivePath.Text.LastIndexOf("\")
             If iLastSlash > 0 Then
               Dim sFolder As String = txtArchivePath.Text.Substring(0, iLastSlash + 1)
               ' The path is checked by the database, not by this machine's file system, because
