@@ -328,15 +328,14 @@ Partial Public Class frmDXMainTreeView
 
 
         ' Clicking the node that already has focus does not change focus, so the focus handler is
-        ' called here when the dashboard shown does not match the clicked object. The branches are
-        ' tested in order, so any group goes to the first branch unless the group dashboard is
-        ' already shown.
+        ' called here when the dashboard shown does not match the clicked object. Management-company
+        ' groups go to the last branch and all other groups to the first.
         If info.HitInfoType = HitInfoType.Cell Then
 
             '2/5/2013 this prevents the focused object grid from loading if the user clicks on the field with the already selected Client/Group/Project selected
 
 
-            If info.Node Is tvMain.FocusedNode And TypeOf info.Node.Tag Is Common_Objects.Group And Not gCore.CurrentDashboard Is uAdmin.uGroup Then     ''a way to catch if selected object is also the user clicked object is a group''
+            If info.Node Is tvMain.FocusedNode And TypeOf info.Node.Tag Is Common_Objects.Group And Not gCore.CurrentDashboard Is uAdmin.uGroup AndAlso Not CType(info.Node.Tag, Common_Objects.Group).MgmtCoGroup Then     ''a way to catch if selected object is also the user clicked object is a group''
                 ' The old and new node are both the focused node, because focus itself does not
                 ' move.
                 Dim args As New FocusedNodeChangedEventArgs(tvMain.FocusedNode, info.Node)
