@@ -299,10 +299,12 @@ Partial Public Class frmDXMainTreeView
                 e.Result = 0
             End If
         ElseIf TypeOf e.Node1.Tag Is Division And TypeOf e.Node2.Tag Is Client Or
-                TypeOf e.Node1.Tag Is Client And TypeOf e.Node2.Tag Is Group Then
+                TypeOf e.Node1.Tag Is Client And TypeOf e.Node2.Tag Is Group Or
+                TypeOf e.Node1.Tag Is Division And TypeOf e.Node2.Tag Is Group Then
             e.Result = -1
         ElseIf TypeOf e.Node1.Tag Is Client And TypeOf e.Node2.Tag Is Division Or
-            TypeOf e.Node1.Tag Is Group And TypeOf e.Node2.Tag Is Client Then
+            TypeOf e.Node1.Tag Is Group And TypeOf e.Node2.Tag Is Client Or
+            TypeOf e.Node1.Tag Is Group And TypeOf e.Node2.Tag Is Division Then
             e.Result = 1
         Else
             e.Result = 0
