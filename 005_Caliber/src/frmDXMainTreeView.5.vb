@@ -137,6 +137,12 @@ Partial Public Class frmDXMainTreeView : Inherits DevExpress.XtraEditors.XtraUse
                                 If TypeOf dgvr.Tag Is Common_Objects.Unit Then
                                     Dim u As Common_Objects.Unit = dgvr.Tag
 
+                                    qry = "EXEC MoveUnitToGroup " & xNullFunctions.iNull(u.UnitID, 1) & ", " & xNullFunctions.iNull(newGroupId, 1) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1)
+                                    If Not DT.ExecuteSQL(qry, RecAff) Then
+                                        MsgBox("Unable to move the unit to the new group.", MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                        Continue For
+                                    End If
+
                                     ' Rows are taken out of gCore.CurrentGroup, so the code treats
                                     ' the dragged rows as coming from the current group's grid. A
                                     ' unit is removed from both Units and AllUnits and added to
@@ -152,13 +158,9 @@ Partial Public Class frmDXMainTreeView : Inherits DevExpress.XtraEditors.XtraUse
                                     DirectCast(targetNode.Tag, Common_Objects.Group).Units.Add(u)
                                     DirectCast(targetNode.Tag, Common_Objects.Group).AllUnits.Add(u)
 
-                                    ' The in-memory lists and GroupID are updated before the
-                                    ' stored procedure runs for each row.
+                                    ' The in-memory lists and GroupID are updated after the
+                                    ' stored procedure succeeds for each row.
                                     u.GroupID = newGroupId
-                                    qry = "EXEC MoveUnitToGroup " & xNullFunctions.iNull(u.UnitID, 1) & ", " & xNullFunctions.iNull(newGroupId, 1) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1)
-
-                                    If DT.ExecuteSQL(qry, RecAff) Then
-                                    End If
                                 ElseIf TypeOf dgvr.Tag Is Common_Objects.CommonArea Then
                                     Dim ca As Common_Objects.CommonArea = dgvr.Tag
 
@@ -185,8 +187,9 @@ Partial Public Class frmDXMainTreeView : Inherits DevExpress.XtraEditors.XtraUse
                 End If
             End If
 
-        Catch
-            ' just eat errors, cause most of what we are doing is testing
+        Catch ex As Exception
+            ' Report the error to the user
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         Finally
         End Try
 
@@ -220,8 +223,8 @@ Partial Public Class frmDXMainTreeView : Inherits DevExpress.XtraEditors.XtraUse
             ' When either node cannot be resolved, no branch here sets the effect, so it keeps its
             ' previous value.
             If (Not sourceNode Is Nothing) And (Not targetNode Is Nothing) Then
-                Dim sourceType As String = sourceNode.Tag.GetType.Name
-                Dim targetType As String = targetNode.Tag.GetType.Name
+                Dim sourceType As String = If(sourceNode.Tag Is Nothing, "", sourceNode.Tag.GetType.Name)
+                Dim targetType As String = If(targetNode.Tag Is Nothing, "", targetNode.Tag.GetType.Name)
                 Dim allow As Boolean = False
                 ' Drop rules. A division may go as a child of the home object or onto a division.
                 ' A client may go as a child of the home object, onto a division, or onto a
@@ -495,7 +498,7 @@ Partial Public Class frmDXMainTreeView : Inherits DevExpress.XtraEditors.XtraUse
 
         ' The form is opened with HomeOwners, but the module actually saved is read back from the
         ' form after OK.
-        Dim clientInfoFRM As New frmChangeClientInfo(AlmeVo.Enums.CaliberMainModules.HomeOwners)
+        Using clientInfoFRM As New frmChangeClientInfo(AlmeVo.Enums.CaliberMainModules.HomeOwners)
 
         Dim Res As String = ""
 
@@ -559,9 +562,10 @@ Partial Public Class frmDXMainTreeView : Inherits DevExpress.XtraEditors.XtraUse
 
             If CustName <> "" Then
 
-                Dim frmClientBasis As New frmAccountingBasis
+                Using frmClientBasis As New frmAccountingBasis
 
-                frmClientBasis.ShowDialog()
+                ' Cancelling the accounting basis dialog ends the operation with nothing saved.
+                If frmClientBasis.ShowDialog <> DialogResult.OK Then Exit Sub
 
                 Dim NewCust As New Client(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr.RefID)
 
@@ -610,7 +614,9 @@ Partial Public Class frmDXMainTreeView : Inherits DevExpress.XtraEditors.XtraUse
                 ' Assignments are saved after the client because they are keyed by
                 ' NewCust.ClientID.
                 If NewCust.EmployeeAssignments IsNot Nothing Then
-                    NewCust.EmployeeAssignments.Save(NewCust.ClientID, Res)
+                    If Not NewCust.EmployeeAssignments.Save(NewCust.ClientID, Res) Then
+                        MsgBox(Res, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    End If
                 End If
 
                 ' The client is registered in gCore and made the current hierarchy object before
@@ -646,12 +652,14 @@ Partial Public Class frmDXMainTreeView : Inherits DevExpress.XtraEditors.XtraUse
                 ' The displayed client count is refreshed after the node is appended so that it
                 ' includes the new client.
                 GetDisplayedClientCount()
+                End Using
             Else
                 ' If user clicks the cancel button then exit without adding a client
             End If
         Else
             ' If user clicks the cancel button then exit without adding a client
         End If
+        End Using
     End Sub
 
     ''' <summary>
