@@ -107,8 +107,12 @@ Partial Public Class frmDXMainTreeView
                 Catch ex As Exception
                 End Try
                 ' Save runs first so that the ID passed to the employee assignments, the tree node
-                ' and the new node's key is the one read after saving.
-                new_group.Save(sErrorMsg)
+                ' and the new node's key is the one read after saving. A failed Save shows its own
+                ' message, and nothing is added.
+                If Not new_group.Save(sErrorMsg) Then
+                    new_group_form.Dispose()
+                    Exit Sub
+                End If
                 If new_group.EmployeeAssignments IsNot Nothing Then
                     new_group.EmployeeAssignments.Save(new_group.ID, sErrorMsg)
                 End If
@@ -134,11 +138,13 @@ Partial Public Class frmDXMainTreeView
                         End If
                     End If
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
                 End Try
                 ' Focus moves to the new node only after any account entry dialog has closed.
                 tvMain.FocusedNode = new_node
             End If
         End If
+        new_group_form.Dispose()
     End Sub
 
     Private Sub cmuDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmuDelete.ItemClick
@@ -285,6 +291,9 @@ Partial Public Class frmDXMainTreeView
                     ' fails stops the whole run.
                     If Not BuildAddressLabels(gCore.CurrentClient.ClientID, group_id, labels, select_option_form.LabelSet, bShowPromptForResidents, select_option_form.ACHFilterOption, sErrorMsg, select_option_form.ExcludeEmail) Then
                         MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
+                        fMain.StatusText = ""
+                        Me.Cursor = Cursors.Default
+                        Cursor.Show()
                         Exit Sub
                     Else
                         'we only want to show the prompt once
@@ -319,6 +328,9 @@ Partial Public Class frmDXMainTreeView
                         fMain.StatusText = "Printing Address Labels..."
                         If Not Functions.PrintAddressLabels(labels_to_print, select_option_form.LabelSet, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
+                            fMain.StatusText = ""
+                            Me.Cursor = Cursors.Default
+                            Cursor.Show()
                             Exit Sub
                         End If
                     End If
