@@ -445,7 +445,8 @@ Partial Public Class frmDXMainTreeView
                 c.Website = xNullFunctions.sNull(dr("Web Site"), 0, True)
                 c.EIN = xNullFunctions.sNull(dr("FED TAX ID"), 0, True)
                 c.ParentType = Enums.ObjectTypes.Company
-                c.Save(sError)
+                ' Save shows its own message when it fails; that row is skipped.
+                If Not c.Save(sError) Then Continue For
                 Globals.gCore.Clients.Add(c)
                 ' When requested, each imported client gets one group with the client's name and
                 ' code, parented to the client with ParentType 1.
