@@ -188,6 +188,8 @@ Partial Public Class frmDXMainTreeView
                         ar.Add(Item)
                     End If
                 Next dr
+            Else
+                Return False
             End If
         End If
 
@@ -217,6 +219,8 @@ Partial Public Class frmDXMainTreeView
                         ar.Add(Item)
                     End If
                 Next dr
+            Else
+                Return False
             End If
         End If
 
@@ -230,6 +234,8 @@ Partial Public Class frmDXMainTreeView
                     Dim item As New AddLabelInfo(dr, True)
                     ar.Add(item)
                 Next dr
+            Else
+                Return False
             End If
         End If
 
@@ -258,6 +264,8 @@ Partial Public Class frmDXMainTreeView
                         ar.Add(Item)
                     End If
                 Next dr
+            Else
+                Return False
             End If
         End If
 
@@ -303,6 +311,8 @@ Partial Public Class frmDXMainTreeView
                 For Each dr As DataRow In ds.Tables("E").Rows
                     ret.Add(New EmailAlertRecipient(dr))
                 Next dr
+            Else
+                MsgBox(eMsg, MsgBoxStyle.Exclamation, gBrandName)
             End If
 
             Return ret
