@@ -127,6 +127,8 @@ Partial Public Class frmCaliberWebClientWizard
 					' add to tab
 					pnl.Controls.Add(chk10Digit)
 				End With
+				pnl.Size = New Size(Math.Max(chk10Digit.Right, chkDefault.Right) + 31, chk10Digit.Bottom + 1)
+				pnl.Enabled = chk.Checked
 
 				' populate provider's data
 				For Each field As CaliberWebProviderFields In provider.Fields
@@ -340,7 +342,7 @@ Partial Public Class frmCaliberWebClientWizard
 
 	' propagates the selected payment provider settings to other clients
 	Private Sub btnPropagateProviderSettings_Click(sender As Object, e As EventArgs) Handles btnPropagateProviderSettings.Click
-		Dim form As New frmSelectClients(True)
+		Using form As New frmSelectClients(True)
 
 		Dim providerList As New List(Of CaliberWebPaymentProvider)
 		Dim sel As Integer = 0
@@ -366,6 +368,10 @@ Partial Public Class frmCaliberWebClientWizard
 				' reset the caliber web provider for each client
 				sql = "EXEC SetClientCaliberWebProvider 0, " & iNull(clientID, 1, True)
 				Globals.DT.ExecuteSQL(sql, message, Nothing)
+				If message <> "" Then
+					XtraMessageBox.Show(message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+					Return
+				End If
 
 				For Each provider As CaliberWebPaymentProvider In providerList
 					sel = provider.ProviderID
@@ -373,11 +379,16 @@ Partial Public Class frmCaliberWebClientWizard
 
 					' execute
 					Globals.DT.ExecuteSQL(sql, message, Nothing)
+					If message <> "" Then
+						XtraMessageBox.Show(message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+						Return
+					End If
 				Next
 			Next
 
 			MsgBox("Payment Provider settings propagated to the specified clients.", MsgBoxStyle.Information, "Propagation Successful")
 		End If
+		End Using
 	End Sub
 
 	Private Function GetSelectedPaymentProviders() As List(Of CaliberWebPaymentProvider)
@@ -398,9 +409,9 @@ Partial Public Class frmCaliberWebClientWizard
 			End If
 		Next
 
-		' With exactly one provider checked, it is returned without asking. With several, the user
+		' With none or exactly one provider checked, the list is returned without asking. With several, the user
 		' picks from a list.
-		If payment_providers.Count = 1 Then
+		If payment_providers.Count <= 1 Then
 			Return payment_providers
 		ElseIf payment_providers.Count > 1 Then
 			Dim list As New List(Of ListItem)
@@ -410,7 +421,7 @@ Partial Public Class frmCaliberWebClientWizard
 			Next
 
 			' show the selection list
-			Dim listSelectForm As New frmSelectFromCheckedList(list, True)
+			Using listSelectForm As New frmSelectFromCheckedList(list, True)
 			listSelectForm.Label1.Text = "Which Payment Provider(s) should be propagated?"
 			If listSelectForm.ShowDialog = DialogResult.OK Then
 				Dim selected_providers As New List(Of CaliberWebPaymentProvider)
@@ -429,6 +440,7 @@ Partial Public Class frmCaliberWebClientWizard
 
 				Return selected_providers
 			End If
+			End Using
 		End If
 
 		Return Nothing
