@@ -171,6 +171,7 @@ Partial Public Class frmCaliberWebClientWizard
                 If Not DT.SetSetting("PortalFailedRegistrationMessage", mPortalFailedRegistrationMessage, strError) Then XtraMessageBox.Show(strError, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                 .SelectedPaymentProviders.Clear()
+                .PaymentProviderOptions = ""
 
                 '-----------------------------
 
@@ -333,7 +334,7 @@ Partial Public Class frmCaliberWebClientWizard
             If ds.Tables("DocNodes").Rows.Count = 0 Then
 
                 ' An empty client-0 result leaves the tree with only the root.
-                If Not DT.SelectFill("EXEC CaliberWeb_LoadDocNodes 0", "DocNodes", ds, strError) Then Exit Sub
+                If Not DT.SelectFill("EXEC CaliberWeb_LoadDocNodes 0", "DocNodes", ds, strError) Then tlDocs.EndUnboundLoad() : Exit Sub
 
                 If ds.Tables("DocNodes").Rows.Count > 0 Then
 
@@ -406,7 +407,7 @@ Partial Public Class frmCaliberWebClientWizard
 
             Dim sql As String = "EXEC CaliberWeb_LoadDocs " & iNull(gCore.CurrentClient.ClientID, 1) & ", " & iNull(iCatID, 1)
 
-            DT.SelectFill(sql, "Docs", ds, strError)
+            If Not DT.SelectFill(sql, "Docs", ds, strError) Then XtraMessageBox.Show(strError, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
 
             Dim dcType As New DataColumn("Type", GetType(String))
 
