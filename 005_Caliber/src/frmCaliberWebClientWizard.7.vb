@@ -110,6 +110,8 @@ Partial Public Class frmCaliberWebClientWizard
                     newNode.ImageIndex = ImageIndex
                     newNode.StateImageIndex = ImageIndex
                     parentNode.Expanded = True
+                Else
+                    parentNode.Nodes.Remove(newNode)
                 End If
             End If
         Catch ex As Exception
@@ -199,6 +201,7 @@ Partial Public Class frmCaliberWebClientWizard
             Dim pn As TreeListNode = n.ParentNode
             If MsgBox("This action will delete this " & IIf(n.ImageIndex = 0, "library", "folder") & " and all documents, sub-folders and libraries underneath it." & vbCrLf & vbCrLf & "Are you sure you want to delete this item", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Confirm Delete") = MsgBoxResult.Yes Then
                 DeleteNode(n)
+                If bNull(CType(n.Tag, DataRow).Item("IsGlobal"), 0, True) Then Exit Sub
                 pn.Nodes.Remove(n)
                 ' Every remaining sibling is renumbered to its zero-based tree index. This closes
                 ' the gap left by the removed node.
