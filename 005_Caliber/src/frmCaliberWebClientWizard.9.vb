@@ -22,6 +22,22 @@ Partial Public Class frmCaliberWebClientWizard
                 Dim sExec As String
 
                 sMsg = ""
+                ' The two documents swap positions, and DisplayOrder takes the zero-based grid
+                ' position. For example, moving row 3 up gives this document 2 and its neighbour
+                ' 3.
+                sExec = "UPDATE WebDocs SET DisplayOrder = " & xNullFunctions.iNull(iRow + iMod, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(id, 1, True)
+                Globals.DT.Update(sExec, sMsg)
+                If sMsg <> "" Then
+                    MsgBox(sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                End If
+                sExec = "UPDATE WebDocs SET DisplayOrder = " & xNullFunctions.iNull(iRow, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(id2, 1, True)
+                Globals.DT.Update(sExec, sMsg)
+                If sMsg <> "" Then
+                    MsgBox(sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                End If
+
                 dtDocs = DirectCast(gcDocs.DataSource, DataTable)
                 ' The values are copied into a new row before the original is removed, and the
                 ' copy is inserted at the target position.
@@ -32,14 +48,6 @@ Partial Public Class frmCaliberWebClientWizard
                 ' This marks the local reorder as unchanged, so it is not left as pending edits on
                 ' the table.
                 dtDocs.AcceptChanges()
-
-                ' The two documents swap positions, and DisplayOrder takes the zero-based grid
-                ' position. For example, moving row 3 up gives this document 2 and its neighbour
-                ' 3.
-                sExec = "UPDATE WebDocs SET DisplayOrder = " & xNullFunctions.iNull(iRow + iMod, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(id, 1, True)
-                Globals.DT.Update(sExec, sMsg)
-                sExec = "UPDATE WebDocs SET DisplayOrder = " & xNullFunctions.iNull(iRow, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE WebDocID = " & xNullFunctions.iNull(id2, 1, True)
-                Globals.DT.Update(sExec, sMsg)
 
                 ' Focus follows the moved document, so repeated Move Up or Move Down clicks keep
                 ' acting on the same one.
