@@ -83,6 +83,8 @@ Partial Public Class frmCaliberWebMaster
             AdjustColumnBestFit(gvLinks)
         Catch ex As Exception
             Dim sMsg As String = ex.Message
+            gcLinks.DataSource = Nothing
+            MsgBox("An error occurred while loading the links.  The error was:  " & sMsg, vbExclamation + vbOKOnly, "Load Failed")
         End Try
     End Sub
 
@@ -176,6 +178,9 @@ Partial Public Class frmCaliberWebMaster
                 tnParent.Expanded = True
                 tlDocs.FocusedNode = tnNew
                 UpdateClients()
+            Else
+                tlDocs.DeleteNode(tnNew)
+                MsgBox("An error occurred while adding the " & IIf(ImageIndex = 0, "library", "folder") & ".  The error was:  " & sError, vbExclamation + vbOKOnly, "Add Failed")
             End If
 
 
@@ -213,7 +218,11 @@ Partial Public Class frmCaliberWebMaster
                     End If
                 End If
 
-                DT.Update(sSql, sCaller)
+                If Not DT.Update(sSql, sCaller) Then
+                    tn.ImageIndex = 1 - tn.StateImageIndex
+                    tn.StateImageIndex = tn.ImageIndex
+                    MsgBox("An error occurred while switching the type.", vbExclamation + vbOKOnly, "Switch Action Failure")
+                End If
             End If
         End If
     End Sub
@@ -254,7 +263,7 @@ Partial Public Class frmCaliberWebMaster
 
                 ' InputBox returns an empty string on Cancel, so cancelling also shows this
                 ' message and nothing is saved.
-                If sNew = "" Then
+                If sNew.Trim = "" Then
                     MsgBox("You cannot have a blank " & IIf(tlDocs.FocusedNode.ImageIndex = 0, "library", "folder") & " name.  Please try again.", vbExclamation + vbOKOnly, "Validation Error")
                     Exit Sub
                 End If
@@ -293,6 +302,7 @@ Partial Public Class frmCaliberWebMaster
                 ' Security is applied starting from the focused node, which may be the root.
                 UpdateSecurity(tlDocs.FocusedNode, dlgSec, True, True)
             End If
+            dlgSec.Dispose()
         End If
     End Sub
 
