@@ -252,6 +252,7 @@ Partial Public Class frmCaliberWebClientWizard
                 End If
                 For Each curRow As DataGridViewRow In dgClients.AllRows
                     curRow.Cells(0).Value = mClientListSelect
+                    TryCast(curRow.Tag, Client).UseCaliberWeb2 = mClientListSelect
                 Next
 
                 ' The flag now holds what the next header click will do. The header text and
