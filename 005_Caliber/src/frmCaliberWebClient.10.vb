@@ -111,6 +111,7 @@ Partial Public Class frmCaliberWebClient
                     If sError <> "" Then MsgBox("Saving the invoice settings failed for the following reason:  " & sError, MsgBoxStyle.Exclamation, "Failure")
                 End If
             End If
+            frm.Dispose()
         End With
     End Sub
 #End Region
