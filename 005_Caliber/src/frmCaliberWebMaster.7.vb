@@ -253,6 +253,7 @@ Partial Public Class frmCaliberWebMaster
             If sdlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 UpdateSecurity(tlLinks.FocusedNode, sdlg, False, True)
             End If
+            sdlg.Dispose()
         End If
 
     End Sub
