@@ -191,7 +191,7 @@ Partial Public Class frmCaliberWebMaster
     End Sub
 
     Private Sub btnPropagateProviderSettings_Click(sender As Object, e As EventArgs) Handles btnPropagateProviderSettings.Click
-        Dim selectForm As New Common_Objects.frmSelectClients(True)
+        Using selectForm As New Common_Objects.frmSelectClients(True)
         Dim SelectedPaymentProviders As List(Of Common_Objects.CaliberWebPaymentProvider) = New List(Of Common_Objects.CaliberWebPaymentProvider)
         Dim CurrentProviderID As Integer = 0
         Dim sErr As String = ""
@@ -231,6 +231,7 @@ Partial Public Class frmCaliberWebMaster
                 MsgBox("Payment Provider settings propagated to the specified clients.", MsgBoxStyle.Information, "Propagation Successful")
             End If
         End If
+        End Using
     End Sub
 
     ''' <summary>
