@@ -1,0 +1,48 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+' Saving the invoice options of the Caliber Portal (frmCaliberWebInvoiceSettings, opened from the
+' portal settings), on the sample book as the manager signed in.
+Public Class PortalInvoiceSettingsTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+    End Sub
+
+    ' A timer on the UI thread (it ticks in a dialog's loop too) that closes each message box.
+    Private Shared Function CloseDialogsAsTheyCome() As Timer
+        Dim closer As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        Return closer
+    End Function
+
+    ' With "All Invoices" chosen, the day counts of the filters and the check image option are
+    ' saved as entered.
+    <Fact>
+    Public Sub WebInvoiceSettings_AllInvoices_KeepTheEnteredDayCountsAndCheckImage()
+        Dim settings As New Common_Objects.CaliberWebInvoiceSettings() With {.ViewAllInvoices = True}
+        Sta.Run(Sub()
+                    Using closer As Timer = CloseDialogsAsTheyCome(), f As New Caliber.frmCaliberWebInvoiceSettings(settings, False)
+                        f.Show()
+                        Member(f, "nudCurrent").Value = 60
+                        Member(f, "nudPaid").Value = 90
+                        Member(f, "chkCheck").Checked = True
+                        Click(f, "btnSave")
+                    End Using
+                End Sub)
+        Assert.True(settings.ViewAllInvoices)
+        Assert.Equal({60, 90, 30}, {settings.CurrentPastDays, settings.PaidPastDays, settings.RejectedPastDays})
+        Assert.True(settings.ProvideCheckImage1)
+    End Sub
+
+End Class
