@@ -1,9 +1,10 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' Saving the invoice options of the Caliber Portal (frmCaliberWebInvoiceSettings, opened from the
-' portal settings), on the sample book as the manager signed in.
-Public Class PortalInvoiceSettingsTests
+' The Caliber Portal's master settings (frmCaliberWebMaster, the main window's portal settings): its
+' online payment options and its invoice options (frmCaliberWebInvoiceSettings), on the sample book
+' as the manager signed in.
+Public Class PortalSettingsJobTests
     Implements IClassFixture(Of LocalDatabase)
 
     Private ReadOnly mDB As LocalDatabase
@@ -43,6 +44,24 @@ Public Class PortalInvoiceSettingsTests
         Assert.True(settings.ViewAllInvoices)
         Assert.Equal({60, 90, 30}, {settings.CurrentPastDays, settings.PaidPastDays, settings.RejectedPastDays})
         Assert.True(settings.ProvideCheckImage1)
+    End Sub
+
+    ' The online payment options show each provider's "Use 10-digit account numbers" box, usable
+    ' only while the provider is allowed; the sample book's providers have no fields of their own.
+    <Fact>
+    Public Sub PaymentOptions_ProvidersWithoutFields_ShowTheirTenDigitBox()
+        Sta.Run(Sub()
+                    Using closer As Timer = CloseDialogsAsTheyCome(), f As New Caliber.frmCaliberWebMaster()
+                        f.Show()
+                        Dim providers = CType(Member(f, "pnlProviders"), Control).Controls.Cast(Of Control)().Where(Function(c) c.Name.StartsWith("chkProvider_")).ToList()
+                        Assert.Equal(2, providers.Count)
+                        For Each provider In providers
+                            Dim box = f.Controls.Find("chk10Digit_" & provider.Name.Substring("chkProvider_".Length), True).Single()
+                            Assert.True(box.Parent.ClientRectangle.Contains(box.Bounds), provider.Text)
+                            Assert.Equal(CBool(Member(provider, "Checked")), box.Parent.Enabled)
+                        Next
+                    End Using
+                End Sub)
     End Sub
 
 End Class
