@@ -504,7 +504,7 @@ Partial Public Class frmChangeClientDetailsInfo
         If chkAllowPics.Checked = True Then
             rNoPicDownload.Enabled = True
             rPicDownload.Enabled = True
-            chkDeletePic.Enabled = True
+            chkDeletePic.Enabled = rNoPicDownload.Checked
         Else
             rNoPicDownload.Enabled = False
             rPicDownload.Enabled = False
