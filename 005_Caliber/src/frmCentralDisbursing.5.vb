@@ -150,7 +150,10 @@ Partial Public Class frmCentralDisbursing
                             ' with this token is rolled back and the invoice is left as it was.
                             If Not Globals.DT.ValidateAndConfirmToken(TID, False, sError) Then
                                 SQL = "EXEC RollbackGLTransactions " & xNullFunctions.iNull(TID, 1)
-                                Globals.DT.ExecuteSQL(SQL, sError)
+                                If Not Globals.DT.ExecuteSQL(SQL, sError) Then
+                                    MsgBox("There was an error validating this transaction and it could not be rolled back.  " & sError, MsgBoxStyle.Exclamation, gBrandName)
+                                    GoTo Outahere
+                                End If
                                 MsgBox("There was an error validating this transaction and it has been rolled back.  The process will be aborted.", MsgBoxStyle.Information, gBrandName)
                                 GoTo Outahere
                             End If
