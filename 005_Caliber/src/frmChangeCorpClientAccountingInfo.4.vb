@@ -345,8 +345,11 @@ Partial Public Class frmChangeCorpClientAccountingInfo
                     ", " & sNull(.OfficialZip, 1, True) & _
                     ", " & sNull(.OfficialCountry, 1, True) & _
                     "," & iNull(gUsr.RefID, 1, True)
-                DT.ExecuteSQL(sql, error_desc, Nothing)
-                gCore.CurrentClient.ClearChildUnitsRecursive()
+                If Not DT.ExecuteSQL(sql, error_desc, Nothing) Then
+                    MsgBox(error_desc, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Else
+                    gCore.CurrentClient.ClearChildUnitsRecursive()
+                End If
             End If
 
         End With
