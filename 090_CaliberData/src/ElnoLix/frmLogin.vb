@@ -313,7 +313,7 @@ Partial Public Class frmLogin
                     regKey.SetValue("SavePassword", True)
                     ' The password is stored DPAPI-encrypted for the current Windows user and
                     ' Base64-encoded, so only that same user can read it back.
-                    regKey.SetValue("Password", ProtectSavedPassword(txtPassword.Text.Trim))
+                    regKey.SetValue("Password", ProtectSavedPassword(txtPassword.Text))
                 Else
                     regKey.SetValue("SavePassword", False)
                     regKey.SetValue("Password", "")
