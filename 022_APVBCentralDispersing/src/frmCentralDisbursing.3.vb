@@ -259,7 +259,10 @@ Partial Public Class frmCentralDisbursing
                         Dim param() As OleDb.OleDbParameter = New ArrayList(New OleDb.OleDbParameter() _
                         {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.LongVarChar, reportHTML, "@CDReportHTML", ParameterDirection.Input, 0), _
                          AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Date, Date.Now, "@CDReportDate", ParameterDirection.Input, 0)}).ToArray(GetType(OleDb.OleDbParameter))
-                        Globals.DT.ExecuteSP("[SaveCDReport]", param, syscontrolid)
+                        If Not Globals.DT.ExecuteSP("[SaveCDReport]", param, syscontrolid) Then
+                            MsgBox(syscontrolid, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                            Exit Sub
+                        End If
                     End If
                     'Post the transfers.
                     'Combine parent node that have the same Payee, Payee Type and GL Account.
@@ -378,7 +381,10 @@ Partial Public Class frmCentralDisbursing
                                 'Something went wrong during posting the APInvoice (could have been do to postglentry)
                                 'Rollback the transaction!
                                 err = "EXEC RollbackGLTransactions " & xNullFunctions.iNull(Token, 1, True)
-                                Globals.DT.ExecuteSQL(err, strError, Nothing)
+                                If Not Globals.DT.ExecuteSQL(err, strError, Nothing) Then
+                                    MsgBox("There was an error validating this transaction and it could not be rolled back.  " & strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                    Exit Sub
+                                End If
                                 MsgBox("There was an error validating this transaction and it has been rolled back.  The process will be aborted.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                                 Exit Sub
                             End If
