@@ -192,9 +192,7 @@ Partial Public Class frmCentralDisbursing
 
                   EventFactory.Factory.RaiseOpenCheckReprintsForm(AListPayments, AListCollections, AListAPC, success, result)
                   If result = 1 Then
-                    ' The result of this dialog is not checked, so reprinting goes ahead whether
-                    ' or not it is cancelled.
-                    PDialog.ShowDialog()
+                    If PDialog.ShowDialog() = DialogResult.Cancel Then checkReprint = False : GoAgain = False
                   Else
                     checkReprint = False
                     GoAgain = False
@@ -211,7 +209,7 @@ Partial Public Class frmCentralDisbursing
                 ' one Boolean per printed check.
                 For i As Integer = 0 To AListPayments.Count - 1
                   If CType(success(i), Boolean) = True Then
-                    APCheckPrint.PrintCheck(AListPayments(i), AListCollections(i), AListAPC(i), False, "", Nothing)
+                    APCheckPrint.PrintCheck(AListPayments(i), AListCollections(i), AListAPC(i), False, "", PDialog)
                   End If
                 Next
               End If
