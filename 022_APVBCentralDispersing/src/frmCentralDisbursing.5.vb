@@ -56,7 +56,10 @@ Partial Public Class frmCentralDisbursing
                     ' The token returned here becomes the transaction id of both reversing
                     ' entries, and it is the id later confirmed or rolled back.
                     tSQL = "EXEC GetTransactionConfirmationToken"
-                    DT.SelectScalarInteger(tSQL, tGLTransactionID, tRevError)
+                    If Not DT.SelectScalarInteger(tSQL, tGLTransactionID, tRevError) Then
+                        MsgBox(tRevError, vbExclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
 
                     'Find the Transfer From Entry First
                     Dim tOriginalCredit As GeneralLedgerEntry = Nothing
@@ -128,7 +131,10 @@ Partial Public Class frmCentralDisbursing
                         ' transfers are processed.
                         If DT.ValidateAndConfirmToken(tGLTransactionID, False, tRevError) = False Then
                             tSQL = "EXEC RollbackGLTransactions " & xNullFunctions.iNull(tGLTransactionID, 1, True)
-                            DT.ExecuteSQL(tSQL, tRevError, Nothing)
+                            If Not DT.ExecuteSQL(tSQL, tRevError, Nothing) Then
+                                MsgBox("There was an error validating this transaction and it could not be rolled back.  " & tRevError, vbExclamation, AlmeVo.Globals.gBrandName)
+                                Exit Sub
+                            End If
                             MsgBox("There was an error validating this transaction and it has been rolled back.  The process will be aborted.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                             Exit Sub
                         End If
