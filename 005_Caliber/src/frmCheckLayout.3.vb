@@ -24,7 +24,7 @@ Partial Public Class frmCheckLayout
             ' Resources are looked up as "<assembly name>.<entry>", so each entry must match the
             ' embedded name after that prefix; a name with no match leaves resourceStream Nothing
             ' and this line throws.
-            Dim aFontData() As Byte = New Byte(CInt(resourceStream.Length)) {}
+            Dim aFontData() As Byte = New Byte(CInt(resourceStream.Length) - 1) {}
             resourceStream.Read(aFontData, 0, Int(CInt(resourceStream.Length)))
             resourceStream.Close()
 
