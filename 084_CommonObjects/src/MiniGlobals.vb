@@ -144,7 +144,7 @@ Public Class MiniGlobals
             ' The name must match an embedded resource exactly, or strm is Nothing and the next
             ' line throws.
             strm = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(namespac & "." & FontResource(i))
-            Dim data As Byte() = New Byte(CInt(strm.Length)) {}
+            Dim data As Byte() = New Byte(CInt(strm.Length) - 1) {}
             strm.Read(data, 0, Int(CInt(strm.Length)))
             strm.Dispose()
             Dim buffer As IntPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal(System.Runtime.InteropServices.Marshal.SizeOf(GetType(Byte)) * (data.Length))
