@@ -169,10 +169,10 @@ Partial Public Class frmMasterChartOfAccounts
 
         Try
             Try
-                Dim fs As New System.IO.FileStream(Globals.gUserSettingsPath & "coatoolbox.ini", FileMode.Create)
-                Dim bFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                bFormatter.Serialize(fs, mSettings)
-                fs.Close()
+                Using fs As New System.IO.FileStream(Globals.gUserSettingsPath & "coatoolbox.ini", FileMode.Create)
+                    Dim bFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                    bFormatter.Serialize(fs, mSettings)
+                End Using
             Catch ex As Exception
 
             End Try
