@@ -63,7 +63,7 @@ Partial Public Class frmMasterChartOfAccounts
                         End If
 
                         Dim strError As String = ""
-                        Dim sL As List(Of Common_Objects.QUAVENOStatementInfo) = talbero.GetAvailableStatementList(Act.BankAccountNumber, strError)
+                        Dim sL As List(Of Common_Objects.QUAVENOStatementInfo) = If(talbero Is Nothing, Nothing, talbero.GetAvailableStatementList(Act.BankAccountNumber, strError))
                         For Each mi As ToolStripMenuItem In ViewBankStatementToolStripMenuItem.DropDownItems
                             RemoveHandler mi.Click, AddressOf GetQUAVENOStatement
                         Next
@@ -77,9 +77,9 @@ Partial Public Class frmMasterChartOfAccounts
 								' in StatementType.
 								Dim strTitle As String = dte.ToShortDateString & If(si.StatementType.ToLower.Contains("ics"), " - ICS", If(si.StatementType.ToLower.Contains("cdars"), " - CDARS", ""))
 								Dim miProgram As New ToolStripMenuItem(strTitle)
-								' For this integration the Tag holds the account number and this
-								' display title. GetQUAVENOStatement reads element 1 back with CDate.
-								miProgram.Tag = New Object() {Act.BankAccountNumber, strTitle}
+								' The Tag holds the account number and the bare date, not the title,
+								' which may carry a suffix. GetQUAVENOStatement reads element 1 back with CDate.
+								miProgram.Tag = New Object() {Act.BankAccountNumber, dte}
 								AddHandler miProgram.Click, AddressOf GetQUAVENOStatement
 								ViewBankStatementToolStripMenuItem.DropDownItems.Add(miProgram)
 							Next
@@ -113,7 +113,7 @@ Partial Public Class frmMasterChartOfAccounts
                         Dim dtList As New List(Of String)
                         ' The existing items are replaced only when the date request succeeds. On
                         ' failure the list is left as it was and no message is shown.
-                        If elmenia.GetStatementDates(AccountTypes.BankAccount, Act.BankAccountNumber, dtList, ErrorText) = True Then
+                        If elmenia IsNot Nothing AndAlso elmenia.GetStatementDates(AccountTypes.BankAccount, Act.BankAccountNumber, dtList, ErrorText) = True Then
                             For Each mi As ToolStripMenuItem In ViewBankStatementToolStripMenuItem.DropDownItems
                                 RemoveHandler mi.Click, AddressOf GetELMENIAStatement
                             Next
@@ -131,8 +131,8 @@ Partial Public Class frmMasterChartOfAccounts
 
                                         Dim strTitle As String = dte.ToShortDateString()
                                         Dim miProgram As New ToolStripMenuItem(strTitle)
-                                        ' Unlike the QUAVENO items, this Tag holds a parsed Date, not
-                                        ' the menu title.
+                                        ' As for the QUAVENO items, this Tag holds a parsed Date, not the menu
+                                        ' title.
                                         miProgram.Tag = New Object() {Act.BankAccountNumber, dte}
                                         AddHandler miProgram.Click, AddressOf GetELMENIAStatement
                                         ViewBankStatementToolStripMenuItem.DropDownItems.Add(miProgram)
