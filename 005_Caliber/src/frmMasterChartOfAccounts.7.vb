@@ -260,7 +260,7 @@ Partial Public Class frmMasterChartOfAccounts
           End If
 
         ElseIf sExt = "xlsx" Then
-          ExcelConnection = New OleDb.OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=""" & file & """;Extended Properties=""Excel 8.0;HDR=Yes;IMEX=1;""")
+          ExcelConnection = New OleDb.OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=""" & file & """;Extended Properties=""Excel 12.0 Xml;HDR=Yes;IMEX=1;""")
         Else
           ' The cursor is reset before the message box so it does not stay busy while the user
           ' reads it.
@@ -309,7 +309,7 @@ Partial Public Class frmMasterChartOfAccounts
             ' "1000" and name "Cash".
             Dim adx() As String = accountRadix.Split(":"c)
             accountNumber = adx(0).Trim
-            accountName = adx(1).Trim
+            accountName = If(adx.Length > 1, adx(1).Trim, "")
 
             accountCategoryName = accountCategory
             accountType = accountClass
@@ -322,38 +322,44 @@ Partial Public Class frmMasterChartOfAccounts
             ' A positive account number matches an existing account by number; otherwise the
             ' match is by name. Only top-level, non-deleted accounts of this client are
             ' considered.
-            If accountNumber > 0 Then
+            If IsNumeric(accountNumber) AndAlso CDbl(accountNumber) > 0 Then
               sSQL = "SELECT AccountID FROM Accounts WHERE IsDeleted = 0 AND (ParentID = 0 OR ParentID IS NULL) AND ClientID = " & iNull(clientId, 1) & " AND AccountNumber = " & sNull(accountNumber, 1)
             Else
               sSQL = "SELECT AccountID FROM Accounts WHERE IsDeleted = 0 AND (ParentID = 0 OR ParentID IS NULL) AND ClientID = " & iNull(clientId, 1) & " AND AccountName = " & sNull(accountName, 1)
             End If
             Globals.DT.SelectScalarInteger(sSQL, accountId, hyphen)
+            If hyphen <> "" Then Throw New Exception(hyphen)
 
             sSQL = "SELECT AcctCategoryID FROM AccountCategories WHERE CategoryName = " & sNull(accountCategoryName, 1) & " AND ClientID = " & iNull(clientId, 1)
             Globals.DT.SelectScalarInteger(sSQL, accountCategoryId, hyphen)
+            If hyphen <> "" Then Throw New Exception(hyphen)
             ' A missing category is created for this client, and the new ID is used for the link
             ' below.
             If accountCategoryId = 0 Then
               sSQL = "INSERT INTO AccountCategories (CategoryName, ClientID) VALUES (" & sNull(accountCategoryName, 1) & ", " & iNull(clientId, 1) & ")"
               Globals.DT.InsertUnique(sSQL, hyphen, accountCategoryId)
+              If hyphen <> "" Then Throw New Exception(hyphen)
             End If
 
             ' Account types are looked up but never created here; accountTypeId stays 0 unless
             ' the lookup sets it.
             sSQL = "SELECT AccountTypeID FROM AccountTypes WHERE AccountType = " & sNull(accountType, 1)
             Globals.DT.SelectScalarInteger(sSQL, accountTypeId, hyphen)
+            If hyphen <> "" Then Throw New Exception(hyphen)
 
             ' Matched accounts are not updated; name and type from the sheet apply only to new
             ' accounts.
             If accountId = 0 Then
               sSQL = "INSERT INTO Accounts (AccountNumber, AccountName, AccountTypeID, ClientID) VALUES (" & sNull(accountNumber, 1) & ", " & sNull(accountName, 1) & ", " & iNull(accountTypeId, 1) & ", " & iNull(clientId, 1) & ")"
               Globals.DT.InsertUnique(sSQL, hyphen, accountId)
+              If hyphen <> "" Then Throw New Exception(hyphen)
             End If
 
             ' The category link is inserted for both newly created and matched accounts.
             If accountId > 0 And accountCategoryId > 0 Then
               sSQL = "INSERT INTO LinkAccountToAccountCategory (AccountID, AcctCategoryID) VALUES (" & iNull(accountId, 1) & ", " & iNull(accountCategoryId, 1) & ")"
               Globals.DT.Insert(sSQL, hyphen)
+              If hyphen <> "" Then Throw New Exception(hyphen)
             End If
 
           Next
