@@ -95,8 +95,9 @@ Partial Public Class frmMasterChartOfAccounts
                         'In this case, we need to turn off ACHAccount from every other row
                         For r As Integer = 0 To Me.gvMain.RowCount - 1
                             Dim t0 As Account = CType(Me.gvMain.GetRow(r), Account)
-                            If Not t0 Is t Then
+                            If Not t0 Is t AndAlso t0.ACHAccount Then
                                 t0.ACHAccount = False
+                                t0.Save("")
                             End If
                         Next
                     End If
@@ -250,8 +251,9 @@ Partial Public Class frmMasterChartOfAccounts
                             'In this case, we need to turn off ACHAccount from every other row
                             For r As Integer = 0 To Me.gvMain.RowCount - 1
                                 Dim t0 As Account = CType(Me.gvMain.GetRow(r), Account)
-                                If Not t0 Is t Then
+                                If Not t0 Is t AndAlso t0.ACHAccount Then
                                     t0.ACHAccount = False
+                                    t0.Save("")
                                 End If
                             Next
                         End If
