@@ -363,6 +363,7 @@ Partial Public Class frmMasterChartOfAccounts
                         'Update Account to IsDeleted = 1, set LastModified = GETDATE(), set ModifiedBy = current user
                         sSQL = "UPDATE Accounts SET IsDeleted = 1, LastModified = getdate(), ModifiedBy = " & SharedObjects.Globals.gUsr.RefID & " WHERE IsDeleted = 0 AND (AccountID = " & iNull(t.AccountID, 1) & " OR ParentID = " & iNull(t.AccountID, 1) & ")"
                         DT.Update(sSQL, Err)
+                        If Err <> "" Then MsgBox(Err, MsgBoxStyle.Exclamation, "Account Deletion Error") : Exit Try
 
                         ' When a child account is deleted, its parent row is found in the grid and
                         ' its live children are counted again. HasSubAccounts is cleared only when
