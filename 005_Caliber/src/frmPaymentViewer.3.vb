@@ -74,8 +74,8 @@ Partial Public Class frmPaymentViewer
                 linesPrinted = linesPrinted + 1
             End While
             ' A non-Nothing line means the loop stopped on the line count rather than at the end
-            ' of the stream, so another page is requested.
-            If line IsNot Nothing Then
+            ' of the stream, so another page is requested when more text remains in the stream.
+            If line IsNot Nothing AndAlso streamToPrint.Peek() <> -1 Then
                 ev.HasMorePages = True
             Else
                 ev.HasMorePages = False
