@@ -596,7 +596,10 @@ Public Class frmDXUnitAccountEntry
                             ' the unit unchanged, but the renter flag below is still applied.
                             If Not gCore.CurrentUnit.IsFullyLoaded Then gCore.CurrentUnit.LoadFull("")
                             gCore.CurrentUnit.IsHOARental = True
-                            gCore.CurrentUnit.Save(erMsg)
+                            If Not gCore.CurrentUnit.Save(erMsg) Then
+                                gCore.CurrentUnit.IsHOARental = False
+                                Exit Sub
+                            End If
                         End If
                     End If
                     If Not uCnt.chkOwner.Checked And uCnt.chkOccupant.Checked Then 'Renters cannot also be owners within a unit - their Is Renter should not be changed if chkOwner is checked
