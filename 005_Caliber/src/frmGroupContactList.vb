@@ -116,7 +116,9 @@ Public Class frmGroupContactList
             If IsLoading = True Then
                 ' Drawn only while IsLoading is True. The grid is emptied during a load, so the
                 ' text is shown over the blank grid.
-                e.Graphics.DrawString("Loading Contact List.  Please wait...", New Font("Microsoft Sans Serif", 9, FontStyle.Regular), Brushes.DarkBlue, 4, 21)
+                Using fLoading As New Font("Microsoft Sans Serif", 9, FontStyle.Regular)
+                    e.Graphics.DrawString("Loading Contact List.  Please wait...", fLoading, Brushes.DarkBlue, 4, 21)
+                End Using
             End If
 
         Catch ex As Exception
@@ -261,7 +263,7 @@ Public Class frmGroupContactList
             ' handle, so matching rows are found even after the user sorts the grid.
             For i As Integer = 0 To mContactSource.Rows.Count - 1
                 'the tag holds the whole datarow; compare its unit id to the incoming unitid
-                If CType(mContactSource.Rows(i)("Tag"), DataRow)("UnitID") = mIncomingUnitID Then
+                If iNull(CType(mContactSource.Rows(i)("Tag"), DataRow)("UnitID"), 0, True) = mIncomingUnitID Then
                     If bAtLeastOneFound = False Then
                         bAtLeastOneFound = True
                         ' Only the first match is scrolled into view. Later matches are just added
@@ -406,7 +408,8 @@ Public Class frmGroupContactList
                 End If
 
                 f.Unit = unit
-                f.UnitAccountID = GetUnitAccountFromUnitID(relatedunitid).ID 'get account id from relatedunitid
+                Dim acct As UnitAccount = GetUnitAccountFromUnitID(relatedunitid) 'get account id from relatedunitid
+                If acct IsNot Nothing Then f.UnitAccountID = acct.ID
                 f.Group = gCore.CurrentGroup
                 f.Client = gCore.CurrentClient
                 ' Modeless, so the handler returns at once and several violation forms can be
@@ -580,8 +583,11 @@ Public Class frmGroupContactList
 
             'run the report
             Dim strErrMsg As String = ""
-            r.RunReport(strErrMsg)
-            ReportGenUtility.Functions.ShowReportViewer(r, False)
+            If r.RunReport(strErrMsg) Then
+                ReportGenUtility.Functions.ShowReportViewer(r, False)
+            Else
+                MessageBox.Show(strErrMsg, "Contact List", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
 
         Catch ex As Exception
             MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
