@@ -54,8 +54,8 @@ Partial Public Class frmDXArchitecturalViewer
                 mh += "      <td style=""height: 100%;"" valign=""top"" colspan=""" & IIf(Actions >= 2, 7, 10) & """>" & vbNewLine
                 mh += "         " & sNotes & vbNewLine
                 mh += "      </td>" & vbNewLine
-                ' Adds a 3-column filler when there are at least as many notes as actions.
-                If notes > Actions - 1 Then mh += "<td colspan=""3"">&nbsp;</td>" & vbNewLine
+                ' Adds a 3-column filler when the notes cell is narrowed to 7 columns.
+                If Actions >= 2 Then mh += "<td colspan=""3"">&nbsp;</td>" & vbNewLine
                 mh += "   </tr>" & vbNewLine
             End If
 
