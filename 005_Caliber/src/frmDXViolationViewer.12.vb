@@ -32,10 +32,10 @@ Partial Public Class frmDXViolationViewer
             Select Case e.Column.FieldName
                 Case "LotNumber", "UnitNumber"
                     ' Sorts on the companion "LotNumberSort" or "UnitNumberSort" column of the
-                    ' row, not the displayed value. The result is negated for descending order.
+                    ' row, not the displayed value. The grid reverses the result for descending order.
                     ds = e.Column.FieldName & "Sort"
-                    e.Result = (String.Compare(CType(CType(e.RowObject1, DataRowView).Row(ds), String),
-                                             CType(CType(e.RowObject2, DataRowView).Row(ds), String)) * IIf(e.SortOrder = ColumnSortOrder.Descending, -1, 1))
+                    e.Result = String.Compare(CType(CType(e.RowObject1, DataRowView).Row(ds), String),
+                                             CType(CType(e.RowObject2, DataRowView).Row(ds), String))
                     e.Handled = True
                 Case "Address"
                     ds = e.Column.FieldName
@@ -126,7 +126,7 @@ Partial Public Class frmDXViolationViewer
                         If d1 > d2 Then iResult = 1
                         If d1 < d2 Then iResult = -1
                         If d1 = d2 Then iResult = 0
-                        e.Result = iResult * IIf(e.SortOrder = ColumnSortOrder.Descending, -1, 1)
+                        e.Result = iResult
                     Catch ex As Exception
                         e.Result = 0
                     End Try
@@ -145,7 +145,7 @@ Partial Public Class frmDXViolationViewer
                         If i1 > i2 Then iResult = 1
                         If i1 < i2 Then iResult = -1
                         If i1 = i2 Then iResult = 0
-                        e.Result = iResult * IIf(e.SortOrder = ColumnSortOrder.Descending, -1, 1)
+                        e.Result = iResult
                     Catch ex As Exception
                         e.Result = 0
                     End Try
