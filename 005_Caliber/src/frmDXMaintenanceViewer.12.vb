@@ -30,9 +30,9 @@ Partial Public Class frmDXMaintenanceViewer
                     sortColumn = e.Column.FieldName & "Sort"
 
                     ' Lot and unit numbers are compared through their companion "...Sort" columns,
-                    ' so the row's table must contain LotNumberSort and UnitNumberSort. Descending
-                    ' order flips the sign of the result.
-                    e.Result = String.Compare(CStr(CType(e.RowObject1, DataRowView).Row(sortColumn)), CStr(CType(e.RowObject2, DataRowView).Row(sortColumn))) * IIf(e.SortOrder = DevExpress.Data.ColumnSortOrder.Descending, -1, 1)
+                    ' so the row's table must contain LotNumberSort and UnitNumberSort. The grid
+                    ' reverses the result for descending order.
+                    e.Result = String.Compare(CStr(CType(e.RowObject1, DataRowView).Row(sortColumn)), CStr(CType(e.RowObject2, DataRowView).Row(sortColumn)))
 
                     'We're done sorting this way
                     e.Handled = True
