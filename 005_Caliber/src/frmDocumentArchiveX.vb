@@ -82,11 +82,10 @@ Public Class frmDocumentArchiveX
                         Return False
                 End Select
 
-                ' Only the text up to and including the first back-slash is sent to the server.
-                ' For example, "C:\Caliber Document Archive" sends "C:\", so the server checks the
-                ' drive root and not the folder. A back-slash at position 0 is refused as not
-                ' local.
-                Dim cBackSlash As Integer = txtArchivePath.Text.IndexOf("\")
+                ' Only the text up to and including the last back-slash is sent to the server, so
+                ' the server checks the parent folder. For example, "C:\Caliber Document Archive"
+                ' sends "C:\". A back-slash at position 0 is refused as not local.
+                Dim cBackSlash As Integer = txtArchivePath.Text.LastIndexOf("\")
                 If cBackSlash > 0 Then
                     Dim mPath As String = txtArchivePath.Text.Substring(0, cBackSlash + 1)
                     vDataCode = sNull(mPath, 1, True)
