@@ -76,12 +76,14 @@ Partial Public Class frmDXMainTreeView
             Debug.WriteLine(sql)
 #End If
 
-            ' If SelectFill reports failure, the caller gets an empty list, the same as when no
-            ' rows match. Only exceptions reach the Catch.
+            ' If SelectFill reports failure, its message is shown and the caller gets an empty
+            ' list. Only exceptions reach the Catch.
             If Globals.DT.SelectFill(sql, "E", DS, sMsg) Then
                 For Each R As DataRow In DS.Tables("E").Rows
                     Recipients.Add(New EmailAlertRecipient(R))
                 Next
+            Else
+                MsgBox(sMsg, MsgBoxStyle.Exclamation, gBrandName)
             End If
 
             Return Recipients
