@@ -1419,14 +1419,16 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM ArchitecturalItemDetail d WHERE d.Archit
 -- [, <days>]" -> the requests of the home / account / group / association / division (0: any; the user's dashboard has
 -- chosen them, so UserID restricts nothing), started in
 -- the last <days> when given, with the home's owner, the latest note, whether a letter is ready (ReadyToPrint) and the
--- attention flag (1 when the next action is due).
+-- attention flag (1 when the next action is due); LotNumberSort and UnitNumberSort are the lot and unit numbers as
+-- text that sorts in their order (the viewer's lot and unit columns sort by them).
 CREATE OR REPLACE FUNCTION LoadArchitecturalItems(p_UnitID integer, p_UnitAccountID integer, p_GroupID integer, p_ClientID integer,
   p_DivisionID integer, p_UserID integer, p_Days integer DEFAULT NULL)
 RETURNS TABLE (ReadyToPrint boolean, AttentionRequired integer, ArchitecturalID integer, ProcessID integer, ProcessName varchar, RequestTypeID integer,
   RequestType varchar, StatusText text, ProcessStartDate timestamp, AccountNumber varchar, LotNumber integer, Homeowner text, StageID integer,
   StageCode varchar, StageName varchar, Address varchar, GroupName varchar, ClientName varchar, NextActionDate timestamp, UnitNumber varchar,
   ApplicationNumber text, MostRecentNote text, AllNotes text, CanPrint boolean, StepTemplateIDs text, Vendor varchar, PrimaryStatus integer,
-  CreatedByType integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, TAcctID integer, Status integer, VendorID integer)
+  CreatedByType integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, TAcctID integer, Status integer, VendorID integer,
+  LotNumberSort varchar, UnitNumberSort varchar)
 LANGUAGE sql STABLE AS $$
   SELECT false, CASE WHEN d.PrimaryStatus = -1 AND d.NextActionDate <= now()::timestamp THEN 1 ELSE 0 END, d.ArchitecturalID, d.ProcessID,
     d.ProcessName, d.RequestTypeID, d.RequestType, d.StatusText, d.ProcessStartDate, d.AccountNumber, d.LotNumber,
@@ -1437,7 +1439,8 @@ LANGUAGE sql STABLE AS $$
     (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 417 AND n.RefID = d.ArchitecturalID AND NOT n.IsDeleted),
     EXISTS (SELECT 1 FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
     (SELECT string_agg(s.TemplateID::text, ',' ORDER BY s.DisplayOrder) FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
-    d.Vendor, d.PrimaryStatus, d.CreatedByType, d.ClientID, d.GroupID, d.UnitID, d.UnitAccountID, d.TAcctID, d.Status, d.VendorID
+    d.Vendor, d.PrimaryStatus, d.CreatedByType, d.ClientID, d.GroupID, d.UnitID, d.UnitAccountID, d.TAcctID, d.Status, d.VendorID,
+    lpad(coalesce(d.LotNumber::text, ''), 10, '0'), lpad(coalesce(d.UnitNumber, ''), 10, '0')
   FROM ArchitecturalItemDetail d
   WHERE NOT d.IsDeleted
     AND (coalesce($1, 0) = 0 OR d.UnitID = $1) AND (coalesce($2, 0) = 0 OR d.UnitAccountID = $2)
