@@ -138,7 +138,6 @@ Partial Public Class frmChartofAccounts
                 Using fs As New IO.FileStream(Globals.gUserSettingsPath & "coatoolbox.ini", IO.FileMode.Create)
                     Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                     bf.Serialize(fs, mSettings)
-                    fs.Close()
                 End Using
             Catch ex As Exception
 

@@ -128,9 +128,10 @@ Partial Public Class frmChartofAccounts
                     ' and every listed account flagged as ACH has its flag cleared and is saved.
                     If .ACHAccount Then
                         For i As Integer = 0 To gvCOA.RowCount - 1
-                            If CType(gvCOA.GetDataRow(i).Item("TAG"), Common_Objects.Account).ACHAccount = True AndAlso gvCOA.GetDataRow(i).Item("TAG") IsNot a Then
-                                CType(gvCOA.GetDataRow(i).Item("TAG"), Common_Objects.Account).ACHAccount = False
-                                CType(gvCOA.GetDataRow(i).Item("TAG"), Common_Objects.Account).Save("")
+                            Dim other As Common_Objects.Account = CType(gvCOA.GetDataRow(i).Item("TAG"), Common_Objects.Account)
+                            If other.ACHAccount AndAlso other IsNot a Then
+                                other.ACHAccount = False
+                                other.Save("")
                             End If
                         Next
                     End If

@@ -178,12 +178,9 @@ Public Class frmClientClosing
                 ' and the grid is left empty.
                 If Not Globals.DT.SelectFill("EXEC [LoadClientClosingSettings] " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True), "ClientClosings", mDS, errorMessage) Then
                     MsgBox(errorMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    ' The empty grid then ends its load as a filled one does.
                     dgCC.ResumeLayout()
-                    bLoading = False
-                    dgCC_ColumnWidthChanged(Me, New DataGridViewColumnEventArgs(dgCC.Columns(0)))
-                    Me.Invalidate(Me.ClientRectangle)
-                    Me.Cursor = Cursors.Default
-                    Exit Sub
+                    Exit Try
                 End If
 
                 For Each row As DataRow In mDS.Tables("ClientClosings").Rows
