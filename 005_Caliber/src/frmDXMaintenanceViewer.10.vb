@@ -176,16 +176,19 @@ Partial Public Class frmDXMaintenanceViewer
                             End If
 
                             Dim bmpCopy As New Bitmap(drawImage)
-                            ' The file is named by PicRecID, so a later call overwrites the
-                            ' earlier copy. The img src below builds the same path, and the two
-                            ' must stay in step. The image is saved at full size; the height and
-                            ' width attributes do the scaling.
-                            bmpCopy.Save(gUserSettingsPath & "PicRecs\" & iNull(dr("PicRecID"), 0) & ".jpg", Imaging.ImageFormat.Jpeg)
-                            'Release Resources for bitmap and temporary pictures
-                            drawImage.Dispose()
-                            drawImage = Nothing
-                            bmpCopy.Dispose()
-                            bmpCopy = Nothing
+                            Try
+                                ' The file is named by PicRecID, so a later call overwrites the
+                                ' earlier copy. The img src below builds the same path, and the two
+                                ' must stay in step. The image is saved at full size; the height and
+                                ' width attributes do the scaling.
+                                bmpCopy.Save(gUserSettingsPath & "PicRecs\" & iNull(dr("PicRecID"), 0) & ".jpg", Imaging.ImageFormat.Jpeg)
+                            Finally
+                                'Release Resources for bitmap and temporary pictures
+                                drawImage.Dispose()
+                                drawImage = Nothing
+                                bmpCopy.Dispose()
+                                bmpCopy = Nothing
+                            End Try
                             'Collect Garbage
                             GCwrap.Collect()
 
