@@ -63,7 +63,7 @@ Partial Public Class frmDXMaintenanceViewer
 
       'Did they click in the column header?
       If e.Button = Windows.Forms.MouseButtons.Left AndAlso gi.InColumnPanel Then
-        Select Case gi.Column.FieldName
+        Select Case gi.Column?.FieldName
           Case "colPrint"
             ' Do the check all code here
             Me.Cursor = Cursors.WaitCursor
