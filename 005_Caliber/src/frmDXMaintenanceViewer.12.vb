@@ -276,6 +276,10 @@ Partial Public Class frmDXMaintenanceViewer
             ' The status window is closed however the load ended, whether it finished, failed or
             ' was cancelled.
             fStatus.Close()
+
+            If e.Error IsNot Nothing Then
+                DevExpress.XtraEditors.XtraMessageBox.Show("The maintenance data could not be loaded." & vbCrLf & vbCrLf & e.Error.Message, "Maintenance Viewer", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
             Throw
