@@ -96,10 +96,10 @@ Partial Public Class frmDXMaintenanceViewer
         Try
 
             ' In Visual Basic, / on two Integers yields a Double, which is converted to the
-            ' Integer percent. For 3 of 10 that is 0.3, which becomes 0. Total must be nonzero: 1
+            ' Integer percent. For 3 of 10 that is 30. Total must be nonzero: 100
             ' / 0 gives Infinity, and its conversion throws OverflowException. ReportProgress also
             ' throws unless the worker reports progress.
-            bwMerge.ReportProgress(index / total, "Merging Documents (" & index & " of " & total & ")" & vbNewLine & vbNewLine & "Please wait...")
+            bwMerge.ReportProgress(CInt(index * 100 / total), "Merging Documents (" & index & " of " & total & ")" & vbNewLine & vbNewLine & "Please wait...")
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
