@@ -183,7 +183,7 @@ Partial Public Class frmDXMaintenanceViewer
                 ' ShowDialog is modal and blocks this method until the status form closes.
                 fStatus.ShowDialog()
 
-                If Not bLoadCancelled Then
+                If Not bLoadCancelled AndAlso dsP.Tables("P") IsNot Nothing Then
                     dTable = dsP.Tables("P")
                     If Not dTable Is Nothing Then
 
@@ -349,6 +349,8 @@ Partial Public Class frmDXMaintenanceViewer
                 ' One row reads "1 record"; any other count, zero included, gets "records".
                 sbMain2.Caption = gvMain.RowCount & " record" & IIf(gvMain.RowCount = 1, "", "s")
             Catch ex As Exception
+                bIsLoading = False
+                Throw
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmDXMaintenanceViewer).GetMethod("LoadProblems", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(Boolean)}, Nothing), ex)
@@ -415,7 +417,8 @@ Partial Public Class frmDXMaintenanceViewer
                     MsgBox("An error occurred while loading maintenance problems.  The error message was:  " & ProcName, MsgBoxStyle.Exclamation, "Error Loading Maintenance Problems")
                 End If
             Catch ex As Exception
-
+                LoggingService.MethodTimeLogger.Fault(GetType(frmDXMaintenanceViewer).GetMethod("LoadData", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {}, Nothing), ex)
+                MsgBox("An error occurred while loading maintenance problems.  The error message was:  " & ex.Message, MsgBoxStyle.Exclamation, "Error Loading Maintenance Problems")
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmDXMaintenanceViewer).GetMethod("LoadData", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {}, Nothing), ex)
