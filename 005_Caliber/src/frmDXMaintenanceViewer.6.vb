@@ -17,7 +17,7 @@ Partial Public Class frmDXMaintenanceViewer
         Try
             ' Open bar menus are closed before a modal dialog appears.
             BarManager1.CloseMenus()
-            Dim f As New frmStatusFilter(vs)
+            Using f As New frmStatusFilter(vs)
             ' The reload hint appears only when a change will not trigger an automatic reload.
             f.lblReload.Visible = Not tsbAutoLoad.Down
 
@@ -38,6 +38,7 @@ Partial Public Class frmDXMaintenanceViewer
                 ' reload manually.
                 If tsbAutoLoad.Down Then tsbReload.PerformClick()
             End If
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmDXMaintenanceViewer).GetMethod("StatusToolStripMenuItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), ex)
             ' The fault is logged first, then the exception is rethrown with its original stack
@@ -165,7 +166,7 @@ Partial Public Class frmDXMaintenanceViewer
                 Exit Sub
             End If
 
-            Dim f As New frmReportFilter(vs)
+            Using f As New frmReportFilter(vs)
 
             If f.ShowDialog() = DialogResult.OK Then
 
@@ -183,6 +184,7 @@ Partial Public Class frmDXMaintenanceViewer
                 ' Assigning a new worker to this WithEvents field moves its Handles-bound event
                 ' handlers onto the new instance, so each export gets a fresh worker that is still
                 ' wired up.
+                If bwReport IsNot Nothing Then bwReport.Dispose()
                 bwReport = New BackgroundWorker
                 ' CancelAsync throws InvalidOperationException unless cancellation is enabled, and
                 ' ReportProgress throws unless progress reporting is enabled.
@@ -193,12 +195,14 @@ Partial Public Class frmDXMaintenanceViewer
                 ' blocks this handler until that dialog closes.
                 bwReport.RunWorkerAsync()
 
+                If fStatus IsNot Nothing Then fStatus.Dispose()
                 fStatus = New frmStatus("Generating Excel report.", True, True, False)
                 ' This call blocks until the status dialog closes, so the elapsed time logged in
                 ' Finally covers the whole report run.
                 fStatus.ShowDialog()
 
             End If
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmDXMaintenanceViewer).GetMethod("ExportToExcelToolStripMenuItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), ex)
             Throw
