@@ -275,7 +275,11 @@ Partial Public Class frmDXMaintenanceViewer
             For i = 0 To gvMain.RowCount - 1
                 Dim dr As DataRow = CType(gvMain.GetRow(i), DataRowView).Row
 
-                If bLoadCancelled Then GoTo LoopDone
+                If bLoadCancelled Then
+                    wb.Close(False)
+                    ExcelApp.Quit()
+                    GoTo LoopDone
+                End If
                 intPrintRecordCount += 1
                 ' Percentage of rows written, e.g. row 3 of 12 reports 25.
                 bwReport.ReportProgress(CInt((intPrintRecordCount * 100) / gvMain.RowCount), "Generating Excel Report (row " & intPrintRecordCount & " of " & gvMain.RowCount & ")")
@@ -310,7 +314,7 @@ Partial Public Class frmDXMaintenanceViewer
             End If
 
             'resize columns
-            For column = 2 To gvMain.Columns.Count - 1
+            For column = firstColumn To totalColumns
                 ws.Columns(column).EntireColumn.AutoFit()
             Next
 
