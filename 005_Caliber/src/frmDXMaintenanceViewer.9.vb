@@ -200,7 +200,7 @@ Partial Public Class frmDXMaintenanceViewer
                 mh += "      <td align=""right"" valign=""top"" style=""font-size:9pt;"">" + vbCrLf
                 mh += "         Pictures:&nbsp;&nbsp;" + vbCrLf
                 mh += "      </td>" + vbCrLf
-                mh &= "      <td valign=""top"" colspan=""" & IIf(ActionCount >= 2, 6, 9) & """>" & vbCrLf
+                mh &= "      <td valign=""top"" colspan=""" & IIf(ActionCount >= 2, 6, 6) & """>" & vbCrLf
                 mh += "         " & p & vbCrLf
                 mh += "      </td>" + vbCrLf
                 mh += "   </tr>" + vbCrLf
