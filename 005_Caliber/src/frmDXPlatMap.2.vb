@@ -82,6 +82,13 @@ Partial Public Class frmDXPlatMap
         End Try
     End Function
 
+    Private Sub ShowPlatBMP(bmp As Bitmap)
+        Dim oldBMP As Image = Me.platBMP
+        Me.platBMP = bmp
+        Me.pbPlat.Image = Me.platBMP
+        If oldBMP IsNot Nothing AndAlso oldBMP IsNot bmp Then oldBMP.Dispose()
+    End Sub
+
     Private Sub pbPlat_MouseDown(sender As Object, e As MouseEventArgs) Handles pbPlat.MouseDown
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Dashboard Toolboxes.Plat Map", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
@@ -127,8 +134,7 @@ Partial Public Class frmDXPlatMap
                         Dim CheckUnit As Unit = DirectCast(gCore.CurrentGroup.Units(i), Unit)
                         If Not CheckUnit.MappedArea Is Nothing AndAlso Not CheckUnit.MappedArea.Region Is Nothing Then
                             If CheckUnit.MappedArea.Region.IsVisible(ClickX, ClickY) Then
-                                Me.platBMP = DrawRegion(CheckUnit.MappedArea)
-                                Me.pbPlat.Image = Me.platBMP
+                                ShowPlatBMP(DrawRegion(CheckUnit.MappedArea))
                                 gCore.CurrentUnit = CType(gCore.CurrentGroup.Units(i), Unit)
                                 gCore.CurrentCommonArea = Nothing
                                 ' Listeners are told the common area is cleared before they get
@@ -150,8 +156,7 @@ Partial Public Class frmDXPlatMap
                         Dim CheckCA As CommonArea = DirectCast(gCore.CurrentGroup.CommonAreas(i), CommonArea)
                         If Not CheckCA.MappedArea Is Nothing AndAlso Not CheckCA.MappedArea.Region Is Nothing Then
                             If CheckCA.MappedArea.Region.IsVisible(ClickX, ClickY) Then
-                                Me.platBMP = DrawRegion(CheckCA.MappedArea)
-                                Me.pbPlat.Image = Me.platBMP
+                                ShowPlatBMP(DrawRegion(CheckCA.MappedArea))
                                 gCore.CurrentUnit = Nothing
                                 ' The unit is cleared and the sub-group is raised as Nothing
                                 ' before CommonAreaSelected, so the new area is the last event
@@ -175,8 +180,7 @@ Partial Public Class frmDXPlatMap
                         Dim CheckSG As Group = DirectCast(gCore.CurrentGroup.Groups(i), Group)
                         If Not CheckSG.MappedArea Is Nothing AndAlso Not CheckSG.MappedArea.Region Is Nothing Then
                             If CheckSG.MappedArea.Region.IsVisible(ClickX, ClickY) Then
-                                Me.platBMP = DrawRegion(CheckSG.MappedArea)
-                                Me.pbPlat.Image = Me.platBMP
+                                ShowPlatBMP(DrawRegion(CheckSG.MappedArea))
                                 gCore.CurrentUnit = Nothing
                                 RaiseEvent UnitSelected(Nothing)
                                 gCore.CurrentCommonArea = Nothing
@@ -197,8 +201,7 @@ Partial Public Class frmDXPlatMap
                 If bFound = False Then
                     'User has clicked on empty space.  Clear the selection.
                     If TypeOf gCore.CurrentDashboard Is ucAcct Then Return
-                    Me.platBMP = DrawRegion(Nothing)
-                    Me.pbPlat.Image = Me.platBMP
+                    ShowPlatBMP(DrawRegion(Nothing))
                     gCore.CurrentCommonArea = Nothing
                     gCore.CurrentUnit = Nothing
                     Me.mSelectedSubGroup = Nothing
@@ -222,8 +225,7 @@ Partial Public Class frmDXPlatMap
                     End If
                     ' The highlight is always redrawn, but events are raised only when the
                     ' selection actually changes.
-                    Me.platBMP = DrawRegion(PrevMOU.MappedArea)
-                    Me.pbPlat.Image = Me.platBMP
+                    ShowPlatBMP(DrawRegion(PrevMOU.MappedArea))
                     If Not isTheCurrentUnit Then
                         ' A failure in a listener is dropped here, so the highlight already drawn
                         ' stays.
@@ -244,8 +246,7 @@ Partial Public Class frmDXPlatMap
                     If Not isTheCurrentCommonArea Then
                         gCore.CurrentCommonArea = CType(gCore.CurrentGroup.CommonAreas(PrevIndex), CommonArea)
                     End If
-                    Me.platBMP = DrawRegion(PrevMOCA.MappedArea)
-                    Me.pbPlat.Image = Me.platBMP
+                    ShowPlatBMP(DrawRegion(PrevMOCA.MappedArea))
                     If Not isTheCurrentCommonArea Then
                         Try
                             If PrevIndex >= 0 Then
@@ -259,11 +260,10 @@ Partial Public Class frmDXPlatMap
                     End If
                 ElseIf Not PrevMOSG Is Nothing Then
                     ' Sub-groups react to a hovered click in every mode.
-                    Me.platBMP = DrawRegion(PrevMOSG.MappedArea)
-                    Me.pbPlat.Image = Me.platBMP
+                    ShowPlatBMP(DrawRegion(PrevMOSG.MappedArea))
                     gCore.CurrentUnit = Nothing
                     gCore.CurrentCommonArea = Nothing
-                    If gCore.CurrentGroup.Groups(PrevIndex) IsNot gCore.CurrentCommonArea Then
+                    If gCore.CurrentGroup.Groups(PrevIndex) IsNot Me.mSelectedSubGroup Then
                         Try
                             If PrevIndex >= 0 Then
                                 Me.mSelectedSubGroup = CType(gCore.CurrentGroup.Groups(PrevIndex), Group)
@@ -303,7 +303,11 @@ Partial Public Class frmDXPlatMap
             If gCore.CurrentGroup.PlatImage Is Nothing Then Return Nothing
             Try
                 ' Drawing goes onto a copy so the group's PlatImage itself is never marked.
-                RetVal = New Bitmap(New Bitmap(DirectCast(gCore.CurrentGroup.PlatImage.Clone, Image), gCore.CurrentGroup.PlatImage.Size))
+                Using srcImage As Image = DirectCast(gCore.CurrentGroup.PlatImage.Clone, Image)
+                    Using midBMP As New Bitmap(srcImage, gCore.CurrentGroup.PlatImage.Size)
+                        RetVal = New Bitmap(midBMP)
+                    End Using
+                End Using
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -328,21 +332,22 @@ Partial Public Class frmDXPlatMap
                     ' The alpha from TransVal is written back into the custom field's own color,
                     ' so it carries over to later draws.
                     Me.mCurCF.DisplayColor = Color.FromArgb(Me.TransVal, Me.mCurCF.DisplayColor.R, Me.mCurCF.DisplayColor.G, Me.mCurCF.DisplayColor.B)
-                    Dim bsh As New SolidBrush(Me.mCurCF.DisplayColor)
-                    For i As Integer = 0 To gCore.CurrentGroup.Units.Count - 1
-                        If TypeOf gCore.CurrentGroup.Units(i) Is Unit Then
-                            Dim CheckUnit As Unit
-                            CheckUnit = DirectCast(gCore.CurrentGroup.Units(i), Unit)
-                            ' Only units listed for the current custom field are shaded, each
-                            ' outlined in 2 px black.
-                            If Me.mCurCF.DisplayedUnitIDs.Contains(CheckUnit.UnitID) Then
-                                If CheckUnit.MappedArea.Poly IsNot Nothing Then
-                                    g.FillPolygon(bsh, CheckUnit.MappedArea.Poly)
-                                    g.DrawPolygon(New Pen(Color.Black, 2), CheckUnit.MappedArea.Poly)
+                    Using bsh As New SolidBrush(Me.mCurCF.DisplayColor), outlinePen As New Pen(Color.Black, 2)
+                        For i As Integer = 0 To gCore.CurrentGroup.Units.Count - 1
+                            If TypeOf gCore.CurrentGroup.Units(i) Is Unit Then
+                                Dim CheckUnit As Unit
+                                CheckUnit = DirectCast(gCore.CurrentGroup.Units(i), Unit)
+                                ' Only units listed for the current custom field are shaded, each
+                                ' outlined in 2 px black.
+                                If Me.mCurCF.DisplayedUnitIDs.Contains(CheckUnit.UnitID) Then
+                                    If CheckUnit.MappedArea IsNot Nothing AndAlso CheckUnit.MappedArea.Poly IsNot Nothing Then
+                                        g.FillPolygon(bsh, CheckUnit.MappedArea.Poly)
+                                        g.DrawPolygon(outlinePen, CheckUnit.MappedArea.Poly)
+                                    End If
                                 End If
                             End If
-                        End If
-                    Next
+                        Next
+                    End Using
                     ' In this view the passed shape is highlighted whether or not it is the
                     ' current selection.
                     If ma IsNot Nothing AndAlso ma.Poly IsNot Nothing AndAlso ma.Poly.Length > 1 Then
@@ -350,15 +355,19 @@ Partial Public Class frmDXPlatMap
 
                             ' The selection fill is 50-alpha blue so the shading underneath stays
                             ' visible.
-                            g.FillPolygon(New SolidBrush(Color.FromArgb(50, 0, 0, 255)), ma.Poly)
-                            g.DrawPolygon(New Pen(Color.Black, 4), ma.Poly)
+                            Using selBrush As New SolidBrush(Color.FromArgb(50, 0, 0, 255)), selPen As New Pen(Color.Black, 4)
+                                g.FillPolygon(selBrush, ma.Poly)
+                                g.DrawPolygon(selPen, ma.Poly)
+                            End Using
                         Else
 
                             ' Ellipse shapes keep the corners of their bounding box in Poly(0) and
                             ' Poly(2). Corners (10,20) and (110,70) give a 100 x 50 box at
                             ' (10,20).
                             Dim rectangl As New Rectangle(ma.Poly(0).X, ma.Poly(0).Y, ma.Poly(2).X - ma.Poly(0).X, ma.Poly(2).Y - ma.Poly(0).Y)
-                            g.FillEllipse(New SolidBrush(Color.FromArgb(50, 0, 0, 255)), rectangl)
+                            Using selBrush As New SolidBrush(Color.FromArgb(50, 0, 0, 255))
+                                g.FillEllipse(selBrush, rectangl)
+                            End Using
                             g.DrawEllipse(Pens.Black, rectangl)
                         End If
 
@@ -376,6 +385,7 @@ Partial Public Class frmDXPlatMap
                     PaintSelectedPoly(ma, g)
                 End If
             End If
+            g.Dispose()
             Return RetVal
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
