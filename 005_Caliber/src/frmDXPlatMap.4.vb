@@ -27,8 +27,10 @@ Partial Public Class frmDXPlatMap
                                 ' An alpha of 100 out of 255 keeps the fill translucent so the
                                 ' plat stays readable underneath; units and sub-groups use the
                                 ' same blue.
-                                g.FillPolygon(New SolidBrush(Color.FromArgb(100, 0, 0, 255)), u.MappedArea.Poly)
-                                g.DrawPolygon(New Pen(Color.Black, 2), u.MappedArea.Poly)
+                                Using br As New SolidBrush(Color.FromArgb(100, 0, 0, 255)), pn As New Pen(Color.Black, 2)
+                                    g.FillPolygon(br, u.MappedArea.Poly)
+                                    g.DrawPolygon(pn, u.MappedArea.Poly)
+                                End Using
                             End If
                         End If
                     Next
@@ -37,8 +39,10 @@ Partial Public Class frmDXPlatMap
                     For Each ca As Common_Objects.CommonArea In gCore.CurrentGroup.CommonAreas
                         If ca.MappedArea IsNot Nothing Then
                             If ca.MappedArea.Poly IsNot Nothing Then
-                                g.FillPolygon(New SolidBrush(Color.FromArgb(100, 0, 255, 0)), ca.MappedArea.Poly)
-                                g.DrawPolygon(New Pen(Color.Black, 2), ca.MappedArea.Poly)
+                                Using br As New SolidBrush(Color.FromArgb(100, 0, 255, 0)), pn As New Pen(Color.Black, 2)
+                                    g.FillPolygon(br, ca.MappedArea.Poly)
+                                    g.DrawPolygon(pn, ca.MappedArea.Poly)
+                                End Using
                             End If
                         End If
                     Next
@@ -51,8 +55,10 @@ Partial Public Class frmDXPlatMap
                     For Each sg As COMMON_OBJECTS.Group In gCore.CurrentGroup.Groups
                         If sg.MappedArea IsNot Nothing Then
                             If sg.MappedArea.Poly IsNot Nothing Then
-                                g.FillPolygon(New SolidBrush(Color.FromArgb(100, 0, 0, 255)), sg.MappedArea.Poly)
-                                g.DrawPolygon(New Pen(Color.Black, 2), sg.MappedArea.Poly)
+                                Using br As New SolidBrush(Color.FromArgb(100, 0, 0, 255)), pn As New Pen(Color.Black, 2)
+                                    g.FillPolygon(br, sg.MappedArea.Poly)
+                                    g.DrawPolygon(pn, sg.MappedArea.Poly)
+                                End Using
                             End If
                         End If
                     Next
@@ -81,7 +87,7 @@ Partial Public Class frmDXPlatMap
         Try
             For i As Integer = 0 To ply.Length - 1
                 'get the low width
-                If lw = 0 Then
+                If lw = 0 AndAlso hw = 0 AndAlso i = 0 Then
                     lw = ply(i).X
                 Else
                     lw = System.Math.Min(lw, ply(i).X)
@@ -89,7 +95,7 @@ Partial Public Class frmDXPlatMap
                 'get the high width
                 hw = System.Math.Max(hw, ply(i).X)
                 'get the low height
-                If lh = 0 Then
+                If lh = 0 AndAlso hh = 0 AndAlso i = 0 Then
                     lh = ply(i).Y
                 Else
                     lh = System.Math.Min(lh, ply(i).Y)
@@ -158,7 +164,7 @@ Partial Public Class frmDXPlatMap
                 ' the check below decides whether to continue.
                 tempImageWidth = gCore.CurrentGroup.PlatImage.Width
             Catch ex As Exception
-                gCore.CurrentGroup.LoadPlatImage(False)
+                If gCore.CurrentGroup IsNot Nothing Then gCore.CurrentGroup.LoadPlatImage(False)
             End Try
             If gCore.CurrentGroup Is Nothing OrElse
                     gCore.CurrentGroup.PlatImage Is Nothing _
@@ -330,6 +336,7 @@ Partial Public Class frmDXPlatMap
                 pbPlat.Image = platBMP
             Else
                 ' With no qualifying unit, the plat is redrawn with no highlighted region.
+                KillBMP(platBMP)
                 platBMP = DrawRegion(Nothing)
                 pbPlat.Image = platBMP
             End If
@@ -378,23 +385,24 @@ Partial Public Class frmDXPlatMap
             If gCore IsNot Nothing AndAlso
                     gCore.CurrentGroup IsNot Nothing AndAlso
                     Not pbPlat.Visible Then
+                Using fntMsg As New Font("Microsoft Sans Serif", 10, FontStyle.Bold), fntHint As New Font("Microsoft Sans Serif", 7, FontStyle.Regular)
                 If gCore.CurrentGroup.PlatImage IsNot Nothing Then
                     msg = "Loading Plat Image. Please wait..."
                     ' The text is centred horizontally: x = (panel width - text width) / 2.
                     ' Example: a 400 px panel and 180 px text give x = 110.
                     e.Graphics.DrawString(msg,
-                                          New Font("Microsoft Sans Serif", 10, FontStyle.Bold),
+                                          fntMsg,
                                           Brushes.DarkBlue,
                                           (pnlPlat.Width - e.Graphics.MeasureString(
-                                              msg, New Font("Microsoft Sans Serif", 10, FontStyle.Bold)).Width) / 2,
+                                              msg, fntMsg).Width) / 2,
                                           pnlPlat.Height / 2)
                 Else
                     msg = "No Plat Image Loaded"
                     e.Graphics.DrawString(msg,
-                                          New Font("Microsoft Sans Serif", 10, FontStyle.Bold),
+                                          fntMsg,
                                           Brushes.DarkBlue,
                                           (pnlPlat.Width - e.Graphics.MeasureString(
-                                              msg, New Font("Microsoft Sans Serif", 10, FontStyle.Bold)).Width) / 2,
+                                              msg, fntMsg).Width) / 2,
                                           pnlPlat.Height / 2)
 
                     ' The hint is shown only when the Plat Mapper button is set to always visible.
@@ -402,14 +410,15 @@ Partial Public Class frmDXPlatMap
                     If tsbPlatMapper.Visibility = DevExpress.XtraBars.BarItemVisibility.Always Then
                         msg = "(click the Plat Mapper toolbar button to begin)"
                         e.Graphics.DrawString(msg,
-                                          New Font("Microsoft Sans Serif", 7, FontStyle.Regular),
+                                          fntHint,
                                           Brushes.DarkBlue,
                                           (pnlPlat.Width - e.Graphics.MeasureString(
-                                              msg, New Font("Microsoft Sans Serif", 7, FontStyle.Regular)).Width) / 2 + 6,
+                                              msg, fntHint).Width) / 2 + 6,
                                           pnlPlat.Height / 2 + 20)
 
                     End If
                 End If
+                End Using
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
