@@ -55,7 +55,7 @@ Partial Public Class frmDXPlatMap
                     If ds.Tables("V") IsNot Nothing Then
                         countI = ds.Tables("V").Rows.Count
                         ' One violation opens directly, several open a picker, and none shows a
-                        ' message. A failed fill or a null "V" table ends silently.
+                        ' message. A null "V" table ends silently.
                         If countI = 1 Then  'Open this one.
                             With ds.Tables("V").Rows(0)
                                 Dim vId As Integer = xNullFunctions.iNull(.Item("ViolationID"), 0, True)
@@ -65,13 +65,18 @@ Partial Public Class frmDXPlatMap
                                 Dim v As Common_Objects.Violation = Nothing
 
                                 sql = "EXEC LoadUnitAccount " & xNullFunctions.iNull(uaID, 1, True)
-                                DT.SelectFill(sql, "UA", ds, errStr)
-                                ' Only the first row returned is used.
-                                For Each r As DataRow In ds.Tables("UA").Rows
-                                    u = New Common_Objects.UnitAccount(r, False)
-                                    u.LoadPrimaryContact(errStr)
-                                    Exit For
-                                Next
+                                If DT.SelectFill(sql, "UA", ds, errStr) AndAlso ds.Tables("UA") IsNot Nothing Then
+                                    ' Only the first row returned is used.
+                                    For Each r As DataRow In ds.Tables("UA").Rows
+                                        u = New Common_Objects.UnitAccount(r, False)
+                                        u.LoadPrimaryContact(errStr)
+                                        Exit For
+                                    Next
+                                End If
+                                If u Is Nothing Then
+                                    MsgBox("The unit account for this violation could not be loaded. " & errStr, MsgBoxStyle.Exclamation, gBrandName)
+                                    Exit Sub
+                                End If
 
                                 sql = "EXEC LoadViolation " & xNullFunctions.iNull(vId, 1, True)
                                 If DT.SelectFill(sql, "Vio", ds, errStr) Then
@@ -115,12 +120,17 @@ Partial Public Class frmDXPlatMap
                                         Dim v As Common_Objects.Violation = Nothing
 
                                         sql = "EXEC LoadUnitAccount " & xNullFunctions.iNull(uaID, 1, True)
-                                        DT.SelectFill(sql, "UA", ds, errStr)
-                                        For Each r As DataRow In ds.Tables("UA").Rows
-                                            u = New Common_Objects.UnitAccount(r, False)
-                                            u.LoadPrimaryContact(errStr)
-                                            Exit For
-                                        Next
+                                        If DT.SelectFill(sql, "UA", ds, errStr) AndAlso ds.Tables("UA") IsNot Nothing Then
+                                            For Each r As DataRow In ds.Tables("UA").Rows
+                                                u = New Common_Objects.UnitAccount(r, False)
+                                                u.LoadPrimaryContact(errStr)
+                                                Exit For
+                                            Next
+                                        End If
+                                        If u Is Nothing Then
+                                            MsgBox("The unit account for this violation could not be loaded. " & errStr, MsgBoxStyle.Exclamation, gBrandName)
+                                            Exit Sub
+                                        End If
 
                                         sql = "EXEC LoadViolation " & xNullFunctions.iNull(vId, 1, True)
                                         If DT.SelectFill(sql, "Vio", ds, errStr) Then
@@ -148,6 +158,8 @@ Partial Public Class frmDXPlatMap
                             Exit Sub
                         End If
                     End If
+                Else
+                    MsgBox(errStr, MsgBoxStyle.Exclamation, gBrandName)
                 End If
             End If
             Exit Sub
@@ -217,8 +229,8 @@ Partial Public Class frmDXPlatMap
                         mState = gCore.CurrentClient.OfficialState
                         mZip = gCore.CurrentClient.OfficialZip
                     End If
-                    ' The address parts are appended as typed, with no escaping.
-                    url = url & .Address1 & ", " & mCity & ", " & mState & "  " & mZip
+                    ' The address parts are escaped before they are appended.
+                    url = url & System.Net.WebUtility.UrlEncode(.Address1 & ", " & mCity & ", " & mState & "  " & mZip)
                     Process.Start(url)
                 End With
             End If
@@ -251,7 +263,7 @@ Partial Public Class frmDXPlatMap
                         mZip = gCore.CurrentClient.OfficialZip
                     End If
                     ' The street, city, state and zip go in separate query parameters.
-                    url = url & .Address1 & "&city=" & mCity & "&state=" & mState & "&zipcode=" & mZip
+                    url = url & System.Net.WebUtility.UrlEncode(.Address1) & "&city=" & System.Net.WebUtility.UrlEncode(mCity) & "&state=" & System.Net.WebUtility.UrlEncode(mState) & "&zipcode=" & System.Net.WebUtility.UrlEncode(mZip)
                     Process.Start(url)
                 End With
             End If
@@ -303,6 +315,7 @@ Partial Public Class frmDXPlatMap
                 ' as well as the image.
                 tsbRefresh.PerformClick()
             End If
+            If f IsNot Nothing Then f.Dispose()
 
             Exit Sub
 
