@@ -114,7 +114,9 @@ Partial Public Class frmDXPlatMap
                     ' Draws on a 32-bit copy, not on the group's image, so overlays never mark the
                     ' source. Graphics.FromImage also fails on indexed-format bitmaps, which this
                     ' copy avoids.
-                    platBMP = New Bitmap(CType(Globals.gCore.CurrentGroup.PlatImage.Clone(), Bitmap))
+                    Using srcClone As Bitmap = CType(Globals.gCore.CurrentGroup.PlatImage.Clone(), Bitmap)
+                        platBMP = New Bitmap(srcClone)
+                    End Using
                     ' The copy takes screen DPI, so the source resolution is set back on it (a source
                     ' saved with none, 0 dpi as Mono writes a JPEG, leaves the copy's own).
                     If Globals.gCore.CurrentGroup.PlatImage.HorizontalResolution > 0 Then platBMP.SetResolution(Globals.gCore.CurrentGroup.PlatImage.HorizontalResolution, Globals.gCore.CurrentGroup.PlatImage.VerticalResolution)
@@ -138,6 +140,7 @@ Partial Public Class frmDXPlatMap
                         End If
                     Catch ex As Exception
                     End Try
+                    g.Dispose()
 
                     pbPlat.Image = platBMP
                     pbPlat.Visible = (True)
