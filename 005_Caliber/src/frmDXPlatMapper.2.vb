@@ -38,7 +38,7 @@ Partial Public Class frmDXPlatMapper
             Me.Text = "Plat Mapper"
         End If
 
-        If gCore.CurrentGroup.PlatImage IsNot Nothing Then
+        If gCore.CurrentGroup IsNot Nothing AndAlso gCore.CurrentGroup.PlatImage IsNot Nothing Then
             Try
                 ' The form draws on its own copy, so the group's plat image is never changed here.
                 ' If cloning throws, the image is reloaded from the group and cloned once more. A
