@@ -148,6 +148,15 @@ Partial Public Class frmDXPlatMapper
 
         Dim bIsClickedEdit As Boolean
 
+        Dim oOldImage As Image = mPlatImage
+        Dim oUnitBrush As New SolidBrush(UnitColor)
+        Dim oCommonAreaBrush As New SolidBrush(CommonAreaColor)
+        Dim oUnboundBrush As New SolidBrush(UnboundColor)
+        Dim oMapBrush As New SolidBrush(Color.FromArgb(100, 255, 255, 0))
+        Dim oCurrentBrush As New SolidBrush(Color.FromArgb(50, 255, 255, 0))
+        Dim oMapPen As New Pen(Color.Blue, 2)
+        Dim oCurrentPen As New Pen(Color.DarkRed, 2)
+
         Dim oHitThing As Object = Nothing
         If gvMain.FocusedRowHandle >= 0 Then oHitThing = gvMain.GetRow(gvMain.FocusedRowHandle)
 
@@ -158,7 +167,7 @@ Partial Public Class frmDXPlatMapper
             Catch ex As Exception
                 gCore.CurrentGroup.LoadPlatImage(False)
                 mBaseImage = gCore.CurrentGroup.PlatImage
-                mPlatImage = New Bitmap(DirectCast(mBaseImage.Clone, Bitmap))
+                mPlatImage = New Bitmap(mBaseImage)
                 oGraph = Graphics.FromImage(mPlatImage)
             End Try
         Else
@@ -195,11 +204,11 @@ Partial Public Class frmDXPlatMapper
                     ' While not mapping, the focused item is skipped here. It is drawn later as
                     ' the highlighted current area, so it does not show twice. And does not
                     ' short-circuit, so every operand is evaluated.
-                    If oThisUnit.MappedArea.Poly IsNot Nothing And (Not bIsClickedEdit Or bIsMapping) _
-                            And (oThisUnit.MappedArea.State <> ObjectStates.Deleted) And (bShowPolys Or bShowOutlines) Then
+                    If oThisUnit.MappedArea IsNot Nothing AndAlso (oThisUnit.MappedArea.Poly IsNot Nothing And (Not bIsClickedEdit Or bIsMapping) _
+                            And (oThisUnit.MappedArea.State <> ObjectStates.Deleted) And (bShowPolys Or bShowOutlines)) Then
 
                         If oThisUnit.MappedArea.ShapeType <> ShapeStyles.Circle Then
-                            If bShowPolys Then oGraph.FillPolygon(New SolidBrush(UnitColor), oThisUnit.MappedArea.Poly)
+                            If bShowPolys Then oGraph.FillPolygon(oUnitBrush, oThisUnit.MappedArea.Poly)
                             oGraph.DrawPolygon(Pens.Black, oThisUnit.MappedArea.Poly)
                         Else
                             ' A circle is stored as a polygon whose point 0 and point 2 are
@@ -207,13 +216,13 @@ Partial Public Class frmDXPlatMapper
                             ' (50,60) give a 40 by 40 ellipse at (10,20). Every circle branch
                             ' below relies on this layout.
                             Dim oRect As New Rectangle(oThisUnit.MappedArea.Poly(0).X, oThisUnit.MappedArea.Poly(0).Y, oThisUnit.MappedArea.Poly(2).X - oThisUnit.MappedArea.Poly(0).X, oThisUnit.MappedArea.Poly(2).Y - oThisUnit.MappedArea.Poly(0).Y)
-                            If bShowPolys Then oGraph.FillEllipse(New SolidBrush(UnitColor), oRect)
+                            If bShowPolys Then oGraph.FillEllipse(oUnitBrush, oRect)
                             oGraph.DrawEllipse(Pens.Black, oRect)
                         End If
                     End If
 
                     sText = oThisUnit.LotNumber
-                    pPoly = oThisUnit.MappedArea.Poly
+                    If oThisUnit.MappedArea IsNot Nothing Then pPoly = oThisUnit.MappedArea.Poly
                 Case MappingTypes.CommonAreas
                     Dim oThisCA As CommonArea = DirectCast(curAR(iIndex), CommonArea)
 
@@ -227,11 +236,11 @@ Partial Public Class frmDXPlatMapper
                         If oThisCA.MappedArea.Poly IsNot Nothing And (Not bIsClickedEdit Or bIsMapping) _
                                 And (oThisCA.MappedArea.State <> ObjectStates.Deleted) And (bShowPolys Or bShowOutlines) Then
                             If oThisCA.MappedArea.ShapeType <> ShapeStyles.Circle Then
-                                If bShowPolys Then oGraph.FillPolygon(New SolidBrush(CommonAreaColor), oThisCA.MappedArea.Poly)
+                                If bShowPolys Then oGraph.FillPolygon(oCommonAreaBrush, oThisCA.MappedArea.Poly)
                                 oGraph.DrawPolygon(Pens.Black, oThisCA.MappedArea.Poly)
                             Else
                                 Dim oRect As New Rectangle(oThisCA.MappedArea.Poly(0).X, oThisCA.MappedArea.Poly(0).Y, oThisCA.MappedArea.Poly(2).X - oThisCA.MappedArea.Poly(0).X, oThisCA.MappedArea.Poly(2).Y - oThisCA.MappedArea.Poly(0).Y)
-                                If bShowPolys Then oGraph.FillEllipse(New SolidBrush(CommonAreaColor), oRect)
+                                If bShowPolys Then oGraph.FillEllipse(oCommonAreaBrush, oRect)
                                 oGraph.DrawEllipse(Pens.Black, oRect)
                             End If
                         End If
@@ -264,11 +273,11 @@ Partial Public Class frmDXPlatMapper
                                 And (oThisGroup.MappedArea.State <> ObjectStates.Deleted) And (bShowPolys Or bShowOutlines) Then
                             If oThisGroup.MappedArea.ShapeType <> ShapeStyles.Circle Then
                                 ' Sub-groups use the unit colour, not a colour of their own.
-                                If bShowPolys Then oGraph.FillPolygon(New SolidBrush(UnitColor), oThisGroup.MappedArea.Poly)
+                                If bShowPolys Then oGraph.FillPolygon(oUnitBrush, oThisGroup.MappedArea.Poly)
                                 oGraph.DrawPolygon(Pens.Black, oThisGroup.MappedArea.Poly)
                             Else
                                 Dim oRect As New Rectangle(oThisGroup.MappedArea.Poly(0).X, oThisGroup.MappedArea.Poly(0).Y, oThisGroup.MappedArea.Poly(2).X - oThisGroup.MappedArea.Poly(0).X, oThisGroup.MappedArea.Poly(2).Y - oThisGroup.MappedArea.Poly(0).Y)
-                                If bShowPolys Then oGraph.FillEllipse(New SolidBrush(UnitColor), oRect)
+                                If bShowPolys Then oGraph.FillEllipse(oUnitBrush, oRect)
                                 oGraph.DrawEllipse(Pens.Black, oRect)
                             End If
                         End If
@@ -303,6 +312,7 @@ Partial Public Class frmDXPlatMapper
                 Dim lX As Integer = CInt((lMinX + lMaxX - oGraph.MeasureString(sText, fText).Width) / 2)
                 Dim lY As Integer = CInt((lMinY + lMaxy - oGraph.MeasureString(sText, fText).Height) / 2)
                 oGraph.DrawString(sText, fText, Brushes.Black, lX, lY)
+                fText.Dispose()
             End If
         Next
         ' Shapes not linked to any item are drawn in UnboundColor, from the list that matches the
@@ -322,11 +332,11 @@ Partial Public Class frmDXPlatMapper
             Dim oThisMA As MappedArea = DirectCast(arSet(iIndex), MappedArea)
             If oThisMA.Poly IsNot Nothing And oThisMA.State <> ObjectStates.Deleted And (bShowPolys Or bShowOutlines) Then
                 If oThisMA.ShapeType <> ShapeStyles.Circle Then
-                    If bShowPolys Then oGraph.FillPolygon(New SolidBrush(UnboundColor), oThisMA.Poly)
+                    If bShowPolys Then oGraph.FillPolygon(oUnboundBrush, oThisMA.Poly)
                     oGraph.DrawPolygon(Pens.Black, oThisMA.Poly)
                 Else
                     Dim oRect As New Rectangle(oThisMA.Poly(0).X, oThisMA.Poly(0).Y, oThisMA.Poly(2).X - oThisMA.Poly(0).X, oThisMA.Poly(2).Y - oThisMA.Poly(0).Y)
-                    If bShowPolys Then oGraph.FillEllipse(New SolidBrush(UnboundColor), oRect)
+                    If bShowPolys Then oGraph.FillEllipse(oUnboundBrush, oRect)
                     oGraph.DrawEllipse(Pens.Black, oRect)
                 End If
             End If
@@ -371,15 +381,15 @@ Partial Public Class frmDXPlatMapper
                     If curMappedArea.Poly.Count > 2 Then
                         'Draw polygon
                         If curMappedArea.ShapeType <> ShapeStyles.Circle Then
-                            oGraph.DrawPolygon(New Pen(Color.Blue, 2), curMappedArea.Poly)
-                            oGraph.FillPolygon(New SolidBrush(Color.FromArgb(100, 255, 255, 0)), curMappedArea.Poly)
+                            oGraph.DrawPolygon(oMapPen, curMappedArea.Poly)
+                            oGraph.FillPolygon(oMapBrush, curMappedArea.Poly)
                         Else
                             Dim oRect As New Rectangle(curMappedArea.Poly(0).X, curMappedArea.Poly(0).Y, curMappedArea.Poly(2).X - curMappedArea.Poly(0).X, curMappedArea.Poly(2).Y - curMappedArea.Poly(0).Y)
-                            oGraph.FillEllipse(New SolidBrush(Color.FromArgb(100, 255, 255, 0)), oRect)
-                            oGraph.DrawEllipse(New Pen(Color.Blue, 2), oRect)
+                            oGraph.FillEllipse(oMapBrush, oRect)
+                            oGraph.DrawEllipse(oMapPen, oRect)
                         End If
                     ElseIf curMappedArea.Poly.Count > 1 Then
-                        oGraph.DrawLine(New Pen(Color.Blue, 2), curMappedArea.Poly(0), curMappedArea.Poly(1))
+                        oGraph.DrawLine(oMapPen, curMappedArea.Poly(0), curMappedArea.Poly(1))
                     ElseIf curMappedArea.Poly.Count = 1 Then
                         oGraph.FillEllipse(Brushes.Red, curMappedArea.Poly(0).X, curMappedArea.Poly(0).Y, 3, 3)
                     End If
@@ -389,12 +399,12 @@ Partial Public Class frmDXPlatMapper
                     ' out.
                     If curMappedArea.State <> ObjectStates.Deleted Then
                         If curMappedArea.ShapeType <> ShapeStyles.Circle Then
-                            oGraph.FillPolygon(New SolidBrush(Color.FromArgb(50, 255, 255, 0)), curMappedArea.Poly)
-                            oGraph.DrawPolygon(New Pen(Color.DarkRed, 2), curMappedArea.Poly)
+                            oGraph.FillPolygon(oCurrentBrush, curMappedArea.Poly)
+                            oGraph.DrawPolygon(oCurrentPen, curMappedArea.Poly)
                         Else
                             Dim oRect As New Rectangle(curMappedArea.Poly(0).X, curMappedArea.Poly(0).Y, curMappedArea.Poly(2).X - curMappedArea.Poly(0).X, curMappedArea.Poly(2).Y - curMappedArea.Poly(0).Y)
-                            oGraph.FillEllipse(New SolidBrush(Color.FromArgb(50, 255, 255, 0)), oRect)
-                            oGraph.DrawEllipse(New Pen(Color.DarkRed, 2), oRect)
+                            oGraph.FillEllipse(oCurrentBrush, oRect)
+                            oGraph.DrawEllipse(oCurrentPen, oRect)
                         End If
                     End If
                 End If
@@ -403,6 +413,15 @@ Partial Public Class frmDXPlatMapper
 
         ' Only this assignment shows the new picture. Drawing alone does not update the control.
         pbMain.Image = Me.mPlatImage
+        oGraph.Dispose()
+        oUnitBrush.Dispose()
+        oCommonAreaBrush.Dispose()
+        oUnboundBrush.Dispose()
+        oMapBrush.Dispose()
+        oCurrentBrush.Dispose()
+        oMapPen.Dispose()
+        oCurrentPen.Dispose()
+        If oOldImage IsNot Nothing AndAlso oOldImage IsNot mPlatImage AndAlso oOldImage IsNot mBaseImage Then oOldImage.Dispose()
     End Sub
 
     ''' <summary>
