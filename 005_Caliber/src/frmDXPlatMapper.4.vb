@@ -268,7 +268,9 @@ Partial Public Class frmDXPlatMapper
             Try
                 ' New Bitmap throws for files that are not images; the Catch below reports that
                 ' instead of failing.
-                mBaseImage = New Bitmap(ofd1.FileName)
+                Dim bmpNew As New Bitmap(ofd1.FileName)
+                If mBaseImage IsNot Nothing Then mBaseImage.Dispose()
+                mBaseImage = bmpNew
                 tsbStart.Enabled = True
                 mnuEditStartMapping.Enabled = True
                 If bHasMappings Then
@@ -341,7 +343,7 @@ Partial Public Class frmDXPlatMapper
         End If
 
         If bImageChanged Then
-            bImageChanged = Globals.gCore.CurrentGroup.UploadPlatImage(mBaseImage, sRaw)
+            bImageChanged = Not Globals.gCore.CurrentGroup.UploadPlatImage(mBaseImage, sRaw)
         End If
 
         ' Saves or deletes each unit's polygon according to its state. Every unit, changed or not,
@@ -446,13 +448,15 @@ Partial Public Class frmDXPlatMapper
             Case ObjectStates.csNew, ObjectStates.csDirty
                 Dim sSQL As String = "EXEC SavePolyData " & xNullFunctions.iNull(ma.MappingType, 1, True) & ", " & xNullFunctions.iNull(Globals.gCore.CurrentGroup.ID, 1, True) & ", " & xNullFunctions.iNull(ma.RefID, 1, True) & ", " & xNullFunctions.iNull(ma.PolyID, 1, True) & ", " & xNullFunctions.sNull(ma.ConvertPolyToPolyData(), 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                 If Not Globals.DT.SelectScalarInteger(sSQL, ma.PolyID, sRaw) Then
+                    MsgBox("Error saving mapping to database.", MsgBoxStyle.Exclamation, "Error")
+                    Exit Sub
                 End If
             Case ObjectStates.csDeletePendingSave
                 Dim sSQL As String = "EXEC DeletePolyData " & xNullFunctions.iNull(ma.PolyID, 1, True)
                 Globals.DT.ExecuteSQL(sSQL, sRaw, Nothing)
         End Select
-        ' Reset whatever the database call returned, so a failed write is not retried on the next
-        ' save.
+        ' Reset once the database call has been made, so the area is not written again on the
+        ' next save.
         ma.State = ObjectStates.csUnchanged
     End Sub
 
