@@ -132,13 +132,13 @@ Partial Public Class frmDXPlatMapper
 							End If
 
 							' The shape leaves the unbound list and takes the focused record's ID.
-							' A shape at osNone keeps that state; any other state becomes
-							' osUpdated.
+							' A shape at osNone becomes osUpdated; any other state is
+							' kept.
 							If bLinkFocused = True Then
 								'the focused row is unbound.  Use the mapped area selected as it was added to the focused unit
 								arUnboundUnits.Remove(ma)
 								ma.RefID = (CType(gvMain.GetRow(gvMain.FocusedRowHandle), Common_Objects.Unit)).UnitID
-								If ma.State <> ObjectStates.osNone Then
+								If ma.State = ObjectStates.osNone Then
 									ma.State = ObjectStates.osUpdated
 								End If
 								CType(gvMain.GetRow(gvMain.FocusedRowHandle), Common_Objects.Unit).MappedArea = ma
@@ -182,7 +182,7 @@ Partial Public Class frmDXPlatMapper
 								'the focused row is unbound.  Use the mapped area selected as it was added to the focused unit
 								arUnboundCommonAreas.Remove(ma)
 								ma.RefID = (CType(gvMain.GetRow(gvMain.FocusedRowHandle), Common_Objects.CommonArea)).CommonAreaID
-								If ma.State <> ObjectStates.osNone Then
+								If ma.State = ObjectStates.osNone Then
 									ma.State = ObjectStates.osUpdated
 								End If
 								CType(gvMain.GetRow(gvMain.FocusedRowHandle), Common_Objects.CommonArea).MappedArea = ma
@@ -226,7 +226,7 @@ Partial Public Class frmDXPlatMapper
 								'the focused row is unbound.  Use the mapped area selected as it was added to the focused unit
 								arUnboundSubGroups.Remove(ma)
 								ma.RefID = (CType(gvMain.GetRow(gvMain.FocusedRowHandle), Common_Objects.Group)).ID
-								If ma.State <> ObjectStates.osNone Then
+								If ma.State = ObjectStates.osNone Then
 									ma.State = ObjectStates.osUpdated
 								End If
 								CType(gvMain.GetRow(gvMain.FocusedRowHandle), Common_Objects.Group).MappedArea = ma
