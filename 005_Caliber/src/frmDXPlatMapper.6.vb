@@ -57,7 +57,7 @@ Partial Public Class frmDXPlatMapper
         frm.lblCurHeight.Text = mPlatImage.Height
         frm.lblCurWidth.Text = mPlatImage.Width
         If frm.ShowDialog = DialogResult.OK Then
-            If IsNumeric(frm.txtNewWidth.Text) And IsNumeric(frm.txtNewHeight.Text) Then
+            If IsNumeric(frm.txtNewWidth.Text) And IsNumeric(frm.txtNewHeight.Text) AndAlso CInt(frm.txtNewWidth.Text) > 0 AndAlso CInt(frm.txtNewHeight.Text) > 0 Then
                 dum = Nothing
                 ' Scales from mBaseImage rather than the displayed mPlatImage, so repeated resizes
                 ' always start from the full source instead of compounding the loss of earlier
@@ -68,13 +68,14 @@ Partial Public Class frmDXPlatMapper
                 scaleData(CInt(frm.txtNewWidth.Text) / mPlatImage.Width, CInt(frm.txtNewHeight.Text) / mPlatImage.Height)
                 'End Handle Rescaling
 
+                If Not mBaseImage Is Nothing Then mBaseImage.Dispose()
                 mBaseImage = thumb
                 bImageChanged = True
                 tsbSave.Enabled = True
                 mnuFileSave.Enabled = True
                 DrawPlatMap()
             Else
-                MsgBox("The values for new height and width must be numeric. Please try again.", MsgBoxStyle.Exclamation, "Entry Error")
+                MsgBox("The values for new height and width must be numeric and greater than zero. Please try again.", MsgBoxStyle.Exclamation, "Entry Error")
             End If
 
         End If
@@ -174,7 +175,9 @@ Partial Public Class frmDXPlatMapper
     Private Sub mnuImageRemovePlatImage_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuImageRemovePlatImage.ItemClick
         If MsgBox("Are you sure you want to remove the current plat image?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm Plat Image Removal") = MsgBoxResult.Yes Then
             pbMain.Image = Nothing
+            If Not mPlatImage Is Nothing Then mPlatImage.Dispose()
             mPlatImage = Nothing
+            If Not mBaseImage Is Nothing Then mBaseImage.Dispose()
             mBaseImage = Nothing
             ' Kept mappings stay in the old image's pixel coordinates.
             If HasMappings Then
@@ -222,11 +225,14 @@ Partial Public Class frmDXPlatMapper
             g = Graphics.FromImage(dpic)
 
             g.FillRectangle(Brushes.White, 0, 0, dpic.Width, dpic.Height)
+            g.Dispose()
             pbMain.Image = dpic
             bShowImage = False
         End If
+        Dim oldPic As Image = pbMain.Image
 
         DrawPlatMap()
+        If Not oldPic Is Nothing AndAlso Not oldPic Is pbMain.Image AndAlso Not oldPic Is mBaseImage Then oldPic.Dispose()
     End Sub
 
     Private Sub mnuViewSaveCurrentViewAsImage_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuViewSaveCurrentViewAsImage.ItemClick
@@ -249,6 +255,8 @@ Partial Public Class frmDXPlatMapper
 
             ' Always written as JPEG, whatever extension the user types.
             dpic.Save(sfd1.FileName, ImageFormat.Jpeg)
+            g.Dispose()
+            dpic.Dispose()
         End If
     End Sub
 
@@ -311,6 +319,7 @@ Partial Public Class frmDXPlatMapper
                 curAR = gCore.CurrentGroup.Units
             Case MappingTypes.CommonAreas
                 sT = "COMMON AREAS"
+                curAR = gCore.CurrentGroup.CommonAreas
             Case MappingTypes.Assets
                 sT = "ASSETS"
                 curAR = gCore.CurrentGroup.CommonAreas
