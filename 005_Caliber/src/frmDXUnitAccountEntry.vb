@@ -149,9 +149,9 @@ Public Class frmDXUnitAccountEntry
         Dim iClientID As Integer = Globals.gCore.CurrentClient.ClientID
         Dim erMsg As String = ""
 
-        LoadCustomFields(iClientID, erMsg)
-
         _IsReadOnly = False
+
+        LoadCustomFields(iClientID, erMsg)
 
         _RentalOwner = IsRentalGroupAccount
         _Renter = IsRenter
@@ -197,7 +197,10 @@ Public Class frmDXUnitAccountEntry
 
         ' _CurUnitAccount and _IsReadOnly must be set before this call. The account ID picks the
         ' stored values, and the read-only flag decides whether the field controls are enabled.
-        LoadCustomFields(iClientID, erMsg)
+        If Not LoadCustomFields(iClientID, erMsg) Then
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            If _ARCFDataObjects Is Nothing Then _ARCFDataObjects = New ArrayList
+        End If
 
 
         _RentalOwner = IsRentalOwner
@@ -585,7 +588,11 @@ Public Class frmDXUnitAccountEntry
                 If _Renter Then
                     .Renter = True
                     .RentalStartDate = dtpStart.Value
-                    .RentalEndDate = dtpEnd.Value
+                    If dtpEnd.Checked Then
+                        .RentalEndDate = dtpEnd.Value
+                    Else
+                        .RentalEndDate = xNullFunctions.dNull(Nothing, 0, True)
+                    End If
                     .CompanyName = ""
                 ElseIf _RentalOwner Then
                     .Renter = False
@@ -741,7 +748,10 @@ Public Class frmDXUnitAccountEntry
         ' This runs after the account save so new exceptions get the account's ID.
         For Each ae As Common_Objects.AccountException In _CurUnitAccount.AccountExceptions
             ae.UnitAccountID = _CurUnitAccount.ID
-            ae.Save(erMsg)
+            If Not ae.Save(erMsg) Then
+                MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
         Next
 
         ' Notes and documents are saved only if their tab was opened, since their controls are
@@ -756,13 +766,16 @@ Public Class frmDXUnitAccountEntry
             Exit Sub
         End If
 
-        If _CurUnitAccount.IsCurrent And Not _RentalOwner Then
+        If _CurUnitAccount.IsCurrent And Not IsRentalAccount() Then
             'Only set other unit accounts not current and set this unit to the current accountid for owner type accounts
             Dim pList As New List(Of System.Data.OleDb.OleDbParameter)
             pList.Add(BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, _CurUnitAccount.ID, "@CurUnitAccountID", ParameterDirection.Input, 0))
             pList.Add(BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, Globals.gCore.CurrentUnit.UnitID, "@CurUnitID", ParameterDirection.Input, 0))
             pList.Add(BuildParam.BuildParam(System.Data.OleDb.OleDbType.Date, _CurUnitAccount.StartDate, "@NewDate", ParameterDirection.Input, 0))
-            DT.ExecuteSP("SetAllOtherUnitAccountsNotCurrent", pList.ToArray, erMsg)
+            If Not DT.ExecuteSP("SetAllOtherUnitAccountsNotCurrent", pList.ToArray, erMsg) Then
+                MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
         End If
 
         If _CurUnitAccount.PrimaryContact IsNot Nothing Then
@@ -1046,11 +1059,12 @@ Public Class frmDXUnitAccountEntry
     End Sub
 
     Private Sub btnUpdateNextDues_Click(sender As Object, e As EventArgs) Handles btnUpdateNextDues.Click
-        Dim frm As New frmNextDuesOptions(frmNextDuesOptions.DuesOptions.ThisUnitAccount, _CurUnitAccount.ID)
-        If frm.ShowDialog() = DialogResult.OK Then
-            ' The amount is reloaded only when the dialog returns OK.
-            LoadNextDuesAmount()
-        End If
+        Using frm As New frmNextDuesOptions(frmNextDuesOptions.DuesOptions.ThisUnitAccount, _CurUnitAccount.ID)
+            If frm.ShowDialog() = DialogResult.OK Then
+                ' The amount is reloaded only when the dialog returns OK.
+                LoadNextDuesAmount()
+            End If
+        End Using
     End Sub
 
     Private Sub tabMain_SelectedTabChanged(sender As Object, e As DevExpress.XtraBars.Ribbon.BackstageViewItemEventArgs) Handles tabMain.SelectedTabChanged
@@ -1136,6 +1150,7 @@ Public Class frmDXUnitAccountEntry
                 e.Cancel = True
             Case DialogResult.Yes
                 Save(True)
+                If _ChangesMade Then e.Cancel = True
         End Select
     End Sub
 
