@@ -228,6 +228,10 @@ Partial Public Class frmDXViolationViewer
             ' RunWorkerCompleted is raised after success, cancellation or failure, so the status
             ' dialog closes in every case.
             fStatus.Close()
+            If e.Error IsNot Nothing Then
+                LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), e.Error)
+                DevExpress.XtraEditors.XtraMessageBox.Show("The data could not be loaded." & vbCrLf & vbCrLf & e.Error.Message, "Violation Viewer", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+            End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
