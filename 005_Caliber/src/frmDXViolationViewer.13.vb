@@ -40,6 +40,7 @@ Partial Public Class frmDXViolationViewer
                 Dim ds As DataSet
                 Dim alAddLabels As New ArrayList
                 Dim processedCount As Integer = 0
+                Dim sNotSaved As String = ""
 
                 ' Cancel is only offered while documents are generated. It is disabled before
                 ' editing, printing and saving begin.
@@ -80,13 +81,13 @@ Partial Public Class frmDXViolationViewer
                                 ' so the results view treats them as done.
                                 bwPrepPrinting_ProgressChanged(ReportProgress.CreateFromMessage("Marking documents as successful - Step 3 of 5"))
                                 cppe.MarkAllSuccessful()
+                                bPrintAndTransmitGood = True
                             End If
 
                             'Needed to add this for the task, because the links weren't happening if NOT combining into one document.
                             Dim actionLinks As List(Of ActionLinkBulkPrintHelper) = New List(Of ActionLinkBulkPrintHelper) 'create an empty list
-                            ' This flag is a field that is never reset at the start of a run. The
-                            ' save-only, no-email branch above does not assign it, so there it
-                            ' keeps whatever value it last held.
+                            ' This flag is a field that is never reset at the start of a run. Each
+                            ' branch above assigns it for the current run.
                             If bPrintAndTransmitGood Then
 
                                 bwPrepPrinting_ProgressChanged(ReportProgress.CreateFromMessage("Generating violation actions - Step 4 of 5"))
@@ -133,13 +134,17 @@ Partial Public Class frmDXViolationViewer
 
                                         'the template method no longer modifies the violation unless it is to "print",
                                         'so the violation is saved here.
-                                        lViol.Save(sError, False)
-
-                                        ' This is created after the save, so it takes va.ID as it
-                                        ' stands once the violation has been saved.
-                                        Dim actionLinkBP As ActionLinkBulkPrintHelper = New ActionLinkBulkPrintHelper(lViol.ViolationID, ObjectTypes.Violation, va.ID, DateTime.Now, lDoc.DocumentID)
-                                        actionLinks.Add(actionLinkBP)
-                                        actionLink = actionLinkBP
+                                        ' A violation that fails to save gets no link and is named
+                                        ' in the result message.
+                                        If lViol.Save(sError, False) Then
+                                            ' This is created after the save, so it takes va.ID as it
+                                            ' stands once the violation has been saved.
+                                            Dim actionLinkBP As ActionLinkBulkPrintHelper = New ActionLinkBulkPrintHelper(lViol.ViolationID, ObjectTypes.Violation, va.ID, DateTime.Now, lDoc.DocumentID)
+                                            actionLinks.Add(actionLinkBP)
+                                            actionLink = actionLinkBP
+                                        Else
+                                            sNotSaved &= IIf(sNotSaved = "", "", ", ") & lViol.ViolationNumber
+                                        End If
                                     Else
                                         actionLink.DocList.Add(lDoc.DocumentID)
                                     End If
@@ -178,12 +183,14 @@ Partial Public Class frmDXViolationViewer
 
                             End If
 
-
+                            'All Good, set to true
+                            mPrintResult = True
+                            mPrintResultMessage = "Violations letter generated successfully."
+                            If sNotSaved <> "" Then mPrintResultMessage = "Violations letter generated, but these violations could not be saved: " & sNotSaved
+                        Else
+                            mPrintResult = False
+                            mPrintResultMessage = "Documents could not be edited and saved."
                         End If
-
-                        'All Good, set to true
-                        mPrintResult = True
-                        mPrintResultMessage = "Violations letter generated successfully."
 
                     Else
 
@@ -249,20 +256,23 @@ Partial Public Class frmDXViolationViewer
                             End If
 
                         ElseIf cppe.MergeViolationBatchDocuments(bps.DocumentType, bps.PrintAll, mMaxPrintJobItemCount, Nothing) _
-                                And openMergedDoc Then
+                                And bps.SaveOnly Then
 
                             'check if we want to view...
-                            officeApplication = Nothing
-                            Process.Start($"""{cppe.MergedFilePath}""")
+                            If Common_Objects.Globals.MessageBox_THREADSAFE(mTopParent, "Would you like to view this document?", "View Document", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                                officeApplication = Nothing
+                                Process.Start($"""{cppe.MergedFilePath}""")
+                            End If
                         End If
 
                     End If
 
                     If bps.PrintLabels Then
-                        Dim lfrmLabelOptions As New frmSimpleLabelOptions
-                        If lfrmLabelOptions.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                            cppe.GenerateAddressLabels(lfrmLabelOptions.LabelSet)
-                        End If
+                        Using lfrmLabelOptions As New frmSimpleLabelOptions
+                            If lfrmLabelOptions.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                cppe.GenerateAddressLabels(lfrmLabelOptions.LabelSet)
+                            End If
+                        End Using
                     End If
 
                     'End Loading Animation
