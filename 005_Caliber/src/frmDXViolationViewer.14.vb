@@ -35,10 +35,10 @@ Partial Public Class frmDXViolationViewer
         sw = Stopwatch.StartNew()
         Try
             Dim erMsg As String = ""
+            Dim fs As System.IO.FileStream = Nothing
+            Dim sw2 As IO.StreamWriter = Nothing
             Try
                 Dim strTempLabel As String = ""
-                Dim fs As System.IO.FileStream = Nothing
-                Dim sw2 As IO.StreamWriter = Nothing
                 Dim lblLC As Boolean = True
                 Dim iLC As Integer = 0
                 ' Tries tempLabels.txt, then tempLabels1.txt, tempLabels2.txt and so on until one
@@ -90,6 +90,8 @@ Partial Public Class frmDXViolationViewer
                     End If
                 End If
             Catch ex As Exception
+                If Not fs Is Nothing Then fs.Close() : fs = Nothing
+                sw2 = Nothing
                 erMsg = ex.Message
                 MessageBox_THREADSAFE(Me, "Labels failed to print for the following reason: " & erMsg, "Address Label Failure", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
