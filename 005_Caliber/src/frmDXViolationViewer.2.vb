@@ -34,7 +34,7 @@ Partial Public Class frmDXViolationViewer
                 AutoLoadAtHomeLevelToolStripMenuItem.Checked = vs.ExcludeHomeFromAutoLoad
             Else
                 AutoLoadAtHomeLevelToolStripMenuItem.Enabled = False
-                AutoLoadAtHomeLevelToolStripMenuItem.Enabled = False
+                AutoLoadAtHomeLevelToolStripMenuItem.Checked = False
             End If
             AllowClosedItemsToBeBulkPrintedToolStripMenuItem.Checked = vs.IncludeClosedItemsFromBulkPrint
             BulkPrintModeToolStripMenuItem.Checked = vs.BulkPrintMode
@@ -105,6 +105,7 @@ Partial Public Class frmDXViolationViewer
                 tsmiMassAdvance.Enabled = False
             Else
                 tsbDelete.Enabled = True
+                tsbNew.Enabled = True
                 tsmiMassAdvance.Enabled = True
             End If
         Catch ex As Exception
@@ -123,8 +124,8 @@ Partial Public Class frmDXViolationViewer
         LoggingService.MethodTimeLogger.Enter(GetType(frmDXViolationViewer).GetMethod("LoadViolations", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Boolean)}, Nothing), "Toolboxes.Violation Viewer", New Object() {ManualLoad}, False)
         Dim sw = Stopwatch.StartNew()
         Try
-            ' Exceptions raised during loading are caught by the inner Catch, so they never reach
-            ' the Fault log or the rethrow below.
+            ' Exceptions raised during loading are caught and logged by the inner Catch, so they
+            ' never reach the rethrow below.
             Try
                 Try
                     ' Any failure reading the dashboard or settings is ignored, so mAtHome and
@@ -328,7 +329,8 @@ Partial Public Class frmDXViolationViewer
                 ' Gives "1 record" but "0 records" or "5 records".
                 sbMain2.Caption = gvMain.RowCount & " record" & IIf(gvMain.RowCount = 1, "", "s")
             Catch ex As Exception
-
+                bIsLoading = False
+                LoggingService.MethodTimeLogger.Fault((GetType(frmDXViolationViewer).GetMethod("LoadViolations", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Boolean)}, Nothing)), ex)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault((GetType(frmDXViolationViewer).GetMethod("LoadViolations", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Boolean)}, Nothing)), ex)
