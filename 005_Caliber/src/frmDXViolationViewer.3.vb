@@ -73,6 +73,8 @@ Partial Public Class frmDXViolationViewer
                     Common_Objects.Globals.MessageBox_THREADSAFE(Me, "An error occurred while loading violations. The error message was: " & myErMsg, "Error Loading Violations", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
             Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
+                Common_Objects.Globals.MessageBox_THREADSAFE(Me, "An error occurred while loading violations. The error message was: " & ex.Message, "Error Loading Violations", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
