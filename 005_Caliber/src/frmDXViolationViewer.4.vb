@@ -121,7 +121,10 @@ Partial Public Class frmDXViolationViewer
                         ' Only the first selected row is deleted, after a single confirmation.
                         rw = CType(gvMain.GetRow(gvMain.GetSelectedRows(0)), DataRowView).Row
                         Dim v As New Common_Objects.Violation(rw)
-                        v.Delete(sErr)
+                        If Not v.Delete(sErr) Then
+                            Common_Objects.Globals.MessageBox_THREADSAFE(Me, "Unable to delete the violation for the following reason:  " & sErr, "Delete Failed", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                            Exit Sub
+                        End If
                         '08/18/23 - we delete the row so that autoload=off does not give the impression that the row was not deleted.  it was deleted and we want to show that
                         Me.gvMain.DeleteRow(gvMain.GetSelectedRows(0))
                     End If
