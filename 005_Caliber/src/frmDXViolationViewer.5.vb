@@ -60,8 +60,8 @@ Partial Public Class frmDXViolationViewer
         Try
             BarManager1.CloseMenus()
 
-            ' Raised while the mode change rewrites the grid, and lowered again at the end of the
-            ' Try block.
+            ' Raised while the mode change rewrites the grid, and lowered again in the Finally
+            ' block.
             bIsLoading = True
             ' This handler serves both the menu check item and the toolbar button. The pressed
             ' link's type name tells which one fired; if it is neither link type, sBarName stays
@@ -102,18 +102,18 @@ Partial Public Class frmDXViolationViewer
                 ' In bulk print mode, each row's colPrint is preset to True only when TemplateName
                 ' is non-empty and Print is true. For example, a row with an empty TemplateName
                 ' stays unticked whatever Print holds. VB's And evaluates both sides.
-                For iRow As Integer = 0 To gvMain.RowCount - 1
+                For iRow As Integer = 0 To gvMain.DataRowCount - 1
                     Dim dr As DataRow = DirectCast(gvMain.GetRow(iRow), DataRowView).Row
                     dr.Item("colPrint") = xNullFunctions.sNull(dr.Item("TemplateName"), 0, True) <> "" And xNullFunctions.bNull(dr.Item("Print"), 0, True)
 
                 Next
             End If
-            bIsLoading = False
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodInfo.GetCurrentMethod, ex)
             Throw
         Finally
+            bIsLoading = False
             startTime.Stop()
             LoggingService.MethodTimeLogger.Log(Reflection.MethodInfo.GetCurrentMethod, startTime.ElapsedMilliseconds, "Toolboxes.Violation Viewer")
         End Try
