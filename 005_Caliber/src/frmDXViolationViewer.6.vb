@@ -343,11 +343,11 @@ Partial Public Class frmDXViolationViewer
             Try
                 BarManager1.CloseMenus()
 
+                Dim raisedIDs As New ArrayList
                 Try
                     bClosingViolations = True
                     Dim sbE As String = ""
 
-                    Dim raisedIDs As New ArrayList
 
                     Dim dra As New List(Of DataRow)
 
@@ -381,10 +381,10 @@ Partial Public Class frmDXViolationViewer
 
                             If Not tViolation.CloseFromViewer(sbE, shouldSendLetterOnClose, currentOnCloseTemplateId, onCloseTemplateName) Then
                                 Dim msg As String = "This violation (" & tViolation.ViolationNumber & ") failed to close for the following reason: " & sbE & vbCrLf & vbCrLf & "Do you want to continue?"
-                                ' Answering No leaves before the saved event is raised, so
-                                ' violations closed earlier in this loop raise no event.
+                                ' Answering No stops the loop; violations closed earlier in this
+                                ' loop still raise the saved event below.
                                 If Common_Objects.Globals.MessageBox_THREADSAFE(Me, msg, "Closing Violation Failed", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
-                                    Exit Sub
+                                    Exit For
                                 End If
                             End If
                             ' A violation is added even when its close failed and the user chose
@@ -396,9 +396,11 @@ Partial Public Class frmDXViolationViewer
                     EventFactory.Factory.RaiseViolationSavedEvent(raisedIDs)
                     bClosingViolations = False
                 Catch ex As Exception
-                    ' Exceptions from the closing loop end here. Only the flag is reset; nothing
-                    ' is rethrown or logged.
+                    ' Exceptions from the closing loop end here. The flag is reset, violations
+                    ' closed so far raise the saved event, and the user is shown the error.
                     bClosingViolations = False
+                    If raisedIDs.Count > 0 Then EventFactory.Factory.RaiseViolationSavedEvent(raisedIDs)
+                    Common_Objects.Globals.MessageBox_THREADSAFE(Me, ex.Message, "Closing Violation Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End Try
             Catch ex As Exception
                 swWatch.StopWithFault(ex)
