@@ -62,12 +62,12 @@ Partial Public Class frmDXViolationViewer
         LoggingService.MethodTimeLogger.Enter(currentMethod, "Toolboxes.Violation Viewer", False)
         Dim t As New Stopwatch
         t.Start()
+        Dim appXL As Microsoft.Office.Interop.Excel.Application = Nothing
         Try
             Dim sNow As String, sFilterInfo As String
             Dim iRowPtr As Integer
             Dim lDisplayColumns As New List(Of DevExpress.XtraGrid.Columns.GridColumn)
             Dim objSorter As DXDisplayColumnSorter
-            Dim appXL As Microsoft.Office.Interop.Excel.Application
             Dim sheet As Microsoft.Office.Interop.Excel.Worksheet
             Dim iNumColumns As Integer, iNumColumnsCounter As Integer
             Dim iRightEdge As Integer
@@ -217,7 +217,7 @@ Partial Public Class frmDXViolationViewer
                 sheet.Range(sheet.Cells(iFieldsLine, iNumColumns), sheet.Cells(iLastColumn, iRightEdge)).Borders.Weight = Excel.XlBorderWeight.xlThin
             End If
 
-            For iColumnCounter = 2 To (CType(gvMain.Columns, CollectionBase).Count - 1)
+            For iColumnCounter = 2 To iRightEdge
                 sheet.Columns(iColumnCounter).EntireColumn.AutoFit()
             Next iColumnCounter
 
@@ -240,6 +240,11 @@ Partial Public Class frmDXViolationViewer
             LoggingService.MethodTimeLogger.Fault(currentMethod, ex)
             Throw
         Finally
+            If appXL IsNot Nothing Then
+                appXL.DisplayAlerts = False
+                appXL.Quit()
+                appXL = Nothing
+            End If
             t.Stop()
             LoggingService.MethodTimeLogger.Log(currentMethod, t.ElapsedMilliseconds, "Toolboxes.Violation Viewer")
         End Try
