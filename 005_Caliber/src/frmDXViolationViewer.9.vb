@@ -94,9 +94,9 @@ Partial Public Class frmDXViolationViewer
                 sb.Append(vbNewLine)
                 sb.Append("      <td style=""height: 100%;"" valign=""top"" colspan=""")
                 ' The Notes row has two blank cells and a label, then this cell. With 8 columns it
-                ' totals 11, leaving 4 for the actions cell spanning down from above. With fewer
-                ' than two action rows it takes 12, for 15 in total.
-                sb.Append(IIf(rows >= 2, count, count + 4))
+                ' totals 11, leaving 4 for the actions cell spanning down from above. The actions
+                ' cell always spans this row, so it stays at 8, for 15 in total.
+                sb.Append(count)
                 sb.Append(""">")
                 sb.Append(vbNewLine)
                 sb.Append("         ")
@@ -475,7 +475,7 @@ Partial Public Class frmDXViolationViewer
 
             sb.Append(vbNewLine)
 
-            If sb.ToString = "" Then
+            If sb.ToString = vbNewLine Then
                 DisplayActions = "&nbsp;"
             Else
                 DisplayActions = sb.ToString
