@@ -16,7 +16,7 @@ Public Class frmDateFilter
         vs = vset
         ' mMode sets the creation-date label, whether Last Action Date is shown, and the
         ' background gradient.
-        mMode = vs.ViewerType
+        If IsNothing(vs) = False Then mMode = vs.ViewerType
 
     End Sub
 
@@ -241,6 +241,7 @@ rdYesterday.CheckedChanged, dpSince.CloseUp, dpBetween1.CloseUp, dpBetween2.Clos
             rdAll.Checked = True
             rCreated.Checked = True
         End If
+        bIsLoading = False
     End Sub
 
     Private Sub frmDateFilter_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
