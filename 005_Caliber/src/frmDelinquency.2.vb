@@ -289,6 +289,8 @@ Partial Public Class frmDelinquency
                 f.ShowDialog()
 
             Catch exReport As Exception
+                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), exReport)
+                MsgBox(exReport.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
