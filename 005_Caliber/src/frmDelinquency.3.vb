@@ -267,8 +267,8 @@ Partial Public Class frmDelinquency
 
         Try
             Try
-                ' Errors here are swallowed by the empty Catch. In that case bChargesLoaded stays
-                ' False and no message is shown.
+                ' Errors here are shown in a message box by the inner Catch. In that case
+                ' bChargesLoaded stays False.
                 dgCharges.ReadOnly = True
                 For Each objCharge As DelinquencyChargeItem In mCurDelinquency.Charges
                     Dim dgr As New DJDataGridViewRow
@@ -277,6 +277,7 @@ Partial Public Class frmDelinquency
                 dgCharges.SetProperties()
                 bChargesLoaded = True
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
