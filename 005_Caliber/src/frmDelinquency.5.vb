@@ -94,7 +94,9 @@ Partial Public Class frmDelinquency : Inherits XtraForm
                         ' The stage edited in the dialog replaces the copy. Cancelling ends with
                         ' True, so nothing is advanced or reported as an error.
                         lCurDeliqStage = mdlgManual.ManualDelinqStage
+                        mdlgManual.Dispose()
                     Else
+                        mdlgManual.Dispose()
                         ' Want to hit this return to pass user selection
                         Return True
                     End If
@@ -108,6 +110,7 @@ Partial Public Class frmDelinquency : Inherits XtraForm
                         If dlgDate.ShowDialog() = Windows.Forms.DialogResult.OK Then
                             dtAsOf = dlgDate.SelectedDate
                         End If
+                        dlgDate.Dispose()
                     End If
                     Dim lDelinquencyProcessing As New DelinquencyProcessing(SharedObjects.Globals.gUsr)
                     Dim iAcct As Integer = 0
@@ -141,9 +144,8 @@ Partial Public Class frmDelinquency : Inherits XtraForm
 
                     ProcSQL = "EXEC LoadClientProcessOverride " & xNullFunctions.iNull(mCurDelinquency.ClientID, 1, True) & ", " & xNullFunctions.iNull(mCurDelinquency.ProcessID, 1, True)
 
-                    ' The return value is not checked. If several override rows come back, the
-                    ' last row's settings win.
-                    Globals.DT.SelectFill(ProcSQL, "CDP", dsCharges, erMsg)
+                    ' If several override rows come back, the last row's settings win.
+                    If Not Globals.DT.SelectFill(ProcSQL, "CDP", dsCharges, erMsg) Then Return False
                     Dim FeeCostCenterOption As DelinquencyFeeCostCenterOption = DelinquencyFeeCostCenterOption.None
                     Dim iFeeCostCenterID As Integer = 0
                     For Each row As DataRow In dsCharges.Tables("CDP").Rows
@@ -151,12 +153,12 @@ Partial Public Class frmDelinquency : Inherits XtraForm
                         iFeeCostCenterID = CInt(xNullFunctions.iNull(row.Item("FeeCostCenterID"), , True))
                     Next
                     ' The fee cost centre is picked here. With Same_Cost_Center_As_Transaction,
-                    ' the configured FeeCostCenterID always replaces iCC, even when it is 0.
+                    ' iCC keeps the charges' cost centre.
                     ' Otherwise it replaces the charges' cost centre only when the charges span
                     ' more than one cost centre and a fee cost centre is set. For example, charges
                     ' in 5 and 7 with fee centre 9 give 9, and charges all in 5 give 5.
                     If FeeCostCenterOption = DelinquencyFeeCostCenterOption.Same_Cost_Center_As_Transaction Then
-                        iCC = iFeeCostCenterID
+                        ' Keep the transaction's cost centre in iCC.
                     Else
                         If bCostCenterChanged And iFeeCostCenterID > 0 Then
                             iCC = iFeeCostCenterID
@@ -207,6 +209,7 @@ Partial Public Class frmDelinquency : Inherits XtraForm
                             Dim duedate As Date = CDate(dlg.StatementDueDate)
                             bIncCoupon = lCurDeliqStage.IncludeCoupon
                             strCoupNote = dlg.CouponNote
+                            dlg.Dispose()
 
                             Dim couponSettings As New DataSet
                             If Not Globals.DT.SelectFill("EXEC [LoadClientCouponSettings] " & xNullFunctions.iNull(curClient.ClientID, 1, True), "CCS", couponSettings, erMsg) Then
@@ -357,6 +360,8 @@ Partial Public Class frmDelinquency : Inherits XtraForm
                                     End If
                                 End If
                             Next
+                        Else
+                            dlg.Dispose()
                         End If
                     End If
                     ' mail based on stage
