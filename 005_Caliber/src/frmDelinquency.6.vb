@@ -195,12 +195,18 @@ Partial Public Class frmDelinquency
                                             Dim mergeOutputPath As String = MergeLetterAndStatementPDF(printDoc.FilePathPDF, statementPDF, mergeError)
                                             If mergeOutputPath <> "" Then
                                                 fromDocPath = mergeOutputPath
+                                            Else
+                                                bPrintError = True
+                                                pd_ErrString = mergeError
                                             End If
                                         End If
                                         Dim f As New System.IO.FileInfo(fromDocPath)
                                         ' pDocID passes through ByRef. The caller stores whatever
                                         ' the last archive call leaves in it on the logged action.
                                         SaveDocToArchive1(f.DirectoryName & "\", f.Name, contactID, AlmeVo.Enums.ObjectTypes.Obligation, da.DelinquencyID, AlmeVo.Enums.ObjectTypes.Delinquency, da.TemplateID, pDocID, OriginID)
+                                    Else
+                                        bPrintError = True
+                                        pd_ErrString = OriginID
                                     End If
 
                                     'Send an email for this contact
