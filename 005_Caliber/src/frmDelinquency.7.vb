@@ -16,19 +16,19 @@ Partial Public Class frmDelinquency
             Dim action As DelinquencyAction
             Dim dAction As DelinquencyAction = GetReadyToPrintStatementDelinquencyAction()
             Dim [continue] As Boolean = False
-            ' On the resend branch this value is passed to ReconstitueIndividualStatement
-            ' unchanged.
+            ' Both branches replace it with the chosen statement action's date.
             Dim statementBeginDate As DateTime = New Date(2000, 1, 1)
             Dim SQL As String = ""
             If dAction Is Nothing Then
                 If MsgBox("There is not a pending statement.  Do you want to resend the last statement?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Resend Previous Statement") = MsgBoxResult.Yes Then
-                    dAction = GetLastPrintDelinquencyAction()
+                    dAction = GetLastStatementPrintDelinquencyAction()
                     If dAction Is Nothing Then
                         MsgBox("Unable to resend the last statement.  To resend a statement, try going to the Actions/Notifications tab and right-click on a sent statement for more options.", MsgBoxStyle.Exclamation, "Resend Statement Failed")
                         Exit Sub
                     End If
                     ' Selects the resend branch; the pending-statement branch below is not run.
                     [continue] = True
+                    statementBeginDate = dAction.ActionDate
 
                 Else
                     Exit Sub
