@@ -56,7 +56,7 @@ Partial Public Class frmDelinquency
             ' disabled and the date is reset to today.
             If cboNextActions.Items.Count > 1 Then
                 cboNextActions.SelectedIndex = 0
-                dpNextFollowUpDate.Value = mCurDelinquency.DelinquencyDate
+                If mCurDelinquency IsNot Nothing Then dpNextFollowUpDate.Value = mCurDelinquency.DelinquencyDate
                 dpNextFollowUpDate.Enabled = True
                 btnActionNow.Enabled = True
             Else
@@ -72,6 +72,7 @@ Partial Public Class frmDelinquency
             bLastNotificationExists = False
             ' The no-match path returns the stored NextActionDate, not the date picker value set
             ' above.
+            If mCurDelinquency Is Nothing Then Return dpNextFollowUpDate.Value
             Return mCurDelinquency.NextActionDate
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
@@ -217,7 +218,7 @@ Partial Public Class frmDelinquency
                     Dim sStatementPath As String = ""
                     Dim d As Date
                     Dim tmpAction As New Common_Objects.DelinquencyAction(mCurDelinquency.DelinquencyID, 0)
-                    If tmpAction Is Nothing = False Then d = tmpAction.ActionDate
+                    If curAction Is Nothing = False Then d = curAction.ActionDate
                     If myCollectionStatements.ReconstitueIndividualStatement(mCurDelinquency.DelinquencyID, 47, sStatementPath, d, sStatus) Then
                         tmpAction = New Common_Objects.DelinquencyAction(mCurDelinquency.DelinquencyID, 0)
                         tmpAction.Action = "Reprinted 'Account Statement'."
@@ -353,8 +354,8 @@ Partial Public Class frmDelinquency
             If chkManualONly.Checked = True Then
                 cmbManualReasons.Enabled = True
                 ' The reason dialog only appears when the account is not yet manual and has no
-                ' stored reason. If a reason is already stored, checking the box only enables the
-                ' combo and leaves IsManualProcessOnly as it is.
+                ' stored reason. If a reason is already stored, checking the box enables the
+                ' combo and sets IsManualProcessOnly again.
                 If mCurDelinquency.IsManualProcessOnly = False And mCurDelinquency.ManualProcessReason <= 0 Then
                     Dim frmMPR As New frmManualProcessReason
                     If frmMPR.ShowDialog = DialogResult.OK Then
@@ -368,6 +369,8 @@ Partial Public Class frmDelinquency
                         chkManualONly.Checked = False
                         Exit Sub
                     End If
+                Else
+                    mCurDelinquency.IsManualProcessOnly = True
                 End If
             Else
                 ' Only the flag is cleared. ManualProcessReason is kept, so checking the box again
