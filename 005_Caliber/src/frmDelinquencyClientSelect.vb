@@ -43,6 +43,7 @@ Public Class frmDelinquencyClientSelect
         Using g As Graphics = Graphics.FromImage(nbm)
             g.DrawImage(bm, 0, -3, 22, 22)
         End Using
+        bm.Dispose()
 
         btnTechCollect.Image = nbm
         mFormSettings.LoadFormSettings(mFormSettings)
@@ -494,6 +495,9 @@ Public Class frmDelinquencyClientSelect
         Try
             For Each tn As DevExpress.XtraTreeList.Nodes.TreeListNode In tvStages.Nodes
                 tn.Checked = False
+                For Each cn As DevExpress.XtraTreeList.Nodes.TreeListNode In tn.Nodes
+                    cn.Checked = False
+                Next
             Next
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
