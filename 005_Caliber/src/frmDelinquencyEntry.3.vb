@@ -72,8 +72,8 @@ Partial Public Class FrmDelinquencyEntry
             ' While a billing record is loading, cell edits skip the cascade, so loaded values are
             ' not overwritten by lookups.
             If bBillingRecordLoading = False Then
-                ' Any exception in the cascade below is caught here and dropped. It never reaches
-                ' the outer Fault logging, and the row keeps whatever cells were already set.
+                ' Any exception in the cascade below is caught here, logged and shown to the user,
+                ' and the row keeps whatever cells were already set.
                 Try
                     Dim cbClientName As DataGridViewComboBoxCell = dgMain.Rows(e.RowIndex).Cells(colClientName.Index)
                     Dim cbClientID As DataGridViewComboBoxCell = dgMain.Rows(e.RowIndex).Cells(colClientCode.Index)
@@ -260,7 +260,7 @@ Partial Public Class FrmDelinquencyEntry
                             cbStage.Items.Clear()
                             ' ccs.DelinquencyStages is held per client, not per row. After this it
                             ' holds only the chosen process's stages, in the same order as
-                            ' cbStage.Items, because the stage cases read it by the combo index.
+                            ' cbStage.Items, because the manual flag check below reads it by the combo index.
                             ccs.DelinquencyStages.Clear()
 
                             For Each row As DataRow In mDSDel.Tables("DS").Select("ProcessID = " & xNullFunctions.iNull(iProcessID, 1, True))
@@ -315,23 +315,24 @@ Partial Public Class FrmDelinquencyEntry
                             ' Remembered so later process changes default to the same stage name.
                             mLastStage = dgMain.Rows(e.RowIndex).Cells(colStage.Index).Value
 
+                            Dim iRowProcessID As Integer = 0
+                            For i As Integer = 0 To ccs.DelinquencyProcesses.Count - 1
+                                If ccs.DelinquencyProcesses(i).ToString = dgMain.Rows(e.RowIndex).Cells(colDelProcess.Index).Value Then
+                                    iRowProcessID = DirectCast(ccs.DelinquencyProcesses(i), Common_Objects.ListItem).Value
+                                End If
+                            Next
+
                             ''check the manual stage flag...
-                            For i As Integer = 0 To cbStage.Items.Count - 1
-                                If cbStage.Items(i).ToString = dgMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Value Then
-                                    ''borderline case... set other cells in the row...
-
-                                    Dim li As Common_Objects.ListItem = ccs.DelinquencyStages.Item(i)
-
-                                    dgMain.Rows(e.RowIndex).Cells(colManual.Index).Value = getManualStageStatus(li.Value, mCurClientID)
+                            For Each row As DataRow In mDSDel.Tables("DS").Select("ProcessID = " & xNullFunctions.iNull(iRowProcessID, 1, True))
+                                If xNullFunctions.sNull(row("StageName"), 0, True) = dgMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Value Then
+                                    dgMain.Rows(e.RowIndex).Cells(colManual.Index).Value = getManualStageStatus(xNullFunctions.iNull(row("StageID"), 0, True), mCurClientID)
                                     Exit For
                                 End If
                             Next
                         Case colTransAccount.Index
 
-                            ' mLastTAcct is shared by the whole form, so transactions are
-                            ' reselected only when the value differs from the last one entered on
-                            ' any row.
-                            If mLastTAcct <> dgMain.Rows(e.RowIndex).Cells(colTransAccount.Index).Value Then
+                            ' mLastTAcct is shared by the whole form and remembers the last value
+                            ' entered on any row; transactions are reselected on every edit.
                                 mLastTAcct = dgMain.Rows(e.RowIndex).Cells(colTransAccount.Index).Value
 
                                 For i As Integer = 0 To cbAcct.Items.Count - 1
@@ -345,8 +346,6 @@ Partial Public Class FrmDelinquencyEntry
                                     End If
                                 Next
 
-
-                            End If
 
                         Case colDelinquencyDate.Index
                             ''check and format the date
@@ -380,7 +379,8 @@ Partial Public Class FrmDelinquencyEntry
 
 
                 Catch ex As Exception
-
+                    LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 End Try
 
             End If
@@ -461,10 +461,9 @@ Partial Public Class FrmDelinquencyEntry
                                                                                          xNullFunctions.iNull(DirectCast(ccs.OBJAccounts.Item(itemIndex), UnitAccount).ID, 1, True) & _
                                                                                          IIf(iTAcctID > 0, " AND TAcctID = " & xNullFunctions.iNull(iTAcctID, 1, True), ""))
                 alTransactions.Add(drtran)
-                ' The assignment happens only inside the loop. When no ART rows match, the tag
-                ' keeps its earlier list.
-                rt.ARTransactions = alTransactions
             Next
+            ' Assigned after the loop, so when no ART rows match the tag holds an empty list.
+            rt.ARTransactions = alTransactions
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
             Throw
