@@ -99,6 +99,9 @@ Public Class frmDelinquencyEntryConfiguration
             objItem.Value = True
             objItem.Tag = "colTransactions"
             arColumns.Add(objItem)
+            For Each objItem In arColumns
+                lstFields.Items.Add(objItem)
+            Next
         Else
             For Each objItem In arColumns
                 lstFields.Items.Add(objItem)
@@ -153,7 +156,7 @@ Public Class frmDelinquencyEntryConfiguration
         Me.Enabled = False
         Application.DoEvents()
 
-        If lstFields.SelectedIndex < lstFields.Items.Count - 1 Then
+        If lstFields.SelectedIndex >= 0 AndAlso lstFields.SelectedIndex < lstFields.Items.Count - 1 Then
             Dim iSelected As Integer = lstFields.SelectedIndex
             Dim Itm As ListItem = CType(lstFields.SelectedItem, ListItem)
             lstFields.Items.RemoveAt(iSelected)
@@ -216,6 +219,8 @@ Public Class frmDelinquencyEntryConfiguration
             file = Nothing
 
         Catch ex As Exception
+            MsgBox("Unable to save settings: " & ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Save Error")
+            Return False
         End Try
 
 
