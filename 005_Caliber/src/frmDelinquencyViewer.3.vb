@@ -343,10 +343,9 @@ Partial Public Class frmDelinquencyViewer
                                         For Each sError As String In alErrors
                                             sErrMsg &= sError & vbNewLine
                                         Next
-                                    Else
-                                        MsgBox(sErrMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-                                        Exit Try
                                     End If
+                                    MsgBox(sErrMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                    Exit Try
                                 End If
 
                                 ' iTDelqID is passed to PostDelinquencies above and is used here
