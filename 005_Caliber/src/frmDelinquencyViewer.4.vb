@@ -211,8 +211,11 @@ Partial Public Class frmDelinquencyViewer
 
                 End If
             Catch ex As Exception
-                ' Any failure while binding or formatting ends here. The complex grid is refreshed
-                ' and the exception is neither logged nor rethrown.
+                ' Any failure while binding or formatting ends here. The exception is logged, the
+                ' complex grid is refreshed and the exception is not rethrown.
+                LoggingService.MethodTimeLogger.Fault(
+                    Reflection.MethodBase.GetCurrentMethod(),
+                    ex)
                 Me.GetDG_ThreadSafe(dgComplex).Refresh()
             End Try
 
