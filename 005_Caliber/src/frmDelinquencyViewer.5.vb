@@ -132,6 +132,7 @@ Partial Public Class frmDelinquencyViewer
                                         Next
                                     Next
                                 Catch ex As Exception
+                                    MsgBox(ex.Message, vbOKOnly + vbInformation, gBrandName)
                                 End Try
 
                             End If
@@ -170,8 +171,8 @@ Partial Public Class frmDelinquencyViewer
                                     Exit Sub
                                 End If
 
-                                ' No value is assigned before the summary loop below, so there it
-                                ' holds the DateTime default.
+                                ' It takes the next action date of the summary reload in the loop
+                                ' below.
                                 Dim currentNextActionDate As DateTime
 
                                 'loop through rows (just one) of grouped row and reset all values EXCEPT the del fields and overwrite
@@ -180,6 +181,7 @@ Partial Public Class frmDelinquencyViewer
                                     For Each dc As DataColumn In summaryDR.Table.Columns
                                         If Not dc.ColumnName.Trim.ToLower = "delinquency date" And Not dc.ColumnName.Trim.ToLower = "last payment date" And Not dc.ColumnName.Trim.ToLower = "last payment amount" And Not dc.ColumnName.Trim.ToLower = "current balance" Then
                                             If dc.ColumnName.Trim.ToLower = "next action date" Then
+                                                currentNextActionDate = dNull(DRtemp(dc.ColumnName))
                                                 If currentNextActionDate > dNull(summaryDR.Item(dc.ColumnName)) Then
                                                     summaryDR.Item(dc.ColumnName) = currentNextActionDate
                                                 End If
@@ -199,8 +201,9 @@ Partial Public Class frmDelinquencyViewer
                                     drparams.Add(BuildParam(OleDb.OleDbType.Integer, DR("DelinquencyID"), "@DelinquencyID", ParameterDirection.Input))
                                     sparams = Nothing
                                     sparams = drparams.ToArray(GetType(OleDb.OleDbParameter))
-                                    ' DStemp, which held the summary result above, is reused as
-                                    ' the fill target for each delinquency.
+                                    ' DStemp is replaced with a fresh DataSet as the fill target
+                                    ' for each delinquency.
+                                    DStemp = New DataSet
                                     If Not DT.ExecuteSPFill("[ReLoadDelinquency]", sparams, "del", DStemp, err) Then
                                         MsgBox(err, vbOKOnly + vbInformation, gBrandName)
                                         Exit Sub
@@ -223,6 +226,7 @@ Partial Public Class frmDelinquencyViewer
                                 Next
 
                             Catch ex As Exception
+                                MsgBox(ex.Message, vbOKOnly + vbInformation, gBrandName)
                             End Try
 
                         End If
@@ -279,6 +283,7 @@ Partial Public Class frmDelinquencyViewer
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
             Throw
         Finally
+            Cursor = Cursors.Default
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod, sw.ElapsedMilliseconds, "Toolboxes.Delinquency Viewer")
         End Try
