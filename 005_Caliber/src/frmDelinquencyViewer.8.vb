@@ -27,6 +27,8 @@ Partial Public Class frmDelinquencyViewer
         Dim sw As New System.Diagnostics.Stopwatch
         sw.Start()
 
+        Dim XL As Microsoft.Office.Interop.Excel.Application = Nothing
+
         Try
 
             Dim dgLayout As BMDataGridView
@@ -100,7 +102,6 @@ Partial Public Class frmDelinquencyViewer
 
             ' Print to excel
 
-            Dim XL As Microsoft.Office.Interop.Excel.Application
             XL = New Microsoft.Office.Interop.Excel.Application()
             Dim re As Microsoft.Office.Interop.Excel.Worksheet
             re = XL.Workbooks.Add.Worksheets(1)
@@ -208,7 +209,7 @@ Partial Public Class frmDelinquencyViewer
             re.Range(re.Cells(startHeaders, startRow), re.Cells(rowEndCount, rowHeaderColor)).Borders.LineStyle = Microsoft.Office.Interop.Excel.XlLineStyle.xlContinuous
             re.Range(re.Cells(startHeaders, startRow), re.Cells(rowEndCount, rowHeaderColor)).Borders.Weight = Microsoft.Office.Interop.Excel.XlBorderWeight.xlThin
 
-            For i1 As Integer = 2 To gvLayout.Columns.Count - 1
+            For i1 As Integer = startRow To rowHeaderColor
                 re.Columns(i1).EntireColumn.AutoFit()
             Next
 
@@ -234,6 +235,11 @@ Partial Public Class frmDelinquencyViewer
         Finally
             sw.Stop()
             Logger.Log(System.Reflection.MethodBase.GetCurrentMethod(), sw.ElapsedMilliseconds, "Toolboxes.Delinquency Viewer")
+            If XL IsNot Nothing Then
+                XL.DisplayAlerts = False
+                XL.Quit()
+                XL = Nothing
+            End If
 
         End Try
 
@@ -307,7 +313,7 @@ Partial Public Class frmDelinquencyViewer
             ' The caption names the view the button will switch to next, not the current view.
             bbiSwitchView.Hint = ""
             Try
-                ' Any error in this block is discarded by the empty Catch below, so the outer
+                ' Any error in this block is logged and discarded by the Catch below, so the outer
                 ' handler only logs failures outside it.
                 If dgSimple.Visible = False Then
                     bbiSwitchView.Caption = "Switch to Complex View"
@@ -339,6 +345,7 @@ Partial Public Class frmDelinquencyViewer
                 ' Saves the chosen view so the viewer opens in the same view next time.
                 vs.Save()
             Catch ex As Exception
+                Logger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
             End Try
 
 
