@@ -126,6 +126,11 @@ Partial Public Class frmDepositEntry
                 If fStatus IsNot Nothing Then
                     fStatus.Close()
                 End If
+                ' The post handler reports the failure once the dialog returns, with this reason.
+                If e.Error IsNot Nothing Then
+                    bBatchFailed = True
+                    BatchFailedMsg = e.Error.Message
+                End If
             Catch ex As Exception
                 LoggingService.MethodTimeLogger.Fault(Reflection.MethodBase.GetCurrentMethod, ex)
                 Throw
@@ -180,6 +185,8 @@ Partial Public Class frmDepositEntry
 
         e.Graphics.FillRectangle(brush, e.CaptionBounds)
         e.Graphics.DrawString(e.Info.Caption, e.Info.AppearanceCaption.Font, e.Cache.GetSolidBrush(Color.Black), e.CaptionBounds, stringFormat)
+        brush.Dispose()
+        stringFormat.Dispose()
         ' Marking the event handled stops the default caption painting from drawing over this
         ' gradient and text.
         e.Handled = True
