@@ -41,15 +41,15 @@ Partial Public Class frmDepositEntry
             uSO.ConfigureSearchArea()
             ' Load stuff in the background
             bwLoad = New System.ComponentModel.BackgroundWorker
+            ' Set before the worker starts, so the owner data is downloaded once per form
+            ' instance. bwLoad_RunWorkerCompleted clears it again if the download fails.
+            LoadedAR = True
             ' The worker is started before the modal status dialog opens. ShowDialog blocks here
             ' until bwLoad_RunWorkerCompleted closes fStatus. That handler runs on the UI thread
             ' through the dialog's message loop, so fStatus is always assigned by then.
             bwLoad.RunWorkerAsync()
             fStatus = New frmStatus("Downloading contact data.", True, False, False)
             fStatus.ShowDialog()
-            ' Set only after the dialog returns, so the owner data is downloaded once per form
-            ' instance.
-            LoadedAR = True
         End If
         uSO.FocusControl()
     End Sub
@@ -242,6 +242,11 @@ Partial Public Class frmDepositEntry
 
     Private Sub bwLoad_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoad.RunWorkerCompleted
         If Not fStatus Is Nothing Then fStatus.Close()
+        If e.Error IsNot Nothing Then
+            LoadedAR = False
+            DevExpress.XtraEditors.XtraMessageBox.Show(Me, "The contact data could not be downloaded." & vbCrLf & e.Error.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
         uSO.LoadDataGrid()
     End Sub
 
