@@ -195,7 +195,7 @@ Partial Public Class frmDepositEntry
                     Dim pcMatch As New PostingCode(drPC)
                     If pcMatch.Type = AlmeVo.Enums.PostingCodeTypes.Payments Then
                         Me.cboPostingCode.Items.Add(pcMatch)
-                        If PC Is Nothing Then
+                        If Me.cboPostingCode.Items.Count = 1 Then
                             bOnePaymentPC = True
                         Else
                             bOnePaymentPC = False
