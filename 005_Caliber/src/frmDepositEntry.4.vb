@@ -326,12 +326,12 @@ Partial Public Class frmDepositEntry
 
             If tsbARDeposits.Down And (cboTransactionAccount.SelectedItem Is Nothing) Then
                 MsgBox("There is no transaction account selected. Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
-                cboCostCenter.Focus()
+                cboTransactionAccount.Focus()
                 Return False
             End If
             If tsbARDeposits.Down And (cboPostingCode.SelectedItem Is Nothing) Then
                 MsgBox("There is no posting code selected. Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
-                cboCostCenter.Focus()
+                cboPostingCode.Focus()
                 Return False
             End If
             If tsbGLDeposits.Down And (cboDebitGLAccount Is Nothing) Then
