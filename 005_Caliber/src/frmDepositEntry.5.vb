@@ -47,7 +47,7 @@ Partial Public Class frmDepositEntry
             'hide all data entry controls
             For Each ctrFound As Control In SplitContainerControl2.Panel1.Controls
                 ' lblSelection and lblEntryType are never hidden here.
-                If (TypeOf ctrFound Is TextBox Or TypeOf ctrFound Is Label Or TypeOf ctrFound Is ComboBox Or TypeOf ctrFound Is DateTimePicker) And ctrFound.Name <> "lblSelection" And ctrFound.Name <> "lblEntryType" Then
+                If (TypeOf ctrFound Is TextBox Or TypeOf ctrFound Is Label Or TypeOf ctrFound Is LabelControl Or TypeOf ctrFound Is TextEdit Or TypeOf ctrFound Is ComboBox Or TypeOf ctrFound Is DateTimePicker) And ctrFound.Name <> "lblSelection" And ctrFound.Name <> "lblEntryType" Then
                     ' The name with every "txt", "lbl", "cbo" and "dp" removed is matched against
                     ' ControlsList, so "txtAmount" matches "Amount". The text is removed wherever
                     ' it appears in the name, not only at the start. Controls found in the list
