@@ -57,6 +57,7 @@ Partial Public Class frmDepositEntry
                         ' appear in the default description.
                         BelteLin.Globals.GetNextBatchID(7, "Deposits", Now, "", DT, BatchID, "")
                         BatchDescription = InputBox("Please enter the description for this deposit batch:", "Batch Description", "Deposit (Batch #:  " & BatchID & ")")
+                        If BatchDescription = "" Then Exit Sub
                         bwPostBatch = New BackgroundWorker
                         bwPostBatch.RunWorkerAsync()
 
@@ -242,7 +243,7 @@ Partial Public Class frmDepositEntry
                         ART.ClientID = ClientID
                         ART.CostCenterID = CCID
                         ART.Description = Desc
-                        ART.GLTransactionID = mTokenID
+                        ART.GLTransactionID = CRBucket.TokenID
                         ART.GroupID = 0
                         ART.PaymentType = PaymentTypes.CASH
                         ART.PostingCode = PostingCodeObj
@@ -261,7 +262,7 @@ Partial Public Class frmDepositEntry
                         If pda IsNot Nothing Then
                             For Each a As PendingDepositsCollection.PendingDeposit.PaymentApplication In pda
                                 'transactions need to be posted to the previous posting date related to the client accounting basis
-                                a.GLTransactionID = mTokenID
+                                a.GLTransactionID = CRBucket.TokenID
                                 a.SetCorrectPostingDate(ART.PostingDate, ART.ClientID)
                                 ART.AppliedPayments.Add(a)
                             Next
@@ -278,7 +279,7 @@ Partial Public Class frmDepositEntry
                         GLD.CreditGLAccountID = CRAccountID
                         GLD.DebitGLAccountID = DBAccountID
                         GLD.Description = Desc
-                        GLD.GLTransactionID = mTokenID
+                        GLD.GLTransactionID = CRBucket.TokenID
                         GLD.PostingDate = PostingDate
                         GLD.RefNumber = RefNum
 
@@ -329,7 +330,12 @@ Partial Public Class frmDepositEntry
                         ' requested fresh.
                         If Not exit_bucket_loops And Not Deposit.Debit Then
                             sSQL = "EXEC FinalizeTransactionConfirmation " & iNull(Deposit.TokenID, 1)
-                            If Not DT.ExecuteSQL(sSQL, eMsg, Nothing) Then Return False
+                            If Not DT.ExecuteSQL(sSQL, eMsg, Nothing) Then
+                                exit_bucket_loops = True
+                                failClientBucketIdx = ClientBuckets.IndexOf(cbk)
+                                failDepositBucketIdx = cbk.DepositBuckets.IndexOf(Deposit)
+                                Exit For
+                            End If
                             mTokenID = 0
                         End If
                     Next
@@ -369,7 +375,9 @@ Partial Public Class frmDepositEntry
                                 ' A bucket with no token has nothing to roll back.
                                 If db.TokenID > 0 Then
                                     sSQL = "EXEC [RollbackARTransactions] " & iNull(db.TokenID, 1)
-                                    DT.ExecuteSQL(sSQL, serr, Nothing)
+                                    If Not DT.ExecuteSQL(sSQL, serr, Nothing) Then
+                                        eMsg = (eMsg & " Rollback failed: " & serr).Trim
+                                    End If
                                 End If
                             Next
                         Next
@@ -378,6 +386,7 @@ Partial Public Class frmDepositEntry
                         ' A rollback exception ends the method with False, so the batch is still
                         ' reported as failed.
                         serr = rbex.ToString
+                        eMsg = (eMsg & " Rollback failed: " & rbex.Message).Trim
                         Return False
                     End Try
                 End If
