@@ -269,10 +269,12 @@ Partial Public Class frmDepositEntry
 
                 mh &= GetRowValues(CType(CurrentDepositType, AlmeVo.Enums.DepositTypes), dr, "")
             Next
-            ' Closes the last posted section. When Posted is empty this still runs, with
-            ' CurrentDepositType -1 and a subtotal of 0.
-            mh &= GetSubTotal(CType(CurrentDepositType, AlmeVo.Enums.DepositTypes), SubTotalPosted)
-            mh &= "         </table>"
+            ' Closes the last posted section. When Posted is empty no section was opened,
+            ' so nothing is closed.
+            If CurrentDepositType >= 0 Then
+                mh &= GetSubTotal(CType(CurrentDepositType, AlmeVo.Enums.DepositTypes), SubTotalPosted)
+                mh &= "         </table>"
+            End If
 
             mh &= "      </td>"
             mh &= "   </tr>"
