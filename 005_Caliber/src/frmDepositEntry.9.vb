@@ -54,9 +54,8 @@ Partial Public Class frmDepositEntry
             'then... save the deposit type, and go into edit mode.
             Me.IndexOfRowBeingEdited = gvBatch.GetSelectedRows(0)
             RowBeingEdited = CType(gvBatch.GetRow(Me.IndexOfRowBeingEdited), DataRowView).Row
-            ' The client is read from deTable using the grid's row handle. This relies on the grid
-            ' rows being in the same order as the table rows.
-            i = iNull(deTable.Rows(gvBatch.GetSelectedRows(0)).Item("ClientID"), , True)
+            ' The client is read from the data row behind the selected grid row.
+            i = iNull(RowBeingEdited.Item("ClientID"), , True)
             curEntryMode = EntryModes.Edit
             lblEntryType.Text = "Edit entry for:"
 
@@ -274,9 +273,8 @@ Partial Public Class frmDepositEntry
         Dim sTimer = Stopwatch.StartNew()
         Try
             Dim rowIndex As Integer = gvBatch.GetSelectedRows(0)
-            ' The same rule as in edit applies: the grid row handle is used as a deTable row
-            ' index.
-            Dim aopForm As New frmDepositEntryAppOfPayment(deTable.Rows(rowIndex), GetPaymentApplicationsForSelectedRow())
+            ' As in edit, the data row is taken from the grid for the selected row handle.
+            Dim aopForm As New frmDepositEntryAppOfPayment(gvBatch.GetDataRow(rowIndex), GetPaymentApplicationsForSelectedRow())
 
             Dim pendingDeposit = GetPendingDepositForSelectedRow()
 
@@ -326,6 +324,7 @@ Partial Public Class frmDepositEntry
                     End If
                 End If
             End If
+            aopForm.Dispose()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex)
             Throw
