@@ -10,6 +10,7 @@ Public Class frmDepositEntryAppOfPayment
     Private mOpenChargesLoaded As Boolean = False
     Private WithEvents bwLoadOpenCharges As System.ComponentModel.BackgroundWorker
     Dim fStatus As Common_Objects.frmStatus
+    Private mLoadError As Exception
     Private mClientID As Integer
     Private mTAcctID As Integer
     Private mUnitAccountID As Integer
@@ -85,6 +86,12 @@ Public Class frmDepositEntryAppOfPayment
                     End Select
                 Next
 
+                Dim restoredApplied As Decimal = 0
+                For Each drRow As DataGridViewRow In dgMain.Rows
+                    restoredApplied += xNullFunctions.decNull(drRow.Cells(colApply.Name).Value, 0, True)
+                Next
+                lblBalance.Text = FormatCurrency(mAmount - restoredApplied, , , , , "$")
+
             End If
 
             ' Cleared only after a successful restore.
@@ -127,6 +134,15 @@ Public Class frmDepositEntryAppOfPayment
 
             fStatus = New Common_Objects.frmStatus("Loading open charges.", True, False, False)
             fStatus.ShowDialog()
+            fStatus.Dispose()
+
+            ' Without its open charges the dialog closes as cancelled, so the entry keeps its
+            ' applications.
+            If mLoadError IsNot Nothing Then
+                MsgBox("The open charges could not be loaded.  The error was:  " & mLoadError.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Me.DialogResult = DialogResult.Cancel
+                Exit Sub
+            End If
 
             Dim totalToApply As Decimal = mAmount
             Dim alreadyApplied As Decimal = 0
@@ -527,6 +543,7 @@ Public Class frmDepositEntryAppOfPayment
         sw = Stopwatch.StartNew
 
         Try
+            mLoadError = e.Error
             If Not fStatus Is Nothing Then fStatus.Close()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -567,7 +584,7 @@ Public Class frmDepositEntryAppOfPayment
     End Sub
 
     ''' <summary>
-    ''' Each Apply value is checked against the Amount column, and the first row over it is selected
+    ''' Each Apply value is checked against the charge's remaining balance, and the first row over it is selected
     ''' with the dialog left open. The total may equal the payment but not exceed it. Only when both
     ''' checks pass does the dialog close with OK.
     ''' </summary>
@@ -583,7 +600,8 @@ Public Class frmDepositEntryAppOfPayment
             For Each dgvr As DataGridViewRow In dgMain.Rows
                 sumApplied += xNullFunctions.decNull(dgvr.Cells(colApply.Index).Value, 0, True)
 
-                If xNullFunctions.decNull(dgvr.Cells(colApply.Index).Value, 0, True) > xNullFunctions.decNull(dgvr.Cells(colAmount.Index).Value, 0, True) Then
+                Dim chargeTrans As Common_Objects.ARTransaction = CType(dgvr.Tag, Common_Objects.ARTransaction)
+                If xNullFunctions.decNull(dgvr.Cells(colApply.Index).Value, 0, True) > chargeTrans.Amount - chargeTrans.TotalAppliedPayments Then
                     MsgBox("You have attempted to apply an amount that is greater than the balance of the charge, please adjust application amounts.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                     dgvr.Selected = True
                     Exit Sub
