@@ -60,6 +60,7 @@ Public Class frmDepositEntryBatchViewer
             SQL = "EXEC LoadDepositEntryBatch " & iNull(mGLTransactionID, 1, True)
 
             DT.SelectFillTable(SQL, deTable, erMsg, "")
+            If erMsg <> "" Then MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             ConstructDepositEntryTable()
 
         Catch ex As Exception
@@ -375,12 +376,21 @@ Public Class frmDepositEntryBatchViewer
                     ' Each checked row adds its reversal to one of the two lists, and posting
                     ' happens below only after all rows are processed. GetSelectedRows returns
                     ' view row handles, so rows hidden by the client filter are never included.
+                    Dim entryRows As New Dictionary(Of Object, DataRow)
                     For Each selectedrow As Integer In selectedrows
                         Dim dr As DataRow = DirectCast(gvMain.GetRow(selectedrow), System.Data.DataRowView).Row
+                        Dim arCount As Integer = ararts.Count
+                        Dim glCount As Integer = gldeposits.Count
                         ReverseBatchItem(dr, ararts, gldeposits, postingDate, reason)
-                        ' Marking the row makes it render yellow, drop out of Net Amount and get
-                        ' unchecked by the selection handler.
-                        dr("Reversed") = True
+                        ' Each added reversal is tied to its row, and the row is marked once that
+                        ' reversal posts. Marking the row makes it render yellow, drop out of Net
+                        ' Amount and get unchecked by the selection handler.
+                        For k As Integer = arCount To ararts.Count - 1
+                            entryRows(ararts(k)) = dr
+                        Next
+                        For k As Integer = glCount To gldeposits.Count - 1
+                            entryRows(gldeposits(k)) = dr
+                        Next
                         linked = True
                     Next
 
@@ -399,12 +409,14 @@ Public Class frmDepositEntryBatchViewer
                             If Not arTransProcess Is Nothing Then
                                 If arTransProcess.ARTransactions.Count > 0 Then
                                     ' A failed post shows the message and leaves the handler.
-                                    ' Later runs, all GL deposits, the totals refresh and the
-                                    ' selection clearing are then skipped.
+                                    ' Later runs, all GL deposits and the selection clearing
+                                    ' are then skipped.
                                     If Not arTransProcess.PostBatchReversalAR(DT, erMsg) Then
                                         MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                        RecomputeTotals()
                                         Exit Sub
                                     End If
+                                    MarkReversed(arTransProcess.ARTransactions, entryRows)
                                 End If
                             End If
 
@@ -428,14 +440,22 @@ Public Class frmDepositEntryBatchViewer
                         If arTransProcess.ARTransactions.Count > 0 Then
                             If Not arTransProcess.PostBatchReversalAR(DT, erMsg) Then
                                 MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                RecomputeTotals()
                                 Exit Sub
                             End If
+                            MarkReversed(arTransProcess.ARTransactions, entryRows)
                         End If
                     End If
 
                     ' GL reversals are posted one at a time, and only after every AR run posted.
                     For Each deposit As GLDeposit In gldeposits
+                        erMsg = ""
                         deposit.Post(erMsg)
+                        If erMsg <> "" Then
+                            MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Else
+                            entryRows(deposit)("Reversed") = True
+                        End If
                     Next
 
                     ' Recomputed so Net Amount leaves out the newly reversed rows.
@@ -595,6 +615,12 @@ Public Class frmDepositEntryBatchViewer
         End Try
     End Sub
 
+
+    Private Sub MarkReversed(ByVal entries As IEnumerable, ByVal entryRows As Dictionary(Of Object, DataRow))
+        For Each entry As Object In entries
+            If entryRows.ContainsKey(entry) Then entryRows(entry)("Reversed") = True
+        Next
+    End Sub
 
     ''' <summary>
     ''' Count includes reversed rows. Amount sums every visible row, and Net Amount leaves the
@@ -818,9 +844,9 @@ Public Class frmDepositEntryBatchViewer
                 Next
                 If amtIndex > 0 Then
                     supportDetails.Append("<tr>")
-                    supportDetails.Append("<td colspan=""" & amtIndex & """ align=""right""><b>Total:&nbsp;&nbsp;</b></td>")
+                    supportDetails.Append("<td colspan=""" & amtIndex - 1 & """ align=""right""><b>Total:&nbsp;&nbsp;</b></td>")
                     supportDetails.Append("<td align=""right""><b>" & FormatCurrency(total, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$") & "</b></td>")
-                    supportDetails.Append("<td colspan=""" & totalColumnCount - amtIndex - 1 & """>&nbsp;</td>")
+                    supportDetails.Append("<td colspan=""" & totalColumnCount - amtIndex & """>&nbsp;</td>")
                     supportDetails.Append("</tr>")
                 End If
                 supportDetails.Append("</table>")
