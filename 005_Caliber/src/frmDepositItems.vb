@@ -214,7 +214,7 @@ Public Class frmDepositItems
                 End While
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
 
     End Function
@@ -437,6 +437,7 @@ Public Class frmDepositItems
                             Exit Sub
                         Else
                             LoadItems()
+                            NeedToReload = True
                         End If
                     End If
                 Else
