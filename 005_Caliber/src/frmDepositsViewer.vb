@@ -175,6 +175,8 @@ Public Class frmDepositsViewer
             If DT.ExecuteSP("CreateNewDepositRegister", params, ErrMsg) Then
                 bbRefresh.PerformClick()
                 MsgBox("A new deposit register was opened.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "New Deposit Register")
+            Else
+                MsgBox("An error occurred while creating the new deposit register. The error was:  " & ErrMsg, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "New Deposit Register Error")
             End If
         End If
     End Sub
@@ -206,6 +208,7 @@ Public Class frmDepositsViewer
                                "ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1) & " " &
                                "WHERE DepositID = " & xNullFunctions.iNull(obj.DepositID, 1)
                         If Not DT.Update(sSQL, error_string) Then
+                            MsgBox("An error occurred while closing the deposit register (" & obj.ClientName & " - " & obj.AccountName & " - " & obj.OpenDate.ToShortDateString & "). The error was:  " & error_string, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Close Deposit Error")
                         End If
 
                     Else
