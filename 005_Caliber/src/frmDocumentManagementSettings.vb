@@ -111,6 +111,7 @@ Public Class frmDocumentManagementSettings
                                     ' the dialog stays open.
                                     If Not DT.CreateDMRootFolder(.Path, sError) Then
                                         MsgBox(sError, MsgBoxStyle.Exclamation, "Error")
+                                        Me.RestoreOriginalSetting()
                                         Exit Sub
                                     End If
 
@@ -118,9 +119,7 @@ Public Class frmDocumentManagementSettings
 
                             End Select
 
-                        Case Enums.DocumentManagementOptions.Other
-
-                        Case Enums.DocumentManagementOptions.FileSystem
+                        Case Enums.DocumentManagementOptions.Other, Enums.DocumentManagementOptions.FileSystem, Enums.DocumentManagementOptions.DocuWare
                             Select Case .DocMgmtOption
                                 Case Enums.DocumentManagementOptions.Caliber
 
@@ -131,6 +130,7 @@ Public Class frmDocumentManagementSettings
                                     .Path = txtPath.Text
                                     If Not DT.CreateDMRootFolder(.Path, sError) Then
                                         MsgBox(sError, MsgBoxStyle.Exclamation, "Error")
+                                        Me.RestoreOriginalSetting()
                                         Exit Sub
                                     End If
 
@@ -138,17 +138,18 @@ Public Class frmDocumentManagementSettings
 
                             End Select
 
-
-                        Case Enums.DocumentManagementOptions.DocuWare
-
                     End Select
 
                 End With
 
-                ' The new setting is saved before the transfer runs. The transfer's result is not
-                ' checked, so the dialog closes with OK even after it shows an error.
+                ' The new setting is saved before the transfer runs. If the transfer fails, the
+                ' original setting is restored and saved again, and the dialog stays open.
                 gDocumentManagementOption.SaveSettings()
-                Me.TransferData(origSetting)
+                If Not Me.TransferData(origSetting) Then
+                    Me.RestoreOriginalSetting()
+                    gDocumentManagementOption.SaveSettings()
+                    Exit Sub
+                End If
 
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             Else
@@ -185,8 +186,7 @@ Public Class frmDocumentManagementSettings
 
     ''' <summary>
     ''' Only three moves do any work: Caliber to folder, folder to Caliber, and folder to another
-    ''' folder. It returns False only when a folder move fails; every other path ends without an
-    ''' explicit Return.
+    ''' folder. It returns False when a move fails and True otherwise.
     ''' </summary>
     Private Function TransferData(origSet As DocumentStorageOption) As Boolean
 
@@ -208,6 +208,7 @@ Public Class frmDocumentManagementSettings
 
                         If Not DT.ExecuteSQL(sSQL, sError, Nothing) Then
                             MsgBox(sError, MsgBoxStyle.Exclamation, "Error")
+                            Return False
                         End If
 
                     Case Enums.DocumentManagementOptions.DocuWare
@@ -239,6 +240,7 @@ Public Class frmDocumentManagementSettings
                         sSQL = "EXEC DM_SaveFilesToCaliberDB " & xNullFunctions.sNull(origSet.Path, 1, True)
                         If Not DT.ExecuteSQL(sSQL, sError, Nothing) Then
                             MsgBox(sError, MsgBoxStyle.Exclamation, "Error")
+                            Return False
                         End If
 
                     Case Enums.DocumentManagementOptions.FileSystem
@@ -267,7 +269,23 @@ Public Class frmDocumentManagementSettings
 
         End Select
 
+        Return True
+
     End Function
+
+    ''' <summary>
+    ''' Puts back the values the global settings held when the form loaded.
+    ''' </summary>
+    Private Sub RestoreOriginalSetting()
+        With gDocumentManagementOption
+            .Server = origSetting.Server
+            .Database = origSetting.Database
+            .UID = origSetting.UID
+            .PWD = origSetting.PWD
+            .Path = origSetting.Path
+            .DocMgmtOption = origSetting.DocMgmtOption
+        End With
+    End Sub
 
     Private Function CreateDatabase() As Boolean
 
