@@ -117,7 +117,10 @@ Public Class frmDocuments
             ' Only Created or Modified documents are saved. Deleted ones go to Delete, and any
             ' other state just reloads the list.
             If doc.State = AlmeVo.Enums.ObjectStates.Created Or doc.State = AlmeVo.Enums.ObjectStates.Modified Then
-                doc.Save(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), Err)
+                If Not doc.Save(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), Err) Then
+                    MsgBox("The document could not be saved." & vbCrLf & vbCrLf & Err, MsgBoxStyle.Exclamation, "Save Failed")
+                    Return
+                End If
                 ' The document is published only when all three hold: DisplayOnWeb is set, the
                 ' company uses CaliberWeb2, and a web category above zero is chosen.
                 If doc.DisplayOnWeb And gMgmtCO.UseCaliberWeb2 And doc.WebCategoryID > 0 Then
@@ -132,11 +135,14 @@ Public Class frmDocuments
                     DT.ExecuteSQL(sSQL, Err, Nothing)
                 End If
             ElseIf doc.State = AlmeVo.Enums.ObjectStates.Deleted Then
-                doc.Delete(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), Err)
+                If Not doc.Delete(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), Err) Then
+                    MsgBox("The document could not be deleted." & vbCrLf & vbCrLf & Err, MsgBoxStyle.Exclamation, "Delete Failed")
+                    Return
+                End If
             End If
 
-            ' Reloads the list after every save or delete. With no current client, the list is
-            ' left as it was.
+            ' Reloads the list after every successful save or delete. With no current client, the
+            ' list is left as it was.
             LoadDocuments()
 
         Catch ex As Exception
