@@ -131,12 +131,14 @@ Public Class frmELMENIASettings
 
                 '   Save credentials to Account Hub by updating partner
                 '   (AccountHub credential methods don't support Western Alliance Bank credentials, so the only way to keep AccountHub in sync is to update the partner table.)
-                With _partner
-                    .ClientId = CStr(txtUsername.EditValue)
-                    .ClientSecret = CStr(txtPassword.EditValue)
-                    .Token = CStr(txtKey.EditValue)  '   Auth Key from bank
-                End With
-                Common_Objects.CommonFunctions.SaveIntegrationPartner(_partner, Globals.DT)
+                If _partner IsNot Nothing Then
+                    With _partner
+                        .ClientId = CStr(txtUsername.EditValue)
+                        .ClientSecret = CStr(txtPassword.EditValue)
+                        .Token = CStr(txtKey.EditValue)  '   Auth Key from bank
+                    End With
+                    Common_Objects.CommonFunctions.SaveIntegrationPartner(_partner, Globals.DT)
+                End If
 
                 '   Save credential through the task agent
                 credential = client.SaveCredential(credential)
@@ -147,9 +149,10 @@ Public Class frmELMENIASettings
                 '   Update scheduled task parameters to use new credential values
                 UpdateCredentialsForScheduledTasks(credential.Username, credential.Password)
             Catch ex As Exception
-                ' Errors are only shown, and the next line still sets DialogResult to OK, so the
-                ' caller sees OK after a failed save too.
+                ' Errors are shown and the dialog stays open, so the caller does not see OK
+                ' after a failed save.
                 XtraMessageBox.Show(ex.Message, "Error Saving Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End Try
 
             '  Close
