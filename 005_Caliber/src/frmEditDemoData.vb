@@ -19,6 +19,10 @@ Public Class frmEditDemoData
         dgMain.ClearDG()
         sSQL = "EXEC LoadFieldCodes -1"
         DT.SelectFill(sSQL, "FC", ds, sErr)
+        If sErr <> "" Then
+            MessageBox.Show(sErr)
+            Exit Sub
+        End If
         For Each dr As DataRow In ds.Tables("FC").Rows
             Dim dgTemp As New DJDataGridViewRow
             dgTemp.Tag = xNullFunctions.iNull(dr.Item("ID"), 0, True)
@@ -40,13 +44,16 @@ Public Class frmEditDemoData
                 Dim sErr As String = ""
                 Dim bitImage As New System.Drawing.Bitmap(img)
                 bitImage.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
+                bitImage.Dispose()
                 ms.Position = 0
                 ReDim imageBytes(ms.Length - 1)
                 ms.Read(imageBytes, 0, imageBytes.Length)
                 ms.Close()
                 DT.UploadObject(imageBytes, "FieldCodes", "ID", "DemoImage", FieldCodeID, sErr)
+                If sErr <> "" Then MessageBox.Show(sErr)
             End If
         End If
+        frm.Dispose()
     End Sub
 
 #End Region
@@ -64,6 +71,10 @@ Public Class frmEditDemoData
             If cTemp IsNot Nothing Then
                 sSql = String.Format("EXEC UpdateFieldCode {0}, {1}", xNullFunctions.sNull(cTemp.Text, 1, True), xNullFunctions.iNull(cTemp.ID, 1, True))
                 DT.Update(sSql, sErr)
+                If sErr <> "" Then
+                    MessageBox.Show(sErr)
+                    Exit Sub
+                End If
             End If
         Next
         Me.DialogResult = Windows.Forms.DialogResult.OK
