@@ -22,6 +22,7 @@ Public Class frmEditDemoImage
                 ' blank.
                 Try
                     Dim img As Drawing.Image = Drawing.Image.FromStream(ms)
+                    bmp = TryCast(img, Bitmap)
                     pb.Image = img
                     AdjustFormToPicture()
                 Catch ex As Exception
@@ -34,8 +35,10 @@ Public Class frmEditDemoImage
     Dim bmp As Bitmap
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         If ofd.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            Dim oldBmp As Bitmap = bmp
             bmp = New Bitmap(ofd.FileName)
             pb.Image = bmp
+            If oldBmp IsNot Nothing Then oldBmp.Dispose()
             AdjustFormToPicture()
         End If
     End Sub
