@@ -25,12 +25,12 @@ Partial Public Class frmEmailAlert
   Private Sub bgSendEmails_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgSendEmails.DoWork
     LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Data Hierarchy.Email Alert.Send", False)
     Dim sw As Stopwatch = Stopwatch.StartNew()
+    Dim smtp As New SmtpClient
+    Dim Msg As New MailMessage
     Try
       Dim sError As String = ""
       Dim bSuccess As Boolean = False
       Dim bNoteCreated As Boolean = False
-      Dim smtp As New SmtpClient
-      Dim Msg As New MailMessage
       Dim successes As Integer = 0
       Dim failures As Integer = 0
       Dim usesTLS As Boolean = False
@@ -83,7 +83,7 @@ Partial Public Class frmEmailAlert
         Try
           ' With no display name configured, the From address itself is used as the display
           ' name.
-          Msg.From = New MailAddress(GetTextBoxText_THREADSAFE(txtFrom), IIf(mDisplayName <> "", mDisplayName, txtFrom.Text))
+          Msg.From = New MailAddress(GetTextBoxText_THREADSAFE(txtFrom), IIf(mDisplayName <> "", mDisplayName, GetTextBoxText_THREADSAFE(txtFrom)))
         Catch ex As Exception
           MsgBox("The 'From' address is not a valid email address.  Please try again.", vbExclamation, "Validation Error")
           Exit Sub
@@ -282,6 +282,8 @@ Partial Public Class frmEmailAlert
       LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
       Throw
     Finally
+      Msg.Dispose()
+      smtp.Dispose()
       sw.Stop()
       LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), sw.ElapsedMilliseconds, "Data Hierarchy.Email Alert.Send")
     End Try
