@@ -38,6 +38,7 @@ Partial Public Class frmEmailAlert
             sSQL = "INSERT INTO Settings (SettingName, SettingValue) " &
                    "VALUES (" & xNullFunctions.sNull(sn, 1, True) & ", " & xNullFunctions.sNull(sv, 1, True) & ")"
             DT.ExecuteSQL(sSQL, sMsg, Nothing)
+            If sMsg <> "" Then Throw New Exception(sMsg)
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
             Throw
@@ -80,6 +81,7 @@ Partial Public Class frmEmailAlert
                 ' one included, and the measured width covers that separator.
                 sText = a.ToString & IIf(arAttachments.Count > 1, ";", "")
                 oSize = oG.MeasureString(sText, [oF])
+                oG.Dispose()
 
                 'handlers for new panel
                 AddHandler oPnl.Paint, AddressOf AttachmentPanels_Paint
@@ -130,9 +132,12 @@ Partial Public Class frmEmailAlert
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
             'clear the pnlAttachments control
-            For Each p As Panel In Me.pnlAttachments.Controls
+            Dim oOld(Me.pnlAttachments.Controls.Count - 1) As Control
+            Me.pnlAttachments.Controls.CopyTo(oOld, 0)
+            For Each p As Panel In oOld
                 RemoveHandler p.Paint, AddressOf AttachmentPanels_Paint
                 RemoveHandler p.Click, AddressOf AttachmentPanels_Click
+                p.Dispose()
             Next
 
             Me.pnlAttachments.Controls.Clear()
@@ -354,9 +359,11 @@ Partial Public Class frmEmailAlert
                     Else
                         ' Leaving here still runs the Finally block, so the timing is logged even
                         ' when the user declines.
+                        popFileClose.Enabled = True
                         Exit Sub
                     End If
                 Else
+                    popFileClose.Enabled = True
                     MsgBox("There are no recipients selected or entered for this email.  Please try again.", MsgBoxStyle.Exclamation, "No Recipients")
                 End If
             End If
