@@ -22,7 +22,7 @@ Partial Public Class frmEmailAlert
         'Purpose: Handles painting controls on screen there is an issue with pains not triggering when form is disposed
         Dim start As DateTime = Now
         Try
-            Dim f As New Font("Tahoma", 7, FontStyle.Regular)
+            Using f As New Font("Tahoma", 7, FontStyle.Regular)
 
             If TypeOf sender Is Panel Then
                 If TypeOf CType(sender, Panel).Tag Is Attachment Then
@@ -43,6 +43,7 @@ Partial Public Class frmEmailAlert
                     End If
                 End If
             End If
+            End Using
         Catch ex As Exception
             LogException(System.Reflection.MethodInfo.GetCurrentMethod().DeclaringType.Name + "." + System.Reflection.MethodInfo.GetCurrentMethod().Name, ex.Message.ToString, ex.StackTrace, gsCurrentLoggedInUser, start)
             Throw
