@@ -232,7 +232,7 @@ Public Class frmEmailSettings
 
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Dim sSQL As String = ""
-        SaveEmailSetting(curSetting)
+        If Not curSetting Is Nothing Then SaveEmailSetting(curSetting)
         curEmail.SMTPServer = txtSMTPServer.Text
         curEmail.Password = txtPassword.Text
         curEmail.PortNumber = txtSMTPPortNumber.Text.Trim
@@ -251,20 +251,25 @@ Public Class frmEmailSettings
                 ' Global settings live in the GlobalEmailSettings row with the highest ID.
                 sSQL = "SELECT Max(ID) FROM GlobalEmailSettings"
                 Globals.DT.SelectScalarInteger(sSQL, ID, ER)
+                If ER <> "" Then MsgBox(ER, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName) : Exit Sub
                 Dim serverParams As New List(Of System.Data.OleDb.OleDbParameter)
                 ' An empty server name is stored as NULL, not as an empty string.
                 serverParams.Add(New System.Data.OleDb.OleDbParameter("@Value", If(String.IsNullOrEmpty(curEmail.SMTPServer), CObj(DBNull.Value), CObj(curEmail.SMTPServer))))
                 Globals.DT.ExecuteSQL("EXEC SaveSetting 'Email_SMTPServer', ?", ER, serverParams)
+                If ER <> "" Then MsgBox(ER, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName) : Exit Sub
                 ' No row exists yet, so one is inserted with a NULL blob and its ID is read back
                 ' before the upload.
                 If ID <= 0 Then
                     sSQL = "INSERT INTO GlobalEmailSettings (SettingBlob) VALUES (NULL)"
                     Globals.DT.ExecuteSQL(sSQL, ER, Nothing)
+                    If ER <> "" Then MsgBox(ER, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName) : Exit Sub
                     sSQL = "SELECT Max(ID) FROM GlobalEmailSettings"
                     Globals.DT.SelectScalarInteger(sSQL, ID, ER)
+                    If ER <> "" Then MsgBox(ER, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName) : Exit Sub
                 End If
                 ' Only the highest-ID row gets the new blob; any older rows are left as they are.
                 Globals.DT.UploadObject(mBuffer, "GlobalEmailSettings", "ID", "SettingBlob", ID, ER)
+                If ER <> "" Then MsgBox(ER, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName) : Exit Sub
             End If
             ' The in-memory copy is updated after the database write so the rest of the program
             ' uses the new values.
@@ -307,8 +312,7 @@ Public Class frmEmailSettings
 
         Try
             If sTo <> "" Then
-                Dim curMailMessage As New MailMessage
-                Dim curSmtp As New SmtpClient
+                Using curMailMessage As New MailMessage, curSmtp As New SmtpClient
 
                 If bDEBUG Then
                     MsgBox("1")
@@ -414,6 +418,7 @@ Public Class frmEmailSettings
                 End If
                 curSmtp.Send(curMailMessage)
                 MsgBox("Test email was sent.", MsgBoxStyle.Information, "Test Email Sent")
+                End Using
             End If
         Catch ex As SmtpException
             ' SMTP and network failures show the full exception text; any other failure shows only
