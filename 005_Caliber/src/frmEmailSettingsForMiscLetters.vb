@@ -30,8 +30,7 @@ Public Class frmEmailSettingsForMiscLetters
 #End Region
 #Region " Methods "
     Private Sub LoadLocalAlertEmailSettings()
-        ' There is no Exit For, so if several Alerts settings exist, the last one is shown and
-        ' kept in curSetting.
+        ' If several Alerts settings exist, the first one is shown and kept in curSetting.
         For Each aSetting As EmailFactory.Email.Setting In curEmail.Settings
             If aSetting.Type = EmailFactory.Email.Setting.EmailSettingTypes.Alerts Then
                 curSetting = aSetting
@@ -46,6 +45,7 @@ Public Class frmEmailSettingsForMiscLetters
                 chkReturnReceipt.Checked = aSetting.ReturnReceipt
                 txtSubject.Text = aSetting.Subject
                 txtBody.Text = aSetting.Body
+                Exit For
             End If
         Next
         ' This is always the template name plus ".pdf"; for example "Reminder" gives
@@ -109,7 +109,7 @@ Public Class frmEmailSettingsForMiscLetters
     ''' The two sender checkboxes are mutually exclusive; checking one clears the other.
     ''' </summary>
     Private Sub chkUseUserEmail_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseUserEmail.CheckedChanged
-        txtFrom.Enabled = Not chkUseUserEmail.Checked
+        txtFrom.Enabled = Not (chkUseUserEmail.Checked Or chkManagerEmail.Checked)
         If chkUseUserEmail.Checked Then
             chkManagerEmail.Checked = False
             txtFrom.Text = Functions.GetEmailAddressFromUserID(SharedObjects.Globals.gUsr.RefID)
@@ -117,7 +117,7 @@ Public Class frmEmailSettingsForMiscLetters
     End Sub
 
     Private Sub chkManagerEmail_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkManagerEmail.CheckedChanged
-        txtFrom.Enabled = Not chkManagerEmail.Checked
+        txtFrom.Enabled = Not (chkUseUserEmail.Checked Or chkManagerEmail.Checked)
         If chkManagerEmail.Checked Then
             chkUseUserEmail.Checked = False
             ' ManagerName from the constructor goes into the From text as given.
