@@ -78,7 +78,7 @@ Public Class frmEmployeeUsageReport
     End Property
     Public ReadOnly Property ShowCurrentStatus As Boolean
         Get
-            Return chkShowCurrentStatus.Checked
+            Return chkShowCurrentStatus.Enabled AndAlso chkShowCurrentStatus.Checked
         End Get
     End Property
     Private Sub frmEmployeeUsageReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -105,6 +105,8 @@ Public Class frmEmployeeUsageReport
                 cboRoles.Items.Add(New ListItem(xNullFunctions.sNull(dr("RoleName")), CObj(xNullFunctions.iNull(dr("RoleID")))))
             Next
 
+        Else
+            MsgBox("Unable to load roles: " & strEr, MsgBoxStyle.Exclamation, "Error")
         End If
         cboRoles.SelectedIndex = 0
     End Sub
@@ -121,6 +123,8 @@ Public Class frmEmployeeUsageReport
                 cboEmployees.Items.Add(New ListItem(xNullFunctions.sNull(dr("FirstName")) & " " & xNullFunctions.sNull(dr("LastName")), CObj(xNullFunctions.iNull(dr("EmployeeID")))))
             Next
 
+        Else
+            MsgBox("Unable to load employees: " & strEr, MsgBoxStyle.Exclamation, "Error")
         End If
         cboEmployees.SelectedIndex = 0
     End Sub
