@@ -139,6 +139,9 @@ Public Class frmFactSheet
                                                                                                                       .DisplayOrder = displayOrder}
                             result = fieldItem.Save(eMsg)
                             id = fieldItem.ID
+                            If Not result Then
+                                MsgBox(eMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, gBrandName)
+                            End If
                         Else
                             MsgBox(eMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, gBrandName)
                         End If
@@ -185,7 +188,9 @@ Public Class frmFactSheet
         Dim eMsg As String = ""
         Dim lookAtThis As Integer
 
-        If Me.gvClientSettings.FocusedRowHandle < Me.gvClientSettings.RowCount - 1 Then
+        If Me.gvClientSettings.FocusedRowHandle < 0 Then
+            lookAtThis = 0
+        ElseIf Me.gvClientSettings.FocusedRowHandle < Me.gvClientSettings.RowCount - 1 Then
             lookAtThis = CType(Me.gvClientSettings.GetRow(Me.gvClientSettings.FocusedRowHandle + 1), Common_Objects.FactSheetItem).ID
         ElseIf Me.gvClientSettings.RowCount = 1 Then
             lookAtThis = 0
@@ -199,7 +204,11 @@ Public Class frmFactSheet
                    MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Remove Field") = MsgBoxResult.Yes) Then
 
                 currRow.Delete(eMsg)
-                LoadFactSheet(lookAtThis)
+                If eMsg <> "" Then
+                    MsgBox(eMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, gBrandName)
+                Else
+                    LoadFactSheet(lookAtThis)
+                End If
             End If
         End If
 
@@ -270,7 +279,10 @@ Public Class frmFactSheet
                     Dim myFSI As FactSheetItem = CType(CType(f.SelectedItem, Common_Objects.ListItem).Tag, FactSheetItem)
 
                     myFSI.DisplayOrder = displayOrder
-                    myFSI.Save(eMsg)
+                    If Not myFSI.Save(eMsg) Then
+                        MsgBox(eMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, gBrandName)
+                        Exit Sub
+                    End If
 
                     sSQL = $"UPDATE CFTypes SET FSI = 1 WHERE ID = {myFSI.CFTypeID}"
                     Call Globals.DT.Update(sSQL, eMsg)
@@ -300,7 +312,7 @@ Public Class frmFactSheet
     End Sub
 
     Private Sub gvFactSheet_CustomRowFilter(sender As Object, e As DevExpress.XtraGrid.Views.Base.RowFilterEventArgs) Handles gvFactSheet.CustomRowFilter
-        Dim fsi As Common_objects.FactSheetItem = Me.gvFactSheet.GetRow(e.ListSourceRow)
+        Dim fsi As Common_objects.FactSheetItem = fsiList(e.ListSourceRow)
         If Not (fsi.Show And fsi.ShowOnFactSheet) Then
             e.Visible = False
             e.Handled = True
@@ -371,6 +383,9 @@ Public Class frmFactSheet
                                                     bChange = False
                                                 End If
                                             End If
+                                        End If
+                                        If Not bChange Then
+                                            MsgBox("Your change did not save for the following reason:  " & eMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Save Failed")
                                         End If
                                     End If
                                 End If
@@ -530,7 +545,10 @@ Public Class frmFactSheet
                         Exit For
                     End If
                 Next
-                chkDisplayOnDB_CheckedChanged(sender, e)
+                If fsi.ShowOnDashboard Then
+                    UpdateUserFactSheetPreference(fsi, "Dashboard", False)
+                    fsi.ShowOnDashboard = False
+                End If
                 RaiseEvent DisplayOnDashboardChange(fsi, False)
 
             End If
@@ -581,7 +599,10 @@ Public Class frmFactSheet
                         Exit For
                     End If
                 Next
-                chkDisplayOnDB_CheckedChanged(sender, e)
+                If fsi.ShowOnDashboard Then
+                    UpdateUserFactSheetPreference(fsi, "Dashboard", False)
+                    fsi.ShowOnDashboard = False
+                End If
                 RaiseEvent DisplayOnDashboardChange(fsi, False)
 
             End If
