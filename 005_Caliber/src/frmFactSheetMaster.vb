@@ -58,6 +58,7 @@ Public Class frmFactSheetMaster
             Exit Sub
         End If
 
+        cfAccount.Clear()
         For Each di As DataRow In d.Tables("CF").Rows
             ' These entries are the custom-field choices for Add Field on the account tab. The
             ' third argument carries the field's data type, which Add Field maps to a display
@@ -297,6 +298,9 @@ Public Class frmFactSheetMaster
             If MsgBox("Removing a field does not delete any data.  If you are removing a CUSTOM field and wish to delete the custom field entirely, you must do so through the custom field configuration process." & vbCrLf & vbCrLf & "Do you wish to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Remove Field") = MsgBoxResult.Yes Then
                 ' The grid is reloaded whether or not Delete reports an error.
                 item.Delete(eMsg)
+                If Not String.IsNullOrEmpty(eMsg) Then
+                    MsgBox(eMsg, MsgBoxStyle.Exclamation, gBrandName)
+                End If
                 Select Case tabMain.SelectedTabPage.Name
                     Case tpClient.Name
                         LoadClientItemsToo(selId)
@@ -396,7 +400,10 @@ Public Class frmFactSheetMaster
                 ' and CFTypeID are at hand without another query.
                 Dim itm As Common_Objects.FactSheetItem = CType(CType(frm.SelectedItem, Common_Objects.ListItem).Tag, Common_Objects.FactSheetItem)
                 itm.DisplayOrder = pos
-                itm.Save(errorMessage)
+                If Not itm.Save(errorMessage) Then
+                    MsgBox(errorMessage, MsgBoxStyle.Exclamation, gBrandName)
+                    Exit Sub
+                End If
                 ' After the item is saved, FSI is set on the custom-field type row.
                 qString = "UPDATE CFTypes SET FSI = 1 WHERE ID = " & itm.CFTypeID
                 DT.Update(qString, errorMessage)
