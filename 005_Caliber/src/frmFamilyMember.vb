@@ -114,7 +114,13 @@ Public Class frmFamilyMember
         If Me.ofdSig.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If System.IO.File.Exists(Me.ofdSig.FileName) Then
                 bPhotoChanged = True
-                Me.pbPhoto.Image = New Bitmap(ofdSig.FileName)
+                Dim oldImage As Image = Me.pbPhoto.Image
+                Using src As New Bitmap(ofdSig.FileName)
+                    Me.pbPhoto.Image = New Bitmap(src)
+                End Using
+                If oldImage IsNot Nothing AndAlso oldImage IsNot Me.mFamilyMember.Photo Then
+                    oldImage.Dispose()
+                End If
                 Me.ResizePhoto(Me.pbPhoto.Image)
                 bIsImageNotFound = False
                 Me.pbPhoto.Refresh()
