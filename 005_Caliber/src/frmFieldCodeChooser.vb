@@ -209,8 +209,11 @@ Public Class frmFieldCodeChooser
                             ReDim imagedata(ms.Length - 1)
                             ms.Read(imagedata, 0, imagedata.Length)
                             ms.Close()
+                            .Dispose()
                         End With
-                        DT.UploadObject(imagedata, "FieldCodes", "ID", "DemoImage", fc.ID, sMsg)
+                        If DT.UploadObject(imagedata, "FieldCodes", "ID", "DemoImage", fc.ID, sMsg) = False Then
+                            MsgBox(sMsg, MsgBoxStyle.Exclamation, "Edit Demo Image")
+                        End If
                     End If
                 End If
             Else
