@@ -56,7 +56,7 @@ Public Class frmFilterArchitectural
 
 
     Public Sub LoadProcesses()
-        mDS = New DataSet
+        Dim newDS As New DataSet
 
         Dim sProcName As String = ""
         Dim sMsg As String = ""
@@ -65,16 +65,18 @@ Public Class frmFilterArchitectural
         sSQL = "EXEC LoadNotificationProcesses 2"
         ' The combo is cleared only after both queries succeed, so a failed load leaves the
         ' earlier entries in place.
-        If Not DT.SelectFill(sSQL, "DP", mDS, sMsg) Then
+        If Not DT.SelectFill(sSQL, "DP", newDS, sMsg) Then
             MsgBox(sMsg, vbExclamation + vbOKOnly, gBrandName)
             Exit Sub
         End If
 
         sSQL = "EXEC [LoadAllArchitecturalStages]"
-        If Not DT.SelectFill(sSQL, "DS", mDS, sMsg) Then
+        If Not DT.SelectFill(sSQL, "DS", newDS, sMsg) Then
             MsgBox(sMsg, vbExclamation + vbOKOnly, gBrandName)
             Exit Sub
         End If
+
+        mDS = newDS
 
         'Clear the combos.
         cboArchitecturalProcess.Items.Clear()
