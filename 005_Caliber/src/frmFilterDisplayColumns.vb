@@ -553,7 +553,7 @@ Public Class frmFilterDisplayColumns
 
         bIsMoving = True
         ' The last item cannot move down.
-        If (clstFields.SelectedIndex < clstFields.Items.Count - 1) Then
+        If (clstFields.SelectedIndex >= 0 AndAlso clstFields.SelectedIndex < clstFields.Items.Count - 1) Then
             Dim val As Integer = clstFields.SelectedIndex
             Dim resi As Integer = val
             Dim li As ListItem = CType(clstFields.SelectedItem, ListItem)
