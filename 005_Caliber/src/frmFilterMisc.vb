@@ -250,9 +250,10 @@ Public Class frmFilterMisc
 
             ' "All Items" is selected before the real items are added, so every category change
             ' resets the item filter.
+            Dim bWasChanging = bChanging
             bChanging = True
             cboItems.SelectedItem = itm
-            bChanging = False
+            bChanging = bWasChanging
 
             ' Index 0 is "All Categories", which has no items to choose from. Only "All Items" and
             ' "Other" are listed, and the box stays disabled.
