@@ -46,12 +46,12 @@ Public Class frmFilterReports
 
     Private Sub tsbOpenReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbOpenReport.Click
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            ' Any exception from an Open handler is caught and dropped, so the user sees no
-            ' message.
+            ' Any exception from an Open handler is caught and its message is shown to the
+            ' user.
             Try
                 RaiseEvent Open(ofd.FileName)
-            Catch swallow As Exception
-
+            Catch ex As Exception
+                Windows.Forms.MessageBox.Show(ex.Message, txtTitle.Text, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
             End Try
         End If
     End Sub
