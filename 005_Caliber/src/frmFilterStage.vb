@@ -80,14 +80,14 @@ Public Class frmFilterStage
         If bSuppress = True Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
         Cursor.Show()
-        RaiseEvent SelectionChanged(rAll.Checked, chkPrint.Checked, IIf(rAll.Checked, True, chkOpen.Checked), IIf(rAll.Checked, True, chkPastDue.Checked), IIf(rAll.Checked, True, chkMonitoredItems.Checked), IIf(rAll.Checked, True, chkClosed.Checked), chkBypassed.Checked, chkServiceRequests.Checked)
+        RaiseEvent SelectionChanged(rAll.Checked, chkPrint.Checked, IIf(rAll.Checked, True, chkOpen.Checked), IIf(rAll.Checked, True, chkPastDue.Checked), IIf(rAll.Checked, True, chkMonitoredItems.Checked), IIf(rAll.Checked, True, chkClosed.Checked), chkBypassed.Checked, IIf(rAll.Checked, True, chkServiceRequests.Checked))
         Me.Cursor = Cursors.Default
         Cursor.Show()
     End Sub
 
     Public Sub RaiseChangedEvent()
-        ' bAll is always False here, even when rAll is checked.
-        RaiseEvent SelectionChanged(False, chkPrint.Checked, chkOpen.Checked, chkPastDue.Checked, chkMonitoredItems.Checked, chkClosed.Checked, chkBypassed.Checked, chkServiceRequests.Checked)
+        ' bAll follows rAll, and the status flags are reported as True when rAll is checked.
+        RaiseEvent SelectionChanged(rAll.Checked, chkPrint.Checked, IIf(rAll.Checked, True, chkOpen.Checked), IIf(rAll.Checked, True, chkPastDue.Checked), IIf(rAll.Checked, True, chkMonitoredItems.Checked), IIf(rAll.Checked, True, chkClosed.Checked), chkBypassed.Checked, IIf(rAll.Checked, True, chkServiceRequests.Checked))
     End Sub
 
     Private Sub frmFilterStage_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
