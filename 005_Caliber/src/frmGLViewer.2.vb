@@ -154,7 +154,7 @@ Partial Public Class frmGLViewer
             Application.DoEvents()
 
             ' The fiscal-year balance column applies only to income and expense accounts.
-            If curAcct.IsIncomeExpense() = True Then
+            If curAcct IsNot Nothing AndAlso curAcct.IsIncomeExpense() = True Then
                 dgMainGL.SetColumnVisible(colFYBalance.Index, True)
             Else
                 dgMainGL.SetColumnVisible(colFYBalance.Index, False)
@@ -307,6 +307,7 @@ Partial Public Class frmGLViewer
             Next
 
 
+            grphx.Dispose()
             dgMainGL.SetProperties()
             If dgMainGL.UseLazyLoad = True Then
                 dgMainGL.UpdateLazyLoadGrid() 'when the grid is lazy loaded we need to be sure and update the datasource
