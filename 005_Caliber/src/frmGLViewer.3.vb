@@ -113,6 +113,9 @@ Partial Public Class frmGLViewer
             gfx.DrawString(mCurAccount.AccountTypeName, gBold, brushBold, pos2 + 120, 29)
 
             gfx = Nothing
+            gBold.Dispose()
+            brushRegular.Dispose()
+            brushBold.Dispose()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -168,10 +171,12 @@ Partial Public Class frmGLViewer
             ' Reset to the restricted state first, so an empty selection or a read-only user never
             ' keeps buttons left enabled by the previous row.
             bbiCopyToJE.Enabled = False
-            bbiEdit.Enabled = True
+            bbiEdit.Enabled = False
             bbiReverse.Enabled = False
 
             If dgMainGL.SelectedRows.Count > 0 Then
+                ' Descriptions of any posting may be edited by users who are not read-only.
+                bbiEdit.Enabled = Not mIsReadOnly
                 ' Details are fetched only while the details panel is shown, which avoids a query
                 ' per selection when it is hidden.
                 If bbiDetails.Down Then
