@@ -18,7 +18,7 @@ Partial Public Class frmGLViewer
             If dgMainGL.SelectedRows.Count > 0 Then
                 If MsgBox("Are you sure you want to reverse this GL entry?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Confirm Reversal") = MsgBoxResult.Yes Then
                     Dim iDate As Date = Today
-                    Dim fSelectDate As New SharedObjects.frmSelectDate
+                    Using fSelectDate As New SharedObjects.frmSelectDate
                     fSelectDate.SelectedDate = Today
                     Dim glDate As Date
                     Try
@@ -167,6 +167,7 @@ Partial Public Class frmGLViewer
                         LoadTransactions()
 
                     End If
+                    End Using
                 End If
             End If
         Catch ex As Exception
@@ -189,7 +190,7 @@ Partial Public Class frmGLViewer
             bbiCopyToJE.Enabled = False
             'when users click the copy to je button, we need to send the "details" of what we just did...
 
-            Dim fJEnew As New frmJournalEntryDX(mCurClient.ClientID, True, False, False)
+            Using fJEnew As New frmJournalEntryDX(mCurClient.ClientID, True, False, False)
             ' This is set before LoadForm, so the flag is in place while the form loads.
             fJEnew.LoadingFromJE = True
             Me.Cursor = Cursors.WaitCursor
@@ -212,11 +213,12 @@ Partial Public Class frmGLViewer
             Me.Cursor = Cursors.Default
 
             fJEnew.ShowDialog()
-            bbiCopyToJE.Enabled = True
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
             Throw
         Finally
+            bbiCopyToJE.Enabled = True
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod, sw.ElapsedMilliseconds, "GL.GL Viewer")
         End Try
@@ -231,7 +233,7 @@ Partial Public Class frmGLViewer
                 Dim sDesc, sLongDesc As String
                 sDesc = sNull(CType(dgMainGL.SelectedRows(0).Tag, DataRow)("Description"), 0, True)
                 sLongDesc = sNull(CType(dgMainGL.SelectedRows(0).Tag, DataRow)("LongDescription"), 0, True)
-                Dim fDesc As New frmGlDescriptions(sDesc, sLongDesc)
+                Using fDesc As New frmGlDescriptions(sDesc, sLongDesc)
                 Dim ret As String = ""
                 If fDesc.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' A save happens only when something changed. Clearing both descriptions to
@@ -275,6 +277,7 @@ Partial Public Class frmGLViewer
                         LoadDetails()
                     End If
                 End If
+                End Using
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
