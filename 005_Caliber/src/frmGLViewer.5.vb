@@ -52,8 +52,8 @@ Partial Public Class frmGLViewer
 
             Dim sError As String = ""
 
-            Dim rpt As New Reports.DataGridReport(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), dgMainGL, mCurClient.LegalName,
-                                      "GL Report " & mCurAccount.AccountNumber & " - " & mCurAccount.AccountName, 1,
+            Dim rpt As New Reports.DataGridReport(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), dgMainGL, If(mCurClient Is Nothing, "", mCurClient.LegalName),
+                                      "GL Report " & If(mCurAccount Is Nothing, "", mCurAccount.AccountNumber & " - " & mCurAccount.AccountName), 1,
                                       cID)
             rpt.RunReport(sError)
             ReportGenUtility.Functions.ShowReportViewer(rpt, False)
@@ -247,11 +247,12 @@ Partial Public Class frmGLViewer
         Dim timer = Stopwatch.StartNew()
         Try
             Try
-                Dim fs As New FileStream(gUserSettingsPath & "glviewer.ini", FileMode.Create)
-                Dim bf As New BinaryFormatter
+                Using fs As New FileStream(gUserSettingsPath & "glviewer.ini", FileMode.Create)
+                    Dim bf As New BinaryFormatter
 
-                bf.Serialize(fs, mSettings)
-                fs.Close()
+                    bf.Serialize(fs, mSettings)
+                    fs.Close()
+                End Using
             Catch ex As Exception
 
             End Try
