@@ -73,6 +73,7 @@ Partial Public Class frmGLViewer
         sw.Start()
         Try
             Dim ret As New List(Of Banking.CheckImage)
+            Dim pdfShown As Boolean = False
             Try
                 ' The provider, lockbox, client name and management settings are the same for
                 ' every document, so they are fetched once before the loop.
@@ -133,6 +134,7 @@ Partial Public Class frmGLViewer
                         })
                         Else        'Requirement of BISAR for All Lock box Check
                             ShowPDFFile(result.FrontImage)
+                            pdfShown = True
 
                             If Not String.IsNullOrEmpty(result.BackImage) Then
                                 ShowPDFFile(result.BackImage)
@@ -144,7 +146,7 @@ Partial Public Class frmGLViewer
 
                 Next
 
-                If ret.Count = 0 Then   'If both the front and back of the check is not available in database.
+                If ret.Count = 0 AndAlso Not pdfShown Then   'If both the front and back of the check is not available in database.
                     DevExpress.XtraEditors.XtraMessageBox.Show(String.Format("{0} has no images to display fot the given check number.", acct.Bank.Name), "Missing check images", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return ret
                 End If
@@ -181,7 +183,7 @@ Partial Public Class frmGLViewer
             Dim basefileName = CommonFunctions.GetTempFileName(".pdf")
             ' FileStream does not create folders, so the temp subfolder under the user settings
             ' path must already exist.
-            Dim fileStream As New FileStream($"{Globals.gUserSettingsPath}\temp\{basefileName}", FileMode.Create)
+            Using fileStream As New FileStream($"{Globals.gUserSettingsPath}\temp\{basefileName}", FileMode.Create)
             Dim pdfByts = Convert.FromBase64String(pdf)
             fileStream.Write(pdfByts, 0, pdfByts.Length)
             fileStream.Flush()
@@ -189,6 +191,7 @@ Partial Public Class frmGLViewer
             ' The temporary file is not deleted here.
             fileStream.Dispose()
             fileStream.Close()
+            End Using
 
             'Show the temporary pdf file in the default program used to view pdf files.
             Process.Start($"{Globals.gUserSettingsPath}\temp\{basefileName}")
@@ -286,7 +289,7 @@ Partial Public Class frmGLViewer
                 Dim ch As List(Of Integrations.Banking.CheckImage) = CType(e.Result, List(Of Integrations.Banking.CheckImage))
 
                 ' An empty list shows no dialog, because the missing-image message has already
-                ' been shown.
+                ' been shown or the images were opened as PDF files.
                 If ch.Count > 0 Then
                     Dim frmCheck As New frmCheck(ch.ToArray)
                     frmCheck.ShowDialog()
