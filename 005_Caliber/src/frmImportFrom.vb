@@ -11,7 +11,6 @@ Public Class frmImportFrom
             ' Set only when the fill succeeds, so a failed load is tried again the next time Other
             ' Client is checked.
             bClientsLoaded = True
-        End If
         ' Cleared first so a repeated load does not list clients twice.
         cboClients.Items.Clear()
         For Each objRow As DataRow In objDS.Tables("Clients").Rows
@@ -19,6 +18,7 @@ Public Class frmImportFrom
             cboClients.Items.Add(item)
 
         Next
+        End If
     End Sub
 
     Private Sub rOther_CheckedChanged(sender As Object, e As EventArgs) Handles rOther.CheckedChanged
