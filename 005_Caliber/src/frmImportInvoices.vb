@@ -214,9 +214,9 @@ Public Class frmImportInvoices
                                 Dim Counter As Integer = 0
                                 Dim Total As Integer = 0
                                 ds.ReadXml(inFile)
-                                Total = ds.Tables(0).Rows.Count
+                                Total = ds.Tables("Invoice").Rows.Count
                                 WriteResults("File contains " & Total & " invoice" & IIf(Total = 1, "", "s"))
-                                For Each dr As DataRow In ds.Tables(0).Rows
+                                For Each dr As DataRow In ds.Tables("Invoice").Rows
                                     Counter += 1
                                     sbMain.Text = "Creating Invoice (" & Counter & " of " & Total & ")  "
                                     ' Example: invoice 3 of 8 gives 300 / 8 = 37.5, which CInt
@@ -251,7 +251,7 @@ Public Class frmImportInvoices
                                             inv.PaymentTypeID = AlmeVo.Enums.PaymentTypes.Check
                                         End If
                                         scannedInvoiceUrl = xNullFunctions.sNull(dr.Item("ScannedInvoiceURL"))
-                                        If ValidateInfo(inv, dr, ds.Relations(0), err) Then
+                                        If ValidateInfo(inv, dr, ds.Tables("Invoice").ChildRelations(0), err) Then
                                             ' even turns True when a line's expense account cannot
                                             ' be matched. The loop stops there and the invoice is
                                             ' not saved; the line items already added go with the
@@ -266,9 +266,9 @@ Public Class frmImportInvoices
                                             ' inv.APBasis, which ValidateInfo has just filled.
                                             postGl = (WFLevelName = "Post to GL" Or WFLevelName = "AP Approved" Or WFLevelName = "Manager Approved" Or WFLevelName = "Board Approved" Or WFLevelName = "Ready to Pay") And inv.APBasis = AlmeVo.Enums.AccountingBasis.Accrual
                                             ' Line items are the rows nested under this invoice
-                                            ' element, reached through the first inferred
-                                            ' relation.
-                                            For Each drLI As DataRow In dr.GetChildRows(ds.Relations(0))
+                                            ' element, reached through the invoice table's
+                                            ' inferred child relation.
+                                            For Each drLI As DataRow In dr.GetChildRows(ds.Tables("Invoice").ChildRelations(0))
                                                 Dim ili As New APClasses.InvoiceLineItem(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr.RefID)
                                                 ili.Description = xNullFunctions.sNull(drLI.Item("Description"))
                                                 ili.ExpenseGLAccountID = GetAccountIDFromAccountNumber(xNullFunctions.sNull(drLI.Item("ExpenseAccountID")), inv.ClientID)
@@ -295,6 +295,15 @@ Public Class frmImportInvoices
                                                 ' is cleared so the previous invoice's client rows
                                                 ' are not read for this one.
                                                 If ds.Tables.Contains("WF") Then ds.Tables("WF").Clear()
+                                                WF_Received = False
+                                                WF_Validated = False
+                                                WF_OnHold = False
+                                                WF_PostedToGL = False
+                                                WF_APApproved = False
+                                                WF_MgrApproved = False
+                                                WF_BoardApproved = False
+                                                WF_ReadyToPay = False
+                                                WF_AutoCheck = False
                                                 sql = "SELECT Received, Validated, OnHold, PostedToGL, APApproved, MgrApproved, BoardApproved, ReadyToPay, AutoCheck FROM PaymentWorkflowDefinitions WHERE IsDeleted = 0 AND ClientID = " & xNullFunctions.iNull(inv.ClientID, 1)
                                                 If Caliber.Globals.DT.SelectFill(sql, "WF", ds, err) Then
                                                     For Each drWF As DataRow In ds.Tables("WF").Rows
@@ -650,7 +659,7 @@ Public Class frmImportInvoices
                                                 If inv.Save(err) Then
                                                     ' The line item count comes from the file's child
                                                     ' rows, not from inv.LineItems.
-                                                    WriteResults("Created invoice " & Counter & " of " & Total & " (Invoice Date: " & CDate(xNullFunctions.dNull(dr.Item("PostingDate"))).ToShortDateString & ", " & FormatCurrency(amt) & ", " & CStr(dr.GetChildRows(ds.Relations(0)).Count) & " line item" & IIf(dr.GetChildRows(ds.Relations(0)).Count = 1, "", "s") & ")")
+                                                    WriteResults("Created invoice " & Counter & " of " & Total & " (Invoice Date: " & CDate(xNullFunctions.dNull(dr.Item("PostingDate"))).ToShortDateString & ", " & FormatCurrency(amt) & ", " & CStr(dr.GetChildRows(ds.Tables("Invoice").ChildRelations(0)).Count) & " line item" & IIf(dr.GetChildRows(ds.Tables("Invoice").ChildRelations(0)).Count = 1, "", "s") & ")")
                                                 Else
                                                     WriteResults("Creation of this invoice failed for the following reason:  " & err)
                                                 End If
