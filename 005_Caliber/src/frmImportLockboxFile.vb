@@ -33,6 +33,7 @@ Public Class frmImportLockboxFile
     Private _scheduledJob As TaskAgent.Models.ScheduledJob
     Private _taskAgentClient As TaskAgentClient
     Private _settings As ImportLockboxSettings
+    Private ReadOnly _toolTip As New ToolTip()
 
     ''' <summary>
     ''' Needs the integration partner to build the task agent client. The scheduled job itself is
@@ -56,6 +57,7 @@ Public Class frmImportLockboxFile
 
         ' Loaded once per dialog and written back in FormClosing.
         _settings = ImportLockboxSettings.Load
+        AddHandler Disposed, Sub() _toolTip.Dispose()
     End Sub
 
     Private Sub btnBrowse_Click(sender As Object, e As EventArgs) Handles btnBrowse.Click
@@ -190,10 +192,10 @@ Public Class frmImportLockboxFile
             ' server's copy, or when the server's copy still has UseTodayAsPostingDate set. The
             ' save always clears that flag, because the posting-date choice is kept per job in the
             ' local _settings and sent with each request as PostingDate.
-            If lockboxConfig.UsePriorAccountNumbers <> chkUsePriorAccountNumbers.EditValue _
+            If lockboxConfig IsNot Nothing AndAlso (lockboxConfig.UsePriorAccountNumbers <> chkUsePriorAccountNumbers.EditValue _
                     Or lockboxConfig.UseTodayAsPostingDate = True _
                     Or lockboxConfig.Description <> txtDescription.EditValue _
-                    Or lockboxConfig.RunPaymentApplications <> chkRunApAfterPosting.EditValue Then
+                    Or lockboxConfig.RunPaymentApplications <> chkRunApAfterPosting.EditValue) Then
                 lockboxConfig.UsePriorAccountNumbers = chkUsePriorAccountNumbers.EditValue
                 lockboxConfig.Description = txtDescription.EditValue
                 lockboxConfig.RunPaymentApplications = chkRunApAfterPosting.EditValue
@@ -217,7 +219,7 @@ Public Class frmImportLockboxFile
 
         Dim qosStopwatch As Stopwatch = Stopwatch.StartNew
         Try
-            Dim toolTip1 As New ToolTip()
+            Dim toolTip1 As ToolTip = _toolTip
             toolTip1.SetToolTip(pbPriorAccountConfigInfo, "Whether to use prior account numbers can only be changed in the Master Bank Setup.")
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -233,7 +235,7 @@ Public Class frmImportLockboxFile
 
         Dim qosStopwatch As Stopwatch = Stopwatch.StartNew
         Try
-            Dim toolTip1 As New ToolTip()
+            Dim toolTip1 As ToolTip = _toolTip
             toolTip1.SetToolTip(pbDescriptionConfigInfo, "The description can only be changed in the Master Bank Setup.")
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -521,7 +523,7 @@ Public Class frmImportLockboxFile
                 Dim dtLockBox = CType(e.Result, DataTable)
                 ' Continue is re-enabled before the result is checked, so it is usable again
                 ' whether the preview was accepted or not.
-                Dim frmLockboxPreview = New frmLockboxPreview(dtLockBox, _scheduledJob.Name, New List(Of Integer), False)
+                Dim frmLockboxPreview = New frmLockboxPreview(dtLockBox, If(_scheduledJob?.Name, String.Empty), New List(Of Integer), False)
                 _previewDlgResponse = frmLockboxPreview.ShowDialog()
 
                 btnContinue.Enabled = True
