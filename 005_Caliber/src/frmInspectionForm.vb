@@ -40,7 +40,7 @@ Public Class frmInspectionForm
                     ' current user, so the label must be set after this line to show the saved
                     ' proxy instead.
                     cboInspectors.SelectedIndex = i
-                    If Not li.Text = curInspection.Proxy Then
+                    If Not curInspection.Proxy = "" AndAlso Not li.Text = curInspection.Proxy Then
                         lblEnteredBy.Text = "Entered by:  " & curInspection.Proxy
                     Else
                         lblEnteredBy.Text = ""
@@ -145,6 +145,7 @@ Public Class frmInspectionForm
                 If Not sError = "" Then
                     MsgBox(sError, MsgBoxStyle.Exclamation, "Save Error")
                 End If
+                Exit Sub
             End If
         End With
 
