@@ -32,7 +32,7 @@ Public Class frmInspections
 
             sProcName = "EXEC LoadInspections " & AlmeVo.xNullFunctions.iNull(gCore.CurrentGroup.ID, 1, True)
 
-            ' If the query fails, the grid stays empty, sError is not shown, and SetProperties
+            ' If the query fails, the grid stays empty, sError is shown, and SetProperties
             ' still runs.
             If DT.SelectFill(sProcName, "Inspections", ds, sError) Then
                 For Each dr As DataRow In ds.Tables("Inspections").Rows
@@ -50,6 +50,8 @@ Public Class frmInspections
                 ' No row is selected after a load, so the row buttons start disabled.
                 dgMain.ClearSelection()
 
+            Else
+                MsgBox(sError, MsgBoxStyle.Exclamation, "Inspections")
             End If
 
             dgMain.SetProperties()
@@ -115,6 +117,8 @@ Public Class frmInspections
                         ' The row is removed only if Delete returns True; otherwise the grid is
                         ' unchanged.
                         dgMain.Rows.Remove(dgMain.SelectedRows(0))
+                    Else
+                        MsgBox(sError, MsgBoxStyle.Exclamation, "Delete Inspection")
                     End If
                 End If
             End If
