@@ -9,7 +9,7 @@ Public Class frmInsurance
     ''' The path is a plain concatenation, so gUserSettingsPath must already end with a path
     ''' separator.
     ''' </summary>
-    Private settingsFile As String = Globals.gUserSettingsPath + Me.Name + "_settings.txt"
+    Private settingsFile As String
 
 #Region "Form Functionality "
     Private Sub frmInsurance_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.GotFocus
@@ -36,6 +36,7 @@ Public Class frmInsurance
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Client Dashboard.Insurance", New Object() {sender, e}, False)
         Dim methodSw As Stopwatch = Stopwatch.StartNew()
         Try
+            settingsFile = Globals.gUserSettingsPath + Me.Name + "_settings.txt"
             LoadSettings()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -116,6 +117,9 @@ Public Class frmInsurance
             ' An exception from DoWork reaches this handler in e.Error, so the overlay is hidden
             ' whether or not the load succeeded.
             lblProgress.Visible = False
+            If e.Error IsNot Nothing Then
+                MsgBox("The Insurance Information failed to load for the following reason:  " & e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
