@@ -407,12 +407,16 @@ Partial Public Class frmDXPlatMap
             If Not ma Is Nothing AndAlso ma.Poly IsNot Nothing AndAlso ma.Poly.Length > 1 Then
                 If ma.ShapeType <> AlmeVo.Enums.ShapeStyles.Ellipse Then
 
-                    g.FillPolygon(New SolidBrush(Color.FromArgb(50, 0, 0, 255)), ma.Poly)
-                    g.DrawPolygon(New Pen(Color.Black, 4), ma.Poly)
+                    Using selBrush As New SolidBrush(Color.FromArgb(50, 0, 0, 255)), selPen As New Pen(Color.Black, 4)
+                        g.FillPolygon(selBrush, ma.Poly)
+                        g.DrawPolygon(selPen, ma.Poly)
+                    End Using
                 Else
 
                     Dim re As New Rectangle(ma.Poly(0).X, ma.Poly(0).Y, ma.Poly(2).X - ma.Poly(0).X, ma.Poly(2).Y - ma.Poly(0).Y)
-                    g.FillEllipse(New SolidBrush(Color.FromArgb(50, 0, 0, 255)), re)
+                    Using selBrush As New SolidBrush(Color.FromArgb(50, 0, 0, 255))
+                        g.FillEllipse(selBrush, re)
+                    End Using
                     g.DrawEllipse(Pens.Black, re)
                 End If
 
