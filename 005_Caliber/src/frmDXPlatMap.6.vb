@@ -196,7 +196,7 @@ Partial Public Class frmDXPlatMap
                     ' Spaces become hyphens and periods are dropped. "12 Oak St.", "Austin", "TX",
                     ' "78701" gives "12-Oak-St,-Austin,-TX--78701_rb/". The two spaces before the
                     ' zip give the double hyphen.
-                    url = url & (.Address1 & ", " & mCity & ", " & mState & "  " & mZip).Replace(" ", "-").Replace(".", "") & "_rb/"
+                    url = url & (.Address1 & ", " & mCity & ", " & mState & "  " & mZip).Replace(" ", "-").Replace(".", "").Replace("#", "%23") & "_rb/"
                     ' Process.Start with a URL opens it through the shell in the default browser.
                     Process.Start(url)
                 End With
