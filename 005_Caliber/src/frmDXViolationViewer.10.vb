@@ -42,7 +42,7 @@ Partial Public Class frmDXViolationViewer
             ' table row.
             rows = ds.Tables("Notes").Rows.Count
             For Each rNotes As DataRow In ds.Tables("Notes").Rows
-                Dim str As String = xNullFunctions.sNull(rNotes("Note"), 0, True)
+                Dim str As String = System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(rNotes("Note"), 0, True))
                 ' A NoteDate at or before what dNull gives for Nothing is treated as missing and
                 ' gets no prefix. Otherwise the date is wrapped in parentheses in M/d/yy form,
                 ' with no leading zeros and a two-digit year.
