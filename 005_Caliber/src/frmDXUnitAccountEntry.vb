@@ -151,7 +151,10 @@ Public Class frmDXUnitAccountEntry
 
         _IsReadOnly = False
 
-        LoadCustomFields(iClientID, erMsg)
+        If Not LoadCustomFields(iClientID, erMsg) Then
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            If _ARCFDataObjects Is Nothing Then _ARCFDataObjects = New ArrayList
+        End If
 
         _RentalOwner = IsRentalGroupAccount
         _Renter = IsRenter
