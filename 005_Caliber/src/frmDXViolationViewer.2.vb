@@ -310,7 +310,7 @@ Partial Public Class frmDXViolationViewer
                     ' "Past Due", unless closed items are allowed. For example, a "Closed" row
                     ' with a template and Print=True is checked only when
                     ' IncludeClosedItemsFromBulkPrint is on.
-                    For r = 0 To gvMain.RowCount - 1
+                    For r = 0 To gvMain.DataRowCount - 1
                         ' The row is taken in the grid's current order, and the flag is written to
                         ' the underlying DataRow, not to a grid cell.
                         With CType(gvMain.GetRow(r), DataRowView).Row
