@@ -36,4 +36,29 @@ Public Class UnitAccountEntryTests
                 End Sub)
         Assert.Equal({True}, enabled)
     End Sub
+
+    ' A tenant moves into Ana Silva's home: a new tenant account (WCH-0102, Mia Lopez, no end date) saved from the
+    ' form. The home's owner account, WCH-0002, stays its current account.
+    <Fact>
+    Public Sub NewTenantAccount_LeavesTheOwnersAccountCurrent()
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
+        Caliber.Globals.gCore.SetCurrentGroup(New Common_Objects.Group(1))
+        Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(2)
+        Dim tenantID As Integer = 0
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmDXUnitAccountEntry(False, False, True), answerer As New Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToList().ForEach(Sub(d) d.Close())
+                        f.Show()
+                        Dim contact As Object = Field(Of Object)(f, "uCnt")
+                        Field(Of RadioButton)(contact, "rPerson").Checked = True
+                        Field(Of Control)(contact, "txtFirstName1").Text = "Mia"
+                        Field(Of Control)(contact, "txtLastName1").Text = "Lopez"
+                        Field(Of Control)(f, "txtAccountNumber").Text = "WCH-0102"
+                        Click(f, "btnSave")
+                        tenantID = f.UnitAccountID
+                    End Using
+                End Sub)
+        Assert.NotEqual(0, tenantID)
+        Assert.True(CBool(mDB.Read("SELECT IsCurrent FROM UnitAccounts WHERE AccountNumber = 'WCH-0002'").Rows(0)(0)))
+    End Sub
 End Class
