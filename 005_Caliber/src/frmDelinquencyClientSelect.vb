@@ -479,6 +479,9 @@ Public Class frmDelinquencyClientSelect
         Try
             For Each tn As DevExpress.XtraTreeList.Nodes.TreeListNode In tvStages.Nodes
                 tn.Checked = True
+                For Each cn As DevExpress.XtraTreeList.Nodes.TreeListNode In tn.Nodes
+                    cn.Checked = True
+                Next
             Next
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
