@@ -44,6 +44,7 @@ Partial Public Class frmDelinquencyList
     Private mCurTabPageNumber As Integer = 1
     Private mMultiPage As Boolean = False
     Private mdsTemplates As DataSet = Nothing
+    Private mTemplatesSelect As String = ""
     Private mFormSettings As New DelinquencyListSettings
     Private mCurrentScrollLoc1 As Integer = 0
     Private mbPostInterest As Boolean = False
@@ -143,7 +144,7 @@ Partial Public Class frmDelinquencyList
             Next
         End If
         ' unitCounter ends one above the number of tab pages created.
-        If unitCounter > 1 Then
+        If unitCounter > 2 Then
             mMultiPage = True
             gbPageControls.Visible = True
         Else
@@ -221,7 +222,7 @@ Partial Public Class frmDelinquencyList
             ar.Add(item)
             curCount += 1
         Next
-        If unitCounter > 1 Then
+        If unitCounter > 2 Then
             mMultiPage = True
             gbPageControls.Visible = True
         Else
@@ -298,7 +299,7 @@ Partial Public Class frmDelinquencyList
     ''' columns in the regular font.
     ''' </summary>
     Private Sub SetMaxWids()
-        Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(New System.Drawing.Bitmap(1, 1))
+        Using measureBmp As New System.Drawing.Bitmap(1, 1), g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(measureBmp)
         For Each item As DelinquencyUnitItems In mArDelinquencyItems
             Me.mMaxAccountNumWid = CInt(Math.Max(mMaxAccountNumWid, g.MeasureString(item.UnitAccountNumber, Me.boldFont).Width))
             Me.mMaxHomeownerNameWid = CInt(Math.Max(mMaxHomeownerNameWid, g.MeasureString(item.HomeownerName, Me.boldFont).Width))
@@ -310,6 +311,7 @@ Partial Public Class frmDelinquencyList
                 Me.mMaxStageLineWid = CInt(Math.Max(mMaxStageLineWid, g.MeasureString(del.StageMoveString, Me.delFont).Width))
             Next
         Next
+        End Using
     End Sub
     Private Sub pnlList_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlList.GotFocus
 
@@ -346,10 +348,11 @@ Partial Public Class frmDelinquencyList
             End If
             For Each item As DelinquencyUnitItems In ar
                 If item.FullRectangle.Contains(e.X, e.Y) Then
-                    ' Templates are fetched once, for the client of the first item right-clicked.
-                    ' The cached set is reused for every later item, whatever its client.
-                    If mdsTemplates Is Nothing Then
-                        TemplateSelect = "EXEC LoadTemplatesForClientShort " & xNullFunctions.iNull(Enums.TemplateUsageTypes.EmailAndLetter) & ", " & xNullFunctions.iNull(item.ClientID)
+                    ' Templates are fetched for the client of the item right-clicked. The cached
+                    ' set is reused while later items belong to the same client.
+                    TemplateSelect = "EXEC LoadTemplatesForClientShort " & xNullFunctions.iNull(Enums.TemplateUsageTypes.EmailAndLetter) & ", " & xNullFunctions.iNull(item.ClientID)
+                    If mdsTemplates Is Nothing OrElse TemplateSelect <> mTemplatesSelect Then
+                        mTemplatesSelect = TemplateSelect
                         mdsTemplates = New DataSet
                         Dim Err As String = ""
 
@@ -620,17 +623,17 @@ Partial Public Class frmDelinquencyList
             Dim curSkin As Skin = GridSkins.GetSkin(DevExpress.LookAndFeel.UserLookAndFeel.Default)
             Dim rowElem As SkinElement = curSkin(DevExpress.Skins.GridSkins.SkinGridRow)
             mDIBackColor = rowElem.Color.GetBackColor()
-            brEven = New SolidBrush(rowElem.Color.GetForeColor())
+            brEven.Color = rowElem.Color.GetForeColor()
             Dim rowOddElem As SkinElement = curSkin(DevExpress.Skins.GridSkins.SkinGridOddRow)
             mDIAltBackColor = rowOddElem.Color.GetBackColor()
             If rowOddElem.Color.ForeColor <> Color.Transparent And rowOddElem.Color.ForeColor.A <> 0 Then
-                brOdd = New SolidBrush(rowOddElem.Color.GetForeColor())
+                brOdd.Color = rowOddElem.Color.GetForeColor()
             Else
-                brOdd = New SolidBrush(rowElem.Color.GetForeColor())
+                brOdd.Color = rowElem.Color.GetForeColor()
             End If
 
             Dim emptyAreaElem As SkinElement = curSkin(DevExpress.Skins.GridSkins.SkinGridEmptyArea)
-            mBGColor = New SolidBrush(emptyAreaElem.Color.GetBackColor())
+            mBGColor.Color = emptyAreaElem.Color.GetBackColor()
             ' While mbPainting is True, LocationChanged and pnlBack_Scroll do not record a scroll
             ' position, so moves made while painting do not overwrite the saved one.
             mbPainting = True
@@ -653,9 +656,11 @@ Partial Public Class frmDelinquencyList
                 ' a 2 px gap.
                 If curClient <> item.ClientName Or curClient = "" Then
                     curClient = item.ClientName
-                    g.FillRectangle(New SolidBrush(Color.White), New Rectangle(1, top, pnlList.Width, 28))
-                    g.DrawRectangle(New Pen(Brushes.Navy, 2), New Rectangle(1, top, pnlList.Width, 28))
-                    g.DrawString(curClient, New Font("Tahoma", 11.25, FontStyle.Bold), Brushes.Navy, 4, top + 4)
+                    Using hdrBrush As New SolidBrush(Color.White), hdrPen As New Pen(Brushes.Navy, 2), hdrFont As New Font("Tahoma", 11.25, FontStyle.Bold)
+                        g.FillRectangle(hdrBrush, New Rectangle(1, top, pnlList.Width, 28))
+                        g.DrawRectangle(hdrPen, New Rectangle(1, top, pnlList.Width, 28))
+                        g.DrawString(curClient, hdrFont, Brushes.Navy, 4, top + 4)
+                    End Using
                     top += 30
                 End If
                 If mARCheckBoxes Is Nothing Then
@@ -845,13 +850,13 @@ Partial Public Class frmDelinquencyList
                 Dim drp As New DelinquencyPostReport(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), cDelinquencies, mDelinquencyDate)
                 If Not drp.RunHTMLReport(sErrorText) Then
                     MsgBox(sErrorText, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-                    ' A report failure returns here, so the toolbox reload and KillDelinquencyList
-                    ' below are skipped.
-                    Exit Sub
-                End If
-                ReportGenUtility.Functions.ShowReportViewer(drp, False)
+                    ' A report failure skips the viewer, and the toolbox reload and
+                    ' KillDelinquencyList below still run.
+                Else
+                    ReportGenUtility.Functions.ShowReportViewer(drp, False)
 
-                Functions.RunSendLetterReport(ar, "Mass Delinquency Posting")
+                    Functions.RunSendLetterReport(ar, "Mass Delinquency Posting")
+                End If
             End If
             ' The delinquency viewer is reloaded only when it is open and the toolbox menu item is
             ' checked.
@@ -1088,7 +1093,10 @@ Partial Public Class frmDelinquencyList
                     Dim g As Graphics = Graphics.FromImage(headerBmp)
                     g.FillRectangle(Brushes.LightGray, New Rectangle(0, 0, headerBmp.Width, headerBmp.Height))
                     g.DrawRectangle(System.Drawing.Pens.Black, New Rectangle(0, 0, headerBmp.Width - 1, headerBmp.Height - 1))
-                    g.DrawString(curClient, New Font("Tahoma", 11.25, FontStyle.Bold), Brushes.Black, 4, 4)
+                    Using hdrFont As New Font("Tahoma", 11.25, FontStyle.Bold)
+                        g.DrawString(curClient, hdrFont, Brushes.Black, 4, 4)
+                    End Using
+                    g.Dispose()
                     Dim img2Bytes() As Byte = Nothing
                     Try
                         Dim ms As New System.IO.MemoryStream()
@@ -1155,7 +1163,7 @@ Partial Public Class frmDelinquencyList
                 ' below and shown by the outer Catch.
                 delList = Globals.gUserSettingsPath & "delinquency\delList" & System.DateTime.Today.Day & System.DateTime.Today.Month & System.DateTime.Today.Year & System.DateTime.Now.Hour & System.DateTime.Now.Minute & System.DateTime.Now.Second & ".pdf"
                 Dim fs1 As New IO.FileStream(delList, IO.FileMode.CreateNew)
-                fs1.Write(fileBytes, 0, fileBytes.Count - 1)
+                fs1.Write(fileBytes, 0, fileBytes.Length)
                 fs1.Flush()
                 fs1.Close()
                 fs1.Dispose()
@@ -1235,7 +1243,7 @@ Partial Public Class frmDelinquencyList
     End Sub
 
     Private Sub chkUnchkAllPage_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUnchkAllPage.CheckedChanged
-        chkChkAllPage.Checked = False
+        chkUnchkAllPage.Checked = False
     End Sub
     Private Sub chkChkAllPage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkChkAllPage.Click
         ChangeAllPage(True)
