@@ -74,9 +74,9 @@ Partial Public Class frmDepositEntry
                     loc = 12
                     If RowBeingEdited Is Nothing = False Then
                         loc = 13
-                        ClientID = xNullFunctions.iNull(deTable.Rows(IndexOfRowBeingEdited).Item("ClientID"), 0, True)
+                        ClientID = xNullFunctions.iNull(RowBeingEdited.Item("ClientID"), 0, True)
                         loc = 14
-                        UnitAccountID = xNullFunctions.iNull(deTable.Rows(IndexOfRowBeingEdited).Item("UnitAccountID"), 0, True)
+                        UnitAccountID = xNullFunctions.iNull(RowBeingEdited.Item("UnitAccountID"), 0, True)
                         loc = 15
                     Else
                         MsgBox("Please reselect an entry to edit.", MsgBoxStyle.Exclamation, "Input Error")
@@ -121,7 +121,7 @@ Partial Public Class frmDepositEntry
                         loc = 26
                     Else
                         loc = 27
-                        RowToUpdate = deTable.Rows(IndexOfRowBeingEdited)
+                        RowToUpdate = RowBeingEdited
                         loc = 28
                     End If
 
