@@ -89,7 +89,6 @@ Public Class frmDepositSlipLayouts
     Private Sub btnPrint_Click(sender As System.Object, e As System.EventArgs) Handles btnTest.Click
         If pd1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             mDSP.SetPrinter(pd1.PrinterSettings, False)
-            mDSP.SetAdjustments(CInt(nudRightLeftDX.Value), CInt(nudUpDownDX.Value))
 
             Dim bMakeNewPrinterSelection As Boolean = False
             If cboPrinters.SelectedItem Is Nothing Then
@@ -99,8 +98,9 @@ Public Class frmDepositSlipLayouts
             End If
 
             ' Changing cboPrinters reloads that printer's saved adjustments into the spin editors.
-            ' The offsets were passed to SetAdjustments above, before this change.
+            ' The offsets are passed to SetAdjustments below, after this change.
             If bMakeNewPrinterSelection = True Then cboPrinters.SelectedItem = pd1.PrinterSettings.PrinterName
+            mDSP.SetAdjustments(CInt(nudRightLeftDX.Value), CInt(nudUpDownDX.Value))
             mDSP.PrintDoc()
             DrawDepositSlip()
         End If
@@ -129,6 +129,8 @@ Public Class frmDepositSlipLayouts
         'now send this statement to the DB...
         If Globals.DT.ExecuteSQL(sSQL, sError, Nothing) = True Then
             MsgBox("Your adjustments for this printer have been saved.", MsgBoxStyle.Information, "Settings Saved")
+        Else
+            MsgBox("An error occurred while trying to save the adjustments for this printer.  The error was:  " & sError, MsgBoxStyle.Exclamation, "Settings Save Error")
         End If
     End Sub
 
