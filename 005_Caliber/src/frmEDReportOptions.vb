@@ -71,6 +71,11 @@ Public Class frmEDReportOptions
         Dim strError As String
         Dim Report As Reports.EscrowDocsReport
 
+        If clstClients.Items.Count > 0 And clstClients.CheckedItems.Count = 0 Then
+            MsgBox("Please select at least one client.", MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
+        End If
+
         GetStartEndDates()
         GetClientIDString()
 
