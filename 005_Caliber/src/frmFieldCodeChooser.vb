@@ -216,6 +216,7 @@ Public Class frmFieldCodeChooser
                         End If
                     End If
                 End If
+                f.Dispose()
             Else
                 Dim sNew As Object = InputBox("Please enter the new demo data value.", "Edit Demo Data", fc.DemoData)
                 Dim sMsg As String = ""
