@@ -276,7 +276,9 @@ Public Class frmFactSheetMaster
                 ' The row to refocus is picked before the delete: the next row, else the previous
                 ' one. When this is the only row it is 0, which leaves focus at the top of the
                 ' reloaded grid.
-                If gvClient.FocusedRowHandle < gvClient.RowCount - 1 Then
+                If gvClient.FocusedRowHandle < 0 Then
+                    selId = 0
+                ElseIf gvClient.FocusedRowHandle < gvClient.RowCount - 1 Then
                     selId = CType(gvClient.GetRow(gvClient.FocusedRowHandle + 1), Common_Objects.FactSheetItem).ID
                 ElseIf gvClient.RowCount = 1 Then
                     selId = 0
@@ -285,7 +287,9 @@ Public Class frmFactSheetMaster
                 End If
             Case tpAccount.Name
                 item = gvAccount.GetFocusedRow
-                If gvAccount.FocusedRowHandle < gvAccount.RowCount - 1 Then
+                If gvAccount.FocusedRowHandle < 0 Then
+                    selId = 0
+                ElseIf gvAccount.FocusedRowHandle < gvAccount.RowCount - 1 Then
                     selId = CType(gvAccount.GetRow(gvAccount.FocusedRowHandle + 1), Common_Objects.FactSheetItem).ID
                 ElseIf gvAccount.RowCount = 1 Then
                     selId = 0
