@@ -160,7 +160,13 @@ Public Class frmGroupContactList
                 strSQL = "EXEC LoadContactListForGroup " & iNull(gCore.CurrentGroup.ID, 1, True) & ", " & bNull(tsbShowFamilyMembers.Checked, 1, True)
 
                 'load the data
-                DT.SelectFill(strSQL, "Con", ds, strErr)
+                If Not DT.SelectFill(strSQL, "Con", ds, strErr) Then
+                    'forget the group so the next call loads it again
+                    mCurGroupID = 0
+                    IsLoading = False
+                    MsgBox(strErr, MsgBoxStyle.Exclamation, "Contact List")
+                    Exit Sub
+                End If
 
                 'create the datatable 
                 mContactSource = New DataTable
@@ -234,6 +240,7 @@ Public Class frmGroupContactList
 
         Try
             tsbShowFamilyMembers.Checked = Not tsbShowFamilyMembers.Checked 'toggle "show family members" button
+            mCurGroupID = 0 'the same group is loaded again
             LoadContacts()  'reload the contacts
 
         Catch ex As Exception
@@ -353,7 +360,7 @@ Public Class frmGroupContactList
                 If gvMain.SelectedRowsCount > 0 Then
                     ' Read only when a row is selected. Otherwise the unit ID from the previous
                     ' click is kept.
-                    mUserSelectedUnitID = CType(gvMain.GetDataRow(e.FocusedRowHandle)("Tag"), DataRow)("UnitID")
+                    mUserSelectedUnitID = iNull(CType(gvMain.GetDataRow(e.FocusedRowHandle)("Tag"), DataRow)("UnitID"), 0, True)
                 End If
                 Application.DoEvents()
                 SelectOtherContacts()
@@ -468,6 +475,7 @@ Public Class frmGroupContactList
             p.Client = gCore.CurrentClient
             ' Modal: the handler waits here until the problem form closes.
             p.ShowDialog()
+            p.Dispose()
         Catch ex As Exception
             MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
             Throw
@@ -604,7 +612,7 @@ Public Class frmGroupContactList
 
         Try
             'get the unitid for the particular row.
-            mUserSelectedUnitID = CType(gvMain.GetDataRow(e.RowHandle)("Tag"), DataRow)("UnitID") 'item.tag holds the entire datarow
+            mUserSelectedUnitID = iNull(CType(gvMain.GetDataRow(e.RowHandle)("Tag"), DataRow)("UnitID"), 0, True) 'item.tag holds the entire datarow
             ' Selection is cleared before the unit's rows are selected, so the rows of the
             ' previous unit do not stay selected.
             gvMain.ClearSelection()
