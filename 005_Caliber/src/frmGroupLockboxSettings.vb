@@ -101,6 +101,9 @@ Public Class frmGroupLockboxSettings
             dgMain.SetProperties()
             Call LoadPermissions()
             lblProgress.Visible = False
+            If e.Error IsNot Nothing Then
+                MsgBox("The Group Lockbox Settings failed to load for the following reason:  " & e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            End If
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
@@ -267,9 +270,7 @@ Public Class frmGroupLockboxSettings
             End If
 
             'Disable features if readonly	
-            If bIsReadOnly Then
-                tsbNew.Enabled = False
-            End If
+            tsbNew.Enabled = Not bIsReadOnly
             ' This is the same rule as dgMain_SelectionChanged, applied here because rows, and so
             ' a first selection, may already exist when the load completes.
             tsbEdit.Enabled = Not bIsReadOnly AndAlso dgMain.SelectedRows.Count > 0
