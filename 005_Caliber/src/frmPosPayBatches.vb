@@ -210,9 +210,7 @@ Public Class frmPosPayBatches
                     ' CreateNew throws if the file already exists. The loop above leaves sFile
                     ' pointing at a name that is absent at that moment.
                     Dim stream As IO.FileStream = New IO.FileStream(sFile, IO.FileMode.CreateNew)
-                    ' The buffer is written with a count of one less than its length, so the last
-                    ' downloaded byte never reaches the file.
-                    stream.Write(pBytes, 0, pBytes.Length - 1)
+                    stream.Write(pBytes, 0, pBytes.Length)
                     stream.Flush()
                     stream.Close()
                     stream.Dispose()
