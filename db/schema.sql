@@ -1368,7 +1368,7 @@ CREATE TABLE IF NOT EXISTS FactSheetItemUserPreferences (
   ID serial PRIMARY KEY,
   FactSheetItemID integer NOT NULL,
   EmployeeID integer NOT NULL,
-  Show boolean, ShowOnFactSheet boolean, ShowOnDashboard boolean, PrintOnFactSheet boolean
+  Show boolean, FactSheet boolean, Dashboard boolean, Print boolean
 );
 
 -- Template field codes (frmCustomFieldCodes, frmCustomFieldCodeEntry, CustomFieldCode).

@@ -120,8 +120,8 @@ RETURNS TABLE (ID integer, Field varchar, Dashboard boolean, DisplayOrder intege
 LANGUAGE sql STABLE AS $$
   SELECT f.ID, f.Field, f.Dashboard, f.DisplayOrder, f.Mobile, f.API, f.Edit, f.Editable, f.SourceTable, f.SourceColumn, f.SourceIDColumn,
          f.JoinTable, f.JoinColumn, f.JoinIDColumn, f.StoredProc, f.CFTypeID, f.DashboardLevel, f.IsLinkable, f.DataFormatType, t.CFDataType,
-         COALESCE(u.Show, c.Show), COALESCE(u.ShowOnFactSheet, c.ShowOnFactSheet, true), COALESCE(u.ShowOnDashboard, c.ShowOnDashboard, f.Dashboard),
-         COALESCE(u.PrintOnFactSheet, c.PrintOnFactSheet, true)
+         COALESCE(u.Show, c.Show), COALESCE(u.FactSheet, c.ShowOnFactSheet, true), COALESCE(u.Dashboard, c.ShowOnDashboard, f.Dashboard),
+         COALESCE(u.Print, c.PrintOnFactSheet, true)
   FROM FactSheetItems f
   LEFT JOIN CFTypes t ON t.ID = f.CFTypeID
   LEFT JOIN FactSheetItemClientPreferences c ON c.FactSheetItemID = f.ID AND c.ClientID = $2

@@ -416,7 +416,7 @@ RETURNS TABLE (ID integer, Field varchar, Value text, Dashboard boolean, Display
 LANGUAGE plpgsql STABLE AS $$
 DECLARE r record; v text;
 BEGIN
-  FOR r IN SELECT f.*, p.Show AS PShow, p.ShowOnDashboard AS PShowOnDashboard, p.ShowOnFactSheet AS PShowOnFactSheet, p.FactSheetItemID AS PID
+  FOR r IN SELECT f.*, p.Show AS PShow, p.Dashboard AS PShowOnDashboard, p.FactSheet AS PShowOnFactSheet, p.FactSheetItemID AS PID
            FROM FactSheetItems f LEFT JOIN FactSheetItemUserPreferences p ON p.FactSheetItemID = f.ID AND p.EmployeeID = $3
            WHERE f.DashboardLevel = $1 AND NOT f.IsDeleted ORDER BY f.DisplayOrder, f.ID LOOP
     v := NULL;
