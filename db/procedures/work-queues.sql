@@ -1982,13 +1982,15 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM TemplateRow t WHERE t.TemplateID = $1 $$
 -- The violations as the viewer lists them: the home and its current owner, the knowledge-base category and item, the
 -- inspector, the latest action (its ID, date, author and the letter template waiting to print when not printed), the next
 -- action date (the latest action's manual date unless empty, else its date plus its stage's follow-up days), the next hearing, the
--- item's fine, the notes, and the status text (Past Due: open and the next action date gone by).
+-- item's fine, the notes, and the status text (Past Due: open and the next action date gone by); DueDate is the next action
+-- date, as the violation log prints it; LotNumberSort and UnitNumberSort sort the lot and unit columns.
 DROP VIEW IF EXISTS ViolationViewerRow CASCADE;
 CREATE VIEW ViolationViewerRow AS
   SELECT y.*, CASE WHEN y.Status = 0 AND y.NextActionDate < now()::date THEN 'Past Due'
                    WHEN y.Status = 0 THEN 'Open' WHEN y.Status = 1 THEN 'Closed' WHEN y.Status = 2 THEN 'Monitored'
                    WHEN y.Status = 3 THEN 'Bypassed' ELSE 'Past Due' END::varchar AS StatusText,
-    to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString
+    to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString, y.NextActionDate AS DueDate,
+    lpad(coalesce(y.LotNumber::text, ''), 10, '0') AS LotNumberSort, lpad(coalesce(y.UnitNumber, ''), 10, '0') AS UnitNumberSort
   FROM (
     SELECT false AS colPrint, v.ViolationID, v.ViolationNumber::varchar AS ViolationNumber, v.ClientID, c.ClientName::varchar AS ClientName,
       v.GroupID, g.GroupName::varchar AS GroupName, v.UnitID, v.UnitAccountID, ua.AccountNumber::varchar AS UnitAccountNumber,
@@ -2121,12 +2123,14 @@ $$;
 -- knowledge-base category and item, inspector, vendor and assignee, the latest action (its ID, date and the letter template
 -- waiting to print when not printed), the fields the work order is built from (MaintenanceProblem(dr), bulk print), the next action date (the latest action's deadline, else the work order's; the
 -- program's empty date, before 1901, is none), notes,
--- whether it is invoiced, and the status text (Past Due: open and the deadline gone by).
+-- whether it is invoiced, and the status text (Past Due: open and the deadline gone by); LotNumberSort and UnitNumberSort sort the
+-- lot and unit columns.
 DROP VIEW IF EXISTS ProblemViewerRow CASCADE;
 CREATE VIEW ProblemViewerRow AS
   SELECT y.*, CASE WHEN y.Status = 0 AND y.NextActionDate < now()::date THEN 'Past Due' WHEN y.Status = 0 THEN 'Open' WHEN y.Status = 1 THEN 'Closed'
                    WHEN y.Status = 2 THEN 'Monitored' WHEN y.Status = 3 THEN 'Service Request' ELSE 'Completed' END::varchar AS StatusText,
-    to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString, to_char(y.DeadlineDate, 'MM/DD/YYYY') AS DeadlineDateString
+    to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString, to_char(y.DeadlineDate, 'MM/DD/YYYY') AS DeadlineDateString,
+    lpad(coalesce(y.LotNumber::text, ''), 10, '0') AS LotNumberSort, lpad(coalesce(y.UnitNumber, ''), 10, '0') AS UnitNumberSort
   FROM (
     SELECT false AS colPrint, p.ProblemID, p.WorkOrderNumber::varchar AS WorkOrderNumber, p.ClientID, c.ClientName::varchar AS ClientName, p.GroupID,
       g.GroupName::varchar AS GroupName, p.RefType, p.RefID, CASE WHEN p.RefType = 3 THEN p.RefID END AS UnitID,
