@@ -37,7 +37,7 @@ Public Class FactSheetSettingsJobTests
     Public Sub ClientDashboardUnticked_KeepsTheUsersDashboardChoiceOff()
         Exec("DELETE FROM FactSheetItemUserPreferences WHERE FactSheetItemID = 91; DELETE FROM FactSheetItems WHERE ID = 91;" &
              "INSERT INTO FactSheetItems (ID, Field, Dashboard, DashboardLevel, DisplayOrder, IsDeleted) VALUES (91, 'Pool Hours', true, 3, 9, false);" &
-             "INSERT INTO FactSheetItemUserPreferences (FactSheetItemID, EmployeeID, ShowOnDashboard) VALUES (91, 1, false)")
+             "INSERT INTO FactSheetItemUserPreferences (FactSheetItemID, EmployeeID, Dashboard) VALUES (91, 1, false)")
         Dim before As Boolean = True, after As Boolean = True
         Dim raised As New List(Of Boolean)
         Sta.Run(Sub()
@@ -77,6 +77,29 @@ Public Class FactSheetSettingsJobTests
                     End Using
                 End Sub)
         Assert.Equal({"Gate Code"}, offered)
+    End Sub
+
+    ' Preferences tab: the user's Dashboard box unticked for an item is kept, so the fact sheet opened
+    ' again shows the item off the user's dashboard.
+    <Fact>
+    Public Sub PreferencesDashboardUnticked_IsKeptWhenTheFactSheetOpensAgain()
+        Exec("DELETE FROM FactSheetItemUserPreferences WHERE FactSheetItemID = 92; DELETE FROM FactSheetItems WHERE ID = 92;" &
+             "INSERT INTO FactSheetItems (ID, Field, Dashboard, DashboardLevel, DisplayOrder, IsDeleted) VALUES (92, 'Gate Hours', true, 3, 9, false)")
+        Dim shown As New List(Of Boolean)
+        Sta.Run(Sub()
+                    For pass As Integer = 1 To 2
+                        Using f As New Caliber.frmFactSheet(AlmeVo.Enums.Dashboards.Client, 1, 1, "Willow Creek HOA", True)
+                            f.Show()
+                            Dim prefs As Object = Member(f, "gvPreferences")
+                            Dim h As Integer = Row(prefs, "Gate Hours")
+                            Assert.True(h >= 0)
+                            prefs.FocusedRowHandle = h
+                            shown.Add(CType(prefs.GetRow(h), Common_Objects.FactSheetItem).ShowOnDashboard)
+                            If pass = 1 Then Invoke(f, "chkDisplayOnDB_CheckedChanged")
+                        End Using
+                    Next
+                End Sub)
+        Assert.Equal({True, False}, shown.ToArray())
     End Sub
 
     ' Master list: a row focused on the client tab, then the account tab opened with no items on it
