@@ -1440,7 +1440,7 @@ LANGUAGE sql STABLE AS $$
     EXISTS (SELECT 1 FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
     (SELECT string_agg(s.TemplateID::text, ',' ORDER BY s.DisplayOrder) FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
     d.Vendor, d.PrimaryStatus, d.CreatedByType, d.ClientID, d.GroupID, d.UnitID, d.UnitAccountID, d.TAcctID, d.Status, d.VendorID,
-    lpad(coalesce(d.LotNumber::text, ''), 10, '0'), lpad(coalesce(d.UnitNumber, ''), 10, '0')
+    lpad(coalesce(d.LotNumber::text, ''), 10, '0'), lpad(coalesce(d.UnitNumber, ''), 20, '0')
   FROM ArchitecturalItemDetail d
   WHERE NOT d.IsDeleted
     AND (coalesce($1, 0) = 0 OR d.UnitID = $1) AND (coalesce($2, 0) = 0 OR d.UnitAccountID = $2)
@@ -1990,7 +1990,7 @@ CREATE VIEW ViolationViewerRow AS
                    WHEN y.Status = 0 THEN 'Open' WHEN y.Status = 1 THEN 'Closed' WHEN y.Status = 2 THEN 'Monitored'
                    WHEN y.Status = 3 THEN 'Bypassed' ELSE 'Past Due' END::varchar AS StatusText,
     to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString, y.NextActionDate AS DueDate,
-    lpad(coalesce(y.LotNumber::text, ''), 10, '0') AS LotNumberSort, lpad(coalesce(y.UnitNumber, ''), 10, '0') AS UnitNumberSort
+    lpad(coalesce(y.LotNumber::text, ''), 10, '0') AS LotNumberSort, lpad(coalesce(y.UnitNumber, ''), 20, '0') AS UnitNumberSort
   FROM (
     SELECT false AS colPrint, v.ViolationID, v.ViolationNumber::varchar AS ViolationNumber, v.ClientID, c.ClientName::varchar AS ClientName,
       v.GroupID, g.GroupName::varchar AS GroupName, v.UnitID, v.UnitAccountID, ua.AccountNumber::varchar AS UnitAccountNumber,
@@ -2130,7 +2130,7 @@ CREATE VIEW ProblemViewerRow AS
   SELECT y.*, CASE WHEN y.Status = 0 AND y.NextActionDate < now()::date THEN 'Past Due' WHEN y.Status = 0 THEN 'Open' WHEN y.Status = 1 THEN 'Closed'
                    WHEN y.Status = 2 THEN 'Monitored' WHEN y.Status = 3 THEN 'Service Request' ELSE 'Completed' END::varchar AS StatusText,
     to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString, to_char(y.DeadlineDate, 'MM/DD/YYYY') AS DeadlineDateString,
-    lpad(coalesce(y.LotNumber::text, ''), 10, '0') AS LotNumberSort, lpad(coalesce(y.UnitNumber, ''), 10, '0') AS UnitNumberSort
+    lpad(coalesce(y.LotNumber::text, ''), 10, '0') AS LotNumberSort, lpad(coalesce(y.UnitNumber, ''), 20, '0') AS UnitNumberSort
   FROM (
     SELECT false AS colPrint, p.ProblemID, p.WorkOrderNumber::varchar AS WorkOrderNumber, p.ClientID, c.ClientName::varchar AS ClientName, p.GroupID,
       g.GroupName::varchar AS GroupName, p.RefType, p.RefID, CASE WHEN p.RefType = 3 THEN p.RefID END AS UnitID,
