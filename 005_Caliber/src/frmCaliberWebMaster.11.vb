@@ -317,10 +317,9 @@ Partial Public Class frmCaliberWebMaster
 
             If oForm.ShowDialog() = DialogResult.OK Then
                 mFailureMessage = oForm.TextValue
-                SaveCustomNote()
                 ' Once the note is saved, the setting is blanked so it no longer feeds the
                 ' fallback above.
-                If mCustomNoteSaved Then DT.SetSetting("PortalFailedRegistrationMessage", "", sErr)
+                If SaveCustomNote() Then DT.SetSetting("PortalFailedRegistrationMessage", "", sErr)
             End If
         Catch ex As Exception
             MsgBox(ex.ToString, MsgBoxStyle.Exclamation, "Caliber")
@@ -344,9 +343,7 @@ Partial Public Class frmCaliberWebMaster
         End If
     End Sub
 
-    Private mCustomNoteSaved As Boolean = False
-
-    Private Sub SaveCustomNote()
+    Private Function SaveCustomNote() As Boolean
         Dim oArray As New ArrayList
         Dim sNote As String = mFailureMessage
         ' Text over 350 characters is cut to the first 350, e.g. 400 becomes 350; exactly 350 is
@@ -361,11 +358,12 @@ Partial Public Class frmCaliberWebMaster
         Dim Params() As System.Data.OleDb.OleDbParameter = oArray.ToArray(GetType(System.Data.OleDb.OleDbParameter))
         Dim sErr As String = ""
 
-        mCustomNoteSaved = DT.ExecuteSP("SaveCustomNote", Params, sErr)
-        If mCustomNoteSaved = False Then
+        If DT.ExecuteSP("SaveCustomNote", Params, sErr) = False Then
             MsgBox(sErr)
+            Return False
         End If
-    End Sub
+        Return True
+    End Function
 
     Private Sub ToolStripMenuItem6_Click(sender As Object, e As EventArgs) Handles CopyDocumentToolStripMenuItem.Click
         FilesCopyDocument()

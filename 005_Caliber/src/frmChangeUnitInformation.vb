@@ -37,7 +37,7 @@ Public Class frmChangeUnitInformation
             LoadUnit()
         End If
         ' This is cleared only after LoadUnit, so the checkbox values it assigns do not open the
-        ' vacancy prompt. ReloadUnit calls LoadUnit with this flag already false.
+        ' vacancy prompt. ReloadUnit sets it around LoadUnit for the same reason.
         bIsLoading = False
     End Sub
 

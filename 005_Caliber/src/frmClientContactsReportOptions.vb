@@ -15,7 +15,6 @@ Public Class frmClientContactsReportOptions
 #Region " Class Variables"
     Private arGroups As New List(Of ListItem)
     Private arContacts As New List(Of ClientContact)
-    Private iChangingGroup As Integer = -1
 #End Region
 
     ''' <summary>
@@ -180,7 +179,7 @@ Public Class frmClientContactsReportOptions
     ''' contact in no group both show as "[Blank Title]". A title checked before the rebuild stays
     ''' checked only if the same text is listed again.
     ''' </summary>
-    Private Sub LoadTitles(ByVal newValue As Boolean)
+    Private Sub LoadTitles(ByVal changingIndex As Integer, ByVal newValue As Boolean)
         ' Create list of old checked items
         Dim arOldItems As New ArrayList
 
@@ -199,7 +198,7 @@ Public Class frmClientContactsReportOptions
         ' Loop through list box items
         For c As Integer = 0 To clstGroups.Items.Count - 1
             ' Check if item is selected
-            If ((clstGroups.GetItemChecked(c) = True) And (iChangingGroup <> c)) Or ((iChangingGroup = c) And (newValue = True)) Then
+            If ((clstGroups.GetItemChecked(c) = True) And (changingIndex <> c)) Or ((changingIndex = c) And (newValue = True)) Then
                 ' Loop through contacts
                 For Each mContact In arContacts
                     ' loop through groups
@@ -244,8 +243,7 @@ Public Class frmClientContactsReportOptions
     Private Sub clstGroups_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles clstGroups.ItemCheck
         ' Refresh titles list removing any unchecked items
         ' and adding any newly checked groups
-        iChangingGroup = e.Index
-        LoadTitles(CBool(e.NewValue))
+        LoadTitles(e.Index, CBool(e.NewValue))
     End Sub
 
     ''' <summary>

@@ -15,7 +15,7 @@ Public Class frmDXUnitAccountEntry
     Dim _IsReadOnly As Boolean = True
     Dim _RentalOwner As Boolean = False
     Dim _Renter As Boolean = False
-    Dim _ARCFDataObjects As ArrayList
+    Dim _ARCFDataObjects As New ArrayList
     Dim _ForceMM As Boolean = False
     Dim _IsLoading As Boolean = True
     Dim _LoadedDocs As Boolean = False
@@ -153,7 +153,6 @@ Public Class frmDXUnitAccountEntry
 
         If Not LoadCustomFields(iClientID, erMsg) Then
             MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-            If _ARCFDataObjects Is Nothing Then _ARCFDataObjects = New ArrayList
         End If
 
         _RentalOwner = IsRentalGroupAccount
@@ -202,7 +201,6 @@ Public Class frmDXUnitAccountEntry
         ' stored values, and the read-only flag decides whether the field controls are enabled.
         If Not LoadCustomFields(iClientID, erMsg) Then
             MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-            If _ARCFDataObjects Is Nothing Then _ARCFDataObjects = New ArrayList
         End If
 
 

@@ -80,7 +80,7 @@ Public Class frmFilterStage
         If bSuppress = True Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
         Cursor.Show()
-        RaiseEvent SelectionChanged(rAll.Checked, chkPrint.Checked, IIf(rAll.Checked, True, chkOpen.Checked), IIf(rAll.Checked, True, chkPastDue.Checked), IIf(rAll.Checked, True, chkMonitoredItems.Checked), IIf(rAll.Checked, True, chkClosed.Checked), chkBypassed.Checked, IIf(rAll.Checked, True, chkServiceRequests.Checked))
+        RaiseChangedEvent()
         Me.Cursor = Cursors.Default
         Cursor.Show()
     End Sub

@@ -251,7 +251,6 @@ Partial Public Class frmGLViewer
                     Dim bf As New BinaryFormatter
 
                     bf.Serialize(fs, mSettings)
-                    fs.Close()
                 End Using
             Catch ex As Exception
 

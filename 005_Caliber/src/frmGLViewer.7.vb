@@ -189,8 +189,6 @@ Partial Public Class frmGLViewer
             fileStream.Flush()
             ' The stream must be released before Process.Start so the viewer can open the file.
             ' The temporary file is not deleted here.
-            fileStream.Dispose()
-            fileStream.Close()
             End Using
 
             'Show the temporary pdf file in the default program used to view pdf files.
