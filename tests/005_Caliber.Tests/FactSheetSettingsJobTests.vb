@@ -118,8 +118,6 @@ Public Class FactSheetSettingsJobTests
                         clientItems = CInt(client.RowCount)
                     End Using
                 End Sub)
-        Dim ds As New DataSet, er As String = ""
-        Assert.True(mDB.Data.SelectFill("SELECT count(*) AS N FROM FactSheetItems WHERE DashboardLevel = 3 AND NOT IsDeleted", "N", ds, er), er)
-        Assert.Equal(CInt(ds.Tables("N").Rows(0)("N")), clientItems)
+        Assert.Equal(CInt(mDB.Read("SELECT count(*) FROM FactSheetItems WHERE DashboardLevel = 3 AND NOT IsDeleted").Rows(0)(0)), clientItems)
     End Sub
 End Class

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -7,7 +6,6 @@ Imports Xunit
 Public Class GLViewerReadOnlyUserTests
     Implements IClassFixture(Of LocalDatabase)
 
-    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
 
     Public Sub New(db As LocalDatabase)
@@ -29,7 +27,7 @@ Public Class GLViewerReadOnlyUserTests
         Sta.Run(Sub()
                     Using f As New Caliber.frmGLViewer()
                         f.LoadForm(acct, client, False, Drawing.Point.Empty, New Drawing.Size(1000, 600))
-                        Dim grid = CType(f.GetType().GetField("_dgMainGL", Any).GetValue(f), ControlsLib.DJDataGridView)
+                        Dim grid = Field(Of ControlsLib.DJDataGridView)(f, "_dgMainGL")
                         grid.SelectRow(grid.AllRows.First(Function(r) CStr(CType(r.Tag, DataRow)("Description")).StartsWith("Check 2001")))
                         enabled = {f.bbiEdit.Enabled, f.bbiReverse.Enabled, f.bbiCopyToJE.Enabled}
                     End Using

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -7,7 +6,6 @@ Imports Xunit
 Public Class ImportInvoicesWrappedFileTests
     Implements IClassFixture(Of LocalDatabase)
 
-    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
 
     Public Sub New(db As LocalDatabase)
@@ -32,15 +30,10 @@ Public Class ImportInvoicesWrappedFileTests
             "</Invoice></Caliber>")
         Dim results As String = Nothing
         Sta.Run(Sub()
-                    Using f As New Caliber.frmImportInvoices(), answer As New Timer With {.Interval = 200, .Enabled = True}
-                        AddHandler answer.Tick, Sub()
-                                                    For Each d In Application.OpenForms.OfType(Of Caliber.frmSelectWorkFlowLevel)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
-                                                        CObj(d.GetType().GetField("_btnSelect", Any).GetValue(d)).PerformClick()
-                                                    Next
-                                                End Sub
-                        CObj(f.GetType().GetField("_lstFiles", Any).GetValue(f)).Items.Add(file)
-                        f.GetType().GetMethod("btnImport_Click", Any).Invoke(f, {f, EventArgs.Empty})
-                        results = CStr(CObj(f.GetType().GetField("_txtResults", Any).GetValue(f)).Text)
+                    Using f As New Caliber.frmImportInvoices(), answering = Answer(Sub(d) If TypeOf d Is Caliber.frmSelectWorkFlowLevel Then Click(d, "_btnSelect"))
+                        Member(f, "_lstFiles").Items.Add(file)
+                        Invoke(f, "btnImport_Click")
+                        results = CStr(Member(f, "_txtResults").Text)
                     End Using
                 End Sub)
         Assert.Contains("Created invoice 1 of 1", results)

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -7,7 +6,6 @@ Imports Xunit
 Public Class InspectionFormEnteredByTests
     Implements IClassFixture(Of LocalDatabase)
 
-    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
 
     Public Sub New(db As LocalDatabase)
@@ -27,8 +25,8 @@ Public Class InspectionFormEnteredByTests
                     Using f As New Caliber.frmInspectionForm(inspection, 1, True)
                         f.Show()
                         Application.DoEvents()
-                        enteredBy = CStr(CObj(f.GetType().GetField("_lblEnteredBy", Any).GetValue(f)).Text)
-                        inspector = CStr(CObj(f.GetType().GetField("_cboInspectors", Any).GetValue(f)).Text)
+                        enteredBy = CStr(Member(f, "_lblEnteredBy").Text)
+                        inspector = CStr(Member(f, "_cboInspectors").Text)
                     End Using
                 End Sub)
         Assert.Equal("Daniel Kim", inspector)

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -7,7 +6,6 @@ Imports Xunit
 Public Class InsuranceColumnSettingsTests
     Implements IClassFixture(Of LocalDatabase)
 
-    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
 
     Public Sub New(db As LocalDatabase)
@@ -29,7 +27,7 @@ Public Class InsuranceColumnSettingsTests
                         host.Controls.Add(f)
                         host.Show()
                         Application.DoEvents()
-                        typeVisible = CType(f.GetType().GetField("_colType", Any).GetValue(f), DataGridViewColumn).Visible
+                        typeVisible = Field(Of DataGridViewColumn)(f, "_colType").Visible
                     End Using
                 End Sub)
         Assert.False(typeVisible)

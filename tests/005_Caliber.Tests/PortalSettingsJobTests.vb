@@ -20,20 +20,13 @@ Public Class PortalSettingsJobTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
     End Sub
 
-    ' A timer on the UI thread (it ticks in a dialog's loop too) that closes each message box.
-    Private Shared Function CloseDialogsAsTheyCome() As Timer
-        Dim closer As New Timer With {.Interval = 200, .Enabled = True}
-        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
-        Return closer
-    End Function
-
     ' With "All Invoices" chosen, the day counts of the filters and the check image option are
     ' saved as entered.
     <Fact>
     Public Sub WebInvoiceSettings_AllInvoices_KeepTheEnteredDayCountsAndCheckImage()
         Dim settings As New Common_Objects.CaliberWebInvoiceSettings() With {.ViewAllInvoices = True}
         Sta.Run(Sub()
-                    Using closer As Timer = CloseDialogsAsTheyCome(), f As New Caliber.frmCaliberWebInvoiceSettings(settings, False)
+                    Using closer As Timer = Answer(Sub(d) d.Close()), f As New Caliber.frmCaliberWebInvoiceSettings(settings, False)
                         f.Show()
                         Member(f, "nudCurrent").Value = 60
                         Member(f, "nudPaid").Value = 90
@@ -51,7 +44,7 @@ Public Class PortalSettingsJobTests
     <Fact>
     Public Sub PaymentOptions_ProvidersWithoutFields_ShowTheirTenDigitBox()
         Sta.Run(Sub()
-                    Using closer As Timer = CloseDialogsAsTheyCome(), f As New Caliber.frmCaliberWebMaster()
+                    Using closer As Timer = Answer(Sub(d) d.Close()), f As New Caliber.frmCaliberWebMaster()
                         f.Show()
                         Dim providers = CType(Member(f, "pnlProviders"), Control).Controls.Cast(Of Control)().Where(Function(c) c.Name.StartsWith("chkProvider_")).ToList()
                         Assert.Equal(2, providers.Count)

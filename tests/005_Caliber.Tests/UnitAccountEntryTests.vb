@@ -7,7 +7,6 @@ Imports Xunit
 Public Class UnitAccountEntryTests
     Implements IClassFixture(Of LocalDatabase)
 
-    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
 
     Public Sub New(db As LocalDatabase)
@@ -30,7 +29,7 @@ Public Class UnitAccountEntryTests
         Dim enabled As New List(Of Boolean)
         Sta.Run(Sub()
                     Using f As New Caliber.frmDXUnitAccountEntry(False, False, False)
-                        Dim fields As ArrayList = GetType(Caliber.frmDXUnitAccountEntry).GetField("_ARCFDataObjects", Any).GetValue(f)
+                        Dim fields As ArrayList = Field(Of ArrayList)(f, "_ARCFDataObjects")
                         enabled.AddRange(fields.Cast(Of Object)().Select(Function(cfd) CType(cfd.CTL, Control).Enabled))
                     End Using
                 End Sub)
@@ -46,8 +45,7 @@ Public Class UnitAccountEntryTests
         Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(2)
         Dim tenantID As Integer = 0
         Sta.Run(Sub()
-                    Using f As New Caliber.frmDXUnitAccountEntry(False, False, True), answerer As New Timer With {.Interval = 200, .Enabled = True}
-                        AddHandler answerer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToList().ForEach(Sub(d) d.Close())
+                    Using f As New Caliber.frmDXUnitAccountEntry(False, False, True), answerer = Answer(Sub(d) d.Close())
                         f.Show()
                         Dim contact As Object = Field(Of Object)(f, "uCnt")
                         Field(Of RadioButton)(contact, "rPerson").Checked = True

@@ -28,8 +28,7 @@ Public Class ViolationAndWorkOrderViewerSortTests
         Dim lots As Integer() = Nothing
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
-                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 300, .Enabled = True}, viewer = make()
-                        AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToList().ForEach(Sub(d) d.Close())
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), statusCloser = Closer(), viewer = make()
                         tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
                         host.Controls.Add(viewer)

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Xunit
 
 ' The violation viewer's log (frmDXViolationViewer): the markup of a violation's actions, notes and
@@ -6,7 +5,6 @@ Imports Xunit
 Public Class ViolationLogTests
     Implements IClassFixture(Of LocalDatabase)
 
-    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
 
     Public Sub New(db As LocalDatabase)
@@ -35,7 +33,7 @@ Public Class ViolationLogTests
         Dim html As String = ""
         Sta.Run(Sub()
                     Using viewer As New Caliber.frmDXViolationViewer()
-                        html = CStr(GetType(Caliber.frmDXViolationViewer).GetMethod("LoadActionsNotesAndPictures", Any).Invoke(viewer, {v.ViolationID, 1, False, 0}))
+                        html = CStr(Invoke(viewer, "LoadActionsNotesAndPictures", v.ViolationID, 1, False, 0))
                     End Using
                 End Sub)
         Assert.Contains("rowspan=""2"">" & vbNewLine & "         &nbsp;" & vbNewLine & "      </td>", html)
