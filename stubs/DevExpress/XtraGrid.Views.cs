@@ -1198,8 +1198,14 @@ namespace DevExpress.XtraGrid.Views.Grid
                 CustomRowCellEdit(this, a);
                 ActiveCellEdit = a.RepositoryItem;
             };
-            // a click on a check box cell changes its check editor's value at once, as the suite's editor does: the column editor's EditValueChanged
-            g.CellContentClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && g.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn && g.Columns[e.ColumnIndex].Tag is GridColumn c && c.ColumnEdit != null && g.IsCurrentCellInEditMode) c.ColumnEdit.RaiseEditValueChanged(g, EventArgs.Empty); };
+            // a click on a check box cell changes its check editor's value at once, as the suite's editor does: the column editor's
+            // CheckedChanged (a check editor's) and EditValueChanged, while the row still holds the old value
+            g.CellContentClick += (s, e) =>
+            {
+                if (e.RowIndex < 0 || e.ColumnIndex < 0 || !(g.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) || !(g.Columns[e.ColumnIndex].Tag is GridColumn c) || c.ColumnEdit == null || !g.IsCurrentCellInEditMode) return;
+                (c.ColumnEdit as RepositoryItemCheckEdit)?.RaiseCheckedChanged(g);
+                c.ColumnEdit.RaiseEditValueChanged(g, EventArgs.Empty);
+            };
             g.CurrentCellDirtyStateChanged += (s, e) =>
             {
                 if (!g.IsCurrentCellDirty || g.CurrentCell == null || !(g.Columns[g.CurrentCell.ColumnIndex].Tag is GridColumn c)) return;
