@@ -8,6 +8,7 @@ Imports Common_Objects
 
 Public Class frmInsuranceReportOptions
     Private iro As InsuranceReportOptions
+    Private mSettingsSaved As Boolean
 
     Public ReadOnly Property ReportTitle As String
         Get
@@ -136,7 +137,7 @@ Public Class frmInsuranceReportOptions
     End Sub
 
     Private Sub btnDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDown.Click
-        If clstColumns.SelectedIndex < clstColumns.Items.Count - 1 Then
+        If clstColumns.SelectedIndex >= 0 AndAlso clstColumns.SelectedIndex < clstColumns.Items.Count - 1 Then
             Dim si As Integer = clstColumns.SelectedIndex
             Dim s As String = clstColumns.Items(si)
             Dim b As Boolean = clstColumns.GetItemChecked(si)
@@ -250,7 +251,8 @@ Public Class frmInsuranceReportOptions
     End Sub
 
     Private Sub SaveSettings()
-        Dim fs As IO.FileStream = New System.IO.FileStream(gUserSettingsPath + "insrepsettings.bin", IO.FileMode.Create)
+        mSettingsSaved = False
+        Dim fs As IO.FileStream = New System.IO.FileStream(gUserSettingsPath + "insrepsettings.bin", IO.FileMode.OpenOrCreate)
         Dim b As Runtime.Serialization.Formatters.Binary.BinaryFormatter =
             New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
 
@@ -314,8 +316,10 @@ Public Class frmInsuranceReportOptions
             .SetColumns(clstColumns)
         End With
 
+        fs.SetLength(0)
         b.Serialize(fs, iro)
         fs.Close()
+        mSettingsSaved = True
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -324,14 +328,19 @@ Public Class frmInsuranceReportOptions
 
     Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
         SaveSettings()
-        Me.DialogResult = DialogResult.OK
+        If mSettingsSaved Then
+            Me.DialogResult = DialogResult.OK
+        Else
+            Me.DialogResult = DialogResult.None
+        End If
     End Sub
 
     Private Sub btnClearSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClearSettings.Click
         iro = New InsuranceReportOptions
 
-        SaveSettings()
+        System.IO.File.Delete(gUserSettingsPath + "insrepsettings.bin")
         LoadSettings()
+        SaveSettings()
     End Sub
 
     Private Sub frmInsuranceReportOptions_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
