@@ -181,6 +181,8 @@ Public Class frmInterest
 
             Me.lblProgress.Visible = False
 
+            If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex)
             Throw
@@ -253,6 +255,7 @@ Public Class frmInterest
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex)
+            If TypeOf e.Argument Is ClientInterestProcessInfo Then CType(e.Argument, ClientInterestProcessInfo).Results.AddError(AlmeVo.Enums.InterestProcessErrorTypes.InterestCalc, Globals.gCore.CurrentClient.ClientID, ex.Message, "Processing Interest")
             Throw
 
         Finally
@@ -336,6 +339,7 @@ Public Class frmInterest
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex)
+            If TypeOf e.Argument Is ClientInterestProcessInfo Then CType(e.Argument, ClientInterestProcessInfo).Results.AddError(AlmeVo.Enums.InterestProcessErrorTypes.InterestCalc, Globals.gCore.CurrentClient.ClientID, ex.Message, "Posting Interest Charges")
             Throw
 
         Finally
@@ -770,6 +774,7 @@ Public Class frmInterest
             cSQL = "EXEC LoadTransactionAccounts"
             Dim ds As DataSet = New DataSet
             Globals.DT.SelectFillDataset(cSQL, "TA", ds, errMsg)
+            If errMsg <> "" Then MsgBox(errMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName) : Exit Sub
 
             ' The dialog's default date is the process's LagDays before today. With LagDays of 10,
             ' it opens ten days back.
