@@ -226,6 +226,14 @@ Public Class frmInterestList
                         mDS.Tables("Interest").Rows.Remove(row.Tag)
                     End If
                 Next
+                ' Rows that never reached the grid were not chosen either.
+                Dim ShownRows As New ArrayList
+                For Each row As DataGridViewRow In dgInterest.Rows
+                    ShownRows.Add(row.Tag)
+                Next
+                For Each dr As DataRow In mDS.Tables("Interest").Select()
+                    If Not ShownRows.Contains(dr) Then mDS.Tables("Interest").Rows.Remove(dr)
+                Next
                 ' Commits the removals so the table holds only the chosen rows with no pending
                 ' changes.
                 mDS.Tables("Interest").AcceptChanges()
@@ -280,9 +288,9 @@ Public Class frmInterestList
             End If
             dgInterest.ClearSelection()
             If bChecked = True Then
-                dgInterest.Columns(colProcess.Index).ToolTipText = "Uncheck All"
-            Else
                 dgInterest.Columns(colProcess.Index).ToolTipText = "Check All"
+            Else
+                dgInterest.Columns(colProcess.Index).ToolTipText = "Uncheck All"
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
@@ -322,10 +330,15 @@ Public Class frmInterestList
                 ' These columns hold currency text. Comparing by value stops "$120.00" sorting
                 ' before "$95.00" as it would as text (1 vs 9).
                 If (e.Column Is colAmount) Or (e.Column Is colOpenBalance) Or (e.Column Is colGroup) Then
-                    Dim dec1 As Decimal = CDec(e.CellValue1.ToString.Replace("$", ""))
-                    Dim dec2 As Decimal = CDec(e.CellValue2.ToString.Replace("$", ""))
+                    Dim dec1 As Decimal
+                    Dim dec2 As Decimal
+                    Dim bOk1 As Boolean = TryCellDecimal(e.CellValue1, dec1)
+                    Dim bOk2 As Boolean = TryCellDecimal(e.CellValue2, dec2)
 
-                    If dec1 > dec2 Then
+                    ' Blank or unreadable cells sort before all values.
+                    If Not (bOk1 And bOk2) Then
+                        e.SortResult = bOk1.CompareTo(bOk2)
+                    ElseIf dec1 > dec2 Then
                         e.SortResult = 1
                     ElseIf dec1 < dec2 Then
                         e.SortResult = -1
@@ -334,9 +347,15 @@ Public Class frmInterestList
                     End If
                     e.Handled = True
                 ElseIf e.Column Is colChargeDate Then
-                    Dim dt1 As Date = CDate(e.CellValue1)
-                    Dim dt2 As Date = CDate(e.CellValue2)
-                    e.SortResult = Date.Compare(dt1, dt2)
+                    Dim dt1 As Date
+                    Dim dt2 As Date
+                    Dim bOk1 As Boolean = TryCellDate(e.CellValue1, dt1)
+                    Dim bOk2 As Boolean = TryCellDate(e.CellValue2, dt2)
+                    If bOk1 And bOk2 Then
+                        e.SortResult = Date.Compare(dt1, dt2)
+                    Else
+                        e.SortResult = bOk1.CompareTo(bOk2)
+                    End If
                     ' Compared as dates so, for example, 2/1 sorts after 12/31 of the year before,
                     ' which text order would not do.
                     e.Handled = True
@@ -353,6 +372,24 @@ Public Class frmInterestList
         End Try
     End Sub
 
+    Private Function TryCellDecimal(ByVal value As Object, ByRef result As Decimal) As Boolean
+        Try
+            result = CDec(value.ToString.Replace("$", ""))
+            Return True
+        Catch
+            Return False
+        End Try
+    End Function
+
+    Private Function TryCellDate(ByVal value As Object, ByRef result As Date) As Boolean
+        Try
+            result = CDate(value)
+            Return True
+        Catch
+            Return False
+        End Try
+    End Function
+
     Private Sub frmInterestList_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
     End Sub
@@ -362,14 +399,15 @@ Public Class frmInterestList
         Dim stp As Stopwatch = Stopwatch.StartNew
         Try
             If mFormSettings IsNot Nothing Then
-                Dim dlg As frmInterestListColumnConfig = New frmInterestListColumnConfig(mFormSettings.VisibleColumns, mFormSettings.SortString)
-                ' Settings are saved and reapplied only when the column dialog returns OK.
-                If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    mFormSettings.VisibleColumns = dlg.ColumnSettings
-                    mFormSettings.SortString = dlg.SortString
-                    mFormSettings.SaveFormSettings(mFormSettings)
-                    SetVisibleColumnsAndOrder()
-                End If
+                Using dlg As frmInterestListColumnConfig = New frmInterestListColumnConfig(mFormSettings.VisibleColumns, mFormSettings.SortString)
+                    ' Settings are saved and reapplied only when the column dialog returns OK.
+                    If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                        mFormSettings.VisibleColumns = dlg.ColumnSettings
+                        mFormSettings.SortString = dlg.SortString
+                        mFormSettings.SaveFormSettings(mFormSettings)
+                        SetVisibleColumnsAndOrder()
+                    End If
+                End Using
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
