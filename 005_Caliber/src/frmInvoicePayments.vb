@@ -31,6 +31,7 @@ Public Class frmInvoicePayments
 
 #Region "Private Variables"
     Private mBShowPrintDialog As Boolean = False
+    Private mPaidItems As New List(Of PaymentItem)
     Dim rKEY As Microsoft.Win32.RegistryKey = Nothing
     Dim footer As String = ""
     Dim header As String = ""
@@ -338,11 +339,12 @@ Public Class frmInvoicePayments
         )
 
         Dim stp As New Stopwatch : stp.Start()
+        Dim frmDate As frmSelectDate = Nothing
         Try
             Try
                 Dim ErrMsg As String = ""
                 Dim dtPaymentDate As Date = Date.Today
-                Dim frmDate As New frmSelectDate("Please select payment date.")
+                frmDate = New frmSelectDate("Please select payment date.")
                 Dim bProcessed As Boolean = True
                 Dim bRePrinting As Boolean = False
                 Dim alChecks As New ArrayList, alClients As New ArrayList, alAccounts As New ArrayList
@@ -441,6 +443,7 @@ Public Class frmInvoicePayments
 
                         For Each Account As AccountPaymentCollection In Client.Accounts
                             For Each PaymentItem As PaymentItem In Account.PaymentItems
+                                If mPaidItems.Contains(PaymentItem) Then Continue For
                                 Dim objPayment As Payment = New Payment(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID,
                                 False, Client.PaymentTypeID)
 
@@ -493,6 +496,7 @@ Public Class frmInvoicePayments
                                 ' A failed save only flags bFailedPayment and moves to the next
                                 ' payment. ErrMsg is shared by every save in the run.
                                 If objPayment.Save(DT, ErrMsg) Then
+                                    mPaidItems.Add(PaymentItem)
                                     Dim sDoc As String = ""
                                     For Each inv As APClasses.Invoice In objPayment.Invoices
                                         ' Non-empty invoice numbers are joined with "; ", giving
@@ -528,12 +532,16 @@ Public Class frmInvoicePayments
                                     '-----------------------End of check printing------------
                                 Else
                                     bFailedPayment = True
+                                    Client.PaymentTypeID = clientPaymentTypeID
                                 End If
                             Next
                         Next
                     Next
 
                     bContinue = True
+                    If bFailedPayment = True Then
+                        Common_Objects.Globals.MessageBox_THREADSAFE(Me, "One or more payments could not be saved. " & ErrMsg, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    End If
                     ' With no checks printed, the success message appears only if no save failed.
                     ' The form still closes with OK either way.
                     If alClients.Count = 0 Then
@@ -590,6 +598,8 @@ Continue2:
                 ' This handler shows the error and leaves the form open. It does not undo payments
                 ' saved before the failure.
                 Common_Objects.Globals.MessageBox_THREADSAFE(Me, ex.Message, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If frmDate IsNot Nothing Then frmDate.Dispose()
             End Try
             '----------------------------------------------------------------------------
         Catch ex As Exception
@@ -686,6 +696,21 @@ Continue2:
                 CType(Me.wbMain, System.Windows.Forms.WebBrowser).ShowPrintDialog()
             Catch ex As Exception
                 Common_Objects.Globals.MessageBox_THREADSAFE(Me, ex.Message, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End Try
+
+            Try
+                If rKEY IsNot Nothing AndAlso bGotValue Then
+                    rKEY.SetValue("footer", footer)
+                    rKEY.SetValue("header", header)
+                    rKEY.SetValue("margin_bottom", margin_bottom)
+                    rKEY.SetValue("margin_left", margin_left)
+                    rKEY.SetValue("margin_right", margin_right)
+                    rKEY.SetValue("margin_top", margin_top)
+                End If
+            Catch ex As Exception
+
+            Finally
+                If rKEY IsNot Nothing Then rKEY.Close() : rKEY = Nothing
             End Try
 
         Catch ex As Exception
