@@ -94,10 +94,11 @@ Partial Public Class frmInvoiceViewer
                         If _invoiceEntry Is Nothing Then
                             Throw New Exception("Cannot open invoice because the application is unavailable (null).")
                         End If
-                        Dim frmNewInvoice As New APForms.Forms.frmAPInvoiceEntry(_invoiceEntry, gGuid, bShowInvoiceNavigation, lInvoiceID)
-                        ' ShowDialog is modal, so the viewer is blocked until the newer screen
-                        ' closes.
-                        frmNewInvoice.ShowDialog()
+                        Using frmNewInvoice As New APForms.Forms.frmAPInvoiceEntry(_invoiceEntry, gGuid, bShowInvoiceNavigation, lInvoiceID)
+                            ' ShowDialog is modal, so the viewer is blocked until the newer screen
+                            ' closes.
+                            frmNewInvoice.ShowDialog()
+                        End Using
                     End If
 
                 End If
