@@ -82,6 +82,10 @@ Partial Public Class frmInvoiceViewer
                         Dim Params() As OleDb.OleDbParameter = DirectCast((New ArrayList() From {BuildParam.BuildParam(OleDb.OleDbType.Integer, ir.InvoiceID, "@InvoiceID")}).ToArray(GetType(OleDb.OleDbParameter)), OleDb.OleDbParameter())
                         Dim sErr As String = ""
                         Globals.DT.ExecuteSPFill("[GetInvoiceAmount]", Params, "INV", dsInv, sErr)
+                        If sErr <> "" OrElse dsInv.Tables("INV") Is Nothing Then
+                            MsgBox(sErr, MsgBoxStyle.Exclamation, gBrandName)
+                            Exit Sub
+                        End If
                         ' If several rows come back, the last one wins. If none come back, the
                         ' record keeps the values it was built with.
                         For Each r As DataRow In dsInv.Tables("Inv").Rows
@@ -113,6 +117,7 @@ Partial Public Class frmInvoiceViewer
                                 End If
                             Next
                         End If
+                        fIP.Dispose()
                     Else
                         Dim fIP As New frmInvoicePayments(checkedInvoices)
                         If fIP.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -125,6 +130,7 @@ Partial Public Class frmInvoiceViewer
                                 End If
                             Next
                         End If
+                        fIP.Dispose()
                     End If
                 End If
             Catch ex As Exception
@@ -185,7 +191,7 @@ Partial Public Class frmInvoiceViewer
         Try
             If dgr IsNot Nothing Then
                 Dim iInvoiceID As Integer = CType(dgr.Tag, DataRow).Item("InvoiceID")
-                Dim sInvoiceNumber As String = CType(CType(dgr.Tag, DataRow).Item("InvoiceNumber"), String)
+                Dim sInvoiceNumber As String = xNullFunctions.sNull(CType(dgr.Tag, DataRow).Item("InvoiceNumber"))
                 '0 was the placeholder for the blank entry invoice
 
                 Dim sError As String = ""
