@@ -29,9 +29,7 @@ Partial Public Class frmInvoiceViewer
                 Application.DoEvents()
                 If dgMain.GetCellValue(Row, colCheck.Index) Then
                     DR = Row.Tag
-                    ' The count includes every ticked row reached, whether or not the database
-                    ' call below succeeds.
-                    iCounter = iCounter + 1
+                    ' The count includes only rows whose database approval call below succeeds.
                     Comment = ""
                     bBoardApproval = False
 
@@ -89,7 +87,9 @@ Partial Public Class frmInvoiceViewer
                         xNullFunctions.bNull(bBoardApproval, 1, True) & ", " &
                         xNullFunctions.iNull(gUsr.RefID, 1, True)
                         If Not Globals.DT.ExecuteSQL(strQuery, ErMsg, Nothing) Then
-
+                            MsgBox(ErMsg, MsgBoxStyle.Exclamation, gBrandName)
+                        Else
+                            iCounter = iCounter + 1
                         End If
                     Else
                         strQuery = "EXEC ApproveInvoice " & xNullFunctions.iNull(GetComboBoxSelectedIndex(), 1, True) & ", " &
@@ -99,8 +99,11 @@ Partial Public Class frmInvoiceViewer
                         xNullFunctions.bNull(bBoardApproval, 1, True) & ", " &
                         xNullFunctions.iNull(gUsr.RefID, 1, True)
 
-                        ' The result and error message of this call are not checked.
-                        Globals.DT.ExecuteSQL(strQuery, ErMsg, Nothing)
+                        If Not Globals.DT.ExecuteSQL(strQuery, ErMsg, Nothing) Then
+                            MsgBox(ErMsg, MsgBoxStyle.Exclamation, gBrandName)
+                        Else
+                            iCounter = iCounter + 1
+                        End If
                     End If
                 End If
             Next
