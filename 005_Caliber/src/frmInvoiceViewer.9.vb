@@ -26,9 +26,12 @@ Partial Public Class frmInvoiceViewer
         curIVC = New InvoiceViewerConfig
         If IO.File.Exists(gUserSettingsPath & "invconfig.bin") Then
           fs = New IO.FileStream(gUserSettingsPath & "invconfig.bin", IO.FileMode.Open)
-          bf = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-          curIVC = bf.Deserialize(fs)
-          fs.Close()
+          Try
+            bf = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            curIVC = bf.Deserialize(fs)
+          Finally
+            fs.Close()
+          End Try
         End If
 
       Catch
