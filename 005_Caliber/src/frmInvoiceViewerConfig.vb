@@ -128,7 +128,7 @@ Public Class frmInvoiceViewerConfig
     Private Sub SaveSettings()
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AP.Invoice Viewer.Invoice Viewer Configuration", False)
 
-        Dim myStream As FileStream
+        Dim myStream As FileStream = Nothing
         Dim x As ComboObj
         Dim myLoadStopwatch As New Stopwatch()
         myLoadStopwatch.Start()
@@ -178,6 +178,7 @@ Public Class frmInvoiceViewerConfig
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), Ex)
             Throw
         Finally
+            If myStream IsNot Nothing Then myStream.Close()
             myLoadStopwatch.Stop()
             LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), myLoadStopwatch.ElapsedMilliseconds, "AP.Invoice Viewer.Invoice Viewer Configuration")
         End Try
