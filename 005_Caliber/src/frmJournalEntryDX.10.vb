@@ -316,6 +316,7 @@ Partial Public Class frmJournalEntryDX
                 recSettings.PostingDay = workingForm.StartDate.Day
                 workingForm = Nothing
             End If
+            frmSchedule.Dispose()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -357,6 +358,11 @@ Partial Public Class frmJournalEntryDX
                     str = "INSERT INTO RecurringGLCategories(Category) VALUES (" & sNull(category, 1) & ")"
 
                     Call DT.Insert(str, strError)
+                    If strError <> "" Then
+                        MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+                        cboRecCategories.SelectedIndex = 1
+                        Exit Sub
+                    End If
 
                     LoadRecCategories()
 
