@@ -27,9 +27,8 @@ Partial Public Class frmJournalEntryDX
                 MDEL = New DEL_SetDGColumnvisible(AddressOf SetDGColumnVisible_THREADSAFE)
                 dg.Invoke(MDEL, New Object() {dg, col, bvisible})
             Else
-                ' Acts on gvMain's column at index 4, whatever dg and col are passed; the Count
-                ' check skips a grid with no columns yet.
-                If gvMain.Columns.Count > 0 Then gvMain.Columns(4).Visible = bvisible
+                ' Acts on the column passed in; a missing column is skipped.
+                If col IsNot Nothing Then col.Visible = bvisible
             End If
 
         Catch ex As Exception
