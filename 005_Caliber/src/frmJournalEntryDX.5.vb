@@ -250,7 +250,7 @@ Partial Public Class frmJournalEntryDX
     ''' <summary>
     ''' Selects the client picker item whose ClientID equals curClientID. The resulting selection
     ''' change starts a worker that resets curClientID to 0. The loop keeps the UI thread pumping
-    ''' messages until that worker sets it again. Nothing is selected when no item matches or
+    ''' messages until that worker's completion handler has run. Nothing is selected when no item matches or
     ''' mDTMaster is Nothing.
     ''' </summary>
     Public Sub SelectClient()
@@ -268,7 +268,7 @@ Partial Public Class frmJournalEntryDX
                         If cURChoice.ClientID = curClientID Then
                             cboClients.SelectedItem = cURChoice
                             Application.DoEvents()
-                            Do While curClientID = 0
+                            Do While mThreadComplete = False
                                 Application.DoEvents()
                             Loop
                             Exit For
@@ -328,9 +328,9 @@ Partial Public Class frmJournalEntryDX
                                     Exit For
                                 End If
                             Next
-                        Else
-                            SetKWComboSelectedIndex_THREADSAFE(cboCodes, -1)
                         End If
+                    Else
+                        SetKWComboSelectedIndex_THREADSAFE(cboCodes, -1)
                     End If
 
                 Else
@@ -388,6 +388,7 @@ Partial Public Class frmJournalEntryDX
 
             Catch ex1 As Exception
                 bSelecting = False
+                Throw
             End Try
 
         Catch ex As Exception
@@ -409,8 +410,8 @@ Partial Public Class frmJournalEntryDX
         Dim swMethodTimer As Diagnostics.Stopwatch = System.Diagnostics.Stopwatch.StartNew()
         Try
 
-            ' Lookups reload only for a run that was not cancelled.
-            If e.Cancelled = False Then
+            ' Lookups reload only for a run that was not cancelled and did not fail.
+            If e.Cancelled = False AndAlso e.Error Is Nothing Then
                 LoadComboRowsTT()
             End If
 
