@@ -69,11 +69,17 @@ Partial Public Class frmJournalEntryDX
 
 
             Try
-                ' If loading the accounts throws, cost centers are not loaded either, and the
-                ' error is dropped.
+                ' Each list loads on its own, so a failure in one still loads the other.
                 LoadExpenseGLAccounts()
+            Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
+            End Try
+            Try
                 LoadCostCenters()
             Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
@@ -349,6 +355,7 @@ Partial Public Class frmJournalEntryDX
             Dim clrLightBlue As Color = Color.White
 
             flBold = New Font("Tahoma", 8.25F, FontStyle.Regular)
+            flBold.Dispose()
 
             rsInfo = ""
             PostDate = dtpPostingDate.Value
@@ -359,8 +366,13 @@ Partial Public Class frmJournalEntryDX
 
             Dim rpt As New Reports.DataGridReport(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), dgMain, "Journal Entry Report", rsInfo, 2, curClientID)
             Dim msg As String = ""
-            rpt.RunReport(msg)
-            ShowReportViewer(rpt, False)
+            If rpt.RunReport(msg) = False Then
+                If msg <> "" Then
+                    MsgBox(msg, MsgBoxStyle.Exclamation, gBrandName)
+                End If
+            Else
+                ShowReportViewer(rpt, False)
+            End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
             Throw
