@@ -164,18 +164,18 @@ Partial Public Class frmJournalEntryDX
                 Dim sTokenSQL As String
 
                 ' The reversal is a separate transaction, so it gets its own token.
-                mTokenID = 0
+                Dim reversalTokenID As Integer = 0
 
                 sTokenSQL = "EXEC GetTransactionConfirmationToken"
 
-                If Not DT.SelectScalarInteger(sTokenSQL, mTokenID, erMsg) Then Return False
+                If Not DT.SelectScalarInteger(sTokenSQL, reversalTokenID, erMsg) Then Return False
 
                 ' Flips each side and moves the entry to the reversal date. A 100.00 debit to an
                 ' account becomes a 100.00 credit, so the reversal stays balanced.
                 For Each ar2 As CaliberData.GeneralLedgerEntry In arGLEntries
                     ar2.Debit = Not (ar2.Debit)
                     ar2.PostingDate = reversalDate
-                    ar2.TransactionID = mTokenID
+                    ar2.TransactionID = reversalTokenID
                     ar2.Description = "[REVERSAL] - " & ar2.Description
                     ' Cleared so the reversal entries don't carry the GLIDs from the first
                     ' posting.
@@ -183,7 +183,7 @@ Partial Public Class frmJournalEntryDX
                 Next
 
                 If DT.PostGLEntries(arGLEntries, erMsg) Then
-                    sSQL = "EXEC FinalizeTransactionConfirmation " & xNullFunctions.iNull(mTokenID, 1)
+                    sSQL = "EXEC FinalizeTransactionConfirmation " & xNullFunctions.iNull(reversalTokenID, 1)
                     If Not DT.ExecuteSQL(sSQL, erMsg, Nothing) Then Return False
                     mlGLReversalEntriesForReport = New List(Of CaliberData.GeneralLedgerEntry)
 
@@ -236,6 +236,8 @@ Partial Public Class frmJournalEntryDX
                                     ZDI.Payer = "Journal Entry"
                                     ZDI.Save(erMsg)
                                 End If
+                            Else
+                                MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
                             End If
                         Next
                     End If
@@ -246,7 +248,7 @@ Partial Public Class frmJournalEntryDX
 
             ' Resets the token so the next post asks for a fresh one.
             mTokenID = 0
-            SetGLIDs(arGLEntries)
+            SetGLIDs(If(arGLEntries.Count > 0, New ArrayList(mlGLEntriesForReport), arGLEntries))
             Return True
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -291,7 +293,7 @@ Partial Public Class frmJournalEntryDX
 
     ''' <summary>
     ''' Writes each entry's GLID back to the Master table. This assumes the entries are in the same
-    ''' order as the grid rows, with the first entry matching row handle 0.
+    ''' order as the grid rows that PostEntry posted, passing over the rows it skipped.
     ''' </summary>
     Private Sub SetGLIDs(arGLEntries As ArrayList)
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "GL.Make Journal Entries", arGLEntries, trackReentry:=False)
@@ -301,7 +303,10 @@ Partial Public Class frmJournalEntryDX
             Dim x As Integer = 0
             Dim ds As Integer = 0
             For Each ar As CaliberData.GeneralLedgerEntry In arGLEntries
-                ds = gvMain.GetDataSourceRowIndex(gvMain.GetRowHandle(x))
+                While x < gvMain.RowCount AndAlso (gvMain.GetDataRow(x) Is Nothing OrElse (xNullFunctions.decNull(gvMain.GetRow(x)("Debit")) <= 0 AndAlso xNullFunctions.decNull(gvMain.GetRow(x)("Credit")) <= 0))
+                    x += 1
+                End While
+                ds = gvMain.GetDataSourceRowIndex(x)
                 mDSSource.Tables("Master").Rows(ds).Item("GLID") = ar.GLID
                 x += 1
             Next
