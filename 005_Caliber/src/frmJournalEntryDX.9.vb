@@ -75,7 +75,10 @@ Partial Public Class frmJournalEntryDX
                     & xNullFunctions.dNull(.LastUsed, 1) & ", " _
                     & xNullFunctions.iNull(gUsr.RefID, 1)
                 ' Every later query filters by recSettings.ID, so this save has to run first.
-                Call Globals.DT.SelectScalarInteger(qry, .ID, ErrMsg)
+                If Not Globals.DT.SelectScalarInteger(qry, .ID, ErrMsg) Then
+                    MsgBox(ErrMsg, MsgBoxStyle.Exclamation, gBrandName)
+                    Exit Sub
+                End If
             End With
 
             '------------------------------
@@ -221,29 +224,35 @@ Partial Public Class frmJournalEntryDX
             'if the posting day is less than the setting's start date day, until higher than the end date, don't loop
             If recSettings.PostingDay > 0 Then
                 ' Picks the first posting date on or after the start, e.g. start 10 Mar with day
-                ' 15 gives 15 Mar, start 20 Mar gives 15 Apr. The string is month/day/year and
-                ' CDate parses it with the current culture.
+                ' 15 gives 15 Mar, start 20 Mar gives 15 Apr. The day is capped at the last day
+                ' of that month.
                 If sd.Day <= recSettings.PostingDay Then
                     'get the day of this month
-                    ed = CDate(sd.Month & "/" & recSettings.PostingDay & "/" & sd.Year)
+                    ed = New Date(sd.Year, sd.Month, Math.Min(CInt(recSettings.PostingDay), Date.DaysInMonth(sd.Year, sd.Month)))
                 Else
                     'get the day of next month
                     sd = DateAdd(DateInterval.Month, 1, sd)
-                    ed = CDate(sd.Month & "/" & recSettings.PostingDay & "/" & sd.Year)
+                    ed = New Date(sd.Year, sd.Month, Math.Min(CInt(recSettings.PostingDay), Date.DaysInMonth(sd.Year, sd.Month)))
                 End If
             End If
 
             ' Existing pending actions are cleared first so that saving again does not add the
             ' same dates twice.
             qry = "EXEC DeletePendingGLActions " & xNullFunctions.iNull(recSettings.ID, 1)
-            Call Globals.DT.ExecuteSQL(qry, ErrMsg)
+            If Not Globals.DT.ExecuteSQL(qry, ErrMsg) Then
+                MsgBox(ErrMsg, MsgBoxStyle.Exclamation, gBrandName)
+                Exit Sub
+            End If
 
             ' The body runs at least once and EndDate is only tested after stepping; dates on or
             ' before today are skipped but still advance the schedule.
             Do
                 If ed > Date.Today Then
                     qry = "EXEC AddPendingGLAction 0, " & xNullFunctions.iNull(recSettings.ID, 1) & ", " & xNullFunctions.dNull(ed, 1)
-                    Call Globals.DT.ExecuteSQL(qry, ErrMsg)
+                    If Not Globals.DT.ExecuteSQL(qry, ErrMsg) Then
+                        MsgBox(ErrMsg, MsgBoxStyle.Exclamation, gBrandName)
+                        Exit Do
+                    End If
                 End If
                 'ed is being over-written in the select case below
 
@@ -419,9 +428,9 @@ Partial Public Class frmJournalEntryDX
     End Sub
 
     ''' <summary>
-    ''' Handles Me.Leave, so the buffer resets whenever the form loses focus.
+    ''' Handles cb.Leave, so the buffer resets whenever the combo loses focus.
     ''' </summary>
-    Private Sub cb_Leave(sender As Object, e As EventArgs) Handles Me.Leave
+    Private Sub cb_Leave(sender As Object, e As EventArgs) Handles cb.Leave
         Dim method As MethodBase = MethodBase.GetCurrentMethod()
         LoggingService.MethodTimeLogger.Enter(method, "GL.Make Journal Entries", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
