@@ -485,12 +485,12 @@ Public Class frmKBOverride
 
             'only save overrides when something has changed
             If chkDefaultDisplayInQP.Checked <> chkDisplayInQP.Checked _
-            Or txtDefaultScore.Text <> cboScore.SelectedText _
+            Or txtDefaultScore.Text <> cboScore.Text _
             Or txtDefaultRequiredAction.Text <> txtRequiredAction.Text _
             Or rDefaultBehavioral.Checked <> rBehavioral.Checked _
             Or chkDefaultReopenViolation.Checked <> chkReopenViolation.Checked _
             Or (chkDefaultReopenViolation.Checked AndAlso txtDefaultReopenViolationDays.Text <> nudReopenViolation.Value) _
-            Or (chkDefaultReopenViolation.Checked AndAlso txtDefaultReopenViolationFrom.Text <> cboReopenViolation.SelectedText) _
+            Or (chkDefaultReopenViolation.Checked AndAlso txtDefaultReopenViolationFrom.Text <> cboReopenViolation.Text) _
             Or (curClient.NPComplianceID <> iNPID And iNPID <> 0) Then
 
                 ' This is the loaded override, or the fresh one built from defaults. Its ID is
@@ -574,6 +574,9 @@ Public Class frmKBOverride
                     kio.Save(sErr)
                 End With
 
+                ' Save shows its own message when it fails.
+                If sErr <> "" Then Exit Sub
+
                 Dim cRw As New ControlsLib.DJDataGridViewRow()
                 With cRw
                     .Tag = kio
@@ -631,6 +634,9 @@ Public Class frmKBOverride
                         kio.Save(sErr)
                     End With
 
+                    ' Save shows its own message when it fails.
+                    If sErr <> "" Then Exit Sub
+
                     ' Column indexes 0 to 4 are Action, Template, Follow Up, Fine and Assess, in
                     ' the order CreateCells uses.
                     dgOverrides.SetCellValue(dgOverrides.SelectedRows(0), 0, kio.Action)
@@ -659,8 +665,12 @@ Public Class frmKBOverride
                 Dim kio As Common_Objects.KBItemProcessOverride = CType(dgOverrides.SelectedRows(0).Tag, Common_Objects.KBItemProcessOverride)
                 Dim sErr As String = ""
 
-                dgOverrides.RemoveRow(dgOverrides.SelectedRows(0))
                 kio.Delete(sErr)
+                If sErr <> "" Then
+                    MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Else
+                    dgOverrides.RemoveRow(dgOverrides.SelectedRows(0))
+                End If
 
             End If
 
@@ -687,6 +697,10 @@ Public Class frmKBOverride
                     Dim kio As Common_Objects.KBItemProcessOverride = CType(row.Tag, Common_Objects.KBItemProcessOverride)
 
                     kio.Delete(sErr)
+                    If sErr <> "" Then
+                        MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
                 Next
 
                 dgOverrides.ClearDG()
@@ -722,6 +736,10 @@ Public Class frmKBOverride
                 For i As Integer = 0 To dgOverrides.AllRows.Count - 1
                     Dim kio As Common_Objects.KBItemProcessOverride = CType(dgOverrides.AllRows(i).Tag, Common_Objects.KBItemProcessOverride)
                     kio.Delete(sErr)
+                    If sErr <> "" Then
+                        MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
                 Next
                 'Reset all UI overrides
                 RestoreDefaults()
