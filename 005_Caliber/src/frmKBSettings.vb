@@ -196,8 +196,8 @@ Public Class frmKBSettings
                 If TypeOf (nNode.Tag) Is Common_Objects.KBCategory Then
                     sSQL = "EXEC KBClientAssignCategory " & xNullFunctions.bNull(nNode.Checked, 1, True) & ", " & xNullFunctions.iNull(CType(nNode.Tag, Common_Objects.KBCategory).KBCatID, 1, True) & ", " & xNullFunctions.iNull(Globals.gCore.CurrentClient.ClientID, 1, True)
                     Globals.DT.ExecuteSQL(sSQL, sState, Nothing)
-                    bIsLoading = True
                     nNode.Expanded = True
+                    bIsLoading = True
                     ' A user tick on a category is copied to all of its items. A tick that came
                     ' from an item (bChecking) is not copied.
                     If Not Me.bChecking Then
@@ -320,6 +320,7 @@ Public Class frmKBSettings
             currentNode.Tag = currentItem
             parentNode.Tag = currentCat
             frmOverride.ShowDialog()
+            frmOverride.Dispose()
         End If
 
     End Sub
@@ -332,12 +333,13 @@ Public Class frmKBSettings
             Dim frmCCR As New frmCCRLinkNew(item, tvMain.SelectedNode.ParentNode.GetDisplayText(0), Globals.gCore.CurrentClient.ClientID, Me.bReadOnly)
             node.Tag = item
             frmCCR.ShowDialog()
+            frmCCR.Dispose()
         End If
 
     End Sub
     Private Sub tsbPrintDX_ItemClick(sender As Object, e As ItemClickEventArgs) Handles tsbPrintDX.ItemClick
 
-        Dim frmSelectKBForPrint As frmSelectKBForPrint
+        Dim frmSelectKBForPrint As frmSelectKBForPrint = Nothing
         Dim IncludeViolations As Boolean = False
         Dim IncludeMP As Boolean = False
         Dim IncludeRA As Boolean = False
@@ -382,8 +384,12 @@ Public Class frmKBSettings
             End If
 
         Catch error1
+            MsgBox(error1.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
-        ' Runs on every path, including exceptions swallowed by the empty Catch.
+        If frmSelectKBForPrint IsNot Nothing Then
+            frmSelectKBForPrint.Dispose()
+        End If
+        ' Runs on every path, including exceptions reported by the Catch.
         Me.Cursor = Cursors.Default
 
     End Sub
@@ -412,6 +418,9 @@ Public Class frmKBSettings
         LoadPermissions()
 
         lblProgress.Visible = False
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+        End If
 
     End Sub
 #End Region
