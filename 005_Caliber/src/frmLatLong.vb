@@ -25,7 +25,9 @@ Public Class frmLatLong
     Private Sub frmLatLong_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If CalibrationPoint IsNot Nothing Then
 
-            txtGoogle.Text = CalibrationPoint.DMSLatitude.Raw & ", " & CalibrationPoint.DMSLongitude.Raw
+            Dim dLat As Decimal = IIf(CalibrationPoint.DMSLatitude.Direction = "N", 1, -1) * Format(Convert.ToDouble(CalibrationPoint.DMSLatitude.Degrees) + (Convert.ToDouble(CalibrationPoint.DMSLatitude.Minutes) + Convert.ToDouble(CalibrationPoint.DMSLatitude.Seconds) / 60) / 60, "#.#####")
+            Dim dLong As Decimal = IIf(CalibrationPoint.DMSLongitude.Direction = "E", 1, -1) * Format(Convert.ToDouble(CalibrationPoint.DMSLongitude.Degrees) + (Convert.ToDouble(CalibrationPoint.DMSLongitude.Minutes) + Convert.ToDouble(CalibrationPoint.DMSLongitude.Seconds) / 60) / 60, "#.#####")
+            txtGoogle.Text = dLat & ", " & dLong
 
             nLatDegrees.Value = CalibrationPoint.DMSLatitude.Degrees
             nLatMinutes.Value = CalibrationPoint.DMSLatitude.Minutes
