@@ -68,7 +68,7 @@ Public Class frmLateFeeException
     End Function
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        If txtReason.Text = "" Then
+        If txtReason.Text.Trim = "" Then
             MsgBox("You must enter a reason to suspend late fees.", MsgBoxStyle.Information, gBrandName)
             txtReason.Focus()
             Exit Sub
