@@ -28,13 +28,13 @@ Public Class frmLayoutItemProperties
     ''' This runs when a font is picked, so the link text names the chosen font.
     ''' </summary>
     Private Sub lblLabelFont_FontChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblLabelFont.FontChanged
-        ' FontStyle is a flag set and Choose is 1-based, hence the +1. Bold (1) shows "Bold" and
-        ' Strikeout (8) shows "Strikeout", but Bold plus Italic (3) shows "Regular".
-        lblLabelFont.Text = lblLabelFont.Font.FontFamily.Name & ", " & lblLabelFont.Font.Size.ToString & ", " & Choose(lblLabelFont.Font.Style + 1, "Regular", "Bold", "Italic", "Regular", "Underline", "Regular", "Regular", "Regular", "Strikeout")
+        ' FontStyle is a flag set, so its ToString names every style that is set, such as
+        ' "Bold, Italic", and "Regular" when none is.
+        lblLabelFont.Text = lblLabelFont.Font.FontFamily.Name & ", " & lblLabelFont.Font.Size.ToString & ", " & lblLabelFont.Font.Style.ToString()
     End Sub
 
     Private Sub lblDataFont_FontChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblDataFont.FontChanged
-        lblDataFont.Text = lblDataFont.Font.FontFamily.Name & ", " & lblDataFont.Font.Size.ToString & ", " & Choose(lblDataFont.Font.Style + 1, "Regular", "Bold", "Italic", "Regular", "Underline", "Regular", "Regular", "Regular", "Strikeout")
+        lblDataFont.Text = lblDataFont.Font.FontFamily.Name & ", " & lblDataFont.Font.Size.ToString & ", " & lblDataFont.Font.Style.ToString()
     End Sub
     Private Sub lblLabelFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblLabelFont.Click
         ' The dialog opens on the current font, and Cancel leaves it unchanged.
