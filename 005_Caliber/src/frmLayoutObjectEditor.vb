@@ -32,7 +32,7 @@ Public Class frmLayoutObjectEditor
 
     Private Sub lblFont_LinkClicked(ByVal sender As Object, ByVal e As DevExpress.Utils.HyperlinkClickEventArgs) Handles lblFont.LinkClicked
         fd1.Font = mCurFont
-        If fd1.ShowDialog Then
+        If fd1.ShowDialog() = DialogResult.OK Then
             ' Assign through the property, not the field, so the label follows the new font.
             CurFont = fd1.Font
         End If
@@ -63,6 +63,10 @@ Public Class frmLayoutObjectEditor
         strSQL = "EXEC LoadFieldCodes 2"
 
         Globals.DT.SelectFill(strSQL, "FC", ds, strError)
+        If strError <> "" OrElse ds.Tables("FC") Is Nothing Then
+            XtraMessageBox.Show(strError)
+            Exit Sub
+        End If
 
         'Load into combo
         cboFieldCodes.Items.Clear()
