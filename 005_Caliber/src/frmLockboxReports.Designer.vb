@@ -237,7 +237,6 @@ Partial Class frmLockboxReports
         '
         Me.btnLoad.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnLoad.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btnLoad.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnLoad.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnLoad.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.btnLoad.ImageIndex = 3

@@ -83,10 +83,6 @@ Public Class frmLockboxReports
                 dgr.Tag = r
                 dgReports.Rows.Add(dgr)
             Next
-
-            ' btnLoad carries DialogResult Cancel from the designer, which would close a modal
-            ' form. Resetting it keeps the form open after loading.
-            Me.DialogResult = DialogResult.None
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -251,6 +247,7 @@ Public Class frmLockboxReports
                         Dim filePath As String = ""
 
                         If Not abi.ConvertReportToPDF(filePath, report, report.LocalFilePath, tTable, False) Then
+                            MsgBox(tTable, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                             Exit Sub
                         End If
 
@@ -264,12 +261,13 @@ Public Class frmLockboxReports
 
                         If Not DT.UploadObject(fileBytes, "LockboxReports", "ReportID", "DocBLOB", reportID, tTable) Then
                             tTable = "Unable to upload lockbox report: " & tTable
+                            MsgBox(tTable, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                         End If
                     End If
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 End Class
