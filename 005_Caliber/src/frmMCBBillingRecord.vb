@@ -454,7 +454,7 @@ Public Class frmMCBBillingRecord
     Private Function GetComboBoxSelectedIndex_THREADSAFE(ByVal cmb As ControlsLib.BMComboBox) As Integer
         If cmb.InvokeRequired Then
             Dim d As New DEL_GetComboBoxSelectedIndex(AddressOf GetComboBoxSelectedIndex_THREADSAFE)
-            Me.Invoke(d, New Object() {cmb})
+            Return CInt(Me.Invoke(d, New Object() {cmb}))
         Else
             Return cmb.SelectedIndex
         End If
