@@ -185,6 +185,9 @@ Public Class frmMCBClientTransactionAccounts : Inherits Common_Objects.ToolboxBa
                 Loop
             End If
 
+            ' Add stays off while the worker fills mTransactionAccounts; RunWorkerCompleted turns it back on.
+            btnAdd.Enabled = False
+
             With lblProgress
                 .Location = dgMain.Location
                 .Size = dgMain.Size
@@ -360,6 +363,8 @@ exitloop:
         sw.Start()
 
         Try
+            btnAdd.Enabled = True
+
             dgMain.SetProperties()
 
             ' Sorting is switched off only after all rows exist, so the setup applies to the
@@ -369,9 +374,10 @@ exitloop:
             dgMain.DisableSorting()
             dgMain.DisableColumnChanging = True
 
-            ' The overlay is hidden whether the load finished, was cancelled or failed. e.Error
-            ' and e.Cancelled are not read here.
+            ' The overlay is hidden whether the load finished, was cancelled or failed. A failed
+            ' load's error is shown to the user; e.Cancelled is not read here.
             lblProgress.Visible = False
+            If e.Error IsNot Nothing Then MessageBox.Show(Me, e.Error.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmMCBClientTransactionAccounts).GetMethod("bwLoad_RunWorkerCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.ComponentModel.RunWorkerCompletedEventArgs)}, Nothing), ex)
             Throw
