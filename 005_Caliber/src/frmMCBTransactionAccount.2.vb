@@ -436,6 +436,8 @@ Partial Public Class frmMCBTransactionAccount
 
         fStatus = New Common_Objects.frmStatus("Loading Transactions.", True, False, False)
         fStatus.ShowDialog()
+        fStatus.Dispose()
+        bw.Dispose()
         dgMain.ResumeLayout()
         dgMain.Update()
     End Sub
@@ -509,7 +511,7 @@ Partial Public Class frmMCBTransactionAccount
             End If
 
             gvmain.RefreshData()
-            If ARTCollection.Count > 0 Then
+            If selectedIndex = -1 AndAlso ARTCollection.Count > 0 Then
                 selectedIndex = Me.ARTCollection.Count - 1
             End If
             If selectedIndex > -1 Then
