@@ -292,7 +292,7 @@ Partial Public Class frmMCBTransactionAccount
                 dg.DataSource = dt
             End If
         Catch ex As Exception
-            Dim errorException As Exception = ex
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
         End Try
     End Sub
 
@@ -348,7 +348,7 @@ Partial Public Class frmMCBTransactionAccount
                 gvmain.OptionsView.ColumnAutoWidth = True
             End If
         Catch ex As Exception
-            Dim errorException As Exception = ex
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
         End Try
     End Sub
 
