@@ -41,7 +41,7 @@ Partial Public Class frmMCBTransactionAccount
         If F.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The moved net value is added to the selected account and taken from the destination
             ' account, so the total across accounts does not change.
-            Dim Bal As Decimal = dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 2)
+            Dim Bal As Decimal = dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 1)
             dgTAccts.SetCellValue(dgTAccts.SelectedRows(0), 1, Bal + F.NetValueChange)
 
             For Each R As DataGridViewRow In dgTAccts.AllRows
@@ -90,179 +90,202 @@ Partial Public Class frmMCBTransactionAccount
         If gvmain.SelectedRowsCount > 0 Then
             sIdent = ""
             Dim curtrans As Common_Objects.ARTransaction = CType(Me.ARTCollection.Item(gvmain.GetSelectedRows(0)), Common_Objects.ARTransaction)
-            Dim fReverse As New frmPartialCredit(-2, curtrans)
-            Dim trans As New Common_Objects.ARTransaction
+            Using fReverse As New frmPartialCredit(-2, curtrans)
+                Dim trans As New Common_Objects.ARTransaction
 
-            Dim pc As PostingCode = Nothing
+                Dim pc As PostingCode = Nothing
 
-            Dim sErrorDescription As String = ""
+                Dim sErrorDescription As String = ""
 
 
-            If fReverse.ShowDialog() <> DialogResult.Cancel Then
-                ' Crediting the full amount is handed to the full reverse entry instead. Answering
-                ' No leaves without posting anything.
-                If fReverse.CreditAmount = curtrans.Amount Then
-                    If MsgBox("You are attempting to post a partial reversal for the full amount of the original charge." & _
-                              "  This would be a charge reversal, would you like to continue and reverse the full charge?", vbYesNo + vbQuestion, "Confirm") <> MsgBoxResult.No Then
-                        ReverseEntryToolStripMenuItem.PerformClick()
+                If fReverse.ShowDialog() <> DialogResult.Cancel Then
+                    ' Crediting the full amount is handed to the full reverse entry instead. Answering
+                    ' No leaves without posting anything.
+                    If fReverse.CreditAmount = curtrans.Amount Then
+                        If MsgBox("You are attempting to post a partial reversal for the full amount of the original charge." & _
+                                  "  This would be a charge reversal, would you like to continue and reverse the full charge?", vbYesNo + vbQuestion, "Confirm") <> MsgBoxResult.No Then
+                            ReverseEntryToolStripMenuItem.PerformClick()
+                        Else
+                            Exit Sub
+                        End If
                     Else
-                        Exit Sub
-                    End If
-                Else
-                    ' Without an inverse posting code nothing is posted.
-                    If GetInversePostingCodeForCredit(curtrans.PostingCode, pc, sErrorDescription) = False Then
-                        MsgBox(sErrorDescription, vbExclamation + vbOKOnly, gBrandName)
-                        Exit Sub
-                    End If
-                    ' The credit is posted as a negative amount. Math.Abs turns it back to
-                    ' positive for matching and for the applied payment.
-                    trans.Amount = fReverse.CreditAmount * -1
-                    trans.ARBasis = GetClientARBasis(curtrans.ClientID)
-                    trans.CCID = curtrans.CCID
-                    trans.CostCenterID = curtrans.CostCenterID
-                    trans.Description = fReverse.Description
-                    trans.GroupID = curtrans.GroupID
-                    trans.ClientID = curtrans.ClientID
-                    trans.Source = AlmeVo.Enums.TransactionSources.None
-                    trans.TAcctID = curtrans.TAcctID
-                    trans.UnitAccountID = curtrans.UnitAccountID
+                        ' Without an inverse posting code nothing is posted.
+                        If GetInversePostingCodeForCredit(curtrans.PostingCode, pc, sErrorDescription) = False Then
+                            MsgBox(sErrorDescription, vbExclamation + vbOKOnly, gBrandName)
+                            Exit Sub
+                        End If
+                        ' The credit is posted as a negative amount. Math.Abs turns it back to
+                        ' positive for matching and for the applied payment.
+                        trans.Amount = fReverse.CreditAmount * -1
+                        trans.ARBasis = GetClientARBasis(curtrans.ClientID)
+                        trans.CCID = curtrans.CCID
+                        trans.CostCenterID = curtrans.CostCenterID
+                        trans.Description = fReverse.Description
+                        trans.GroupID = curtrans.GroupID
+                        trans.ClientID = curtrans.ClientID
+                        trans.Source = AlmeVo.Enums.TransactionSources.None
+                        trans.TAcctID = curtrans.TAcctID
+                        trans.UnitAccountID = curtrans.UnitAccountID
 
-                    trans.PostingCode = pc
-                    trans.PostingCodeID = pc.ID
+                        trans.PostingCode = pc
+                        trans.PostingCodeID = pc.ID
 
-                    trans.PostingDate = fReverse.PostingDate
+                        trans.PostingDate = fReverse.PostingDate
 
-                    trans.PartialCreditReversal = True
-                    ' Links this credit to the charge it partly reverses.
-                    trans.PartialReversalID = curtrans.ID
-                    trans.PaymentType = 8
-                    trans.SupportingText = fReverse.Reason
-                    Dim sQ As String
-                    Dim al As New ArrayList
+                        trans.PartialCreditReversal = True
+                        ' Links this credit to the charge it partly reverses.
+                        trans.PartialReversalID = curtrans.ID
+                        trans.PaymentType = 8
+                        trans.SupportingText = fReverse.Reason
+                        Dim sQ As String
+                        Dim al As New ArrayList
 
-                    al.Add(trans)
+                        al.Add(trans)
 
-                    Dim tp As New Common_Objects.TransactionProcess(al, trans.Amount, trans.PostingCode, trans.Description, trans.PostingDate, CaliberData.GeneralLedgerEntry.GLSources.None, False, trans.CostCenterID)
+                        Dim tp As New Common_Objects.TransactionProcess(al, trans.Amount, trans.PostingCode, trans.Description, trans.PostingDate, CaliberData.GeneralLedgerEntry.GLSources.None, False, trans.CostCenterID)
 
-                    ' If posting fails, no applied payments are touched.
-                    If tp.PostAR(DT, 0, sErrorDescription, False) = False Then
-                        MsgBox(sErrorDescription, vbExclamation + vbOKOnly, gBrandName)
-                    Else
-                        'fix partial payments
-                        If curtrans.Amount - curtrans.AppliedAmount < Math.Abs(trans.Amount) Then
-                            'reapply payments
-                            Dim ds As New DataSet
-                            ' Loads the payments already applied to the original charge, so the
-                            ' credit can be taken back out of them.
-                            sQ = "EXEC [LoadAppliedPaymentsByChargeTransactionID] " & iNull(curtrans.ID, 1, True)
-                            DT.SelectFill(sQ, "APDetail", ds, sErrorDescription)
+                        ' If posting fails, no applied payments are touched.
+                        If tp.PostAR(DT, 0, sErrorDescription, False) = False Then
+                            MsgBox(sErrorDescription, vbExclamation + vbOKOnly, gBrandName)
+                        Else
+                            'fix partial payments
+                            If curtrans.Amount - curtrans.AppliedAmount < Math.Abs(trans.Amount) Then
+                                'reapply payments
+                                Dim ds As New DataSet
+                                ' Loads the payments already applied to the original charge, so the
+                                ' credit can be taken back out of them.
+                                sQ = "EXEC [LoadAppliedPaymentsByChargeTransactionID] " & iNull(curtrans.ID, 1, True)
+                                sErrorDescription = ""
+                                DT.SelectFill(sQ, "APDetail", ds, sErrorDescription)
+                                If sErrorDescription <> "" Then
+                                    MsgBox(sErrorDescription, vbExclamation + vbOKOnly, gBrandName)
+                                    Exit Sub
+                                End If
 
 
-                            ' nAmt is the part of the credit still to be freed from applied
-                            ' payments. It starts at the positive credit amount.
-                            Dim nAmt As Decimal = Math.Abs(trans.Amount)
-                            Dim bDone As Boolean = False
-                            ' First pass looks for applied payments that exactly equal the credit,
-                            ' ignoring earlier partial credit reversals. Every exact match is
-                            ' cleared, not only the first.
-                            For Each foundRow As DataRow In ds.Tables("APDetail").Select("PartialCreditReversal = 0 AND Amount = " & decNull(nAmt, 1, True, Nothing))
-                                sQ = "EXEC ClearAppliedPaymentByAppliedPaymentID " & iNull(foundRow("ID"), 1, True) & ", " & dNull(trans.PostingDate, 1, True) & "," & iNull(gUsr.RefID, 1, True)
-                                DT.ExecuteSQL(sQ, sErrorDescription, Nothing)
-                                bDone = True
-                            Next
-
-                            ' With no exact match, payments are freed in table order until the
-                            ' credit is covered.
-                            If bDone = False Then
-
-                                For Each foundrow As DataRow In ds.Tables("APDetail").Select("PartialCreditReversal = 0")
-                                    ' A larger payment is cleared and reposted for the remainder.
-                                    ' For example, a payment of 100 against a credit of 30 is
-                                    ' reposted as 70.
-                                    If decNull(foundrow("Amount"), 0, True, Nothing) > nAmt Then
-                                        'clear and partial this one
-                                        sQ = "EXEC [ClearAndRepostAppliedPaymentByAppliedPaymentID] " & iNull(foundrow("ID"), 1, True) & ", " & dNull(trans.PostingDate, 1, True) & ","
-                                        sQ &= decNull(CDec(decNull(foundrow("Amount"), 0, True, Nothing) - nAmt), 1, True, Nothing)    ' <-- this is the amount for the new partial
-                                        sQ &= "," & iNull(gUsr.RefID, 1, True)
-
-                                        DT.ExecuteSQL(sQ, sErrorDescription, Nothing)
-
-                                        nAmt -= decNull(foundrow("Amount"), 0, True, Nothing)
-
-                                        bDone = True
-                                    ElseIf decNull(foundrow("Amount"), 0, True, Nothing) = nAmt Then
-                                        'just clear this one
-                                        sQ = "EXEC ClearAppliedPaymentByAppliedPaymentID " & iNull(foundrow("ID"), 1, True) & ", " & dNull(trans.PostingDate, 1, True) & "," & iNull(gUsr.RefID, 1, True)
-                                        DT.ExecuteSQL(sQ, sErrorDescription, Nothing)
-
-                                        nAmt -= decNull(foundrow("Amount"), 0, True, Nothing)
-
-                                        bDone = True
-                                    Else
-                                        'clear em
-
-                                        sQ = "EXEC ClearAppliedPaymentByAppliedPaymentID " & iNull(foundrow("ID"), 1, True) & ", " & dNull(trans.PostingDate, 1, True) & "," & iNull(gUsr.RefID, 1, True)
-                                        ' A smaller payment is cleared in full, and the loop goes
-                                        ' on with what is left. For example, a credit of 30
-                                        ' against payments of 20 then 50 clears the 20, then
-                                        ' reposts the 50 as 40.
-                                        DT.ExecuteSQL(sQ, sErrorDescription, Nothing)
-
-                                        nAmt -= decNull(foundrow("Amount"), 0, True, Nothing)
+                                ' nAmt is the part of the credit still to be freed from applied
+                                ' payments. It starts at the positive credit amount.
+                                Dim nAmt As Decimal = Math.Abs(trans.Amount)
+                                Dim bDone As Boolean = False
+                                ' First pass looks for applied payments that exactly equal the credit,
+                                ' ignoring earlier partial credit reversals. Only the first exact
+                                ' match is cleared.
+                                For Each foundRow As DataRow In ds.Tables("APDetail").Select("PartialCreditReversal = 0 AND Amount = " & decNull(nAmt, 1, True, Nothing))
+                                    sQ = "EXEC ClearAppliedPaymentByAppliedPaymentID " & iNull(foundRow("ID"), 1, True) & ", " & dNull(trans.PostingDate, 1, True) & "," & iNull(gUsr.RefID, 1, True)
+                                    DT.ExecuteSQL(sQ, sErrorDescription, Nothing)
+                                    If sErrorDescription <> "" Then
+                                        MsgBox(sErrorDescription, vbExclamation + vbOKOnly, gBrandName)
+                                        Exit Sub
                                     End If
-
-                                    ' Stop after the payment that covered the rest of the credit.
-                                    If bDone Then
-                                        Exit For
-                                    End If
+                                    bDone = True
+                                    Exit For
                                 Next
+
+                                ' With no exact match, payments are freed in table order until the
+                                ' credit is covered.
+                                If bDone = False Then
+
+                                    For Each foundrow As DataRow In ds.Tables("APDetail").Select("PartialCreditReversal = 0")
+                                        ' A larger payment is cleared and reposted for the remainder.
+                                        ' For example, a payment of 100 against a credit of 30 is
+                                        ' reposted as 70.
+                                        If decNull(foundrow("Amount"), 0, True, Nothing) > nAmt Then
+                                            'clear and partial this one
+                                            sQ = "EXEC [ClearAndRepostAppliedPaymentByAppliedPaymentID] " & iNull(foundrow("ID"), 1, True) & ", " & dNull(trans.PostingDate, 1, True) & ","
+                                            sQ &= decNull(CDec(decNull(foundrow("Amount"), 0, True, Nothing) - nAmt), 1, True, Nothing)    ' <-- this is the amount for the new partial
+                                            sQ &= "," & iNull(gUsr.RefID, 1, True)
+
+                                            DT.ExecuteSQL(sQ, sErrorDescription, Nothing)
+                                            If sErrorDescription <> "" Then
+                                                MsgBox(sErrorDescription, vbExclamation + vbOKOnly, gBrandName)
+                                                Exit Sub
+                                            End If
+
+                                            nAmt -= decNull(foundrow("Amount"), 0, True, Nothing)
+
+                                            bDone = True
+                                        ElseIf decNull(foundrow("Amount"), 0, True, Nothing) = nAmt Then
+                                            'just clear this one
+                                            sQ = "EXEC ClearAppliedPaymentByAppliedPaymentID " & iNull(foundrow("ID"), 1, True) & ", " & dNull(trans.PostingDate, 1, True) & "," & iNull(gUsr.RefID, 1, True)
+                                            DT.ExecuteSQL(sQ, sErrorDescription, Nothing)
+                                            If sErrorDescription <> "" Then
+                                                MsgBox(sErrorDescription, vbExclamation + vbOKOnly, gBrandName)
+                                                Exit Sub
+                                            End If
+
+                                            nAmt -= decNull(foundrow("Amount"), 0, True, Nothing)
+
+                                            bDone = True
+                                        Else
+                                            'clear em
+
+                                            sQ = "EXEC ClearAppliedPaymentByAppliedPaymentID " & iNull(foundrow("ID"), 1, True) & ", " & dNull(trans.PostingDate, 1, True) & "," & iNull(gUsr.RefID, 1, True)
+                                            ' A smaller payment is cleared in full, and the loop goes
+                                            ' on with what is left. For example, a credit of 30
+                                            ' against payments of 20 then 50 clears the 20, then
+                                            ' reposts the 50 as 40.
+                                            DT.ExecuteSQL(sQ, sErrorDescription, Nothing)
+                                            If sErrorDescription <> "" Then
+                                                MsgBox(sErrorDescription, vbExclamation + vbOKOnly, gBrandName)
+                                                Exit Sub
+                                            End If
+
+                                            nAmt -= decNull(foundrow("Amount"), 0, True, Nothing)
+                                        End If
+
+                                        ' Stop after the payment that covered the rest of the credit.
+                                        If bDone Then
+                                            Exit For
+                                        End If
+                                    Next
+                                End If
+
                             End If
 
-                        End If
+                            'now clear the reverseto payment from the chargerow
+                            Dim AP As New Common_Objects.AppliedPayment(Common_Objects.AppliedPayment.AppliedPaymentApplicationTypes.PartialCreditReversal)
+                            AP.Amount = Math.Abs(trans.Amount)
+                            AP.ARTransChargeID = curtrans.ID
+                            AP.ARTransPaymentID = trans.ID
 
-                        'now clear the reverseto payment from the chargerow
-                        Dim AP As New Common_Objects.AppliedPayment(Common_Objects.AppliedPayment.AppliedPaymentApplicationTypes.PartialCreditReversal)
-                        AP.Amount = Math.Abs(trans.Amount)
-                        AP.ARTransChargeID = curtrans.ID
-                        AP.ARTransPaymentID = trans.ID
+                            Dim dc As DateTime
+                            Dim dp As DateTime
 
-                        Dim dc As DateTime
-                        Dim dp As DateTime
+                            Dim al2 As New ArrayList
+                            al2.Add(curtrans.PostingDate)
+                            al2.Add(trans.PostingDate)
 
-                        Dim al2 As New ArrayList
-                        al2.Add(curtrans.PostingDate)
-                        al2.Add(trans.PostingDate)
+                            ' The day after the last general ledger close, set to midnight, is one of
+                            ' the candidate dates. This keeps the application out of a closed period.
+                            dc = SharedObjects.Globals.CCSettings.GetLastClosingDate(curtrans.ClientID, AlmeVo.Enums.ClosingTypes.GeneralLedger)
+                            dc = dc.AddDays(1)
+                            dc = New DateTime(dc.Year, dc.Month, dc.Day, 0, 0, 0)
+                            al2.Add(dc)
 
-                        ' The day after the last general ledger close, set to midnight, is one of
-                        ' the candidate dates. This keeps the application out of a closed period.
-                        dc = SharedObjects.Globals.CCSettings.GetLastClosingDate(curtrans.ClientID, AlmeVo.Enums.ClosingTypes.GeneralLedger)
-                        dc = dc.AddDays(1)
-                        dc = New DateTime(dc.Year, dc.Month, dc.Day, 0, 0, 0)
-                        al2.Add(dc)
+                            ' After sorting, the last item is the latest of the charge date, the
+                            ' credit date and the first open day.
+                            al2.Sort(New BelteLin.ARAutomation.DateSorter)
 
-                        ' After sorting, the last item is the latest of the charge date, the
-                        ' credit date and the first open day.
-                        al2.Sort(New BelteLin.ARAutomation.DateSorter)
+                            ' If the ledger closed after both postings, the application lands on the
+                            ' day after the close. Otherwise it lands on the later posting date.
+                            dp = al2.Item(al2.Count - 1)
+                            dp = New DateTime(dp.Year, dp.Month, dp.Day, 0, 0, 0)
 
-                        ' If the ledger closed after both postings, the application lands on the
-                        ' day after the close. Otherwise it lands on the later posting date.
-                        dp = al2.Item(al2.Count - 1)
-                        dp = New DateTime(dp.Year, dp.Month, dp.Day, 0, 0, 0)
+                            AP.PostingDate = dp
+                            ' The debit account comes from the original charge. The credit account is
+                            ' the charge's own on accrual basis, otherwise the reversal's inverse
+                            ' code.
+                            Dim apProcess As New Common_Objects.AppliedPaymentProcess(AP, trans.ClientID, curtrans.PostingCode.DebitGLAcctID, IIf(curtrans.ARBasis = AlmeVo.Enums.AccountingBasis.Accrual, curtrans.PostingCode.CreditGLAcctID, trans.PostingCode.CreditGLAcctID), trans.CostCenterID, curtrans.CostCenterID, dp, CaliberData.GeneralLedgerEntry.GLSources.None)
 
-                        AP.PostingDate = dp
-                        ' The debit account comes from the original charge. The credit account is
-                        ' the charge's own on accrual basis, otherwise the reversal's inverse
-                        ' code.
-                        Dim apProcess As New Common_Objects.AppliedPaymentProcess(AP, trans.ClientID, curtrans.PostingCode.DebitGLAcctID, IIf(curtrans.ARBasis = AlmeVo.Enums.AccountingBasis.Accrual, curtrans.PostingCode.CreditGLAcctID, trans.PostingCode.CreditGLAcctID), trans.CostCenterID, curtrans.CostCenterID, dp, CaliberData.GeneralLedgerEntry.GLSources.None)
-
-                        If Not apProcess.Post(DT, sErrorDescription) Then
-                            MsgBox(sErrorDescription, MsgBoxStyle.Exclamation, gBrandName)
-                        Else
-                            LoadTransactionAccount_THREADED()
+                            If Not apProcess.Post(DT, sErrorDescription) Then
+                                MsgBox(sErrorDescription, MsgBoxStyle.Exclamation, gBrandName)
+                            Else
+                                LoadTransactionAccount_THREADED()
+                            End If
                         End If
                     End If
                 End If
-            End If
+            End Using
         End If
 
         Exit Sub
