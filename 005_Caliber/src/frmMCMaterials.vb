@@ -157,6 +157,7 @@ Public Class frmMCMaterials
             LoadCombos(m.MaterialID)
 
         End If
+        ff.Dispose()
     End Sub
 
     Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
@@ -276,7 +277,7 @@ Public Class frmMCMaterials
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Error")
         End Try
     End Sub
 
