@@ -168,6 +168,8 @@ Public Class frmMCTime
                 txtRate.Text = FormatCurrency(employee.Rate)
                 If AlmeVo.xNullFunctions.decNull(txtHours.Text) <> 0 And AlmeVo.xNullFunctions.decNull(txtRate.Text) <> 0 Then
                     txtCost.Text = FormatCurrency(AlmeVo.xNullFunctions.decNull(txtRate.Text) * AlmeVo.xNullFunctions.decNull(txtHours.Text))
+                Else
+                    txtCost.Text = ""
                 End If
 
             ElseIf TypeOf cboEmployees.SelectedItem Is String Then
@@ -295,9 +297,11 @@ Public Class frmMCTime
     Private Sub txtHours_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRate.Leave, txtHours.Leave
         ' The rate is reformatted as currency whenever either field loses focus. decNull then
         ' reads the formatted text back as a number.
-        txtRate.Text = FormatCurrency(txtRate.Text)
+        txtRate.Text = FormatCurrency(AlmeVo.xNullFunctions.decNull(txtRate.Text))
         If AlmeVo.xNullFunctions.decNull(txtHours.Text) <> 0 And AlmeVo.xNullFunctions.decNull(txtRate.Text) <> 0 Then
             txtCost.Text = FormatCurrency(AlmeVo.xNullFunctions.decNull(txtRate.Text) * AlmeVo.xNullFunctions.decNull(txtHours.Text))
+        Else
+            txtCost.Text = ""
         End If
     End Sub
 
