@@ -100,10 +100,9 @@ Public Class frmMUO
             arUnits = GetUnits(arUnitAccounts)
             Dim fUS As New frmUnitSelection(Globals.gCore.CurrentClient.ClientID, arUnits, 75, True, False, False)
             If fUS.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' Both lists are rebuilt on every accepted selection, so only the latest
-                ' selection's differences reach Save.
+                ' The added list is rebuilt on every accepted selection. Removals carry over
+                ' until Save, and an account that is chosen again leaves the removed list.
                 arAdded.Clear()
-                arRemoved.Clear()
                 Dim arSelectedUnits As New ArrayList
                 Dim arUA As New ArrayList
                 For Each r As DataGridViewRow In fUS.dgMain.Rows
@@ -128,6 +127,7 @@ Public Class frmMUO
                 For i As Integer = 0 To arUA.Count - 1
                     If Not arUnitAccounts.Contains(CInt(arUA(i))) Then
                         arAdded.Add(CInt(arUA(i)))
+                        arRemoved.Remove(CInt(arUA(i)))
                     End If
                 Next
                 For i As Integer = 0 To (arUnitAccounts.Count - 1)
@@ -177,7 +177,10 @@ Public Class frmMUO
                     SetContactValueBlank(cMerge, col)
                 End If
             Next
-            cMerge.Save(Msg)
+            If Not cMerge.Save(Msg) Then
+                MsgBox(Msg, MsgBoxStyle.Exclamation, "Save Error")
+                Exit Sub
+            End If
 
             'move links
             For Each row As DataGridViewRow In dgMain.Rows
@@ -216,11 +219,11 @@ Public Class frmMUO
         For Each i As Integer In arRemoved
             'create new contact for removed account
             Dim uac As UnitAccountContact = GetUAContactFromUnitAccountID(i)
+            If uac Is Nothing Then Continue For
             Dim ua As UnitAccount = GetUnitAccountFromID(i)
 
-            'remove old contact and link
+            'old link is removed once the new contact and link are saved
             SQL = "UPDATE LinkContactToUnitAccount SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & iNull(gUsr.RefID, 1, True) & " WHERE UnitAccountID = " & iNull(i, 1, True) & " AND ContactID = " & iNull(uac.Contact.ContactID, 1, True)
-            DT.Update(SQL, Msg)
 
             ' The shared contact object is edited in place and wrapped in mUAC, so mUAC.Contact
             ' and uac.Contact are the same object. Clearing the ID is what sets the saved record
@@ -229,7 +232,10 @@ Public Class frmMUO
             Dim mUAC As New UnitAccountContact With {.Contact = uac.Contact}
             ' The contact is saved before the link that refers to it. The flags come from the old
             ' link, while IsOwner and IsPrimary are set as the lookup query required.
-            mUAC.Contact.Save(Msg)
+            If Not mUAC.Contact.Save(Msg) Then
+                MsgBox(Msg, MsgBoxStyle.Exclamation, "Save Error")
+                Continue For
+            End If
             mUAC.Is3rdParty = uac.Is3rdParty
             mUAC.IsOccupant = uac.IsOccupant
             mUAC.IsOwner = True
@@ -237,7 +243,9 @@ Public Class frmMUO
             mUAC.IsPrimaryOccupant = uac.IsPrimaryOccupant
             mUAC.IsRenter = uac.IsRenter
             mUAC.UnitAccount = ua
-            mUAC.Save(Msg)
+            If mUAC.Save(Msg) Then
+                DT.Update(SQL, Msg)
+            End If
 
         Next
     End Sub
@@ -502,6 +510,7 @@ Public Class frmMUO
                             ph.RefType = ObjectTypes.Contact
                             ph.RefID = c.ContactID
                             GetPhoneTypeID("Cell", ph.PhoneType, ph.PhoneTypeName)
+                            ph.NameOption = NameOptions.FirstName2
                             ParsePhoneNumber(colVal, ph.AreaCode, ph.Number, ph.Extension)
                             ph.State = ObjectStates.Edited
                             c.Phones.Add(ph)
