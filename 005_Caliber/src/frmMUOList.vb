@@ -104,6 +104,8 @@ Public Class frmMUOList
 
             dgMain.ClearSelection()
             dgMain.AutoResizeColumns()
+        Else
+            XtraMessageBox.Show(strError, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
