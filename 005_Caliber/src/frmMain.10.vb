@@ -47,11 +47,13 @@ Partial Public Class frmMain
                 params.Add(BuildParam.BuildParam(OleDb.OleDbType.LongVarChar, xNullFunctions.sNull(reason), "@Reason"))
                 params.Add(BuildParam.BuildParam(OleDb.OleDbType.Integer, Globals.gUsr.RefID, "@UserID"))
 
-                DT.ExecuteSP("SaveLockboxDidNotProcess", params.ToArray(GetType(OleDb.OleDbParameter)), erMsg)
+                If Not DT.ExecuteSP("SaveLockboxDidNotProcess", params.ToArray(GetType(OleDb.OleDbParameter)), erMsg) Then
+                    LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, New Exception(erMsg))
+                End If
 
 
             Catch ex As Exception
-
+                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
             End Try
 
         Catch e As Exception
