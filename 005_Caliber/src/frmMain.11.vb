@@ -361,7 +361,9 @@ NotError:
             fDelinquencyStatus = Nothing
         End If
 
-        If mDelinquencyResult = False Then
+        If e.Error IsNot Nothing Then delErMsg = e.Error.Message
+
+        If e.Error IsNot Nothing OrElse mDelinquencyResult = False Then
             MsgBox("Delinquency Process Failed: " & delErMsg, MsgBoxStyle.Exclamation, gBrandName)
             ' Both failure exits end with KillDelinquencyList and show no list.
             Functions.KillDelinquencyList()
