@@ -359,7 +359,7 @@ Partial Public Class frmMain
         mTimer.Enabled = True
 
         StatusBarMinimum = 0
-        StatusBarMinimum = 100
+        StatusBarMaximum = 100
     End Sub
 
     Private Sub PBTimerTick(sender As Object, e As EventArgs)
