@@ -64,7 +64,7 @@ Partial Public Class frmMain
                     ' The first matching row wins. A group name that starts with the short name,
                     ' ignoring case, matches directly. The branches after it map abbreviated short
                     ' names to group-name prefixes.
-                    If sNull(foundRow("GroupName")).Trim.ToLower.StartsWith(shortname.Trim.ToLower) Then
+                    If shortname.Trim <> "" AndAlso sNull(foundRow("GroupName")).Trim.ToLower.StartsWith(shortname.Trim.ToLower) Then
                         unacctid = iNull(foundRow("UnitAccountID"))
                         Exit For
                     ElseIf shortname.Trim.ToLower = "coalcreek" And sNull(foundRow("GroupName")).Trim.ToLower.StartsWith("coal creek") Then
@@ -118,7 +118,7 @@ Partial Public Class frmMain
                     ElseIf shortname = "VillageMontr" And sNull(foundRow("GroupName")).Trim.ToLower.StartsWith("village at montreux") Then
                         unacctid = iNull(foundRow("UnitAccountID"))
                         Exit For
-                    ElseIf shortname = "WashShore1" And sNull(foundRow("GroupName")).Trim.ToLower.StartsWith("bellanex shores i") Then
+                    ElseIf shortname = "WashShore1" And sNull(foundRow("GroupName")).Trim.ToLower.StartsWith("bellanex shores i") And Not sNull(foundRow("GroupName")).Trim.ToLower.StartsWith("bellanex shores ii") Then
                         unacctid = iNull(foundRow("UnitAccountID"))
                         Exit For
                     ElseIf shortname = "Waterford" And sNull(foundRow("GroupName")).Trim.ToLower.StartsWith("wateford court") Then
@@ -126,7 +126,10 @@ Partial Public Class frmMain
                         Exit For
                     End If
                 Next
-                ' If no group matched, unacctid stays 0 and is still sent as @UnitAccountID.
+                ' If no group matched, unacctid stays 0 and the row is skipped.
+                If unacctid = 0 Then
+                    Continue For
+                End If
                 c = New Contact(cp)
                 saved = False
                 c.Renter = True
@@ -141,9 +144,10 @@ Partial Public Class frmMain
                     c.LastName2 = sNull(dr(22))
                 End If
                 If saved Then
-                    ' A failed contact save is reported, but the link step below still runs.
+                    ' A failed contact save is reported and the row is not linked.
                     If Not c.Save(ms) Then
                         MsgBox(ms, MsgBoxStyle.Exclamation, gBrandName)
+                        Continue For
                     End If
                     ' The contact is linked as a renter and occupant only, never as owner, primary
                     ' or third party.
@@ -168,6 +172,7 @@ Partial Public Class frmMain
                 End If
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
         End Try
     End Sub
 
@@ -209,6 +214,7 @@ Partial Public Class frmMain
                 Next
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
         End Try
     End Sub
 
@@ -240,7 +246,7 @@ Partial Public Class frmMain
         ' Only an OK result reloads the vendor view on the home screen, and only when that view
         ' exists.
         If r = Windows.Forms.DialogResult.OK Then
-            If Not mAdmin.uHome.fV Is Nothing Then
+            If Not mAdmin.uHome Is Nothing AndAlso Not mAdmin.uHome.fV Is Nothing Then
                 mAdmin.uHome.fV.Reload()
             End If
         End If
@@ -254,7 +260,8 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub ManagementToolStripMenuItem_DropDownOpening(ByVal sender As Object, ByVal e As CancelEventArgs) Handles ManagementMenuPopup.BeforePopup
         MaintenanceCompanyToolStripMenuItem.Visible = False
-        Me.RentalPropertySettingsToolStripMenuItem.Visible = True
+        ' The rental item shows wherever the rental option is on, outside the Express edition.
+        Me.RentalPropertySettingsToolStripMenuItem.Visible = gMgmtCO.UseRental And Not gCaliberExpress
         ' Within this If, the maintenance-company setting is checked before the rental one. The
         ' Express edition shows neither item.
         If gMgmtCO.MaintenanceCompany And Not gCaliberExpress Then
