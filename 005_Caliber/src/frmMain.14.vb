@@ -493,7 +493,7 @@ Partial Public Class frmMain
         'REPORT RUNNER NO LONGER USES THE COMMAND LOG FOR EMAIL RESULTS
         'IT USES THE NEW RREmailResults OBJECT. SEE ReportGroupMgmt.vb
 
-        If mRGResult Then
+        If e.Error Is Nothing AndAlso mRGResult Then
             Try
 
                 Try
@@ -546,8 +546,9 @@ Partial Public Class frmMain
             End Try
 
         Else
-            ' On failure, only the error text set by RunReportGroup or
-            ' LoadReportGroupReportsAllClients is shown.
+            ' On failure, the error text set by RunReportGroup or
+            ' LoadReportGroupReportsAllClients, or the worker's exception message, is shown.
+            If e.Error IsNot Nothing Then mReportGroupErMsg = e.Error.Message
             MsgBox(mReportGroupErMsg, MsgBoxStyle.Information, gBrandName)
         End If
     End Sub
@@ -558,6 +559,11 @@ Partial Public Class frmMain
         Dim timer As Stopwatch = Stopwatch.StartNew()
 
         Try
+
+            If bwReportRunner IsNot Nothing AndAlso bwReportRunner.IsBusy Then
+                MsgBox("A report group is already running.", MsgBoxStyle.Information, gBrandName)
+                Exit Sub
+            End If
 
             mReportGroupManager = New ReportGroupMgmt
             Dim arClient As New ArrayList
