@@ -67,7 +67,7 @@ Partial Public Class frmMain
                 Application.DoEvents()
                 ReportGenUtility.Functions.ShowReportViewer(Report)
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             End Try
         End If
     End Sub
@@ -190,17 +190,26 @@ Partial Public Class frmMain
         Try
             Dim sError As String = ""
 
-            Dim sourceFile As String = "C:\Users\jdoe\Desktop\CLIENT DOCUMENTS\SampleClient\CouponNOSpaces.pdf"
+            Dim fbd As New FolderBrowserDialog
+            fbd.Description = "Choose the folder of printed documents to combine."
+            If fbd.ShowDialog <> Windows.Forms.DialogResult.OK Then Return
+            Dim sfd As New SaveFileDialog
+            sfd.Filter = "PDF files (*.pdf)|*.pdf"
+            If sfd.ShowDialog <> Windows.Forms.DialogResult.OK Then Return
+            Dim sourceFile As String = sfd.FileName
 
             'Write the rest of the coupon library
             Dim alSources As New ArrayList
-            Dim damn2 As New DirectoryInfo("C:\Users\jdoe\Desktop\CLIENT DOCUMENTS\SampleClient\Printed")
+            Dim damn2 As New DirectoryInfo(fbd.SelectedPath)
             For Each n As IO.FileInfo In damn2.GetFiles
                 alSources.Add(n.FullName)
             Next
 
             Dim m As New ReportGenUtility.MassReportGenerator
-            m.CombinePages(alSources, sourceFile, sError)
+            If m.CombinePages(alSources, sourceFile, sError) = False Then
+                MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+                Return
+            End If
 
             If File.Exists(sourceFile) Then
                 For Each sName As String In alSources
