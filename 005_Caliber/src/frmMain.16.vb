@@ -122,7 +122,10 @@ Partial Public Class frmMain
                     'Get the interest processing date
                     sSQL = "EXEC LoadTransactionAccounts"
                     Dim ds2 As New DataSet
-                    DT.SelectFillDataset(sSQL, "TA", ds2, sError)
+                    If Not DT.SelectFillDataset(sSQL, "TA", ds2, sError) Then
+                        MessageBox.Show(sError, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                        Exit Sub
+                    End If
 
 
                     ' The dialog opens with yesterday as the default processing date.
@@ -164,7 +167,7 @@ Partial Public Class frmMain
                         ' user's cancel, a failed payment application, and a No answer after an
                         ' interest error.
                         If Not bThreadCancelled Then
-                            If runInterestProcess.Results.ErrorCount > 0 Then
+                            If runInterestProcess.Results.ErrorCount > 0 AndAlso (runInterestProcess.InterestDataSet.Tables("Interest") Is Nothing OrElse runInterestProcess.InterestDataSet.Tables("Interest").Rows.Count = 0) Then
                                 'Display errors
                                 DisplayInterestErrorReport(runInterestProcess.Results)
                             Else
@@ -192,6 +195,8 @@ Partial Public Class frmMain
                                             'Display errors
                                             DisplayInterestErrorReport(runInterestProcess.Results)
                                         End If
+                                    Else
+                                        DisplayInterestErrorReport(runInterestProcess.Results)
                                     End If
                                 Else
                                     MsgBox("No new interest charges were generated.", vbInformation, "Run Interest Process Complete")
