@@ -146,6 +146,12 @@ Partial Public Class frmMain
   End Sub
 
   Private Sub bwOutgoingACH_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwOutgoingACH.RunWorkerCompleted
+    If e.Error IsNot Nothing Then
+      OutgoingACHRunning = False
+      MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, gBrandName)
+      Exit Sub
+    End If
+
     If mOutgoingACHError Then
       MsgBox(mOutgoingACHErrorMessage, MsgBoxStyle.Information, gBrandName)
       Exit Sub
@@ -267,7 +273,12 @@ Partial Public Class frmMain
           End If
         End If
       Catch ex As Exception
-
+        MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
+        address.Success = False
+        vSuccess = False
+        For Each a As OutlookMailObject.EmailAddress In omo.Addresses
+          If a.Success Then vSuccess = True
+        Next
       End Try
     Next
 
@@ -453,7 +464,7 @@ Partial Public Class frmMain
       If gUserLoggedIn Then LoginToolStripMenuItem_Click(Me, EventArgs.Empty)
 
     Catch ex As Exception
-
+      MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
     End Try
   End Sub
 
