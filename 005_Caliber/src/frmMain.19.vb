@@ -232,9 +232,10 @@ Partial Public Class frmMain
                         Next
                     End If
                 Catch ex As Exception
-                    ' An exception here is logged and not shown, and building continues with
-                    ' whatever customOutput holds at that point.
+                    ' An exception here is logged and shown, and the validation file is not built.
                     AddToLog(ex.Message, LogEntryTypes.ERR, "")
+                    XtraMessageBox.Show(ex.Message, "Error [LoadCustomOutputWithID]", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
                 End Try
             End If
 
