@@ -191,7 +191,7 @@ Partial Public Class frmMain
                         Dim parts() As String = a.AlertText.Split({"|"c}, StringSplitOptions.RemoveEmptyEntries)
                         If parts.Count > 0 Then
                             title = "Caliber - " & parts(0)
-                            message = parts(1)
+                            If parts.Count > 1 Then message = parts(1)
                         End If
                     End If
                     ' An empty name or empty first piece would leave a bare prefix, so a fixed
