@@ -30,9 +30,10 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub APAutomationBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles APAutomationBarButtonItem.ItemClick
-        Dim APAutomationMgmt As New frmAPAutomation
-        ' The dialog is modal, so the main window is blocked until it closes.
-        APAutomationMgmt.ShowDialog()
+        Using APAutomationMgmt As New frmAPAutomation
+            ' The dialog is modal, so the main window is blocked until it closes.
+            APAutomationMgmt.ShowDialog()
+        End Using
     End Sub
 
     Private Sub BtnSuiteManager_ItemClick(sender As Object, e As ItemClickEventArgs) Handles BtnSuiteManager.ItemClick
