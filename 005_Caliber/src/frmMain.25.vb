@@ -349,6 +349,18 @@ Public Class DashboardLayout
 
             ' When the file is missing nothing is deleted or written, and True is still returned.
             If File.Exists(filePath) Then
+                'De-Serialize
+                Dim d As New DashboardLayout()
+                Using fs As New FileStream(filePath, FileMode.Open)
+                    ' If opening or deserializing fails, Import returns False before any
+                    ' existing XML file is deleted.
+                    Dim formatter As New BinaryFormatter()
+                    formatter.Binder = New LayoutBinder()
+
+                    d = CType(formatter.Deserialize(fs), DashboardLayout)
+                    fs.Close()
+                End Using
+
                 'Delete Existing XML
                 If File.Exists(gUserSettingsPath & "DEadmin.xml") Then File.Delete(gUserSettingsPath & "DEadmin.xml")
                 If File.Exists(gUserSettingsPath & "DEhome.xml") Then File.Delete(gUserSettingsPath & "DEhome.xml")
@@ -358,17 +370,6 @@ Public Class DashboardLayout
                 If File.Exists(gUserSettingsPath & "DEacct.xml") Then File.Delete(gUserSettingsPath & "DEacct.xml")
                 If File.Exists(gUserSettingsPath & "DErntgroup.xml") Then File.Delete(gUserSettingsPath & "DErntgroup.xml")
                 If File.Exists(gUserSettingsPath & "MainScrConfig.xml") Then File.Delete(gUserSettingsPath & "MainScrConfig.xml")
-
-                'De-Serialize
-                Dim fs As New FileStream(filePath, FileMode.Open)
-                ' The existing XML files are already deleted at this point. If opening or
-                ' deserializing fails, Import returns False and those settings stay removed.
-                Dim formatter As New BinaryFormatter()
-                formatter.Binder = New LayoutBinder()
-                Dim d As New DashboardLayout()
-
-                d = CType(formatter.Deserialize(fs), DashboardLayout)
-                fs.Close()
 
                 'Create XML Files
                 If Not d.Admin Is Nothing Then
