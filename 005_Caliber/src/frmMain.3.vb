@@ -443,7 +443,7 @@ Partial Public Class frmMain
 		Try
 			' Define the registry key and path
 			Dim CaliberUriKeyPath As String = "Software\\Classes\\melribexCaliber"
-			Dim CaliberUriKey As RegistryKey = Registry.CurrentUser.OpenSubKey(CaliberUriKeyPath)
+			Dim CaliberUriKey As RegistryKey = Registry.CurrentUser.OpenSubKey(CaliberUriKeyPath, True)
 
 			If CaliberUriKey Is Nothing Then
 				' Create the registry key for the URI scheme
@@ -453,7 +453,7 @@ Partial Public Class frmMain
 
 			' Define the shell open command path
 			Dim shellOpenCommandPath As String = "shell\open\command"
-			Dim shellOpenCommandKey As RegistryKey = CaliberUriKey.OpenSubKey(shellOpenCommandPath)
+			Dim shellOpenCommandKey As RegistryKey = CaliberUriKey.OpenSubKey(shellOpenCommandPath, True)
 
 			If shellOpenCommandKey Is Nothing Then
 				' Create the shell open command key
@@ -607,7 +607,7 @@ Partial Public Class frmMain
 				Dim di As New DirectoryInfo(gUserSettingsPath + "Statements")
 
 				For Each fi In di.GetFiles()
-					If fi.LastWriteTimeUtc < Now.AddDays(-3) Then
+					If fi.LastWriteTimeUtc < DateTime.UtcNow.AddDays(-3) Then
 						fi.Delete()
 					End If
 				Next
