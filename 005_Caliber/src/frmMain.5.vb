@@ -73,21 +73,21 @@ Partial Public Class frmMain
             ' becomes "16.0". Any missing key gives Nothing here, and the exception is swallowed,
             ' so nothing changes when Word is absent.
             intermediateregpath = CType(Registry.ClassesRoot.OpenSubKey("Word.Application\\CurVer").GetValue(""), String).Replace("Word.Application.", "") + ".0"
-            Dim regKey As Microsoft.Win32.RegistryKey
+            Using regKey As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("Software\\Microsoft\\Office\\" + intermediateregpath + "\\Word\\Options", True)
+                'default '1 [or Nothing] = True
+                'to-use  '0 = False
 
-            regKey = Registry.CurrentUser.OpenSubKey("Software\\Microsoft\\Office\\" + intermediateregpath + "\\Word\\Options", True)
-            'default '1 [or Nothing] = True
-            'to-use  '0 = False
-
-            If regKey.GetValue("ExportPictureWithMetafile") Is Nothing Then
-                regKey.CreateSubKey("ExportPictureWithMetafile", RegistryKeyPermissionCheck.ReadWriteSubTree)
-                regKey.SetValue("ExportPictureWithMetafile", "0")
-            Else
-                ' The value is written only when it differs from "0".
-                If Not regKey.GetValue("ExportPictureWithMetafile").ToString = "0" Then
+                If regKey.GetValue("ExportPictureWithMetafile") Is Nothing Then
+                    Using subKey As Microsoft.Win32.RegistryKey = regKey.CreateSubKey("ExportPictureWithMetafile", RegistryKeyPermissionCheck.ReadWriteSubTree)
+                    End Using
                     regKey.SetValue("ExportPictureWithMetafile", "0")
+                Else
+                    ' The value is written only when it differs from "0".
+                    If Not regKey.GetValue("ExportPictureWithMetafile").ToString = "0" Then
+                        regKey.SetValue("ExportPictureWithMetafile", "0")
+                    End If
                 End If
-            End If
+            End Using
 
         Catch ex As Exception
         End Try
