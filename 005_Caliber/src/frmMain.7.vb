@@ -138,6 +138,7 @@ Partial Public Class frmMain
             Dim frm As New frmJournalEntryDX
             frm.LoadForm()
             frm.ShowDialog()
+            frm.Dispose()
         Else
             MsgBox("The current user lacks sufficient permissions to access this area.", MsgBoxStyle.Information, gBrandName)
         End If
@@ -172,6 +173,7 @@ Partial Public Class frmMain
     Private Sub CorporateAccountingChargesToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CorporateAccountingCharges.ItemClick
         Dim oFrm As New CalveNix.frmMCBCreateCharge(DT, gUsr)
         oFrm.ShowDialog()
+        oFrm.Dispose()
     End Sub
 
     ''' <summary>
@@ -556,6 +558,7 @@ Partial Public Class frmMain
         StatusText = ""
 
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub SaveLayoutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveLayoutToolStripMenuItem.ItemClick
