@@ -65,12 +65,14 @@ Partial Public Class frmMain
         Catch ex As Exception
         End Try
 
+        Dim zipOut As FileStream = Nothing
         Try
             ' The bundled library is written out only when the file is missing, so an existing
             ' copy is never replaced. The resource name is gAppName followed by "." and the file
             ' name. Any failure, including a missing resource, is silently skipped.
             If Not File.Exists(gPrimaryAppPath & "ICSharpCode.SharpZipLib.dll") Then
                 Dim out As New FileStream(gPrimaryAppPath & "ICSharpCode.SharpZipLib.dll", FileMode.Create, FileAccess.Write)
+                zipOut = out
                 Dim image = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & ".ICSharpCode.SharpZipLib.dll")
 
                 ' Copies the resource one byte at a time, for exactly the stream's Length.
@@ -89,12 +91,24 @@ Partial Public Class frmMain
                 image = Nothing
             End If
         Catch ex As Exception
+            If zipOut IsNot Nothing Then
+                Try
+                    zipOut.Dispose()
+                Catch
+                End Try
+                Try
+                    File.Delete(gPrimaryAppPath & "ICSharpCode.SharpZipLib.dll")
+                Catch
+                End Try
+            End If
         End Try
 
+        Dim coreOut As FileStream = Nothing
         Try
             ' Same extraction rule as above, applied to DataCore.dll.
             If Not File.Exists(gPrimaryAppPath & "DataCore.dll") Then
                 Dim out As New FileStream(gPrimaryAppPath & "DataCore.dll", FileMode.Create, FileAccess.Write)
+                coreOut = out
                 Dim image = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & ".DataCore.dll")
 
                 For i As Integer = 0 To image.Length - 1
@@ -112,6 +126,12 @@ Partial Public Class frmMain
                 image = Nothing
             End If
         Catch ex As Exception
+            If coreOut IsNot Nothing Then
+                Try
+                    coreOut.Dispose()
+                Catch
+                End Try
+            End If
         End Try
 
         SetupSpellChecker()
@@ -439,13 +459,12 @@ Partial Public Class frmMain
             ' The folders are written with backslashes; on a system whose separator is another
             ' character they are turned into it, so the nested folders are really made.
             sDirectory = sDirectory.Replace("\"c, IO.Path.DirectorySeparatorChar)
-            ' sDirectory is a relative path, so it resolves against the process's current
-            ' directory.
-            If Not Directory.Exists(sDirectory) Then
-                Directory.CreateDirectory(sDirectory)
+            ' sDirectory is a relative path, so it resolves against the application folder.
+            If Not Directory.Exists(gPrimaryAppPath & sDirectory) Then
+                Directory.CreateDirectory(gPrimaryAppPath & sDirectory)
             End If
 
-            Using out As New FileStream(sDirectory & "\" & sFileName, FileMode.Create, FileAccess.Write)
+            Using out As New FileStream(gPrimaryAppPath & sDirectory & "\" & sFileName, FileMode.Create, FileAccess.Write)
                 Using image = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & "." & sFileName)
                     For i As Integer = 0 To image.Length - 1
                         out.WriteByte(image.ReadByte)
