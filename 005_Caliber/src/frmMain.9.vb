@@ -81,12 +81,19 @@ Partial Public Class frmMain
                 End If
                 ' Handlers are detached before the links are cleared, so discarded items keep no
                 ' subscription to this form.
+                Dim oldItems As New List(Of BarItem)
                 For Each link As Object In LockboxToolStripMenuItem.ItemLinks
                     RemoveHandler DirectCast(link, BarButtonItemLink).Item.ItemClick, New DevExpress.XtraBars.ItemClickEventHandler(AddressOf LockBoxMenuItemClick)
+                    RemoveHandler DirectCast(link, BarButtonItemLink).Item.ItemClick, New DevExpress.XtraBars.ItemClickEventHandler(AddressOf TaskAgentLockboxMenuItemClick)
+                    oldItems.Add(DirectCast(link, BarButtonItemLink).Item)
                 Next
 
                 LockboxToolStripMenuItem.ItemLinks.Clear()
                 LockboxToolStripMenuItem.DropDownItems.Clear()
+                For Each oldItem As BarItem In oldItems
+                    Me.BarManager1.Items.Remove(oldItem)
+                    oldItem.Dispose()
+                Next
 
                 'Now that we have the import types from the table then create a toolstrip
                 For Each row As DataRow In mDTLBTypes.Select("", "ImportDefinitionID DESC")
@@ -131,8 +138,9 @@ Partial Public Class frmMain
             ' exception is logged and rethrown.
             Dim fileTemplateId = job.JobConfigurations(0).Lockbox.FileTemplateId
 
-            Dim fLockbox As New frmImportLockboxFile(jobId, fileTemplateId)
-            fLockbox.ShowDialog()
+            Using fLockbox As New frmImportLockboxFile(jobId, fileTemplateId)
+                fLockbox.ShowDialog()
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -267,9 +275,7 @@ Partial Public Class frmMain
                                 Me.Cursor = Cursors.Default
                                 System.Windows.Forms.Cursor.Show()
                                 MsgBox(xPath, MsgBoxStyle.Exclamation, gBrandName)
-                            End If
-
-                            If iCount > 0 Then
+                            ElseIf iCount > 0 Then
                                 Me.Cursor = Cursors.Default
                                 System.Windows.Forms.Cursor.Show()
 
@@ -287,12 +293,14 @@ Partial Public Class frmMain
 
                         Me.Cursor = Cursors.Default
                         System.Windows.Forms.Cursor.Show()
+                        fOpenWithPreview.Dispose()
                         Exit Sub
 
                     End If
 
 
                 Loop
+                fOpenWithPreview.Dispose()
 
 
                 If Not mvarImport.LoadSourceDataForLockbox(xPath, bAllowPriorAccountNumbers) Then
@@ -394,45 +402,46 @@ Partial Public Class frmMain
 
                     ' The preview receives a copy, so unchecked rows are removed from dtImportData
                     ' by Unique_ID rather than by the preview itself.
-                    Dim fPreview As New DataImport.frmLockboxPreview(dtImportData.Copy(), e.Item.Caption, listCalPayClientIDs, False)
-                    If fPreview.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                        If isCalPayImport Then
-                            'removes any unselected rows(unchecked) from the original datatable
-                            Dim alRows As ArrayList = New ArrayList
-                            For Each row As Integer In fPreview.listUncheckedRows
-                                For Each importRow As DataRow In dtImportData.Rows
-                                    If xNullFunctions.iNull(importRow.Item("Unique_ID"), 0, True) = row Then
-                                        alRows.Add(importRow)
-                                        Exit For
-                                    End If
+                    Using fPreview As New DataImport.frmLockboxPreview(dtImportData.Copy(), e.Item.Caption, listCalPayClientIDs, False)
+                        If fPreview.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                            If isCalPayImport Then
+                                'removes any unselected rows(unchecked) from the original datatable
+                                Dim alRows As ArrayList = New ArrayList
+                                For Each row As Integer In fPreview.listUncheckedRows
+                                    For Each importRow As DataRow In dtImportData.Rows
+                                        If xNullFunctions.iNull(importRow.Item("Unique_ID"), 0, True) = row Then
+                                            alRows.Add(importRow)
+                                            Exit For
+                                        End If
+                                    Next
                                 Next
-                            Next
-                            'remove the rows
-                            If alRows.Count > 0 Then
-                                For Each unSelect As DataRow In alRows
-                                    Dim reason As String = "User unchecked item in Preview Screen"
-                                    'Add the calpay to disposition note only
-                                    If (listCalPayClientIDs.Contains(xNullFunctions.iNull(unSelect.Item("ClientID"), 0, True))) Then
-                                        reason = "This is a CalPay transaction"
-                                    End If
-                                    PostTo_LockboxDidNotProcessTable(unSelect, reason)
-                                    dtImportData.Rows.Remove(unSelect)
-                                Next
+                                'remove the rows
+                                If alRows.Count > 0 Then
+                                    For Each unSelect As DataRow In alRows
+                                        Dim reason As String = "User unchecked item in Preview Screen"
+                                        'Add the calpay to disposition note only
+                                        If (listCalPayClientIDs.Contains(xNullFunctions.iNull(unSelect.Item("ClientID"), 0, True))) Then
+                                            reason = "This is a CalPay transaction"
+                                        End If
+                                        PostTo_LockboxDidNotProcessTable(unSelect, reason)
+                                        dtImportData.Rows.Remove(unSelect)
+                                    Next
 
-                                dtImportData.Columns.Remove("Unique_ID")
-                                dtImportData.AcceptChanges()
+                                    dtImportData.Columns.Remove("Unique_ID")
+                                    dtImportData.AcceptChanges()
+                                End If
                             End If
-                        End If
 
-                        ' A failed post ends the handler. The message for it is left to
-                        ' PostLockbox through xPath.
-                        If Not PostLockbox(mvarImport, dtImportData, desc, bRunApplications, lBankID, xPath) Then
+                            ' A failed post ends the handler. The message for it is left to
+                            ' PostLockbox through xPath.
+                            If Not PostLockbox(mvarImport, dtImportData, desc, bRunApplications, lBankID, xPath) Then
+                                Exit Sub
+                            End If
+                        Else
+                            MsgBox("The lockbox process was aborted.", MsgBoxStyle.Information, gBrandName)
                             Exit Sub
                         End If
-                    Else
-                        MsgBox("The lockbox process was aborted.", MsgBoxStyle.Information, gBrandName)
-                        Exit Sub
-                    End If
+                    End Using
                 Else
                     If Not PostLockbox(mvarImport, dtImportData, desc, bRunApplications, lBankID, xPath) Then
                         Exit Sub
