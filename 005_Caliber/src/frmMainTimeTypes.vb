@@ -23,10 +23,15 @@ Public Class frmMainTimeTypes
 
     Private Sub btnSaveExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveExit.Click
 
+        Dim lOldName = mMainTimeType.Name
+        Dim lOldRate = mMainTimeType.Rate
+        Dim lOldDescription = mMainTimeType.Description
+        Dim lOldBillable = mMainTimeType.Billable
+
         Try
 
-            ' These assignments change the caller's own TimeType, so a failed Save still leaves
-            ' the edited values in it.
+            ' These assignments change the caller's own TimeType; a failed Save puts the
+            ' previous values back.
             mMainTimeType.Name = txtName.Text
             mMainTimeType.Rate = txtRate.Text
             mMainTimeType.Description = txtDescription.Text
@@ -34,11 +39,19 @@ Public Class frmMainTimeTypes
 
             Dim lstrError As String = ""
             If Not mMainTimeType.Save(lstrError) Then
+                mMainTimeType.Name = lOldName
+                mMainTimeType.Rate = lOldRate
+                mMainTimeType.Description = lOldDescription
+                mMainTimeType.Billable = lOldBillable
                 MsgBox(lstrError, vbInformation, gBrandName)
                 Exit Sub
             End If
 
         Catch ex As Exception
+            mMainTimeType.Name = lOldName
+            mMainTimeType.Rate = lOldRate
+            mMainTimeType.Description = lOldDescription
+            mMainTimeType.Billable = lOldBillable
             MsgBox(ex.Message)
             Exit Sub
         End Try
