@@ -30,6 +30,7 @@ Public Class frmMaintenanceCompany
     ''' </summary>
     Private arAddedContacts As New ArrayList
     Private arDeletedContacts As New ArrayList
+    Private sWriteErrors As String = ""
 
     Private Sub frmMaintenanceCompany_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         colEmployeeHourlyRate.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
@@ -438,7 +439,7 @@ Public Class frmMaintenanceCompany
 
     Private Sub RemoveItemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveItemToolStripMenuItem.Click
         If dgMaterials.SelectedRows.Count > 0 Then
-            If MsgBox("Are you sure you want to remove this item?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "Confirm Item Removal") = MsgBoxResult.Yes Then
+            If MsgBox("Are you sure you want to remove this item?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm Item Removal") = MsgBoxResult.Yes Then
                 Dim mat As Material = dgMaterials.SelectedRows(0).Tag
                 dgMaterials.Rows.Remove(dgMaterials.SelectedRows(0))
                 dgMaterials.AutoResizeColumns()
@@ -451,11 +452,14 @@ Public Class frmMaintenanceCompany
 
     ''' <summary>
     ''' Writes in a fixed order: vendor additions, vendor removals, contact additions, contact
-    ''' removals, materials, then the sales tax code. The dialog then closes with OK.
+    ''' removals, materials, then the sales tax code. The dialog then closes with OK, unless a
+    ''' write failed.
     ''' </summary>
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Dim sError As String = ""
         Dim vID As Integer
+        Dim bMaterialNotSaved As Boolean = False
+        sWriteErrors = ""
         ' arAddedVendors must hold only integers. Any other item fails the conversion to vID.
         For Each vID In arAddedVendors
             UpdateVendor(vID, True)
@@ -474,14 +478,21 @@ Public Class frmMaintenanceCompany
 
         For Each mat As Material In arMaterials
             If mat.State = ObjectStates.Added Or mat.State = ObjectStates.Modified Then
-                mat.Save(sError)
+                ' A failed Save shows its own message.
+                If Not mat.Save(sError) Then bMaterialNotSaved = True
             ElseIf mat.State = ObjectStates.Deleted Then
-                mat.Delete(sError)
+                If Not mat.Delete(sError) Then sWriteErrors &= sError & vbCrLf
             End If
         Next
 
         gMgmtCO.SalesTaxCode = txtSalesTaxCode.Text
-        gMgmtCO.Save(sError)
+        If Not gMgmtCO.Save(sError) Then sWriteErrors &= sError & vbCrLf
+
+        If sWriteErrors <> "" Then
+            MsgBox("Some changes could not be saved:" & vbCrLf & sWriteErrors, MsgBoxStyle.Exclamation, "Save Error")
+            Exit Sub
+        End If
+        If bMaterialNotSaved Then Exit Sub
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
@@ -500,6 +511,9 @@ Public Class frmMaintenanceCompany
             " WHERE VendorID = " & iNull(vID, 1)
 
         DT.ExecuteSQL(sSQL, sError)
+        If sError <> "" Then
+            sWriteErrors &= sError & vbCrLf
+        End If
 
     End Sub
 
@@ -517,6 +531,9 @@ Public Class frmMaintenanceCompany
             " WHERE VContactID = " & iNull(vcID, 1)
 
         DT.ExecuteSQL(sSQL, sError)
+        If sError <> "" Then
+            sWriteErrors &= sError & vbCrLf
+        End If
 
     End Sub
 
