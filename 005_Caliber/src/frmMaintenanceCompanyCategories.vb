@@ -73,7 +73,7 @@ Public Class frmMaintenanceCompanyCategories
         Dim iNewID As String = ""
 
         ' InputBox returns an empty string on Cancel, so this also handles Cancel.
-        If category = "" Then
+        If category.Trim = "" Then
             Exit Sub
         End If
 
@@ -119,8 +119,12 @@ Public Class frmMaintenanceCompanyCategories
                 Dim oCat As MaintenanceCategory = DirectCast(row.Tag, MaintenanceCategory)
                 Dim sMsg As String = ""
 
-                dgMain.Rows.Remove(row)
                 oCat.Delete(sMsg)
+                If sMsg <> "" Then
+                    MsgBox(sMsg, MsgBoxStyle.Exclamation, "Delete Failed")
+                    Exit Sub
+                End If
+                dgMain.Rows.Remove(row)
 
             End If
 
@@ -143,7 +147,7 @@ Public Class frmMaintenanceCompanyCategories
 
         oCat.Save(Msg)
 
-        LoadCategories(oCat.Category)
+        Me.BeginInvoke(New MethodInvoker(Sub() LoadCategories(oCat.Category)))
 
     End Sub
 
