@@ -44,6 +44,8 @@ Public Class frmMaintenanceLocations
                 dgMain.Rows.Add(vRow)
                 If Location = cMaintLoc.Location Then SelectedR = vRow.Index
             Next
+        Else
+            MsgBox(strError, MsgBoxStyle.Exclamation, "Load Error")
         End If
         dgMain.ClearSelection()
         dgMain.AutoResizeColumns()
@@ -80,8 +82,12 @@ Public Class frmMaintenanceLocations
                 Dim dRow As DataGridViewRow = dgMain.SelectedRows(0)
                 Dim MLC As TaxType = CType(dRow.Tag, TaxType)
                 Dim strError As String = ""
-                dgMain.Rows.Remove(dRow)
                 MLC.Delete(strError)
+                If strError <> "" Then
+                    MsgBox(strError, MsgBoxStyle.Exclamation, "Delete Error")
+                Else
+                    dgMain.Rows.Remove(dRow)
+                End If
             End If
         End If
     End Sub
@@ -92,12 +98,12 @@ Public Class frmMaintenanceLocations
         Dim strError As String = ""
         MLC.Location = dRow.Cells(colLocation.Index).Value
         ' Reads back the cell's text, which carries the "%" suffix added on load unless the user
-        ' retyped the rate.
-        MLC.SalesTax = xNullFunctions.decNull(dRow.Cells(colSalesTax.Index).Value)
+        ' retyped the rate, so the suffix is dropped before the number is read.
+        MLC.SalesTax = xNullFunctions.decNull(Convert.ToString(dRow.Cells(colSalesTax.Index).Value).Replace("%", "").Trim)
         MLC.Save(strError)
         ' Reload rebuilds every row from the database, so earlier row indices and Tag objects no
         ' longer apply.
-        LoadLocations(MLC.Location)
+        Me.BeginInvoke(New MethodInvoker(Sub() LoadLocations(MLC.Location)))
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
