@@ -131,6 +131,7 @@ Public Class frmManageClientContactGroup
             If Not sNewGroup.Trim = "" Then
                 sError = ""
                 xC = cboClients.SelectedItem
+                If xC Is Nothing Then Exit Sub
 
                 'check for duplicates
                 For Each xItem In lstGroups.Items
@@ -184,21 +185,19 @@ Public Class frmManageClientContactGroup
         If Not frmG.ShowDialog = Windows.Forms.DialogResult.Cancel Then
 
             If Not xG.ArcCommittee = frmG.ArcCommittee Then
-                xG.ArcCommittee = frmG.ArcCommittee
                 bDoEdit = True
             End If
 
             If Not xG.IncludeInBeneficialOwnerFilings = frmG.IncludeInBeneficialOwnerFilings Then
-                xG.IncludeInBeneficialOwnerFilings = frmG.IncludeInBeneficialOwnerFilings
                 bDoEdit = True
             End If
 
             sNewGroup = frmG.GroupName
             sError = ""
 
-            ' A save needs a non-blank name that differs from the old one ignoring case, or a
-            ' changed flag. A change only in letter case is not saved unless a flag also changed.
-            If (Not sNewGroup.Trim = "" And Not sNewGroup.Trim.ToLower = sPrevGroup.Trim.ToLower) Or bDoEdit Then
+            ' A save needs a non-blank name that either differs from the old one ignoring case or
+            ' comes with a changed flag. A change only in letter case is not saved unless a flag also changed.
+            If Not sNewGroup.Trim = "" And (Not sNewGroup.Trim.ToLower = sPrevGroup.Trim.ToLower Or bDoEdit) Then
 
                 'check for duplicates
                 For Each xItem As ContactGroup In lstGroups.Items
@@ -210,6 +209,8 @@ Public Class frmManageClientContactGroup
                     End If
                 Next
 
+                xG.ArcCommittee = frmG.ArcCommittee
+                xG.IncludeInBeneficialOwnerFilings = frmG.IncludeInBeneficialOwnerFilings
                 xG.GroupName = sNewGroup
 
                 If Not xG.Save(sError) Then
@@ -236,9 +237,14 @@ Public Class frmManageClientContactGroup
             ' and stamped with the current user, and no rows are removed.
             sSQL = "UPDATE ContactGroups SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID) & " WHERE GroupID = " & AlmeVo.xNullFunctions.iNull(xG.ContactGroupID)
             Globals.DT.ExecuteSQL(sSQL, sError)
+            If Not sError = "" Then
+                MsgBox(sError, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
 
             sSQL = "UPDATE LinkContactToContactGroup SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID) & " WHERE ContactGroupID = " & AlmeVo.xNullFunctions.iNull(xG.ContactGroupID)
             Globals.DT.ExecuteSQL(sSQL, sError)
+            If Not sError = "" Then MsgBox(sError, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, AlmeVo.Globals.gBrandName)
 
             ' The item leaves the list after both updates run.
             lstGroups.Items.Remove(xG)
