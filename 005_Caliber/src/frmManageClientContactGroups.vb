@@ -24,6 +24,8 @@ Public Class frmManageClientContactGroups
     Private bIsLoading As Boolean = False
     Private curItem As ListItem
     Private bNew As Boolean = False
+    Private bDocsLoadFailed As Boolean = False
+    Private bCommsLoadFailed As Boolean = False
 
 
     Private Sub frmManageClientContactGroups_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -47,6 +49,9 @@ Public Class frmManageClientContactGroups
             For Each dr As DataRow In ds.Tables("D").Rows
                 clstDocs.Items.Add(New Document(dr))
             Next
+        Else
+            bDocsLoadFailed = True
+            MessageBox.Show("Error: " & sMessage)
         End If
 
 
@@ -66,6 +71,9 @@ Public Class frmManageClientContactGroups
             For Each dr As DataRow In ds.Tables("WC").Rows
                 clstComms.Items.Add(New WebComm(dr))
             Next
+        Else
+            bCommsLoadFailed = True
+            MessageBox.Show("Error: " & sMessage)
         End If
 
 
@@ -120,6 +128,7 @@ Public Class frmManageClientContactGroups
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Save Changes")
                 Case MsgBoxResult.Yes
                     'save
+                    Dim clickedItem As Object = lstMain.SelectedItem
                     If Not Save() Then
 
                         bIsLoading = True
@@ -127,6 +136,7 @@ Public Class frmManageClientContactGroups
                         bIsLoading = False
                         Exit Sub
                     End If
+                    lstMain.SelectedItem = clickedItem
                 Case MsgBoxResult.No
                     If curItem IsNot Nothing AndAlso curItem.Value = 0 Then
 
@@ -301,6 +311,7 @@ Public Class frmManageClientContactGroups
         Dim bAdded As Boolean = False
         Dim iID As Integer
         Dim sSQL As String = ""
+        Dim sLinkErrors As String = ""
         If txtGroupName.Text.Trim = "" Then
             MsgBox("You must first enter a group name.  Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
             txtGroupName.Focus()
@@ -320,6 +331,12 @@ Public Class frmManageClientContactGroups
                 & ", " & sNull(txtGroupName.Text, 1, True) _
                 & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
             DT.SelectScalarInteger(sSQL, iID, sMessage)
+            If iID = 0 Then
+                bNew = False
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                MessageBox.Show("Error: " & sMessage)
+                Return False
+            End If
 
             btnSave.Enabled = False
             mItem.Text = txtGroupName.Text
@@ -374,38 +391,38 @@ Public Class frmManageClientContactGroups
         'Delete all existing links before saving new ones.
         'Save features
         sSQL = "EXEC DeleteClientContactGroupFeatureLinks " & iNull(mItem.Value, 1, True)
-        DT.ExecuteSQL(sSQL, sMessage, Nothing)
+        ExecLinkSQL(sSQL, sLinkErrors)
         'Save Links
         For fe As Integer = 0 To clstFeatures.Items.Count - 1
             If clstFeatures.GetItemChecked(fe) Then
                 sSQL = "EXEC SaveClientContactGroupFeatureLink " _
                         & iNull(mItem.Value, 1, True) & ", " _
                         & iNull(fe, 1, True)
-                DT.ExecuteSQL(sSQL, sMessage, Nothing)
+                ExecLinkSQL(sSQL, sLinkErrors)
             End If
         Next
 
         sSQL = "EXEC DeleteClientContactGroupDocLinks " & iNull(mItem.Value, 1, True)
-        DT.ExecuteSQL(sSQL, sMessage, Nothing)
+        If Not bDocsLoadFailed Then ExecLinkSQL(sSQL, sLinkErrors)
         'Save Links
         For d As Integer = 0 To clstDocs.Items.Count - 1
             If clstDocs.GetItemChecked(d) Then
                 sSQL = "EXEC SaveClientContactGroupDocLink " _
                         & iNull(mItem.Value, 1, True) & ", " _
                         & iNull(CType(clstDocs.Items(d), Document).ID, 1, True)
-                DT.ExecuteSQL(sSQL, sMessage, Nothing)
+                ExecLinkSQL(sSQL, sLinkErrors)
             End If
         Next
 
         sSQL = "EXEC DeleteClientContactGroupCommLinks " & iNull(mItem.Value, 1, True)
-        DT.ExecuteSQL(sSQL, sMessage, Nothing)
+        If Not bCommsLoadFailed Then ExecLinkSQL(sSQL, sLinkErrors)
         'Save Links
         For c As Integer = 0 To clstComms.Items.Count - 1
             If clstComms.GetItemChecked(c) Then
                 sSQL = "EXEC SaveClientContactGroupCommLink " _
                         & iNull(mItem.Value, 1, True) & ", " _
                         & iNull(CType(clstComms.Items(c), WebComm).ID, 1, True)
-                DT.ExecuteSQL(sSQL, sMessage, Nothing)
+                ExecLinkSQL(sSQL, sLinkErrors)
 
             End If
         Next
@@ -413,11 +430,25 @@ Public Class frmManageClientContactGroups
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Cursor.Show()
 
+        If sLinkErrors <> "" Then
+            MessageBox.Show("Error: " & sLinkErrors)
+            btnSave.Enabled = True
+            Return False
+        End If
+
         btnSave.Enabled = False
 
         Save = True
 
     End Function
+
+    Private Sub ExecLinkSQL(ByVal sSQL As String, ByRef sErrors As String)
+        Dim sMessage As String = ""
+        DT.ExecuteSQL(sSQL, sMessage, Nothing)
+        If sMessage <> "" Then
+            sErrors &= sMessage & vbCrLf
+        End If
+    End Sub
 
     Private Sub AddGroupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddGroupToolStripMenuItem.Click
         Dim itm As New ListItem("<new group>", 0)
@@ -439,6 +470,11 @@ Public Class frmManageClientContactGroups
 
                     sSQL = "EXEC DeleteContactGroup " & iNull(CType(lstMain.SelectedItem, ListItem).Value, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                     DT.ExecuteSQL(sSQL, sMessage, Nothing)
+                    If sMessage <> "" Then
+                        MessageBox.Show("Error: " & sMessage)
+                        Exit Sub
+                    End If
+                    btnSave.Enabled = False
                     lstMain.Items.Remove(lstMain.SelectedItem)
 
             End Select
