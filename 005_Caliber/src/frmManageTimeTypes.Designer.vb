@@ -24,7 +24,7 @@ Partial Class frmManageTimeTypes
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmManageMaintStatuses))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmManageTimeTypes))
         Me.dgMain = New ControlsLib.DJDataGridView()
         Me.colName = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colRate = New System.Windows.Forms.DataGridViewTextBoxColumn()
