@@ -251,7 +251,9 @@ Partial Public Class frmManagementCompanySettings
       If System.IO.File.Exists(ofdSig.FileName) Then
         ' Marks the logo as changed so the new picture is treated as a replacement.
         bPhoto1Changed = True
+        Dim oldImage As Image = pb1.Image
         pb1.Image = New Bitmap(ofdSig.FileName)
+        If oldImage IsNot Nothing AndAlso Not "nopicture".Equals(oldImage.Tag) Then oldImage.Dispose()
         pb1.Image.Tag = ""
         ResizePhoto(pb1.Image, pb1)
         bIsImage1NotFound = False
