@@ -42,13 +42,16 @@ Public Class frmMappingTypes
         Try
             Dim o As New ArrayList
             o.Add(xNullFunctions.sNull(dr("ClientName"), 0, True))
-            ' MapType 0 loads as Google Maps checked, and any other value loads as Caliber Maps
-            ' checked.
+            ' MapType 0 loads as Google Maps checked, the Caliber Maps type loads as Caliber Maps
+            ' checked, and any other value loads with neither box checked.
             If xNullFunctions.iNull(dr("MapType"), 0, True) = 0 Then
                 o.Add(False) 'Original
                 o.Add(True) 'Google
-            Else
+            ElseIf xNullFunctions.iNull(dr("MapType"), 0, True) = CInt(Enums.MVCMappingTypes.CaliberMaps) Then
                 o.Add(True) 'Original
+                o.Add(False) 'Google
+            Else
+                o.Add(False) 'Original
                 o.Add(False) 'Google
             End If
             Return o.ToArray(GetType(Object))
@@ -63,7 +66,7 @@ Public Class frmMappingTypes
             Dim row As DataGridViewRow = dgMain.Rows(e.RowIndex)
 
             ' The click handler flips the clicked box itself, then sets the other box to the
-            ' opposite value. Each row therefore always has exactly one of the two boxes checked.
+            ' opposite value. A clicked row therefore always has exactly one of the two boxes checked.
             If e.ColumnIndex = colGMaps.Index Or e.ColumnIndex = colOriginalMaps.Index Then
                 If row.Cells(e.ColumnIndex).Value = True Then
                     row.Cells(e.ColumnIndex).Value = False
