@@ -176,7 +176,7 @@ Public Class frmMassAdvanceViolations
             If Not ValidateSelection(erMsg) Then Return False
 
             Dim lViolationIDs As New ArrayList
-            mFinishedViolations = New List(Of Violation)
+            If mFinishedViolations Is Nothing Then mFinishedViolations = New List(Of Violation)
 
             For i = 0 To gvMain.SelectedRowsCount - 1
                 If gvMain.GetSelectedRows(i) >= 0 Then
@@ -237,7 +237,7 @@ Public Class frmMassAdvanceViolations
                 For Each v In mViolations
                     If lViolationIDs.Contains(v.ViolationID) Then
                         Dim ns As NPSettings = mNPSettings.Find(Function(c) c.ClientID = v.ClientID And c.GroupID = v.GroupID)
-                        If proceed Then
+                        If proceed AndAlso Not mFinishedViolations.Contains(v) Then
                             ' Fines use today's date and the current time as the action timestamp.
                             v.AdvanceToNextStage(Date.Today, Date.Now, ns.ClientCompliancePostingCode, ns.ClientComplianceCostCenterID, ns.GroupComplianceCostCenterID, ns.ClientComplianceTransactionAccountID)
                             ' Added one at a time, so an exception partway leaves earlier
@@ -299,7 +299,7 @@ Public Class frmMassAdvanceViolations
     Private Sub gvMain_SelectionChanged(sender As Object, e As DevExpress.Data.SelectionChangedEventArgs) Handles gvMain.SelectionChanged
         Dim rowHandle As Integer = e.ControllerRow
 
-        If rowHandle = Integer.MinValue And gvMain.GetRowCellDisplayText(rowHandle, gvMain.Columns("colNextStage")) = "" Then gvMain.InvertRowSelection(rowHandle)
+        If rowHandle >= 0 AndAlso gvMain.IsRowSelected(rowHandle) AndAlso gvMain.GetRowCellDisplayText(rowHandle, gvMain.Columns("colNextStage")) = "" Then gvMain.InvertRowSelection(rowHandle)
 
     End Sub
 
