@@ -88,6 +88,9 @@ Partial Public Class frmMasterChartOfAccounts
                         Me.Cursor = Cursors.Default
                         Cursor.Show()
 
+                        If strError <> "" Then
+                            MsgBox(strError, MsgBoxStyle.Exclamation, "Statement Retrieval Error")
+                        End If
                     ElseIf BankIsELMENIA(Act.AccountID) Then
                         Me.Cursor = Cursors.WaitCursor
                         Cursor.Show()
