@@ -312,6 +312,8 @@ Partial Public Class frmMasterChartOfAccounts
 
         Try
             If bwLoad.CancellationPending = False Then
+                Accounts = New List(Of Account)
+                listAllowTransferBankIDs = New List(Of ListItem)
                 For Each dr As DataRow In dsA.Tables("Accounts").Select("ParentID = 0 OR ParentID IS NULL", "AccountNumber")
                     Dim account As New Account(dr, DT.ConnectionString, DT.URL, DT.ConnectionType)
 
@@ -438,12 +440,13 @@ Partial Public Class frmMasterChartOfAccounts
                     Application.DoEvents()
 
                     Dim acc As Account = CType(gvMain.GetRow(gvMain.FocusedRowHandle), Account)
-                    Dim frmGL As New frmGLViewer
+                    Using frmGL As New frmGLViewer
                     If gcMain.IsDisposed Then Exit Sub
                     frmGL.LoadForm(acc, mCurrentClient, bReadonly, fMain.Location, fMain.Size)
                     frmGL.Location = fMain.Location
                     frmGL.Size = fMain.Size
                     frmGL.ShowDialog()
+                    End Using
                 End If
             Else
                 MsgBox("The current user lacks sufficient permissions to access this area.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
