@@ -27,7 +27,7 @@ Partial Public Class frmMasterChartOfAccounts
                 LastClientID = mCurrentClient.ClientID
             End If
 
-            Dim af As New frmAccount(False, bIsMaster, LastClientID, Not bIsMaster)
+            Using af As New frmAccount(False, bIsMaster, LastClientID, Not bIsMaster)
             If af.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim t As New Account(DT.ConnectionString, DT.URL, DT.ConnectionType)
                 Dim Err As String = ""
@@ -114,6 +114,7 @@ Partial Public Class frmMasterChartOfAccounts
                     End Try
 
                     .Save(Err)
+                    If Err <> "" Then Exit Sub
                 End With
 
                 ' Keeps Accounts ordered by AccountNumber: the new account goes before the first
@@ -144,6 +145,7 @@ Partial Public Class frmMasterChartOfAccounts
                     Me.tsbNew.PerformClick()
                 End If
             End If
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
             ' The fault is logged and then rethrown, so the caller still sees the exception. The
@@ -173,7 +175,7 @@ Partial Public Class frmMasterChartOfAccounts
                     LastClientID = mCurrentClient.ClientID
                 End If
 
-                Dim af As New frmAccount(bReadonly, bIsMaster, LastClientID, Not bIsMaster, t)
+                Using af As New frmAccount(bReadonly, bIsMaster, LastClientID, Not bIsMaster, t)
                 If af.ShowDialog = Windows.Forms.DialogResult.OK Then
                     With t
                         ' bNeedReset is worked out before the assignments below, because they
@@ -259,12 +261,14 @@ Partial Public Class frmMasterChartOfAccounts
                         End If
 
                         .Save(Err)
+                        If bNeedReset Or Err <> "" Then LoadAccountsThreaded()
 
                         Me.gcMain.RefreshDataSource()
                         Me.gvMain.RefreshData()
                         Me.gvMain.BestFitColumns()
                     End With
                 End If
+                End Using
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
