@@ -44,7 +44,7 @@ Partial Public Class frmMasterChartOfAccounts
             End If
 
             ' The caption is built as name-number, for example "Operating-1010".
-            Dim frmRecon As New frmReconciliation(CurrentAccount.AccountID, CurrentAccount.Bank.BankID, CurrentAccount.ClientID, mCurrentClient.Name, CurrentAccount.AccountName & "-" & CurrentAccount.AccountNumber, CurrentAccount.Bank.Name)
+            Using frmRecon As New frmReconciliation(CurrentAccount.AccountID, CurrentAccount.Bank.BankID, CurrentAccount.ClientID, mCurrentClient.Name, CurrentAccount.AccountName & "-" & CurrentAccount.AccountNumber, CurrentAccount.Bank.Name)
             If frmRecon.ShowDialog = DialogResult.OK Then
                 ' Once reconciliation is accepted, the report viewer is brought forward if one is
                 ' open.
@@ -52,6 +52,7 @@ Partial Public Class frmMasterChartOfAccounts
                     ReportGenUtility.Functions.SRV.BringToFront()
                 End If
             End If
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -170,9 +171,10 @@ Partial Public Class frmMasterChartOfAccounts
 
             ' Prior reports are looked up by account ID only, but a bank is still required before
             ' they can open.
-            Dim frmPRR As New frmPriorReconReports(CurrentAccount.AccountID)
+            Using frmPRR As New frmPriorReconReports(CurrentAccount.AccountID)
 
             frmPRR.ShowDialog()
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -252,27 +254,30 @@ Partial Public Class frmMasterChartOfAccounts
             Next
 
             If sCOANums.Count > 0 Then
-                Dim frmProp As New frmSelectCOAClients(sCOANums)
+                Using frmProp As New frmSelectCOAClients(sCOANums)
                 If frmProp.ShowDialog = DialogResult.OK Then
                     ' With "all" chosen, every listed client not flagged Exists gets the accounts.
                     ' Otherwise only rows with the first cell checked get them, whatever their
                     ' Exists flag.
+                    Dim bComplete As Boolean = True
                     If frmProp.rAll.Checked Then
                         For Each row As DataGridViewRow In frmProp.dgMain.Rows
                             If Not xNullFunctions.bNull(CType(row.Tag, DataRow)("Exists"), 0, True) Then
-                                PropagateAccount(xNullFunctions.iNull(CType(row.Tag, DataRow)("ClientID"), 0, True), iAcctIDs)
+                                If Not PropagateAccount(xNullFunctions.iNull(CType(row.Tag, DataRow)("ClientID"), 0, True), iAcctIDs) Then bComplete = False
                             End If
                         Next
                     Else
                         For Each row As DataGridViewRow In frmProp.dgMain.Rows
                             If xNullFunctions.bNull(row.Cells(0).Value, 0, True) Then
-                                PropagateAccount(xNullFunctions.iNull(CType(row.Tag, DataRow)("ClientID"), 0, True), iAcctIDs)
+                                If Not PropagateAccount(xNullFunctions.iNull(CType(row.Tag, DataRow)("ClientID"), 0, True), iAcctIDs) Then bComplete = False
                             End If
                         Next
                     End If
-                    ' This message is shown after every chosen client has been processed.
-                    MsgBox("Propagation of the selected accounts is complete.", MsgBoxStyle.Information, "Propagation Complete")
+                    ' This message is shown after every chosen client has been processed, and only
+                    ' when no account failed.
+                    If bComplete Then MsgBox("Propagation of the selected accounts is complete.", MsgBoxStyle.Information, "Propagation Complete")
                 End If
+                End Using
             Else
                 MsgBox("You must first select one or more accounts to propagate.  Please try again.", MsgBoxStyle.Exclamation, "Selection Error")
             End If
@@ -288,9 +293,10 @@ Partial Public Class frmMasterChartOfAccounts
 
     ''' <summary>
     ''' Makes one stored procedure call per account for a single client, passing client ID, account
-    ''' ID and the current user's RefID, for example "EXEC PropagateAccount 12, 345, 7".
+    ''' ID and the current user's RefID, for example "EXEC PropagateAccount 12, 345, 7". A failed
+    ''' call is shown and the client's remaining accounts are skipped; False is then returned.
     ''' </summary>
-    Private Sub PropagateAccount(ClientID As Integer, arAcctIDs As ArrayList)
+    Private Function PropagateAccount(ClientID As Integer, arAcctIDs As ArrayList) As Boolean
 
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "GL.Master Chart of Accounts", New Object() {ClientID, arAcctIDs}, False)
         Dim oProcessTimer As Stopwatch = Stopwatch.StartNew
@@ -303,11 +309,14 @@ Partial Public Class frmMasterChartOfAccounts
 
                 sSQL = "EXEC PropagateAccount " & xNullFunctions.iNull(ClientID, 1, True) & ", " & xNullFunctions.sNull(AcctID, 1, True) & ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
 
-                ' sError is not read, so the loop goes on to the next account whatever it
-                ' contains.
                 DT.ExecuteSQL(sSQL, sError, Nothing)
+                If Not String.IsNullOrEmpty(sError) Then
+                    MsgBox(sError, MsgBoxStyle.Exclamation, "Propagation Error")
+                    Return False
+                End If
 
             Next
+            Return True
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -316,7 +325,7 @@ Partial Public Class frmMasterChartOfAccounts
             LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), oProcessTimer.ElapsedMilliseconds, "GL.Master Chart of Accounts")
         End Try
 
-    End Sub
+    End Function
 
 #End Region
 
