@@ -39,10 +39,14 @@ Partial Public Class frmMasterChartOfAccounts
     End Sub
 
     Private Sub BankTransferToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles BankTransferToolStripMenuItem.Click
-        ' A negative handle means no data row is focused, and AndAlso then skips building the
+        ' A negative handle means no data row is focused, and the If then skips building the
         ' dialog. Accounts reload only when the transfer is confirmed with OK.
-        If gvMain.FocusedRowHandle >= 0 AndAlso New frmBankTransfer(mCurrentClient.ClientID, CType(gvMain.GetRow(gvMain.FocusedRowHandle), Account)).ShowDialog() = DialogResult.OK Then
-            LoadAccounts()
+        If gvMain.FocusedRowHandle >= 0 Then
+            Using frm As New frmBankTransfer(mCurrentClient.ClientID, CType(gvMain.GetRow(gvMain.FocusedRowHandle), Account))
+                If frm.ShowDialog() = DialogResult.OK Then
+                    LoadAccounts()
+                End If
+            End Using
         End If
     End Sub
 
@@ -253,6 +257,10 @@ Partial Public Class frmMasterChartOfAccounts
                                 talbero = New QUAVENO.Integration(sUrl, sKey, sSecret)
                             End If
                         End If
+                        If talbero Is Nothing Then
+                            MsgBox("Bank integration credentials are not configured for this account.", MsgBoxStyle.Exclamation, "Balance Retrieval Error")
+                            Exit Sub
+                        End If
                         Dim sError As String = ""
                         Dim dBalance As Decimal = 0
                         Dim dtAsOf As Date = Today
@@ -282,6 +290,10 @@ Partial Public Class frmMasterChartOfAccounts
                         End If
                         Dim sError As String = ""
                         Dim dBalance As Decimal
+                        If elmenia Is Nothing Then
+                            MsgBox("Bank integration credentials are not configured for this account.", MsgBoxStyle.Exclamation, "Balance Retrieval Error")
+                            Exit Sub
+                        End If
                         ' The bank account number must convert to a whole number for CLng. The
                         ' account type is always Checking here.
                         If elmenia.GetCurrentBalance(CLng(acct.BankAccountNumber), ZalnoTia.AccountTypes.Checking, dBalance, sError) Then
