@@ -352,7 +352,7 @@ Public Class frmMasterNotificationProcesses
                         np.ProcessName = e.Value
                         bSave = True
                     End If
-                ElseIf mLastValue = "" Then
+                ElseIf mLastValue <> "" Then
                     ' Writing the value back raises CellValueChanged again; bManualChange makes
                     ' that call exit.
                     bManualChange = True
@@ -400,7 +400,7 @@ Public Class frmMasterNotificationProcesses
             ' The root node cannot be renamed or deleted.
             tsEditRename.Enabled = (TypeOf tvMain.SelectedNode.Tag Is NotificationProcess)
             tsEditDelete.Enabled = (TypeOf tvMain.SelectedNode.Tag Is NotificationProcess)
-            chkDefaultProcess.Enabled = (TypeOf tvMain.SelectedNode.Tag Is NotificationProcess)
+            chkDefaultProcess.Enabled = (TypeOf tvMain.SelectedNode.Tag Is NotificationProcess) AndAlso bCanEdit
         End If
 
         bIsLoading = False
@@ -423,7 +423,7 @@ Public Class frmMasterNotificationProcesses
                     np.ProcessType = CInt(tvMain.SelectedNode.Tag)
                 End If
 
-                np.Save(sErr)
+                If Not np.Save(sErr) Then Exit Sub
 
                 ' New processes are always added directly under the root.
                 child = AppendNode(sInput, mHomeNode, np)
@@ -447,7 +447,11 @@ Public Class frmMasterNotificationProcesses
                 Dim sErr As String = ""
                 ' curProcess is the selected node's process, set in FocusedNodeChanged.
                 curProcess.Delete(sErr)
-                mHomeNode.Nodes.Remove(tvMain.SelectedNode)
+                If sErr <> "" Then
+                    MessageBox.Show(sErr, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Else
+                    mHomeNode.Nodes.Remove(tvMain.SelectedNode)
+                End If
             End If
         End If
     End Sub
@@ -586,10 +590,9 @@ Public Class frmMasterNotificationProcesses
                 curProcess.Save(sErr)
             End If
 
-            ' After a save the current process is recorded as the one a later discard restores as
-            ' default.
-            mDefaultProcessChanged = True
-            mOriginalDefaultProcess = curProcess.ProcessID
+            ' After a save nothing is left for a later discard to restore as default.
+            mDefaultProcessChanged = False
+            mOriginalDefaultProcess = 0
 
             ' Save the Notification Stage
             If Not curStage Is Nothing Then
@@ -637,8 +640,11 @@ Public Class frmMasterNotificationProcesses
                         ' A new stage goes to the end: with 3 rows it gets DisplayOrder 3.
                         .DisplayOrder = dgMain.RowCount
                     End If
+                    sErr = ""
                     .Save(sErr)
                 End With
+
+                If sErr <> "" Then Exit Sub
 
                 Dim dgr As DJDataGridViewRow = Nothing
 
@@ -648,9 +654,9 @@ Public Class frmMasterNotificationProcesses
 
                     dgr = New DJDataGridViewRow()
                     dgr.Tag = curStage
-                    ' This row gets text markers and formats the fine as one value; LoadStages
-                    ' passes Booleans and splits an escalating list.
-                    dgr.CreateCells(dgMain, IIf(curStage.SendLetter, "ü", ""), curStage.TemplateName, curStage.FollowUpDays, Functions.FormatCurrency(curStage.FineAmount, , , , , "$"), IIf(curStage.AssessFine, "ü", ""))
+                    ' The row is built as LoadStages builds it: the two boxes as Booleans, an
+                    ' escalating fine list formatted part by part.
+                    dgr.CreateCells(dgMain, curStage.SendLetter, curStage.TemplateName, curStage.FollowUpDays, String.Join(";", Array.ConvertAll(Of String, String)(curStage.FineAmount.Split(";"c), Function(s) Functions.FormatCurrency(s, , , , , "$"))), curStage.AssessFine)
                     dgMain.SetProperties()
                 End If
 
@@ -737,11 +743,15 @@ Public Class frmMasterNotificationProcesses
                 Dim stage As NotificationStage = CType(dgr.Tag, NotificationStage)
                 Dim sErr As String = ""
 
-                ' The stage is removed from the collection before it is deleted and its row
+                ' The stage is deleted before it is removed from the collection and its row
                 ' removed.
+                stage.Delete(sErr)
+                If sErr <> "" Then
+                    MsgBox(sErr, MsgBoxStyle.Information, gBrandName)
+                    Exit Sub
+                End If
                 curProcess.Stages.Remove(stage)
                 curProcess.ReorderStages()
-                stage.Delete(sErr)
                 dgMain.RemoveRow(dgr)
             End If
         End If
