@@ -182,6 +182,7 @@ Partial Public Class frmMemorizedInvoices
             ' On a load failure the message from tTS is shown and no dialog opens.
             If Not Globals.DT.SelectFill(sSQL, "ILI", d, tTS) Then
                 MsgBox(String.Format("An error occurred tying to load invoice line items : {0}", tTS))
+                itri.Dispose()
                 Return
             End If
 
@@ -221,6 +222,7 @@ Partial Public Class frmMemorizedInvoices
             ' The list is reloaded only when the dialog reports a changed amount, so the invoice
             ' totals reflect the edit.
             If itri.AmountChanged Then LoadRecurringInvoices()
+            itri.Dispose()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
             Throw
