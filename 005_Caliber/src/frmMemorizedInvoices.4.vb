@@ -160,8 +160,8 @@ Partial Public Class frmMemorizedInvoices
 
         Try
 
-            Dim frmStages As New frmSelectWorkFlowLevel
-            Dim frmDatePosting As New SharedObjects.frmSelectDate("Please select the Invoice/Posting date.")
+            Using frmStages As New frmSelectWorkFlowLevel,
+                  frmDatePosting As New SharedObjects.frmSelectDate("Please select the Invoice/Posting date.")
             Dim sSelectedWorkFlowLevel As String = ""
             Dim dtSelectedPostDateTime As DateTime = Today
 
@@ -196,6 +196,7 @@ Partial Public Class frmMemorizedInvoices
                             Dim oInvoice As APClasses.Invoice = oDataGridViewRow.Tag
                             If Not GenerateThisInvoiceOLD(oInvoice, workflowLevel, dtSelectedPostDateTime, errorMessage) Then
                                 MsgBox("There was an error generating an invoice: " & errorMessage, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, gBrandName)
+                                GenInvErrorCount += 1
                             End If
                         End If
 
@@ -218,6 +219,7 @@ Partial Public Class frmMemorizedInvoices
 
                 End If
             End If
+            End Using
 
         Catch ex As Exception
 
