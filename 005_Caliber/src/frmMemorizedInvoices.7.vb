@@ -449,17 +449,20 @@ Partial Public Class frmMemorizedInvoices
                         pmtFrm.Invoice = i
                         ' Returning here leaves the new invoice saved while the old invoice is
                         ' still recurring, because that update comes after printing.
-                        If pmtFrm.LoadSilent(PrntType, i.InvoiceDate, erMsg) = False Then Return False
-                        If pmtFrm.PrintPaymentSilent(PrntType, i.PaymentTypeID, erMsg) = False Then Return False
-                        pmtFrm.Dispose()
+                        Try
+                            If pmtFrm.LoadSilent(PrntType, i.InvoiceDate, erMsg) = False Then Return False
+                            If pmtFrm.PrintPaymentSilent(PrntType, i.PaymentTypeID, erMsg) = False Then Return False
+                        Finally
+                            pmtFrm.Dispose()
+                        End Try
 
                     End If
 
                     ' Update the OLD invoice to not be recurring
                     query = "UPDATE Invoices SET Recurring = 0, UsePrevAmounts = 0, RecInvCategoryID = 0 WHERE InvoiceID = " & iNull(inv.InvoiceID, 1, True)
                     ' This runs only after the new invoice is saved, and printed where required.
-                    ' Its result is not checked, and the notes are copied whatever it returns.
-                    DT.Update(query, erMsg)
+                    ' A failed update returns False before the notes are copied.
+                    If DT.Update(query, erMsg) = False Then Return False
 
                     ' Get the memorized notes
                     query = "SELECT * FROM Notes WHERE RefID = " & iNull(inv.InvoiceID, 1, True) & " AND RefType = " & iNull(Enums.ObjectTypes.Invoice, 1, True) & " AND Recurring = 1 AND IsDeleted = 0"
