@@ -173,6 +173,7 @@ Partial Public Class frmMemorizedInvoices
                    ' rewrites the schedule unchanged and only the name differs.
                    Dim newItem As RecurrenceABS = APFactory.GetEmptyRecurrence
                    newItem.RecurrenceName = InputBox("Please enter a description for this invoice:", "Memorized Invoice Description", des)
+                   If newItem.RecurrenceName = "" Then Exit Sub
                    newItem.RecurrenceID = iNull(dr("RecurrenceID"))
                    newItem.CategoryID = iNull(dr("CategoryID"))
                    newItem.InvoiceID = iNull(dr("InvoiceID"))
@@ -233,7 +234,7 @@ Partial Public Class frmMemorizedInvoices
                ' change.
                Dim _oldcatid As Integer = recurr.CategoryID
                Dim _olduseamounts As Boolean = recurr.UseAmounts
-               Dim dlg As frmRecurringInvoiceConfig = New frmRecurringInvoiceConfig(recurr, data.RecurrenceCatagories)
+               Using dlg As frmRecurringInvoiceConfig = New frmRecurringInvoiceConfig(recurr, data.RecurrenceCatagories)
                If dlg.ShowDialog() = DialogResult.OK Then
                    Try
                        ' Cache updates run only after a successful save. A cancelled dialog or a
@@ -252,6 +253,7 @@ Partial Public Class frmMemorizedInvoices
                        XtraMessageBox.Show(ex.Message, "Error Saving Recurrence", MessageBoxButtons.OK, MessageBoxIcon.Error)
                    End Try
                End If
+               End Using
            Catch ex As System.Exception
                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
                Throw
