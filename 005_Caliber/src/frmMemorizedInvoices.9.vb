@@ -80,10 +80,14 @@ Partial Public Class frmMemorizedInvoices
                 theItem.Text = sCat
 
                 nIndex = clstCategories.Items.IndexOf(theItem)
+                Dim bWasChecked As Boolean = clstCategories.GetItemChecked(nIndex)
 
                 clstCategories.Items.Remove(theItem)
 
                 clstCategories.Items.Insert(nIndex, theItem)
+                bIsLoading = True
+                clstCategories.SetItemChecked(nIndex, bWasChecked)
+                bIsLoading = False
             End If
 
         Catch ex As Exception
