@@ -291,8 +291,9 @@ Public Class frmMergeOwners
                     .BackgroundColor = dgMain.BackgroundColor
                     .CellBorderStyle = dgMain.CellBorderStyle
                     .ColumnHeadersHeightSizeMode = dgMain.ColumnHeadersHeightSizeMode
-                    .ContextMenuStrip = dgMain.ContextMenuStrip
-                    .ContextMenuStrip.Tag = nudOwners.Value
+                    .ContextMenuStrip = New ContextMenuStrip
+                    .ContextMenuStrip.Items.Add(SelectEntireRowToolStripMenuItem.Text)
+                    .ContextMenuStrip.Tag = i
                     .DefaultCellStyle = dgMain.DefaultCellStyle
                     .Dock = DockStyle.Fill
                     .MultiSelect = dgMain.MultiSelect
