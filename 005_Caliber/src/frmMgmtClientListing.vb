@@ -83,7 +83,11 @@ Public Class frmMgmtClientListing
 
                 strSQL = "EXEC LoadClientsNew 0, 0, " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1)
 
-                Globals.DT.SelectFill(strSQL, "Clients", ds, errmsg)
+                If Not Globals.DT.SelectFill(strSQL, "Clients", ds, errmsg) Then
+                    MsgBox(errmsg, MsgBoxStyle.Exclamation, "Load Error")
+                    treeMain.EndUpdate()
+                    Exit Sub
+                End If
 
 
                 mdsClients = New DataSet
