@@ -227,6 +227,7 @@ Public Class frmMiscFilter
             If DR.Table.Columns.Contains("EmployeeID") Then lItem.Value = xNullFunctions.iNull(DR("EmployeeID"), 0, True)
             cboInspectors.Items.Add(lItem)
         Next
+        cboInspectors.SelectedIndex = 0
     End Sub
 
     Private Sub LoadMaintenanceCompanyEmployees()
