@@ -151,7 +151,7 @@ Public Class frmMultiJEs
                     mARCostCenters.Add(oBHK)
                 Next
             Catch ex As Exception
-                mARAccounts = Nothing
+                mARCostCenters = Nothing
                 Return False
             End Try
 
@@ -457,12 +457,18 @@ Public Class frmMultiJEs
                     Dim ota As Common_Objects.ListItem
                     agla.Items.Clear()
                     acc.Items.Clear()
-                    For Each ota In co.GLAccounts
-                        agla.Items.Add(ota.ToString)
-                    Next
-                    For Each ota In co.CostCenters
-                        acc.Items.Add(ota.Text)
-                    Next
+                    Dim accts As ArrayList = co.GLAccounts
+                    If accts IsNot Nothing Then
+                        For Each ota In accts
+                            agla.Items.Add(ota.ToString)
+                        Next
+                    End If
+                    Dim ccs As ArrayList = co.CostCenters
+                    If ccs IsNot Nothing Then
+                        For Each ota In ccs
+                            acc.Items.Add(ota.Text)
+                        Next
+                    End If
                 End If
             End If
         Catch ex As Exception
@@ -526,12 +532,14 @@ Public Class frmMultiJEs
                                 Exit For
                             End If
                         Next
-                        For z As Integer = 0 To mARClientObjects(x).CostCenters.Count - 1
-                            If mARClientObjects(x).CostCenters(z).ToString = AlmeVo.xNullFunctions.sNull(dgvr.Cells(colCostCenter.Index).Value) Then
-                                costCenterID = CType(CType(mARClientObjects(x).CostCenters(z), Common_Objects.ListItem).Value, Integer)
-                                Exit For
-                            End If
-                        Next
+                        If mARClientObjects(x).CostCenters IsNot Nothing Then
+                            For z As Integer = 0 To mARClientObjects(x).CostCenters.Count - 1
+                                If mARClientObjects(x).CostCenters(z).ToString = AlmeVo.xNullFunctions.sNull(dgvr.Cells(colCostCenter.Index).Value) Then
+                                    costCenterID = CType(CType(mARClientObjects(x).CostCenters(z), Common_Objects.ListItem).Value, Integer)
+                                    Exit For
+                                End If
+                            Next
+                        End If
                         Exit For
                     End If
                 Next
@@ -604,14 +612,15 @@ Public Class frmMultiJEs
                     Next
 
 
-                    If Globals.DT.PostGLEntries(glb.GLES, ermsg) Then
+                    If g AndAlso Globals.DT.PostGLEntries(glb.GLES, ermsg) Then
                         sSQL = "EXEC FinalizeTransactionConfirmation " & AlmeVo.xNullFunctions.iNull(tid, 1)
                         If Not Globals.DT.ExecuteSQL(sSQL, ermsg, Nothing) Then
                             g = False
                             MsgBox(ermsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                         End If
-                    Else
+                    ElseIf g Then
                         g = False
+                        MsgBox(ermsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                     End If
                     ' Grid rows are removed only when fetching the token, posting and finalizing
                     ' all succeeded. On any failure the client's rows stay in the grid as they
