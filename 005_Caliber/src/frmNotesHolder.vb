@@ -78,7 +78,7 @@ Public Class frmNotesHolder
         Try
             Dim fi As String = Globals.gUserSettingsPath & "\nholder.ini"
             If (IO.File.Exists(fi)) Then
-                Dim oStream As New IO.FileStream(fi, IO.FileMode.Open, IO.FileAccess.ReadWrite)
+                Using oStream As New IO.FileStream(fi, IO.FileMode.Open, IO.FileAccess.ReadWrite)
                 Dim oFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
                 ' Limits what the file may construct. A rejected type throws, which is swallowed
                 ' below, so mFormSettings keeps its previous value.
@@ -87,6 +87,7 @@ Public Class frmNotesHolder
                 oStream.Flush()
                 oStream.Close()
                 oStream.Dispose()
+                End Using
             Else
                 mFormSettings = New NotesHolderSettings
                 mFormSettings.ShowUnitNotes = True
