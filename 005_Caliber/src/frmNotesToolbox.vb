@@ -107,6 +107,9 @@ Public Class frmNotesToolbox
         LoggingService.MethodTimeLogger.Enter(GetType(frmNotesToolbox).GetMethod(NameOf(bwLoad_RunWorkerCompleted), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(Object), GetType(System.ComponentModel.RunWorkerCompletedEventArgs)}, Nothing), "Dashboard Toolboxes.Notes", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew
         Try
+            If e.Error IsNot Nothing Then
+                MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, "Loading Error")
+            End If
             dgNotes.SetProperties()
             dgNotes.ClearSelection()
             lblProgress.Visible = False
@@ -238,16 +241,18 @@ Public Class frmNotesToolbox
                                 ' Set after the note's Save, so each document is saved against the
                                 ' note's ID as it stands after that save.
                                 doc.ItemID = curNote.NoteID
-                                doc.Save(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), strErrMsg)
+                                If Not doc.Save(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), strErrMsg) Then
+                                    MsgBox(strErrMsg, MsgBoxStyle.Exclamation, "Save Error")
+                                End If
                             Next
+
+                            dgNotes.SetCellValue(dgr, colNote.Index, curNote.NoteText)
+                            dgNotes.SetCellValue(dgr, colAuthor.Index, curNote.Author)
+                            dgNotes.SetCellValue(dgr, colCategory.Index, curNote.Category)
 
                         Else
                             MsgBox(strErrMsg, MsgBoxStyle.Exclamation, "Save Error")
                         End If
-
-                        dgNotes.SetCellValue(dgr, colNote.Index, curNote.NoteText)
-                        dgNotes.SetCellValue(dgr, colAuthor.Index, curNote.Author)
-                        dgNotes.SetCellValue(dgr, colCategory.Index, curNote.Category)
 
                     End If
 
@@ -285,9 +290,10 @@ Public Class frmNotesToolbox
 
                     If MsgBox("Are you sure you want to delete this note?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Confirm Delete") = MsgBoxResult.Yes Then
                         curNote.State = ObjectStates.Deleted
-                        curNote.Delete(erMsg)
-                        dgNotes.RemoveRow(dgr)
-                        dgNotes.ClearSelection()
+                        If curNote.Delete(erMsg) Then
+                            dgNotes.RemoveRow(dgr)
+                            dgNotes.ClearSelection()
+                        End If
                     End If
 
                 End If
