@@ -82,6 +82,8 @@ Public Class frmOtherDeposits
         Dim sSQL As String = ""
         sSQL = "EXEC LoadAllClients"
         If Not Globals.DT.SelectFill(sSQL, "Clients", DS, sMsg) Then
+            MsgBox("Clients Failed to Load." & vbCrLf & sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
         End If
         cboClients.Items.Clear()
         cboCodes.Items.Clear()
@@ -111,11 +113,13 @@ Public Class frmOtherDeposits
             Dim sMsg As String = ""
             Dim sSQL As String = ""
             sSQL = "EXEC LoadAllAccountsPlusIncome " & xNullFunctions.iNull(mClientID, 1)
-            If Not Globals.DT.SelectFill(sSQL, "GL", DS, sMsg) Then
-            End If
             arAllAccounts.Clear()
             arIncomeAccounts.Clear()
             cboAccounts.Items.Clear()
+            If Not Globals.DT.SelectFill(sSQL, "GL", DS, sMsg) Then
+                MsgBox("Accounts Failed to Load." & vbCrLf & sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
             For Each dr As DataRow In DS.Tables("GL").Rows
                 ' The separator appears only when both parts exist. "4000" and "Rent" give "4000 -
                 ' Rent"; an empty number and "Rent" give "Rent".
@@ -152,13 +156,13 @@ Public Class frmOtherDeposits
         If mClientID > 0 Then
             Dim liSelect As ListItem = Nothing
             sSQL = "EXEC LoadPaymentGLAccounts " & xNullFunctions.iNull(mClientID, 1)
-            If Not Globals.DT.SelectFill(sSQL, "G", DS, sMsg) Then
-                MsgBox("Bank Accounts Failed to Load." & vbCrLf & sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-                ' On a load failure the previous bank list is left in place.
-                Exit Sub
-            End If
             cboBanks.Items.Clear()
             cboBanks.Text = ""
+            If Not Globals.DT.SelectFill(sSQL, "G", DS, sMsg) Then
+                MsgBox("Bank Accounts Failed to Load." & vbCrLf & sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                ' On a load failure the bank list is left empty.
+                Exit Sub
+            End If
             For Each dr As DataRow In DS.Tables("G").Rows
                 If xNullFunctions.iNull(dr("BankID"), , True) > 0 Then
                     li = New ListItem
@@ -193,9 +197,11 @@ Public Class frmOtherDeposits
             Dim sMsg As String = ""
             Dim sSQL As String = ""
             sSQL = "EXEC LoadCostCenters " & xNullFunctions.iNull(mClientID, 1)
-            If Not Globals.DT.SelectFill(sSQL, "CC", DS, sMsg) Then
-            End If
             cboCostCenters.Items.Clear()
+            If Not Globals.DT.SelectFill(sSQL, "CC", DS, sMsg) Then
+                MsgBox("Cost Centers Failed to Load." & vbCrLf & sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
             If DS.Tables("CC").Rows.Count > 0 Then
                 For Each dr As DataRow In DS.Tables("CC").Rows
                     Dim li As New ListItem(xNullFunctions.sNull(dr("CostCenterNumber"), , True) & IIf(xNullFunctions.sNull(dr("CostCenterNumber"), , True) = "" Or xNullFunctions.sNull(dr("CostCenterName"), , True) = "", "", " - ") & xNullFunctions.sNull(dr("CostCenterName"), , True), xNullFunctions.iNull(dr("CostCenterID"), , True))
@@ -274,7 +280,7 @@ Public Class frmOtherDeposits
             ' early while it is set.
             bSelecting = True
             If sender Is cboClients Then
-                If cboClients.SelectedItem IsNot Nothing AndAlso cboClients.SelectedItem IsNot Nothing Then
+                If cboClients.SelectedItem IsNot Nothing AndAlso TypeOf cboClients.SelectedItem Is ListItem Then
                     For i As Integer = 0 To cboCodes.Items.Count - 1
                         If CType(cboCodes.Items(i), ListItem).Value = CType(cboClients.SelectedItem, ListItem).Value Then
                             cboCodes.SelectedIndex = i
@@ -294,7 +300,7 @@ Public Class frmOtherDeposits
             End If
             bSelecting = False
             Dim liCust As ListItem = Nothing
-            If cboClients.SelectedItem IsNot Nothing Then
+            If TypeOf cboClients.SelectedItem Is ListItem Then
                 liCust = CType(cboClients.SelectedItem, ListItem)
                 ' Account, bank, cost center and payer lists are reloaded only when the client ID
                 ' actually changes.
@@ -567,6 +573,11 @@ Public Class frmOtherDeposits
             If bAddNewPayer Then
                 sMsg = "INSERT INTO OtherDepositPayers (Payer, ClientID) VALUES (" & xNullFunctions.sNull(cboFrom.Text, 1) & ", " & xNullFunctions.iNull(mClientID, 1) & ")"
                 Globals.DT.Insert(sMsg, sError)
+                LoadPayers()
+                For Each liPayer As ListItem In cboFrom.Items
+                    If liPayer.ToString = sFrom Then cboFrom.SelectedItem = liPayer
+                Next
+                If cboFrom.SelectedItem Is Nothing Then cboFrom.Text = sFrom
             End If
 
             Dim gl As GeneralLedgerEntry
@@ -576,7 +587,11 @@ Public Class frmOtherDeposits
             ' written, and if so nothing is posted again.
             If mTokenID = 0 Then
                 sMsg = "EXEC GetTransactionConfirmationToken"
-                Globals.DT.SelectScalarInteger(sMsg, mTokenID, sError)
+                If Not Globals.DT.SelectScalarInteger(sMsg, mTokenID, sError) Then
+                    mTokenID = 0
+                    MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Return False
+                End If
             Else
                 sMsg = "EXEC GetTransactionConfirmationTokenFromID " & xNullFunctions.iNull(mTokenID, 1)
                 Globals.DT.SelectScalarInteger(sMsg, bRevision, sError)
@@ -628,7 +643,7 @@ Public Class frmOtherDeposits
             If Globals.DT.PostGLEntries(al, sError) Then
                 sMsg = "EXEC FinalizeTransactionConfirmation " & xNullFunctions.iNull(mTokenID, 1)
                 If Not Globals.DT.ExecuteSQL(sMsg, sError) Then
-
+                    MsgBox("The transaction could not be confirmed." & vbCrLf & sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 End If
             Else
                 MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
@@ -658,7 +673,7 @@ Public Class frmOtherDeposits
                             ' The slip item is tied to the GL entries through the same token ID.
                             .GLTransactionID = mTokenID
                             .Payer = cboFrom.Text
-                            .Save(sError)
+                            If Not .Save(sError) Then MsgBox("The deposit slip item could not be saved." & vbCrLf & sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 
                         End With
 
@@ -844,6 +859,8 @@ Public Class frmOtherDeposits
         e.Graphics.DrawString("Deposit Into:  " & cboBanks.SelectedItem.ToString, sf, Brushes.Black, 100, iStart)
         iStart += iNext
         e.Graphics.DrawString("Memo:  " & txtMemo.Text, sf, Brushes.Black, 100, iStart)
+        sf.Dispose()
+        sftitle.Dispose()
     End Sub
 
     Private Sub frmOtherDeposits_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
