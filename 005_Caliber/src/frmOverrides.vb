@@ -31,13 +31,13 @@ Public Class frmOverrides
                     cboStages.Items.Add(ns)
                 Next
 
-                If cboStages.Items.Count > 0 Then
-                    cboStages.SelectedIndex = 0
-                End If
-
                 ' LoadTemplates clears and refills cboTemplates, so it must run before the
                 ' override's template is matched below.
                 LoadTemplates()
+
+                If cboStages.Items.Count > 0 Then
+                    cboStages.SelectedIndex = 0
+                End If
 
                 If Not kbOverride Is Nothing Then
                     'Load the override data into the form.  This is typically when the user wants to edit rather than add
@@ -111,6 +111,11 @@ Public Class frmOverrides
         ' Index 0 is a blank entry with value 0; TemplateID and TemplateText treat it as "keep the
         ' stage's own template".
         cboTemplates.Items.Add(New Common_Objects.ListItem("", 0))
+
+        If strErr <> "" Then
+            MsgBox(strErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         For Each dr As DataRow In ds.Tables("Templates").Rows
             Dim li As Common_Objects.ListItem = New Common_Objects.ListItem(AlmeVo.xNullFunctions.sNull(dr("Name"), , True), AlmeVo.xNullFunctions.iNull(dr("TemplateID"), , True))
