@@ -66,7 +66,9 @@ Public Class frmPartialCredit
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         ' Captured on every Save attempt, before any check, so CreditAmount holds the last entered
         ' value even when a check below stops the save.
-        Me.mCreditAmount = txtCreditAmount.Text
+        If Not Decimal.TryParse(txtCreditAmount.Text, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, Me.mCreditAmount) Then
+            Me.mCreditAmount = 0D
+        End If
 
         Dim dv As New Validation.DateValidation(Common_Objects.Globals.gMgmtCoPostingDaysLimit)
         ' Time of day is dropped so the window check compares calendar dates only.
