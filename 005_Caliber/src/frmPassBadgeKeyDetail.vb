@@ -107,6 +107,8 @@ Public Class frmPassBadgeKeyDetail
             For Each dr In ds.Tables("typ").Rows
                 Me.cboTypes.Items.Add(New ListItem(sNull(dr.Item("PBKType")), iNull(dr.Item("TypeID"))))
             Next
+        Else
+            MsgBox("Unable to load the list of types." & vbCrLf & sErrString, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End If
 
         ' The "<Add New>" entry must stay last. The insert logic below relies on Count - 1 being
