@@ -59,9 +59,11 @@ Public Class frmPassesBadgesKeys
                                 dgMain.Rows.Add(dgRow)
                             Next
                         End If
+                    Else
+                        MsgBox(ViewName, vbExclamation)
                     End If
                 Catch ex As Exception
-
+                    MsgBox(ex.Message, vbExclamation)
                 End Try
 
                 ' This sits outside the Try, so it runs whether or not loading the rows threw.
@@ -98,6 +100,7 @@ Public Class frmPassesBadgesKeys
 
                 LoadRecords()
             End If
+            pbDetail.Dispose()
 
         End Using
     End Sub
@@ -132,6 +135,7 @@ Public Class frmPassesBadgesKeys
 
                 LoadRecords()
             End If
+            pbDetail.Dispose()
 
         End Using
     End Sub
@@ -144,6 +148,7 @@ Public Class frmPassesBadgesKeys
                 Pass = dgMain.SelectedRows(0).Tag
                 Dim sError As String = ""
                 Pass.Delete(sError)
+                If sError <> "" Then MsgBox(sError, vbExclamation)
 
                 LoadRecords()
             End If
