@@ -106,7 +106,7 @@ Partial Public Class frmPaymentViewer
 
 				' A client whose main module is corporate accounting is listed only when the
 				' management company allows corporate accounting.
-				If iNull.iNull(client.MainModule, 0, True) = AlmeVo.Enums.CaliberMainModules.EMM_CORPACCT Then
+				If iNull.iNull(dr.Item("IsRentalClient"), 0, True) = AlmeVo.Enums.CaliberMainModules.EMM_CORPACCT Then
 					If Common_Objects.Globals.gMgmtCoAllowCorporateAccounting = False Then
 						bAllow = False
 					End If
@@ -129,13 +129,14 @@ Partial Public Class frmPaymentViewer
 			' With no clients, no selection is made, so the accounts combo and the grid are left
 			' as they were.
 			If cboClients.Items.Count > 0 Then
+				cboClients.SelectedIndex = -1
+				mIsLoading = False
+
 				If iClientIndex >= 0 Then
 					cboClients.SelectedIndex = iClientIndex
 				Else
 					cboClients.SelectedIndex = 0
 				End If
-
-				cboClients.SelectedIndex = -1
 			End If
 
 			mIsLoading = False
