@@ -54,10 +54,12 @@ Partial Public Class frmPaymentViewer
         Dim stopwatch As Stopwatch = stopwatch.StartNew()
         Try
             ' While the flag is set, the chkAAll handler raised by the assignment below returns at
-            ' once. In that case cboAccounts keeps its selection and enabled state.
+            ' once, so cboAccounts is cleared and disabled here instead.
             bIgnoreChange = True
             If chkCAll.Checked Then
                 chkAAll.Checked = True
+                cboAccounts.SelectedIndex = -1
+                cboAccounts.Enabled = False
                 chkAAll.Enabled = False
                 cboClients.SelectedIndex = -1
                 cboClients.Enabled = False
@@ -274,7 +276,9 @@ Partial Public Class frmPaymentViewer
 
             ' Nothing here means no image was found, the lookup failed, or the check went through
             ' the QUAVENO path.
-            If e.Result IsNot Nothing Then
+            If e.Error IsNot Nothing Then
+                XtraMessageBox.Show("Error getting check image.", "Error Downloading Check Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ElseIf e.Result IsNot Nothing Then
                 Dim checkImageList As List(Of CheckImage) = CType(e.Result, List(Of CheckImage))
                 Dim frmCheck As New frmCheck(checkImageList.ToArray)
                 frmCheck.ShowDialog()
@@ -324,12 +328,13 @@ Partial Public Class frmPaymentViewer
             Dim sSQL As String = ""
 
             Try
-                ' Any database error is swallowed and an empty string is returned. The bank name
-                ' that comes back is not used.
+                ' A failed query is passed on to the caller with the message that comes back
+                ' in sBankName.
                 sSQL = "EXEC GetBankAccountNumber " & AlmeVo.xNullFunctions.iNull(AccountID, 1, True)
-                DT.SelectScalarString(sSQL, sBankAcct, sBankName)
+                If Not DT.SelectScalarString(sSQL, sBankAcct, sBankName) Then Throw New Exception(sBankName)
 
             Catch ex As Exception
+                Throw
             End Try
 
             Return sBankAcct
