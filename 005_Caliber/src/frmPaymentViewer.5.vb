@@ -37,6 +37,10 @@ Partial Class frmPaymentViewer
 
             Dim c As Integer
             c = 0
+            If e.Error IsNot Nothing Then
+                mDtPayments = Nothing
+                XtraMessageBox.Show(Me, e.Error.Message)
+            End If
             ' The grid is hidden while rows are rebuilt and shown again once the count is set;
             ' clearing first makes each load replace the previous rows.
             dgMain.Visible = False
@@ -141,9 +145,9 @@ Partial Class frmPaymentViewer
                                                             ", " & xNullFunctions.bNull(Me.chkShowVoids.Checked, 1, True) & _
                                                             ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
 
-                ' A failed fill also yields Nothing, which the completion handler treats the same
-                ' as no selection.
-                Return If(DT.SelectFill(sql, "Payments", ds, msg), ds, Nothing)
+                ' A failed fill raises its message so the worker finishes with the error.
+                If Not DT.SelectFill(sql, "Payments", ds, msg) Then Throw New Exception(msg)
+                Return ds
 
             End If
 
