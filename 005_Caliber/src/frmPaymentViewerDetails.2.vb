@@ -48,8 +48,8 @@ Partial Public Class frmPaymentViewerDetails
                     ' tested in this order, and the first one that matches wins.
                     If Common_Objects.CommonFunctions.BankIsQUAVENO(curPayment.PaymentGLAccountID1, False) And (curPayment.PaymentType1 = PaymentTypes.Check Or curPayment.PaymentType1 = PaymentTypes.LegacyCheck) Then
                         ' The QUAVENO client is created once and reused on later loads. If its
-                        ' constructor throws, talbero stays Nothing and the buttons are left
-                        ' unchanged.
+                        ' constructor throws, talbero stays Nothing, the error is logged and
+                        ' both buttons are hidden.
                         If talbero Is Nothing Then
                             Dim TALBEROIapiPath As String = ""
                             Dim TALBEROIapiUser As String = ""
@@ -58,7 +58,9 @@ Partial Public Class frmPaymentViewerDetails
                             Try
                                 talbero = New QUAVENO.Integration(TALBEROIapiPath, TALBEROIapiUser, TALBEROIapiPassword)
                             Catch ex As Exception
-
+                                _logger.Error(ex, $"Unable to create the bank client while loading payment {curPayment.PaymentID}")
+                                btnViewClearedCheck.Visible = False
+                                btnStopPayment.Visible = False
                             End Try
                         End If
                         If talbero Is Nothing Then
