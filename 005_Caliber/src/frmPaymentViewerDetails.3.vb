@@ -32,7 +32,9 @@ Partial Public Class frmPaymentViewerDetails
 
             s = "EXEC LoadPaymentDetails " & xNullFunctions.iNull(curPayment.PaymentID)
 
-            DT.SelectFill(s, "Inv", ds, ErrMsg)
+            If Not DT.SelectFill(s, "Inv", ds, ErrMsg) Then
+                Throw New Exception(ErrMsg)
+            End If
 
             Dim r As DataRow
 
@@ -220,6 +222,8 @@ Partial Public Class frmPaymentViewerDetails
                                 ' The stamp is centred. For example, a 2550 px wide page with a
                                 ' 600 px stamp puts it at x = 975.
                                 g.DrawImage(bmp, CInt((pimg.Image.Width - bmp.Width) / 2), CInt((pimg.Image.Height - bmp.Height) / 2))
+                                g.Dispose()
+                                bmp.Dispose()
                             End If
                         Else
                             cp.Stub = pimg
@@ -273,53 +277,56 @@ Partial Public Class frmPaymentViewerDetails
                     ' The raw PDF bytes are kept so the full-size view opens the original file
                     ' rather than the renders.
                     mAvidPdfBytes = pdfBytes
-                    Dim pdfDocument As PdfiumViewer.PdfDocument = PdfiumViewer.PdfDocument.Load(New IO.MemoryStream(pdfBytes))
+                    Using pdfDocument As PdfiumViewer.PdfDocument = PdfiumViewer.PdfDocument.Load(New IO.MemoryStream(pdfBytes))
 
-                    For i As Integer = 1 To pdfDocument.PageCount
-                        Dim pageSize As SizeF = pdfDocument.PageSizes(i - 1)
-                        ' Each PDF page is rendered 2550 px wide, and its height and DPI keep the
-                        ' page's aspect ratio. PDF sizes are in points (72 per inch), so a 612 x
-                        ' 792 letter page gives scale 4.1667, height 3300 and 300 DPI.
-                        Dim targetWidth As Integer = 2550
-                        Dim scaleFactor As Double = targetWidth / pageSize.Width
-                        Dim targetHeight As Integer = CInt(scaleFactor * pageSize.Height)
-                        Dim renderDpi As Integer = CInt(72 * scaleFactor)
-                        Dim bitmap As Bitmap = CType(pdfDocument.Render(i - 1, targetWidth, targetHeight, renderDpi, renderDpi, True), Bitmap)
+                        For i As Integer = 1 To pdfDocument.PageCount
+                            Dim pageSize As SizeF = pdfDocument.PageSizes(i - 1)
+                            ' Each PDF page is rendered 2550 px wide, and its height and DPI keep the
+                            ' page's aspect ratio. PDF sizes are in points (72 per inch), so a 612 x
+                            ' 792 letter page gives scale 4.1667, height 3300 and 300 DPI.
+                            Dim targetWidth As Integer = 2550
+                            Dim scaleFactor As Double = targetWidth / pageSize.Width
+                            Dim targetHeight As Integer = CInt(scaleFactor * pageSize.Height)
+                            Dim renderDpi As Integer = CInt(72 * scaleFactor)
+                            Dim bitmap As Bitmap = CType(pdfDocument.Render(i - 1, targetWidth, targetHeight, renderDpi, renderDpi, True), Bitmap)
 
-                        Dim pageImage As New PaymentImage
-                        pageImage.PaymentID = curPayment.PaymentID
-                        ' Each PDF page becomes the check image of its page.
-                        pageImage.ImageType = AlmeVo.Enums.PaymentImageTypes.Check
-                        pageImage.PageNumber = i
-                        pageImage.Image = bitmap
-                        ' Matches the resolution of the stored images and the stamp bitmap.
-                        pageImage.Image.SetResolution(res, res)
+                            Dim pageImage As New PaymentImage
+                            pageImage.PaymentID = curPayment.PaymentID
+                            ' Each PDF page becomes the check image of its page.
+                            pageImage.ImageType = AlmeVo.Enums.PaymentImageTypes.Check
+                            pageImage.PageNumber = i
+                            pageImage.Image = bitmap
+                            ' Matches the resolution of the stored images and the stamp bitmap.
+                            pageImage.Image.SetResolution(res, res)
 
-                        Dim cp As New CheckPage
-                        If pageImage.PageNumber > mCheckPages.Count Then
-                            cp = New CheckPage(If(ckSet Is Nothing, 1, ckSet.Dimensions), res, pageImage.PageNumber)
-                            mCheckPages.Add(cp)
-                        Else
-                            cp = CType(mCheckPages(pageImage.PageNumber - 1), CheckPage)
-                        End If
-
-                        If pageImage.ImageType = AlmeVo.Enums.PaymentImageTypes.Check Then
-                            cp.Check = pageImage
-
-                            If pageImage.PageNumber = 1 Then
-                                Dim resourceImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & IIf(curPayment.Voided, ".void", ".copy") & ".gif"))
-                                Dim g As Graphics = Graphics.FromImage(pageImage.Image)
-                                resourceImage.SetResolution(res, res)
-                                Try
-                                    g.FillRectangle(Brushes.White, New RectangleF(0, pageImage.Image.Height - 112, pageImage.Image.Width, pageImage.Image.Height - 112))
-                                Catch ex As Exception
-                                End Try
-                                g.DrawImage(resourceImage, CInt((pageImage.Image.Width - resourceImage.Width) / 2), CInt((pageImage.Image.Height - resourceImage.Height) / 2))
+                            Dim cp As New CheckPage
+                            If pageImage.PageNumber > mCheckPages.Count Then
+                                cp = New CheckPage(If(ckSet Is Nothing, 1, ckSet.Dimensions), res, pageImage.PageNumber)
+                                mCheckPages.Add(cp)
+                            Else
+                                cp = CType(mCheckPages(pageImage.PageNumber - 1), CheckPage)
                             End If
-                        Else
-                            cp.Stub = pageImage
-                        End If
-                    Next
+
+                            If pageImage.ImageType = AlmeVo.Enums.PaymentImageTypes.Check Then
+                                cp.Check = pageImage
+
+                                If pageImage.PageNumber = 1 Then
+                                    Dim resourceImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & IIf(curPayment.Voided, ".void", ".copy") & ".gif"))
+                                    Dim g As Graphics = Graphics.FromImage(pageImage.Image)
+                                    resourceImage.SetResolution(res, res)
+                                    Try
+                                        g.FillRectangle(Brushes.White, New RectangleF(0, pageImage.Image.Height - 112, pageImage.Image.Width, pageImage.Image.Height - 112))
+                                    Catch ex As Exception
+                                    End Try
+                                    g.DrawImage(resourceImage, CInt((pageImage.Image.Width - resourceImage.Width) / 2), CInt((pageImage.Image.Height - resourceImage.Height) / 2))
+                                    g.Dispose()
+                                    resourceImage.Dispose()
+                                End If
+                            Else
+                                cp.Stub = pageImage
+                            End If
+                        Next
+                    End Using
                 Catch ex As Exception
                     XtraMessageBox.Show($"Error getting Avid Proof of Payment: {ex.Message}", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
@@ -341,11 +348,15 @@ Partial Public Class frmPaymentViewerDetails
         Try
 
             pbCheck.SizeMode = PictureBoxSizeMode.Zoom
-            btnViewFullSize.Visible = True
+            btnViewFullSize.Visible = e.Error Is Nothing
 
             If fStatus IsNot Nothing Then
                 fStatus.Close()
                 fStatus.Dispose()
+            End If
+
+            If e.Error IsNot Nothing Then
+                XtraMessageBox.Show($"Error getting Avid Proof of Payment: {e.Error.Message}", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
@@ -411,13 +422,21 @@ Partial Public Class frmPaymentViewerDetails
             Dim linePt As Point = New Point(CInt((bmpStub.Width - g.MeasureString(messAr, mf).Width) / 2), CInt((bmpStub.Height - g.MeasureString(messAr, mf).Height) / 2))
             Dim messRect As Rectangle = New Rectangle(linePt.X, linePt.Y, CInt(messSz.Width), CInt(messSz.Height))
 
-            g.DrawLine(New Pen(Color.Firebrick, 6), 0, 0, bmpStub.Width, bmpStub.Height)
-            g.DrawLine(New Pen(Color.Firebrick, 6), bmpStub.Width, 0, 0, bmpStub.Height)
+            Using p As New Pen(Color.Firebrick, 6)
+                g.DrawLine(p, 0, 0, bmpStub.Width, bmpStub.Height)
+                g.DrawLine(p, bmpStub.Width, 0, 0, bmpStub.Height)
+            End Using
             ' The nearly opaque white box (alpha 230 of 255) keeps the crossing lines from
             ' obscuring the text.
-            g.FillRectangle(New SolidBrush(System.Drawing.Color.FromArgb(230, 255, 255, 255)), messRect)
-            g.DrawRectangle(New Pen(Color.Black, 2), messRect)
+            Using b As New SolidBrush(System.Drawing.Color.FromArgb(230, 255, 255, 255))
+                g.FillRectangle(b, messRect)
+            End Using
+            Using p As New Pen(Color.Black, 2)
+                g.DrawRectangle(p, messRect)
+            End Using
             g.DrawString(messAr, mf, Brushes.Black, linePt)
+            mf.Dispose()
+            g.Dispose()
 
             pbStub.Image = bmpStub
         Catch ex As Exception
