@@ -28,21 +28,25 @@ Partial Public Class frmPaymentViewerDetails
             bmpCheck = New Bitmap(2550, 1100)
             bmpCheck.SetResolution(res, res)
 
-            Dim g As Graphics = Graphics.FromImage(bmpCheck)
+            Using g As Graphics = Graphics.FromImage(bmpCheck)
 
-            Dim f As New Font("Arial", 24, FontStyle.Regular)
-            Dim s As String = " Check Image Missing"
-            Dim sSz As SizeF = g.MeasureString(s, f, 0)
-            ' The caption's size is centred in both directions on the bitmap.
-            Dim ptLeft As New Point(CInt((bmpCheck.Width - g.MeasureString(s, f, 0).Width) / 2), CInt((bmpCheck.Height - g.MeasureString(s, f, 0).Height) / 2))
+                Using f As New Font("Arial", 24, FontStyle.Regular)
+                    Dim s As String = " Check Image Missing"
+                    Dim sSz As SizeF = g.MeasureString(s, f, 0)
+                    ' The caption's size is centred in both directions on the bitmap.
+                    Dim ptLeft As New Point(CInt((bmpCheck.Width - g.MeasureString(s, f, 0).Width) / 2), CInt((bmpCheck.Height - g.MeasureString(s, f, 0).Height) / 2))
 
-            Dim rRect As New Rectangle(ptLeft.X, ptLeft.Y, sSz.Width, sSz.Height)
+                    Dim rRect As New Rectangle(ptLeft.X, ptLeft.Y, sSz.Width, sSz.Height)
 
-            g.DrawLine(New Pen(Color.Firebrick, 6), 0, 0, bmpCheck.Width, bmpCheck.Height)
-            g.DrawLine(New Pen(Color.Firebrick, 6), bmpCheck.Width, 0, 0, bmpCheck.Height)
-            g.FillRectangle(New SolidBrush(Color.FromArgb(230, 255, 255, 255)), rRect)
-            g.DrawRectangle(New Pen(Color.Black, 2), rRect)
-            g.DrawString(s, f, Brushes.Black, ptLeft)
+                    Using redPen As New Pen(Color.Firebrick, 6), blackPen As New Pen(Color.Black, 2), boxBrush As New SolidBrush(Color.FromArgb(230, 255, 255, 255))
+                        g.DrawLine(redPen, 0, 0, bmpCheck.Width, bmpCheck.Height)
+                        g.DrawLine(redPen, bmpCheck.Width, 0, 0, bmpCheck.Height)
+                        g.FillRectangle(boxBrush, rRect)
+                        g.DrawRectangle(blackPen, rRect)
+                        g.DrawString(s, f, Brushes.Black, ptLeft)
+                    End Using
+                End Using
+            End Using
 
             pbCheck.Image = bmpCheck
 
