@@ -33,10 +33,11 @@ Partial Public Class frmPaymentViewerDetails
 
                 Dim paymentItem As New PaymentItem(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
 
-                ' On failure the message is shown and execution goes on, so NewBatchID keeps its
-                ' starting value of 0 for the save below.
+                ' On failure the message is shown and the reissue stops, so nothing is saved
+                ' without a batch number.
                 If Not GetNextBatchID(3, "Invoice Payments", Now, "Void and reissue of payment (PaymentID = " & curPayment.PaymentID & ")", DT, NewBatchID, ErrorString) Then
                     MsgBox(ErrorString, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                    Exit Sub
                 End If
 
                 ClientAccounts.APBasis = curPayment.APBasis
@@ -69,8 +70,9 @@ Partial Public Class frmPaymentViewerDetails
                     ' The replacement is dated today, not on the voided payment's date.
                     .PaymentDate = Today
                     ' The payment is saved once before printing. Printed is set and saved a second
-                    ' time only after PrintCheck returns True.
-                    .Save(DT, ErrorString)
+                    ' time only after PrintCheck returns True. A failed save shows its own message
+                    ' and stops the reissue before anything is printed.
+                    If Not .Save(DT, ErrorString) Then Exit Sub
                 End With
 
                 Dim InvoiceNumbers As String = ""
@@ -229,6 +231,7 @@ Partial Public Class frmPaymentViewerDetails
             ' This needs a selected row in Parentdg. It walks back past rows whose first cell is
             ' not visible and stops at row 0.
             curIndex = Parentdg.SelectedRows(0).Index - 1
+            If curIndex < 0 Then Exit Sub
 
             Do Until Parentdg.Rows(curIndex).Cells(0).Visible Or curIndex = 0
                 curIndex -= 1
@@ -255,6 +258,7 @@ Partial Public Class frmPaymentViewerDetails
             Dim curIndex As Integer
 
             curIndex = Parentdg.SelectedRows(0).Index + 1
+            If curIndex >= Parentdg.Rows.Count Then Exit Sub
 
             ' The walk forward stops at the last row, and that row is rechecked below.
             Do Until Parentdg.Rows(curIndex).Cells(0).Visible Or curIndex = Parentdg.Rows.Count - 1
