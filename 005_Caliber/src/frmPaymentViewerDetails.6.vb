@@ -95,6 +95,12 @@ Partial Public Class frmPaymentViewerDetails
                     Exit Sub
                 End If
 
+                Dim lstAAImages As New List(Of Integrations.Banking.CheckImage)
+                lstAAImages.Add(New Integrations.Banking.CheckImage() With {
+                                .FrontOfCheck = bmFront,
+                                .BackOfCheck = bmBack})
+                e.Result = lstAAImages
+
             ElseIf CommonFunctions.BankIsUnion(curPayment.PaymentGLAccountID1) Then
                 Dim iCheckNumber As Object
                 Dim acc As Account = CommonFunctions.GetAccount(curPayment.PaymentGLAccountID1, DT)
@@ -143,7 +149,7 @@ Partial Public Class frmPaymentViewerDetails
 
                 Using sr As New StringReader(xml)
                     ' Find returns the first matching transaction, or Nothing when none match.
-                    Dim gzTranRq As RqTransaction = CType(xs.Deserialize(sr), TranRqResp).Transactions.Find(Function(asx) asx.Amount = iCheckNumber)
+                    Dim gzTranRq As RqTransaction = CType(xs.Deserialize(sr), TranRqResp).Transactions.Find(Function(asx) asx.Amount = accountchecknumber)
 
                     If gzTranRq IsNot Nothing Then
                         sMsg = UB.GetCheckImageData(cUsn, cPw, gzTranRq.TransactionID, lFront, lBack)
@@ -162,7 +168,7 @@ Partial Public Class frmPaymentViewerDetails
                                     .BackOfCheck = Integrations.Banking.CheckImage.ConvertToBitmap(lBack)})
                     e.Result = CheckImages
                 Else
-                    ' Reports the value matched against the transaction list, which came from
+                    ' Reports the check number, which came from
                     ' ar(1).
                     XtraMessageBox.Show("SmartStreet does not have an available image for Check Number " & iCheckNumber & ".", "Missing Check Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
