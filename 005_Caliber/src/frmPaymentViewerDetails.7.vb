@@ -167,8 +167,8 @@ Partial Public Class frmPaymentViewerDetails
 
                 ElseIf (BankIsELMENIA(curPayment.PaymentGLAccountID1) And (curPayment.PaymentType1 = Enums.PaymentTypes.ElectronicPayment Or curPayment.PaymentType1 = Enums.PaymentTypes.Undefined)) Then
                     'The bank is integrated with ELMENIA, send the stop payment there.
-                    Dim alliance As ZalnoTia.AllianceAPI = GetAllianceFromDb()
                     Try
+                        Dim alliance As ZalnoTia.AllianceAPI = GetAllianceFromDb()
                         alliance.StopPayment(GetBankAccountNumberFromAccountID(curPayment.PaymentGLAccountID1, DT), Convert.ToInt32(curPayment.Amount), curPayment.CheckNumber, curPayment.PaymentDate, curPayment.PayeeName, sReason)
                     Catch ex As Exception
                         XtraMessageBox.Show("Stop payment request failed for the following reason: " & ex.Message, "Stop Payment Request Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
