@@ -19,13 +19,12 @@ Public Class frmPendingBankTransactions
     Private Sub frmPendingBankTransactions_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' This must run before GetPendingTransactions, which seeds its running balance from
         ' mStartingBalance.
-        mStartingBalance = GetStartingBalance()
-        lblStartingBalance.Text = Functions.FormatCurrency(mStartingBalance, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$")
-
         ' Failures from any bank service, including a wrapped task exception, surface here as a
         ' message box.
         Try
+            mStartingBalance = GetStartingBalance()
             dgMain.DataSource = GetPendingTransactions()
+            lblStartingBalance.Text = Functions.FormatCurrency(mStartingBalance, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$")
         Catch ex As Exception
             XtraMessageBox.Show(ex.Message, "Error Loading Pending Transactions", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
@@ -83,6 +82,7 @@ Public Class frmPendingBankTransactions
                     Dim errorMessage As String = ""
                     Dim accountDate As Date = Today()
                     If Not quavenoIntegration.GetAccountBalance(acct.AccountNumber, mStartingBalance, accountDate, errorMessage) Then Throw New Exception(errorMessage)
+                    runningBalance = mStartingBalance
 
                     Dim pendingTransactions As New List(Of QUAVENO.PendingTransaction)
                     If Not quavenoIntegration.GetPendingTransactions(acct.BankAccountNumber, pendingTransactions, errorMessage) Then Throw New Exception(errorMessage)
@@ -182,7 +182,7 @@ Public Class frmPendingBankTransactions
                         Dim newRow As DataRow = dt.NewRow()
                         runningBalance -= trans.Amount
                         newRow("Transaction Date") = trans.Date
-                        newRow("Tran Code") = trans.CheckNumber
+                        newRow("Tran Code") = DBNull.Value
                         newRow("Description") = trans.Description
                         newRow("Source") = acct.AccountNumber
                         newRow("Check #") = trans.CheckNumber
