@@ -128,7 +128,13 @@ Public Class frmPet
         If ofdSig.ShowDialog = Windows.Forms.DialogResult.OK Then
             If System.IO.File.Exists(ofdSig.FileName) Then
                 bPhotoChanged = True
-                pbPhoto.Image = New Bitmap(ofdSig.FileName)
+                Dim oldImage As Image = pbPhoto.Image
+                Using bmpFile As New Bitmap(ofdSig.FileName)
+                    pbPhoto.Image = New Bitmap(bmpFile)
+                End Using
+                If oldImage IsNot Nothing AndAlso oldImage IsNot mPet.Photo Then
+                    oldImage.Dispose()
+                End If
 
                 ResizePhoto(pbPhoto.Image)
 
