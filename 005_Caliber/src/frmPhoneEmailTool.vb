@@ -220,6 +220,8 @@ Public Class frmPhoneEmailTool
         ' and a second run while statements execute.
         EnableForm_ThreadSafe(False)
 
+        mFailed = False
+        mErMsg = ""
         If Not Globals.DT.ExecuteMultiple(mArSQLs, mErMsg) Then
             mFailed = True
         End If
