@@ -22,15 +22,20 @@ Public Class frmPicRec
                 'Load the image
                 For i As Integer = 0 To 0
                     Dim fs As New FileStream(txtFilePath.Text, FileMode.Open, FileAccess.Read)
-                    Dim bmp As New Bitmap(fs)
-                    ' The picture box keeps only the clone, because bmp and fs are disposed right
-                    ' after this call.
-                    LoadImage(bmp.Clone)
-                    bmp.Dispose()
-                    bmp = Nothing
-                    fs.Close()
-                    fs.Dispose()
-                    fs = Nothing
+                    Try
+                        Dim bmp As New Bitmap(fs)
+                        ' The picture box keeps only an independent copy, because bmp and fs are
+                        ' disposed right after this call.
+                        LoadImage(New Bitmap(bmp))
+                        bmp.Dispose()
+                        bmp = Nothing
+                    Catch ex As ArgumentException
+                        MsgBox("The selected file could not be loaded as a picture.  The error was:  " & ex.Message, 48, "Picture Error")
+                    Finally
+                        fs.Close()
+                        fs.Dispose()
+                        fs = Nothing
+                    End Try
                     GCwrap.Collect()
                 Next
             End If
