@@ -257,14 +257,21 @@ Public Class frmPostingCode
         End If
         Dim costCenterID As Integer = 0
         If cboCostCenters.SelectedItem IsNot Nothing Then
-            ' A disabled list (no client, or the Rents module) or the blank first item gives cost
-            ' center 0.
+            ' A disabled list (no client) or the blank first item gives cost center 0. The Rents
+            ' module gives the group cost center (-1) below, as the save does.
             If cboCostCenters.Enabled And cboCostCenters.SelectedIndex > 0 And cboCostCenters.SelectedIndex < cboCostCenters.Items.Count Then
                 costCenterID = CType(CType(cboCostCenters.SelectedItem, Common_Objects.ListItem).Value, Integer)
             Else
                 costCenterID = 0
             End If
         End If
+        Try
+            If gCore.CurrentClient.MainModule = Enums.CaliberMainModules.Rents Then
+                costCenterID = -1
+            End If
+        Catch ex As Exception
+            'Do nothing
+        End Try
         ' This warning is only informational. It appears before the lockbox check and the save, so
         ' it can show even when the save then stops.
         If mCurPC.CostCenterID <> costCenterID Then
