@@ -805,6 +805,21 @@ Public Class frmInvoicePaymentsNewAP
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             End Try
+
+            Try
+                If rKEY IsNot Nothing AndAlso bGotValue Then
+                    rKEY.SetValue("footer", footer)
+                    rKEY.SetValue("header", header)
+                    rKEY.SetValue("margin_bottom", margin_bottom)
+                    rKEY.SetValue("margin_left", margin_left)
+                    rKEY.SetValue("margin_right", margin_right)
+                    rKEY.SetValue("margin_top", margin_top)
+                End If
+            Catch ex As Exception
+
+            Finally
+                If rKEY IsNot Nothing Then rKEY.Close() : rKEY = Nothing
+            End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
             Throw
