@@ -237,6 +237,7 @@ Partial Public Class frmInvoiceViewer
                 End If
 
                 entryForm.ShowDialog()
+                entryForm.Dispose()
             End If
 
         Catch ex As Exception
