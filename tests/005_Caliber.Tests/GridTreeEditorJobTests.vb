@@ -110,6 +110,51 @@ Public Class GridTreeEditorJobTests
                      posted.Rows.Cast(Of DataRow).Select(Function(r) $"{r(0)} {r(1)} {r(2)} {r(3)}").ToArray())
     End Sub
 
+    ' The same two lines posted with Auto Reverse ticked: the entry and its reversal are both written,
+    ' and the grid's lines keep the GLIDs of the entry itself, not those of its reversal.
+    <Fact>
+    Public Sub JournalEntry_AutoReversed_KeepsTheEntrysOwnGLIDsOnItsLines()
+        Dim last As Integer = CInt(Rows("SELECT coalesce(max(GLID), 0) AS m FROM GeneralLedger").Rows(0)(0))
+        Dim onLines As New List(Of Integer)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmJournalEntryDX
+                        f.LoadForm()
+                        f.Show()
+                        Threading.SynchronizationContext.SetSynchronizationContext(New FormContext(f))
+                        CType(Member(f, "cboClients"), Control).Text = "Willow Creek HOA"
+                        Dim view = CType(Member(f, "gvMain"), DevExpress.XtraGrid.Views.Grid.GridView)
+                        WaitFor(Function() view.Columns("General Ledger Account").ColumnEdit IsNot Nothing, "the accounts")
+                        WaitFor(Function() view.Columns("Cost Center").ColumnEdit IsNot Nothing, "the cost centers")
+                        WaitFor(Function() CType(Member(f, "dgMain"), Control).Enabled, "the grid enabled")
+                        Dim grid = CType(Member(f, "dgMain"), Control).Controls.OfType(Of DataGridView)().Single()
+                        Type(grid, 0, 0, "5100")
+                        Type(grid, 0, 1, "125.50")
+                        Type(grid, 0, 3, "Utility bill")
+                        Type(grid, 0, 4, "1")
+                        Type(grid, 1, 0, "2000")
+                        Type(grid, 1, 2, "125.50")
+                        Type(grid, 1, 4, "1")
+                        CType(Member(f, "chkAutoReverse"), DevExpress.XtraEditors.CheckEdit).Checked = True
+                        Dim reversalDate As Object = Member(f, "dtpReversalDate")
+                        reversalDate.Value = Date.Today
+                        Dim lines = CType(Member(f, "mDTMaster"), DataTable)
+                        ' The question whether to print comes once the entry is posted, before the grid is cleared.
+                        Using closer As New Timer With {.Interval = 200, .Enabled = True}
+                            AddHandler closer.Tick, Sub()
+                                                        For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+                                                            onLines = lines.Rows.Cast(Of DataRow)().Select(Function(r) If(IsDBNull(r("GLID")), 0, CInt(r("GLID")))).ToList()
+                                                            d.Close()
+                                                        Next
+                                                    End Sub
+                            Click(f, "btnSave")
+                        End Using
+                    End Using
+                End Sub)
+        Dim posted = mDB.Read("SELECT GLID, Description FROM GeneralLedger WHERE GLID > ? ORDER BY GLID", last).Rows.Cast(Of DataRow)().ToList()
+        Assert.Equal(2, posted.Where(Function(r) CStr(r(1)).StartsWith("[REVERSAL]")).Count())
+        Assert.Equal(posted.Where(Function(r) Not CStr(r(1)).StartsWith("[REVERSAL]")).Select(Function(r) CInt(r(0))).ToArray(), onLines.ToArray())
+    End Sub
+
     ' Billing preview (frmBillingPreviewDX): the records show check boxes; ticking one in the tree (the
     ' setting BillingPreview.UseBulkLoad left unset) lists its charges, one row per home.
     <Fact>
