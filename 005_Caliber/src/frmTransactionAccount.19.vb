@@ -94,20 +94,29 @@ Partial Public Class frmTransactionAccount
                     'first lets find the original transaction - it should be the one on the other side of our 
                     'reversal transaction - that is, the one with an amount equal to - the partial credit reversal amount that is marked partial reversal false...
                     strSQL = "EXEC [LoadAppliedPaymentsByChargeTransactionID] " & xNullFunctions.iNull(curARTransaction.ID)
+                    strError = ""
                     DT.SelectFill(strSQL, "APDetail", DSAppliedPayments, strError)
+                    If strError <> "" Then
+                        MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+                        Exit Sub
+                    End If
 
                     Dim partialReversalAmount As Decimal = Math.Abs(ReversalTran.Amount)
                     Dim bDone As Boolean = False
-                    ' The first pass clears applied payments whose amount exactly equals the
-                    ' credit. Every matching row is cleared, because the loop does not stop at the
-                    ' first match.
+                    ' The first pass clears the first applied payment whose amount exactly equals
+                    ' the credit.
                     Dim drReversals() As DataRow = DSAppliedPayments.Tables("APDetail").Select("PartialCreditReversal = 0 AND Amount = " & xNullFunctions.decNull(partialReversalAmount, 1))
                     For i As Integer = 0 To drReversals.Length - 1
                         Dim drReversal As DataRow = drReversals(i)
                         'clear it.
                         strSQL = "EXEC ClearAppliedPaymentByAppliedPaymentID " & xNullFunctions.iNull(drReversal("ID")) & ", " & xNullFunctions.dNull(ReversalTran.PostingDate, 1, True) & "," & xNullFunctions.iNull(gUsr.RefID)
                         DT.ExecuteSQL(strSQL, strError)
+                        If strError <> "" Then
+                            MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+                            Exit Sub
+                        End If
                         bDone = True
+                        Exit For
                     Next
 
                     If Not bDone Then
@@ -124,6 +133,10 @@ Partial Public Class frmTransactionAccount
                                 Dim repostAmount As Decimal = xNullFunctions.decNull(drIndividualReversal("Amount"), 0) - partialReversalAmount
                                 strSQL = "EXEC [ClearAndRepostAppliedPaymentByAppliedPaymentID] " & xNullFunctions.iNull(drIndividualReversal("ID")) & ", " & xNullFunctions.dNull(ReversalTran.PostingDate, 1, True) & "," & xNullFunctions.decNull(repostAmount, 1) & "," & xNullFunctions.iNull(gUsr.RefID)
                                 DT.ExecuteSQL(strSQL, strError)
+                                If strError <> "" Then
+                                    MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+                                    Exit Sub
+                                End If
                                 ' After a repost this goes negative, but bDone ends the loop right
                                 ' after, so the value is not read again.
                                 partialReversalAmount = partialReversalAmount - xNullFunctions.decNull(drIndividualReversal("Amount"), 0)
@@ -131,12 +144,20 @@ Partial Public Class frmTransactionAccount
                             ElseIf xNullFunctions.decNull(drIndividualReversal("Amount"), 0) = partialReversalAmount Then
                                 strSQL = "EXEC ClearAppliedPaymentByAppliedPaymentID " & xNullFunctions.iNull(drIndividualReversal("ID")) & ", " & xNullFunctions.dNull(ReversalTran.PostingDate, 1, True) & "," & xNullFunctions.iNull(gUsr.RefID)
                                 DT.ExecuteSQL(strSQL, strError)
+                                If strError <> "" Then
+                                    MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+                                    Exit Sub
+                                End If
                                 partialReversalAmount = partialReversalAmount - xNullFunctions.decNull(drIndividualReversal("Amount"), 0)
                                 bDone = True
                             Else
                                 'If the payment we are handling is smaller than our partial reversal amount
                                 strSQL = "EXEC ClearAppliedPaymentByAppliedPaymentID " & xNullFunctions.iNull(drIndividualReversal("ID")) & ", " & xNullFunctions.dNull(ReversalTran.PostingDate, 1, True) & "," & xNullFunctions.iNull(gUsr.RefID)
                                 DT.ExecuteSQL(strSQL, strError)
+                                If strError <> "" Then
+                                    MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+                                    Exit Sub
+                                End If
                                 partialReversalAmount = partialReversalAmount - xNullFunctions.decNull(drIndividualReversal("Amount"), 0)
                             End If
                             If bDone Then Exit For
