@@ -201,17 +201,27 @@ Partial Public Class frmRentalUnitTransactionAccount
                         If Charge.Amount - Charge.AppliedAmount < Math.Abs(CM.Amount) Then
                             Dim DS As DataSet = New DataSet
                             sql = "EXEC [LoadAppliedPaymentsByChargeTransactionID] " & xNullFunctions.iNull(Charge.ID, 1, True)
+                            errorMsg = ""
                             DT.SelectFill(sql, "APDetail", DS, errorMsg)
+                            If errorMsg <> "" Then
+                                MsgBox(errorMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.ApplicationModal, gBrandName)
+                                Exit Sub
+                            End If
                             Dim CurCreditRev As Decimal = Charge.Amount - Charge.AppliedAmount
                             Dim RemainingToClear As Decimal = Math.Abs(CM.Amount)
                             Dim ClearedPartialCredit As Boolean = False
-                            ' First pass: every applied payment that is not itself a partial
+                            ' First pass: the first applied payment that is not itself a partial
                             ' credit reversal and matches the credit amount exactly is cleared as
                             ' of the credit's posting date.
                             For Each dr As DataRow In DS.Tables("APDetail").Select("PartialCreditReversal = 0 AND Amount = " & xNullFunctions.decNull(RemainingToClear, 1, True, Nothing))
                                 sql = "EXEC ClearAppliedPaymentByAppliedPaymentID " & xNullFunctions.iNull(dr("ID"), 1, True) & ", " & xNullFunctions.dNull(CM.PostingDate, 1, True) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                                 DT.ExecuteSQL(sql, errorMsg, Nothing)
+                                If errorMsg <> "" Then
+                                    MsgBox(errorMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.ApplicationModal, gBrandName)
+                                    Exit Sub
+                                End If
                                 ClearedPartialCredit = True
+                                Exit For
                             Next
                             If Not ClearedPartialCredit Then
                                 ' Second pass, only when no exact match was found. Payments are
@@ -226,16 +236,28 @@ Partial Public Class frmRentalUnitTransactionAccount
                                         Dim RepostAmount As Decimal = xNullFunctions.decNull(dr("Amount"), 0, True, Nothing) - RemainingToClear
                                         sql = "EXEC [ClearAndRepostAppliedPaymentByAppliedPaymentID] " & xNullFunctions.iNull(dr("ID"), 1, True) & ", " & xNullFunctions.dNull(CM.PostingDate, 1, True) & "," & xNullFunctions.decNull(RepostAmount, 1, True, Nothing) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                                         DT.ExecuteSQL(sql, errorMsg, Nothing)
+                                        If errorMsg <> "" Then
+                                            MsgBox(errorMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.ApplicationModal, gBrandName)
+                                            Exit Sub
+                                        End If
                                         RemainingToClear -= xNullFunctions.decNull(dr("Amount"), 0, True, Nothing)
                                         ClearedPartialCredit = True
                                     ElseIf xNullFunctions.decNull(dr("Amount"), 0, True, Nothing) = RemainingToClear Then
                                         sql = "EXEC ClearAppliedPaymentByAppliedPaymentID " & xNullFunctions.iNull(dr("ID"), 1, True) & ", " & xNullFunctions.dNull(CM.PostingDate, 1, True) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                                         DT.ExecuteSQL(sql, errorMsg, Nothing)
+                                        If errorMsg <> "" Then
+                                            MsgBox(errorMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.ApplicationModal, gBrandName)
+                                            Exit Sub
+                                        End If
                                         RemainingToClear -= xNullFunctions.decNull(dr("Amount"), 0, True, Nothing)
                                         ClearedPartialCredit = True
                                     Else
                                         sql = "EXEC ClearAppliedPaymentByAppliedPaymentID " & xNullFunctions.iNull(dr("ID"), 1, True) & ", " & xNullFunctions.dNull(CM.PostingDate, 1, True) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                                         DT.ExecuteSQL(sql, errorMsg, Nothing)
+                                        If errorMsg <> "" Then
+                                            MsgBox(errorMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.ApplicationModal, gBrandName)
+                                            Exit Sub
+                                        End If
                                         RemainingToClear -= xNullFunctions.decNull(dr("Amount"), 0, True, Nothing)
                                     End If
                                     ' Stop once a payment has covered the rest of the credit.
