@@ -52,7 +52,7 @@ Partial Public Class frmTransactionAccount
                 ' because the handles below refer to the new table.
                 Me.gvmain.RefreshData()
 
-                If Me.ARTCollection.Count > 0 Then selRowIdx = Me.ARTCollection.Count - 1
+                If selRowIdx = -1 AndAlso Me.ARTCollection.Count > 0 Then selRowIdx = Me.ARTCollection.Count - 1
                 If selRowIdx > -1 Then 'Check for >= 0 cause if it doesn't exist it will find a 0 row, which if not found is -1.
                     gvmain.SelectRow(selRowIdx)
                     Me.gvmain.FocusedRowHandle = selRowIdx
