@@ -37,7 +37,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                     'keep selection
                     If gvmain.SelectedRowsCount > 0 Then
                         ' A row selected in the full list may be a reversal that is absent from
-                        ' the hidden list. That gives -1, and no row is selected.
+                        ' the hidden list. That gives -1, and the last row is selected.
                         Dim ART As ARTransaction = mAllARTS(gvmain.GetSelectedRows(0))
                         Try
                             selID = mHiddenARTS.IndexOf(ART)
@@ -50,7 +50,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                 End If
 
                 gvmain.RefreshData()
-                If ARTCollection.Count > 0 Then
+                If selID = -1 AndAlso ARTCollection.Count > 0 Then
                     selID = ARTCollection.Count - 1
                 End If
 
