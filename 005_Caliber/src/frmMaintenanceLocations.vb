@@ -58,7 +58,7 @@ Public Class frmMaintenanceLocations
         Dim strError As String = ""
 
         ' InputBox returns an empty string on Cancel, so nothing is added.
-        If sLocation <> "" Then
+        If sLocation.Trim <> "" Then
             For Each vRow As DataGridViewRow In Me.dgMain.Rows
                 ' Exact, case-sensitive match on the trimmed input.
                 If CType(vRow.Tag, TaxType).Location = sLocation.Trim Then
