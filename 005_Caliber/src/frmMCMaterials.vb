@@ -105,7 +105,7 @@ Public Class frmMCMaterials
                 Dim strLineItem As String = ""
 
                 ' An empty answer, including Cancel, adds nothing.
-                If strCategory <> "" Then
+                If strCategory.Trim <> "" Then
                     ' Count - 2 skips the trailing "<new category>" entry.
                     For i = 0 To cboCategories.Items.Count - 2
                         If TypeOf cboCategories.Items(i) Is MaintenanceCategory Then
