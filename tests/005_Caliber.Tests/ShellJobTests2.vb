@@ -135,6 +135,30 @@ Public Class ShellJobTests2
                 End Sub)
     End Sub
 
+    ' Maintenance tax types (frmMaintenanceLocations, AP menu): a tax type renamed in its grid keeps
+    ' the rate the grid shows with its percent sign.
+    <Fact>
+    Public Sub MaintenanceTaxTypes_ARenamedTaxTypeKeepsItsRate()
+        Dim er As String = ""
+        Dim t As New Common_Objects.TaxType With {.Location = "Pool supplies", .SalesTax = 7.5D}
+        Assert.True(t.Save(er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmMaintenanceLocations()
+                        f.Show()
+                        Dim grid = CType(Member(f, "dgMain"), DataGridView)
+                        Dim row = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CType(r.Tag, Common_Objects.TaxType).MLocID = t.MLocID)
+                        grid.CurrentCell = row.Cells("colLocation")
+                        grid.BeginEdit(True)
+                        grid.EditingControl.Text = "Pool and spa supplies"
+                        grid.EndEdit()
+                        Application.DoEvents()
+                    End Using
+                End Sub)
+        Dim saved = mDB.Read("SELECT Location, SalesTax FROM MaintenanceLocations WHERE MLocID = ?", t.MLocID)
+        Assert.Equal("Pool and spa supplies", CStr(saved.Rows(0)(0)))
+        Assert.Equal(7.5D, CDec(saved.Rows(0)(1)))
+    End Sub
+
     ' Custom file formats (UtilityClasses.CustomFile, frmCustomValidationOutput): a saved format
     ' with one of the catalog's columns is read back whole by its ID, the column with its settings.
     <Fact>
