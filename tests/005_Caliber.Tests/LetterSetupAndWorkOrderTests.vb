@@ -74,6 +74,25 @@ Public Class LetterSetupAndWorkOrderTests
                 End Sub)
     End Sub
 
+    ' A work order's labour charge (frmMCTime): a cost worked out from rate and hours goes when the
+    ' hours are then set to zero, so the charge can't be entered with the old cost.
+    <Fact>
+    Public Sub LabourCharge_HoursSetToZero_ClearTheCost()
+        Dim cost As String = Nothing
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmMCTime(0, Nothing)
+                        f.Show()
+                        Member(f, "txtRate").Text = "10"
+                        Member(f, "txtHours").Text = "2"
+                        Invoke(f, "txtHours_Leave")
+                        Member(f, "txtHours").Text = "0"
+                        Invoke(f, "txtHours_Leave")
+                        cost = CType(Member(f, "txtCost"), Control).Text
+                    End Using
+                End Sub)
+        Assert.Equal("", cost)
+    End Sub
+
     ' Architectural request: the "Advanced to" action the processing saves moves the
     ' request's own StageID to that stage.
     <Fact>
