@@ -380,7 +380,7 @@ Public Class frmOtherDeposits
                     Next
                 End If
             Else
-                If cboCodes.SelectedItem IsNot Nothing AndAlso cboCodes.SelectedItem IsNot Nothing Then
+                If cboCodes.SelectedItem IsNot Nothing AndAlso TypeOf cboCodes.SelectedItem Is ListItem Then
                     For i As Integer = 0 To cboClients.Items.Count - 1
                         If CType(cboClients.Items(i), ListItem).Value = CType(cboCodes.SelectedItem, ListItem).Value Then
                             cboClients.SelectedIndex = i
@@ -391,7 +391,7 @@ Public Class frmOtherDeposits
             End If
             bSelecting = False
             Dim liCust As ListItem = Nothing
-            If cboClients.SelectedItem IsNot Nothing Then
+            If TypeOf cboClients.SelectedItem Is ListItem Then
                 liCust = CType(cboClients.SelectedItem, ListItem)
                 If mClientID <> liCust.Value Then
                     mClientID = liCust.Value
