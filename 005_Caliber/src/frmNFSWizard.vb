@@ -468,7 +468,7 @@ Public Class frmNFSWizard
                 Else
                     ' Without a reason, the posting code's line-item description is used, or the
                     ' posting code itself when that is empty.
-                    .Description = IIf(DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription <> "", DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription, .PostingCode)
+                    .Description = IIf(DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription <> "", DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription, .PostingCode.ToString)
                 End If
 
                 ' ToShortDateString drops the time of day from the fee date.
@@ -937,7 +937,8 @@ Public Class frmNFSWizard
                                             oParam = arParams.ToArray(GetType(OleDb.OleDbParameter))
 
                                             If Not DT.ExecuteSP("SaveStatement", oParam, eMsg) Then
-
+                                                MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                                Return False
                                             End If
                                         End If
                                     Else
@@ -956,7 +957,7 @@ Public Class frmNFSWizard
             End If
 
         Catch ex As Exception
-            ' Any exception returns False with no message.
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             Return False
 
         End Try
