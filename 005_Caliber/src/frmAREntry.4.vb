@@ -56,7 +56,7 @@ Partial Public Class frmAREntry
         End If
         ' The description falls back from the typed text, to the posting code's line item
         ' description, to the posting code itself.
-        .Description = IIf(txtDescription.Text <> "", txtDescription.Text, IIf(DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription <> "", DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription, mCurTrans.PostingCode))
+        .Description = IIf(txtDescription.Text <> "", txtDescription.Text, IIf(DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription <> "", DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription, mCurTrans.PostingCode.ToString))
         If cboPaymentType.SelectedItem IsNot Nothing Then
           .PaymentType = CType(CType(cboPaymentType.SelectedItem, ListItem).Value, AlmeVo.Enums.PaymentTypes)
         End If
