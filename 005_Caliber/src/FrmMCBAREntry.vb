@@ -810,7 +810,7 @@ Public Class frmMCBAREntry
 
                 ' The description falls back in this order: the typed text, then the posting
                 ' code's LineItemDescription, then the posting code itself.
-                .Description = IIf(txtDescription.Text <> "", txtDescription.Text, IIf(CType(cboPostingCodes.SelectedItem, CaliberData.PostingCode).LineItemDescription <> "", CType(cboPostingCodes.SelectedItem, CaliberData.PostingCode).LineItemDescription, .PostingCode))
+                .Description = IIf(txtDescription.Text <> "", txtDescription.Text, IIf(CType(cboPostingCodes.SelectedItem, CaliberData.PostingCode).LineItemDescription <> "", CType(cboPostingCodes.SelectedItem, CaliberData.PostingCode).LineItemDescription, .PostingCode.ToString))
 
                 If cboPaymentType.SelectedItem IsNot Nothing Then .PaymentType = CInt(CType(cboPaymentType.SelectedItem, Common_Objects.ListItem).Value)
 
