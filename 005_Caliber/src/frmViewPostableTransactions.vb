@@ -262,7 +262,7 @@ Public Class frmViewPostableTransactions
                 End If
                 ' Falls back from the row description to the posting code's line item description
                 ' when the row description is blank.
-                .Description = IIf(ldesc <> "", ldesc, IIf(pc.LineItemDescription <> "", pc.LineItemDescription, .PostingCode))
+                .Description = IIf(ldesc <> "", ldesc, IIf(pc.LineItemDescription <> "", pc.LineItemDescription, .PostingCode.ToString))
                 If pc.Type = Enums.PostingCodeTypes.Credit Then .PaymentType = Enums.PaymentTypes.Credit
                 .PostingDate = dPostDate.ToShortDateString
                 .RefNumber = xNullFunctions.iNull(CType(dgr.Tag, iColligoTransaction).AccountTransID, 0, True)
