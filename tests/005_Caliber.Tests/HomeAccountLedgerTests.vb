@@ -142,4 +142,28 @@ Public Class HomeAccountLedgerTests
                 End Sub)
         Assert.DoesNotContain(False, reversed())
     End Sub
+
+    ' Partial Credit on a charge (frmPartialCredit): Save with the amount box emptied is answered with the message asking
+    ' for an amount, and the dialog stays open.
+    <Fact>
+    Public Sub PartialCredit_SaveWithTheAmountEmptied_AsksForAnAmount()
+        Dim messages As New List(Of String), result As DialogResult
+        Sta.Run(Sub()
+                    Dim charge As New Common_Objects.ARTransaction() With {.PostingDate = Today, .Amount = 150D, .Description = "Assessment"}
+                    Using f As New Caliber.frmPartialCredit(1, charge), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub()
+                                                      For Each d As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+                                                          messages.Add(CStr(d.GetType().GetField("msgbox_text", Any)?.GetValue(d)))
+                                                          d.Close()
+                                                      Next
+                                                  End Sub
+                        f.Show()
+                        CType(Member(f, "txtCreditAmount"), Control).Text = ""
+                        Click(f, "btnSave")
+                        result = f.DialogResult
+                    End Using
+                End Sub)
+        Assert.Contains("You have not configured an amount to credit, please check your settings and try again.", messages)
+        Assert.Equal(DialogResult.None, result)
+    End Sub
 End Class
