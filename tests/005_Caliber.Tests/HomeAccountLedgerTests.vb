@@ -166,4 +166,33 @@ Public Class HomeAccountLedgerTests
         Assert.Contains("You have not configured an amount to credit, please check your settings and try again.", messages)
         Assert.Equal(DialogResult.None, result)
     End Sub
+
+    ' Returned item (frmNFSWizard) for WCH-0002's payment, its fee charged with no reason on the Late Fee code stored
+    ' without a line-item description: the fee is posted to the payment's account under the posting code's name.
+    <Fact>
+    Public Sub ReturnedItemFee_WithoutAReason_IsPostedUnderThePostingCode()
+        Dim er As String = "", ds As New DataSet, posted As Boolean
+        SharedObjects.Globals.CCSettings = New SharedObjects.ClientClosingSettings
+        Assert.True(mDB.Data.ExecuteSQL("UPDATE PostingCodes SET LineItemDescription = '' WHERE ClientID = 1 AND PostingCode = 'LATE'", er), er)
+        Try
+            Assert.True(mDB.Data.SelectFill("EXEC LoadUnitTransactionAccountDetails 2, 1", "D", ds, er), er)
+            Dim payment As New Common_Objects.ARTransaction(ds.Tables("D").Select("Description = 'Payment'").First(), 0)
+            Assert.True(mDB.Data.SelectFill("EXEC LoadPostingCodes 1", "PC", ds, er), er)
+            payment.PostingCode = New CaliberData.PostingCode(ds.Tables("PC").Select("PostingCode = 'PMT'").Single())
+            Sta.Run(Sub()
+                        Using f As New Caliber.frmNFSWizard(payment, Common_Objects.CommonFunctions.LoadUnitAccount(2)), answerer = Answer(Sub(d) d.Close())
+                            Dim codes = CType(Member(f, "cboPostingCodes"), DevExpress.XtraEditors.ComboBoxEdit)
+                            codes.Properties.Items.Add(New CaliberData.PostingCode(ds.Tables("PC").Select("PostingCode = 'LATE'").Single()))
+                            codes.SelectedIndex = 0
+                            CType(Member(f, "txtNSFFee"), Control).Text = "25"
+                            CType(Member(f, "dpPostingDateFee"), DevExpress.XtraEditors.DateEdit).DateTime = Today
+                            posted = CBool(Invoke(f, "PostFee", ""))
+                        End Using
+                    End Sub)
+            Assert.True(posted)
+            Assert.Equal(1, mDB.Read("SELECT Amount FROM ARTransactions WHERE UnitAccountID = 2 AND TAcctID = 1 AND Description = 'LATE' AND Amount = 25").Rows.Count)
+        Finally
+            Assert.True(mDB.Data.ExecuteSQL("UPDATE PostingCodes SET LineItemDescription = 'Late Fee' WHERE ClientID = 1 AND PostingCode = 'LATE'; DELETE FROM ARTransactions WHERE UnitAccountID = 2 AND Description = 'LATE'", er), er)
+        End Try
+    End Sub
 End Class
