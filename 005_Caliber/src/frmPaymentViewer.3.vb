@@ -45,9 +45,9 @@ Partial Public Class frmPaymentViewer
             Dim x2 As Integer = xPos + 250
             Dim x3 As Integer = xPos + 500
             yPos = 0
-            ' This is the number of lines that fit between the margins. For example, a 900-unit
-            ' margin height and a 15-unit font line give 60.
-            linesPerPage = CDec(ev.MarginBounds.Height / printFont.GetHeight(ev.Graphics))
+            ' This is the number of whole lines that fit between the margins below the title. For
+            ' example, a 900-unit margin height and a 15-unit font line give 56.
+            linesPerPage = Math.Floor(CDec((ev.MarginBounds.Height - 50) / printFont.GetHeight(ev.Graphics)))
             ev.Graphics.DrawString(docName, titleFont, Brushes.Black, xPos, yMargin)
             yMargin = yMargin + 50
             While linesPrinted < linesPerPage
@@ -61,15 +61,19 @@ Partial Public Class frmPaymentViewer
                 yPos = yMargin + (linesPrinted * printFont.GetHeight(ev.Graphics))
                 If firstRow Then
                     firstRow = False
-                    ev.Graphics.DrawString(s(0), New Font(printFont, FontStyle.Underline), Brushes.Black, xPos, yPos, New StringFormat)
-                    ev.Graphics.DrawString(s(1), New Font(printFont, FontStyle.Underline), Brushes.Black, x1, yPos, New StringFormat)
-                    ev.Graphics.DrawString(s(2), New Font(printFont, FontStyle.Underline), Brushes.Black, x2, yPos, New StringFormat)
-                    ev.Graphics.DrawString(s(3), New Font(printFont, FontStyle.Underline), Brushes.Black, x3, yPos, New StringFormat)
+                    Using underlineFont As New Font(printFont, FontStyle.Underline), fmt As New StringFormat
+                        ev.Graphics.DrawString(s(0), underlineFont, Brushes.Black, xPos, yPos, fmt)
+                        ev.Graphics.DrawString(s(1), underlineFont, Brushes.Black, x1, yPos, fmt)
+                        ev.Graphics.DrawString(s(2), underlineFont, Brushes.Black, x2, yPos, fmt)
+                        ev.Graphics.DrawString(s(3), underlineFont, Brushes.Black, x3, yPos, fmt)
+                    End Using
                 Else
-                    ev.Graphics.DrawString(s(0), printFont, Brushes.Black, xPos, yPos, New StringFormat)
-                    ev.Graphics.DrawString(s(1), printFont, Brushes.Black, x1, yPos, New StringFormat)
-                    ev.Graphics.DrawString(s(2), printFont, Brushes.Black, x2, yPos, New StringFormat)
-                    ev.Graphics.DrawString(s(3), printFont, Brushes.Black, x3, yPos, New StringFormat)
+                    Using fmt As New StringFormat
+                        ev.Graphics.DrawString(s(0), printFont, Brushes.Black, xPos, yPos, fmt)
+                        ev.Graphics.DrawString(s(1), printFont, Brushes.Black, x1, yPos, fmt)
+                        ev.Graphics.DrawString(s(2), printFont, Brushes.Black, x2, yPos, fmt)
+                        ev.Graphics.DrawString(s(3), printFont, Brushes.Black, x3, yPos, fmt)
+                    End Using
                 End If
                 linesPrinted = linesPrinted + 1
             End While
