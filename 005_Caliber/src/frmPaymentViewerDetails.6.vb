@@ -328,8 +328,10 @@ Partial Public Class frmPaymentViewerDetails
             End If
 
             ' An empty result means the branch already reported the problem or found no image. In
-            ' either case no viewer opens.
-            If e.Result IsNot Nothing Then
+            ' either case no viewer opens. A failed lookup is reported here.
+            If e.Error IsNot Nothing Then
+                XtraMessageBox.Show("Error getting check image.", "Error Downloading Check Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ElseIf e.Result IsNot Nothing Then
                 ' Every branch that sets e.Result stores a List(Of CheckImage). A different type
                 ' here would make this cast throw.
                 Dim CheckImages = CType(e.Result, List(Of Integrations.Banking.CheckImage))
