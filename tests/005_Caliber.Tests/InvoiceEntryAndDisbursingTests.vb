@@ -173,6 +173,32 @@ Public Class InvoiceEntryAndDisbursingTests
         End Using
     End Sub
 
+    ' Payment Viewer opened for Willow Creek HOA: the association is chosen and its bank accounts are listed; with
+    ' corporate accounting not allowed, Lakeside Corporate (a corporate-accounting client) is not offered.
+    <Fact>
+    Public Sub PaymentViewer_OpenedForAClient_ChoosesItAndListsItsAccounts()
+        Dim allowed = Common_Objects.Globals.gMgmtCoAllowCorporateAccounting
+        Dim willowCreek = CInt(mDB.Read("SELECT ClientID FROM Clients WHERE ClientCode = ?", "WCH").Rows(0)(0))
+        Dim clients As String() = Nothing, chosen As String = Nothing, accounts As Integer = 0
+        Try
+            Common_Objects.Globals.gMgmtCoAllowCorporateAccounting = False
+            Sta.Run(Sub()
+                        Using f As New Caliber.frmPaymentViewer(willowCreek)
+                            f.Show()
+                            clients = f.cboClients.Items.Cast(Of Common_Objects.Client)().Select(Function(c) c.Name).ToArray()
+                            chosen = CType(f.cboClients.SelectedItem, Common_Objects.Client)?.Name
+                            accounts = f.cboAccounts.Items.Count
+                        End Using
+                    End Sub)
+        Finally
+            Common_Objects.Globals.gMgmtCoAllowCorporateAccounting = allowed
+        End Try
+        Assert.Contains("Harbor View Rentals", clients)
+        Assert.DoesNotContain("Lakeside Corporate", clients)
+        Assert.Equal("Willow Creek HOA", chosen)
+        Assert.NotEqual(0, accounts)
+    End Sub
+
     ' AP workflow: a stage saved with no name (the AP setup's save) is loaded back with its process, with an empty name.
     <Fact>
     Public Sub WorkflowStage_SavedWithNoName_LoadsWithItsProcess()
