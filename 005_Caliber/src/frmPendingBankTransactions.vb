@@ -56,7 +56,7 @@ Public Class frmPendingBankTransactions
         Dim dt As New DataTable()
         Dim acct As Account = CommonFunctions.GetAccount(_accountId, Globals.DT)
 
-        ' Taken before any bank call. A later change to mStartingBalance does not reach this copy.
+        ' Taken before any bank call. The QUAVENO path takes it again once it has fetched the balance.
         Dim runningBalance As Decimal = mStartingBalance
 
         dt.Columns.Add("Transaction Date", GetType(Date))
