@@ -131,6 +131,10 @@ Partial Public Class frmMain
                     coreOut.Dispose()
                 Catch
                 End Try
+                Try
+                    File.Delete(gPrimaryAppPath & "DataCore.dll")
+                Catch
+                End Try
             End If
         End Try
 
