@@ -139,7 +139,7 @@ Partial Public Class frmMain
 
             Dim abi As New BelteLin.AutomatedBankingIntegration(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, "C:\Users\alex.sample\AppData\Roaming\Caliber\auto-rec.log")
             Dim eMsg1 As String = ""
-            abi.RunAllianceNightlyTransactionProcessing(clientId, transDate, 999, clntNumber, alliancePass, eMsg1)
+            If Not abi.RunAllianceNightlyTransactionProcessing(clientId, transDate, 999, clntNumber, alliancePass, eMsg1) Then Throw New Exception(eMsg1)
 
         Catch ex As Exception
 
@@ -265,7 +265,10 @@ Partial Public Class frmMain
 
             ' The bank ID is fixed at 1, and iNull also falls back to 1.
             Dim sqlClnts = $"EXEC GetClientIDsPerBank " & xNullFunctions.iNull(iBankID, 1)
-            Globals.DT.SelectFill(sqlClnts, "Clients", ds, eMsg)
+            If Not Globals.DT.SelectFill(sqlClnts, "Clients", ds, eMsg) Then
+                MsgBox(eMsg)
+                Exit Sub
+            End If
 
             Dim autoRecSched As New ArrayList
 
@@ -420,7 +423,7 @@ Partial Public Class frmMain
                 ' The arguments are positional, so their order must match the method's parameter
                 ' list exactly. eMsgDfd sits between the DFD and IFD skip flags, not with the
                 ' other skip flags.
-                abi.RunAutomatedBankingIntegration(clientId, skipBcfd, skipDfd, eMsgDfd, skipIfd, skipMajor, skipAmlm, skipArb, rn, -1, eMsg, True, lockboxFileFolder, clntNumber, alliancePass)
+                If Not abi.RunAutomatedBankingIntegration(clientId, skipBcfd, skipDfd, eMsgDfd, skipIfd, skipMajor, skipAmlm, skipArb, rn, -1, eMsg, True, lockboxFileFolder, clntNumber, alliancePass) Then Throw New Exception(eMsg)
 
             Catch ex As Exception
 
