@@ -57,4 +57,22 @@ Public Class LockboxImportTests
         Dim applied = mDB.Read("SELECT sum(p.Amount) FROM AppliedPayments p JOIN ARTransactions t ON t.ARTransactionID = p.ARTransPaymentID WHERE t.Description = ? GROUP BY t.UnitAccountID ORDER BY t.UnitAccountID", "Lockbox test")
         Assert.Equal({"50", "175"}, applied.Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0)).ToString("0")).ToArray())
     End Sub
+
+    ' AR > Import Lockbox File opened twice: the second opening lists the same imports, and the
+    ' main window's bar manager holds no more items than after the first.
+    <Fact>
+    Public Sub LockboxMenu_OpenedAgain_HoldsTheSameItems()
+        Sta.Run(Sub()
+                    Using main As New Caliber.frmMain(), answerer = Answer(Sub(f) f.Close())
+                        Dim items = CType(Member(main, "BarManager1"), DevExpress.XtraBars.BarManager).Items
+                        Dim captions = Function() main.LockboxToolStripMenuItem.ItemLinks.Cast(Of DevExpress.XtraBars.BarItemLink)().Select(Function(l) l.Item.Caption).ToArray()
+                        Invoke(main, "LockboxToolStripMenuItem_DropDownOpening")
+                        Dim first = captions(), count = items.Count
+                        Invoke(main, "LockboxToolStripMenuItem_DropDownOpening")
+                        Assert.NotEmpty(first)
+                        Assert.Equal(first, captions())
+                        Assert.Equal(count, items.Count)
+                    End Using
+                End Sub)
+    End Sub
 End Class

@@ -111,6 +111,25 @@ Public Class MainWindowTests
         Assert.All(days, Sub(d) Assert.True(d.DayOfWeek = DayOfWeek.Friday AndAlso d.Day >= 20 AndAlso d.Day <= 26 AndAlso d >= Today))
     End Sub
 
+    ' View > Import Dashboard Layout (DashboardLayout.Import): a file that is no layout export is
+    ' refused, and the dashboard layouts saved before stay as they were.
+    <Fact>
+    Public Sub ImportingAFileThatIsNoLayout_KeepsTheSavedLayouts()
+        Dim saved As String = Caliber.Globals.gUserSettingsPath & "DEhome.xml"
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "layout-" & Guid.NewGuid().ToString("N") & ".cdbl")
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
+        Dim before As Byte() = If(IO.File.Exists(saved), IO.File.ReadAllBytes(saved), Nothing)
+        IO.File.WriteAllText(saved, "<home layout />")
+        IO.File.WriteAllText(file, "Dashboard notes, not a layout")
+        Try
+            Assert.False(New Caliber.DashboardLayout().Import(file))
+            Assert.Equal("<home layout />", IO.File.ReadAllText(saved))
+        Finally
+            IO.File.Delete(file)
+            If before Is Nothing Then IO.File.Delete(saved) Else IO.File.WriteAllBytes(saved, before)
+        End Try
+    End Sub
+
     ' The update feed as 005_Caliber/start.sh writes it.
     Private Shared Function WriteFeed(version As String) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "caliber-feed-" & Guid.NewGuid().ToString("N") & ".xml")
