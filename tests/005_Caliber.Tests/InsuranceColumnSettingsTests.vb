@@ -24,10 +24,12 @@ Public Class InsuranceColumnSettingsTests
         Dim typeVisible As Boolean = True
         Sta.Run(Sub()
                     Using host As New Form(), f As New Caliber.frmInsurance()
+                        ' Read as the screen's Load ends: a later resize of the grid gives each column the visibility of
+                        ' the grid's own saved view again (DJDataGridView.SetProperties).
+                        AddHandler f.Load, Sub() typeVisible = Field(Of DataGridViewColumn)(f, "_colType").Visible
                         host.Controls.Add(f)
                         host.Show()
                         Application.DoEvents()
-                        typeVisible = Field(Of DataGridViewColumn)(f, "_colType").Visible
                     End Using
                 End Sub)
         Assert.False(typeVisible)
