@@ -115,7 +115,7 @@ Partial Public Class frmMasterChartOfAccounts
                         Dim ErrorText As String = ""
                         Dim dtList As New List(Of String)
                         ' The existing items are replaced only when the date request succeeds. On
-                        ' failure the list is left as it was and no message is shown.
+                        ' failure the list is left as it was and the error is shown.
                         If elmenia IsNot Nothing AndAlso elmenia.GetStatementDates(AccountTypes.BankAccount, Act.BankAccountNumber, dtList, ErrorText) = True Then
                             For Each mi As ToolStripMenuItem In ViewBankStatementToolStripMenuItem.DropDownItems
                                 RemoveHandler mi.Click, AddressOf GetELMENIAStatement
@@ -148,6 +148,9 @@ Partial Public Class frmMasterChartOfAccounts
                         Me.Cursor = Cursors.Default
                         Cursor.Show()
 
+                        If ErrorText <> "" Then
+                            MsgBox(ErrorText, MsgBoxStyle.Exclamation, "Statement Retrieval Error")
+                        End If
                     ElseIf CommonFunctions.HasBankStatements(Act.AccountID) = True Then
                         Me.Cursor = Cursors.WaitCursor 'shows the hourglass cursor
                         Cursor.Show()
@@ -175,6 +178,10 @@ Partial Public Class frmMasterChartOfAccounts
 
                         Me.Cursor = Cursors.Default
                         Cursor.Show()
+
+                        If strError <> "" Then
+                            MsgBox(strError, MsgBoxStyle.Exclamation, "Statement Retrieval Error")
+                        End If
                     Else
                         ' Reached only for a bank-linked account that matches none of the three
                         ' sources. Exit Sub still runs the Finally block, so the timing is logged.
