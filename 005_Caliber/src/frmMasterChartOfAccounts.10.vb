@@ -417,7 +417,7 @@ Partial Public Class frmMasterChartOfAccounts
             If Me.gvMain.FocusedRowHandle >= 0 Then
                 Dim Act As Account = Me.gvMain.GetRow(Me.gvMain.FocusedRowHandle)
 
-                Dim frm As New frmQUAVENOLoadTransactions
+                Using frm As New frmQUAVENOLoadTransactions
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     Dim FromDate As Date = frm.FromDate
                     Dim ToDate As Date = frm.ToDate
@@ -438,6 +438,7 @@ Partial Public Class frmMasterChartOfAccounts
                         MsgBox("An error occurred while downloading and processing DataVault transactions.  The error was:  " & strError, MsgBoxStyle.Exclamation, "DataVault Loading Failed")
                     End If
                 End If
+                End Using
             End If
 
         Catch ex As Exception
@@ -459,8 +460,9 @@ Partial Public Class frmMasterChartOfAccounts
                 Dim Act As Account = Me.gvMain.GetRow(Me.gvMain.FocusedRowHandle)
                 ' The pending-transactions form is keyed by AccountID only. The same focused-row
                 ' rule applies: no row means no form.
-                Dim frm As New frmPendingBankTransactions(Act.AccountID)
+                Using frm As New frmPendingBankTransactions(Act.AccountID)
                 frm.ShowDialog()
+                End Using
             End If
 
         Catch ex As Exception
