@@ -200,7 +200,7 @@ Partial Public Class frmMasterChartOfAccounts
             Try
                 Dim CurrentAccount As Account = gvMain.GetRow(gvMain.FocusedRowHandle)
 
-                Dim frmCR As New SharedObjects.frmCRReportOptions(False)
+                Using frmCR As New SharedObjects.frmCRReportOptions(False)
                 ' Cancel stops here; the outer Finally still records the timing.
                 If (frmCR.ShowDialog = Windows.Forms.DialogResult.Cancel) Then
                     Exit Sub
@@ -218,6 +218,7 @@ Partial Public Class frmMasterChartOfAccounts
                 Else
                     ReportGenUtility.Functions.ShowReportViewer(rpt, False)
                 End If
+                End Using
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             End Try
