@@ -58,6 +58,27 @@ Public Class LedgerJobTests2
         Exec("DELETE FROM Accounts WHERE AccountNumber = '6100'")
     End Sub
 
+    ' Master chart of accounts (an association's chart opened again, as choosing the association
+    ' again does): each account is listed once.
+    <Fact>
+    Public Sub ChartOfAccounts_OpenedAgain_ListsEachAccountOnce()
+        Sta.Run(Sub()
+                    Dim client As New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1}
+                    Using f As New Caliber.frmMasterChartOfAccounts(False)
+                        f.Show()
+                        Dim loaded = Function() Not CType(Member(f, "bwLoad"), System.ComponentModel.BackgroundWorker).IsBusy
+                        f.LoadForm(client)
+                        WaitFor(loaded)
+                        f.LoadForm(client)
+                        WaitFor(loaded)
+                        Dim grid = CType(Member(f, "gvMain"), DevExpress.XtraGrid.Views.Grid.GridView)
+                        Dim ids = Enumerable.Range(0, grid.RowCount).Select(Function(i) CType(grid.GetRow(i), Common_Objects.Account).AccountID).ToList()
+                        Assert.NotEmpty(ids)
+                        Assert.Equal(ids.Distinct().Count(), ids.Count)
+                    End Using
+                End Sub)
+    End Sub
+
     ' Transferring entries between transaction accounts (frmTransferTransactions): an entry of a
     ' delinquency is bound to the other entries of that delinquency, so they move together.
     <Fact>
