@@ -45,6 +45,32 @@ Public Class AssociationsJobTests2
                 End Sub)
     End Sub
 
+    ' Contact groups (frmManageClientContactGroup, Edit): a group whose name is blanked while its ARC
+    ' committee box is ticked is not saved, and keeps its stored name.
+    <Fact>
+    Public Sub ContactGroup_EditedWithItsNameBlanked_KeepsItsStoredName()
+        Dim g As New Common_Objects.ContactGroup() With {.ClientID = 1, .GroupName = "Tennis Committee"}
+        Dim er As String = ""
+        Assert.True(g.Save(er), er)
+        Caliber.Globals.gCore.LoadStubs()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmManageClientContactGroup(1), answer As New Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler answer.Tick, Sub()
+                                                    For Each d In Application.OpenForms.OfType(Of Caliber.frmContactGroup)().Where(Function(x) x.Visible).ToArray()
+                                                        d.GroupName = ""
+                                                        d.ArcCommittee = True
+                                                        Click(d, "btnOK")
+                                                    Next
+                                                End Sub
+                        f.GetType().GetMethod("LoadClients", Any).Invoke(f, Nothing)
+                        Dim list = CType(f.GetType().GetField("_lstGroups", Any).GetValue(f), DevExpress.XtraEditors.ListBoxControl)
+                        list.SelectedItem = CType(list.Items, IEnumerable).Cast(Of Common_Objects.ContactGroup)().Single(Function(x) x.ContactGroupID = g.ContactGroupID)
+                        Click(f, "tsbEdit")
+                    End Using
+                End Sub)
+        Assert.Equal("Tennis Committee", CStr(mDB.Read("SELECT GroupName FROM ContactGroups WHERE GroupID = ?", g.ContactGroupID).Rows(0)(0)))
+    End Sub
+
     ' A new owner's account number (GenerateNewAccountNumber, as the import and the change-of-owner
     ' wizard draw it): the client code, the delimiter and the next number not yet used, padded to
     ' the association's minimum length.
