@@ -366,6 +366,12 @@ Public Class frmManageClientContactGroups
                      & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
 
                 DT.ExecuteSQL(sSQL, sMessage, Nothing)
+                If sMessage <> "" Then
+                    bNew = False
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
+                    MessageBox.Show("Error: " & sMessage)
+                    Return False
+                End If
                 btnSave.Enabled = False
                 mItem.Text = txtGroupName.Text
 
