@@ -261,7 +261,9 @@ Public Class frmPostingCodes
         Dim tableInputs As Dictionary(Of String, DataTable) = New Dictionary(Of String, DataTable) From {{"@IDValues", SharedObjects.Functions.BuildIdValueListDatatable(d)}}
         Dim dbparm() As OleDb.OleDbParameter = New ArrayList().ToArray(GetType(OleDb.OleDbParameter))
 
-        Globals.DT.ExecuteSPWithTableInputs(tableInputs, dbparm, "ChangePostingCodePrecedence_v2", errMsg)
+        If Globals.DT.ExecuteSPWithTableInputs(tableInputs, dbparm, "ChangePostingCodePrecedence_v2", errMsg) = False Then
+            MsgBox(errMsg, vbExclamation, AlmeVo.Globals.gBrandName)
+        End If
     End Sub
 
     Private Sub tsbDown_Click(sender As Object, e As EventArgs) Handles tsbDown.Click
@@ -327,6 +329,12 @@ Public Class frmPostingCodes
                         Exit Sub
                     Else
                         dgMain.RemoveRow(dgvr)
+
+                        'Save the new Posting Code Precedence
+                        SetPostingCodePrecedence()
+
+                        'Reload the posting codes.
+                        LoadPostingCodes()
                     End If
                 End If
 
@@ -366,6 +374,10 @@ Public Class frmPostingCodes
 
         'Setup Event Listeners
         AddHandler EventFactory.Factory.PostingCodeImportHappened, AddressOf PostingCodeImportHappened
+    End Sub
+
+    Private Sub frmPostingCodes_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler EventFactory.Factory.PostingCodeImportHappened, AddressOf PostingCodeImportHappened
     End Sub
 
     Private Sub PostingCodeImportHappened()
@@ -410,7 +422,7 @@ Public Class frmPostingCodes
             dgMain.SetProperties()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbExclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 
