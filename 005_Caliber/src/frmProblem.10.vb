@@ -80,7 +80,7 @@ Partial Public Class frmProblem
                 ElseIf iNull(CType(cboInspectors.SelectedItem, ListItem).Value, 0) <> SharedObjects.Globals.gUsr.RefID Then
                     lblCreatedBy.Text = "(created by:  " & SharedObjects.Globals.gUsr.DisplayFL & ")"
                 End If
-            ElseIf curProblem.CreatedByName <> "" Then
+            ElseIf curProblem IsNot Nothing AndAlso curProblem.CreatedByName <> "" Then
                 lblCreatedBy.Text = "(created by:  " & curProblem.CreatedByName & ")"
             End If
 
@@ -126,6 +126,10 @@ Partial Public Class frmProblem
                         Dim sError As String = ""
                         If MsgBox("Are you sure you want to delete this action?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Confirm Delete") = MsgBoxResult.Yes Then
                             pAction.Delete(sError)
+                            If sError <> "" Then
+                                MessageBox.Show(sError, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Exit Sub
+                            End If
 
                             ' This must run while SelectedRows(0) is still the deleted action's
                             ' row.
@@ -258,7 +262,7 @@ Partial Public Class frmProblem
             Dim sSQL As String = ""
 
             sSQL = "EXEC GetPreviouslyPrintedDocID " & iNull(refType) & ", " & iNull(refID) & ", " & iNull(templateID)
-            Globals.DT.SelectFill(sSQL, "PD", ds, sError)
+            If Not Globals.DT.SelectFill(sSQL, "PD", ds, sError) Then Return False
 
             If ds.Tables("PD").Rows.Count > 0 Then
                 Dim pdIDArrayList As New ArrayList
