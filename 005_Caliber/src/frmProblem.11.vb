@@ -21,6 +21,8 @@ Partial Public Class frmProblem
                     MsgBox("This maintenance issue must be saved prior to entering maintenance company items.", vbOKOnly + vbInformation, gBrandName)
                     Exit Sub
                 End If
+            Else
+                Exit Sub
             End If
 
             Dim VendorID As Integer = 0
@@ -86,6 +88,7 @@ Partial Public Class frmProblem
                     LoadTimeMaterialsEntries()
                 End With
             End If
+            frm.Dispose()
         Catch ex As Exception
             ' The failure is logged first, then rethrown with a bare Throw so the original stack
             ' trace is kept.
@@ -108,6 +111,8 @@ Partial Public Class frmProblem
                     MsgBox("This maintenance issue must be saved prior to entering maintenance company items.", vbOKOnly + vbInformation, gBrandName)
                     Exit Sub
                 End If
+            Else
+                Exit Sub
             End If
 
             Dim frm As New frmMCMaterials(Nothing)
@@ -151,6 +156,7 @@ Partial Public Class frmProblem
                     LoadTimeMaterialsEntries()
                 End With
             End If
+            frm.Dispose()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
             Throw
@@ -228,6 +234,7 @@ Partial Public Class frmProblem
                             End If
                             LoadLocations(MLoc)
                         End If
+                        frm.Dispose()
 
                     Case TimeMaterialEntry.TimeMaterialTypes.RepairedPart, TimeMaterialEntry.TimeMaterialTypes.NewPart
                         Dim frm As New frmMCMaterials(TM)
@@ -264,6 +271,7 @@ Partial Public Class frmProblem
                                 LoadTimeMaterialsEntries()
                             End With
                         End If
+                        frm.Dispose()
                 End Select
             End If
         Catch ex As Exception
@@ -293,6 +301,10 @@ Partial Public Class frmProblem
                 If ConfirmResult = MsgBoxResult.Yes Then
                     Dim ErrMsg As String = ""
                     TM.Delete(ErrMsg)
+                    If ErrMsg <> "" Then
+                        MsgBox(ErrMsg, vbOKOnly + vbExclamation, gBrandName)
+                        Exit Sub
+                    End If
                     ' The grid row is removed in place instead of calling LoadTimeMaterialsEntries
                     ' to rebuild the list.
                     dgTM.RemoveRow(dgTM.SelectedRows(0))
