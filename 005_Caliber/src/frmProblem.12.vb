@@ -52,7 +52,7 @@ Partial Public Class frmProblem
                     Shell("explorer.exe """ & docFilePath.Replace(".rtf", ".pdf") & """", AppWinStyle.NormalFocus, False, -1)
 
                     If bin IsNot Nothing AndAlso bin.Length > 0 Then
-                        Globals.DT.UploadObject(bin, "MaintenanceCompanyInvoices", "MCInvoiceID", "DocBLOB", mci.MCInvoiceID, eMsg)
+                        If Not Globals.DT.UploadObject(bin, "MaintenanceCompanyInvoices", "MCInvoiceID", "DocBLOB", mci.MCInvoiceID, eMsg) Then MsgBox("Failed to store the invoice document for the following reason:  " & eMsg, MsgBoxStyle.Exclamation, "Document Upload Failed")
 
                         Dim doc As New Document : eMsg = ""
                         doc.CreatedBy = gUsr.RefID
@@ -67,14 +67,16 @@ Partial Public Class frmProblem
                         doc.Save(New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr), eMsg)
                     End If
 
-                    ' Entries are marked invoiced only after the invoice records exist. Each Save
-                    ' writes to eMsg, and that text is not shown.
+                    ' Entries are marked invoiced only after the invoice records exist. A failed
+                    ' Save shows its own error, and the success message is then left out.
+                    Dim tmSaveFailed As Boolean = False
                     For Each tm As TimeMaterialEntry In tms
-                        tm.Invoiced = True : tm.Save(eMsg)
+                        tm.Invoiced = True : If Not tm.Save(eMsg) Then tmSaveFailed = True
                     Next
 
                     ' Reloading the grid drops the newly invoiced entries from the next run.
                     LoadTimeMaterialsEntries()
+                    If tmSaveFailed Then Exit Sub
                     MsgBox("Maintenance Company invoice records were created successfully.", MsgBoxStyle.Information, "Invoice Records Created Successfully") : Exit Sub
                 Else
                     If GenerateCaliberInvoice(mci, mciInvoice, bin, eMsg) Then
@@ -87,10 +89,10 @@ Partial Public Class frmProblem
                             End If
                         Next
                         ' This second save stores CaliberInvoiceID and the line links set above.
-                        mci.Save(eMsg)
+                        Dim bSaveFailed As Boolean = Not mci.Save(eMsg)
 
                         If bin IsNot Nothing AndAlso bin.Length > 0 Then
-                            Globals.DT.UploadObject(bin, "MaintenanceCompanyInvoices", "MCInvoiceID", "DocBLOB", mci.MCInvoiceID, eMsg)
+                            If Not Globals.DT.UploadObject(bin, "MaintenanceCompanyInvoices", "MCInvoiceID", "DocBLOB", mci.MCInvoiceID, eMsg) Then MsgBox("Failed to store the invoice document for the following reason:  " & eMsg, MsgBoxStyle.Exclamation, "Document Upload Failed")
 
                             Dim doc As New Document : eMsg = ""
                             doc.CreatedBy = gUsr.RefID
@@ -118,10 +120,11 @@ Partial Public Class frmProblem
                         End If
 
                         For Each tm As TimeMaterialEntry In tms
-                            tm.Invoiced = True : tm.Save(eMsg)
+                            tm.Invoiced = True : If Not tm.Save(eMsg) Then bSaveFailed = True
                         Next
 
                         LoadTimeMaterialsEntries()
+                        If bSaveFailed Then Exit Sub
                         MsgBox("Maintenance Company invoice and Caliber invoice records were created successfully.", MsgBoxStyle.Information, "Invoice Records Created Successfully") : Exit Sub
                     Else
                         MsgBox("Failed to generate the Caliber invoice for the following reason:  " & eMsg, MsgBoxStyle.Exclamation, "Create Invoice Failed") : Exit Sub
@@ -177,9 +180,9 @@ Partial Public Class frmProblem
 
                     For Each mcLineItem As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                         If mcLineItem.Code = tm.PartNumber And mcLineItem.CategoryID = tm.CategoryID And mcLineItem.Type = tm.Type Then
-                            ' Merged entries add to TotalAmount, but AmountPer and Quantity take
-                            ' the values of the last entry merged.
-                            mcLineItem.TotalAmount += tm.TotalCost : mcLineItem.AmountPer = tm.UnitCost : mcLineItem.Quantity = tm.Quantity : mcLineItem.Details.Add(tm.TMID)
+                            ' Merged entries add to TotalAmount and Quantity, but AmountPer takes
+                            ' the value of the last entry merged.
+                            mcLineItem.TotalAmount += tm.TotalCost : mcLineItem.AmountPer = tm.UnitCost : mcLineItem.Quantity += tm.Quantity : mcLineItem.Details.Add(tm.TMID)
                             ' The line keeps the latest date among its entries.
                             If mcLineItem.LineDate < tm.Date Then mcLineItem.LineDate = tm.Date
                             ' The rate is a percentage. For example, TotalCost 200 at rate 8.25
