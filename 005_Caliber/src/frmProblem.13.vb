@@ -185,23 +185,28 @@ Partial Class frmProblem
             If IO.File.Exists(DocPath) = True Then
                 'Open the file and verify that we can create a bin object from the file
                 Try
-                    Dim Fs As New System.IO.FileStream(DocPath, IO.FileMode.Open, IO.FileAccess.Read)
-                    ' The upper bound is Length - 1, e.g. a 2048-byte file gives indexes 0 to
-                    ' 2047. An empty file gives an empty array.
-                    ReDim bin(Fs.Length - 1)
-                    Fs.Read(bin, 0, CInt(Fs.Length))
-                    Fs.Close()
+                    Using Fs As New System.IO.FileStream(DocPath, IO.FileMode.Open, IO.FileAccess.Read)
+                        ' The upper bound is Length - 1, e.g. a 2048-byte file gives indexes 0 to
+                        ' 2047. An empty file gives an empty array.
+                        ReDim bin(Fs.Length - 1)
+                        Fs.Read(bin, 0, CInt(Fs.Length))
+                        Fs.Close()
+                    End Using
                 Catch ex As Exception
                     ' If opening or reading the file fails, a copy is read instead. For example,
                     ' "inv.docx" is copied to "inv.docxtmp.pdf" beside it. File.Copy does not
                     ' overwrite, so a leftover copy of that name makes this throw.
                     Dim tmpFile As String = String.Concat(DocPath, "tmp.pdf")
                     IO.File.Copy(DocPath, tmpFile)
-                    Dim tempFs As New System.IO.FileStream(tmpFile, IO.FileMode.Open, IO.FileAccess.Read)
-                    ReDim bin(tempFs.Length - 1)
-                    tempFs.Read(bin, 0, CInt(tempFs.Length))
-                    tempFs.Close()
-                    IO.File.Delete(tmpFile)
+                    Try
+                        Using tempFs As New System.IO.FileStream(tmpFile, IO.FileMode.Open, IO.FileAccess.Read)
+                            ReDim bin(tempFs.Length - 1)
+                            tempFs.Read(bin, 0, CInt(tempFs.Length))
+                            tempFs.Close()
+                        End Using
+                    Finally
+                        IO.File.Delete(tmpFile)
+                    End Try
                 End Try
                 Return True
             Else
