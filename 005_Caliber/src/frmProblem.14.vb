@@ -41,6 +41,7 @@ Partial Public Class frmProblem
                             TemplateName = DirectCast(templateForm.cboTemplates.SelectedItem, ListItem).Text
                         End If
                     End If
+                    templateForm.Dispose()
                 ElseIf tmpDS.Tables("Templates").Rows.Count = 1 Then
                     TemplateID = xNullFunctions.iNull(tmpDS.Tables("Templates").Rows(0).Item("TemplateID"), 0, True)
                     TemplateName = xNullFunctions.sNull(tmpDS.Tables("Templates").Rows(0).Item("Name"), 0, True)
@@ -88,13 +89,13 @@ Partial Public Class frmProblem
                 Return ReceivedDate
             Else
                 ' The last word is tried first, so "Net 30" adds 30 days to the received date.
-                Dim temp As String = func.Substring(func.LastIndexOf(" ")).Trim
+                Dim temp As String = func.Substring(func.LastIndexOf(" ") + 1).Trim
                 If IsNumeric(temp) Then
                     Return DateAdd(DateInterval.Day, CInt(temp), ReceivedDate)
                 Else
                     ' Otherwise the first word is tried, so "30 days" also adds 30. Terms with no
                     ' number in either place give the received date.
-                    temp = func.Substring(0, func.IndexOf(" ")).Trim
+                    temp = func.Substring(0, Math.Max(func.IndexOf(" "), 0)).Trim
                     If IsNumeric(temp) Then
                         Return DateAdd(DateInterval.Day, CInt(temp), ReceivedDate)
                     Else
@@ -136,6 +137,9 @@ Partial Public Class frmProblem
                      "WHERE InvoiceNumber LIKE '" & Replace(clientCode, "'", "''") &
                      IIf(clientCode <> "", "-", "") & invDate.Year & "-" & "%'"
             DT.SelectScalarInteger(sSQL, tmpLong, eMsg)
+            If eMsg <> "" Then
+                Throw New Exception(eMsg)
+            End If
 
             len = tmpLong.ToString.Length
             id = tmpLong.ToString
@@ -265,6 +269,10 @@ Partial Public Class frmProblem
                     ' same.
                     newlocname = newloc.Trim
                     Dim taxrate = InputBox("Please enter the Sales Tax rate for this new location", "Enter Sales Tax Rate")
+                    If Not IsNumeric(taxrate.Trim) Then
+                        MsgBox("Please enter a numeric Sales Tax rate.", MsgBoxStyle.Exclamation, "Invalid Sales Tax Rate")
+                        Exit Sub
+                    End If
                     Dim myTaxType As New TaxType
                     myTaxType.Location = newlocname
                     myTaxType.SalesTax = CDec(taxrate.Trim)
@@ -293,8 +301,9 @@ Partial Public Class frmProblem
                      {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
-            Dim v = New frmViewMCInvoices(curProblem.ProblemID, 0)
-            v.ShowDialog()
+            Using v = New frmViewMCInvoices(curProblem.ProblemID, 0)
+                v.ShowDialog()
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
             Throw
@@ -394,6 +403,7 @@ Partial Public Class frmProblem
                     curProblem.SchEndDate = .EndDate
                 End With
             End If
+            f.Dispose()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
             Throw
