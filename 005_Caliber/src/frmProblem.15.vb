@@ -45,6 +45,11 @@ Partial Public Class frmProblem
                         'Insert new category into DB
                         sSQL = "INSERT INTO RecurringWOCategories(Category) VALUES (" & AlmeVo.xNullFunctions.sNull(newCategory, 1, True) & ")"
                         DT.Insert(sSQL, erMsg)
+                        If erMsg <> "" Then
+                            MsgBox(erMsg, MsgBoxStyle.Exclamation, "Error Adding Category")
+                            cboRecCategories.SelectedIndex = 1
+                            Exit Sub
+                        End If
 
                         'Refresh categories list and re-select new category
                         LoadRecCategories()
@@ -124,8 +129,8 @@ Partial Public Class frmProblem
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Toolboxes.Maintenance Viewer.Maintenance Problem", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
-            ' Errors from building or showing the report stop here. They are not rethrown and are
-            ' not logged as faults by the outer handler.
+            ' Errors from building or showing the report are logged and shown here. They are not
+            ' rethrown to the outer handler.
             Try
                 Dim rptTypeName, rptProjectName As String
                 rptTypeName = ""
@@ -143,6 +148,8 @@ Partial Public Class frmProblem
                 Dim rptViewer As New Reports.frmReportViewer(rr, False)
                 rptViewer.ShowDialog()
             Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Report Error")
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
