@@ -172,7 +172,7 @@ Partial Class frmProblem
                     Dim errStr As String = ""
                     Dim strSQL As String = ""
                     strSQL = String.Format("EXEC [LoadVendorsForClient] {0}", xNullFunctions.iNull(curClient.ClientID, 1))
-                    If Not DT.SelectFill(strSQL, "V", DS, errStr) Then MessageBox.Show(errStr, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    If Not DT.SelectFill(strSQL, "V", DS, errStr) Then MessageBox.Show(errStr, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
                     For Each row As DataRow In DS.Tables("V").Rows
                         Dim CV As New ClientVendor(row, DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr.RefID)
 
@@ -251,7 +251,7 @@ Partial Class frmProblem
                 Dim strSQL As String = ""
                 cboCategories.Items.Clear()
                 strSQL = String.Format("EXEC LoadClientKBCategories 1, {0}", xNullFunctions.iNull(curClient.ClientID, 1))
-                DT.SelectFill(strSQL, "KBC", DS, errStr)
+                If Not DT.SelectFill(strSQL, "KBC", DS, errStr) Then MessageBox.Show(errStr, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
                 For Each row As System.Data.DataRow In DS.Tables("KBC").Rows
                     ' An inactive category is still listed when it is the problem's current
                     ' category. Either way it must also be assigned to the client.
@@ -279,7 +279,7 @@ Partial Class frmProblem
                 cboTemplates.Items.Clear()
                 If curClient IsNot Nothing Then
                     strSQL = "EXEC LoadTemplatesForClient 1, " & iNull(curClient.ClientID, 1)
-                    DT.SelectFill(strSQL, "Tmp", DS, errStr)
+                    If Not DT.SelectFill(strSQL, "Tmp", DS, errStr) Then MessageBox.Show(errStr, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
                     Dim DefaultTMP As Template = Nothing
                     For Each row As DataRow In DS.Tables("Tmp").Rows
                         Dim T As Template = New Template(row, SharedObjects.Globals.gUsr)
