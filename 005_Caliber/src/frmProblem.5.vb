@@ -223,6 +223,7 @@ Partial Public Class frmProblem
 			LoggingService.MethodTimeLogger.Fault(GetType(frmProblem).GetMethod("LoadPictures", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {}, Nothing), ex)
 			Throw
 		Finally
+			Me.Cursor = Cursors.Default
 			sw.Stop()
 			LoggingService.MethodTimeLogger.Log(GetType(frmProblem).GetMethod("LoadPictures", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {}, Nothing), sw.ElapsedMilliseconds, "Toolboxes.Maintenance Viewer.Maintenance Problem")
 		End Try
@@ -352,7 +353,7 @@ Partial Public Class frmProblem
 			If Me.cboTemplates.Items.Count > 1 Then
 				' Set to 'Initial Notice' as this is the first action
 				Me.cboTemplates.SelectedIndex = 0
-				Me.dpDeadlineDate.Value = Me.curProblem.ProblemDate()
+				Me.dpDeadlineDate.Value = If(Me.curProblem IsNot Nothing, Me.curProblem.ProblemDate(), Today)
 				Me.dpDeadlineDate.Enabled = True
 			Else
 				Me.dpDeadlineDate.Value = Today
@@ -365,7 +366,7 @@ Partial Public Class frmProblem
 			' Set Past Due flag
 			Me.bIsPastDue = False
 
-			Return Me.curProblem.ProblemDate
+			Return If(Me.curProblem IsNot Nothing, Me.curProblem.ProblemDate, Today)
 
 		Catch ex As Exception
 			LoggingService.MethodTimeLogger.Fault(GetType(frmProblem).GetMethod("GetLastNotificationDateAndSetNextAction", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {}, Nothing), ex)
@@ -434,7 +435,7 @@ Partial Public Class frmProblem
 			Dim i As Common_Objects.KBItem
 			Dim bAdd As Boolean
 
-			Globals.DT.SelectFill(sql, "KBI", Items, err)
+			If Not Globals.DT.SelectFill(sql, "KBI", Items, err) Then MessageBox.Show(err, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Try
 
 			For Each dr In Items.Tables("KBI").Rows
 				' A row is kept if it is active or is the item already on this problem. It must
