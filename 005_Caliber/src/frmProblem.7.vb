@@ -5,6 +5,7 @@ Partial Public Class frmProblem
 
 #Region "Methods"
     Private Sub dpNextFollowUpDate_CloseUp(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.CloseUpEventArgs) Handles dpDeadlineDate.CloseUp
+        Dim ac As Common_Objects.ProblemAction = Nothing
         Try
             bChangingDate = True
             Dim nd As Date = e.Value
@@ -21,13 +22,13 @@ Partial Public Class frmProblem
                     ' bIsLoading is raised around the label update so any handler it triggers
                     ' treats the change as loading.
                     bIsLoading = True
-                    lblDeadlineDate.Text = nnd.ToShortDateString
+                    lblDeadlineDate.Text = DeadlineDate.ToShortDateString
                     bIsLoading = False
                     dpDeadlineDate.Focus()
                     Exit Sub
                 End If
 
-                Dim ac As New Common_Objects.ProblemAction
+                ac = New Common_Objects.ProblemAction
                 ac.Action = String.Format("Deadline date was changed from {0} to {1}.", DeadlineDate.ToShortDateString, nnd.ToShortDateString)
                 ac.ActionDate = Now
                 ac.ActionType = AlmeVo.Enums.MaintenanceActions.NextDeadline_Set
@@ -50,12 +51,16 @@ Partial Public Class frmProblem
                     Exit Sub
                 End If
 
+                ac = Nothing
                 LoadActions()
             End If
         Catch ex As Exception
-            'Nothing for now.
+            If ac IsNot Nothing Then
+                curProblem.Actions.Remove(ac)
+            End If
+            MsgBox("The deadline date could not be changed." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Error")
         Finally
-            ' This runs on Exit Sub and on a swallowed exception too, so bChangingDate never stays
+            ' This runs on Exit Sub and on an exception too, so bChangingDate never stays
             ' set.
             bChangingDate = False
         End Try
