@@ -181,6 +181,7 @@ Partial Public Class frmProblem
 
                     ' Finally, draw the image on the platform panel canvas
                     g.DrawImage(gdiBMP, curPolyRect)
+                    gdiBMP.Dispose()
 
                     ' Draw a blip at the X, Y coordinates.
                     If (AlmeVo.xNullFunctions.iNull(Me.txtLocX.Text, 0, True) <> 0) Or (AlmeVo.xNullFunctions.iNull(Me.txtLocY.Text, 0, True) <> 0) Then
@@ -213,12 +214,15 @@ Partial Public Class frmProblem
                         End If
                         ' With padding 6 the cross spans 3 pixels each side of centre, and the
                         ' backing ellipse is 11 by 10 starting 6 left and 5 above the centre.
-                        g.FillEllipse(New SolidBrush(Color.LightGoldenrodYellow), X - CInt(width / 2) - 3, Y - CInt(height / 2) - 2, width + 5, height + 4)
+                        Using brush As New SolidBrush(Color.LightGoldenrodYellow)
+                            g.FillEllipse(brush, X - CInt(width / 2) - 3, Y - CInt(height / 2) - 2, width + 5, height + 4)
+                        End Using
                         g.DrawLine(pen, X - CInt(width / 2), Y - CInt(height / 2), X + CInt(width / 2), Y + CInt(height / 2))
                         g.DrawLine(pen, X - CInt(width / 2), Y - CInt(height / 2), X + CInt(width / 2), Y + CInt(height / 2))
                         g.DrawLine(pen, X - CInt(width / 2), Y + CInt(height / 2), X + CInt(width / 2), Y - CInt(height / 2))
                         g.DrawLine(pen, X - CInt(width / 2), Y + CInt(height / 2), X + CInt(width / 2), Y - CInt(height / 2))
                         g.DrawEllipse(pen, X - CInt(width / 2) - 3, Y - CInt(height / 2) - 2, width + 5, height + 4)
+                        pen.Dispose()
                     End If
                 Else
                     g.FillRectangle(SystemBrushes.Control, Me.pnlPlat.ClientRectangle)
@@ -297,41 +301,42 @@ Partial Public Class frmProblem
                     ' backslash.
                     fullPath = String.Format("{0}PicRecs\{1}", unifiedSettingsPath, p.Filename)
 
-                    Dim fs As New FileStream(fullPath, FileMode.Open, FileAccess.Read)
-                    bmpBuffer = Image.FromStream(fs)
+                    Using fs As New FileStream(fullPath, FileMode.Open, FileAccess.Read)
+                        bmpBuffer = Image.FromStream(fs)
 
-                    ' This runs before the size is read, so the box sizing below uses the image as
-                    ' this call leaves it.
-                    UtilityClasses.Imaging.ImageHelper.FixImageOrientation(bmpBuffer)
+                        ' This runs before the size is read, so the box sizing below uses the image as
+                        ' this call leaves it.
+                        UtilityClasses.Imaging.ImageHelper.FixImageOrientation(bmpBuffer)
 
-                    ' Compute dimensions for image box.
-                    w = Math.Min(bmpBuffer.Width, Me.tpPictures.Right - Me.pbMain.Left - 8)
-                    h = Math.Min(bmpBuffer.Height, Me.tpPictures.Height - 22)
+                        ' Compute dimensions for image box.
+                        w = Math.Min(bmpBuffer.Width, Me.tpPictures.Right - Me.pbMain.Left - 8)
+                        h = Math.Min(bmpBuffer.Height, Me.tpPictures.Height - 22)
 
-                    ' Resize picture box based on the image dimensions
-                    ' and the pix rec panel dimensions.
-                    If bmpBuffer.Width > bmpBuffer.Height Then
-                        Me.pbMain.Width = w
-                        Me.pbMain.Height = bmpBuffer.Height / bmpBuffer.Width * w
-                    Else
-                        Me.pbMain.Height = h
-                        Me.pbMain.Width = bmpBuffer.Width / bmpBuffer.Height * h
-                    End If
+                        ' Resize picture box based on the image dimensions
+                        ' and the pix rec panel dimensions.
+                        If bmpBuffer.Width > bmpBuffer.Height Then
+                            Me.pbMain.Width = w
+                            Me.pbMain.Height = bmpBuffer.Height / bmpBuffer.Width * w
+                        Else
+                            Me.pbMain.Height = h
+                            Me.pbMain.Width = bmpBuffer.Width / bmpBuffer.Height * h
+                        End If
 
-                    ' Create an image on the pic box by 
-                    ' cloning the buffer.
-                    Me.pbMain.Image = CType(bmpBuffer.Clone, Image)
+                        ' Create an image on the pic box by 
+                        ' cloning the buffer.
+                        Me.pbMain.Image = CType(bmpBuffer.Clone, Image)
 
-                    ' Enable save button.
-                    Me.tsbSavePicture.Enabled = True
+                        ' Enable save button.
+                        Me.tsbSavePicture.Enabled = True
 
-                    bmpBuffer.Dispose()
-                    bmpBuffer = Nothing
+                        bmpBuffer.Dispose()
+                        bmpBuffer = Nothing
 
-                    ' Close the file stream.
-                    fs.Close()
+                        ' Close the file stream.
+                        fs.Close()
+                    End Using
                 Catch ex As Exception
-
+                    If bmpBuffer IsNot Nothing Then bmpBuffer.Dispose()
                 End Try
             End If
         Catch ex As Exception
@@ -487,6 +492,7 @@ Partial Public Class frmProblem
                     p.Type = PicRec.PicRecTypes.Maintenance
                     p.Author = f.lblAuthor.Text
                     p.Save(errMsg)
+                    If Not String.IsNullOrEmpty(errMsg) Then MsgBox(errMsg, MsgBoxStyle.Exclamation, "Save Picture")
 
 
                     '   Raise SelectedIndexChanged event
@@ -521,6 +527,10 @@ Partial Public Class frmProblem
 
                     errMsg = ""
                     p.Delete(errMsg)
+                    If Not String.IsNullOrEmpty(errMsg) Then
+                        MsgBox(errMsg, MsgBoxStyle.Exclamation, "Delete Picture")
+                        Exit Sub
+                    End If
                     Me.lstPictures.Items.Remove(p)
                     Me.curProblem.Pictures.Remove(p)
 
