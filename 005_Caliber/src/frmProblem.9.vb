@@ -65,8 +65,9 @@ Partial Public Class frmProblem
                     If pbMain.Image IsNot Nothing Then
                         ' Writes a copy of the displayed image as JPEG, whatever format it was
                         ' loaded from.
-                        Dim tmpBitmap As New Bitmap(pbMain.Image)
-                        tmpBitmap.Save(savefile.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        Using tmpBitmap As New Bitmap(pbMain.Image)
+                            tmpBitmap.Save(savefile.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        End Using
                     End If
                     MsgBox("Image saved to " & savefile.FileName, MsgBoxStyle.Information, gBrandName)
                 Catch ex As Exception
