@@ -2878,6 +2878,7 @@ Partial Public Class frmProblem
         CType(Me.cboInspectors.Properties, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.cboInspectors, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.cboVendors.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboVendors, System.ComponentModel.ISupportInitialize).EndInit()
         Me.tpActions.ResumeLayout(False)
         Me.Panel8.ResumeLayout(False)
         Me.Panel8.PerformLayout()
