@@ -91,8 +91,8 @@ Public Class frmQUAVENOLockboxOptions
 
     Private Sub btnContinue_Click(sender As System.Object, e As System.EventArgs) Handles btnContinue.Click
         ' A rejected date leaves DialogResult unset, so the dialog stays open for another try. The
-        ' check compares against Now, including the time of day.
-        If chkSetCutoffDate.Checked And dpCutoff.Value > Now Then
+        ' check compares the picked day against today's date.
+        If chkSetCutoffDate.Checked And dpCutoff.Value.Date >= Today Then
             MsgBox("You cannot set a cutoff date greater than or equal to today.  The cutoff date is the farthest date backwards that you want Caliber to pull data from DataVault.  Please try again.", MsgBoxStyle.Exclamation, "Invalid Cutoff Date")
         Else
             DialogResult = DialogResult.OK
@@ -120,6 +120,8 @@ Public Class frmQUAVENOLockboxOptions
         ' follows the label at any text length. For example, Left 68 plus a 61-pixel text gives
         ' 137.
         btnClear.Left = CInt(lblLastRun.Left + tempGraphics.MeasureString(lblLastRun.Text, lblLastRun.Font).Width + 8)
+        tempGraphics.Dispose()
+        tempControl.Dispose()
     End Sub
 
     Private Sub chkSetCutoffDate_CheckedChanged(sender As Object, e As EventArgs) Handles chkSetCutoffDate.CheckedChanged
