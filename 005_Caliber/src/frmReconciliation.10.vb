@@ -28,7 +28,7 @@ Partial Public Class frmReconciliation
                 squery = "EXEC GetTransactionConfirmationToken"
 
                 'Get the ID for the transaction from the database
-                Globals.DT.SelectScalarInteger(squery, ARTransID, erMsg)
+                If Not Globals.DT.SelectScalarInteger(squery, ARTransID, erMsg) Then Return False
             Else
                 'Reuse the token if it already has been created...
                 squery = "EXEC GetTransactionConfirmationTokenFromID " & xNullFunctions.iNull(ARTransID, , True)
@@ -221,6 +221,9 @@ Partial Public Class frmReconciliation
                 ' token. If posting fails, mTokenID stays set, so the next call takes the reuse
                 ' branch and checks whether that token was already written.
                 mTokenID = 0
+            Else
+                erMsg = If(er <> "", er, "Transactions failed to properly post.")
+                Return False
             End If
 
             Return True
@@ -306,7 +309,7 @@ Partial Public Class frmReconciliation
                     ' and id "123".
                     If bankIntegration.IntegrationPartnerID = 16 Then
                         Dim split = statementId.Split("_"c)
-                        If split.Length > 0 Then
+                        If split.Length > 1 Then
                             statementType = split(0)
                             statementId = split(1)
                         End If
@@ -420,6 +423,11 @@ Partial Public Class frmReconciliation
                 End If
             End If
 
+            If talbero Is Nothing Then
+                MsgBox("The bank API credentials are not configured for this account.", MsgBoxStyle.Exclamation, "Statement Retrieval Error")
+                Return
+            End If
+
             Dim strError As String = ""
             If Not talbero.GetStatement(BankAccountNumber.ToString(), StatementDate, strError) Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, "Statement Retrieval Error")
@@ -456,6 +464,10 @@ Partial Public Class frmReconciliation
                 If apiKey <> "" Then
                     elmenia = New ZalnoTia.AllianceAPI(apiID, apiKey, SharedObjects.Globals.gUsr.RefID)
                 End If
+            End If
+            If elmenia Is Nothing Then
+                MsgBox("The bank API credentials are not configured for this account.", MsgBoxStyle.Exclamation, "Statement Retrieval Error")
+                Return
             End If
             Dim ePath As String = ""
             Dim strFileName As String = ""
