@@ -47,17 +47,21 @@ Partial Public Class frmReconciliation
         Dim watch As Stopwatch = Stopwatch.StartNew()
         Try
 
+            If _isPostingReconciliation Then Exit Try
             _isPostingReconciliation = True
 
-            ' The balance is recomputed from the current fields before posting. DoEvents lets
-            ' pending messages, such as the repaint of that balance, be processed before the
-            ' button is disabled and Postrecon runs.
-            UpdateReconciledBalance()
-            Application.DoEvents()
-            btnPost.Enabled = False
-            Postrecon()
-            _isPostingReconciliation = False
-            btnPost.Enabled = True
+            Try
+                ' The balance is recomputed from the current fields before posting. DoEvents lets
+                ' pending messages, such as the repaint of that balance, be processed before the
+                ' button is disabled and Postrecon runs.
+                UpdateReconciledBalance()
+                Application.DoEvents()
+                btnPost.Enabled = False
+                Postrecon()
+            Finally
+                _isPostingReconciliation = False
+                btnPost.Enabled = True
+            End Try
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmReconciliation).GetMethod("btnPost_Click", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(EventArgs)}, Nothing), ex)
@@ -271,11 +275,12 @@ Partial Public Class frmReconciliation
 
                 ' CDec throws on non-numeric interest text. The exception is shown in a message
                 ' box and the dialog does not open.
-                Dim dlg As New frmCCSplit(mClientID, CDec(txtInterestEarned.Text), mARCCTotals)
-                If dlg.ShowDialog() = DialogResult.OK Then
-                    ' The totals are replaced only on OK. Cancelling keeps the previous split.
-                    mARCCTotals = dlg.ARCCTotals
-                End If
+                Using dlg As New frmCCSplit(mClientID, CDec(txtInterestEarned.Text), mARCCTotals)
+                    If dlg.ShowDialog() = DialogResult.OK Then
+                        ' The totals are replaced only on OK. Cancelling keeps the previous split.
+                        mARCCTotals = dlg.ARCCTotals
+                    End If
+                End Using
 
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
