@@ -336,10 +336,14 @@ Partial Public Class frmReconciliation
                     Dim foFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter() With {.Binder = New CustomFormatBinder}
                     ' Deserialize returns Object. Any file that is not a ReconciliationSave fails
                     ' this assignment with an InvalidCastException.
-                    Dim rs As ReconciliationSave = foFormatter.Deserialize(fs)
-                    fs.Flush()
-                    fs.Close()
-                    fs.Dispose()
+                    Dim rs As ReconciliationSave = Nothing
+                    Try
+                        rs = foFormatter.Deserialize(fs)
+                    Finally
+                        fs.Flush()
+                        fs.Close()
+                        fs.Dispose()
+                    End Try
 
                     ' The output folder path ends in a backslash so the file name can be appended
                     ' directly. FileMode.Create overwrites an earlier output of the same name.
@@ -351,6 +355,7 @@ Partial Public Class frmReconciliation
                     fs.Dispose()
                 Next
             Catch ex As Exception
+                Throw
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
