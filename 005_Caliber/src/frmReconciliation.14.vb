@@ -79,6 +79,7 @@ Partial Public Class frmReconciliation
         ' in, so the digits sit inside the red ellipse.
         e.Graphics.FillEllipse(Brushes.Red, iX, Y, szf.Width + 2, szf.Height + 2)
         e.Graphics.DrawString(sText, fnt, Brushes.White, iX + 1, Y + 1)
+        fnt.Dispose()
     End Sub
 
     <Serializable>
@@ -113,9 +114,12 @@ Partial Public Class frmReconciliation
                 ' default True, Load would construct another UISettings that calls Load again,
                 ' recursing without end.
                 Dim ui As New UISettings(False)
-                ui = CType(Formatter.Deserialize(Stream), UISettings)
-                Stream.Close()
-                Stream.Dispose()
+                Try
+                    ui = CType(Formatter.Deserialize(Stream), UISettings)
+                Finally
+                    Stream.Close()
+                    Stream.Dispose()
+                End Try
 
                 ' Only HideTransactions is copied from the file; a new setting needs its own
                 ' line here as well as its own field.
@@ -422,7 +426,7 @@ Public Class ReconciliationItem
             szf = g.MeasureString("Desc: " & mDescription, mFont)
             g.DrawString("Desc: " & mDescription, mFont, brForeColor, New Rectangle(x, y, szf.Width + 2, szf.Height))
             x = x + szf.Width
-            mHighlightPen = New Pen(Brushes.DarkOrange, 2.0F)
+            mHighlightPen.Color = Color.DarkOrange
             If mHighlighted = True Then
                 ' The highlight outline is drawn just inside the normal outline so both remain
                 ' visible.
@@ -445,17 +449,17 @@ Public Class ReconciliationItem
 
             szf = g.MeasureString("Amount: " & Functions.FormatCurrency(mAmount, 2, , , , "$"), mFont)
 
-            x = mRec.Left + 2
+            x = x + szf.Width + 2
             y = y + szf.Height
 
-            szf = g.MeasureString(mDescription, mFont)
+            szf = g.MeasureString("Desc: " & mDescription, mFont)
 
             x = Math.Max(szf.Width + 2, x)
             x = x + 8
 
             ' The rectangle is reset to the origin, so the caller must position it. Height is
             ' two text lines plus 8, e.g. 13 + 13 + 8 = 34; width is the larger of the
-            ' description width plus 2 and mRec.Left + 2, plus 8.
+            ' description line width plus 2 and the first line width, plus 8.
             mRec = New Rectangle(0, 0, x, y + 8)
         Catch ex As Exception
         End Try
