@@ -177,12 +177,10 @@ Partial Public Class frmReconciliation
                     ''# Check if deposit slip (DepositID) has already been added to ARDepositSlips to avoid duplicate entry
                     Dim dsAddItem As Boolean = True
 
-                    ' A slip is skipped when a slip with the same DepositID was already added and
-                    ' passes the hide filter, so a duplicate DepositID keeps the first slip.
+                    ' A slip is skipped when a slip with the same DepositID was already added,
+                    ' so a duplicate DepositID keeps the first slip.
                     For Each rds As ReconciliationDepositSlip In mARDepositSlips
-                        If ((rds.AutoRecClearedDate < StatementCutoff) And HideDeposits) Or (Not HideDeposits) Then
-                            If rds.DepositID = ds.DepositID Then dsAddItem = False : Exit For
-                        End If
+                        If rds.DepositID = ds.DepositID Then dsAddItem = False : Exit For
                     Next
                     If dsAddItem Then mARDepositSlips.Add(ds)
                 Next
@@ -362,6 +360,8 @@ Partial Public Class frmReconciliation
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
+            Me.Cursor = Cursors.Default
+            Me.Enabled = True
             ' The exception is logged and rethrown unchanged, and the timing is still logged in
             ' Finally.
             Throw
