@@ -307,12 +307,14 @@ Partial Public Class frmReconciliation
                 Me.cmbBankFeeCC.Items.Clear()
                 ' The cost center <None> item uses ID 0, whereas the GL account combos use -1.
                 Me.cmbBankFeeCC.Items.Add(New SharedObjects.ComboObj(0, "<None>"))
-                ' If the cost center load fails, sError is not shown and the combo holds only
+                ' If the cost center load fails, sError is shown and the combo holds only
                 ' <None>.
                 If DT.SelectFill("EXEC LoadCostCenters " & AlmeVo.xNullFunctions.iNull(mClientID, 1), "CC", DS, sError) Then
                     For Each row As DataRow In DS.Tables("CC").Rows
                         Me.cmbBankFeeCC.Items.Add(New SharedObjects.ComboObj(AlmeVo.xNullFunctions.iNull(row("CostCenterID")), AlmeVo.xNullFunctions.sNull(row("CostCenterNumber")) & " - " & AlmeVo.xNullFunctions.sNull(row("CostCenterName"))))
                     Next
+                Else
+                    MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
                 End If
 
 
