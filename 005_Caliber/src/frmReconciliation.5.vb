@@ -100,7 +100,7 @@ Partial Public Class frmReconciliation
                                     chk.AutoRecItemID = xNullFunctions.iNull(drNew("AutoRecItemID"), 0, True)
                                     chk.AutoRecClearedDate = xNullFunctions.dNull(drNew("ClearedDate"), 0, True)
 
-                                    po.SetItemChecked(1, chk.AutoRecItemID, GLID, 0)
+                                    po.SetItemChecked(0, chk.AutoRecItemID, GLID, 0)
                                     SetDGCellValue_THREADSAFE(dgChecks, dgRow, 0, True)
 
                                     alist2.Add(dgRow)
@@ -307,7 +307,7 @@ Partial Public Class frmReconciliation
                             ' The first try for ledger items uses a narrower filter than the
                             ' retry below. Both require the posting date to equal the cleared
                             ' date and accept the same item types.
-                            For Each drView As DataRow In mDS.Tables("AutoRecItems").Select("CheckAmount = " & xNullFunctions.decNull(al.Amount, 1, True, Nothing) & " And Description = " & xNullFunctions.decNull(al.Description, 1, True, Nothing) & " And Used Is NULL" & _
+                            For Each drView As DataRow In mDS.Tables("AutoRecItems").Select("CheckAmount = " & xNullFunctions.decNull(al.Amount, 1, True, Nothing) & " And Description = '" & xNullFunctions.sNull(al.Description, 0, True).Replace("'", "''") & "' And Used Is NULL" & _
                                 IIf(chkHide.Checked, " AND ClearedDate < #" & xNullFunctions.dNull(dtmCurr, 0, True) & "#", ""))
 
                                 If al.PostingDate = CDate(xNullFunctions.dNull(drView("ClearedDate"), 0, True)) Then
