@@ -92,12 +92,13 @@ Partial Public Class frmReconciliation
 				recSave.Documents = mDocuments
 				If bEnableAutoRecItems Then fRecPopup.SaveItems()
 
-				Dim strm As New FileStream(fileName, FileMode.Create, FileAccess.ReadWrite)
-				Dim bFormat As New BinaryFormatter
-				bFormat.Serialize(strm, recSave)
-				strm.Flush()
-				strm.Close()
-				strm.Dispose()
+				Using strm As New FileStream(fileName, FileMode.Create, FileAccess.ReadWrite)
+					Dim bFormat As New BinaryFormatter
+					bFormat.Serialize(strm, recSave)
+					strm.Flush()
+					strm.Close()
+					strm.Dispose()
+				End Using
 			Catch ex As Exception
 				MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 				Return False
@@ -118,13 +119,15 @@ Partial Public Class frmReconciliation
  Try
 		Try
 
-			Dim strm As New FileStream(fileName, FileMode.Open, FileAccess.Read)
-			Dim bFormat As New BinaryFormatter()
-			bFormat.Binder = New CustomFormatBinder
-			Dim recSave As ReconciliationSave = bFormat.Deserialize(strm)
-			strm.Flush()
-			strm.Close()
-			strm.Dispose()
+			Dim recSave As ReconciliationSave
+			Using strm As New FileStream(fileName, FileMode.Open, FileAccess.Read)
+				Dim bFormat As New BinaryFormatter()
+				bFormat.Binder = New CustomFormatBinder
+				recSave = bFormat.Deserialize(strm)
+				strm.Flush()
+				strm.Close()
+				strm.Dispose()
+			End Using
 
 			If recSave.AccountID <> mAccountID Then
 				MsgBox("The reconciliation record Is For another account And cannot be reloaded.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
@@ -301,7 +304,8 @@ Partial Public Class frmReconciliation
 			Next
 			mBUpdatingRows = False
 		Catch ex As Exception
-
+			mBUpdatingRows = False
+			MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 		End Try
  Catch ex As Exception
 	LoggingService.MethodTimeLogger.Fault(GetType(frmReconciliation).GetMethod("UpdateOtherRows", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(ArrayList)}, Nothing), ex)
