@@ -116,6 +116,7 @@ Partial Public Class frmReconciliation
                         StmtBalance = elmenia.GetAccountBalance(CLng(BankAccountID), dtDate)
                         If StmtBalance > 0 Then
                             txtStatementBalanceText_THREADSAFE(FormatCurrency(StmtBalance))
+                            isError = False
                             Exit Do
                         End If
                         dtDate = DateAdd(DateInterval.Day, -1, dtDate)
