@@ -223,7 +223,7 @@ Partial Public Class frmReconciliation
                         ' item's first GL entry is marked.
                         For Each mRecItem As ReconciliationItem In DirectCast(r.Tag, ReconciliationDepositSlip).ReconciliationItems
                             mSQL.Add("UPDATE GeneralLedger SET Reconciled = 1,ReconciledID = " & YN & ", LastModified = GetDate(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE GLID = " & xNullFunctions.iNull(mRecItem.GLIDS(0), 1, True))
-                            If mRecItem.AutoRecItemID <> 0 Then
+                            If DirectCast(r.Tag, ReconciliationDepositSlip).AutoRecItemID <> 0 Then
                                 mSQL.Add("UPDATE AutoRecItems SET Reconciled = 1, GLID = " & xNullFunctions.iNull(mRecItem.GLIDS(0), 1, True) & ", LastModified = GetDate(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE AutoRecItemID = " & xNullFunctions.iNull(DirectCast(r.Tag, ReconciliationDepositSlip).AutoRecItemID, 1, True))
                             End If
                         Next
@@ -231,9 +231,10 @@ Partial Public Class frmReconciliation
                 End If
             Next
 
-            ' A failure here only shows the message. The report, documents and alert still run.
+            ' A failure here shows the message and stops. The report, documents and alert do not run.
             If Not DT.ExecuteMultiple(mSQL, mError) Then
                 MsgBox(mError, MsgBoxStyle.Exclamation, gBrandName)
+                Exit Sub
             End If
 
             ' Run the reconciliation report:
@@ -287,6 +288,9 @@ Partial Public Class frmReconciliation
             ' unchanged DialogResult.
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             Exit Sub
+        Finally
+            Cursor.Current = Cursors.Default
+            Me.Cursor = Cursors.Default
         End Try
 
     End Sub
