@@ -16,7 +16,7 @@ Partial Public Class frmReconciliation
     ''' the full report and the outstanding-only report. Both reports are shown only after both are
     ''' saved. Returns False at the first failed run or save.
     ''' </summary>
-    Private Overloads Function RunReconiliationReport(ReconID As Integer, ByRef iReconReportID As Integer, ByRef arReportIDsForDocuments As ArrayList, COAAccountID As Integer, erMsg As String) As Boolean
+    Private Overloads Function RunReconiliationReport(ReconID As Integer, ByRef iReconReportID As Integer, ByRef arReportIDsForDocuments As ArrayList, COAAccountID As Integer, ByRef erMsg As String) As Boolean
 
         Using timer = LoggingService.MethodTimeLogger.Enter(module_name:= LoggingService.Modules.Gl_Reconciliation)
 
