@@ -295,7 +295,7 @@ Partial Class frmReconciliationPopup
         'mnuDeposit
         '
         Me.mnuDeposit.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mniLinkDeposit, Me.mniDepositRemoveLink, Me.mniRemoveDeposit})
-        Me.mnuDeposit.Name = "mnuChecks"
+        Me.mnuDeposit.Name = "mnuDeposit"
         Me.mnuDeposit.Size = New System.Drawing.Size(280, 70)
         '
         'mniLinkDeposit
