@@ -200,26 +200,41 @@ Public Class frmReconciliationPopup
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "GL.Reconciliation", New Object() {Type, AutoRecItemID, RefID, RefType})
 
         Try
+            Dim erMsg As String = ""
             If Type = 0 Then
                 For Each dgr As DataGridViewRow In Me.GetDGRows_ThreadSafe(dgRecItemChecks)
                     Dim art As AutoRecItemProperties = dgr.Tag
                     If art.AutoRecItemID = AutoRecItemID Then
-                        art.Linked = True
+                        Dim oldRefID As Integer = art.RefID
+                        Dim oldRefType As Integer = art.RefType
                         art.RefID = RefID
                         art.RefType = RefType
-                        Me.SetDGCellValueThreadSafe(Me.dgRecItemChecks, dgr, Me.colCheck.Index, True)
-                        art.Save()
+                        If art.Save(erMsg) Then
+                            art.Linked = True
+                            Me.SetDGCellValueThreadSafe(Me.dgRecItemChecks, dgr, Me.colCheck.Index, True)
+                        Else
+                            art.RefID = oldRefID
+                            art.RefType = oldRefType
+                            MsgBox(erMsg, MsgBoxStyle.Exclamation, "Error")
+                        End If
                     End If
                 Next
             ElseIf Type = 1 Then
                 For Each dgr As DataGridViewRow In Me.GetDGRows_ThreadSafe(dgRecItemsDeposits)
                     Dim art As AutoRecItemProperties = dgr.Tag
                     If art.AutoRecItemID = AutoRecItemID Then
-                        Me.SetDGCellValueThreadSafe(Me.dgRecItemsDeposits, dgr, Me.colCheck.Index, True)
-                        art.Linked = True
+                        Dim oldRefID As Integer = art.RefID
+                        Dim oldRefType As Integer = art.RefType
                         art.RefID = RefID
                         art.RefType = RefType
-                        art.Save()
+                        If art.Save(erMsg) Then
+                            Me.SetDGCellValueThreadSafe(Me.dgRecItemsDeposits, dgr, Me.colCheck.Index, True)
+                            art.Linked = True
+                        Else
+                            art.RefID = oldRefID
+                            art.RefType = oldRefType
+                            MsgBox(erMsg, MsgBoxStyle.Exclamation, "Error")
+                        End If
                     End If
                 Next
             End If
@@ -544,7 +559,10 @@ Public Class frmReconciliationPopup
                     prms.Add(New OleDb.OleDbParameter("@AutoRecItemID", OleDb.OleDbType.Integer) With {.Value = xNullFunctions.iNull(CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).AutoRecItemID, 1, True)})
                     prms.Add(New OleDb.OleDbParameter("@UserID", OleDb.OleDbType.Integer) With {.Value = xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)})
                     erMsg = ""
-                    Globals.DT.ExecuteSQL(sSQL, erMsg, prms)
+                    If Not Globals.DT.ExecuteSQL(sSQL, erMsg, prms) Then
+                        MsgBox(erMsg, MsgBoxStyle.Exclamation, "Error")
+                        Exit Sub
+                    End If
                     ' The event is raised before the row is removed, because both calls read
                     ' SelectedRows(0) and that row is gone after Remove.
                     RaiseEvent ClearAutoRecItem(0, CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).AutoRecItemID)
@@ -572,7 +590,10 @@ Public Class frmReconciliationPopup
                     prms.Add(New OleDb.OleDbParameter("@AutoRecItemID", OleDb.OleDbType.Integer) With {.Value = xNullFunctions.iNull(CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).AutoRecItemID, 1, True)})
                     prms.Add(New OleDb.OleDbParameter("@UserID", OleDb.OleDbType.Integer) With {.Value = xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)})
                     erMsg = ""
-                    Globals.DT.ExecuteSQL(sSQL, erMsg, prms)
+                    If Not Globals.DT.ExecuteSQL(sSQL, erMsg, prms) Then
+                        MsgBox(erMsg, MsgBoxStyle.Exclamation, "Error")
+                        Exit Sub
+                    End If
                     ' Raised before Remove for the same reason as in the checks handler:
                     ' SelectedRows(0) is still the deleted item here.
                     RaiseEvent ClearAutoRecItem(1, CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).AutoRecItemID)
@@ -588,7 +609,7 @@ Public Class frmReconciliationPopup
     End Sub
 
     ''' <summary>
-    ''' The same ClearAutoRecItem event used for deletion is raised here. Afterwards RefID is reset
+    ''' The same ClearAutoRecItem event used for deletion is raised here, once RefID has been reset
     ''' to 0 and saved, while RefType keeps its old value.
     ''' </summary>
     Private Sub mniDepositRemoveLink_Click(sender As Object, e As EventArgs) Handles mniDepositRemoveLink.Click
@@ -596,11 +617,17 @@ Public Class frmReconciliationPopup
 
         Try
             If Me.dgRecItemsDeposits.SelectedRows.Count > 0 Then
+                Dim erMsg As String = ""
+                Dim oldRefID As Integer = CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).RefID
+                CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).RefID = 0
+                If Not CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).Save(erMsg) Then
+                    CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).RefID = oldRefID
+                    MsgBox(erMsg, MsgBoxStyle.Exclamation, "Error")
+                    Exit Sub
+                End If
                 RaiseEvent ClearAutoRecItem(1, CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).AutoRecItemID)
                 CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).Linked = False
                 Me.dgRecItemsDeposits.SelectedRows(0).Cells(0).Value = False
-                CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).RefID = 0
-                CType(Me.dgRecItemsDeposits.SelectedRows(0).Tag, AutoRecItemProperties).Save()
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -611,18 +638,23 @@ Public Class frmReconciliationPopup
     End Sub
 
     ''' <summary>
-    ''' Same steps as removing a deposit link, with type 0. The cell is cleared after Save here
-    ''' rather than before.
+    ''' Same steps as removing a deposit link, with type 0.
     ''' </summary>
     Private Sub mniCheckRemoveLink_Click(sender As System.Object, e As System.EventArgs) Handles mniCheckRemoveLink.Click
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "GL.Reconciliation", New Object() {sender, e})
 
         Try
             If Me.dgRecItemChecks.SelectedRows.Count > 0 Then
+                Dim erMsg As String = ""
+                Dim oldRefID As Integer = CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).RefID
+                CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).RefID = 0
+                If Not CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).Save(erMsg) Then
+                    CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).RefID = oldRefID
+                    MsgBox(erMsg, MsgBoxStyle.Exclamation, "Error")
+                    Exit Sub
+                End If
                 RaiseEvent ClearAutoRecItem(0, CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).AutoRecItemID)
                 CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).Linked = False
-                CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).RefID = 0
-                CType(Me.dgRecItemChecks.SelectedRows(0).Tag, AutoRecItemProperties).Save()
                 Me.dgRecItemChecks.SelectedRows(0).Cells(0).Value = False
             End If
         Catch ex As Exception
