@@ -12,6 +12,7 @@ Public Class frmRecurringGLEntries
     Dim curCIdxCheckedValue As Boolean = False
     Dim curCatIdx As Integer = -1
     Dim curCatIdxCheckedValue As Boolean = False
+    Private bPostFailed As Boolean = False
 
 #Region "Event Handlers"
     Private Sub frmRecurringGLEntries_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
@@ -294,9 +295,15 @@ Public Class frmRecurringGLEntries
                     ' Removal is a soft delete: the setting and all of its lines are marked
                     ' IsDeleted by SettingID. The grid row is removed locally with no reload.
                     sQuery = "UPDATE RecurringGLSettings SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & AlmeVo.xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE SettingID = " & AlmeVo.xNullFunctions.iNull(DR("SettingID"), 1, True)
-                    DT.Update(sQuery, lstError)
+                    If Not DT.Update(sQuery, lstError) Then
+                        MsgBox(lstError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
                     sQuery = "UPDATE RecurringGLEntries SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & AlmeVo.xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE SettingID = " & AlmeVo.xNullFunctions.iNull(DR("SettingID"), 1, True)
-                    DT.Update(sQuery, lstError)
+                    If Not DT.Update(sQuery, lstError) Then
+                        MsgBox(lstError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
                     Me.dgMain.Rows.Remove(Me.dgMain.SelectedRows(0))
                 End If
             End If
@@ -539,6 +546,7 @@ Public Class frmRecurringGLEntries
                     ' Posting runs only after the closed-period prompts, and only for rows whose
                     ' check cell is true. Rows start out checked, because
                     ' LoadRecurringJournalEntries creates every row with True in column 0.
+                    bPostFailed = False
                     For Each r As DataGridViewRow In Me.dgMain.Rows
                         If AlmeVo.xNullFunctions.bNull(r.Cells(0).Value, 0, True) Then
                             PostEntry(DirectCast(r.Tag, DataRow), postDate)
@@ -547,7 +555,11 @@ Public Class frmRecurringGLEntries
                     ' PostEntry moves LastUsed to the posting date. Reloading lets the Last Used
                     ' Before and schedule filters drop rows that no longer qualify.
                     LoadRecurringJournalEntries()
-                    MsgBox("These memorized journal entries have been posted.", MsgBoxStyle.Information, "Memorized Journal Entries Posted")
+                    If bPostFailed Then
+                        MsgBox("Some memorized journal entries could not be posted.", MsgBoxStyle.Exclamation, "Memorized Journal Entries")
+                    Else
+                        MsgBox("These memorized journal entries have been posted.", MsgBoxStyle.Information, "Memorized Journal Entries Posted")
+                    End If
                 End If
             End If
         Catch ex As Exception
@@ -582,7 +594,11 @@ Public Class frmRecurringGLEntries
                 ' A fresh token is fetched for every entry, so two entries posted in one run never
                 ' share a transaction ID.
                 sQuery = "EXEC GetTransactionConfirmationToken"
-                DT.SelectScalarInteger(sQuery, transactionID, lstError)
+                If Not DT.SelectScalarInteger(sQuery, transactionID, lstError) Then
+                    MsgBox(lstError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    bPostFailed = True
+                    Exit Sub
+                End If
             Else
                 sQuery = "EXEC GetTransactionConfirmationTokenFromID " & AlmeVo.xNullFunctions.iNull(transactionID, 1, True)
                 DT.SelectScalarInteger(sQuery, bAlreadyExists, lstError)
@@ -639,9 +655,12 @@ Public Class frmRecurringGLEntries
                 ' schedule check later compare against.
                 sQuery = "UPDATE RecurringGLSettings SET LastUsed = " & AlmeVo.xNullFunctions.dNull(PostingDate, 1, True) & ", LastModified = getdate(), ModifiedBy = " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE SettingID = " & AlmeVo.xNullFunctions.iNull(drs("SettingID"), 1, True)
                 If Not DT.Update(sQuery, lstError) Then
+                    MsgBox(lstError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    bPostFailed = True
                 End If
             Else
                 MsgBox(lstError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                bPostFailed = True
                 Exit Sub
             End If
 
@@ -678,6 +697,7 @@ Public Class frmRecurringGLEntries
                     newID = 0
                     If Not DT.InsertUnique(sQuery, lstError, newID) Then
                         MsgBox(lstError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
                     End If
                     Dim newItem As New Common_Objects.ListItem(newCatName, newID)
                     Me.clstCategories.Items.Insert(0, newItem)
@@ -719,8 +739,10 @@ Public Class frmRecurringGLEntries
                     ' Removing the item and inserting it back at the same index makes the list
                     ' redraw the renamed text.
                     Dim selIdx As Integer = Me.clstCategories.Items.IndexOf(selCat)
+                    Dim selChecked As Boolean = Me.clstCategories.GetItemChecked(selIdx)
                     Me.clstCategories.Items.Remove(selCat)
                     Me.clstCategories.Items.Insert(selIdx, selCat)
+                    Me.clstCategories.SetItemChecked(selIdx, selChecked)
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
@@ -823,7 +845,9 @@ Public Class frmRecurringGLEntries
                 Else
                     ReportGenUtility.Functions.ShowReportViewer(rpt, False)
                 End If
-            Catch
+            Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(methodName, ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             End Try
             Me.dgMain.Columns(0).Visible = True
         Catch ex As Exception
