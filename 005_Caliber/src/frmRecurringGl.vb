@@ -60,6 +60,7 @@ Public Class frmRecurringGL
 
     Public Sub Reload()
 
+        dgMain.Rows.Clear()
         LoadRecurringEntries()
     End Sub
 
@@ -117,16 +118,16 @@ Public Class frmRecurringGL
             ' otherwise of the next month. Example: start 15 Jan with posting day 10 gives 10 Feb,
             ' and start 5 Jan gives 10 Jan.
             If (dtActionDate.Day <= iNull(dr("PostingDay"), , True)) Then
-                dtEndDate = CDate(dtActionDate.Month & "/" & iNull(dr("PostingDay"), , True) & "/" & dtActionDate.Year)
+                dtEndDate = New DateTime(dtActionDate.Year, dtActionDate.Month, Math.Min(iNull(dr("PostingDay"), , True), DateTime.DaysInMonth(dtActionDate.Year, dtActionDate.Month)))
             Else
                 dtActionDate = DateAdd(DateInterval.Month, 1, dtActionDate)
-                dtEndDate = CDate(dtActionDate.Month & "/" & iNull(dr("PostingDay"), , True) & "/" & dtActionDate.Year)
+                dtEndDate = New DateTime(dtActionDate.Year, dtActionDate.Month, Math.Min(iNull(dr("PostingDay"), , True), DateTime.DaysInMonth(dtActionDate.Year, dtActionDate.Month)))
             End If
 
 
-            ' The body runs at least once. Only dates after today are listed, and EndDate itself
-            ' is included because the loop stops only once the next date passes it.
-            Do
+            ' Only dates after today are listed, and EndDate itself
+            ' is included because the loop stops only once the date passes it.
+            Do While dtEndDate <= dNull(dr("EndDate"), , True)
                 If dtEndDate > System.DateTime.Today Then
                     If sRet = "" Then
                         sRet = "  - " & dtEndDate.ToShortDateString
@@ -149,7 +150,7 @@ Public Class frmRecurringGL
                         dtEndDate = DateAdd(DateInterval.Year, 1, dtEndDate)
 
                 End Select
-            Loop Until dtEndDate > dNull(dr("EndDate"), , True)
+            Loop
             If sRet = "" Then
                 sRet = "There are no pending action dates"
             Else
