@@ -27,6 +27,11 @@ Partial Public Class frmRecurringInvoices
                 If i.LineItems.Count = 0 Then
                     sSQL = "EXEC LoadInvoiceLineItems " & xNullFunctions.iNull(i.InvoiceID, 1, True)
                     Globals.DT.SelectFill(sSQL, "ILI", dt1, errMsg)
+                    If errMsg <> "" Then
+                        MsgBox(errMsg, vbExclamation, AlmeVo.Globals.gBrandName)
+                        frmLI.Dispose()
+                        Exit Sub
+                    End If
                     For Each dr As DataRow In dt1.Tables("ILI").Rows
                         Dim ili As InvoiceLineItem = New InvoiceLineItem(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr.RefID, dr)
                         frmLI.dgMain.Rows.Add()
@@ -63,8 +68,8 @@ Partial Public Class frmRecurringInvoices
                             LoadCell(frmLI.dgMain, "colDescription", .Description)
                             LoadCell(frmLI.dgMain, "colLongDescription", .LongDescription)
                             LoadCell(frmLI.dgMain, "colExpenseGLAccount", .ExpenseGLAccountID)
-                            ' This branch shows Amount only, with no RecNextAmount check.
-                            LoadCell(frmLI.dgMain, "colExtendedPrice", Functions.FormatCurrency(.Amount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"))
+                            ' Shows RecNextAmount when it is nonzero and falls back to Amount otherwise.
+                            LoadCell(frmLI.dgMain, "colExtendedPrice", Functions.FormatCurrency(IIf(.RecNextAmount = Decimal.Zero, .Amount, .RecNextAmount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"))
                             LoadCell(frmLI.dgMain, "colCostCenter", .CostCenterID)
                             LoadCell(frmLI.dgMain, "colQuantity", .Quantity)
                             LoadCell(frmLI.dgMain, "colUnitOfMeasure", .UnitOfMeasure)
@@ -83,6 +88,7 @@ Partial Public Class frmRecurringInvoices
                 If frmLI.AmountChanged Then
                     LoadRecurringInvoices()
                 End If
+                frmLI.Dispose()
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -196,7 +202,11 @@ Partial Public Class frmRecurringInvoices
                     Dim i As Invoice = dgMain.SelectedRows(0).Tag
                     sSQL = "UPDATE Invoices SET Recurring = 0, UsePrevAmounts = 0, RecInvCategoryID = 0, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE InvoiceID = " & xNullFunctions.iNull(i.InvoiceID, 1, True)
                     Globals.DT.Update(sSQL, errMsg)
-                    dgMain.RemoveRow(dgMain.SelectedRows(0))
+                    If errMsg <> "" Then
+                        MsgBox(errMsg, vbExclamation, AlmeVo.Globals.gBrandName)
+                    Else
+                        dgMain.RemoveRow(dgMain.SelectedRows(0))
+                    End If
                 End If
             End If
         Catch ex As Exception
@@ -223,7 +233,12 @@ Partial Public Class frmRecurringInvoices
                 UsePreviousAmountsToolStripMenuItem.Checked = Not UsePreviousAmountsToolStripMenuItem.Checked
                 sSQL = "UPDATE Invoices SET UsePrevAmounts = " & xNullFunctions.bNull(UsePreviousAmountsToolStripMenuItem.Checked, 1, True) & ", LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE InvoiceID = " & xNullFunctions.iNull(i.InvoiceID, 1, True)
                 Globals.DT.Update(sSQL, errMsg)
-                i.UsePrevAmounts = UsePreviousAmountsToolStripMenuItem.Checked
+                If errMsg <> "" Then
+                    UsePreviousAmountsToolStripMenuItem.Checked = i.UsePrevAmounts
+                    MsgBox(errMsg, vbExclamation, AlmeVo.Globals.gBrandName)
+                Else
+                    i.UsePrevAmounts = UsePreviousAmountsToolStripMenuItem.Checked
+                End If
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
