@@ -59,11 +59,11 @@ Partial Public Class frmRecurringInvoices
 
                         If Not GenerateThisInvoice(invRecurring, WorkFlowLevel, dtePostDate, bUsePrevAmt, strReturnMessage) Then
                             MsgBox("There was an error generating an invoice: " & strReturnMessage, MsgBoxStyle.Exclamation, gBrandName)
+                        Else
+                            nNumberOfInvoicesGenerate += 1
                         End If
 
                         bAnyInvoices = True
-
-                        nNumberOfInvoicesGenerate += 1
                     End If
                 Next
 
@@ -72,7 +72,9 @@ Partial Public Class frmRecurringInvoices
                 If bAnyInvoices Then
                     LoadRecurringInvoices()
                     ' A count of 1 gives "This invoice has"; any other count gives the plural.
-                    MsgBox(IIf(nNumberOfInvoicesGenerate = 1, "This invoice has", "These invoices have") & " been generated.", MsgBoxStyle.Information, "Generate Invoices Complete")
+                    If nNumberOfInvoicesGenerate > 0 Then
+                        MsgBox(IIf(nNumberOfInvoicesGenerate = 1, "This invoice has", "These invoices have") & " been generated.", MsgBoxStyle.Information, "Generate Invoices Complete")
+                    End If
                 End If
             End If
         End If
