@@ -442,15 +442,15 @@ Partial Public Class frmRecurringInvoices
                         frmP.Invoice = NewInv
                         ' The invoice is already saved here, so a False from loading or printing
                         ' the payment leaves it saved but unpaid.
-                        If Not frmP.LoadSilent(PaymentType, NewInv.InvoiceDate, erMsg) Then Return False
-                        If Not frmP.PrintPaymentSilent(PaymentType, NewInv.PaymentTypeID, erMsg) Then Return False
+                        If Not frmP.LoadSilent(PaymentType, NewInv.InvoiceDate, erMsg) Then frmP.Dispose() : Return False
+                        If Not frmP.PrintPaymentSilent(PaymentType, NewInv.PaymentTypeID, erMsg) Then frmP.Dispose() : Return False
                         frmP.Dispose()
                     End If
                     ' The template stops recurring only after the new invoice is saved (and paid,
                     ' for manual or online). A failure before this point leaves the template
                     ' recurring.
                     Sql = "UPDATE Invoices SET Recurring = 0, UsePrevAmounts = 0, RecInvCategoryID = 0 WHERE InvoiceID = " & iNull(inv.InvoiceID, 1)
-                    DT.Update(Sql, erMsg)
+                    If Not DT.Update(Sql, erMsg) Then Return False
                     ' Only undeleted notes flagged recurring are copied. DS is reused, and the
                     ' notes go into their own "Notes" table.
                     Sql = "SELECT * FROM Notes WHERE RefID = " & iNull(inv.InvoiceID, 1) & " AND RefType = " & iNull(ObjectTypes.Invoice, 1) & " AND Recurring = 1 AND IsDeleted = 0"
