@@ -266,14 +266,17 @@ Partial Public Class frmRecurringInvoices
                     frm.EndDate = inv.SchEndDate
 
                     If frm.ShowDialog = DialogResult.OK Then
-                        With frm
-                            inv.SchFrequency = .Frequency
-                            inv.SchStartDate = .StartDate
-                            inv.SchEndType = .EndType
-                            inv.SchEndDate = .EndDate
-                        End With
-                        sSQL = "UPDATE Invoices SET SchFrequency = " & AlmeVo.xNullFunctions.iNull(inv.SchFrequency) & ", SchStartDate = " & AlmeVo.xNullFunctions.dNull(inv.SchStartDate) & ", SchEndType = " & AlmeVo.xNullFunctions.iNull(inv.SchEndType) & ", SchEndDate = " & AlmeVo.xNullFunctions.dNull(inv.SchEndDate) & " WHERE InvoiceID = " & AlmeVo.xNullFunctions.iNull(inv.InvoiceID)
-                        DT.Update(sSQL, sTempErrOut)
+                        sSQL = "UPDATE Invoices SET SchFrequency = " & AlmeVo.xNullFunctions.iNull(frm.Frequency) & ", SchStartDate = " & AlmeVo.xNullFunctions.dNull(frm.StartDate) & ", SchEndType = " & AlmeVo.xNullFunctions.iNull(frm.EndType) & ", SchEndDate = " & AlmeVo.xNullFunctions.dNull(frm.EndDate) & " WHERE InvoiceID = " & AlmeVo.xNullFunctions.iNull(inv.InvoiceID)
+                        If DT.Update(sSQL, sTempErrOut) = True Then
+                            With frm
+                                inv.SchFrequency = .Frequency
+                                inv.SchStartDate = .StartDate
+                                inv.SchEndType = .EndType
+                                inv.SchEndDate = .EndDate
+                            End With
+                        Else
+                            MsgBox(sTempErrOut, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        End If
                     End If
                 End If
 
@@ -322,6 +325,7 @@ Partial Public Class frmRecurringInvoices
                     Dim refId = 0
                     If Not DT.InsertUnique(sSQL, sTempErrOut, refId) Then
                         MsgBox(sTempErrOut, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
                     End If
 
                     ' New categories go to the top of the list, keyed by the ID that InsertUnique
