@@ -141,6 +141,7 @@ Partial Public Class frmRecurringInvoices
                 Me.Cursor = Cursors.Default
                 Application.DoEvents()
             Catch ex As Exception
+                dgMain.Columns(colCheck.Index).Visible = True
                 MsgBox(ex.Message)
             Finally
                 ' l_spacer is still Nothing if an exception came before it was created. The
@@ -296,7 +297,12 @@ Partial Public Class frmRecurringInvoices
                         ' Only the recurring flags and category are cleared, with LastModified and
                         ' ModifiedBy stamped. The invoice record itself stays in the table.
                         sSQL = "UPDATE Invoices SET Recurring = 0, UsePrevAmounts = 0, RecInvCategoryID = 0, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE InvoiceID = " & xNullFunctions.iNull(iv.InvoiceID, 1, True)
+                        sErr = ""
                         DT.Update(sSQL, sErr)
+                        If sErr <> "" Then
+                            MsgBox(sErr, MsgBoxStyle.Exclamation, gBrandName)
+                            Exit For
+                        End If
                         dgMain.RemoveRow(Row)
                     Next
                 End If
