@@ -217,6 +217,10 @@ Public Class frmRecurringWorkOrders
                 asql = "UPDATE MaintenanceProblems SET Recurring = 0, RecInvCategoryID = 0, LastModified = GETDATE(), ModifiedBy = " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE ProblemID = " & AlmeVo.xNullFunctions.iNull(p.ProblemID, 1, True)
 
                 Globals.DT.Update(asql, error_msg)
+                If error_msg <> "" Then
+                    MsgBox(error_msg, MsgBoxStyle.Critical, "Remove Failed")
+                    Exit Sub
+                End If
 
                 ' MultiSelect is False, so the first selected row is the only one.
                 dgMain.RemoveRow(dgMain.SelectedRows.Item(0))
@@ -357,9 +361,11 @@ Public Class frmRecurringWorkOrders
 
         ' Must run before the notes are copied, because each copied note is attached to
         ' k.ProblemID.
-        k.Save(error_msg)
+        If Not k.Save(error_msg) Then
+            Exit Sub
+        End If
 
-        ' This runs even if the save above reported an error in error_msg.
+        ' This runs only after the save above succeeded.
         sSQL = "UPDATE MaintenanceProblems SET Recurring = 0, RecInvCategoryID = 0 WHERE ProblemID = " & AlmeVo.xNullFunctions.iNull(p.ProblemID, 1, True)
         Globals.DT.Update(sSQL, error_msg)
 
