@@ -150,9 +150,9 @@ Public Class frmRefund
                 oItem.Value = CInt(PaymentTypes.ACHIAT)
             End If
             Dim bHasCheckInDataBase As Boolean = True
-            If oItem.Value = (Enums.PaymentTypes.NEFTAWeekCheck Or
-                              Enums.PaymentTypes.NEFTADaily Or
-                              Enums.PaymentTypes.NEFTAMonthCheck Or Enums.PaymentTypes.UnitAccountACH) Then
+            If oItem.Value = Enums.PaymentTypes.NEFTAWeekCheck OrElse
+                              oItem.Value = Enums.PaymentTypes.NEFTADaily OrElse
+                              oItem.Value = Enums.PaymentTypes.NEFTAMonthCheck OrElse oItem.Value = Enums.PaymentTypes.UnitAccountACH Then
                 Dim iRowsAffected As Integer
 
                 Dim [paramArray] As System.Data.OleDb.OleDbParameter() =
