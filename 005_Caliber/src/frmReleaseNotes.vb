@@ -13,21 +13,19 @@ Public Class frmReleaseNotes
         If releaseNotesIsPdf Then
             ' Here releaseNotesInfo is a URL; otherwise it is HTML text.
             Dim request As WebRequest = WebRequest.Create(releaseNotesInfo)
-            Dim theReader As BinaryReader
-            theReader = New BinaryReader(request.GetResponse().GetResponseStream())
             Dim tempLoc As String = Path.GetTempFileName
-            Dim theStream As FileStream = File.OpenWrite(tempLoc)
-            ' An upper bound of 1024 gives a 1025-byte buffer.
-            Dim byteChunk(1024) As Byte
-            Dim intByte As Integer
-            intByte = theReader.Read(byteChunk, 0, byteChunk.Length)
-            While intByte > 0
-                theStream.Write(byteChunk, 0, intByte)
-                theStream.Flush()
+            Using response As WebResponse = request.GetResponse(), theReader As BinaryReader = New BinaryReader(response.GetResponseStream()), theStream As FileStream = File.OpenWrite(tempLoc)
+                ' An upper bound of 1024 gives a 1025-byte buffer.
+                Dim byteChunk(1024) As Byte
+                Dim intByte As Integer
                 intByte = theReader.Read(byteChunk, 0, byteChunk.Length)
-            End While
-            ' Closed before loading so the viewer reads a complete file.
-            theStream.Close()
+                While intByte > 0
+                    theStream.Write(byteChunk, 0, intByte)
+                    theStream.Flush()
+                    intByte = theReader.Read(byteChunk, 0, byteChunk.Length)
+                End While
+                ' Closed before loading so the viewer reads a complete file.
+            End Using
             pdfView.LoadDocument(tempLoc)
 
             ' Both controls fill the same area, so only one is shown.
