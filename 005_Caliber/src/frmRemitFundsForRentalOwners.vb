@@ -103,8 +103,8 @@ Public Class frmRemitFundsForRentalOwners
     End Sub
 
     ''' <summary>
-    ''' This rebuilds the tree under one root node, then runs payment application for the collected
-    ''' clients.
+    ''' This rebuilds the tree under one root node, then, when bRunApplications is True, runs payment
+    ''' application for the collected clients.
     ''' </summary>
     Private Sub LoadClients(ByVal bRunApplications As Boolean)
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "AP.Remit Funds to Rental Owners", New Object() {bRunApplications})
@@ -152,13 +152,15 @@ Public Class frmRemitFundsForRentalOwners
             ' This runs once per client in the order collected. Each run uses that client's last
             ' applications closing date, sort type and run-through-today setting. A failed run
             ' only shows its message, and the remaining clients still run.
-            For Each cid As Integer In arClientIDs
-                Dim arn As New BelteLin.ARAutomation(gUsr)
-                Dim oMsg As String = ""
-                If arn.RunAutoApplicationOfPaymentsBatched(cid, CCSettings.GetLastClosingDate(cid, AlmeVo.Enums.ClosingTypes.Applications), 0, CCSettings.AppliedPaymentSortType(cid), False, DT.ConnectionString, DT.URL, DT.ConnectionType, CCSettings.GetAppliedPaymentRunThroughToday(cid), oMsg) = False Then
-                    MsgBox(oMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
-                End If
-            Next
+            If bRunApplications Then
+                For Each cid As Integer In arClientIDs
+                    Dim arn As New BelteLin.ARAutomation(gUsr)
+                    Dim oMsg As String = ""
+                    If arn.RunAutoApplicationOfPaymentsBatched(cid, CCSettings.GetLastClosingDate(cid, AlmeVo.Enums.ClosingTypes.Applications), 0, CCSettings.AppliedPaymentSortType(cid), False, DT.ConnectionString, DT.URL, DT.ConnectionType, CCSettings.GetAppliedPaymentRunThroughToday(cid), oMsg) = False Then
+                        MsgBox(oMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                    End If
+                Next
+            End If
 
             divnode.Expanded = True
         Catch ex As Exception
@@ -370,7 +372,7 @@ Public Class frmRemitFundsForRentalOwners
         Try
             Dim r As DataGridViewRow
             Try
-
+                r = dgMain.Rows(e.RowIndex)
                 dgMain.BeginEdit(False)
                 r.Cells(colCheck.Index).Value = Not (r.Cells(colCheck.Index).Value)
                 dgMain.CommitEdit(DataGridViewDataErrorContexts.Commit)
@@ -531,9 +533,8 @@ Public Class frmRemitFundsForRentalOwners
                             If PostInvoice(CType(dr.Tag, ArrayList), amt, ivst, erMsg) = False Then
                                 MsgBox(erMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                                 ' An error stops the pass at this row. Invoices posted earlier in
-                                ' the pass stay posted, and their rows stay in the grid, because
-                                ' removal happens only after the loop.
-                                Exit Sub
+                                ' the pass stay posted, and their rows are removed after the loop.
+                                Exit For
                             End If
                             'Remove processed transactions
                             drs.Add(dr)
@@ -708,7 +709,7 @@ Public Class frmRemitFundsForRentalOwners
                 Dim erorHelper As Abstracts.General.ErrorHelperABS = x.GetEmptyErrorHelper()
                 Dim applicationLayer As New APApplicationLayer.APInvoiceEntry(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID, gUsr.Username, gUsr.Password, gUsr.DisplayFL)
                 Dim invABS As Abstracts.AP.APInvoiceAbs = applicationLayer.Invoice
-                applicationLayer.LoadProcess(invABS.ClientID, erorHelper)
+                applicationLayer.LoadProcess(clientID, erorHelper)
                 If erorHelper.SomethingWrong Then
                     ermsg = erorHelper.Message
                     Return False
@@ -717,9 +718,17 @@ Public Class frmRemitFundsForRentalOwners
                 Dim ad As Abstracts.General.AccountDisplayObjABS = x.GetAccountDisplayObj()
                 GetAccountingInfo(clientID, ad.AccountID, invABS.APBasis)
                 invABS.InvoiceDetails.InvoiceNumber = "REMIT"
-                ' Every bucket's invoice carries refundamount, the grid's remit for the whole unit
-                ' account. The buckets differ only in their applied payments.
-                invABS.InvoiceDetails.Amount = refundamount
+                ' With several buckets, each bucket's invoice carries the total of its own applied
+                ' payments. A single bucket carries refundamount, the grid's remit for the whole
+                ' unit account.
+                Dim bucketAmount As Decimal = refundamount
+                If arBuckets.Count > 1 Then
+                    bucketAmount = 0
+                    For Each bap As Common_Objects.AppliedPayment In bck.List
+                        bucketAmount += bap.Amount
+                    Next
+                End If
+                invABS.InvoiceDetails.Amount = bucketAmount
                 invABS.ClientID = clientID
 
                 'GET PAYEEID AND PAYEENAME
@@ -753,7 +762,7 @@ Public Class frmRemitFundsForRentalOwners
                 bFound = False
                 ' The last row matching the account decides. A BankID of 0 or less, or no matching
                 ' row, opens frmSelectPaymentAccount.
-                Dim arDRs As DataRow() = dssrc.Tables("PGL").Select("AccountID = " & AlmeVo.xNullFunctions.iNull(invABS.InvoiceDetails.PaymentGLAccount.AccountID, 1))
+                Dim arDRs As DataRow() = dssrc.Tables("PGL").Select("AccountID = " & AlmeVo.xNullFunctions.iNull(pg.AccountID, 1))
                 For i As Integer = 0 To arDRs.Length - 1
                     If xNullFunctions.iNull(arDRs(i)("BankID"), 0) <= 0 Then
                         bFound = False
@@ -767,10 +776,11 @@ Public Class frmRemitFundsForRentalOwners
                     If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                         pg.AccountID = frm.SelectedPaymentGL
                     End If
+                    frm.Dispose()
                 End If
                 AddWFActionsNew(invABS, InvoiceStatus, refundPostingDate, invABS.APBasis)
                 Dim li As Abstracts.AP.APInvoiceLineItemAbs = x.GetEmptyInvoiceLineItem()
-                li.Amount = refundamount
+                li.Amount = bucketAmount
                 li.CostCenterID = ccID
                 li.ShortDesc = "Remit Rental Income"
                 Dim pfa As Abstracts.General.AccountDisplayObjABS = x.GetAccountDisplayObj()
@@ -826,7 +836,7 @@ Public Class frmRemitFundsForRentalOwners
 
 
                 With arTran
-                    .Amount = refundamount
+                    .Amount = bucketAmount
                     .ARBasis = ARBasis
                     .ClientID = clientID
                     .Description = "[REMIT] - Remit Rents Received"
@@ -1281,7 +1291,7 @@ Public Class frmRemitFundsForRentalOwners
 #End Region
     ''' <summary>
     ''' Changing the prior-to date clears the grid and rebuilds the tree. Every group is then
-    ''' queried again with the new date when it is rechecked, and LoadClients runs payment
+    ''' queried again with the new date when it is rechecked; LoadClients does not run payment
     ''' application again.
     ''' </summary>
     Private Sub DateTimePicker1_ValueChanged(sender As System.Object, e As System.EventArgs) Handles dtpPriorTo.ValueChanged
