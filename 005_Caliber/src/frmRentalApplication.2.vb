@@ -35,12 +35,14 @@ Partial Public Class frmRentalApplication
         ' The ID is concatenated straight into the command text rather than passed as a parameter.
         strSQL = "EXEC LoadApplicant " & xNullFunctions.iNull(aID, 1, True)
 
-        ' If the query fails or returns no rows, the caller gets a blank Applicant rather than
-        ' Nothing. With several rows, the last one wins.
+        ' If the query returns no rows, the caller gets a blank Applicant rather than
+        ' Nothing; if it fails, an exception carrying the error text is raised. With several rows, the last one wins.
         If Globals.DT.SelectFill(strSQL, "Appl", ds, strMessage) Then
             For Each dr As DataRow In ds.Tables("Appl").Rows
                 tmpApp = New Common_Objects.Applicant(dr)
             Next
+        Else
+            Throw New Exception(strMessage)
         End If
 
         Return tmpApp
