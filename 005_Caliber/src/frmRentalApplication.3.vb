@@ -18,7 +18,7 @@ Partial Public Class frmRentalApplication
 
     ''' <summary>
     ''' Copies every field on the form into curApplicant, saves it, then links it to the client,
-    ''' group, unit and status. It returns False only when Save fails, after showing the save error.
+    ''' group, unit and status. It returns False when Save or the link fails, after showing the error.
     ''' </summary>
     Private Function SaveApplicant() As Boolean
         Dim sError As String = ""
@@ -275,7 +275,12 @@ Partial Public Class frmRentalApplication
             ' This runs only after a successful Save, so it uses the ApplicantID and the context
             ' IDs as they stand once the record is saved.
             sSQL = $"EXEC AddApplicantLink {xNullFunctions.iNull(Me.curApplicant.ApplicantID, 1, True)}, {xNullFunctions.iNull(Me.curApplicant.ClientID, 1, True)}, {xNullFunctions.iNull(Me.curApplicant.GroupID, 1, True)}, {xNullFunctions.iNull(Me.curApplicant.UnitID, 1, True)}, {xNullFunctions.iNull(Me.curApplicant.StatusID, 1, True)}, {xNullFunctions.iNull(gUsr.RefID, 1, True)}"
+            sError = ""
             DT.ExecuteSQL(sSQL, sError)
+            If sError <> "" Then
+                MsgBox(sError, MsgBoxStyle.Exclamation, "Link Applicant Failed")
+                Return False
+            End If
             MsgBox("Applicant was successfully saved.", MsgBoxStyle.Information, "Applicant Saved")
             Return True
         End If
