@@ -311,7 +311,7 @@ Partial Public Class frmRentalApplication
                 If cli.Value = 0 Then
                     ' InputBox returns an empty string when cancelled, so a cancel and a blank
                     ' entry take the same path.
-                    Dim sStatus As String = InputBox("Please enter a new status:", "New Status")
+                    Dim sStatus As String = InputBox("Please enter a new status:", "New Status").Trim
                     If sStatus.Trim <> "" Then
                         ' If the text matches an existing status, ignoring case, that status
                         ' is selected and no row is inserted. Only real statuses (Value > 0)
