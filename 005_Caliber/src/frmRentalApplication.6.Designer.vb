@@ -121,7 +121,7 @@ Partial Class frmRentalApplication
         '
         Me.colPetPhoto.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
         DataGridViewCellStyle8.Alignment = System.Windows.Forms.DataGridViewContentAlignment.TopCenter
-        DataGridViewCellStyle8.NullValue = "Nothing"
+        DataGridViewCellStyle8.NullValue = Nothing
         Me.colPetPhoto.DefaultCellStyle = DataGridViewCellStyle8
         Me.colPetPhoto.HeaderText = "Photo"
         Me.colPetPhoto.ImageLayout = System.Windows.Forms.DataGridViewImageCellLayout.Zoom
