@@ -166,6 +166,7 @@ Partial Public Class frmRentalOwnerAccounts
             ' The previously selected account is restored if it still exists. Otherwise the first
             ' row is selected, but only when the grid has rows.
             If SelectedRow IsNot Nothing Then
+                dgAccounts.SelectRow(SelectedRow)
                 gCore.CurrentUnitAccount = CType(SelectedRow.Tag, Common_Objects.UnitAccount)
             Else
 
@@ -196,6 +197,7 @@ Partial Public Class frmRentalOwnerAccounts
                 bbiStatusLetter.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
             End If
 
+            If gCore.CurrentGroup IsNot Nothing Then
             User = New DataSet
             preSQL = "EXEC [LoadRentalUnitAccounts] " & iNull(gCore.CurrentGroup.ID, 1)
             ' The rental grid is cleared and refilled only when the fill succeeds. Otherwise its
@@ -207,6 +209,7 @@ Partial Public Class frmRentalOwnerAccounts
                     Dim dgr As New ControlsLib.DJDataGridViewRow With {.Tag = iNull(dr("UnitID"), 0)}
                     dgr.CreateCells(dgRentalAccounts, GetDGArray(dr))
                 Next
+            End If
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodInfo.GetCurrentMethod(), ex)
@@ -328,7 +331,9 @@ Partial Public Class frmRentalOwnerAccounts
         Try
             ' The placeholder text is drawn only when the grid holds no rows at all.
             If dgAccounts.AllRows.Count = 0 Then
-                e.Graphics.DrawString("No Accounts Present", New Font("Tahoma", 10.75, FontStyle.Regular), New SolidBrush(Color.Blue), 4, 24)
+                Using f As New Font("Tahoma", 10.75, FontStyle.Regular), b As New SolidBrush(Color.Blue)
+                    e.Graphics.DrawString("No Accounts Present", f, b, 4, 24)
+                End Using
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodInfo.GetCurrentMethod(), ex)
@@ -355,6 +360,8 @@ Partial Public Class frmRentalOwnerAccounts
                     bChanged = True
 
                 End If
+            Else
+                bChanged = True
             End If
 
             If bChanged Then
