@@ -107,7 +107,7 @@ Partial Public Class frmRentalOwnerAccounts
                     sSQL = "EXEC [CheckForUnitAccountActivity] " & xNullFunctions.iNull(uaCurrent.ID, 1, True)
 
                     Dim ds As New DataSet
-                    If Not DT.SelectFill(sSQL, "ACT", ds, sError) Then MsgBox(sError, vbExclamation, gBrandName)
+                    If Not DT.SelectFill(sSQL, "ACT", ds, sError) Then MsgBox(sError, vbExclamation, gBrandName) : Exit Sub
 
                     For Each uaRow As DataRow In ds.Tables("ACT").Rows
                         ' Or evaluates all three counts, and a null count is read as 0; a positive
@@ -121,6 +121,7 @@ Partial Public Class frmRentalOwnerAccounts
                     Next
 
                     uaCurrent.Delete(sError)
+                    If sError <> "" Then MsgBox(sError, vbExclamation, gBrandName) : Exit Sub
 
                     ' Only the selected grid row is removed; the list is not reloaded after a
                     ' delete.
@@ -172,6 +173,7 @@ Partial Public Class frmRentalOwnerAccounts
                     dgAccounts.ClearSelection()
                     LoadUnitAccounts()
                 End If
+                fCOOW.Dispose()
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodBase.GetCurrentMethod(),
