@@ -297,6 +297,7 @@ Partial Public Class frmRentalOwnerAccounts
 
             sSQL = "EXEC LoadUnitAccountContacts " & xNullFunctions.iNull(nAccountId, 1, True)
             DT.SelectFill(sSQL, "Con", tDS, sErr)
+            If sErr <> "" Then Throw New Exception(sErr)
 
             ' The outputs are reset only after the query returns, so a query that throws leaves
             ' the caller's values untouched.
