@@ -66,6 +66,9 @@ Partial Public Class frmRentalOwnerAccounts
         Try
 
             If fStatus IsNot Nothing Then fStatus.Close()
+            If e.Error IsNot Nothing Then
+                MsgBox("The escrow document failed for the following reason:  " & e.Error.Message, MsgBoxStyle.Exclamation, "Escrow Document Failed")
+            End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
