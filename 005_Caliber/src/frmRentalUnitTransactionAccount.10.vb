@@ -51,57 +51,58 @@ Partial Public Class frmRentalUnitTransactionAccount
                     End If
                 End If
 
-                Dim dg As New frmSelDateAndReasonValidated(True, oTr.PostingDate, oTr.ClientID, oTr.Amount, oTr.Description, oTr.PostingDate)
-                If dg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Dim lReason As String = ""
-                    lReason = dg.ReversalReason
-                    ' Only the date part of the posting date counts, so a reversal dated the same
-                    ' day as the original posting is allowed. For an entry posted at 14:30 on a
-                    ' given day, a selected date of that day at 00:00 passes, and any earlier day
-                    ' is rejected.
-                    If dg.SelectedDate < New Date(oTr.PostingDate.Year, oTr.PostingDate.Month, oTr.PostingDate.Day, 0, 0, 0) Then
-                        MsgBox("You cannot select a reversal date prior to the original posting date.", MsgBoxStyle.Information, gBrandName)
-                        Exit Sub
-                    End If
-                    If Not CCSettings.AllowPostingToThisPeriod(oTr.ClientID, AlmeVo.Enums.ClosingTypes.A_RClosed, dg.SelectedDate) Then
-                        ' In a closed AR period, the reversal goes ahead only if the user accepts
-                        ' the closed-period prompt.
-                        If Not ClosedPeriodMsgBox(Me, gUsr, False, "") Then
-                            MsgBox("Transaction was canceled.", MsgBoxStyle.Information, gBrandName)
+                Using dg As New frmSelDateAndReasonValidated(True, oTr.PostingDate, oTr.ClientID, oTr.Amount, oTr.Description, oTr.PostingDate)
+                    If dg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        Dim lReason As String = ""
+                        lReason = dg.ReversalReason
+                        ' Only the date part of the posting date counts, so a reversal dated the same
+                        ' day as the original posting is allowed. For an entry posted at 14:30 on a
+                        ' given day, a selected date of that day at 00:00 passes, and any earlier day
+                        ' is rejected.
+                        If dg.SelectedDate < New Date(oTr.PostingDate.Year, oTr.PostingDate.Month, oTr.PostingDate.Day, 0, 0, 0) Then
+                            MsgBox("You cannot select a reversal date prior to the original posting date.", MsgBoxStyle.Information, gBrandName)
                             Exit Sub
                         End If
-                    End If
-                    Dim lReverseFees As Boolean = False
-                    If oTr.InterestHasBeenApplied Then
-                        If MsgBox("Interest fees have been charged to this Transaction, do you wish to credit those fees?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, gBrandName) = MsgBoxResult.Yes Then
-                            lReverseFees = True
+                        If Not CCSettings.AllowPostingToThisPeriod(oTr.ClientID, AlmeVo.Enums.ClosingTypes.A_RClosed, dg.SelectedDate) Then
+                            ' In a closed AR period, the reversal goes ahead only if the user accepts
+                            ' the closed-period prompt.
+                            If Not ClosedPeriodMsgBox(Me, gUsr, False, "") Then
+                                MsgBox("Transaction was canceled.", MsgBoxStyle.Information, gBrandName)
+                                Exit Sub
+                            End If
                         End If
-                    End If
-                    oTr.ShowReversal = dg.ShowReversal
-                    If oTr.ReverseEntry(DT, dg.SelectedDate, lReverseFees, lReason, lMsg, False, False) Then
-                        If dgTAccts.Visible Then
-                            ' Column 2 of the selected account row is reduced by the reversed
-                            ' amount. With a balance of 500, reversing 200 leaves 300, and
-                            ' reversing a -50 payment gives 550. The selection handler then runs
-                            ' again to refresh the dependent view.
-                            dgTAccts.SetCellValue(dgTAccts.SelectedRows(0), 2, xNullFunctions.decNull(dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 2), 0, True, Nothing) - oTr.Amount)
-                            dgTAccts_SelectionChanged(sender, e)
+                        Dim lReverseFees As Boolean = False
+                        If oTr.InterestHasBeenApplied Then
+                            If MsgBox("Interest fees have been charged to this Transaction, do you wish to credit those fees?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, gBrandName) = MsgBoxResult.Yes Then
+                                lReverseFees = True
+                            End If
+                        End If
+                        oTr.ShowReversal = dg.ShowReversal
+                        If oTr.ReverseEntry(DT, dg.SelectedDate, lReverseFees, lReason, lMsg, False, False) Then
+                            If dgTAccts.Visible Then
+                                ' Column 2 of the selected account row is reduced by the reversed
+                                ' amount. With a balance of 500, reversing 200 leaves 300, and
+                                ' reversing a -50 payment gives 550. The selection handler then runs
+                                ' again to refresh the dependent view.
+                                dgTAccts.SetCellValue(dgTAccts.SelectedRows(0), 2, xNullFunctions.decNull(dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 2), 0, True, Nothing) - oTr.Amount)
+                                dgTAccts_SelectionChanged(sender, e)
+                            Else
+                                ReloadThisTransactionAccount()
+                            End If
+                            ' The external posting is reversed only after the local reversal
+                            ' succeeded.
+                            If oTr.Source = AlmeVo.Enums.TransactionSources.SentToiColligo Then
+                                Dim ldisc As String = ""
+                                lSQL = "EXEC iColligoReversePosting " & xNullFunctions.iNull(oTr.RefNumber, 0, True)
+                                DT.ExecuteSQL(lSQL, ldisc, Nothing)
+                            End If
+                            ' An alert is sent only when accounting requests exist for this entry.
+                            If oTr.RequestCount > 0 Then SendResponseAlert(oTr.ID, AlmeVo.Enums.AccountingRequestTypes.Reversal)
                         Else
-                            ReloadThisTransactionAccount()
+                            MsgBox(lMsg)
                         End If
-                        ' The external posting is reversed only after the local reversal
-                        ' succeeded.
-                        If oTr.Source = AlmeVo.Enums.TransactionSources.SentToiColligo Then
-                            Dim ldisc As String = ""
-                            lSQL = "EXEC iColligoReversePosting " & xNullFunctions.iNull(oTr.RefNumber, 0, True)
-                            DT.ExecuteSQL(lSQL, ldisc, Nothing)
-                        End If
-                        ' An alert is sent only when accounting requests exist for this entry.
-                        If oTr.RequestCount > 0 Then SendResponseAlert(oTr.ID, AlmeVo.Enums.AccountingRequestTypes.Reversal)
-                    Else
-                        MsgBox(lMsg)
                     End If
-                End If
+                End Using
                 ' This runs whether the dialog was confirmed or not and whether the reversal
                 ' succeeded. Any failure here only ends the auto-close pass, and exceptions are
                 ' caught here, so they never reach the outer fault logging.
