@@ -46,8 +46,9 @@ Partial Public Class frmRentalUnitTransactionAccount
 	Private Sub OldRefund()
 		LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger", False)
 		Dim timeToExecute As Stopwatch = Stopwatch.StartNew()
+		Dim dlg As frmRefund = Nothing
 		Try
-			Dim dlg As New frmRefund(Me.mCurUnitAccount.ClientID, Me.mCurUnitTransactionAccount.TAcctID, Me.mCurUnitAccount.ID)
+			dlg = New frmRefund(Me.mCurUnitAccount.ClientID, Me.mCurUnitTransactionAccount.TAcctID, Me.mCurUnitAccount.ID)
 			Dim dteEffectiveDate As Date = Today
 			Dim strRefundComment As String = ""
 			Dim _unitsNeedingARResponse As New ArrayList
@@ -105,6 +106,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 					Next
 
 					For Each b As Bucket In lstBuckets
+						If b.List.Count = 0 Then Continue For
 						'see if we should see if we already have an invoice send to them
 						Dim atx As New ARTransaction
 						Dim totalAmount As Decimal = 0
@@ -198,11 +200,12 @@ Partial Public Class frmRentalUnitTransactionAccount
 												boolAddedToInvoice = True
 											Else
 												'show them a dialog to select the proper invoice
-												Dim dlg2 As New frmSelectFromDatagrid(alInvoices, ds, True)
-												If dlg2.ShowDialog() = Windows.Forms.DialogResult.OK Then
-													inv.InvoiceID = dlg2.SelectedInvoiceID
-													boolAddedToInvoice = True
-												End If
+												Using dlg2 As New frmSelectFromDatagrid(alInvoices, ds, True)
+													If dlg2.ShowDialog() = Windows.Forms.DialogResult.OK Then
+														inv.InvoiceID = dlg2.SelectedInvoiceID
+														boolAddedToInvoice = True
+													End If
+												End Using
 											End If
 										End If
 									End If
@@ -298,14 +301,18 @@ Partial Public Class frmRentalUnitTransactionAccount
 								End If
 
 								If Not boolHasAccount Then
-									Dim dlgPayAccount As New frmSelectPaymentAccount(dsAccount)
-									' If the user cancels, the debit GL stays as the payment
-									' account and the invoice is still saved.
-									If dlgPayAccount.ShowDialog() = Windows.Forms.DialogResult.OK Then
-										inv.PaymentGLAccountID1 = dlgPayAccount.SelectedPaymentGL
-									End If
+									Using dlgPayAccount As New frmSelectPaymentAccount(dsAccount)
+										' If the user cancels, the debit GL stays as the payment
+										' account and the invoice is still saved.
+										If dlgPayAccount.ShowDialog() = Windows.Forms.DialogResult.OK Then
+											inv.PaymentGLAccountID1 = dlgPayAccount.SelectedPaymentGL
+										End If
+									End Using
 								End If
 								.Save(strMsg)
+								If .InvoiceID <= 0 Then
+									Return
+								End If
 							End With
 						End If
 
@@ -365,6 +372,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 			Throw
 		Finally
 			timeToExecute.Stop()
+			If dlg IsNot Nothing Then dlg.Dispose()
 			LoggingService.MethodTimeLogger.Log(System.Reflection.MethodInfo.GetCurrentMethod, timeToExecute.ElapsedMilliseconds, "Shared.Transaction Account Ledger")
 		End Try
 	End Sub
