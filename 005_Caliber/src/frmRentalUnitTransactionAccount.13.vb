@@ -91,11 +91,12 @@ Partial Public Class frmRentalUnitTransactionAccount
 									iInvoiceID = CType(lExisting(0), Integer)
 									Return True
 								Else
-									Dim frm As New frmSelectFromDatagrid(lExisting, ds, True)
-									If frm.ShowDialog = DialogResult.OK Then
-										iInvoiceID = frm.SelectedInvoiceID
-										Return True
-									End If
+									Using frm As New frmSelectFromDatagrid(lExisting, ds, True)
+										If frm.ShowDialog = DialogResult.OK Then
+											iInvoiceID = frm.SelectedInvoiceID
+											Return True
+										End If
+									End Using
 								End If
 							End If
 						End If
