@@ -84,7 +84,7 @@ Partial Public Class frmRentalUnitTransactionAccount
             ' Preselect a start date from the first transaction so the default covers the whole
             ' history.
             If SourceDT IsNot Nothing AndAlso ARTCollection.Count > 0 Then
-                Dim vStartDate As Date = xNullFunctions.dNull(CType(ARTCollection(0), ARTransaction), 0, True)
+                Dim vStartDate As Date = xNullFunctions.dNull(CType(ARTCollection(0), ARTransaction).PostingDate, 0, True)
                 vDateFrm.SelectedDate = vStartDate
             End If
             ' Only Cancel aborts. Any other result goes on to build the report.
@@ -100,6 +100,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                     Else
                         vNote = ""
                     End If
+                    vTextFrm.Dispose()
                 End If
 
                 dgMain.SuspendLayout()
@@ -127,6 +128,11 @@ Partial Public Class frmRentalUnitTransactionAccount
                 Dim aRpt As New TransactionHistoryReport(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dgMain, vStartBalance, vDateFrm.SelectedDate, "Homeowner Transaction History", vUnit, vName, vAddr1, vAddr2, vVendAddr1, vVendAddr2, vVendUnitNumber, vVendCity, vCity, vCont, Globals.gCore.CurrentClient.LegalName, vNote)
                 If Not aRpt.RunHTMLReport(vMsg) Then
                     MsgBox(vMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    If SourceDT.Columns.Contains("Hidden") Then
+                        SourceDT.Columns.Remove("Hidden")
+                    End If
+                    dgMain.ResumeLayout()
+                    vDateFrm.Dispose()
                     Exit Sub
                 End If
 
@@ -144,9 +150,11 @@ Partial Public Class frmRentalUnitTransactionAccount
                     Dim vSRV As New frmSuperReportViewer(Globals.gAppName)
                     vSRV.AddPage(aRpt, False)
                     vSRV.ShowDialog()
+                    vSRV.Dispose()
                 End If
                 dgMain.ResumeLayout()
             End If
+            vDateFrm.Dispose()
         Catch ex As System.Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
             ' The fault is logged and rethrown. The Finally block still logs the elapsed time.
