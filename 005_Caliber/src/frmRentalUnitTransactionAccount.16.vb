@@ -88,8 +88,7 @@ Partial Public Class frmRentalUnitTransactionAccount
             Dim art As ARTransaction
             Dim frm As frmAREntry
             Dim ex As Exception
-            ' Any exception while printing is caught and dropped here, so the outer handler never
-            ' logs it. Only failures reported through sMsg reach the user.
+            ' Any exception while printing is caught here, logged and shown to the user.
             Try
                 If gvmain.SelectedRowsCount > 0 Then
                     'Print Confirmation
@@ -102,6 +101,8 @@ Partial Public Class frmRentalUnitTransactionAccount
                     End If
                 End If
             Catch ex
+                LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -261,12 +262,12 @@ Partial Public Class frmRentalUnitTransactionAccount
             ' show.
             ReloadThisTransactionAccount()
 
-            Cursor = Cursors.Default
-            System.Windows.Forms.Application.DoEvents()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
         Finally
+            Cursor = Cursors.Default
+            System.Windows.Forms.Application.DoEvents()
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), sw.ElapsedMilliseconds, "AR.Apply Payments")
         End Try
@@ -354,76 +355,80 @@ Partial Public Class frmRentalUnitTransactionAccount
             End If
 
             dgMain.SuspendLayout()
+            Try
 
-            'Hide rows of the grid that we dont want to show in the report
-            If SourceDT.Columns.Contains("Hidden") = False Then
-                SourceDT.Columns.Add("Hidden", GetType(Boolean))
-                SourceDT.Columns("Hidden").DefaultValue = False
-            End If
-
-            For Each art As Common_Objects.ARTransaction In ARTCollection
-                Dim HideTransaction As Boolean = False
-                Dim Amount As Decimal = 0
-
-                If art.Amount > 0 Then
-                    If art.Reversed = True Or art.ReversalID > 0 Then
-                        ' For a reversed or reversing positive transaction the amount cancels
-                        ' itself, leaving only the negated applied part. For example, Amount 100
-                        ' with AppliedAmount 30 gives -30. Unreversed, the same numbers give 70.
-                        Amount = art.Amount - art.AppliedAmount + (art.Amount * -1)
-                    Else
-                        Amount = art.Amount - art.AppliedAmount
-                    End If
-                Else
-                    If art.Reversed Or art.ReversalID Then
-                        ' On the negative side the applied part is added back instead. Amount -50
-                        ' with AppliedAmount 20 gives 20 when reversed and -30 when not.
-                        Amount = art.Amount + art.AppliedAmount + (art.Amount * -1)
-                    Else
-                        Amount = art.Amount + art.AppliedAmount
-                    End If
+                'Hide rows of the grid that we dont want to show in the report
+                If SourceDT.Columns.Contains("Hidden") = False Then
+                    SourceDT.Columns.Add("Hidden", GetType(Boolean))
+                    SourceDT.Columns("Hidden").DefaultValue = False
                 End If
 
-                ' Reversals stay in the report when the transaction itself has ShowReversal set or
-                ' the reversal toggle is down.
-                If (art.Reversed = True Or art.ReversalID > 0) And art.ShowReversal = False And tsbShowReversals.Down = False Then 'We are a reversed transaction and we are hiding them 
-                    HideTransaction = True
+                For Each art As Common_Objects.ARTransaction In ARTCollection
+                    Dim HideTransaction As Boolean = False
+                    Dim Amount As Decimal = 0
+
+                    If art.Amount > 0 Then
+                        If art.Reversed = True Or art.ReversalID > 0 Then
+                            ' For a reversed or reversing positive transaction the amount cancels
+                            ' itself, leaving only the negated applied part. For example, Amount 100
+                            ' with AppliedAmount 30 gives -30. Unreversed, the same numbers give 70.
+                            Amount = art.Amount - art.AppliedAmount + (art.Amount * -1)
+                        Else
+                            Amount = art.Amount - art.AppliedAmount
+                        End If
+                    Else
+                        If art.Reversed Or art.ReversalID Then
+                            ' On the negative side the applied part is added back instead. Amount -50
+                            ' with AppliedAmount 20 gives 20 when reversed and -30 when not.
+                            Amount = art.Amount + art.AppliedAmount + (art.Amount * -1)
+                        Else
+                            Amount = art.Amount + art.AppliedAmount
+                        End If
+                    End If
+
+                    ' Reversals stay in the report when the transaction itself has ShowReversal set or
+                    ' the reversal toggle is down.
+                    If (art.Reversed = True Or art.ReversalID > 0) And art.ShowReversal = False And tsbShowReversals.Down = False Then 'We are a reversed transaction and we are hiding them 
+                        HideTransaction = True
+                    Else
+                        ' A transaction with nothing left open is left out of the report, whatever its
+                        ' original amount.
+                        If CType(Amount, Double) = 0 Then HideTransaction = True
+                    End If
+
+                    gvmain.GetRow(ARTCollection.IndexOf(art))("Hidden") = HideTransaction
+                Next
+                Dim errStr As String = ""
+
+                Dim chgHist As New TransactionHistoryReport(
+                     New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr),
+                        Me.dgMain, -1, Date.Today, "Homeowner Transaction History", OCRUnitNum, rptCTO, OCRAddy1, OCRAddy2,
+                    PCAddy1, PCAddy2, PCUnitNum, PCCityStateZip, OCRCityStateZip, TAStr, mClientName, "")
+
+                If chgHist.RunHTMLReport(errStr) = False Then
+                    MsgBox(errStr, MsgBoxStyle.Exclamation, gBrandName)
                 Else
-                    ' A transaction with nothing left open is left out of the report, whatever its
-                    ' original amount.
-                    If CType(Amount, Double) = 0 Then HideTransaction = True
+                    ' The column is dropped again once the report has run, so it does not stay in the
+                    ' ledger's table.
+                    If SourceDT.Columns.Contains("Hidden") Then SourceDT.Columns.Remove("Hidden")
+
+                    Dim str As String = chgHist.ReportHTML
+
+                    ' With no SRV set, the shared viewer routine shows the report. Otherwise a viewer
+                    ' form opens modally.
+                    If ReportGenUtility.Functions.SRV Is Nothing Then
+                        ReportGenUtility.Functions.ShowReportViewer(chgHist, False)
+                    Else
+                        Dim rptV As Reports.frmReportViewer
+                        rptV = New Reports.frmReportViewer(chgHist, False)
+                        rptV.ShowDialog()
+                    End If
+
                 End If
-
-                gvmain.GetRow(ARTCollection.IndexOf(art))("Hidden") = HideTransaction
-            Next
-            Dim errStr As String = ""
-
-            Dim chgHist As New TransactionHistoryReport(
-                 New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr),
-                    Me.dgMain, -1, Date.Today, "Homeowner Transaction History", OCRUnitNum, rptCTO, OCRAddy1, OCRAddy2,
-                PCAddy1, PCAddy2, PCUnitNum, PCCityStateZip, OCRCityStateZip, TAStr, mClientName, "")
-
-            If chgHist.RunHTMLReport(errStr) = False Then
-                MsgBox(errStr, MsgBoxStyle.Exclamation, gBrandName)
-            Else
-                ' The column is dropped again once the report has run, so it does not stay in the
-                ' ledger's table.
+            Finally
                 If SourceDT.Columns.Contains("Hidden") Then SourceDT.Columns.Remove("Hidden")
-
-                Dim str As String = chgHist.ReportHTML
-
-                ' With no SRV set, the shared viewer routine shows the report. Otherwise a viewer
-                ' form opens modally.
-                If ReportGenUtility.Functions.SRV Is Nothing Then
-                    ReportGenUtility.Functions.ShowReportViewer(chgHist, False)
-                Else
-                    Dim rptV As Reports.frmReportViewer
-                    rptV = New Reports.frmReportViewer(chgHist, False)
-                    rptV.ShowDialog()
-                End If
-
                 dgMain.ResumeLayout()
-            End If
+            End Try
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
