@@ -32,9 +32,9 @@ Partial Public Class frmRentalUnitTransactionAccount
 
                 End Try
 
-                ' Leaving here also skips the delinquency asterisks on the right panel. The
-                ' Finally block still logs the timing.
-                If OriginalART Is Nothing Then Exit Sub
+                ' Without a selected transaction the indicator is skipped and painting goes on to
+                ' the delinquency asterisks.
+                If OriginalART Is Nothing Then GoTo DrawAsterisks
                 Dim RelatedART As Common_Objects.ARTransaction = Nothing
 
                 ' The selected grid row is used directly as an ARTCollection index, so the grid
@@ -43,6 +43,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                 Dim RelatedRowIndex As Integer
                 Dim bUseOtherRowIndex As Boolean = False
                 ' A new two-pixel pen in the grid's fore colour is made on every paint.
+                If mIndicatorLineColor IsNot Nothing Then mIndicatorLineColor.Dispose()
                 mIndicatorLineColor = New Pen(dgMain.ForeColor, 2)
                 ' ReversalID is checked before Reversed and PartialCreditReversal, so a
                 ' transaction carrying more than one of these is linked through its ReversalID.
@@ -117,6 +118,8 @@ Partial Public Class frmRentalUnitTransactionAccount
                     ' is rounded to 32 when stored in the Integer.
                     Dim nLineSTART As Integer = nOriginalARTRowId + 0 + ((gvmain.RowHeight + 1) / 2) - (gvmain.TopRowIndex * (gvmain.RowHeight + 1))
                     Dim nLineEND As Integer = nRelatedARTRowId + 0 + ((gvmain.RowHeight + 1) / 2) - (gvmain.TopRowIndex * (gvmain.RowHeight + 1))
+                    If nLineSTART < 0 OrElse nLineSTART > pnlLeft.Height Then nOriginalARTRowId = 0
+                    If nLineEND < 0 OrElse nLineEND > pnlLeft.Height Then nRelatedARTRowId = 0
                     If nOriginalARTRowId > 0 And nRelatedARTRowId > 0 Then
                         'Line is on top of visible area
                         e.Graphics.DrawLine(mIndicatorLineColor, nLeftStartL, nLineSTART, nLeftStartL, nLineEND)
@@ -159,13 +162,19 @@ Partial Public Class frmRentalUnitTransactionAccount
                     End If
                 End If
             End If
+DrawAsterisks:
             ' Asterisks are drawn only on the right panel and only when SourceDT has rows. They
             ' use the same row pitch and scroll offset as the indicator lines.
             If sender Is pnlRight Then
                 If SourceDT IsNot Nothing AndAlso SourceDT.Rows.Count > 0 Then
+                    Dim nHiddenRows As Integer = 0
                     For Each art As Common_Objects.ARTransaction In Me.ARTCollection
+                        If RowVisibility.Item(ARTCollection.IndexOf(art)) = False Then
+                            nHiddenRows += 1
+                            Continue For
+                        End If
                         If art.Delinquent Then
-                            Dim asteriskY As Integer = (ARTCollection.IndexOf(art) + 1) * (gvmain.RowHeight + 1)
+                            Dim asteriskY As Integer = (ARTCollection.IndexOf(art) + 1 - nHiddenRows) * (gvmain.RowHeight + 1)
                             asteriskY = asteriskY + ((gvmain.RowHeight + 1) / 2) - (gvmain.TopRowIndex * (gvmain.RowHeight + 1))
                             e.Graphics.DrawString("*", lblAsterisk.Font, Brushes.DarkRed, 1.0F, asteriskY)
                         End If
