@@ -348,6 +348,10 @@ Partial Public Class frmRentalUnitTransactionAccount
                                 For Each s As String In arFeesAdded
                                     sError &= s & vbNewLine
                                 Next
+                                If sError <> "" Then
+                                    MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                    Exit Sub
+                                End If
                             End If
                         End If
                     End If
@@ -418,6 +422,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                     artS = JsonConvert.DeserializeObject(Of ARTSettings)(LogSR.ReadToEnd())
                     LogIS.Flush()
                     LogIS.Close()
+                    LogIS = Nothing
                     tsbShowReversals.Down = artS.ShowReversals
                     tsbNotationColumn.Down = artS.ShowNotationColumn
                     ' The notation column and its caption follow the toggle, so the caption always
