@@ -114,6 +114,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                 Me.Invoke(d, New Object() {sText, bVisible})
             Else
                 lblTodaysBal.Text = sText
+                lblTodaysBal.Visible = bVisible
             End If
         Catch ex As Exception
             mtl.Fault(MethodInfo.GetCurrentMethod, ex)
