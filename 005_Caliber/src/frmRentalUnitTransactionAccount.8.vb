@@ -136,7 +136,7 @@ Partial Public Class frmRentalUnitTransactionAccount
    ' so they follow the grid's current position after a resize.
    Const iMouseTolerance As Integer = 12
    lRect = New Rectangle(0, dgMain.Top, iMouseTolerance, dgMain.Bottom)
-   rRect = New Rectangle(dgMain.Right, dgMain.Top, dgMain.Right + iMouseTolerance, dgMain.Bottom)
+   rRect = New Rectangle(dgMain.Right, dgMain.Top, iMouseTolerance, dgMain.Bottom)
    Return
   Catch ex As Exception
    LoggingService.MethodTimeLogger.Fault(GetType(frmRentalUnitTransactionAccount).GetMethod("frmTransactionAccount_Activated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(EventArgs)}, Nothing), ex)
@@ -270,7 +270,9 @@ Partial Public Class frmRentalUnitTransactionAccount
       e.Graphics.DrawString("Client: " & mClientName, fB10, b, New RectangleF(6, iTopOffset, iMaxWidth - 4, 18))
       iTopOffset += 18
      End If
-     e.Graphics.DrawString("Unit Information", New Font(f10, FontStyle.Bold Or FontStyle.Underline), b, 6, iTopOffset)
+     Using fU As New Font(f10, FontStyle.Bold Or FontStyle.Underline)
+      e.Graphics.DrawString("Unit Information", fU, b, 6, iTopOffset)
+     End Using
      iTopOffset += 20
      e.Graphics.DrawString("Unit Number:", f10, b, iLeftOffset, iTopOffset)
      e.Graphics.DrawString(.UnitNumber, fB10, b, 120, iTopOffset)
@@ -338,12 +340,16 @@ Partial Public Class frmRentalUnitTransactionAccount
     Dim iMaxNewWidth As Integer = Math.Max(174, e.Graphics.MeasureString(TAcctName, fB10).Width)
 
     e.Graphics.DrawString("Transaction Account Name:", f10, b, pnlMain.Width - iMaxNewWidth - 12, 6)
-    e.Graphics.DrawString(TAcctName, fB10, New SolidBrush(pnlMain.ForeColor), pnlMain.Width - iMaxNewWidth - 12, 22)
+    e.Graphics.DrawString(TAcctName, fB10, b, pnlMain.Width - iMaxNewWidth - 12, 22)
     If mCurUnitAccount IsNot Nothing Then
      ' The account number is drawn in 9-point bold at y 42, and only when mCurUnitAccount is set.
-     e.Graphics.DrawString(mTAcctNumber, (New Font(fB10.FontFamily, 9, FontStyle.Bold)), New SolidBrush(pnlMain.ForeColor), pnlMain.Width - iMaxNewWidth - 12, 42)
+     Using f9 As New Font(fB10.FontFamily, 9, FontStyle.Bold)
+      e.Graphics.DrawString(mTAcctNumber, f9, b, pnlMain.Width - iMaxNewWidth - 12, 42)
+     End Using
     End If
    End If
+   fB10.Dispose()
+   b.Dispose()
    Return
   Catch ex As Exception
    LoggingService.MethodTimeLogger.Fault(GetType(frmRentalUnitTransactionAccount).GetMethod("pnlMain_Paint", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(PaintEventArgs)}, Nothing), ex)
