@@ -153,8 +153,10 @@ Partial Public Class frmRentalUnitTransactionAccount
                 ' The text is measured with a wrap width 6 pixels narrower than the grid and then
                 ' centred. For example, a 400-wide client area with 200-wide text gives x = (400 -
                 ' 200) / 2 = 100.
-                textSize = e.Graphics.MeasureString(EmptyMessage, New Font("Tahoma", 10.75F, FontStyle.Regular), dgMain.Width - 6)
-                e.Graphics.DrawString(EmptyMessage, New Font("Tahoma", 10.75F, FontStyle.Regular), New SolidBrush(Color.Blue), (dgMain.ClientRectangle.Width - textSize.Width) / 2, (dgMain.ClientRectangle.Height - textSize.Height) / 2)
+                Using msgFont As New Font("Tahoma", 10.75F, FontStyle.Regular), msgBrush As New SolidBrush(Color.Blue)
+                    textSize = e.Graphics.MeasureString(EmptyMessage, msgFont, dgMain.Width - 6)
+                    e.Graphics.DrawString(EmptyMessage, msgFont, msgBrush, (dgMain.ClientRectangle.Width - textSize.Width) / 2, (dgMain.ClientRectangle.Height - textSize.Height) / 2)
+                End Using
             End If
             Return
         Catch ex As Exception
@@ -342,8 +344,8 @@ Partial Public Class frmRentalUnitTransactionAccount
                 aArt = DirectCast(ARTCollection.Item(gvmain.GetSelectedRows(0)), ARTransaction)
                 fEdit.LoadForm(aArt)
                 If fEdit.ShowDialog = DialogResult.OK Then
-                    ' The request count is raised before the alert check, so a saved correction
-                    ' sends a response alert.
+                    ' The request count is raised before the alert check, so the check allows
+                    ' for the added one.
                     aArt.RequestCount += 1
                     If dgTAccts.Visible Then
                         ' Column 2 is adjusted by NewTransactionAmountValue, as for a new entry.
@@ -353,7 +355,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                         ReloadThisTransactionAccount()
                     End If
 
-                    If aArt.RequestCount > 0 Then
+                    If aArt.RequestCount > 1 Then
                         ' Notifies those who requested this transaction's correction.
                         SendResponseAlert(aArt.ID, AccountingRequestTypes.Correction)
                     End If
