@@ -238,6 +238,16 @@ Partial Public Class frmReports
             End Try
 
     End Sub
+
+    Private Sub SetSetupButtonsVisible_THREADSAFE(ByVal defineVisible As Boolean, ByVal configureVisible As Boolean, ByVal groupsVisible As Boolean)
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Boolean, Boolean, Boolean)(AddressOf SetSetupButtonsVisible_THREADSAFE), defineVisible, configureVisible, groupsVisible)
+            Return
+        End If
+        tsbDefine.Visible = defineVisible
+        tsbConfigure.Visible = configureVisible
+        tsbReportGroups.Visible = groupsVisible
+    End Sub
 #End Region
 
     Private Sub bwLoad_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwLoad.DoWork
@@ -254,40 +264,34 @@ Partial Public Class frmReports
                     ' The home level always loads with client ID 0, whatever was set before.
                     mClientID = 0
                     LoadHomeLevelReports()
-                    tsbDefine.Visible = False
-                    tsbConfigure.Visible = False
-                    tsbReportGroups.Visible = False
+                    SetSetupButtonsVisible_THREADSAFE(False, False, False)
                 ElseIf mTBoxLevel = ReportsToolboxTypes.ClientLevel Then
                     Reports.Globals.LoadReportsDataGrid(Me, bwLoad, dgMain, Globals.gMgmtCO.UseCaliberWeb2, Globals.CustomerID, mClientID, False)
-                    tsbDefine.Visible = True
-                    tsbConfigure.Visible = True
-                    tsbReportGroups.Visible = True
+                    SetSetupButtonsVisible_THREADSAFE(True, True, True)
                     ' Without the "Manage Client Reports" role only Define is hidden. Configure
                     ' and Report Groups stay visible.
                     If Not SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Client Reports") Then
-                        tsbDefine.Visible = False
+                        SetSetupButtonsVisible_THREADSAFE(False, True, True)
                     End If
                 ElseIf mTBoxLevel = ReportsToolboxTypes.ManagementCompanyLevel Then
                     Reports.Globals.LoadReportsDataGrid(Me, bwLoad, dgMain, Globals.gMgmtCO.UseCaliberWeb2, Globals.CustomerID, mClientID, False)
-                    tsbDefine.Visible = True
-                    tsbConfigure.Visible = True
-                    tsbReportGroups.Visible = True
+                    SetSetupButtonsVisible_THREADSAFE(True, True, True)
                     If Not SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Client Reports") Then
-                        tsbDefine.Visible = False
+                        SetSetupButtonsVisible_THREADSAFE(False, True, True)
                     End If
                 ElseIf mTBoxLevel = ReportsToolboxTypes.CorpAccountingLevel Then
                     ' This call differs from the client and management branches only in the final
                     ' True, which matches mCorpAccounting being set below.
                     Reports.Globals.LoadReportsDataGrid(Me, bwLoad, dgMain, Globals.gMgmtCO.UseCaliberWeb2, Globals.CustomerID, mClientID, True)
                     mCorpAccounting = True
-                    tsbDefine.Visible = False
-                    tsbConfigure.Visible = False
-                    tsbReportGroups.Visible = False
+                    SetSetupButtonsVisible_THREADSAFE(False, False, False)
                 End If
                 ' This is reached only when the branch above completes. If it throws, the inner
                 ' Catch skips this line and LoadedInitial keeps its earlier value.
                 LoadedInitial = True
             Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
