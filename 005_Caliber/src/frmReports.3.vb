@@ -30,7 +30,7 @@ Partial Public Class frmReports
             ' A worker error is shown to the user, but the reports that did finish are still
             ' opened below.
             If e.Error IsNot Nothing Then
-                MsgBox(e.Error, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 
             End If
             Dim clarray As New ArrayList
@@ -132,11 +132,13 @@ Partial Public Class frmReports
                 End If
             End If
 
-            ' Only the Tick handler is detached here, and any failure doing so is ignored. tmr is
+            ' The Tick handler is detached and the timer stopped and disposed here, and any failure doing so is ignored. tmr is
             ' then cleared, so the next busy wait builds a fresh timer with its count back at 0.
             Try
                 If tmr IsNot Nothing Then
                     RemoveHandler tmr.Tick, AddressOf tmrtick
+                    tmr.Stop()
+                    tmr.Dispose()
                 End If
             Catch
             End Try
