@@ -95,6 +95,10 @@ Partial Public Class frmReports
                     vendors = vendors & " OR VendorID = " & iNull(rw.Item("VendorID"), 1, True)
                 End If
             Next
+            If vendors = "" Then
+                MsgBox("There are no recipients for the chosen selections.", vbExclamation, "No Letter Recipients")
+                Exit Sub
+            End If
             Dim sel As String = "SELECT * FROM Vendors WHERE IsDeleted = 0 AND (" & vendors & ")"
             Dim ErrString As String = ""
             If DT.SelectFill(sel, "Vendors", vendorDs, ErrString) Then
@@ -113,6 +117,8 @@ Partial Public Class frmReports
                     fMain.StatusText = ""
                     MsgBox("There are no recipients for the chosen selections.", vbExclamation, "No Letter Recipients")
                 End If
+            Else
+                MsgBox(ErrString, vbExclamation, "Send Letter")
             End If
         Catch
             Throw
@@ -182,8 +188,10 @@ Partial Public Class frmReports
     Private Sub Panel1_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs)
 
         Try
-            e.Graphics.DrawString("Client Reports",
-                                    New Font("Tahoma", 9.25, FontStyle.Bold), Brushes.Black, 4, 4)
+            Using titleFont As New Font("Tahoma", 9.25, FontStyle.Bold)
+                e.Graphics.DrawString("Client Reports",
+                                        titleFont, Brushes.Black, 4, 4)
+            End Using
         Catch
             Throw
         End Try
@@ -277,6 +285,9 @@ Partial Public Class frmReports
     Private Sub tsbCategoryOrder_Click(sender As Object, e As System.EventArgs) Handles tsbCategoryOrder.Click
 
         Try
+            If gCore.CurrentClient Is Nothing Then
+                Exit Sub
+            End If
             Dim co As New frmCategoryOrder(gCore.CurrentClient.ClientID)
             co.ShowDialog()
         Catch
