@@ -545,7 +545,10 @@ Partial Public Class frmReports
                 Case Enums.ReportTypes.PassBadgeKey
                   Dim ds As New DataSet : Dim iSelectedPBK As Integer = 0
                   query = "EXEC LoadPassBadgeKeyTypes"
-                  Globals.DT.SelectFill(query, "PBKT", ds, strError)
+                  If Not Globals.DT.SelectFill(query, "PBKT", ds, strError) Then
+                    MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                  End If
                   ' The type picker appears only when more than one type exists. With zero or one
                   ' type, iSelectedPBK stays 0.
                   If ds.Tables("PBKT").Rows.Count > 1 Then
@@ -940,7 +943,9 @@ Partial Public Class frmReports
                           columnSql = "v." & columnNames(i)
                         End If
                     End Select
-                    If columns = "" Then
+                    If columnSql = "" Then
+                      ' A blank name adds no column.
+                    ElseIf columns = "" Then
                       columns = columnSql
                     Else
                       columns = columns & ", " & columnSql
@@ -1232,7 +1237,10 @@ Partial Public Class frmReports
               Dim melretroBalanceSheet As New Reports.MelretroCustomBalanceSheet(cp, mClientID, LocalClientName, "Balance Sheet", frmBS.ToDate, True, "Net Income", LocalOperatingREGLID, LocalFYStartMonth)
               ' The balance sheet is run here only to fill CustomReportDataSet. That dataset, not
               ' this object, feeds the custom report that is queued.
-              melretroBalanceSheet.RunReport(strError)
+              If Not melretroBalanceSheet.RunReport(strError) Then
+                MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+              End If
               Dim melretroDataset As DataSet = melretroBalanceSheet.CustomReportDataSet
               Dim kcr = New Caliber.CustomReports.Melretro.CustomReport(cp, mClientID, LocalClientName, "Balance Sheet", frmBS.FromDate, frmBS.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, melretroDataset)
               mListThreadedReports.Add(kcr)
@@ -1331,7 +1339,10 @@ Partial Public Class frmReports
               Dim keysGenerator As New Reports.KeysCustomReportGenerator(cp, mClientID, LocalClientName, "Resident/Staff Requests", frmKeys.ToDate)
               ' Run only to produce CustomReportDataSet for the custom report that is queued
               ' below.
-              keysGenerator.RunReport(strError)
+              If Not keysGenerator.RunReport(strError) Then
+                MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+              End If
               Dim keysDataset As DataSet = keysGenerator.CustomReportDataSet
               Dim kcr = New Caliber.CustomReports.Keys.CustomReport(cp, mClientID, LocalClientName, "Resident/Staff Requests", frmKeys.ToDate, frmKeys.FromDate, False, False, "", 0, 0, keysDataset)
               mListThreadedReports.Add(kcr)
@@ -1853,7 +1864,10 @@ Partial Public Class frmReports
               Dim dt As New DataTable
               ' The data is loaded synchronously on the UI thread. Only the display is left to the
               ' worker.
-              Globals.DT.SelectFillTable("EXEC [GetAllACHDataWithDetail]", dt, strError, "")
+              If Not Globals.DT.SelectFillTable("EXEC [GetAllACHDataWithDetail]", dt, strError, "") Then
+                MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+              End If
 
               Dim achReport As New DataTableReport(cp, dt, "ACH Report", "")
               mListThreadedReports.Add(achReport)
