@@ -103,6 +103,8 @@ Public Class frmRequestNewBankAccount
             End If
 
             lupAccountTypes.Enabled = True
+        Else
+            XtraMessageBox.Show(e.Error.Message, "Error Loading Account Types", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
 
@@ -213,8 +215,8 @@ Public Class frmRequestNewBankAccount
                 openAcctRequest.SetupAch = chkSetupACH.Checked
                 openAcctRequest.SetupLockbox = chkSetupLockbox.Checked
                 ' Sent as digits only, for example "12-3456789" becomes "123456789". A leading
-                ' zero is dropped: "01-2345678" becomes "12345678".
-                openAcctRequest.Tin = CStr(TaxIdAsLong(txtTin.EditValue.ToString))
+                ' zero is kept: "01-2345678" becomes "012345678".
+                openAcctRequest.Tin = New String(txtTin.EditValue.ToString.Where(Function(c) Char.IsDigit(c)).ToArray())
                 If txtTitle.EditValue IsNot Nothing Then openAcctRequest.Title = CStr(txtTitle.EditValue)
                 openAcctRequest.Type = CStr(lupAccountTypes.EditValue)
 
@@ -273,7 +275,8 @@ Public Class frmRequestNewBankAccount
                 ' account this form was opened for.
                 CommonFunctions.SaveBankAccountRequest(New Telmevia.Base.Models.BankAccountRequest() With {.AccountId = _accountId, .SubmittedDate = Date.Now, .AccountNumber = newAcct.AccountNumber, .Status = Telmevia.Base.Utility.Enums.BankAccountRequestStatus.SUBMITTED, .UserId = SharedObjects.Globals.gUsr.RefID}, Globals.DT)
             Catch ex As Exception
-                XtraMessageBox.Show(ex.Message, "Error Updating Caliber", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                btnSave.Enabled = False
+                XtraMessageBox.Show("The account was created at the bank, but the request could not be recorded: " & ex.Message, "Error Updating Caliber", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End Try
 
@@ -505,7 +508,8 @@ Public Class frmRequestNewBankAccount
     ''' </summary>
     Private Sub txtDebitAccountNumber_Validating(sender As Object, e As CancelEventArgs) Handles txtDebitAccountNumber.Validating
         'only validate if the amount is > 0
-        If txtAmount.EditValue Is Nothing OrElse CDec(txtAmount.EditValue) <= 0 Then Exit Sub
+        Dim amount As Decimal
+        If txtAmount.EditValue Is Nothing OrElse Not Decimal.TryParse(txtAmount.EditValue.ToString, amount) OrElse amount <= 0 Then Exit Sub
 
         Dim txt As TextEdit = DirectCast(sender, TextEdit)
         Dim value As String = String.Empty
@@ -519,7 +523,8 @@ Public Class frmRequestNewBankAccount
 
     Private Sub txtDebitRoutingNumber_Validating(sender As Object, e As CancelEventArgs) Handles txtDebitRoutingNumber.Validating
         'only validate if the amount is > 0
-        If txtAmount.EditValue Is Nothing OrElse CDec(txtAmount.EditValue) <= 0 Then Exit Sub
+        Dim amount As Decimal
+        If txtAmount.EditValue Is Nothing OrElse Not Decimal.TryParse(txtAmount.EditValue.ToString, amount) OrElse amount <= 0 Then Exit Sub
 
         Dim txt As TextEdit = DirectCast(sender, TextEdit)
         Dim value As String = String.Empty
@@ -602,9 +607,9 @@ Public Class frmRequestNewBankAccount
 
     Private Sub lupAccountTypes_Validating(sender As Object, e As CancelEventArgs) Handles lupAccountTypes.Validating
         Dim csd As LookUpEdit = DirectCast(sender, LookUpEdit)
-        ' Only an empty string is rejected; Nothing passes. The design-time EditValue is "", so an
+        ' Nothing and an empty string are both rejected. The design-time EditValue is "", so an
         ' untouched lookup fails.
-        If csd.EditValue IsNot Nothing AndAlso String.IsNullOrEmpty(CStr(csd.EditValue)) Then
+        If csd.EditValue Is Nothing OrElse String.IsNullOrEmpty(CStr(csd.EditValue)) Then
             e.Cancel = True
             csd.ErrorText = "You must select an account type"
         End If
