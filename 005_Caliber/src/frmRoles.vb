@@ -272,7 +272,7 @@ Partial Public Class frmRoles
         ' Rules are keyed on the display text "Administrator" and "Accounting Administrator", so
         ' renaming those properties in the data turns the rules off. Checking Administrator
         ' unchecks every other property in the list and, in tree view, in the tree.
-        If rp.Text = "Administrator" And newValue = True Then
+        If rp.Text = "Administrator" And newValue = True And Not bIsLoading Then
             'Uncheck all other properties, if necessary.
 
             'Set all others to be unchecked
@@ -405,15 +405,24 @@ Partial Public Class frmRoles
 
         Dim success As Boolean = Globals.DT.ExecuteSP("SaveRole", Params, err)
         If Not success Then
+            Globals.fMain.StatusText = ""
+            Cursor.Current = Cursors.Default
+            Cursor.Show()
+            MsgBox(err, vbInformation, AlmeVo.Globals.gBrandName)
             Return False
         Else
             If iReturn = 0 Then
                 iReturn = AlmeVo.xNullFunctions.iNull(Params(3).Value)
             End If
             'Now set new role properties for this role
+            Dim bPropsOK As Boolean = True
+            Dim sPropErr As String = ""
             For i As Integer = 0 To clstRoleProperties.Items.Count - 1
                 sql = "EXEC SetRoleToRolePropertiesLookup " & AlmeVo.xNullFunctions.iNull(iReturn, 1) & ", " & AlmeVo.xNullFunctions.iNull(CType(clstRoleProperties.Items(i), Caliber.RoleProperty).ID, 1) & ", " & AlmeVo.xNullFunctions.bNull(clstRoleProperties.GetItemChecked(i), 1)
-                Globals.DT.ExecuteSQL(sql, err)
+                If Not Globals.DT.ExecuteSQL(sql, err) Then
+                    bPropsOK = False
+                    sPropErr = err
+                End If
             Next
 
             EnableEdit(False)
@@ -428,6 +437,10 @@ Partial Public Class frmRoles
             Globals.fMain.StatusText = ""
             Cursor.Current = Cursors.Default
             Cursor.Show()
+            If Not bPropsOK Then
+                MsgBox(sPropErr, vbInformation, AlmeVo.Globals.gBrandName)
+                Return False
+            End If
 
         End If
 
@@ -605,6 +618,7 @@ Partial Public Class frmRoles
             lstRoles.SelectedIndex = -1
             State = AlmeVo.Enums.FormStates.addState
             grpDef.Enabled = True
+            EnableEdit(True)
             txtRoleName.Focus()
             bIsLoading = False
         End If
