@@ -707,7 +707,7 @@ Public Class frmRunCoupons
                 ' In client-settings mode, or when the coupon provider is bank work files, each
                 ' client's own coupon type picks the output. Otherwise every client goes through
                 ' the single assigned provider.
-                If rdoClientSettings.Checked OrElse assignment.Provider.PrinterProvider = Enums.PrintingProviders.BankACountWorkFiles Then
+                If rdoClientSettings.Checked OrElse (assignment IsNot Nothing AndAlso assignment.Provider.PrinterProvider = Enums.PrintingProviders.BankACountWorkFiles) Then
 
 
                     For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In Me.selectedClients
@@ -753,11 +753,11 @@ Public Class frmRunCoupons
                             Case Enums.CouponTypes.SDStatementIncVendorAuth
                                 outFile = "SD_" & CType(n.Tag, SharedObjects.ComboObj).Text & "_" & Date.Today.Month & "-" & Date.Today.Day & "-" & Date.Today.Year & ".csv"
                             Case Enums.CouponTypes.OptimalOutsourcing
-                                ' Only one shared list file is opened per run. Once uFilePath is
-                                ' set, here or from Item3 after a client finishes, these cases
-                                ' skip the open. Later clients then append through the same
-                                ' haCouponListWriter, and the header is written once.
-                                If uFilePath = "" Then
+                                ' Only one shared list file is opened per run. Once
+                                ' haCouponListWriter is set, these cases skip the open. Later
+                                ' clients then append through the same haCouponListWriter, and
+                                ' the header is written once.
+                                If haCouponListWriter Is Nothing Then
                                     uFilePath = outFileName & "\Optimal_Coupons_" & Date.Today.Month.ToString & "-" & Date.Today.Day.ToString & "-" & Date.Today.Year.ToString & ".csv"
                                     ' FileMode.Create replaces a file of the same name. A second
                                     ' run on the same day into the same folder overwrites the
@@ -769,21 +769,21 @@ Public Class frmRunCoupons
                                     BelteLin.ClientCouponOutput.AddHeaderLine(haCouponListWriter)
                                 End If
                             Case Enums.CouponTypes.HOAMailers
-                                If uFilePath = "" Then
+                                If haCouponListWriter Is Nothing Then
                                     uFilePath = outFileName & "\HOAMailers_Coupons_" & Date.Today.Month.ToString & "-" & Date.Today.Day.ToString & "-" & Date.Today.Year.ToString & ".csv"
                                     haCouponListFileStream = New IO.FileStream(uFilePath, IO.FileMode.Create, IO.FileAccess.Write)
                                     haCouponListWriter = New IO.StreamWriter(haCouponListFileStream, New System.Text.UTF8Encoding(True))
                                     BelteLin.ClientCouponOutput.AddHoaMailersHeaderLine(haCouponListWriter)
                                 End If
                             Case Enums.CouponTypes.LetterStream
-                                If uFilePath = "" Then
+                                If haCouponListWriter Is Nothing Then
                                     uFilePath = outFileName & "\LetterStream_Coupons_" & Date.Today.Month.ToString & "-" & Date.Today.Day.ToString & "-" & Date.Today.Year.ToString & ".csv"
                                     haCouponListFileStream = New IO.FileStream(uFilePath, IO.FileMode.Create, IO.FileAccess.Write)
                                     haCouponListWriter = New IO.StreamWriter(haCouponListFileStream, New System.Text.UTF8Encoding(True))
                                     BelteLin.ClientCouponOutput.AddLetterStreamHeaderLine(haCouponListWriter)
                                 End If
                             Case Enums.CouponTypes.OptimalOutsourcingVendor
-                                If uFilePath = "" Then
+                                If haCouponListWriter Is Nothing Then
                                     uFilePath = outFileName & "\Optimal_Coupons_" & Date.Today.Month.ToString & "-" & Date.Today.Day.ToString & "-" & Date.Today.Year.ToString & ".csv"
                                     haCouponListFileStream = New IO.FileStream(uFilePath, IO.FileMode.Create, IO.FileAccess.Write)
                                     haCouponListWriter = New IO.StreamWriter(haCouponListFileStream, New System.Text.UTF8Encoding(True))
@@ -1073,6 +1073,11 @@ Public Class frmRunCoupons
 
                         Select Case assignment.Provider.PrinterProvider
                             Case Enums.PrintingProviders.OptimalOutsourcing
+                                If Not haCouponListWriter Is Nothing Then
+                                    haCouponListWriter.Close()
+                                    haCouponListWriter = Nothing
+                                    haCouponListFileStream = Nothing
+                                End If
                                 If Not p.TransmitFileOptimalOutsourcing(ThirdPartyPrinting.Assignment.PrintJobTypes.ClientCoupon, uFilePath, assignment.ProviderOptions, SharedObjects.Globals.gUsr, sBtch) Then
                                     Me.Cursor = Cursors.Default
                                     Timer1.Enabled = False
@@ -1091,7 +1096,7 @@ Public Class frmRunCoupons
                                 ' so that the closing block after the branches skips it.
                                 Try
                                     If Not haCouponListFileStream Is Nothing Then
-                                        haCouponListFileStream.Flush()
+                                        haCouponListWriter.Flush()
                                         haCouponListFileStream.Close()
                                         haCouponListFileStream.Dispose()
                                         haCouponListWriter = Nothing
@@ -1161,7 +1166,7 @@ Public Class frmRunCoupons
                 ' closing is ignored.
                 Try
                     If Not haCouponListFileStream Is Nothing Then
-                        haCouponListFileStream.Flush()
+                        haCouponListWriter.Flush()
                         haCouponListFileStream.Close()
                         haCouponListFileStream.Dispose()
                         haCouponListWriter = Nothing
@@ -1192,7 +1197,7 @@ Public Class frmRunCoupons
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             Finally
                 ' Runs on every exit, including the Exit Sub paths. It hides the progress bar and
-                ' status text but does not re-enable the controls.
+                ' status text, re-enables the controls and closes the shared list file if open.
                 Me.Cursor = Cursors.Default
                 Timer1.Enabled = False
                 pbMain.EditValue = 0
@@ -1200,6 +1205,16 @@ Public Class frmRunCoupons
                 pbMain.Visible = False
                 sbMain.Visible = False
                 sbMain.Text = ""
+                dtpStartDate.Enabled = True
+                tvMain.Enabled = True
+                btnRun.Enabled = True
+                btnCancel.Enabled = True
+                Try
+                    If Not haCouponListWriter Is Nothing Then haCouponListWriter.Dispose()
+                    If Not haCouponListFileStream Is Nothing Then haCouponListFileStream.Dispose()
+                Catch ex As System.IO.IOException
+
+                End Try
             End Try
             ' Exit Sub paths skip this, so the form stays open after a cancel or a failure. If the
             ' form was shown with ShowDialog, setting DialogResult closes it.
