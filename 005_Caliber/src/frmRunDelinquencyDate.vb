@@ -6,7 +6,7 @@ Public Class frmRunDelinquencyDate
 
         InitializeComponent()
         Me.Icon = SharedObjects.Globals.Favicon
-        Me.chkAllowSuperAdv.Visible = False
+        Me.chkAllowSuperAdv.Visible = enableSuperAdvance
         ' The as-of date defaults to the 16th of the current month. It can be later than today
         ' when today is before the 16th.
         Me.calAsOfDate.SelectedDate = New Date(Today.Year, Today.Month, 16)
