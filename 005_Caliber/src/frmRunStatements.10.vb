@@ -21,6 +21,9 @@ Partial Public Class frmRunStatements
         Dim wfClientFiles As New List(Of ThirdPartyPrinting.ClientFile)
         Dim wsql As String = ""
         Dim Provider As Integer = 0
+        Dim pdfwDoc As iTextSharp.text.Document = Nothing
+        Dim pdfwCopy As PdfCopy = Nothing
+        Dim p_OutputStream As System.IO.FileStream = Nothing
 
 
         ' The print-vendor assignment is checked before any dialog appears, so a missing vendor
@@ -189,10 +192,6 @@ Partial Public Class frmRunStatements
                 Exit Function
             End If
 
-            Dim pdfwDoc As iTextSharp.text.Document = Nothing
-            Dim pdfwCopy As PdfCopy = Nothing
-            Dim p_OutputStream As System.IO.FileStream = Nothing
-
             ' The PDF writer is created only for PDF output. FileMode.Create overwrites a file of
             ' the same name, and the document must be opened before any pages are copied into it.
             If rdoPDF.Checked Then
@@ -280,6 +279,7 @@ Partial Public Class frmRunStatements
 
                             If Not DT.SelectFill(wsql, "CCS", dsClientCoupon, sErrorString) Then
                                 MsgBox(sErrorString, MsgBoxStyle.Exclamation, gBrandName)
+                                Me.Cursor = Cursors.Default
                                 GoTo ExitSub
                             End If
 
@@ -941,17 +941,19 @@ Partial Public Class frmRunStatements
                             Me.Cursor = Cursors.Default
                             Application.DoEvents()
                             MsgBox(sErrorString, MsgBoxStyle.Exclamation, gBrandName)
+                            OutputWriter.Close()
                             GoTo ExitSub
                         End If
                     Next
 
-                    ' Errors raised while closing the writer and stream are ignored.
+                    ' Errors raised while closing the writer and stream are added to the error list.
                     Try
                         OutputWriter.Flush()
                         p_OutputStream.Flush()
                         OutputWriter.Close()
                         p_OutputStream.Close()
                     Catch ex As Exception
+                        ErrorList.Add(ex.Message)
                     End Try
 
                 ElseIf rdoOutput.Checked And CoupontypeID = CouponTypes.LetterStream Then
@@ -1817,6 +1819,7 @@ Partial Public Class frmRunStatements
 
                         If Not report.RunReport(BListTable) Then
                             ErrorList.Add("Error generating Statement Email Report: " & BListTable)
+                            bErrors = True
                         ElseIf MessageBox.Show("A Statement Email Report has been generated. Would you like to view it now?", "Statement Email Report", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                             ReportGenUtility.Functions.ShowReportViewer(report, False)
                         End If
@@ -1858,6 +1861,19 @@ Partial Public Class frmRunStatements
 ' the wait cursor restore it themselves before jumping.
 ExitSub:
 
+        If pdfwCopy IsNot Nothing Then
+            Try
+                pdfwCopy.Close()
+            Catch ex As Exception
+            End Try
+        End If
+
+        If p_OutputStream IsNot Nothing Then
+            Try
+                p_OutputStream.Close()
+            Catch ex As Exception
+            End Try
+        End If
 
     End Function
 
