@@ -77,10 +77,15 @@ Partial Public Class frmRunStatements
                         ' Clients and divisions go into the same DataSet as separate tables. Only
                         ' the divisions call stops the expand when it fails.
                         tmpCMD = "EXEC LoadClients " & xNullFunctions.iNull(gUsr.RefID) & ", " & xNullFunctions.iNull(tmpObjectID)
-                        DT.SelectFill(tmpCMD, "Clients", tmpDS2, tmpErrMsg)
+                        If DT.SelectFill(tmpCMD, "Clients", tmpDS2, tmpErrMsg) = False Then
+                            MsgBox(tmpErrMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Load Error")
+                        End If
                         tmpCMD = "EXEC LoadDivisions " & xNullFunctions.iNull(gUsr.RefID) & ", " & xNullFunctions.iNull(tmpObjectID)
                         If DT.SelectFill(tmpCMD, "Divisions", tmpDS2, tmpErrMsg) = False Then
                             MsgBox(tmpErrMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Load Error")
+                            tvMain.AppendNode("DUMMYNODE", e.Node.Id)
+                            e.CanExpand = False
+                            Cursor = Cursors.Default : Cursor.Show() : Application.DoEvents()
                             Exit Sub
                         End If
                         If Not tmpDS2.Tables("Divisions") Is Nothing Then
@@ -94,7 +99,7 @@ Partial Public Class frmRunStatements
                         End If
                         ' A user with no division (ID 0 or less) always sees clients. A user tied
                         ' to a division sees them under that division. Otherwise clients appear
-                        ' only if the walk up the tree meets a Division node with this node's ID
+                        ' only if the walk up the tree meets a Division node with the user's division ID
                         ' or reaches the company home node.
                         Dim bShowClients As Boolean = True
                         If gUsr.DivisionID > 0 Then bShowClients = False
@@ -108,7 +113,7 @@ Partial Public Class frmRunStatements
                                 ' found.
                                 Do Until tmpNode Is Nothing
                                     If TypeOf tmpNode.Tag Is Common_Objects.Division Then
-                                        If CType(tmpNode.Tag, Common_Objects.Division).DivisionID = tmpObjectID Then
+                                        If CType(tmpNode.Tag, Common_Objects.Division).DivisionID = gUsr.DivisionID Then
                                             bShowClients = True
                                             tmpNode = Nothing
                                         Else
@@ -158,6 +163,7 @@ Partial Public Class frmRunStatements
                             If DT.SelectFill(tmpCMD, "Groups", tmpDS, tmpErrMsg) = False Then
                                 MsgBox(tmpErrMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, gBrandName)
                             End If
+                            If Not tmpDS.Tables("Groups") Is Nothing Then
                             For Each drx As DataRow In tmpDS.Tables("Groups").Rows
                                 iClientCount += 1
                                 Dim nodx As TreeListNode = tvMain.AppendNode(xNullFunctions.sNull(drx("GroupName")), e.Node.Id)
@@ -169,6 +175,7 @@ Partial Public Class frmRunStatements
                                 ' while a long list is added.
                                 System.Windows.Forms.Application.DoEvents()
                             Next
+                            End If
                         End If
                     End If
                 End If
