@@ -209,7 +209,8 @@ Partial Public Class frmRunStatements
                             Try
                                 myDoc.Close()
                             Catch ex As Exception
-
+                                erMsg = ex.Message
+                                Return False
                             Finally
                                 Try
                                     iStream.Close()
