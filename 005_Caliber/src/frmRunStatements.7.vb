@@ -180,7 +180,7 @@ Partial Public Class frmRunStatements
             ' OfType skips any entry that is not an OptimalOutsourceStatementObject, and Where
             ' skips statements whose ARTransactionItems is Nothing. Neither kind counts toward the
             ' maximum.
-            maxATI = hoaMailerStatementObjects.OfType(Of OptimalOutsourceStatementObject).Where(Function(oos) oos.ARTransactionItems IsNot Nothing).Max(Function(oos) If(oos.ARTransactionItems Is Nothing, 0, oos.ARTransactionItems.Count))
+            maxATI = hoaMailerStatementObjects.OfType(Of OptimalOutsourceStatementObject).Where(Function(oos) oos.ARTransactionItems IsNot Nothing).Select(Function(oos) If(oos.ARTransactionItems Is Nothing, 0, oos.ARTransactionItems.Count)).DefaultIfEmpty(0).Max()
         Else
             MsgBox("With the current settings, no homeowners will be included in the file.", MsgBoxStyle.Information)
             maxATI = 0
@@ -305,6 +305,7 @@ Partial Public Class frmRunStatements
         k = 0
         For Each a In columnNames
             line = line & a & IIf(k < columnNames.Count - 1, ",", "")
+            k = k + 1
         Next
         sw.WriteLine(line)
     End Sub
@@ -390,14 +391,16 @@ Partial Public Class frmRunStatements
         Dim line As String
         line = ""
         Dim aline As String
+        Dim idx As Integer = 0
         Try
             ' Each item passes through appendItem before it joins the row. The row is built fully
             ' in memory first, so if an item fails, nothing for this statement reaches the file.
             For Each aline In pppso.ARFileItems
                 line = line & BelteLin.ClientCouponOutput.appendItem(aline, True)
-                If pppso.ARFileItems.IndexOf(aline) < pppso.ARFileItems.Count Then
+                If idx < pppso.ARFileItems.Count - 1 Then
                     line = line & ","
                 End If
+                idx = idx + 1
             Next
             ' The row is written only after every item has been appended. This keeps the write
             ' all-or-nothing for each statement.
