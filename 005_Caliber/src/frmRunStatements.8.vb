@@ -256,11 +256,13 @@ Partial Public Class frmRunStatements
                 Next
 
                 ' Numeric amounts in ARFileItems are converted to String by the loop variable.
+                transitemcount = 0
                 For Each item As String In oos.ARFileItems
                     mystring &= BelteLin.ClientCouponOutput.appendItem(item, False)
-                    If (transitemcount < oos.ARFileItems.Count - 1 Or (maxTransCount > 0)) Then
+                    If transitemcount < oos.ARFileItems.Count - 1 Then
                         mystring += ","
                     End If
+                    transitemcount += 1
                 Next
 
                 sw.WriteLine(mystring)
@@ -309,15 +311,17 @@ Partial Public Class frmRunStatements
                 Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode
                 Dim hitbottom As Boolean = False
                 Dim bHaveClient As Boolean = False
+                Dim bAdvance As Boolean = (curNode IsNot Nothing)
                 node = tvMain.Nodes(0)
                 If (Not curNode Is Nothing) Then
                     node = curNode
                 End If
 
                 Do
-                    If Not (node Is Nothing) Then
+                    If bAdvance AndAlso Not (node Is Nothing) Then
                         node = node.NextNode
                     End If
+                    bAdvance = True
                     If node Is Nothing Then
                         hitbottom = True
                     Else
