@@ -48,6 +48,7 @@ Partial Public Class frmRunStatements
             lsError = ""
             If Not CheckUncheckAll(mbCheckedAll, lsError) Then
                 MsgBox(lsError, , gBrandName)
+                mbCheckedAll = Not mbCheckedAll
             Else
                 If Not mbCheckedAll Then
                     Me.bbiCheckUncheck.Caption = "Check All"
@@ -206,7 +207,8 @@ Partial Public Class frmRunStatements
                                            emailJobSelected, includeEmailStatements)
 
             Catch Exception As Exception
-
+                LoggingService.MethodTimeLogger.Fault(timedMethod, Exception)
+                MsgBox("Statements were not generated: " & Exception.Message, MsgBoxStyle.Critical, gBrandName)
             End Try
 
             Me.Cursor = Cursors.Default
