@@ -48,8 +48,10 @@ Partial Public Class frmMCBTransactionAccount
             If Me.bIsReloading Then sNoTransactionsText = "Reloading Transactions... please wait."
             ' The measured width is capped at the grid width less 6, so long text wraps. The
             ' result then centres the text in the client area.
-            Dim s As SizeF = e.Graphics.MeasureString(sNoTransactionsText, New Font("Tahoma", 10.75F, FontStyle.Regular), Me.dgMain.Width - 6)
-            e.Graphics.DrawString(sNoTransactionsText, New Font("Tahoma", 10.75F, FontStyle.Regular), New SolidBrush(Me.dgMain.ForeColor), (Me.dgMain.ClientRectangle.Width - s.Width) / 2, (Me.dgMain.ClientRectangle.Height - s.Height) / 2)
+            Using fnt As New Font("Tahoma", 10.75F, FontStyle.Regular), br As New SolidBrush(Me.dgMain.ForeColor)
+                Dim s As SizeF = e.Graphics.MeasureString(sNoTransactionsText, fnt, Me.dgMain.Width - 6)
+                e.Graphics.DrawString(sNoTransactionsText, fnt, br, (Me.dgMain.ClientRectangle.Width - s.Width) / 2, (Me.dgMain.ClientRectangle.Height - s.Height) / 2)
+            End Using
         End If
     End Sub
 
@@ -69,6 +71,7 @@ Partial Public Class frmMCBTransactionAccount
     ''' </summary>
     Private Sub ContextMenuStrip1_Opening(sender As Object, e As CancelEventArgs) Handles ContextMenuStrip1.Opening
         AddNewEntryToolStripMenuItem.Enabled = True
+        ReverseEntryToolStripMenuItem.Enabled = True
         VoidTransactionToolStripMenuItem.Enabled = True
         ViewDetailsToolStripMenuItem.Enabled = gvmain.SelectedRowsCount > 0
         VoidTransactionToolStripMenuItem.Visible = False
@@ -344,7 +347,7 @@ Partial Public Class frmMCBTransactionAccount
     ''' </summary>
     Private Sub dgMain_Resize(sender As Object, e As EventArgs) Handles dgMain.Resize
         lRect = New Rectangle(0, dgMain.Top, 12, dgMain.Bottom)
-        rRect = New Rectangle(dgMain.Right, dgMain.Top, dgMain.Right + 12, dgMain.Bottom)
+        rRect = New Rectangle(dgMain.Right, dgMain.Top, 12, dgMain.Bottom)
         Me.Invalidate(lRect)
         Me.Invalidate(rRect)
         Me.Update()
