@@ -107,6 +107,7 @@ Public Class frmSearch
                     fs.Dispose()
                     bHasSettings = True
                 Catch ex As Exception
+                    If fs IsNot Nothing Then fs.Close()
                 End Try
             End If
 
@@ -377,6 +378,7 @@ Public Class frmSearch
                             txtSearch.AutoCompleteCustomSource.Add(txt)
                         End If
                     Loop While txt <> ""
+                    sr.Close()
                 End If
             Catch ex As Exception
             End Try
@@ -459,7 +461,8 @@ Public Class frmSearch
 
             'is the backgroundworker still running - this should never happen
             'but just in case
-            If bgw1.CancellationPending Then
+            If bgw1.IsBusy Then
+                bgw1.CancelAsync()
                 Do
                     Application.DoEvents()
                 Loop While bgw1.IsBusy
@@ -621,6 +624,8 @@ Public Class frmSearch
                         If fSR IsNot Nothing Then fSR.dgMain.Rows.Clear()
                         MsgBox("There were no records that matched the search criteria.", MsgBoxStyle.Information, "No Results")
                     End If
+                Else
+                    MsgBox("The search could not be completed.", MsgBoxStyle.Exclamation, "Search")
                 End If
             End If
         Catch ex As Exception
