@@ -204,10 +204,12 @@ Public Class frmSearchAdvanced
                     ' Moves each configured column to position x, and columns not listed end up
                     ' after them. Example: table order ID, City, Name with ResultsColumns {Name,
                     ' City} becomes Name, City, ID. Names not found in the table are skipped.
+                    Dim ordinal As Integer = 0
                     For x = 0 To curSearchTab.ResultsColumns.Count - 1
                         Dim dc As DataColumn = dt.Columns(curSearchTab.ResultsColumns(x))
                         If dc IsNot Nothing Then
-                            dc.SetOrdinal(x)
+                            dc.SetOrdinal(ordinal)
+                            ordinal += 1
                         End If
                     Next
 
@@ -1044,6 +1046,8 @@ Public Class frmSearchAdvanced
 
                 LoadData(True)
                 ConfigureSearchArea()
+                Search(False)
+                lblRows.Text = "Rows = " & gvMain.RowCount
 
             End If
         Catch ex As Exception
@@ -1062,6 +1066,8 @@ Public Class frmSearchAdvanced
             ' Empties the boxes and filter before the fresh fetch.
             tsbClear.PerformClick()
             LoadData(True)
+            Search(False)
+            lblRows.Text = "Rows = " & gvMain.RowCount
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
