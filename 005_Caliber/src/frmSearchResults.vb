@@ -1239,9 +1239,9 @@ Public Class frmSearchResults
 
         Next
 
-        ' Rows.Count counts every row in the grid, hidden ones included. Example labels: 1 gives
+        ' Only visible rows are counted, as in the toggle handler. Example labels: 1 gives
         ' "1 record" and 3 gives "3 records".
-        i = dgMain.Rows.Count
+        i = dgMain.Rows.GetRowCount(DataGridViewElementStates.Visible)
         lblResult.Text = "Results Count:  " & CStr(i) & " record" & IIf(i = 1, "", "s")
     End Sub
 
@@ -1491,6 +1491,7 @@ Public Class frmSearchResults
             End If
         Catch ex As Exception
             erMsg = ex.Message
+            gSearching = False
             Return False
         End Try
 
@@ -1692,6 +1693,7 @@ Public Class frmSearchResults
         Dim fVP As New frmViewPayment(DT)
         fVP.LoadPayment(xNullFunctions.iNull(dr("PaymentID")))
         fVP.ShowDialog()
+        fVP.Dispose()
     End Sub
 
     ''' <summary>
@@ -1716,6 +1718,7 @@ Public Class frmSearchResults
     Private Sub OpenVendor(ByVal dr As DataRow)
         Dim fVM As New frmDXMain(CInt(xNullFunctions.iNull(dr("VendorID"))), gUsr, gMgmtCO.TrackVendorInsurance)
         fVM.ShowDialog()
+        fVM.Dispose()
     End Sub
 
     ''' <summary>
