@@ -93,12 +93,14 @@ Public Class frmSearchToolboxConfigurator
             End If
         Next
         Try
-            Dim fsStream As New System.IO.FileStream(Globals.gUserSettingsPath & "searchconfig.bin", IO.FileMode.Create)
-            Dim bFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            bFormatter.Serialize(fsStream, ar)
-            fsStream.Close()
-            fsStream.Dispose()
+            Using fsStream As New System.IO.FileStream(Globals.gUserSettingsPath & "searchconfig.bin", IO.FileMode.Create)
+                Dim bFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                bFormatter.Serialize(fsStream, ar)
+                fsStream.Close()
+                fsStream.Dispose()
+            End Using
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -125,8 +127,12 @@ Public Class frmSearchToolboxConfigurator
 
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        SaveSettings()
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Try
+            SaveSettings()
+            Me.DialogResult = Windows.Forms.DialogResult.OK
+        Catch ex As Exception
+            Windows.Forms.MessageBox.Show(ex.Message, Me.Text, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
