@@ -104,7 +104,7 @@ Public Class frmSelectAccountNotesReportOptions
                 Return False
             End If
         Catch ex As Exception
-            Me.erMsg = ex.Message
+            erMsg = ex.Message
             Return False
         End Try
 
@@ -155,13 +155,14 @@ Public Class frmSelectAccountNotesReportOptions
                 File.Delete(mSettingsPath)
             End If
 
-            Dim fs As New FileStream(mSettingsPath, FileMode.Create, FileAccess.ReadWrite)
-            Dim bf As New BinaryFormatter()
+            Using fs As New FileStream(mSettingsPath, FileMode.Create, FileAccess.ReadWrite)
+                Dim bf As New BinaryFormatter()
 
-            bf.Serialize(fs, mSettings)
-            fs.Flush()
-            fs.Close()
-            fs.Dispose()
+                bf.Serialize(fs, mSettings)
+                fs.Flush()
+                fs.Close()
+                fs.Dispose()
+            End Using
         Catch ex As Exception
             erMsg = ex.Message
             Return False
@@ -313,6 +314,8 @@ Public Class frmSelectAccountNotesReportOptions
             ' Settings are saved first because DoWork and the completion handler read mSettings,
             ' not the controls. The wait cursor stays until RunWorkerCompleted resets it.
             If Not SaveSettings(erMsg) Then
+                Me.Cursor = Cursors.Default
+                Cursor.Show()
                 Return False
             End If
 
@@ -358,6 +361,8 @@ Public Class frmSelectAccountNotesReportOptions
     End Sub
 
     Private Sub bwRunReport_DoWork(sender As Object, e As DoWorkEventArgs) Handles bwRunReport.DoWork
+        mGenerateReport = False
+        mComplete = False
         mDS = New DataSet()
         Dim params As OleDbParameter() = GetParams()
         ' ExecuteSPFill reports failure through the erMsg field, which RunWorkerCompleted checks
@@ -460,6 +465,12 @@ Public Class frmSelectAccountNotesReportOptions
 
                 Me.Cursor = Cursors.Default
                 Cursor.Show()
+                If erMsg <> "" Then
+                    MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    erMsg = ""
+                    mComplete = False
+                    Exit Sub
+                End If
                 ReportGenUtility.Functions.ShowReportViewer(report, False)
 
                 mComplete = True
@@ -491,7 +502,7 @@ Public Class frmSelectAccountNotesReportOptions
     End Sub
 
     Private Sub btnColDown_Click(sender As Object, e As EventArgs) Handles btnColDown.Click
-        If clbColumns.SelectedIndex < clbColumns.Items.Count - 1 Then
+        If clbColumns.SelectedIndex >= 0 AndAlso clbColumns.SelectedIndex < clbColumns.Items.Count - 1 Then
             Dim idx As Integer = clbColumns.SelectedIndex
             Dim sColumn As String = CStr(clbColumns.Items(idx))
             ' The checked state is saved before removal and restored after reinserting one
