@@ -52,6 +52,10 @@ Public Class frmSelectAccounts
 
         sql = "EXEC LoadChartOfAccounts " & xNullFunctions.iNull(SelectedClientID)
         DT.SelectFill(sql, "Accounts", ds, strError)
+        If strError <> "" Then
+            MessageBox.Show(strError, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
 
         ' Top-level accounts are sorted by AccountNumber, and each is followed directly by its own
         ' sub-accounts. Accounts whose parent is itself a sub-account get no row.
