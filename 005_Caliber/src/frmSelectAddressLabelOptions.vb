@@ -166,6 +166,8 @@ Public Class frmSelectAddressLabelOptions
                 nudFontSize.Value = .FontSize
                 cboSort.SelectedIndex = .SortByIndex
                 chkOmitEmail.Checked = .OmitEmail
+                chkThirdParty.Checked = .ThirdParty
+                chkIncludeExpiredContacts.Checked = .IncludeExpriredContacts
 
             End With
         End If
@@ -209,6 +211,11 @@ Public Class frmSelectAddressLabelOptions
                     Exit Function
                 End If
             Next
+            If count = 1 Then
+                MsgBox("There is a problem with the layout of this label, one or more of the codes isn't complete with an opening ""["" and closing ""]"" bracket.", vbInformation, AlmeVo.Globals.gBrandName)
+                ValidateFormat = False
+                Exit Function
+            End If
 
             Dim pattern As String = ".+\[(?<Tag>.+?)\].+"
             ' The lazy quantifier makes each bracket pair its own match, so "[City], [State]"
@@ -377,6 +384,7 @@ Public Class frmSelectAddressLabelOptions
         UnitNumberToolStripMenuItem.Enabled = Not txtFormat.Text.ToLower.Contains("[unitnumber]")
         ZipCodeToolStripMenuItem.Enabled = Not txtFormat.Text.ToLower.Contains("[zipcode]")
         InCareOfToolStripMenuItem.Enabled = Not txtFormat.Text.ToLower.Contains("[incareof]")
+        ClientCodeToolStripMenuItem.Enabled = Not txtFormat.Text.ToLower.Contains("[clientcode]")
     End Sub
 
     Private Sub AccountNumberToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AccountNumberToolStripMenuItem.Click
