@@ -186,7 +186,7 @@ Public Class frmSelectBankStatement
             Dim ResponseDescription As String = ""
             Dim bankxid As Decimal ' not used for this interface
             GetQUAVENOBankInfo(mAccountID, bankxid, mBankAccountNumber)
-            Dim stmtlist As List(Of Common_Objects.QUAVENOStatementInfo) = talbero.GetAvailableStatementList(mBankAccountNumber, ResponseDescription)
+            Dim stmtlist As List(Of Common_Objects.QUAVENOStatementInfo) = talbero?.GetAvailableStatementList(mBankAccountNumber, ResponseDescription)
             If stmtlist IsNot Nothing Then
                 For Each stmt In stmtlist
                     cboStatements.Items.Add(stmt.StatementDate.ToShortDateString)
@@ -209,7 +209,7 @@ Public Class frmSelectBankStatement
             Dim ResponseDescription As String = ""
             Dim stmtdates As New List(Of String)
             GetELMENIABankInfo(mAccountID, mBankAccountNumber)
-            If elmenia.GetStatementDates(ZalnoTia.AccountTypes.CheckingAccounts, mBankAccountNumber, stmtdates, ResponseDescription) Then
+            If elmenia IsNot Nothing AndAlso elmenia.GetStatementDates(ZalnoTia.AccountTypes.CheckingAccounts, mBankAccountNumber, stmtdates, ResponseDescription) Then
                 If stmtdates IsNot Nothing Then
                     Dim sds As New StatementDateSorter
                     stmtdates.Sort(sds)
@@ -237,6 +237,8 @@ Public Class frmSelectBankStatement
                     Dim li As New ListItem(CDate(xNullFunctions.dNull(dr.Item("StatementDate"), 0, True)).ToShortDateString, xNullFunctions.iNull(dr.Item("ID"), 0, True))
                     cboStatements.Items.Add(li)
                 Next
+            Else
+                DevExpress.XtraEditors.XtraMessageBox.Show(sErr, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         End If
         Cursor = Cursors.Default
@@ -251,6 +253,9 @@ Public Class frmSelectBankStatement
         ' OK is never returned without a selection.
         If cboStatements.SelectedItem Is Nothing Then
             MsgBox("You must first select a statement date. Please try again.", MsgBoxStyle.Exclamation, "Selection Error")
+            cboStatements.Focus()
+        ElseIf Not TypeOf (cboStatements.SelectedItem) Is ListItem AndAlso Not IsDate(cboStatements.SelectedItem) Then
+            MsgBox("The selected statement has no valid date. Please select another.", MsgBoxStyle.Exclamation, "Selection Error")
             cboStatements.Focus()
         Else
             DialogResult = DialogResult.OK
