@@ -143,7 +143,7 @@ Public Class frmSelectCOAClients
                                                             "ClientID = " & xNullFunctions.iNull(iClientID, 1, True)
             If Globals.DT.SelectScalarInteger(sQuery, iTmp, AliasKey) AndAlso iTmp > 0 Then
                 iCount += 1
-                ' At most ten conflicts are listed. The eleventh appends a summary and stops the
+                ' At most ten conflicts are listed. Any more are counted and summarised after the
                 ' lookups.
                 If iCount <= 10 Then
                     If sMsg = "" Then
@@ -151,12 +151,12 @@ Public Class frmSelectCOAClients
                     Else
                         sMsg &= vbCrLf & "Account '" & acctNum & "' already exists."
                     End If
-                Else
-                    sMsg &= vbCrLf & (mAccountNumbers.Count() - 10) & " more conflict" & IIf(mAccountNumbers.Count() - 10 = 1, "", "s") & "..."
-                    Exit For
                 End If
             End If
         Next
+        If iCount > 10 Then
+            sMsg &= vbCrLf & (iCount - 10) & " more conflict" & IIf(iCount - 10 = 1, "", "s") & "..."
+        End If
 
         If sMsg <> "" Then
             MsgBox(sMsg, MsgBoxStyle.Exclamation, "Account Conflicts")
