@@ -19,8 +19,9 @@ Public Class frmSelectDivisions
         sql = "EXEC LoadDivisions " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & ", 0"
         If Not Globals.DT.SelectFill(sql, "Div", ds, err) Then
             MsgBox(err, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
-            ' The list stays empty on failure, and pressing OK then leaves the employee with no
-            ' divisions.
+            ' The list stays empty on failure, so OK is disabled and the employee's divisions
+            ' stay as they are.
+            btnSelect.Enabled = False
             Return
         End If
 
@@ -45,9 +46,11 @@ Public Class frmSelectDivisions
     End Sub
 
     Private Sub btnSelect_Click(sender As Object, e As EventArgs) Handles btnSelect.Click
-        ' Only checked rows are re-added, so any division the list filtered out for a division
-        ' admin is also removed from the employee.
-        curEmp.DivisionIDs.Clear()
+        ' Only divisions shown in the list are replaced, so any division the list filtered out
+        ' for a division admin stays on the employee.
+        For Each itm As SharedObjects.ComboObj In clstDivisions.Items
+            curEmp.DivisionIDs.Remove(itm.ID)
+        Next
         For Each itm As SharedObjects.ComboObj In clstDivisions.CheckedItems
             curEmp.DivisionIDs.Add(itm.ID)
         Next
