@@ -386,6 +386,7 @@ Public Class frmSelectEmailRecipientType
 
             ' This depends only on the radio's state, which persists even if Client Contacts was
             ' later unchecked.
+            mUseSelectedClientContacts = False
             If rSelectedClientContacts.Checked Then
                 mUseSelectedClientContacts = True
                 Dim sER As String = ""
