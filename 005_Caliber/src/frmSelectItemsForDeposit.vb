@@ -31,7 +31,7 @@ Public Class frmSelectItemsForDeposit
                 Next
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
     Private Function RowArray(ByVal rr As DataRow) As Object()
@@ -73,13 +73,21 @@ Public Class frmSelectItemsForDeposit
                         DI.DepositID = DepositID
                         DI.GLTransactionID = xNullFunctions.iNull(DR("GLTransactionID"), 0, True)
                         DI.Payer = xNullFunctions.sNull(DR("Payer"), 0, True)
+                        sError = ""
                         DI.Save(sError)
+                        If sError <> "" Then
+                            MsgBox(sError, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                            iCount -= 1
+                        End If
                     End If
+                Else
+                    MsgBox(sError, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                    iCount -= 1
                 End If
             End If
         Next
-        ' iCount counts ticked rows, not saved items, so OK is returned even when nothing was
-        ' saved.
+        ' iCount counts ticked rows that did not fail, not saved items, so OK is returned even
+        ' when the picker was cancelled for every row.
         If iCount = 0 Then
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Else
