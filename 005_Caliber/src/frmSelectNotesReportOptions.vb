@@ -199,6 +199,11 @@ Public Class frmSelectNotesReportOptions
         Me.Cursor = Cursors.Default
         Cursor.Show()
 
+        If ErrorMessage <> "" Then
+            XtraMessageBox.Show(ErrorMessage, rptTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+
         ReportGenUtility.Functions.ShowReportViewer(rpt, False)
     End Sub
 
@@ -218,7 +223,7 @@ Public Class frmSelectNotesReportOptions
     End Sub
 
     Private Sub btnDown_Click(sender As Object, e As EventArgs) Handles btnDown.Click
-        If clstColumns.SelectedIndex < clstColumns.Items.Count - 1 Then
+        If clstColumns.SelectedIndex >= 0 AndAlso clstColumns.SelectedIndex < clstColumns.Items.Count - 1 Then
             Dim i As Integer = clstColumns.SelectedIndex
             Dim val As String = clstColumns.Items(i)
             Dim ch As Boolean = clstColumns.GetItemChecked(i)
