@@ -99,8 +99,9 @@ Public Class frmSelectOpenDepositRegister
                 ", " & xNullFunctions.iNull(BankAccountID, 1)
 
             ' If the query fails or returns no "OD" table, the grid stays empty because it was
-            ' already cleared above. The error string is not shown to the user.
+            ' already cleared above. If the query fails, the error string is shown to the user.
             If Not DT.SelectFill(sSQL, "OD", ds, sErrString) Then
+                Windows.Forms.MessageBox.Show(sErrString, Me.Text, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
             Else
                 If ds.Tables("OD") Is Nothing Then
                 Else
