@@ -68,6 +68,7 @@ Public Class frmSelectOrAddVendor
         Dim unused = 0
         Dim frm As New AP___Vendor_Management.frmDXMain(unused, SharedObjects.Globals.gUsr, Globals.gMgmtCO.TrackVendorInsurance)
         frm.ShowDialog()
+        frm.Dispose()
 
         ' Reload after the management dialog closes so vendors added or renamed there show in the
         ' list.
