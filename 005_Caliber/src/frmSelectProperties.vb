@@ -39,7 +39,7 @@ Public Class frmSelectProperties
         If Not SelNode Is Nothing Then
             ' The node is matched by its display text, not by identity, so a node from another
             ' tree can be passed. When no node matches, the focus is cleared.
-            tlMain.FocusedNode = tlMain.FindNodeByFieldValue("Properties", SelNode.GetDisplayText(0))
+            tlMain.FocusedNode = tlMain.FindNodeByFieldValue(tlMain.Columns(0).FieldName, SelNode.GetDisplayText(0))
         End If
 
 
