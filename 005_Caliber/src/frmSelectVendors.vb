@@ -55,6 +55,10 @@ Public Class frmSelectVendors
                 mVendorsWithClientInvoices.Add(v)
             Next dr
 
+        Else
+            MsgBox(sErrorMessage, MsgBoxStyle.Exclamation, gBrandName)
+            clstVendors.Enabled = False
+            chkCheckUncheckAll.Enabled = False
         End If
 
     End Sub
