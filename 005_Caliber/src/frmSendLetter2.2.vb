@@ -169,7 +169,7 @@ Partial Public Class frmSendLetter2
                 sSQL = "EXEC LoadTemplatesForClient " & xNullFunctions.iNull(Common_Objects.Template.TemplateTypes.MiscellaneousLetter, 1, True) & ", " & xNullFunctions.iNull(curClientID, 1, True)
             End If
 
-            ' If the fill fails, the combo is left empty and no error is shown.
+            ' If the fill fails, the combo is left empty and the error message is shown.
             If Globals.DT.SelectFill(sSQL, "Templates", DS, erMsg) = True Then
                 For Each dr As DataRow In DS.Tables("Templates").Rows
                     Dim t As New Common_Objects.Template(SharedObjects.Globals.gUsr)
@@ -180,6 +180,8 @@ Partial Public Class frmSendLetter2
                         cboTemplates.Items.Add(t)
                     End With
                 Next
+            Else
+                DevExpress.XtraEditors.XtraMessageBox.Show(Me, erMsg, "Load Templates", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
 
             ' No template is preselected, so the user has to choose one.
@@ -210,7 +212,7 @@ Partial Public Class frmSendLetter2
 
                 ' Progress is reported through bwLoadRecipients, so this method expects to run
                 ' inside that worker.
-                bwLoadRecipients.ReportProgress(CInt((i + 1) / arRecipients.Count), "Loading Recipients (" & i + 1 & " of " & arRecipients.Count & ")" & vbCrLf & vbCrLf & "Please wait...")
+                bwLoadRecipients.ReportProgress(CInt((i + 1) * 100 / arRecipients.Count), "Loading Recipients (" & i + 1 & " of " & arRecipients.Count & ")" & vbCrLf & vbCrLf & "Please wait...")
                 dr.Tag = recipient
                 ' Cells are created from dgMain's columns, so GetDGVRArray must return values in
                 ' the grid's column order.
