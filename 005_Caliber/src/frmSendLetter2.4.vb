@@ -13,7 +13,7 @@ Partial Public Class frmSendLetter2
         LoggingService.MethodTimeLogger.Enter(Reflection.MethodInfo.GetCurrentMethod, "Data Hierarchy.Send Letter", False)
         Dim iStartTime As Stopwatch = Stopwatch.StartNew()
 
-        Dim xlApp As Microsoft.Office.Interop.Excel.Application
+        Dim xlApp As Microsoft.Office.Interop.Excel.Application = Nothing
         Dim xlSheet As Microsoft.Office.Interop.Excel.Worksheet
 
         Try
@@ -59,13 +59,13 @@ Partial Public Class frmSendLetter2
             xlSheet.Cells(iRowNum, 12).FormulaR1C1 = "Renter"
             xlSheet.Cells(iRowNum, 13).FormulaR1C1 = "ClientContact"
             xlSheet.Cells(iRowNum, 14).FormulaR1C1 = "Vendor"
-            xlSheet.Range(xlSheet.Cells(iRowNum, 1), xlSheet.Cells(iRowNum, 13)).Borders(Microsoft.Office.Interop.Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Microsoft.Office.Interop.Excel.XlLineStyle.xlContinuous
+            xlSheet.Range(xlSheet.Cells(iRowNum, 1), xlSheet.Cells(iRowNum, 14)).Borders(Microsoft.Office.Interop.Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Microsoft.Office.Interop.Excel.XlLineStyle.xlContinuous
 
             iRowNum += 1
 
             For Each r As DataGridViewRow In dgMain.Rows
-                ' Exit Sub leaves before the totals are written. The Finally block still runs and
-                ' logs the elapsed time.
+                ' Exit Sub leaves before the totals are written. The Finally block still runs,
+                ' closes the hidden Excel application and logs the elapsed time.
                 If bExportCanceled = True Then
                     Exit Sub
                 End If
@@ -193,6 +193,11 @@ Partial Public Class frmSendLetter2
             ' logged.
             Throw
         Finally
+            If xlApp IsNot Nothing Then
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
+                xlApp = Nothing
+            End If
             iStartTime.Stop()
             LoggingService.MethodTimeLogger.Log(Reflection.MethodInfo.GetCurrentMethod, iStartTime.ElapsedMilliseconds, "Data Hierarchy.Send Letter")
         End Try
