@@ -46,15 +46,14 @@ Partial Public Class frmSendLetter2
                 Next
             End If
 
-            Me.Cursor = Cursors.Default
-            Cursor.Show()
-
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmSendLetter2).GetMethod(methodName, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {}, Nothing), ex)
             ' The exception is logged, then rethrown with its stack intact. The Finally still logs
             ' the elapsed time on failure.
             Throw
         Finally
+            Me.Cursor = Cursors.Default
+            Cursor.Show()
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(GetType(frmSendLetter2).GetMethod(methodName, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {}, Nothing), sw.ElapsedMilliseconds, logGroup)
         End Try
