@@ -49,6 +49,8 @@ Partial Public Class frmSendLetter2
             'Close frmStatus
             fStatus.Close()
 
+            If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Send Letter")
+
         Catch ex As Exception
             Logger.Fatal($"Exception processing method 'bwPrep_RunWorkerCompleted' {ex.ToString}")
             Throw
@@ -149,7 +151,7 @@ Partial Public Class frmSendLetter2
     ''' </summary>
     Private Sub bwLoadRecipients_DoWork(sender As Object, e As ComponentModel.DoWorkEventArgs) Handles bwLoadRecipients.DoWork
         '****************************************************************************************
-        'Description:  	Clears the grid and loads the recipients in the background
+        'Description:  	Loads the recipients in the background
         'Parameters:    Standard DoWork Parameters
         'Returns:		None
         '****************************************************************************************
@@ -158,9 +160,6 @@ Partial Public Class frmSendLetter2
         Try
             'Cycle the UI
             Application.DoEvents()
-
-            'Clear the grid
-            dgMain.Rows.Clear()
 
             'Invoke the main load method
             LoadRecipients()
@@ -212,6 +211,15 @@ Partial Public Class frmSendLetter2
         Logger.Information("Starting bwLoadRecipients_RunWorkerCompleted method 'Send Letter'")
         Dim sw As Stopwatch = Stopwatch.StartNew
         Try
+            If e.Error IsNot Nothing Then
+                fStatus.Close()
+                MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Send Letter")
+                Return
+            End If
+
+            'Clear the grid
+            dgMain.Rows.Clear()
+
             ' Each row built during loading is added to dgMain in the order it appears in rows.
             For Each row As DataGridViewRow In rows
                 dgMain.Rows.Add(row)
