@@ -78,7 +78,7 @@ Partial Public Class frmSendLetter2
                         MsgBox(sError, vbInformation, gBrandName)
                     End If
                 Catch ex As Exception
-
+                    Throw
                 Finally
                     dgMain.Columns(0).Visible = True
                 End Try
