@@ -196,12 +196,13 @@ Public Class frmSendMessage
     End Sub
 
     Private Sub btnSchedule_Click(sender As Object, e As EventArgs) Handles btnSchedule.Click
-        Dim frm As New Common_Objects.frmCalendarClock
-        If frm.ShowDialog() = DialogResult.OK Then
-            ' Only OK replaces the date. Once a date is set, this form offers no way back to
-            ' sending now.
-            mScheduleDate = frm.Reminder
-        End If
+        Using frm As New Common_Objects.frmCalendarClock
+            If frm.ShowDialog() = DialogResult.OK Then
+                ' Only OK replaces the date. Once a date is set, this form offers no way back to
+                ' sending now.
+                mScheduleDate = frm.Reminder
+            End If
+        End Using
     End Sub
 
     Private Sub chkCheckAll_CheckedChanged(sender As Object, e As EventArgs) Handles chkCheckAll.CheckedChanged
