@@ -39,6 +39,30 @@ Public Class LedgerJobTests2
                 End Sub)
     End Sub
 
+    ' Bank reconciliation with auto-rec on: of two bank items with a ledger deposit's amount and
+    ' date, the matching ticks the deposit for the one with its description.
+    <Fact>
+    Public Sub AutoReconciliation_MatchesADepositToTheBankItemWithItsDescription()
+        Dim receipt As Integer = Common_Objects.AutoRecItem.ItemTypes.Receipt, dues As Long, er As String = ""
+        Exec("DELETE FROM AutoRecItems WHERE AccountID = 2;" &
+             "INSERT INTO GeneralLedger (ClientID, AccountID, PostingDate, Debit, Amount, Description) VALUES (1, 2, '2026-01-15', true, 987.65, 'Dues deposit');" &
+             $"INSERT INTO AutoRecItems (AccountID, ItemType, CheckAmount, Description, ClearedDate) VALUES (2, {receipt}, 987.65, 'Transfer in', '2026-01-15'), (2, {receipt}, 987.65, 'Dues deposit', '2026-01-15')")
+        Assert.True(mDB.Data.SelectScalarInteger("SELECT AutoRecItemID FROM AutoRecItems WHERE Description = 'Dues deposit'", dues, er), er)
+        Sta.Run(Sub()
+                    Using answerer = Answer(Sub(d) Sta.Answer()), f As New Caliber.frmReconciliation(2, 2, 1, "Maple Grove", "Reserve Cash-1010", "Coastal Savings Bank")
+                        ' The window is made before Load starts the matching worker, which reaches the form through Invoke.
+                        Dim handle = f.Handle
+                        f.Show()
+                        WaitFor(Function() Not CType(Member(f, "bwAutoRec"), System.ComponentModel.BackgroundWorker).IsBusy)
+                        Dim grid = CType(Member(f, "dgDeposits"), ControlsLib.DJDataGridView)
+                        Dim row = grid.AllRows.Cast(Of DataGridViewRow).Single(Function(r) TypeOf r.Tag Is Caliber.ReconciliationItem AndAlso CType(r.Tag, Caliber.ReconciliationItem).Description = "Dues deposit")
+                        Assert.True(CBool(grid.GetCellValue(row, 0)))
+                        Assert.Equal(CInt(dues), CType(row.Tag, Caliber.ReconciliationItem).AutoRecItemID)
+                    End Using
+                End Sub)
+        Exec("DELETE FROM AutoRecItems WHERE AccountID = 2; DELETE FROM GeneralLedger WHERE Description = 'Dues deposit'")
+    End Sub
+
     ' Master chart of accounts (propagating): a master account goes into an association's chart
     ' once; propagating it again adds no second copy.
     <Fact>
