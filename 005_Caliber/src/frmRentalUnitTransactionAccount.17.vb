@@ -36,7 +36,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 
             ' With Ctrl held, an open notes window is moved to overlay the top of this form at
             ' full width and 200 pixels high.
-            If ModifierKeys = Keys.Control Then
+            If ModifierKeys = Keys.Control AndAlso fNotes IsNot Nothing Then
                 If tsbNotes.Down Then
                     fNotes.Location = New Point(Me.Left, Me.Top + 80)
                     fNotes.Size = New Size(Me.Width, 200)
