@@ -196,8 +196,9 @@ Partial Public Class frmRentalUnitTransactionAccount
                         End If
                         ' The open balance (amount minus already applied) is smaller than the
                         ' credit, so applied payments on this charge are cleared or reposted for
-                        ' the full credit amount. For example, a charge of 100 with 80 applied has
-                        ' 20 open, and a credit of 50 takes this path.
+                        ' the part of the credit above that open balance. For example, a charge of
+                        ' 100 with 80 applied has 20 open, and a credit of 50 takes this path and
+                        ' clears 30.
                         If Charge.Amount - Charge.AppliedAmount < Math.Abs(CM.Amount) Then
                             Dim DS As DataSet = New DataSet
                             sql = "EXEC [LoadAppliedPaymentsByChargeTransactionID] " & xNullFunctions.iNull(Charge.ID, 1, True)
@@ -208,10 +209,10 @@ Partial Public Class frmRentalUnitTransactionAccount
                                 Exit Sub
                             End If
                             Dim CurCreditRev As Decimal = Charge.Amount - Charge.AppliedAmount
-                            Dim RemainingToClear As Decimal = Math.Abs(CM.Amount)
+                            Dim RemainingToClear As Decimal = Math.Abs(CM.Amount) - CurCreditRev
                             Dim ClearedPartialCredit As Boolean = False
                             ' First pass: the first applied payment that is not itself a partial
-                            ' credit reversal and matches the credit amount exactly is cleared as
+                            ' credit reversal and matches the amount to clear exactly is cleared as
                             ' of the credit's posting date.
                             For Each dr As DataRow In DS.Tables("APDetail").Select("PartialCreditReversal = 0 AND Amount = " & xNullFunctions.decNull(RemainingToClear, 1, True, Nothing))
                                 sql = "EXEC ClearAppliedPaymentByAppliedPaymentID " & xNullFunctions.iNull(dr("ID"), 1, True) & ", " & xNullFunctions.dNull(CM.PostingDate, 1, True) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
@@ -226,7 +227,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                             If Not ClearedPartialCredit Then
                                 ' Second pass, only when no exact match was found. Payments are
                                 ' walked in table order and the remaining amount is carried from
-                                ' one row to the next. For example, with a credit of 50 and
+                                ' one row to the next. For example, with 50 to clear and
                                 ' payments of 30 then 40, the 30 is cleared and 20 remains. The 40
                                 ' is then cleared and reposted at 20.
                                 For Each dr As DataRow In DS.Tables("APDetail").Select("PartialCreditReversal = 0")
