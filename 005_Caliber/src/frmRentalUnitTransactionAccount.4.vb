@@ -375,7 +375,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                 newRow.Item("Notation") = art.SupportingText
                 newRow.Item("Ref #") = art.RefNumber
                 newRow.Item("Amount") = art.Amount
-                newRow.Item("Open Amount") = art.OpenAmount
+                newRow.Item("Open Amount") = openAmt
                 newRow.Item("Balance") = balance
 
                 mAllRowsSource.Rows.Add(newRow)
@@ -394,7 +394,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                     newRow.Item("Notation") = art.SupportingText
                     newRow.Item("Ref #") = art.RefNumber
                     newRow.Item("Amount") = art.Amount
-                    newRow.Item("Open Amount") = art.OpenAmount
+                    newRow.Item("Open Amount") = openAmt
                     newRow.Item("Balance") = balance
 
                     mHiddenRowsSource.Rows.Add(newRow)
