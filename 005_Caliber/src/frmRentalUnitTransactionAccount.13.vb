@@ -233,7 +233,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 
 		Try
 			lRect = New Rectangle(0, dgMain.Top, 12, dgMain.Bottom)
-			rRect = New Rectangle(dgMain.Right, dgMain.Top, dgMain.Right + 12, dgMain.Bottom)
+			rRect = New Rectangle(dgMain.Right, dgMain.Top, 12, dgMain.Bottom)
 
 			' Invalidates the strips beside the grid, and Update repaints them immediately instead
 			' of waiting for the next paint cycle.
