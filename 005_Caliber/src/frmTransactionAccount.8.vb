@@ -90,13 +90,13 @@ Partial Public Class frmTransactionAccount
         LoggingService.MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "Shared.Transaction Account Ledger", New Object() {sText, bVisible}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
-            ' If the caller is on another thread, this marshals through the form. bVisible is
-            ' passed along but only the text is set.
+            ' If the caller is on another thread, this marshals through the form.
             If Me.lblTodaysBal.InvokeRequired Then
                 Dim dlg As New DEL_SetlblTodaysBalanceText(AddressOf SetlblTodaysBalance_THREADSAFE)
                 Me.Invoke(dlg, New Object() {sText, bVisible})
             Else
                 Me.lblTodaysBal.Text = sText
+                Me.lblTodaysBal.Visible = bVisible
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex)
