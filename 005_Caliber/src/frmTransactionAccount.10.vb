@@ -296,7 +296,7 @@ Partial Public Class frmTransactionAccount
                 Dim sT As ARTransaction = CType(ARTCollection(Me.gvmain.GetSelectedRows(0)), ARTransaction)
                 fEdit.LoadForm(sT)
                 ' After OK, the selected account cell is updated and the list reloaded in the same
-                ' way as for a new entry, then the response alert is sent.
+                ' way as for a new entry, then the response alert is sent if a request was open.
                 If fEdit.ShowDialog = Windows.Forms.DialogResult.OK Then
                     sT.RequestCount += 1
                     If dgTAccts.Visible Then
@@ -306,7 +306,7 @@ Partial Public Class frmTransactionAccount
                         ReloadThisTransactionAccount()
                     End If
 
-                    If sT.RequestCount > 0 Then
+                    If sT.RequestCount > 1 Then
                         SendResponseAlert(sT.ID, AlmeVo.Enums.AccountingRequestTypes.AREntryChange)
                     End If
                 Else
