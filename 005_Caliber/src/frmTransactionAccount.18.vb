@@ -143,7 +143,7 @@ Partial Public Class frmTransactionAccount
         Try
             ' Ctrl+click with the button down moves the panel to 80 pixels below the form top, at
             ' full form width and 200 high. Ctrl+click with the button up does nothing.
-            If ModifierKeys = Keys.Control Then
+            If ModifierKeys = Keys.Control AndAlso fNotes IsNot Nothing Then
                 If tsbNotes.Down Then
                     fNotes.Location = New Point(Left, Top + 80)
                     fNotes.Size = New Size(Width, 200)
