@@ -101,10 +101,10 @@ Partial Public Class frmTransactionAccount
                         Exit Sub
                     End If
 
-                    Dim partialReversalAmount As Decimal = Math.Abs(ReversalTran.Amount)
+                    Dim partialReversalAmount As Decimal = Math.Abs(ReversalTran.Amount) - (curARTransaction.Amount - curARTransaction.AppliedAmount)
                     Dim bDone As Boolean = False
                     ' The first pass clears the first applied payment whose amount exactly equals
-                    ' the credit.
+                    ' the amount to clear.
                     Dim drReversals() As DataRow = DSAppliedPayments.Tables("APDetail").Select("PartialCreditReversal = 0 AND Amount = " & xNullFunctions.decNull(partialReversalAmount, 1))
                     For i As Integer = 0 To drReversals.Length - 1
                         Dim drReversal As DataRow = drReversals(i)
