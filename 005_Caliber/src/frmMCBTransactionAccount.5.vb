@@ -164,10 +164,11 @@ Partial Public Class frmMCBTransactionAccount
 
 
                                 ' nAmt is the part of the credit still to be freed from applied
-                                ' payments. It starts at the positive credit amount.
-                                Dim nAmt As Decimal = Math.Abs(trans.Amount)
+                                ' payments. It starts at the part of the credit above the charge's
+                                ' open balance.
+                                Dim nAmt As Decimal = Math.Abs(trans.Amount) - (curtrans.Amount - curtrans.AppliedAmount)
                                 Dim bDone As Boolean = False
-                                ' First pass looks for applied payments that exactly equal the credit,
+                                ' First pass looks for applied payments that exactly equal nAmt,
                                 ' ignoring earlier partial credit reversals. Only the first exact
                                 ' match is cleared.
                                 For Each foundRow As DataRow In ds.Tables("APDetail").Select("PartialCreditReversal = 0 AND Amount = " & decNull(nAmt, 1, True, Nothing))
