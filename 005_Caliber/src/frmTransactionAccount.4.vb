@@ -358,7 +358,7 @@ Partial Public Class frmTransactionAccount
                 row("Notation") = art.SupportingText
                 row("Ref #") = art.RefNumber
                 row("Amount") = art.Amount
-                row("Open Amount") = art.OpenAmount
+                row("Open Amount") = openAmt
                 row("Balance") = balance
                 mAllRowsSource.Rows.Add(row)
                 mAllARTS.Add(art)
@@ -377,7 +377,7 @@ Partial Public Class frmTransactionAccount
                     row("Notation") = art.SupportingText
                     row("Ref #") = art.RefNumber
                     row("Amount") = art.Amount
-                    row("Open Amount") = art.OpenAmount
+                    row("Open Amount") = openAmt
                     row("Balance") = balance
                     mHiddenRowsSource.Rows.Add(row)
                     mHiddenARTS.Add(art)
