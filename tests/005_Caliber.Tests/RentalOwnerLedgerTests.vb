@@ -79,4 +79,50 @@ Public Class RentalOwnerLedgerTests
                 End Sub)
         Assert.Equal({"Monthly Owner Dues 200 red", "Payment -200 green"}, shown)
     End Sub
+
+    ' HVR-0102's ledger opened with an empty ledger settings file (artsettings.bin) in the user's
+    ' settings folder: the settings are left as they are and the ledger lists its $200.00 charge.
+    <Fact>
+    Public Sub RentalOwnerLedger_OpensWithAnEmptySettingsFile()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(dir)
+        IO.File.WriteAllText(dir & "artsettings.bin", "")
+        Dim saved = Caliber.Globals.gUserSettingsPath
+        Caliber.Globals.gUserSettingsPath = dir
+        Dim rows As Integer = -1
+        Try
+            OpenLedger(5, Sub(d) rows = CType(Member(d, "SourceDT"), DataTable).Rows.Count)
+        Finally
+            Caliber.Globals.gUserSettingsPath = saved
+        End Try
+        Assert.Equal(1, rows)
+    End Sub
+
+    ' Opens the unit account's ledger from the Accounting Summary and reads it once loaded, while it is still shown.
+    Private Sub OpenLedger(unitAccountID As Integer, read As Action(Of Form))
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 2))
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(unitAccountID)
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler ticker.Tick, Sub()
+                                                    Dim d = LoadedLedger(Of Caliber.frmRentalUnitTransactionAccount)()
+                                                    If d Is Nothing Then Return
+                                                    ticker.Stop()
+                                                    Try
+                                                        read(d)
+                                                    Finally
+                                                        d.Close()
+                                                    End Try
+                                                End Sub
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        Dim grid = CType(Member(summary, "dgMain"), ControlsLib.DJDataGridView)
+                        grid.SelectRow(grid.AllRows(0))
+                        Click(summary, "bbiView")
+                    End Using
+                End Sub)
+    End Sub
 End Class
