@@ -98,6 +98,15 @@ Public Class RentalOwnerLedgerTests
         Assert.Equal(1, rows)
     End Sub
 
+    ' HVR-0102's ledger, with nothing posted after today: the "Balance as of today" line, which tells
+    ' a balance that differs from the ledger's own, is hidden.
+    <Fact>
+    Public Sub RentalOwnerLedger_HidesTodaysBalance_WhenNothingIsPostedAfterToday()
+        Dim shown As Boolean = True
+        OpenLedger(5, Sub(d) shown = CType(Member(d, "lblTodaysBal"), Control).Visible)
+        Assert.False(shown)
+    End Sub
+
     ' Opens the unit account's ledger from the Accounting Summary and reads it once loaded, while it is still shown.
     Private Sub OpenLedger(unitAccountID As Integer, read As Action(Of Form))
         Sta.Run(Sub()
