@@ -110,7 +110,8 @@ Partial Public Class frmTransactionAccount
                     End If
                 End If
             Catch ex As System.Exception
-
+                LoggingService.MethodTimeLogger.Fault(Reflection.MethodInfo.GetCurrentMethod, ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodInfo.GetCurrentMethod, ex)
