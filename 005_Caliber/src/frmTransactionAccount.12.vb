@@ -101,6 +101,7 @@ Partial Public Class frmTransactionAccount
 
             Next
             For Each bucket As Bucket In BucketArray
+                If bucket.List.Count = 0 Then Continue For
                 ' Combine all of the same AP transaction payments into one.
                 Dim NewARTrans As New Common_Objects.ARTransaction
                 Dim NewBucketAmount As Decimal = 0
@@ -288,6 +289,7 @@ Partial Public Class frmTransactionAccount
                     End If
 
                     BlankInvoice.Save(ErrMsg)
+                    If BlankInvoice.InvoiceID <= 0 Then Exit Sub
 
                 End If
 
