@@ -367,7 +367,8 @@ Partial Public Class frmTransactionAccount
                                 AP.Invoice.Process = AP.GetProcess
                                 AP.SaveInvoice(ErrorHelper)
                             Catch ex As Exception
-
+                                ErrorHelper.SomethingWrong = True
+                                ErrorHelper.Message = ex.Message
                             End Try
 
                             If CheckHelperAndDisplayError(ErrorHelper) = False Then Exit Sub
