@@ -236,4 +236,19 @@ Public Class AdminFormsTests
                 End Sub)
     End Sub
 
+    ' User Roles (frmRoles): the sample book's Administrator role, selected, shows each property it
+    ' holds checked, also those listed before Administrator (Add/Delete Clients).
+    <Fact>
+    Public Sub UserRoles_ASelectedRoleShowsEachPropertyItHolds()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmRoles()
+                        f.LoadForm()
+                        Dim list As ControlsLib.TGCheckedListBox = Member(f, "clstRoleProperties")
+                        Dim shown = Enumerable.Range(0, list.Items.Count).Where(Function(i) list.GetItemChecked(i)).Select(Function(i) list.Items(i).ToString()).ToArray()
+                        Assert.Contains("Administrator", shown)
+                        Assert.Contains("Add/Delete Clients", shown)
+                    End Using
+                End Sub)
+    End Sub
+
 End Class
