@@ -201,4 +201,19 @@ Public Class StatementRunTests
         Assert.False(New Caliber.Statements().ReconstitueIndividualStatement(990, 47, file, New Date(2026, 2, 15), er))
         Assert.True(New Caliber.Statements().ReconstitueIndividualStatement(990, 47, file, New Date(2026, 1, 15), er), er)
     End Sub
+
+    ' Statements in the Optimal advanced format (frmRunStatements, file output): a row has as many
+    ' fields as the header has columns, with no comma after the last (two fields, one transaction slot
+    ' of five: seven fields).
+    <Fact>
+    Public Sub OptimalAdvancedRow_EndsWithItsLastField()
+        Dim stmt As New Caliber.OptimalOutsourceStatementObject With {.ARFileItems = New ArrayList From {"WCH-0002", "50.00"}, .ARTransactionItems = New ArrayList}
+        Dim buffer As New IO.MemoryStream, er As String = ""
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmRunStatements(), w As New IO.StreamWriter(buffer)
+                        Assert.True(CBool(Invoke(f, "OOAddAdvancedItemLine", stmt, w, 1, er)), er)
+                    End Using
+                End Sub)
+        Assert.Equal("WCH-0002,50.00,,,,,", System.Text.Encoding.UTF8.GetString(buffer.ToArray()).TrimEnd())
+    End Sub
 End Class
