@@ -92,4 +92,51 @@ Public Class MaintenanceBulkPrintTests
                 End Sub)
         Assert.Equal(2, CInt(mDB.Read("SELECT VendorID FROM MaintenanceProblems WHERE WorkOrderNumber = ?", "WO-1002").Rows(0)(0)))
     End Sub
+
+    ' A work order's maintenance company invoice (WO-1002): two labour entries of one category and
+    ' code make one line, whose quantity is the sum of their hours as its amount is the sum of
+    ' their costs, and so it is stored.
+    <Fact>
+    Public Sub MaintenanceCompanyInvoice_MergedEntries_AddTheirQuantities()
+        Dim quantity As Decimal, stored As Decimal
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, New Caliber.ucAdmin())
+                    Dim mp As New Common_Objects.MaintenanceProblem(mDB.Read("SELECT * FROM ProblemViewerRow WHERE WorkOrderNumber = ?", "WO-1002").Rows(0))
+                    Using f As New Caliber.frmProblem(mp)
+                        f.Client = Caliber.Globals.gCore.GetObjectFromIDFull(DataCore.Core.MainObjectTypes.Client, 1)
+                        f.Group = Caliber.Globals.gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Group, 1)
+                        f.Unit = New Common_Objects.Unit(2)
+                        f.Show()
+                        Dim entries As New ArrayList
+                        For Each hours In {2D, 3D}
+                            entries.Add(New Common_Objects.TimeMaterialEntry With {.Type = Common_Objects.TimeMaterialEntry.TimeMaterialTypes.Time, .PartNumber = "LAB",
+                                        .CategoryID = 1, .Category = "Plumbing", .Quantity = hours, .UnitCost = 40, .TotalCost = hours * 40, .Date = Today})
+                        Next
+                        Dim args As Object() = {entries, New Common_Objects.MaintenanceCompanyInvoice, ""}
+                        Assert.True(CBool(Invoke(f, "CreateMaintenanceCompanyInvoice", args)), CStr(args(2)))
+                        Dim mci = CType(args(1), Common_Objects.MaintenanceCompanyInvoice)
+                        quantity = CType(mci.LineItems(0), Common_Objects.MaintenanceCompanyInvoiceLineItem).Quantity
+                        stored = CDec(mDB.Read("SELECT Quanity FROM MaintenanceCompanyInvoiceLineItems WHERE MCInvoiceID = ?", mci.MCInvoiceID).Rows(0)(0))
+                    End Using
+                End Sub)
+        Assert.Equal(5D, quantity)
+        Assert.Equal(5D, stored)
+    End Sub
+
+    ' A work order's maintenance company invoice is due on the day it was received when the
+    ' vendor's account term is one word with no number of days, such as "COD".
+    <Fact>
+    Public Sub MaintenanceCompanyInvoice_OneWordTerm_IsDueWhenReceived()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO AcctTerms (AcctTerm, Days, IsDefault) VALUES ('COD', 0, false)", er), er)
+        Dim term = CInt(mDB.Read("SELECT AcctTermID FROM AcctTerms WHERE AcctTerm = ?", "COD").Rows(0)(0))
+        Dim due As Date
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmProblem()
+                        due = CDate(Invoke(f, "GetDueDate", term, #3/2/2026#))
+                    End Using
+                End Sub)
+        Assert.Equal(#3/2/2026#, due)
+    End Sub
 End Class
