@@ -313,12 +313,15 @@ Public Class ucPostingCodes
                             Else
                                 'remove from the list of posting codes we manage
                                 PostingCodes.Remove(pc)
+                                'adjust precedence and reload posting code list
+                                SetPostingCodePrecedence()
+                                LoadPostingCodes()
                                 'refresh the grid which will force unchanged values for sorting and such but with the new list
                                 gvMain.RefreshData()
                             End If
                         End If
                     Else
-                        ' Unlike the branch above, this branch renumbers precedence and reloads
+                        ' As in the branch above, precedence is renumbered and the list reloaded
                         ' from the server after removing the code.
                         If MsgBox("Are you sure you wish to delete this posting code?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm") = MsgBoxResult.Yes Then
                             If Not DT.ExecuteSQL("EXEC DeletePostingCode " & xNullFunctions.iNull(pc.ID) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID), strFill) Then
@@ -419,7 +422,7 @@ Public Class ucPostingCodes
                 Dim comboItem As New ComboObj(postingCodeItem.ID, postingCodeItem.PostingCode, postingCodeItem.ApplicationPrecedence)
                 If postingCodeItem.AutoApplyPayment = True And postingCodeItem.Type <> Enums.PostingCodeTypes.InvoiceReference Then postingCodeList.Add(comboItem)
             Next
-            ' Any exception from the dialog or the saves is discarded here. Codes saved before the
+            ' Any exception from the dialog or the saves is shown here. Codes saved before the
             ' failure keep their new precedence.
             Try
                 With New frmPostingCodePrecedence(postingCodeList)
@@ -440,6 +443,7 @@ Public Class ucPostingCodes
                     End If
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
@@ -533,7 +537,7 @@ Public Class ucPostingCodes
             dictionary.Add("@IDValues", SharedObjects.Functions.BuildIdValueListDatatable(idValues))
             ' An empty parameter array; the table of IDs is the procedure's only input.
             Dim params As OleDbParameter() = New ArrayList().ToArray(GetType(OleDbParameter))
-            Call Globals.DT.ExecuteSPWithTableInputs(dictionary, params, "ChangePostingCodePrecedence_v2", strError)
+            If Not Globals.DT.ExecuteSPWithTableInputs(dictionary, params, "ChangePostingCodePrecedence_v2", strError) Then MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
             Throw
