@@ -251,4 +251,27 @@ Public Class AdminFormsTests
                 End Sub)
     End Sub
 
+    ' Users > Division Assignments (frmSelectDivisions) by a division administrator of the
+    ' Springfield Office: OK keeps the user's other division, which the list does not show.
+    <Fact>
+    Public Sub DivisionAssignments_ByADivisionAdmin_KeepTheDivisionsNotListed()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Divisions (Name) VALUES ('Lakeside Office')", er), er)
+        Dim other As Long = 0
+        Assert.True(mDB.Data.SelectScalarInteger("SELECT MAX(DivisionID) FROM Divisions", other, er), er)
+        Try
+            SharedObjects.Globals.gUsr.AllowedRoleProperties.Add("Division Administrator")
+            SharedObjects.Globals.gUsr.DivisionIDs = New ArrayList From {1}
+            Dim emp As New Common_Objects.Employee With {.DivisionIDs = New ArrayList From {1, CInt(other)}}
+            Sta.Run(Sub()
+                        Using f As New Caliber.frmSelectDivisions(emp)
+                            f.Show()
+                            Click(f, "btnSelect")
+                        End Using
+                    End Sub)
+            Assert.Equal({1, CInt(other)}, emp.DivisionIDs.Cast(Of Integer)().OrderBy(Function(d) d).ToArray())
+        Finally
+            Assert.True(mDB.Data.ExecuteSQL("DELETE FROM Divisions WHERE DivisionID = " & other, er), er)
+        End Try
+    End Sub
 End Class
