@@ -87,4 +87,22 @@ Public Class NotesAndLetterStepTests
                 End Sub)
         Assert.Equal({"Vendor asked for net 30"}, notes)
     End Sub
+
+    ' Account Notes report options (frmSelectAccountNotesReportOptions, Willow Creek HOA's first
+    ' home): Move Down with no column selected leaves the column order as it was.
+    <Fact>
+    Public Sub AccountNotesReportOptions_MoveDownWithNoColumnSelected_KeepsTheOrder()
+        Sta.Run(Sub()
+                    Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit() With {.UnitID = 1, .ClientID = 1}
+                    Caliber.Globals.gCore.CurrentUnitAccount = New Common_Objects.UnitAccount() With {.ID = 1, .ClientID = 1}
+                    Using f As New Caliber.frmSelectAccountNotesReportOptions(False)
+                        f.Show()
+                        Dim columns As ControlsLib.TGCheckedListBox = Member(f, "clbColumns")
+                        Dim before As String() = columns.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
+                        columns.SelectedIndex = -1
+                        Click(f, "btnColDown")
+                        Assert.Equal(before, columns.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray())
+                    End Using
+                End Sub)
+    End Sub
 End Class
