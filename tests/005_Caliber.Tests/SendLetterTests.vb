@@ -45,6 +45,7 @@ Public Class SendLetterTests
         Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
         Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(2)
         Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
                     ' Message boxes are answered as they come (with No); the status form closes itself.
                     Using closer As New Timer With {.Interval = 200, .Enabled = True}, f As New frmOwnerAccounts()
                         AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal AndAlso Not TypeOf d Is Common_Objects.frmStatus).ToList().ForEach(Sub(d) d.Close())
