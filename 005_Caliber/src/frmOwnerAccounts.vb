@@ -293,6 +293,7 @@ Public Class frmOwnerAccounts
                         Dim blnGood As Boolean = Globals.DT.SelectFill(csql, "ACT", dsAct, msg)
                         If Not blnGood Then
                             MsgBox(msg, MsgBoxStyle.Exclamation, gBrandName)
+                            Exit Sub
                         End If
 
                         For Each dr As DataRow In dsAct.Tables("ACT").Rows
@@ -302,7 +303,10 @@ Public Class frmOwnerAccounts
                             End If
                         Next
 
-                        ua.Delete(msg)
+                        If Not ua.Delete(msg) Then
+                            MsgBox(msg, MsgBoxStyle.Exclamation, gBrandName)
+                            Exit Sub
+                        End If
 
                         ' The row is removed from the grid without reloading the accounts.
                         dgAccounts.RemoveRow(dgAccounts.SelectedRows(0))
