@@ -908,6 +908,9 @@ Public Class frmOwnerAccounts
             If Not fStatus Is Nothing Then
                 fStatus.Close()
             End If
+            If e.Error IsNot Nothing Then
+                MsgBox("The escrow document failed for the following reason:  " & e.Error.Message, MsgBoxStyle.Exclamation, "Escrow Document Failed")
+            End If
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodBase.GetCurrentMethod(), ex)
