@@ -1701,6 +1701,7 @@ Public Class frmOwnerAccounts
             sSQL = "EXEC LoadUnitAccountContacts " & iNull(uaID, 1, True)
 
             Globals.DT.SelectFill(sSQL, "Con", dsCon, msg)
+            If msg <> "" Then Throw New Exception(msg)
             Dim nPLevel As Integer = 0
 
             priOwner = Nothing
