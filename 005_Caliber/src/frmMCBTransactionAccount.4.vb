@@ -489,7 +489,7 @@ Partial Public Class frmMCBTransactionAccount
         ' 12-pixel strips at the left and right edges of the grid. The mouse handlers repaint
         ' them.
         lRect = New Rectangle(0, dgMain.Top, 12, dgMain.Bottom)
-        rRect = New Rectangle(dgMain.Right, dgMain.Top, dgMain.Right + 12, dgMain.Bottom)
+        rRect = New Rectangle(dgMain.Right, dgMain.Top, 12, dgMain.Bottom)
     End Sub
 
     Private Sub frmTransactionAccount_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
