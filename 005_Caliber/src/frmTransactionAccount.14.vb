@@ -241,7 +241,7 @@ Partial Public Class frmTransactionAccount
             ' Marks the 12-pixel strips beside the grid's left and right edges as invalid. Update
             ' then repaints them at once after a resize.
             lRect = New Rectangle(0, dgMain.Top, 12, dgMain.Bottom)
-            rRect = New Rectangle(dgMain.Right, dgMain.Top, dgMain.Right + 12, dgMain.Bottom)
+            rRect = New Rectangle(dgMain.Right, dgMain.Top, 12, dgMain.Bottom)
             Invalidate(lRect)
             Invalidate(rRect)
             Update()

@@ -175,7 +175,7 @@ Partial Public Class frmTransactionAccount
             ' These strips beside the grid are rebuilt on every activation so they follow the
             ' grid's current bounds.
             lRect = New Rectangle(0, dgMain.Top, 12, dgMain.Bottom)
-            rRect = New Rectangle(dgMain.Right, dgMain.Top, dgMain.Right + 12, dgMain.Bottom)
+            rRect = New Rectangle(dgMain.Right, dgMain.Top, 12, dgMain.Bottom)
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod, ex)
