@@ -141,4 +141,51 @@ Public Class SearchKindsTests
                      rows.Select(Function(r) r(3) & "|" & r(4)).OrderBy(Function(s) s).ToArray())
     End Sub
 
+    ' Owner Last Name "Carter" with a prior owner's account on James Carter's home and Show Prior Owners turned off in
+    ' the results: the next search's count gives the one row shown, not the hidden prior account.
+    <Fact>
+    Public Sub OwnerLastName_WithPriorOwnersHidden_CountsTheRowsShown()
+        mDB.Read("INSERT INTO UnitAccounts (ClientID, UnitID, GroupID, AccountNumber, AccountType, StartDate, IsCurrent) VALUES (1, 1, 1, 'WCH-0900', 0, '2020-01-01', false); " &
+                 "INSERT INTO LinkContactToUnitAccount (ContactID, UnitAccountID, IsPrimary, IsOwner) SELECT 1, UnitAccountID, true, true FROM UnitAccounts WHERE AccountNumber = 'WCH-0900'")
+        Dim er As String = "", counts As New List(Of String)
+        Dim home As String = IO.Path.Combine(IO.Path.GetTempPath(), "search-kinds-" & Guid.NewGuid().ToString("N"))
+        Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        IO.Directory.CreateDirectory(home)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)
+        Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString, .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+        Try
+            Sta.Run(Sub()
+                        Caliber.Globals.fMain = New Caliber.frmMain()
+                        Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 200, .Enabled = True}, f As New Caliber.frmSearch()
+                            AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Visible AndAlso (d.Modal OrElse TypeOf d Is Common_Objects.frmStatus)).ToList().ForEach(Sub(d) d.Close())
+                            tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                            host.Controls.Add(tv.uAdmin)
+                            host.Show()
+                            GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                            tv.LoadControl()
+                            f.Show()
+                            f.GetType().GetMethod("LoadForm", Any).Invoke(f, Nothing)
+                            Member(f, "chkEverywhere").Checked = True
+                            Dim kinds As Object = Member(f, "cboSearch")
+                            kinds.SelectedItem = CType(kinds.Properties.Items, IEnumerable).Cast(Of Object)().First(Function(i) i.ToString() = "Owner Last Name")
+                            Member(f, "txtSearch").Text = "Carter"
+                            For pass As Integer = 1 To 2
+                                Member(f, "btnSearch").PerformClick()
+                                WaitFor(Function() f.fSR IsNot Nothing AndAlso f.fSR.Visible)
+                                Assert.True(f.fSR IsNot Nothing AndAlso f.fSR.Visible, "no results window")
+                                counts.Add(CType(Member(f.fSR, "lblResult"), Control).Text)
+                                Dim toggle = CType(Member(f.fSR, "tsbShowPriorOwners"), ToolStripButton)
+                                If toggle.Checked Then toggle.PerformClick() ' Show Prior Owners off, kept for the next search
+                                f.fSR.Close()
+                            Next
+                        End Using
+                    End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
+            IO.Directory.Delete(home, True)
+            mDB.Read("DELETE FROM LinkContactToUnitAccount WHERE UnitAccountID IN (SELECT UnitAccountID FROM UnitAccounts WHERE AccountNumber = 'WCH-0900'); DELETE FROM UnitAccounts WHERE AccountNumber = 'WCH-0900'")
+        End Try
+        Assert.Equal({"Results Count:  2 records", "Results Count:  1 record"}, counts.ToArray())
+    End Sub
+
 End Class
