@@ -93,4 +93,21 @@ Public Class AdvancedSearchTests
                 End Sub)
     End Sub
 
+    ' Division tab whose results columns (set in Configure) name two columns its rows lack before Name: the names missing
+    ' are skipped, and the tab lists the divisions with Name first.
+    <Fact>
+    Public Sub DivisionTab_ResultsColumnsTheRowsLack_AreSkipped()
+        Sta.Run(Sub()
+                    WithAdvancedSearch(Sub(tv, f)
+                                           Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "gvMain")
+                                           Dim settings = Field(Of Common_Objects.AdvSearchSettings)(f, "advSettings")
+                                           settings.GetTabByName("Division").ResultsColumns = New List(Of String) From {"DivisionCode", "Region", "Name"}
+                                           GetType(Control).GetMethod("OnClick", Any).Invoke(Field(Of Label)(f, "lblDivision"), {EventArgs.Empty})
+                                           f.Reload()
+                                           Assert.NotEmpty(Column(gv, "Name"))
+                                           Assert.Equal("Name", gv.Columns(0).FieldName)
+                                       End Sub)
+                End Sub)
+    End Sub
+
 End Class
