@@ -371,8 +371,9 @@ Partial Public Class frmRecurringInvoices
                     ' The item is removed and reinserted at the same index because changing Text
                     ' on the object alone does not make the list redraw it.
                     idx = Me.clstCategories.Items.IndexOf(cat)
+                    Dim bWasChecked As Boolean = Me.clstCategories.GetItemChecked(idx)
                     Me.clstCategories.Items.Remove(cat)
-                    Me.clstCategories.Items.Insert(idx, cat)
+                    Me.clstCategories.Items.Insert(idx, cat, bWasChecked)
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
