@@ -944,8 +944,15 @@ Public Class frmRemitFundsForRentalOwners
                 Dim arTran As New Common_Objects.ARTransaction
                 Dim nInv As New APClasses.Invoice(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
                 Dim ili As New APClasses.InvoiceLineItem(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
-                ili.Amount = refundamount
-                ili.AmountApplied = refundamount
+                Dim bucketAmount As Decimal = refundamount
+                If arBuckets.Count > 1 Then
+                    bucketAmount = 0
+                    For Each bap As Common_Objects.AppliedPayment In bck.List
+                        bucketAmount += bap.Amount
+                    Next
+                End If
+                ili.Amount = bucketAmount
+                ili.AmountApplied = bucketAmount
                 ili.CostCenterID = ccID
                 ili.Description = "Remit Rental Income"
                 ili.ExpenseGLAccountID = (CType(bck.Tag, PostingCode)).CreditGLAcctID
@@ -958,7 +965,7 @@ Public Class frmRemitFundsForRentalOwners
                 Dim payName As String = ""
                 GetPayeeInfo(UnitAccountID, payID, payName)
 
-                nInv.Amount = refundamount
+                nInv.Amount = bucketAmount
                 GetAccountingInfo(clientID, nInv.APAccountID, nInv.APBasis)
                 nInv.ClientID = clientID
                 nInv.CombinePayments = True
@@ -1126,7 +1133,7 @@ Public Class frmRemitFundsForRentalOwners
 
 
                 With arTran
-                    .Amount = refundamount
+                    .Amount = bucketAmount
                     .ARBasis = ARBasis
                     .ClientID = clientID
                     .Description = "[REMIT] - Remit Rents Received"
