@@ -55,7 +55,7 @@ Partial Public Class frmReconciliation
         ' finishes.
         Dim DEL As New DEL_dtpStatementDate_Value(AddressOf dtpStatementDateValue_THREADSAFE)
         If dtpStatementDate.InvokeRequired Then
-            Me.Invoke(DEL, New Object() {value})
+            dtpStatementDate.Invoke(DEL, New Object() {value})
         Else
             dtpStatementDate.Value = value
         End If
@@ -65,7 +65,7 @@ Partial Public Class frmReconciliation
         LoggingService.LogComponentMethod("txtStatementBalanceText_THREADSAFE", "GL.Reconciliation", txt)
         Dim DEL As New DEL_txtStatementBalance_Text(AddressOf txtStatementBalanceText_THREADSAFE)
         If txtStatementBalance.InvokeRequired Then
-            Me.Invoke(DEL, New Object() {txt})
+            txtStatementBalance.Invoke(DEL, New Object() {txt})
         Else
             txtStatementBalance.Text = txt
         End If
@@ -75,7 +75,7 @@ Partial Public Class frmReconciliation
         LoggingService.LogComponentMethod("SetDGCellValue_THREADSAFE", "GL.Reconciliation", dg, dgr, colindex, value)
         Dim DEL As New DEL_SetDGCellValue(AddressOf SetDGCellValue_THREADSAFE)
         If dg.InvokeRequired Then
-            Me.Invoke(DEL, New Object() {dg, dgr, colindex, value})
+            dg.Invoke(DEL, New Object() {dg, dgr, colindex, value})
         Else
             dg.SetCellValue(dgr, colindex, value)
         End If
@@ -91,7 +91,7 @@ Partial Public Class frmReconciliation
         If fRecPopup IsNot Nothing Then
             If fRecPopup.InvokeRequired Then
                 Dim DEL As New DEL_GetRecItemPopup(AddressOf GetRecItemPopup_THREADSAFE)
-                result = Me.Invoke(DEL)
+                result = fRecPopup.Invoke(DEL)
             Else
                 result = fRecPopup
             End If

@@ -257,7 +257,7 @@ Public Class frmReconciliationPopup
             Dim rows As DataGridViewRowCollection
             If dg.InvokeRequired Then
                 Dim d As New DEL_GetDGRows(AddressOf GetDGRows_ThreadSafe)
-                rows = Me.Invoke(d, New Object() {dg})
+                rows = dg.Invoke(d, New Object() {dg})
             Else
                 rows = dg.Rows
             End If
@@ -277,7 +277,7 @@ Public Class frmReconciliationPopup
 
             If dg.InvokeRequired Then
                 Dim d As New DEL_SetDGCellValue(AddressOf SetDGCellValueThreadSafe)
-                Me.Invoke(d, New Object() {dg, dgr, colindex, value})
+                dg.Invoke(d, New Object() {dg, dgr, colindex, value})
             Else
                 dgr.Cells(colindex).Value = value
             End If
