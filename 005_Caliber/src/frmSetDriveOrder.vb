@@ -225,8 +225,8 @@ Public Class frmSetDriveOrder
     End Sub
     ''' <summary>
     ''' Runs on the worker thread. Every grid access goes through the *_ThreadSafe helpers, which
-    ''' Invoke onto the UI thread. Any exception ends the load silently and can leave the grid
-    ''' partly filled.
+    ''' Invoke onto the UI thread. Any exception ends the load with a message and clears the
+    ''' grid.
     ''' </summary>
     Private Sub LoadUnitsThreaded()
 
@@ -242,6 +242,7 @@ Public Class frmSetDriveOrder
                 If curGroup.Units.Count = 0 Then
 
                     gCore.Units.LoadFull(curGroup, strErr)
+                    If strErr <> "" Then MsgBox(strErr, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName) : Exit Sub
                     bCollapseView = True
 
                 End If
@@ -308,6 +309,9 @@ Public Class frmSetDriveOrder
 
         Catch ex As Exception
 
+            MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+            ClearDGRows_ThreadSafe(dgMain)
+
         End Try
 
     End Sub
@@ -348,7 +352,7 @@ Public Class frmSetDriveOrder
         Dim strError As String = ""
 
         ' On failure the message is shown and the dialog stays open.
-        If ar.Count > 0 Then If Not DT.ExecuteMultiple(ar, strError) Then MsgBox(strError, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName) : Exit Sub
+        If ar.Count > 0 Then If Not DT.ExecuteMultiple(ar, strError) Then Me.Cursor = Cursors.Default : MsgBox(strError, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName) : Exit Sub
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
 
@@ -627,7 +631,7 @@ Public Class frmSetDriveOrder
     ''' <summary>
     ''' Typing a number N into a row's drive order shifts every other row holding N or more up by
     ''' one to make room. For example, with rows 1, 2, 3, typing 2 into the third row gives 1, 3, 2.
-    ''' mCurrDriveOrder is raised to the highest shifted value.
+    ''' mCurrDriveOrder is raised to one past the highest shifted value.
     ''' </summary>
     Private Sub dgMain_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgMain.CellEndEdit
 
@@ -642,7 +646,7 @@ Public Class frmSetDriveOrder
                 If CInt(dgr.Cells(0).Value) >= NewDriveOrder And dgr IsNot Me.dgMain.Rows(e.RowIndex) Then
 
                     dgr.Cells(0).Value = CInt(dgr.Cells(0).Value) + 1
-                    If CInt(dgr.Cells(0).Value) > mCurrDriveOrder Then mCurrDriveOrder = CInt(dgr.Cells(0).Value)
+                    If CInt(dgr.Cells(0).Value) >= mCurrDriveOrder Then mCurrDriveOrder = CInt(dgr.Cells(0).Value) + 1
 
                 End If
 
