@@ -50,7 +50,7 @@ Public Class frmShowPCBreakdown
         ' what the designer height holds.
         If mBuckets.Count > 1 And mUnappliedPaymentTotal < 0 Then
             Me.Height += 18 * mBuckets.Count
-        ElseIf mUnappliedPaymentTotal = 0 And mBuckets.Count > 2 Then
+        ElseIf mUnappliedPaymentTotal >= 0 And mBuckets.Count > 2 Then
             Me.Height += 18 * (mBuckets.Count - 2)
         End If
 
@@ -210,7 +210,7 @@ Public Class frmShowPCBreakdown
                 ' The row just before "Total:" gets a bottom border, matching the line drawn
                 ' above the total on screen.
                 If nextBdr IsNot Nothing AndAlso nextBdr.Col1 = "Total:" Then bdrStyle = " style=""border-bottom: 1px solid black"""
-                body &= "<tr><td" & IIf(bdr.Col1 = "Total:", " align=""right""", "") & ">" & bdr.Col1 & "</td><td align=""right""" & bdrStyle & "><b>" & bdr.Col2 & "</b></td></tr>"
+                body &= "<tr><td" & IIf(bdr.Col1 = "Total:", " align=""right""", "") & ">" & bdr.Col1.Replace("&&", "&amp;") & "</td><td align=""right""" & bdrStyle & "><b>" & bdr.Col2 & "</b></td></tr>"
             Next
 
             body &= "</table></td></tr></table></body></html>"
