@@ -46,6 +46,8 @@ Public Class frmShowRecurringInvoiceLineItems
                 I.RecNextAmount = sNewAmount
                 dgMain.Refresh()
                 AmountChanged = True
+            Else
+                MessageBox.Show("The amount could not be changed." & vbCrLf & sErrors, "Enter New Amount", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         End If
     End Sub
