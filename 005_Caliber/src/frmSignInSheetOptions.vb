@@ -35,7 +35,7 @@ Public Class frmSignInSheetOptions
     Private Sub LoadSettings()
 
 
-        Dim tStream As System.IO.FileStream
+        Dim tStream As System.IO.FileStream = Nothing
         Dim tFormatter As System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
         Dim MetricsSize() As Byte = Nothing
 
@@ -49,6 +49,7 @@ Public Class frmSignInSheetOptions
                 curSet = DirectCast(tFormatter.Deserialize(tStream), SignInSheetSettings)
                 tStream.Close()
             Catch z As Exception
+                If tStream IsNot Nothing Then tStream.Close()
                 curSet = New SignInSheetSettings
             End Try
         Else
@@ -64,7 +65,7 @@ Public Class frmSignInSheetOptions
             rDateShort.Checked = True
         End If
         clstColumns.Items.Clear()
-        For I As Integer = 0 To 12
+        For I As Integer = 0 To 13
             If curSet.LineNumberOrder = I Then
                 clstColumns.Items.Add("Line Numbers", curSet.LineNumber)
             ElseIf curSet.OwnerNameOrder = I Then
@@ -180,7 +181,7 @@ Public Class frmSignInSheetOptions
             Else
                 curSet.DateType = AlmeVo.Enums.DateTypes.Short
             End If
-            For I As Integer = 0 To 12
+            For I As Integer = 0 To clstColumns.Items.Count - 1
                 Select Case clstColumns.Items(I).ToString
                     Case "Line Numbers"
                         curSet.LineNumber = clstColumns.GetItemChecked(I)
