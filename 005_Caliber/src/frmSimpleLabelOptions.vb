@@ -19,9 +19,15 @@ Public Class frmSimpleLabelOptions
 
         If File.Exists(gUserSettingsPath & "\lblsettings.bin") Then
             ls = New FileStream(gUserSettingsPath & "\lblsettings.bin", FileMode.Open)
-            LabelSet = DirectCast(sf.Deserialize(ls), LabelSetting)
-            ls.Flush()
-            ls.Close()
+            Try
+                LabelSet = DirectCast(sf.Deserialize(ls), LabelSetting)
+                ls.Flush()
+            Catch ex As Exception
+                LabelSet = New LabelSetting
+                Exit Sub
+            Finally
+                ls.Close()
+            End Try
             With LabelSet
                 txtFormat.Text = .Format
                 cboCountryOptions.SelectedIndex = CInt(.CountryOption)
