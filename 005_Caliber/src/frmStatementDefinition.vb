@@ -23,6 +23,7 @@ Public Class frmStatementDefinition
         err = LoadTAAccounts()
         If SDID > 0 Then
             err = LoadCurrentDefiniton(SDID)
+            If mStatementDef Is Nothing Then btnSave.Enabled = False
         Else
             mStatementDef = New StatementDefinition(iClientID)
         End If
