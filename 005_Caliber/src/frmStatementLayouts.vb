@@ -210,7 +210,7 @@ Public Class frmStatementLayouts
 		iSmallWithStubOffset -= nudUpDown.Value * 1.25
 		iOriginalTopCorrection -= nudUpDown.Value * 1.25
 
-		' This prints whatever bitmap DrawCoupon last built. The paper path does not redraw before
+		' This prints whatever bitmap DrawCoupon last built. The paper path redraws it just before
 		' printing.
 		e.Graphics.DrawImage(bmpCoupon, iLeft, iTop, bmpCoupon.Width * 100.0F / bmpCoupon.HorizontalResolution, bmpCoupon.Height * 100.0F / bmpCoupon.VerticalResolution)
 	End Sub
@@ -234,6 +234,7 @@ Public Class frmStatementLayouts
 				H = Me.mSmallWithStubSize.Height
 		End Select
 
+		Dim oldBmp As Bitmap = bmpCoupon
 		bmpCoupon = New Bitmap(W, H)
 		bmpCoupon.SetResolution(res, res)
 		Dim g As Graphics = Graphics.FromImage(bmpCoupon)
@@ -427,11 +428,19 @@ Public Class frmStatementLayouts
 		End If
 
 		' The highlight is drawn last so it sits on top of every field.
-		If curLI IsNot Nothing Then
-			g.DrawRectangle(New Pen(Color.Blue, 3), curLI.Rectangle)
+		If curLI IsNot Nothing AndAlso Not bTestPDF Then
+			Using hoverPen As New Pen(Color.Blue, 3)
+				g.DrawRectangle(hoverPen, curLI.Rectangle)
+			End Using
 		End If
 
 		pbCoupon.Image = bmpCoupon
+		If oldBmp IsNot Nothing Then oldBmp.Dispose()
+		g.Dispose()
+		SmallFont.Dispose()
+		MicroFont.Dispose()
+		LabelFont.Dispose()
+		OCRFont.Dispose()
 	End Sub
 
 	Private Sub btnClose_Click(sender As System.Object, e As System.EventArgs) Handles btnClose.Click
@@ -444,6 +453,11 @@ Public Class frmStatementLayouts
 
 			' This draws with a white fill and exports the bitmap as BMP bytes together with the
 			' offsets and size. The resulting file path comes back in sFN and is opened.
+			If cboCoupDimensions.SelectedItem Is Nothing Then
+				MsgBox("Please select a coupon size.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+				Exit Sub
+			End If
+
 			DrawCoupon(True)
 
 			Dim MS As New IO.MemoryStream
@@ -453,11 +467,6 @@ Public Class frmStatementLayouts
 			MS.Flush()
 			MS.Close()
 			MS.Dispose()
-
-			If cboCoupDimensions.SelectedItem Is Nothing Then
-				MsgBox("Please select a coupon size.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
-				Exit Sub
-			End If
 
 			Dim eSize As CouponSizes = DirectCast(cboCoupDimensions.SelectedItem, ComboObj).ID
 			Dim sFN As String = ""
@@ -493,6 +502,7 @@ Public Class frmStatementLayouts
 					cboPrinters.SelectedItem = pd1.PrinterSettings.PrinterName
 				End If
 
+				DrawCoupon(True)
 				doc.Print()
 			End If
 		End If
@@ -535,6 +545,8 @@ Public Class frmStatementLayouts
 
 			If Globals.DT.ExecuteSQL(sSQL, sMessage, Nothing) Then
 				MsgBox("Your adjustments for this printer have been saved.", MsgBoxStyle.Information, "Settings Saved")
+			Else
+				MsgBox(sMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 			End If
 		End If
 	End Sub
@@ -940,16 +952,20 @@ Public Class frmStatementLayouts
 
 				If DirectCast(cboCoupDimensions.SelectedItem, ComboObj).ID = 2 Then
 					For Each LI As LayoutItem In curCoupon.LayoutItems
-						LI.Location = New Point(LI.Location.X - iStubOffset, LI.Location.Y)
-						LI.SetRectangle(LI.Rectangle.X - iStubOffset, LI.Rectangle.Y, LI.Rectangle.Width, LI.Rectangle.Height)
-						LI.CalculateRectangleLowRes(mPnl, mGraphics)
+						If Not LI.IsStubItem Then
+							LI.Location = New Point(LI.Location.X - iStubOffset, LI.Location.Y)
+							LI.SetRectangle(LI.Rectangle.X - iStubOffset, LI.Rectangle.Y, LI.Rectangle.Width, LI.Rectangle.Height)
+							LI.CalculateRectangleLowRes(mPnl, mGraphics)
+						End If
 					Next
 				Else
 					If curCoupon.CouponDimensions = 2 Then
 						For Each LI As LayoutItem In curCoupon.LayoutItems
-							LI.Location = New Point(LI.Location.X + iStubOffset, LI.Location.Y)
-							LI.SetRectangle(LI.Rectangle.X + iStubOffset, LI.Rectangle.Y, LI.Rectangle.Width, LI.Rectangle.Height)
-							LI.CalculateRectangleLowRes(mPnl, mGraphics)
+							If Not LI.IsStubItem Then
+								LI.Location = New Point(LI.Location.X + iStubOffset, LI.Location.Y)
+								LI.SetRectangle(LI.Rectangle.X + iStubOffset, LI.Rectangle.Y, LI.Rectangle.Width, LI.Rectangle.Height)
+								LI.CalculateRectangleLowRes(mPnl, mGraphics)
+							End If
 						Next
 					End If
 				End If
@@ -978,6 +994,7 @@ Public Class frmStatementLayouts
 
 					If Not curCoupon.Save(sMessage) Then
 						MsgBox(sMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+						bIsLoading = False
 						Exit Sub
 					End If
 
@@ -1059,6 +1076,28 @@ Public Class frmStatementLayouts
 	''' shift items.
 	''' </summary>
 	Private Sub LoadThisSetting()
+		liSequenceNumber = Nothing
+		liAccountNumber = Nothing
+		liLockboxAccountNumber = Nothing
+		liDueDate = Nothing
+		liAmountDue = Nothing
+		liLateDate = Nothing
+		liLateAmount = Nothing
+		liMakeCheckPayableTo = Nothing
+		liARCCheck21 = Nothing
+		liLockboxAddr = Nothing
+		liUnitAddress = Nothing
+		liMailingAddress = Nothing
+		liOCRLine = Nothing
+		liStubAccountNum = Nothing
+		liStubAmount = Nothing
+		liStubAmountPaidLn = Nothing
+		liStubCheckNumLin = Nothing
+		liStubClientName = Nothing
+		liStubDueDate = Nothing
+		liStubSequenceNumber = Nothing
+		liNote = Nothing
+
 		If curCoupon IsNot Nothing Then
 			With curCoupon
 				chkDefault.Checked = .IsDefault
@@ -1217,28 +1256,28 @@ Public Class frmStatementLayouts
 
 					.IsDefault = chkDefault.Checked
 
-					' The current item fields are appended to the layout's item list before Save.
-					.LayoutItems.Add(liAccountNumber)
-					.LayoutItems.Add(liLockboxAccountNumber)
-					.LayoutItems.Add(liAmountDue)
-					.LayoutItems.Add(liARCCheck21)
-					.LayoutItems.Add(liDueDate)
-					.LayoutItems.Add(liLateAmount)
-					.LayoutItems.Add(liLateDate)
-					.LayoutItems.Add(liLockboxAddr)
-					.LayoutItems.Add(liUnitAddress)
-					.LayoutItems.Add(liMailingAddress)
-					.LayoutItems.Add(liMakeCheckPayableTo)
-					.LayoutItems.Add(liOCRLine)
-					.LayoutItems.Add(liSequenceNumber)
-					.LayoutItems.Add(liStubAccountNum)
-					.LayoutItems.Add(liStubAmount)
-					.LayoutItems.Add(liStubAmountPaidLn)
-					.LayoutItems.Add(liStubCheckNumLin)
-					.LayoutItems.Add(liStubClientName)
-					.LayoutItems.Add(liStubDueDate)
-					.LayoutItems.Add(liStubSequenceNumber)
-					.LayoutItems.Add(liNote)
+					' Current item fields not yet in the layout's item list are appended before Save.
+					AddIfMissing(.LayoutItems, liAccountNumber)
+					AddIfMissing(.LayoutItems, liLockboxAccountNumber)
+					AddIfMissing(.LayoutItems, liAmountDue)
+					AddIfMissing(.LayoutItems, liARCCheck21)
+					AddIfMissing(.LayoutItems, liDueDate)
+					AddIfMissing(.LayoutItems, liLateAmount)
+					AddIfMissing(.LayoutItems, liLateDate)
+					AddIfMissing(.LayoutItems, liLockboxAddr)
+					AddIfMissing(.LayoutItems, liUnitAddress)
+					AddIfMissing(.LayoutItems, liMailingAddress)
+					AddIfMissing(.LayoutItems, liMakeCheckPayableTo)
+					AddIfMissing(.LayoutItems, liOCRLine)
+					AddIfMissing(.LayoutItems, liSequenceNumber)
+					AddIfMissing(.LayoutItems, liStubAccountNum)
+					AddIfMissing(.LayoutItems, liStubAmount)
+					AddIfMissing(.LayoutItems, liStubAmountPaidLn)
+					AddIfMissing(.LayoutItems, liStubCheckNumLin)
+					AddIfMissing(.LayoutItems, liStubClientName)
+					AddIfMissing(.LayoutItems, liStubDueDate)
+					AddIfMissing(.LayoutItems, liStubSequenceNumber)
+					AddIfMissing(.LayoutItems, liNote)
 
 					bSuccess = .Save(sMessage)
 				End With
@@ -1282,6 +1321,10 @@ Public Class frmStatementLayouts
 			End If
 		End If
 
+	End Sub
+
+	Private Sub AddIfMissing(items As IList, li As LayoutItem)
+		If li IsNot Nothing AndAlso Not items.Contains(li) Then items.Add(li)
 	End Sub
 
 	Private Sub tsbSave_Click(sender As System.Object, e As System.EventArgs) Handles tsbSave.Click
