@@ -67,6 +67,7 @@ Public Class frmStatusFilter
             chkClosed.Top = 95
             Panel1.Top = 170
         End If
+        bIsLoading = False
     End Sub
 
     Private Sub rAll_CheckedChanged(sender As Object, e As EventArgs) Handles rAll.CheckedChanged, rSelected.CheckedChanged
