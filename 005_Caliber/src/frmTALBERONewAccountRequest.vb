@@ -81,8 +81,6 @@ Public Class frmTALBERONewAccountRequest
         ' Sets which extra fields are visible for the currently selected purpose.
         ManageAdditionalControls()
 
-        LoadAccountPurposes(IntegrationUtils.AccountRequestSettings.AccountTypes.Checking)
-
     End Sub
 
     Private Sub btnNext_Click(sender As Object, e As EventArgs) Handles btnNext.Click
@@ -242,7 +240,8 @@ Public Class frmTALBERONewAccountRequest
             End If
 
         Catch ex As Exception
-            ' Any exception also returns False without a message, leaving the window open.
+            ' Any exception shows its message and returns False, leaving the window open.
+            MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
             Return False
         Finally
             Cursor = Cursors.Default
@@ -310,7 +309,14 @@ Public Class frmTALBERONewAccountRequest
 
             llSigCard.Text = mARS.SigCardPath
 
-            If mARS.AccountPurpose <> "" Then cmbAccountPurpose.SelectedItem.Text = mARS.AccountPurpose
+            If mARS.AccountPurpose <> "" Then
+                For i As Integer = 0 To cmbAccountPurpose.Items.Count - 1
+                    If DirectCast(cmbAccountPurpose.Items(i), SharedObjects.ComboObj).Text = mARS.AccountPurpose Then
+                        cmbAccountPurpose.SelectedIndex = i
+                        Exit For
+                    End If
+                Next
+            End If
             txtOtherExplanation.Text = mARS.OtherExplanation
             txtAmount.Text = mARS.ActualAmount
             ' A blank saved term leaves the control's current value.
