@@ -286,7 +286,7 @@ Skip:
             Dim truistSettings As New frmTruistBankSettings(bank.IntegrationPartnerID)
             truistSettings.ShowDialog()
         Catch ex As Exception
-
+            DevExpress.XtraEditors.XtraMessageBox.Show("Unable to open the bank settings. Please select a bank format." & Environment.NewLine & ex.Message, "Error Loading Bank", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -322,7 +322,7 @@ Skip:
                 e.Cancel = True
             ElseIf IsDBNull(fileTemplateLookupEdit.EditValue) And lueDataExchangeType.EditValue = TaskAgent.Models.DataExchangeTypes.API Then
                 e.Cancel = True
-            ElseIf fileTemplateLookupEdit.EditValue = 0 And lueDataExchangeType.EditValue = TaskAgent.Models.DataExchangeTypes.API Then
+            ElseIf lueDataExchangeType.EditValue = TaskAgent.Models.DataExchangeTypes.API AndAlso fileTemplateLookupEdit.EditValue = 0 Then
                 e.Cancel = True
             Else
                 fileTemplateLookupEdit.ErrorText = String.Empty
