@@ -19,7 +19,7 @@ Public Class frmTaskAgentChargebacksJob
 
         ' Providers with no ProviderJobs give Nothing here and are left out. The query is
         ' deferred, so each later use re-runs the filter.
-        _providers = TaskAgentClient.GetBankServicesLookup().Where(Function(x) x.ProviderJobs?.Select(Function(p) p.JobType).Contains(Me.JobType.ToString()))
+        _providers = TaskAgentClient.GetBankServicesLookup().Where(Function(x) If(x.ProviderJobs?.Select(Function(p) p.JobType).Contains(Me.JobType.ToString()), False))
         ' ToDictionary throws if two providers share a BankId.
         lueBankProviders.Properties.DataSource = _providers.ToDictionary(Function(x) x.BankId, Function(y) y.DisplayName)
         lueBankProviders.Properties.DropDownRows = _providers.Count()
