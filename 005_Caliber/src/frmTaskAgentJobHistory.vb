@@ -44,41 +44,54 @@ Public Class frmTaskAgentJobHistory
 
     Private Sub LoadJobHistory()
         Cursor = Cursors.WaitCursor
-        Dim pagedList As PagedList(Of JobHistoryItem) = _client.GetPagedJobHistory(_id, _pagingParams)
-        gcJobHistory.DataSource = pagedList.Items
-        ' Next and Previous change PageNumber without bounds checks, so these flags are what keep
-        ' it in range.
-        btnNext.Enabled = pagedList.HasNext
-        btnPrevious.Enabled = pagedList.HasPrevious
-        cboPageNumbers.Properties.Items.Clear()
-        ' The selector lists ten pages past the selected one, capped at TotalPages; page 3 of 20
-        ' gives 1 to 13.
-        Dim pageNums As Integer = 10
-        If cboPageNumbers.SelectedItem IsNot Nothing Then
-            pageNums += cboPageNumbers.SelectedItem
-        End If
+        Try
+            Dim pagedList As PagedList(Of JobHistoryItem) = _client.GetPagedJobHistory(_id, _pagingParams)
+            gcJobHistory.DataSource = pagedList.Items
+            ' Next and Previous change PageNumber without bounds checks, so these flags are what keep
+            ' it in range.
+            btnNext.Enabled = pagedList.HasNext
+            btnPrevious.Enabled = pagedList.HasPrevious
+            cboPageNumbers.Properties.Items.Clear()
+            ' The selector lists ten pages past the selected one, capped at TotalPages; page 3 of 20
+            ' gives 1 to 13.
+            Dim pageNums As Integer = 10
+            If cboPageNumbers.SelectedItem IsNot Nothing Then
+                pageNums += cboPageNumbers.SelectedItem
+            End If
 
-        If pageNums > pagedList.TotalPages Then
-            pageNums = pagedList.TotalPages
-        End If
+            If pageNums > pagedList.TotalPages Then
+                pageNums = pagedList.TotalPages
+            End If
 
-        For i As Integer = 1 To pageNums
-            cboPageNumbers.Properties.Items.Add(i)
-        Next
+            For i As Integer = 1 To pageNums
+                cboPageNumbers.Properties.Items.Add(i)
+            Next
 
-        cboPageNumbers.SelectedItem = pagedList.CurrentPage
-        txtTotalPages.EditValue = pagedList.TotalPages
-        Cursor = Cursors.Default
+            cboPageNumbers.SelectedItem = pagedList.CurrentPage
+            txtTotalPages.EditValue = pagedList.TotalPages
+        Finally
+            Cursor = Cursors.Default
+        End Try
     End Sub
 
     Private Sub btnNext_Click(sender As Object, e As EventArgs) Handles btnNext.Click
         _pagingParams.PageNumber += 1
-        LoadJobHistory()
+        Try
+            LoadJobHistory()
+        Catch ex As Exception
+            _pagingParams.PageNumber -= 1
+            XtraMessageBox.Show(ex.Message, "Error Loading Job History", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub btnPrevious_Click(sender As Object, e As EventArgs) Handles btnPrevious.Click
         _pagingParams.PageNumber -= 1
-        LoadJobHistory()
+        Try
+            LoadJobHistory()
+        Catch ex As Exception
+            _pagingParams.PageNumber += 1
+            XtraMessageBox.Show(ex.Message, "Error Loading Job History", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub cboPageNumbers_SelectedValueChanged(sender As Object, e As EventArgs) Handles cboPageNumbers.SelectedValueChanged
