@@ -288,7 +288,7 @@ Public Class frmTaskAgentLockboxImport
             End If
         End Using
 
-        ' LockboxFileException is caught without a message; any other exception shows its message.
+        ' LockboxFileException and any other exception show their message.
         Try
             Dim lockboxTransactions As List(Of Caliber.TaskAgent.Models.LockboxTransaction) = Await taskAgentClient.GetLockboxTransactionsAsync(lockboxImportRequest, filePath)
 
@@ -304,7 +304,7 @@ Public Class frmTaskAgentLockboxImport
                 preview.ShowDialog()
             End If
         Catch ex As LockboxFileException
-
+            XtraMessageBox.Show(ex.Message, "Invalid Lockbox File", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             XtraMessageBox.Show(ex.Message, "Error Processing Lockbox File", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
