@@ -122,11 +122,13 @@ Public Class frmTaskAgentLockboxJob
         ' Reset first so that a bank without a stored credential shows an empty username, not the
         ' one from the previous bank.
         _bankUsername = String.Empty
+        ' A saved job opening on its bank keeps its credential (CENTRASTATE's may not be the bank's).
+        If editor.OldEditValue IsNot Nothing Then Job.JobConfigurations(0).ThirdPartyCredentialId = Nothing
 
         If bank.TaskAgentCredentialID > 0 Then
             Dim credentials = TaskAgentClient.GetCredential(bank.TaskAgentCredentialID)
             ' The job takes the credential of whichever bank was picked last. If the new bank has
-            ' no credential, the job's earlier id stays.
+            ' no credential, a bank switch clears the job's id.
             Job.JobConfigurations(0).ThirdPartyCredentialId = credentials.ThirdPartyCredentialId
             _bankUsername = credentials.Username
         End If
@@ -240,18 +242,23 @@ Public Class frmTaskAgentLockboxJob
         Select Case bank.AdvancedIntegration
             Case AlmeVo.Enums.AdvancedIntegrationBanks.AmericanBankersAssociation
                 ' Only the credential id returned by the dialog is written back to the bank.
-                Dim frm = New frmELMENIASettings(bank.ELMENIAMgmtCoAuthKey, bank.MgmtCoID, bank.BankID, bank.TaskAgentCredentialID)
-                If frm.ShowDialog = DialogResult.OK Then
-                    bank.TaskAgentCredentialID = frm.CredentialID
-                    Try
-                        Dim message = ""
-                        If Not bank.Save(message) Then
-                            Throw New Exception(message)
-                        End If
-                    Catch ex As Exception
-                        XtraMessageBox.Show(ex.Message, "Error Updating Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    End Try
-                End If
+                Using frm = New frmELMENIASettings(bank.ELMENIAMgmtCoAuthKey, bank.MgmtCoID, bank.BankID, bank.TaskAgentCredentialID)
+                    If frm.ShowDialog = DialogResult.OK Then
+                        bank.TaskAgentCredentialID = frm.CredentialID
+                        Try
+                            Dim message = ""
+                            If Not bank.Save(message) Then
+                                Throw New Exception(message)
+                            End If
+                            Dim credentials = TaskAgentClient.GetCredential(bank.TaskAgentCredentialID)
+                            Job.JobConfigurations(0).ThirdPartyCredentialId = credentials.ThirdPartyCredentialId
+                            _bankUsername = credentials.Username
+                            txtUsername.EditValue = _bankUsername
+                        Catch ex As Exception
+                            XtraMessageBox.Show(ex.Message, "Error Updating Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        End Try
+                    End If
+                End Using
 
             Case AlmeVo.Enums.AdvancedIntegrationBanks.CitiBank
                 Try
@@ -287,45 +294,12 @@ Public Class frmTaskAgentLockboxJob
                 End Try
 
             Case AlmeVo.Enums.AdvancedIntegrationBanks.UnionBank
-                Dim frm = New frmUnionBankSettings(bank.CABMOHuname, bank.CABMOHpword, bank.MgmtCoID, bank.TaskAgentCredentialID)
-                If frm.ShowDialog = DialogResult.OK Then
-                    bank.TaskAgentCredentialID = frm.CredentialID
-                    bank.CABMOHuname = frm.Uname
-                    bank.CABMOHpword = frm.Password
+                Using frm = New frmUnionBankSettings(bank.CABMOHuname, bank.CABMOHpword, bank.MgmtCoID, bank.TaskAgentCredentialID)
+                    If frm.ShowDialog = DialogResult.OK Then
+                        bank.TaskAgentCredentialID = frm.CredentialID
+                        bank.CABMOHuname = frm.Uname
+                        bank.CABMOHpword = frm.Password
 
-                    Try
-                        Dim message = ""
-                        If Not bank.Save(message) Then
-                            Throw New Exception(message)
-                        End If
-                    Catch ex As Exception
-                        XtraMessageBox.Show(ex.Message, "Error Updating Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    End Try
-                    _bankUsername = bank.CABMOHuname
-                    txtUsername.EditValue = _bankUsername
-                End If
-            Case AlmeVo.Enums.AdvancedIntegrationBanks.Truist
-                Dim truistCredentials = bank.IntegrationPartnerID
-                Dim frm = New frmTruistBankSettings(truistCredentials)
-                frm.ShowDialog()
-            Case AlmeVo.Enums.AdvancedIntegrationBanks.CENTRASTATE
-                ' With provider 6 and a bank not on partner 7, credentials are entered against
-                ' partner 7. The job's credential id and the username display then follow the new
-                ' credential.
-                If lueBankServices.EditValue = 6 And Not (7 = bank.IntegrationPartnerID) Then
-                    'can not change between Partner Id for CSB-Bank which has no Agent to CSB-DDA which has an agent
-                    Dim frm = New frmIntegrationPartner(7, True) With {.StartPosition = FormStartPosition.CenterParent}
-                    If frm.ShowDialog() = DialogResult.OK Then
-                        bank.TaskAgentCredentialID = frm.CredentialID
-                        Dim credentials = TaskAgentClient.GetCredential(bank.TaskAgentCredentialID)
-                        Job.JobConfigurations(0).ThirdPartyCredentialId = credentials.ThirdPartyCredentialId
-                        _bankUsername = credentials.Username
-                        txtUsername.EditValue = _bankUsername
-                    End If
-                Else
-                    Dim frm = New frmIntegrationPartner(bank.IntegrationPartnerID, True) With {.StartPosition = FormStartPosition.CenterParent}
-                    If frm.ShowDialog() = DialogResult.OK Then
-                        bank.TaskAgentCredentialID = frm.CredentialID
                         Try
                             Dim message = ""
                             If Not bank.Save(message) Then
@@ -334,7 +308,44 @@ Public Class frmTaskAgentLockboxJob
                         Catch ex As Exception
                             XtraMessageBox.Show(ex.Message, "Error Updating Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
+                        _bankUsername = bank.CABMOHuname
+                        txtUsername.EditValue = _bankUsername
                     End If
+                End Using
+            Case AlmeVo.Enums.AdvancedIntegrationBanks.Truist
+                Dim truistCredentials = bank.IntegrationPartnerID
+                Using frm = New frmTruistBankSettings(truistCredentials)
+                    frm.ShowDialog()
+                End Using
+            Case AlmeVo.Enums.AdvancedIntegrationBanks.CENTRASTATE
+                ' With provider 6 and a bank not on partner 7, credentials are entered against
+                ' partner 7. The job's credential id and the username display then follow the new
+                ' credential.
+                If lueBankServices.EditValue = 6 And Not (7 = bank.IntegrationPartnerID) Then
+                    'can not change between Partner Id for CSB-Bank which has no Agent to CSB-DDA which has an agent
+                    Using frm = New frmIntegrationPartner(7, True) With {.StartPosition = FormStartPosition.CenterParent}
+                        If frm.ShowDialog() = DialogResult.OK Then
+                            bank.TaskAgentCredentialID = frm.CredentialID
+                            Dim credentials = TaskAgentClient.GetCredential(bank.TaskAgentCredentialID)
+                            Job.JobConfigurations(0).ThirdPartyCredentialId = credentials.ThirdPartyCredentialId
+                            _bankUsername = credentials.Username
+                            txtUsername.EditValue = _bankUsername
+                        End If
+                    End Using
+                Else
+                    Using frm = New frmIntegrationPartner(bank.IntegrationPartnerID, True) With {.StartPosition = FormStartPosition.CenterParent}
+                        If frm.ShowDialog() = DialogResult.OK Then
+                            bank.TaskAgentCredentialID = frm.CredentialID
+                            Try
+                                Dim message = ""
+                                If Not bank.Save(message) Then
+                                    Throw New Exception(message)
+                                End If
+                            Catch ex As Exception
+                                XtraMessageBox.Show(ex.Message, "Error Updating Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            End Try
+                        End If
+                    End Using
                 End If
 
             Case Else
