@@ -101,7 +101,7 @@ Public Class frmTaskAgentPositivePayFileJob
 
         ' When no pattern is saved yet, the label shows a default.
         If Job.JobConfigurations.ElementAtOrDefault(0).FileTransfer.NamingConvention Is Nothing Then
-            lblNamingConvention.Text = "PP_[YYYY_[MM]_[DD].txt"
+            lblNamingConvention.Text = "PP_[YYYY]_[MM]_[DD].txt"
         End If
 
         ' assign first provider if it is a new template and only 1 option
@@ -241,10 +241,12 @@ Public Class frmTaskAgentPositivePayFileJob
     Private Sub btnTruistCreds_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnTruistCreds.Click
         Try
             Dim bank = CommonFunctions.GetBank(CInt(lueBankTemplates.EditValue), Globals.DT)
-            Dim frmTruistBank = New frmTruistBankSettings(CStr(bank.IntegrationPartnerID))
-            frmTruistBank.ShowDialog()
+            Using frmTruistBank = New frmTruistBankSettings(CStr(bank.IntegrationPartnerID))
+                frmTruistBank.ShowDialog()
+            End Using
 
         Catch ex As Exception
+            XtraMessageBox.Show(ex.Message, "Truist Bank Settings", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -252,15 +254,16 @@ Public Class frmTaskAgentPositivePayFileJob
     Private Sub btnNamingConvention_Click(sender As Object, e As EventArgs) Handles btnNamingConvention.Click
         ' The dialog is seeded with the default pattern. A missing file name keeps the current
         ' label.
-        Dim namingConvention As New frmNamingConventionHelp("PP_YYYY_MM_DD.txt")
-        If namingConvention.ShowDialog() = DialogResult.OK Then
-            If namingConvention.FileName Is Nothing Then
-                XtraMessageBox.Show("Please insert a correct naming format", "Invalid Naming Convention", MessageBoxButtons.OK,
-                                    MessageBoxIcon.Error)
-                Return
+        Using namingConvention As New frmNamingConventionHelp("PP_YYYY_MM_DD.txt")
+            If namingConvention.ShowDialog() = DialogResult.OK Then
+                If namingConvention.FileName Is Nothing Then
+                    XtraMessageBox.Show("Please insert a correct naming format", "Invalid Naming Convention", MessageBoxButtons.OK,
+                                        MessageBoxIcon.Error)
+                    Return
+                End If
+                lblNamingConvention.Text = namingConvention.FileName
             End If
-            lblNamingConvention.Text = namingConvention.FileName
-        End If
+        End Using
     End Sub
 
     Private Sub lueFileTemplates_Validating(sender As Object, e As CancelEventArgs) Handles lueFileTemplates.Validating
