@@ -65,7 +65,7 @@ Public Class frmTaskAgentValidationFileJob
 
 
         ' The bank lookup sits at the same location and takes over this label. The hidden template
-        ' editor is still checked in IsTaskValid, so FileTemplateId must be nonzero to save.
+        ' editor is checked in IsTaskValid only while it is visible.
         lueFileTemplates.Visible = False
         lblFileTemplates.Text = "Bank"
 
@@ -255,12 +255,15 @@ Public Class frmTaskAgentValidationFileJob
             Return
         End If
 
+        Dim prevBank = _currBank
         _currBank = GetBank(lue.EditValue, Globals.DT)
 
         ' The bank's stored credential is reused, so btnSave_Click skips creating one.
         If _currBank.TaskAgentCredentialID > 0 Then
             Dim credential = TaskAgentClient.GetCredential(_currBank.TaskAgentCredentialID)
             Job.JobConfigurations(0).ThirdPartyCredentialId = credential.ThirdPartyCredentialId
+        ElseIf prevBank IsNot Nothing AndAlso prevBank.TaskAgentCredentialID > 0 Then
+            Job.JobConfigurations(0).ThirdPartyCredentialId = Nothing
         End If
 
         btnAdvancedSettings.Enabled = True
@@ -315,7 +318,7 @@ Public Class frmTaskAgentValidationFileJob
 
         ' And, not AndAlso, makes every editor validate and show its own error, instead of
         ' stopping at the first failure.
-        Return MyBase.IsTaskValid() And lueBankProviders.DoValidate() And Me.lueFileTemplates.DoValidate() And lueBankTemplates.DoValidate()
+        Return MyBase.IsTaskValid() And lueBankProviders.DoValidate() And (Not Me.lueFileTemplates.Visible OrElse Me.lueFileTemplates.DoValidate()) And lueBankTemplates.DoValidate()
     End Function
 
 
@@ -325,21 +328,23 @@ Public Class frmTaskAgentValidationFileJob
             Dim frmTruistBankSettings As New frmTruistBankSettings(bank.IntegrationPartnerID)
             frmTruistBankSettings.ShowDialog()
         Catch ex As Exception
+            XtraMessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
     Private Sub btnNamingConvention_Click(sender As Object, e As EventArgs) Handles btnNamingConvention.Click
-        Dim frm As New frmNamingConventionHelp("PP_YYYY_MM_DD.txt")
-        If frm.ShowDialog() = DialogResult.OK Then
-            ' A Nothing result leaves the earlier pattern in place.
-            If frm.FileName Is Nothing Then
-                XtraMessageBox.Show("Please insert a correct naming format", "Invalid Naming Convention", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Return
+        Using frm As New frmNamingConventionHelp("PP_YYYY_MM_DD.txt")
+            If frm.ShowDialog() = DialogResult.OK Then
+                ' A Nothing result leaves the earlier pattern in place.
+                If frm.FileName Is Nothing Then
+                    XtraMessageBox.Show("Please insert a correct naming format", "Invalid Naming Convention", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return
+                End If
+                ' The label is bound to FileTransfer.NamingConvention, so assigning Text is what
+                ' stores the pattern.
+                lblNamingConvention.Text = frm.FileName
             End If
-            ' The label is bound to FileTransfer.NamingConvention, so assigning Text is what
-            ' stores the pattern.
-            lblNamingConvention.Text = frm.FileName
-        End If
+        End Using
     End Sub
 
     Private Sub btnAdvancedSettings_Click(sender As Object, e As EventArgs) Handles btnAdvancedSettings.Click
