@@ -120,9 +120,21 @@ Partial Public Class frmTemplatesCE
 
     Private Sub bwFixTemplates_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwFixTemplates.RunWorkerCompleted
         fStatus.Close()
-        MsgBox("DONE")
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         Dim lError As List(Of BWErrorHelper) = e.Result
+        If lError IsNot Nothing AndAlso lError.Count > 0 Then
+            Dim sMsg As String = ""
+            For Each oError As BWErrorHelper In lError
+                sMsg &= oError.ID & " - " & oError.Name & ": " & oError.ErrorMessage & vbCrLf
+            Next
+            MsgBox(sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+        Else
+            MsgBox("DONE")
+        End If
     End Sub
 
     Private Sub btnGlobalMailMatrixOverride_Click(sender As Object, e As EventArgs) Handles btnGlobalMailMatrixOverride.Click
