@@ -160,12 +160,17 @@ Partial Class frmTemplatesCE
             End If
         Else
             Dim sql As String = "SELECT TemplateID, Name FROM Templates WHERE IsDeleted = 0 ORDER BY Name"
-            DT.SelectFill(sql, "T", ds, sMessage)
+            If Not DT.SelectFill(sql, "T", ds, sMessage) Then
+                MsgBox(sMessage, MsgBoxStyle.Exclamation, gBrandName)
+                tvMain.EndUnboundLoad()
+                Exit Sub
+            End If
             For Each dr As DataRow In ds.Tables("T").Rows
                 Dim sName As String = xNullFunctions.sNull(dr("Name"))
                 Dim bIsDefault As Boolean = False
                 If Not IsThisADefault(xNullFunctions.iNull(dr("TemplateID")), bIsDefault, sMessage) Then
                     MsgBox(sMessage, MsgBoxStyle.Exclamation, gBrandName)
+                    tvMain.EndUnboundLoad()
                     Exit Sub
                 Else
                     If bIsDefault = True Then
@@ -242,6 +247,8 @@ Partial Class frmTemplatesCE
                 Dim bIsDefault As Boolean = False
                 If Not IsThisADefault(curTemplate.TemplateID, bIsDefault, sErrMsg) Then
                     MsgBox(sErrMsg, MsgBoxStyle.Exclamation, gBrandName)
+                    bIsLoading = False
+                    State = AlmeVo.Enums.ObjectStates.Unstable_Unchanged
                     Exit Sub
                 Else
                     chkDefaultWorkOrderTemplate.Checked = bIsDefault
@@ -331,7 +338,7 @@ Partial Class frmTemplatesCE
             If fieldCode.ID = 0 Then
                 sSQL = "SELECT DemoData FROM FieldCodes WHERE Code = " & xNullFunctions.sNull(fieldCode.Code, 1)
                 If DT.SelectScalarObject(sSQL, oData, "s", sErrMsg) Then
-                    template = template.Replace(fieldCode.Code, "\highlight7 " & CleanedAndParameterizedFieldCodeData(oData.ToString, fieldCode))
+                    template = template.Replace(fieldCode.Code, "{\highlight7 " & CleanedAndParameterizedFieldCodeData(oData.ToString, fieldCode) & "}")
                 End If
             ElseIf fieldCode.ID < 0 Then
                 sSQL = "SELECT DemoData FROM FieldCodes WHERE Code = " & xNullFunctions.sNull(fieldCode.Code, 1)
@@ -370,6 +377,8 @@ Partial Class frmTemplatesCE
                                 iImageHeightTwips = fieldCode.MaxHeight
                                 iImageWidthTwips = img.Width / img.Height * iImageHeightTwips
                             End If
+                            img.Dispose()
+                            msImage.Dispose()
 
                             If sDemoData <> "" Then
                                 ' Sizes are written multiplied by 15, so 100 becomes 1500. With a
