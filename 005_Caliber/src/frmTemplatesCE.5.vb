@@ -241,6 +241,8 @@ Partial Public Class frmTemplatesCE
         Dim dSql = "EXEC LoadDivisions " & iNull(gUsr.RefID, 1, True) & ", 0"
         If Not DT.SelectFill(dSql, "Divisions", tempDS, errString) Then
             MsgBox(errString, MsgBoxStyle.Exclamation, "Load Error")
+            If reEnable Then tvAssign.Enabled = False
+            tvAssign.EndUnboundLoad()
             Exit Sub
         End If
 
@@ -259,7 +261,7 @@ Partial Public Class frmTemplatesCE
             For Each aRow As DataRow In tempDS.Tables("Clients").Select("DivisionID <= 0", "ClientName")
                 If Not bNull(aRow.Item("Inactive"), 0, True) Then
                     Dim tempText = sNull(aRow.Item("ClientName"), 0, True)
-                    Dim cliHasChildren As Boolean = True
+                    Dim cliHasChildren As Boolean = False
                     If bShowGroups Or iNull(aRow.Item("Children"), 0, True) > iNull(aRow.Item("GroupChildren"), 0, True) Then cliHasChildren = True
                     AppendNode(tvAssign, tempText, mHomeNodeAssign, New DataItemObject(aRow, DataItemObject.DataItemTypes.Customer), cliHasChildren)
                 End If ' client not inactive
@@ -364,6 +366,8 @@ Partial Public Class frmTemplatesCE
                 tSql = "EXEC LoadDivisions " & iNull(gUsr.RefID, 1, True) & ", " & iNull(theID, 1, True)
                 If Not DT.SelectFill(tSql, "Divisions", tempDS, errString) Then
                     MsgBox(errString, MsgBoxStyle.Exclamation, "Load Error")
+                    Cursor = Cursors.Default
+                    Cursor.Show()
                     Exit Sub
                 End If
                 ' Get the divisions underneath:
@@ -390,7 +394,7 @@ Partial Public Class frmTemplatesCE
                     While tNode IsNot Nothing
                         If TypeOf (tNode.Tag) Is Common_Objects.Division Then
                             ' this is the one we're looking for
-                            If CType(tNode.Tag, Common_Objects.Division).DivisionID = theID Then
+                            If CType(tNode.Tag, Common_Objects.Division).DivisionID = gUsr.DivisionID Then
                                 showCustomers = True
                                 tNode = Nothing
                             Else
@@ -401,7 +405,7 @@ Partial Public Class frmTemplatesCE
                             ' This is the end of the line, don't show the companyHome object.  That is, however,
                             ' the last time through. But we need to let it show customers later on.
                             tNode = Nothing
-                            showCustomers = True ' allow the WHOLE home company to be shown to those whose priviledges allow it.
+                            showCustomers = (gUsr.DivisionID <= 0) ' allow the WHOLE home company to be shown to those whose priviledges allow it.
                         End If
                     End While
 
@@ -448,16 +452,18 @@ Partial Public Class frmTemplatesCE
                 If bShowGroups Then
                     tSql = "EXEC LoadGroups " & iNull(theType, 1, True) & ", " & iNull(theID, 1, True)
                     If Not DT.SelectFill(tSql, "Groups", ds, errString) Then MsgBox(errString, MsgBoxStyle.Exclamation, gBrandName)
-                    For Each aRow As DataRow In ds.Tables("Groups").Rows
-                        pGroupCount += 1
-                        Dim tempText = sNull(aRow.Item("GroupName"), 0, True)
-                        Dim hasChildren As Boolean = False
-                        If iNull(aRow.Item("Children"), 0, True) > 0 Then hasChildren = True
-                        AppendNode(tvAssign, tempText, e.Node, New DataItemObject(aRow, DataItemObject.DataItemTypes.Group), hasChildren)
-                        ' DoEvents on every group keeps the UI responsive during large group
-                        ' lists.
-                        Application.DoEvents()
-                    Next
+                    If ds.Tables("Groups") IsNot Nothing Then
+                        For Each aRow As DataRow In ds.Tables("Groups").Rows
+                            pGroupCount += 1
+                            Dim tempText = sNull(aRow.Item("GroupName"), 0, True)
+                            Dim hasChildren As Boolean = False
+                            If iNull(aRow.Item("Children"), 0, True) > 0 Then hasChildren = True
+                            AppendNode(tvAssign, tempText, e.Node, New DataItemObject(aRow, DataItemObject.DataItemTypes.Group), hasChildren)
+                            ' DoEvents on every group keeps the UI responsive during large group
+                            ' lists.
+                            Application.DoEvents()
+                        Next
+                    End If
                 End If
             End If ' Load more objects.
         End If
