@@ -106,14 +106,13 @@ Partial Public Class frmTemplatesCE
         Dim nNode2 As DevExpress.XtraTreeList.Nodes.TreeListNode = tvAssign.Nodes.LastOrDefault
         Dim curNode As DevExpress.XtraTreeList.Nodes.TreeListNode = nNode1
         If curNode IsNot Nothing Then
-            ' The walk starts at the first root and follows NextVisibleNode until it reaches
-            ' the last root, which is then set on its own. With a single root both ends are
-            ' the same node, so the loop runs until NextVisibleNode returns Nothing, and the
-            ' check after the loop keeps that root from being set twice.
+            ' The walk starts at the first root and follows NextVisibleNode until it returns
+            ' Nothing, so the last root and its visible children are covered. With several
+            ' roots the last root is set once more after the loop, to the same state.
             Do
                 SetNodeChecked(curNode)
                 curNode = curNode.NextVisibleNode
-            Loop Until (curNode Is nNode2) Or (curNode Is Nothing)
+            Loop Until (curNode Is Nothing)
             If nNode2 IsNot nNode1 Then SetNodeChecked(nNode2)
         End If
         bIsPainting = False
