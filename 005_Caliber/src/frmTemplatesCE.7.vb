@@ -179,7 +179,7 @@ Partial Public Class frmTemplatesCE
 				Dim newRTF As String = curTemplate.RTF
 				' The RTF references each field code by the hidden-text marker "\v fc:" plus its
 				' ID, so the copy's markers must follow the copied field codes.
-				newRTF = newRTF.Replace("\v fc:" & oldfccid, "\v fc:" & fc.ID)
+				newRTF = System.Text.RegularExpressions.Regex.Replace(newRTF, "\\v fc:" & oldfccid & "(?!\d)", "\v fc:" & fc.ID)
 				curTemplate.RTF = newRTF
 			Next
 		End If
@@ -326,13 +326,19 @@ Partial Public Class frmTemplatesCE
 		'Delete our local templates to pick up the files from the remote
 		If Directory.Exists(gUserSettingsPath & "Templates") Then
 			Dim files As String() = Directory.GetFiles(gUserSettingsPath & "Templates")
+			Dim bAllDeleted As Boolean = True
 			For j As Integer = 0 To files.Length - 1
 				Try
 					File.Delete(files(j))
 				Catch ex As Exception
+					bAllDeleted = False
 				End Try
 			Next j
-			MsgBox("Local template copies have been cleared", MsgBoxStyle.Information, "Local Template Copies Cleared")
+			If bAllDeleted Then
+				MsgBox("Local template copies have been cleared", MsgBoxStyle.Information, "Local Template Copies Cleared")
+			Else
+				MsgBox("Some local template copies could not be cleared because they are in use or read-only.", MsgBoxStyle.Exclamation, "Local Template Copies Not Cleared")
+			End If
 		End If
 	End Sub
 
