@@ -59,7 +59,7 @@ Partial Public Class frmTemplatesCE
         Dim isDefault As Boolean = False
 
         ' Make sure the checked list usage selection has at least one item checked.
-        If curTemplate.TemplateID > 0 AndAlso clstUsage.CheckedItemsCount <= 0 Then
+        If clstUsage.CheckedItemsCount <= 0 Then
             MsgBox("At least one usage category must be selected. Please select usage categories before saving.", MsgBoxStyle.Information, gBrandName)
             Exit Sub
         End If
@@ -204,7 +204,7 @@ Partial Public Class frmTemplatesCE
                                                     End If
                                                 Next
                                                 If bTemplateExists = False Then
-                                                    AppendNode(tvMain, node.GetDisplayText(0), childNode, Nothing, False)
+                                                    AppendNode(tvMain, sDispText, childNode, Nothing, False)
                                                 End If
                                             Else
                                                 ' The usage category is unchecked, so we can remove this node.
@@ -233,7 +233,7 @@ Partial Public Class frmTemplatesCE
                     End If
                 Else
                     ' The user is assigning templates to free floating parent (bucket node)
-                    If .Name <> txtName.Text Or State = ObjectStates.New Then node.SetValue(0, txtName.Text)    ' Used as a bucket for template setup
+                    If .Name <> txtName.Text Or State = ObjectStates.New Or node.GetDisplayText(0) <> sDispText Then node.SetValue(0, sDispText)    ' Used as a bucket for template setup
                 End If
             End If
 
