@@ -171,39 +171,40 @@ Public Class frmTimeEntries
 
         Try
 
-            Dim frm As New frmTimeTracking
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim entry As MCBClasses.TimeTracking.TimeEntry = frm.TimeEntry
+            Using frm As New frmTimeTracking
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    Dim entry As MCBClasses.TimeTracking.TimeEntry = frm.TimeEntry
 
-                Dim Msg As New StringBuilder("")
+                    Dim Msg As New StringBuilder("")
 
 
-                If Not entry.Save(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr, Msg) Then
-                    MsgBox(Msg.ToString, vbInformation, gBrandName)
-                    Exit Sub
+                    If Not entry.Save(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr, Msg) Then
+                        MsgBox(Msg.ToString, vbInformation, gBrandName)
+                        Exit Sub
 
+                    End If
+
+                    ' Relies on LoadList having bound a DataTable to the grid.
+                    Dim table As DataTable = Me.gcMain.DataSource
+                    Dim dr As DataRow = table.NewRow
+
+
+                    ' Each column name must exist in "TE". An unknown name throws ArgumentException
+                    ' before the row is added.
+                    dr("TimeID") = entry.TimeID
+                    dr("Client") = entry.ClientName
+                    dr("ClientID") = entry.ClientID
+                    dr("Entry Date") = entry.EntryDate
+                    dr("Time (hh:mm:ss)") = entry.FormattedTimeSpan
+                    dr("Description") = entry.Description
+                    dr("Employee") = entry.WorkUser
+                    dr("IsBillable") = entry.IsBillable
+                    dr("Status") = entry.Status
+                    table.Rows.Add(dr)
+                    Me.gcMain.Update()
+                    Me.gvMain.OptionsView.ColumnAutoWidth = True
                 End If
-
-                ' Relies on LoadList having bound a DataTable to the grid.
-                Dim table As DataTable = Me.gcMain.DataSource
-                Dim dr As DataRow = table.NewRow
-
-
-                ' Each column name must exist in "TE". An unknown name throws ArgumentException
-                ' before the row is added.
-                dr("TimeID") = entry.TimeID
-                dr("Client") = entry.ClientName
-                dr("ClientID") = entry.ClientID
-                dr("Entry Date") = entry.EntryDate
-                dr("Time (hh:mm:ss)") = entry.FormattedTimeSpan
-                dr("Description") = entry.Description
-                dr("Employee") = entry.WorkUser
-                dr("IsBillable") = entry.IsBillable
-                dr("Status") = entry.Status
-                table.Rows.Add(dr)
-                Me.gcMain.Update()
-                Me.gvMain.OptionsView.ColumnAutoWidth = True
-            End If
+            End Using
 
         Catch exc As Exception
             MethodTimeLogger.Fault(degbugHelper, exc)
@@ -402,7 +403,9 @@ Public Class frmTimeEntries
                 Exit Sub
 
             End If
+            row("Status") = entry.Status
             Me.gcMain.Update()
+            dgMain_SelectionChanged(Me.gvMain, EventArgs.Empty)
 
 
         Catch exc As Exception
@@ -440,7 +443,9 @@ Public Class frmTimeEntries
                 Exit Sub
 
             End If
+            row("Status") = entry.Status
             Me.gcMain.Update()
+            dgMain_SelectionChanged(Me.gvMain, EventArgs.Empty)
 
 
         Catch exc As Exception
