@@ -106,7 +106,7 @@ Public Class frmTimeTracking
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information, gBrandName)
         End Try
     End Sub
 
@@ -178,7 +178,7 @@ Public Class frmTimeTracking
         ' Only whole hours, minutes and seconds are kept; Days are not carried, so 25 hours reads
         ' as "1hrs".
         Dim ms As Decimal = ts.Milliseconds
-        If Math.Round(ms) = 1 Then
+        If ms >= 500 Then
             ts = New TimeSpan(ts.Hours, ts.Minutes, ts.Seconds + 1)
         Else
             ts = New TimeSpan(ts.Hours, ts.Minutes, ts.Seconds)
@@ -242,9 +242,10 @@ Public Class frmTimeTracking
             Dim err As New Text.StringBuilder
             If Not _TimeEntry.Save(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr, err) Then
                 MsgBox(err.ToString, MsgBoxStyle.Information, gBrandName)
+                Exit Sub
             End If
 
-            ' The dialog closes as OK even when Save reports an error.
+            ' The dialog closes as OK only when Save succeeds.
             Me.DialogResult = DialogResult.OK
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, gBrandName)
