@@ -123,6 +123,8 @@ Public Class frmToolboxMenu
             nTotalHeight = clstToolboxes.Items.Count * itemHeight
 
         End If
+        g.Dispose()
+        iw.Dispose()
 
         Me.Height = nTotalHeight + PanelControl1.Height + 2
         pnlHolder.Height = nTotalHeight
@@ -147,13 +149,14 @@ Public Class frmToolboxMenu
     Private Sub clstToolboxes_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles clstToolboxes.ItemCheck
 
         ' NewValue is the state about to take effect. ItemCheck fires before the list updates.
+        If mbToolboxLoading Then Return
         RaiseEvent ItemChecked(clstToolboxes.Items(e.Index).tag, mTBType, e.NewValue)
     End Sub
     Private Sub frmToolboxMenu_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
     End Sub
 
     Private Sub frmToolboxMenu_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        e.Graphics.DrawRectangle(Pens.Black, New Rectangle(0, 0, Me.ClientRectangle.Width, Me.ClientRectangle.Height))
+        e.Graphics.DrawRectangle(Pens.Black, New Rectangle(0, 0, Me.ClientRectangle.Width - 1, Me.ClientRectangle.Height - 1))
     End Sub
 
 #End Region
