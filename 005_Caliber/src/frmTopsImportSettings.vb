@@ -20,7 +20,7 @@ Public Class frmTopsImportSettings
 
     ''' <summary>
     ''' Every combo gets the same list in the same order: two unit fields, two owner account fields,
-    ''' then custom fields. Value names the target ("units", "unitaccounts" or "custom"), and for
+    ''' custom fields, then a last entry for a new custom field. Value names the target ("units", "unitaccounts", "custom" or "newcustom"), and for
     ''' custom fields Tag holds the ID.
     ''' </summary>
     Private Sub LoadCombos()
@@ -107,6 +107,11 @@ Public Class frmTopsImportSettings
             l.Tag = xNullFunctions.iNull(dr("ID"), 0, True)
             cbo5.Items.Add(l)
         Next
+        cbo1.Items.Add(New Common_Objects.ListItem("New Custom Field", "newcustom"))
+        cbo2.Items.Add(New Common_Objects.ListItem("New Custom Field", "newcustom"))
+        cbo3.Items.Add(New Common_Objects.ListItem("New Custom Field", "newcustom"))
+        cbo4.Items.Add(New Common_Objects.ListItem("New Custom Field", "newcustom"))
+        cbo5.Items.Add(New Common_Objects.ListItem("New Custom Field", "newcustom"))
     End Sub
     Private Sub btnContinue_Click(sender As System.Object, e As System.EventArgs) Handles btnContinue.Click
         Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -118,8 +123,8 @@ Public Class frmTopsImportSettings
     Private Sub cbo1_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cbo1.SelectedIndexChanged, cbo2.SelectedIndexChanged, cbo4.SelectedIndexChanged, cbo5.SelectedIndexChanged, cbo3.SelectedIndexChanged
         Dim cbo As ControlsLib.BMComboBox = DirectCast(sender, ControlsLib.BMComboBox)
         ' The custom field name box is enabled only when the last entry in the list is chosen.
-        ' With custom fields loaded, that is the last one the query returned; with none, it is
-        ' "SecurityCode". No selection (-1) never matches, because every list holds at least four
+        ' That is the new custom field entry added after the query results. No selection (-1)
+        ' never matches, because every list holds at least four
         ' items.
         If cbo.SelectedIndex = cbo.Items.Count - 1 Then
             'enable custom field name
