@@ -53,9 +53,9 @@ Partial Public Class frmTransactionAccount
         Dim ElapsedStopwatch As Stopwatch = Stopwatch.StartNew
         Try
             Dim r As Integer = Me.gvmain.CalcHitInfo(New Point(e.X, e.Y)).RowHandle
-            ' Only a hit with row handle -1 clears the selection. That leaves the
+            ' Only a hit outside any row clears the selection. That leaves the
             ' selection-dependent menu items disabled on the next opening.
-            If r = -1 Then
+            If r = GridControl.InvalidRowHandle Then
                 Me.gvmain.ClearSelection()
             End If
             ' Update forces these two regions to repaint now instead of waiting for the next paint
@@ -117,8 +117,10 @@ Partial Public Class frmTransactionAccount
                 ' Wrapping is limited to the grid width minus 6. The text is centred in the client
                 ' area: with a 400 px width and a 150 px measured width, x = (400 - 150) / 2 =
                 ' 125.
-                Dim SizeF As SizeF = e.Graphics.MeasureString(sData, New Font("Tahoma", 10.75, FontStyle.Regular), dgMain.Width - 6)
-                e.Graphics.DrawString(sData, New Font("Tahoma", 10.75, FontStyle.Regular), New SolidBrush(dgMain.ForeColor), (dgMain.ClientRectangle.Width - SizeF.Width) / 2, (dgMain.ClientRectangle.Height - SizeF.Height) / 2)
+                Using fnt As New Font("Tahoma", 10.75, FontStyle.Regular), br As New SolidBrush(dgMain.ForeColor)
+                    Dim SizeF As SizeF = e.Graphics.MeasureString(sData, fnt, dgMain.Width - 6)
+                    e.Graphics.DrawString(sData, fnt, br, (dgMain.ClientRectangle.Width - SizeF.Width) / 2, (dgMain.ClientRectangle.Height - SizeF.Height) / 2)
+                End Using
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
