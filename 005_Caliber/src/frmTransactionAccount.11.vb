@@ -143,6 +143,9 @@ Partial Public Class frmTransactionAccount
                             Dim strError As String = ""
                             strSQL = "EXEC iColligoReversePosting " & xNullFunctions.iNull(aRT.RefNumber, 0, True)
                             DT.ExecuteSQL(strSQL, strError, Nothing)
+                            If Not String.IsNullOrEmpty(strError) Then
+                                MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+                            End If
                         End If
 
                         ' A response alert is sent only when accounting requests exist for this
@@ -153,7 +156,6 @@ Partial Public Class frmTransactionAccount
                     Else
                         MsgBox(cError)
                         If Me.dgTAccts.Visible Then
-                            Me.dgTAccts.SetCellValue(Me.dgTAccts.SelectedRows(0), 2, xNullFunctions.decNull(Me.dgTAccts.GetCellValue(Me.dgTAccts.SelectedRows(0), 2), 0, True) - aRT.Amount)
                             ReloadThisTransactionAccount()
                         Else
                             ReloadThisTransactionAccount()
