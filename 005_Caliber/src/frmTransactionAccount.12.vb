@@ -32,9 +32,11 @@ Partial Public Class frmTransactionAccount
 
         Dim sw As Stopwatch = Stopwatch.StartNew()
 
+        Dim MyRefund As frmRefund = Nothing
+
         Try
 
-            Dim MyRefund As New frmRefund(mCurUnitAccount.ClientID, mCurUnitTransactionAccount.TAcctID, mCurUnitAccount.ID)
+            MyRefund = New frmRefund(mCurUnitAccount.ClientID, mCurUnitTransactionAccount.TAcctID, mCurUnitAccount.ID)
             Dim PostingDate As Date = Today
             Dim RefundReason As String = ""
             Dim RequestTransactionsArray As New ArrayList
@@ -183,6 +185,7 @@ Partial Public Class frmTransactionAccount
                                             BlankInvoice.InvoiceID = linkToInvForm.SelectedInvoiceID
                                             WantToLink = True
                                         End If
+                                        linkToInvForm.Dispose()
                                     End If
                                 End If
                             End If
@@ -286,6 +289,7 @@ Partial Public Class frmTransactionAccount
                         If MyForm.ShowDialog = DialogResult.OK Then
                             BlankInvoice.PaymentGLAccountID1 = MyForm.SelectedPaymentGL
                         End If
+                        MyForm.Dispose()
                     End If
 
                     BlankInvoice.Save(ErrMsg)
@@ -350,6 +354,7 @@ Partial Public Class frmTransactionAccount
 
             Throw
         Finally
+            If MyRefund IsNot Nothing Then MyRefund.Dispose()
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), sw.ElapsedMilliseconds, "Shared.Transaction Account Ledger")
         End Try
