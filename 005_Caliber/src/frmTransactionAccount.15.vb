@@ -63,9 +63,9 @@ Partial Public Class frmTransactionAccount
             End If
 
             ' When the account grid is shown, the number comes from the first column of its
-            ' first selected row. That needs at least one selected row.
+            ' first selected row, if there is one.
             If dgTAccts.Visible Then
-                mTAcctNum = AlmeVo.xNullFunctions.sNull(dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 0), 0, True)
+                If dgTAccts.SelectedRows.Count > 0 Then mTAcctNum = AlmeVo.xNullFunctions.sNull(dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 0), 0, True)
             Else
                 mTAcctNum = mTAcctNumber
             End If
@@ -78,7 +78,10 @@ Partial Public Class frmTransactionAccount
                 mSelectDateForm.SelectedDate = date1
             End If
             ' Cancelling here returns before the data table is touched.
-            If mSelectDateForm.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
+            If mSelectDateForm.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
+                mSelectDateForm.Dispose()
+                Exit Sub
+            End If
 
             Dim myNote As String 'add Note
             myNote = ""
@@ -90,6 +93,7 @@ Partial Public Class frmTransactionAccount
                 Else
                     myNote = ""
                 End If
+                ufrmText.Dispose()
             End If
 
             dgMain.SuspendLayout()
@@ -108,18 +112,22 @@ Partial Public Class frmTransactionAccount
                 For Each temp As Common_Objects.ARTransaction In ARTCollection
                     If temp.PostingDate < mSelectDateForm.SelectedDate Then
                         ' The opening balance is the running balance of the last earlier
-                        ' transaction met in collection order. This relies on ARTCollection
-                        ' indexes matching the grid rows. For example, rows with balances 100
+                        ' transaction met in collection order. ARTCollection indexes match the
+                        ' source table's rows. For example, rows with balances 100
                         ' then 150 both dated before the start give 150.
-                        StartingBalance = CDec(gvmain.GetRow(ARTCollection.IndexOf(temp))("Balance"))
-                        gvmain.GetRow(ARTCollection.IndexOf(temp))("Hidden") = True
+                        StartingBalance = CDec(SourceDT.Rows(ARTCollection.IndexOf(temp))("Balance"))
+                        SourceDT.Rows(ARTCollection.IndexOf(temp))("Hidden") = True
                     End If
                 Next
                 Dim errMsg As String = ""
                 Dim report As Reports.TransactionHistoryReport = New Reports.TransactionHistoryReport(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dgMain, StartingBalance, mSelectDateForm.SelectedDate, "Homeowner Transaction History", mUnitNum, mAcctName, mAddr1, mAddr2, mAcctAddr1, mAcctAddr2, mAcctAddrUnit, mAcctAddrCSZ, mAddrCSZ, mTAcctNum, mClientName, myNote)
 
+                mSelectDateForm.Dispose()
+
                 If Not report.RunHTMLReport(errMsg) Then
                     MsgBox(errMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    If SourceDT.Columns.Contains("Hidden") Then SourceDT.Columns.Remove("Hidden")
+                    dgMain.ResumeLayout()
                     Exit Sub
                 End If
                 ' The flag column is dropped once the report is built, so the next print
@@ -137,6 +145,7 @@ Partial Public Class frmTransactionAccount
                     frmproSRV = New ReportGenUtility.frmSuperReportViewer(Globals.gAppName)
                     frmproSRV.AddPage(report, False)
                     frmproSRV.ShowDialog()
+                    frmproSRV.Dispose()
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
