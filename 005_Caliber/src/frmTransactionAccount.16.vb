@@ -80,7 +80,6 @@ Partial Public Class frmTransactionAccount
                     'Consolidate
                     Dim lCConObjects As New ArrayList
                     If lQCouponArray.Count > 0 Then
-                        Dim mFreq As AlmeVo.Enums.StatementFrequencies = CType(lQCouponArray(0), QueuedCoupon).Frequency
                         Dim mAmount As System.Decimal = CType(lQCouponArray(0), QueuedCoupon).Amount
                         ' Coupons with the same amount and frequency fold into one queue record.
                         ' When no record matches yet, the coupon itself becomes the record.
@@ -93,10 +92,9 @@ Partial Public Class frmTransactionAccount
                                     mNewCoupon = NewCoupon
                                 End If
                             Next
-                            ' The period length comes from the first coupon's frequency and is
-                            ' used for every group. EndDate grows to the latest coupon date plus
-                            ' one period.
-                            Select Case mFreq
+                            ' The period length comes from each coupon's own frequency. EndDate
+                            ' grows to the latest coupon date plus one period.
+                            Select Case mCoupon.Frequency
                                 Case AlmeVo.Enums.StatementFrequencies.Annually
                                     If mNewCoupon.EndDate < mCoupon.CouponDate.AddMonths(12) Then
                                         mNewCoupon.EndDate = mCoupon.CouponDate.AddMonths(12)
@@ -352,10 +350,10 @@ Partial Public Class frmTransactionAccount
                         End If
 
                         ' A percentage fee is turned into a flat amount only while the flat fee is
-                        ' zero. At 5% on 150.00 this gives 7.50. Once it is set, later coupons in
-                        ' this loop reuse that value.
+                        ' zero. At 5% on 150.00 this gives 7.50. Each coupon uses its own amount.
+                        Dim mCouponLateFee As Decimal = mStatementLateFee
                         If mStatementLateFeePercentage > 0 And mStatementLateFee = 0D Then
-                            mStatementLateFee = Math.Round(NewCoupon.Amount * (mStatementLateFeePercentage / 100), 2)
+                            mCouponLateFee = Math.Round(NewCoupon.Amount * (mStatementLateFeePercentage / 100), 2)
                         End If
 
                         Dim MailAddr As String = ""
@@ -373,7 +371,7 @@ Partial Public Class frmTransactionAccount
                         Dim xClient As Client = CType(Globals.gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Client, mCurUnitAccount.ClientID), Client)
                         ' A failed render stops the whole run. Pages already sent to the printer
                         ' are not recalled.
-                        If Not MyCoupon.PrintCoupon(CouponImage, CurBank.MgmtCoID, mTaxID, mLockboxCode, mAcctPacFundNumber, mCurUnitAccount.PrimaryContact.DisplayName, mCurUnitAccount.PrimaryContact.LastName1, mCurUnitAccount.PrimaryContact.FirstName1, MailAddr, UnitAddr, CStr(NewCoupon.Amount), CS, NewCoupon.CouponDate, mStatementLateFee, DueDate, xCouponAddressBlock, xLegalName, intCt, CurBank.ScanLineType, xLegalName, xCouponNote, xError, mQRCodeStatement, mQRURL) Then
+                        If Not MyCoupon.PrintCoupon(CouponImage, CurBank.MgmtCoID, mTaxID, mLockboxCode, mAcctPacFundNumber, mCurUnitAccount.PrimaryContact.DisplayName, mCurUnitAccount.PrimaryContact.LastName1, mCurUnitAccount.PrimaryContact.FirstName1, MailAddr, UnitAddr, CStr(NewCoupon.Amount), CS, NewCoupon.CouponDate, mCouponLateFee, DueDate, xCouponAddressBlock, xLegalName, intCt, CurBank.ScanLineType, xLegalName, xCouponNote, xError, mQRCodeStatement, mQRURL) Then
                             MsgBox(xError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                             Exit Sub
                         End If
