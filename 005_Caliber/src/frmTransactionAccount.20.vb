@@ -104,14 +104,16 @@ Partial Public Class frmTransactionAccount
                     lockboxRecord.PostingDate,
                     lockboxRecord.GetExternalId())
             Catch ex As Exception
-                DevExpress.XtraEditors.XtraMessageBox.Show($"Error getting check image for check number {lockboxRecord.RefNumber}.", "Error Downloading Check Image", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+                dgMain.Invoke(New MethodInvoker(Sub() DevExpress.XtraEditors.XtraMessageBox.Show($"Error getting check image for check number {lockboxRecord.RefNumber}.", "Error Downloading Check Image", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)))
                 Exit Sub
             End Try
 
             ' When the bank returns no image, nothing is shown.
             If checkImg IsNot Nothing Then
-                Dim chk = New frmCheck({checkImg})
-                chk.ShowDialog()
+                dgMain.Invoke(New MethodInvoker(Sub()
+                                                    Dim chk = New frmCheck({checkImg})
+                                                    chk.ShowDialog()
+                                                End Sub))
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -315,6 +317,7 @@ Partial Public Class frmTransactionAccount
                     Dim iSelectedRowIndex As Integer = gvmain.GetSelectedRows(0)
                     Dim hasIndicator As Boolean = False
                     Dim iTargetIndex As Integer
+                    If mIndicatorLineColor IsNot Nothing Then mIndicatorLineColor.Dispose()
                     mIndicatorLineColor = New Pen(dgMain.ForeColor, 2)
 
                     ' On the left panel the vertical line sits at x=5 with ticks running out to
@@ -435,10 +438,14 @@ Partial Public Class frmTransactionAccount
                             For Each art As ARTransaction In ARTCollection
                                 If art.Delinquent Then
                                     Dim iOffset As Integer
-                                    ' Same row arithmetic as the reversal line, but hidden rows
-                                    ' are not subtracted. Example: RowHeight 20, index 2,
-                                    ' TopRowIndex 1: 3 * 21 + 10.5 - 21 = 52.5, stored as 52.
-                                    iOffset = (ARTCollection.IndexOf(art) + 1) * (gvmain.RowHeight + 1)
+                                    ' Same row arithmetic as the reversal line, with hidden rows
+                                    ' above subtracted. Example: RowHeight 20, index 2, no hidden
+                                    ' rows, TopRowIndex 1: 3 * 21 + 10.5 - 21 = 52.5, stored as 52.
+                                    Dim iHiddenBefore As Integer = 0
+                                    For iRow = 0 To ARTCollection.IndexOf(art) - 1
+                                        If Not RowVisibility(iRow) Then iHiddenBefore += 1
+                                    Next
+                                    iOffset = (ARTCollection.IndexOf(art) + 1 - iHiddenBefore) * (gvmain.RowHeight + 1)
                                     iOffset = iOffset + ((gvmain.RowHeight + 1) / 2) - (gvmain.TopRowIndex * (gvmain.RowHeight + 1))
                                     e.Graphics.DrawString("*", lblAsterisk.Font, System.Drawing.Brushes.DarkRed, 1, iOffset)
                                 End If
