@@ -329,6 +329,7 @@ Partial Public Class frmTransactionAccount
                             For Each sr As String In ExceptionItems
                                 sRes &= sr & vbCrLf
                             Next
+                            If sRes <> "" Then MsgBox(sRes, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                         End If
                     End If
                 End If
