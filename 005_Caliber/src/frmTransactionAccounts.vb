@@ -188,6 +188,10 @@ Public Class frmTransactionAccounts
                         Dim ErrStr As String = ""
                         strSQL = "EXEC DeleteTransactionAccount " & tCurTAcct.TAcctID & ", " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                         Globals.DT.ExecuteSQL(strSQL, ErrStr, Nothing)
+                        If ErrStr <> "" Then
+                            MsgBox(ErrStr, MsgBoxStyle.Critical, AlmeVo.Globals.gBrandName)
+                            Exit Sub
+                        End If
                         curTA = Nothing
                         ClearForm()
                         btnSave.Enabled = False
@@ -538,11 +542,9 @@ Public Class frmTransactionAccounts
                         btnSave.Enabled = False
                         btnClose.Text = "Close"
                         Return True
-                    ' Cancel discards the pending edits the same way No does.
+                    ' Cancel keeps the pending edits, so the panel is not reloaded.
                     Case MsgBoxResult.Cancel
-                        btnSave.Enabled = False
-                        btnClose.Text = "Close"
-                        Return True
+                        Return False
                 End Select
             Else
                 Return True
