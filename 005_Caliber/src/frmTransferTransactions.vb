@@ -193,11 +193,11 @@ Public Class frmTransferTransactions
                 Dim tTag As Common_Objects.ARTransaction = dgMr.Tag
                 Dim bChecked As Boolean = dgMain.GetCellValue(dgMr, 0)
                 For Each drow As DataGridViewRow In dgMain.AllRows
-                    ' Ticks every row whose BoundTransactions lists the changed row's ID. The
-                    ' row's new checkbox value is never used, so unticking a row still ticks its
+                    ' Sets every row whose BoundTransactions lists the changed row's ID to the
+                    ' changed row's new checkbox value, so unticking a row also unticks its
                     ' bound rows.
                     If CType(drow.Tag, Common_Objects.ARTransaction).BoundTransactions.Contains(tTag.ID) Then
-                        dgMain.SetCellValue(drow, 0, True)
+                        dgMain.SetCellValue(drow, 0, bChecked)
                     End If
                 Next
             End If
@@ -229,6 +229,8 @@ Public Class frmTransferTransactions
 
         Dim bCPpromptShown As Boolean = False
 
+        mNetChangeAmount = 0
+
         Dim ErrMsg As String = ""
         For Each dgMr As DataGridViewRow In dgMain.AllRows
             If dgMain.GetCellValue(dgMr, 0) Then
@@ -246,14 +248,6 @@ Public Class frmTransferTransactions
                     End If
                 End If
 
-                ' Type 0 adds and Type 1 subtracts; other types do not change the total. For
-                ' example, a 100.00 charge and a 40.00 payment give +60.00. The total is
-                ' accumulated before the procedure call.
-                If tAT.PostingCode.Type = 1 Then
-                    mNetChangeAmount -= tAT.Amount
-                ElseIf tAT.PostingCode.Type = 0 Then
-                    mNetChangeAmount += tAT.Amount
-                End If
                 Dim params() As System.Data.OleDb.OleDbParameter = (New ArrayList From {
                                              BuildParam.BuildParam(OleDb.OleDbType.Integer, tAT.ID, "@ArtID", System.Data.ParameterDirection.Input, 0),
                                              BuildParam.BuildParam(OleDb.OleDbType.Integer, mNewTAcctID, "@TAcctID", System.Data.ParameterDirection.Input, 0),
@@ -265,6 +259,15 @@ Public Class frmTransferTransactions
                 If Not Globals.DT.ExecuteSP("[TransferARTransactionTAcct]", params, ErrMsg) Then
                     MsgBox("Some data failed to commit." & vbCrLf & ErrMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                     Exit Sub
+                End If
+
+                ' Type 0 adds and Type 1 subtracts; other types do not change the total. For
+                ' example, a 100.00 charge and a 40.00 payment give +60.00. The total is
+                ' accumulated only after the procedure call succeeds.
+                If tAT.PostingCode.Type = 1 Then
+                    mNetChangeAmount -= tAT.Amount
+                ElseIf tAT.PostingCode.Type = 0 Then
+                    mNetChangeAmount += tAT.Amount
                 End If
 
             End If
