@@ -143,8 +143,15 @@ Public Class frmTruistBankSettings
                 $"&redirect_uri={Uri.EscapeDataString(_truistClient.RedirectUri)}" +
                 $"&grant_type={_truistClient.GrantTypeAuthorization}"
             Dim authInfo As String = $"{_partner.ClientId}:{_partner.ClientSecret}"
-            Dim dataStream As Stream = Me.TruistHTTPCall(tokenUrl, body, authInfo, "POST").GetResponseStream()
-            Dim tokenInfoResponse = Newtonsoft.Json.Linq.JObject.Parse((New StreamReader(dataStream)).ReadToEnd).Children.ToList()
+            Dim tokenInfoResponse As List(Of Newtonsoft.Json.Linq.JToken)
+            Using response As WebResponse = Me.TruistHTTPCall(tokenUrl, body, authInfo, "POST")
+                Using dataStream As Stream = response.GetResponseStream()
+                    Using reader As New StreamReader(dataStream)
+                        tokenInfoResponse = Newtonsoft.Json.Linq.JObject.Parse(reader.ReadToEnd).Children.ToList()
+                    End Using
+                End Using
+            End Using
+            _tokenInfo.RefreshToken = Nothing
             For Each item As Newtonsoft.Json.Linq.JProperty In tokenInfoResponse
                 If item.Name.Equals("refresh_token") Then _tokenInfo.RefreshToken = CStr(item.Value)
                 If item.Name.Equals("access_token") Then _tokenInfo.AccessToken = CStr(item.Value)
