@@ -71,6 +71,7 @@ Public Class frmUnionBankSettings
                 mCredentialID = credential.ThirdPartyCredentialId
             Catch ex As Exception
                 XtraMessageBox.Show(ex.Message, "Error Saving Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End Try
             MyBase.DialogResult = Windows.Forms.DialogResult.OK
         End If
