@@ -37,10 +37,9 @@ Public Class frmUnitAccountTransactionAccounts
             Dim showZeroBalanceTAccts As Boolean = True
             showZeroBalanceTAccts = Settings.ShowZeroBalanceTAccts
             Dim cat As Enums.CaliberMainModules = Globals.gCore.CurrentClient.MainModule
-            ' mRentalGroup is only ever set to True in this class, here and from the MainModule
-            ' column below. Once set, every later OpenAccount call takes the rental dialog path
-            ' for the life of this control.
-            If cat = Enums.CaliberMainModules.Rentals Then mRentalGroup = True
+            ' mRentalGroup is recomputed on each load, here and from the MainModule column
+            ' below. While it is True, OpenAccount takes the rental dialog path.
+            mRentalGroup = (cat = Enums.CaliberMainModules.Rentals)
 
             Dim unitAcctID As Integer = 0
             Dim err As String = ""
