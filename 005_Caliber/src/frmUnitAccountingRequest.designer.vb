@@ -208,16 +208,11 @@ Partial Class frmUnitAccountingRequest
         Me.cboRequestTypes.DropDownWidth = 0
         Me.cboRequestTypes.DroppedDown = False
         Me.cboRequestTypes.FormattingEnabled = False
-        Me.cboRequestTypes.Items.Add("Reversal")
-        Me.cboRequestTypes.Items.Add("Correction")
-        Me.cboRequestTypes.Items.Add("Refund")
-        Me.cboRequestTypes.Items.Add("Review")
-        Me.cboRequestTypes.Items.Add("New Entry")
         Me.cboRequestTypes.Location = New System.Drawing.Point(101, 5)
         Me.cboRequestTypes.MaxDropDownItems = 7
         Me.cboRequestTypes.Name = "cboRequestTypes"
         Me.cboRequestTypes.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.cboRequestTypes.Properties.Items.AddRange(New Object() {"Reversal", "Correction", "Refund", "Review", "New Entry", "Reversal", "Correction", "Refund", "Review", "New Entry", "Reversal", "Correction", "Refund", "Review", "New Entry", "Reversal", "Correction", "Refund", "Review", "New Entry"})
+        Me.cboRequestTypes.Properties.Items.AddRange(New Object() {"Reversal", "Correction", "Refund", "Review", "New Entry"})
         Me.cboRequestTypes.Size = New System.Drawing.Size(266, 20)
         Me.cboRequestTypes.Sorted = False
         Me.cboRequestTypes.TabIndex = 5
