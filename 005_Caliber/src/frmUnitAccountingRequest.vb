@@ -191,7 +191,7 @@ Partial Public Class frmUnitAccountingRequest
     End Sub
 
     ''' <summary>
-    ''' Save runs first so that AccountingRequestID exists for the alert's SourceID. If the save
+    ''' Save runs before the alert is built so that AccountingRequestID exists for the alert's SourceID. If the save
     ''' fails, nothing else happens.
     ''' </summary>
     Private Sub btnSubmit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSubmit.Click
@@ -201,6 +201,11 @@ Partial Public Class frmUnitAccountingRequest
         mCurRequest.RequestType = CType(cboRequestTypes.SelectedItem, SharedObjects.ComboObj).ID()
 
         Dim erStr As String = ""
+        'no transaction to align it to, see if we have one
+        If mCurRequest.HasARTransaction AndAlso mART Is Nothing AndAlso Not LoadARTransaction(erStr) Then
+            MsgBox(erStr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Return
+        End If
         If Not mCurRequest.Save(erStr) Then
             MsgBox(erStr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             Return
@@ -246,11 +251,6 @@ Partial Public Class frmUnitAccountingRequest
 
         alp = New Alerts.AlertExecuteParameter("UnitAccountID", mCurRequest.UnitAccountID)
         al.AlertParameters.Add(alp)
-        'no transaction to align it to, see if we have one
-        If mCurRequest.HasARTransaction AndAlso mART Is Nothing AndAlso Not LoadARTransaction(erStr) Then
-            MsgBox(erStr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-            Return
-        End If
 
         ' The alert has an amount only when a transaction could be loaded.
         If Not mART Is Nothing Then al.Amount = mART.Amount
@@ -299,10 +299,11 @@ Partial Public Class frmUnitAccountingRequest
         ' The old status must be read before it is overwritten below. SendResponseAlert needs both
         ' values to detect a resolution.
         Dim currentstat = mCurRequest.Status
-        Dim newstat = CType(cmbStatus.SelectedItem, SharedObjects.ComboObj).ID()
+        Dim newstat = currentstat
+        If cmbStatus.SelectedItem IsNot Nothing Then newstat = CType(cmbStatus.SelectedItem, SharedObjects.ComboObj).ID()
 
         mCurRequest.RequestDate = dtpDate.Value
-        mCurRequest.Status = CType(cmbStatus.SelectedItem, SharedObjects.ComboObj).ID()
+        mCurRequest.Status = newstat
         mCurRequest.RequestText = txtNote.Text
         mCurRequest.RequestType = CType(cboRequestTypes.SelectedItem, SharedObjects.ComboObj).ID()
 
@@ -352,6 +353,7 @@ Partial Public Class frmUnitAccountingRequest
                     s &= "The review request "
             End Select
 
+            If al.AlertParameters Is Nothing Then al.AlertParameters = New ArrayList
             Dim alp As New Alerts.AlertExecuteParameter("ClientID", mCurRequest.ClientID)
             al.AlertParameters.Add(alp)
             alp = New Alerts.AlertExecuteParameter("GroupID", mCurRequest.GroupID)
@@ -411,6 +413,10 @@ Partial Public Class frmUnitAccountingRequest
             MsgBox(erStr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             Exit Sub
         End If
+        If mART Is Nothing Then
+            MsgBox("The transaction could not be found.", MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
         ' An already reversed transaction only closes the request as Completed. No new reversal
         ' and no response alert are made.
         If mART.Reversed = True Then
@@ -430,50 +436,49 @@ Partial Public Class frmUnitAccountingRequest
             Exit Sub
         End If
         ' The original posting date is passed as the default reversal date.
-        Dim frm As New SharedObjects.frmSelDateAndReasonValidated(True, mART.PostingDate, mART.ClientID, mART.Amount, mART.Description, mART.PostingDate)
+        Using frm As New SharedObjects.frmSelDateAndReasonValidated(True, mART.PostingDate, mART.ClientID, mART.Amount, mART.Description, mART.PostingDate)
 
-        If frm.ShowDialog = DialogResult.OK Then
+            If frm.ShowDialog = DialogResult.OK Then
 
-            ' The resolved alert is sent as soon as the date dialog returns OK. This happens
-            ' before the date and closed-period checks and before ReverseEntry runs.
-            SendResponseAlert(curStat, newstat)
+                Dim sReversalReason = ""
+                sReversalReason = frm.ReversalReason
 
-            Dim sReversalReason = ""
-            sReversalReason = frm.ReversalReason
-
-            ' The check compares against midnight of the posting date, so any time on the same day
-            ' passes. For example, a transaction posted at 15:45 can be reversed dated that day.
-            If frm.SelectedDate < New Date(mART.PostingDate.Year, mART.PostingDate.Month, mART.PostingDate.Day, 0, 0, 0) Then
-                MsgBox("You cannot select a reversal date prior to the original posting date.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
-                Exit Sub
-            ElseIf Not SharedObjects.Globals.CCSettings.AllowPostingToThisPeriod(mART.ClientID, AlmeVo.Enums.ClosingTypes.ARClosing, frm.SelectedDate) AndAlso Not SharedObjects.Globals.ClosedPeriodMsgBox(Me, SharedObjects.Globals.gUsr, False, "") Then
-                MsgBox("Transaction was canceled.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
-            Else
-                Dim bCreditInterest As Boolean = False
-                ' The user is asked about crediting interest only when interest was charged to the
-                ' transaction.
-                If mART.InterestHasBeenApplied Then
-                    If MsgBox("Interest fees have been charged to this Transaction, do you wish to credit those fees?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, AlmeVo.Globals.gBrandName) = MsgBoxResult.Yes Then
-                        bCreditInterest = True
-                    End If
-                End If
-                ' ShowReversal must be copied onto the transaction before ReverseEntry runs.
-                mART.ShowReversal = frm.ShowReversal
-                If mART.ReverseEntry(Globals.DT, frm.SelectedDate, bCreditInterest, sReversalReason, erStr, False, False) Then
-                    'update request status
-                    mCurRequest.Status = AlmeVo.Enums.AccountRequestStatuses.RequestCompleted
-                    If Not mCurRequest.Save(erStr) Then
-                        MsgBox(erStr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-                        Exit Sub
-                    End If
-                    MsgBox("The transaction has been reversed.")
-                    DialogResult = DialogResult.OK
-                    Me.Close()
+                ' The check compares against midnight of the posting date, so any time on the same day
+                ' passes. For example, a transaction posted at 15:45 can be reversed dated that day.
+                If frm.SelectedDate < New Date(mART.PostingDate.Year, mART.PostingDate.Month, mART.PostingDate.Day, 0, 0, 0) Then
+                    MsgBox("You cannot select a reversal date prior to the original posting date.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                    Exit Sub
+                ElseIf Not SharedObjects.Globals.CCSettings.AllowPostingToThisPeriod(mART.ClientID, AlmeVo.Enums.ClosingTypes.ARClosing, frm.SelectedDate) AndAlso Not SharedObjects.Globals.ClosedPeriodMsgBox(Me, SharedObjects.Globals.gUsr, False, "") Then
+                    MsgBox("Transaction was canceled.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                 Else
-                    MsgBox(erStr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Dim bCreditInterest As Boolean = False
+                    ' The user is asked about crediting interest only when interest was charged to the
+                    ' transaction.
+                    If mART.InterestHasBeenApplied Then
+                        If MsgBox("Interest fees have been charged to this Transaction, do you wish to credit those fees?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, AlmeVo.Globals.gBrandName) = MsgBoxResult.Yes Then
+                            bCreditInterest = True
+                        End If
+                    End If
+                    ' ShowReversal must be copied onto the transaction before ReverseEntry runs.
+                    mART.ShowReversal = frm.ShowReversal
+                    If mART.ReverseEntry(Globals.DT, frm.SelectedDate, bCreditInterest, sReversalReason, erStr, False, False) Then
+                        'update request status
+                        mCurRequest.Status = AlmeVo.Enums.AccountRequestStatuses.RequestCompleted
+                        If Not mCurRequest.Save(erStr) Then
+                            MsgBox(erStr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                            Exit Sub
+                        End If
+                        ' The resolved alert is sent only after the reversal has posted and the request is saved.
+                        SendResponseAlert(curStat, newstat)
+                        MsgBox("The transaction has been reversed.")
+                        DialogResult = DialogResult.OK
+                        Me.Close()
+                    Else
+                        MsgBox(erStr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    End If
                 End If
             End If
-        End If
+        End Using
     End Sub
 
     <DebuggerStepThrough()> Private Sub frmUnitAccountingRequest_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
