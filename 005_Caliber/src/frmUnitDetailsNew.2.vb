@@ -234,7 +234,7 @@ Partial Public Class frmUnitDetailsNew
             Dim rows() As DataRow = dsAttrib.Tables(0).Select("ParentID = " & parentID)
 
             For Each row As DataRow In rows
-                Dim val As Integer = 0
+                Dim val As Integer = -1
                 If parentNode IsNot Nothing Then
                     val = parentNode.Id
                 End If
@@ -323,7 +323,9 @@ Partial Public Class frmUnitDetailsNew
 
             Dim sSQL As String = ""
             sSQL = "EXEC SaveAttributeData 0, " & xNullFunctions.iNull(attID, 1) & ", 3, " & xNullFunctions.iNull(u, 1) & ", ?, " & xNullFunctions.iNull(gUsr.RefID, 1) & ", 0"
-            DT.ExecuteSQL(sSQL, sError, params)
+            If Not DT.ExecuteSQL(sSQL, sError, params) Then
+                MsgBox(sError, MsgBoxStyle.Exclamation, "Save Attribute")
+            End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex)
             Throw
@@ -432,14 +434,17 @@ Partial Public Class frmUnitDetailsNew
                     ' The percentage is rounded the same way as the billing value before it is
                     ' sent.
                     sSQL = "EXEC SaveUnitBillingParameterValue " & xNullFunctions.iNull(li.Value, 1) & ", " & xNullFunctions.iNull(gCore.CurrentUnit.UnitID, 1) & ", " & xNullFunctions.decNull(Round(dCur, 12, MidpointRounding.AwayFromZero), 1)
-                    Call DT.ExecuteSQL(sSQL, sError, Nothing)
+                    If Not DT.ExecuteSQL(sSQL, sError, Nothing) Then
+                        MsgBox(sError, MsgBoxStyle.Exclamation, "Save Parameters")
+                        Return
+                    End If
                     ' Tag is updated so that later comparisons treat this value as saved.
                     li.Tag = dCur
                 End If
             Next
 
             ' The billing-parameter procedures have already run by this point. If the unit save
-            ' fails, those changes stay saved, the grid is not reloaded and no message is shown.
+            ' fails, those changes stay saved, the grid is not reloaded and Save shows the error.
             If u.Save(sError) Then
                 ' After a successful save the grid and totals are rebuilt from mAR, so they show
                 ' the stored values.
