@@ -93,6 +93,7 @@ Partial Public Class frmUnitDetailsNew
                     igMain.DisplayPictures()
                 End If
             Catch ex As Exception
+                Throw
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
