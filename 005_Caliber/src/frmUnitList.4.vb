@@ -8,7 +8,7 @@ Partial Public Class frmUnitList
 #Region "Controlled Methods"
 
     ''' <summary>
-    ''' Builds the GenerateAccountNumbers call for the current client and user, tagged with Source.
+    ''' Builds and runs the GenerateAccountNumbers call for the current client and user, tagged with Source.
     ''' </summary>
     Private Sub RunGenerateAccountNumbers(ByVal Source As String)
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod, "Dashboard Toolboxes.Unit List", New Object() {Source}, False)
@@ -23,6 +23,8 @@ Partial Public Class frmUnitList
                         AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.CleanUpTypes.SingleFS, 1, True) & ", 1, 1, 0, " &
                         AlmeVo.xNullFunctions.sNull(Source, 1, True) & ", " &
                         AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
+            Dim strError As String = ""
+            Globals.DT.ExecuteSQL(strSQl, strError, Nothing)
 
         Catch ex As Exception
             ' Logs the failure and rethrows, so callers still see the original exception. The
