@@ -284,9 +284,10 @@ Partial Public Class frmUnitList
             Dim sSQL As String = ""
             sSQL = "EXEC GetUnitAccountFromUnitID " & iNull(unitID, 1, True)
 
-            ' The error message is not checked. Only the first row of "UA" becomes the result, and
-            ' an empty result returns Nothing.
+            ' A reported error message is raised as an exception. Only the first row of "UA" becomes
+            ' the result, and an empty result returns Nothing.
             DT.SelectFill(sSQL, "UA", ds, sErrorMessage)
+            If Not String.IsNullOrEmpty(sErrorMessage) Then Throw New Exception(sErrorMessage)
 
             Dim r As DataRow
             For Each r In ds.Tables("UA").Rows
@@ -386,6 +387,8 @@ Partial Public Class frmUnitList
         End Try
     End Sub
 
+    Private bSelectingUnit As Boolean = False
+
     ''' <summary>
     ''' Selects the grid row for gCore.CurrentUnit. If there is no current unit, or no row matches,
     ''' the grid is left with nothing selected.
@@ -400,13 +403,18 @@ Partial Public Class frmUnitList
 
         Dim s As New Stopwatch
         s.Start()
+        Dim bOuter As Boolean = Not bSelectingUnit
+        Dim bPrevSuppress As Boolean = False
         Try
 
-            ' Waits for any selection already in progress, pumping messages so it can finish. The
+            ' Waits for any selection already in progress, pumping messages so it can finish. A
+            ' nested call made during a selection does not wait. The
             ' flag is then held at the caller's value until this selection completes.
-            Do While bSuppressEvents
+            Do While bSuppressEvents AndAlso bOuter
                 Application.DoEvents()
             Loop
+            bPrevSuppress = bSuppressEvents
+            bSelectingUnit = True
             bSuppressEvents = bSuppressEvts
 
             If Not gCore.CurrentUnit Is Nothing Then
@@ -432,14 +440,20 @@ Partial Public Class frmUnitList
                 dgMain.ClearSelection()
             End If
 
-            ' This is reset only on the normal path. An exception leaves bSuppressEvents at the
-            ' caller's value.
+            ' This is reset here and again in Finally, so an exception does not leave
+            ' bSuppressEvents set.
             bSuppressEvents = False
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(sMethod, ex)
             Throw
         Finally
+            If bOuter Then
+                bSuppressEvents = False
+                bSelectingUnit = False
+            Else
+                bSuppressEvents = bPrevSuppress
+            End If
             s.Stop()
             LoggingService.MethodTimeLogger.Log(sMethod, s.ElapsedMilliseconds,
                                                 "Dashboard Toolboxes.Unit List")
@@ -529,7 +543,9 @@ Partial Public Class frmUnitList
             ' The message shows only while IsLoading is set. Code that changes IsLoading must have
             ' the grid repaint for the message to appear or disappear.
             If IsLoading Then
-                e.Graphics.DrawString("Loading Unit List.  Please wait...", New Font("Microsoft Sans Serif", 9.0F, FontStyle.Regular), Brushes.DarkBlue, 4, 25)
+                Using f As New Font("Microsoft Sans Serif", 9.0F, FontStyle.Regular)
+                    e.Graphics.DrawString("Loading Unit List.  Please wait...", f, Brushes.DarkBlue, 4, 25)
+                End Using
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(sMethod, ex)
