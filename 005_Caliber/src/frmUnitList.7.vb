@@ -102,10 +102,13 @@ Partial Public Class frmUnitList
             Dim U As Unit = DR.Tag
             Dim strSQL As String = ""
             ' The activity check runs before the confirmation prompt. If it fails, its message is
-            ' shown and deletion still proceeds to the prompt.
+            ' shown and deletion stops.
             strSQL = "EXEC [CheckForUnitAccountingActivity] " & xNullFunctions.iNull(U.UnitID, 1, True)
             Dim ds As New DataSet
-            If Not DT.SelectFill(strSQL, "ACT", ds, strMessage) Then MsgBox(strMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            If Not DT.SelectFill(strSQL, "ACT", ds, strMessage) Then
+                MsgBox(strMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
             If MsgBox("Are you sure that you wish to permanently delete the selected item?", vbQuestion + vbYesNo, "Confirm") = vbNo Then
                 Exit Sub
             End If
@@ -259,10 +262,11 @@ Partial Public Class frmUnitList
                         strMessage = ""
                         ' Reloads the account so the entry form gets the stored row. If no row
                         ' comes back, UA stays as the instance saved above.
-                        DT.SelectFill(strSQL, "A", ds, strMessage)
-                        For Each DR2 As DataRow In ds.Tables("A").Rows
-                            UA = New UnitAccount(DR2, False)
-                        Next
+                        If DT.SelectFill(strSQL, "A", ds, strMessage) Then
+                            For Each DR2 As DataRow In ds.Tables("A").Rows
+                                UA = New UnitAccount(DR2, False)
+                            Next
+                        End If
                         ' The reloaded instance comes from a data row, so the contact is attached
                         ' again.
                         UA.PrimaryContact = Contact
@@ -288,6 +292,7 @@ Partial Public Class frmUnitList
             Catch ex As Exception
                 MsgBox(ex.Message)
             Finally
+                bSuppressEvents = False
                 Cursor = Cursors.Default
                 Application.DoEvents()
             End Try
@@ -338,8 +343,10 @@ Partial Public Class frmUnitList
                     If fDm.OwnerLotImportHasBeenRun Then
                         bImportComplete = True
                     End If
+                    fDm.Dispose()
                 End If
             End If
+            Fsi.Dispose()
             ' Follow-up steps run only when the chosen importer reports completion. Account
             ' numbers are generated before display names are updated and the list is resorted.
             If bImportComplete Then
