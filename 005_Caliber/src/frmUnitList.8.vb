@@ -58,6 +58,7 @@ Partial Public Class frmUnitList
             ' Every item starts disabled, so items stay off when no unit is current or a role
             ' check fails.
             NewViolationToolStripMenuItem.Enabled = False
+            OpenViolationToolStripMenuItem.Enabled = False
 
             NewMaintenanceIssueToolStripMenuItem.Enabled = False
             mniArcRequest.Enabled = False
@@ -151,7 +152,7 @@ Partial Public Class frmUnitList
                 ' gID stays 0 when no group is current.
                 If gCore.CurrentGroup IsNot Nothing Then gID = gCore.CurrentGroup.ClientID
 
-                Dim Report As New Reports.DataGridReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), dgMain, "Unit List - " & gCore.CurrentGroup.Name, "", 3, gID)
+                Dim Report As New Reports.DataGridReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), dgMain, "Unit List - " & If(gCore.CurrentGroup IsNot Nothing, gCore.CurrentGroup.Name, ""), "", 3, gID)
                 Dim Mesg As String = ""
 
                 ' RunReport returns False and puts the reason in Mesg; the viewer opens only on
@@ -285,6 +286,7 @@ Partial Public Class frmUnitList
                                 newUA.LoadPrimaryContact(ErrString)
                                 Exit For
                             Next
+                            If newUA Is Nothing Then MessageBox.Show("Problem loading the Owner Account for selected Unit.", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error) : Return
 
                             SQL = "EXEC LoadViolation " & xNullFunctions.iNull(newVID, 1, True)
                             If DT.SelectFill(SQL, "Vio", DS, ErrString) Then
@@ -331,6 +333,7 @@ Partial Public Class frmUnitList
                                         newUA.LoadPrimaryContact(ErrString)
                                         Exit For
                                     Next
+                                    If newUA Is Nothing Then MessageBox.Show("Problem loading the Owner Account for selected Unit.", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error) : Return
 
                                     SQL = "EXEC LoadViolation " & xNullFunctions.iNull(newVID, 1, True)
                                     If DT.SelectFill(SQL, "Vio", DS, ErrString) Then
