@@ -52,9 +52,8 @@ Partial Public Class frmUnitList
                     lsZip = gCore.CurrentClient.OfficialZip
                 End If
                 ' The street line always comes from the unit, even when city, state and zip come
-                ' from the client. The parts are appended to the query as they are, without URL
-                ' encoding.
-                lsURL = lsURL & loUnit.Address1 & ", " & lsCity & ", " & lsState & "  " & lsZip
+                ' from the client. The parts are URL-encoded before they are appended to the query.
+                lsURL = lsURL & Uri.EscapeDataString(loUnit.Address1 & ", " & lsCity & ", " & lsState & "  " & lsZip)
                 ' Process.Start on a URL opens it in the default browser, because .NET Framework
                 ' uses shell execute by default.
                 Process.Start(lsURL)
@@ -92,7 +91,7 @@ Partial Public Class frmUnitList
                 Dim lsURL As String
                 ' MapQuest takes each part as its own query parameter, unlike the single free-text
                 ' query sent to Google Maps.
-                lsURL = "http://www.mapquest.com/maps?address=" & loUnit.Address1 & "&city=" & lsCity & "&state=" & lsState & "&zipcode=" & lsZip
+                lsURL = "http://www.mapquest.com/maps?address=" & Uri.EscapeDataString(loUnit.Address1 & "") & "&city=" & Uri.EscapeDataString(lsCity & "") & "&state=" & Uri.EscapeDataString(lsState & "") & "&zipcode=" & Uri.EscapeDataString(lsZip & "")
                 System.Diagnostics.Process.Start(lsURL)
             End If
         Catch ex As Exception
@@ -126,9 +125,10 @@ Partial Public Class frmUnitList
         Try
             ' The dialog gets the current client's ID when it is built. ShowDialog is modal and
             ' blocks here until the user closes it.
-            Dim lfrmSetDriveOrder As New frmSetDriveOrder(gCore.CurrentClient.ClientID)
+            Using lfrmSetDriveOrder As New frmSetDriveOrder(gCore.CurrentClient.ClientID)
 
-            lfrmSetDriveOrder.ShowDialog()
+                lfrmSetDriveOrder.ShowDialog()
+            End Using
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmUnitList).GetMethod("tsiDriveOrder_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(EventArgs)}, Nothing), ex)
