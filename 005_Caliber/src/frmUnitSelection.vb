@@ -234,9 +234,14 @@ Private Class ColumnSettings
                 bf.Binder = New SettingsBinder
 
                 ' Deserialize returns Object and is converted on assignment. A root of another
-                ' allowed type, such as an ArrayList, fails the conversion, and the catch leaves
-                ' mCSUnitSelSettings Nothing.
-                mCSUnitSelSettings = bf.Deserialize(fs)
+                ' allowed type, such as an ArrayList, fails the conversion, and the catch falls
+                ' back to an empty ColumnSettings.
+                Try
+                    mCSUnitSelSettings = bf.Deserialize(fs)
+                Catch
+                    fs.Dispose()
+                    Throw
+                End Try
                 fs.Flush()
                 fs.Close()
                 fs.Dispose()
@@ -291,7 +296,7 @@ Private Class ColumnSettings
                 SaveSettings()
             End If
         Catch ex As Exception
-
+            If mCSUnitSelSettings Is Nothing Then mCSUnitSelSettings = New ColumnSettings
         End Try
     End Sub
 
@@ -337,8 +342,8 @@ Private Class ColumnSettings
     Private mCSUnitSelSettings As ColumnSettings = Nothing
     Private ReadOnly Property UnitSelSettings() As ColumnSettings
         Get
-            ' The first access reads or creates unitsel.ini. While loading keeps failing the field
-            ' stays Nothing, so every access tries again.
+            ' The first access reads or creates unitsel.ini. If loading fails, an empty
+            ' ColumnSettings is used instead.
             If mCSUnitSelSettings Is Nothing Then LoadSettings()
             Return mCSUnitSelSettings
         End Get
@@ -628,7 +633,7 @@ Private Class ColumnSettings
         u.Selected = Not u.Selected
 
         For Each dgr As DataGridViewRow In dgMain.Rows
-            If CType(dgr.Tag, Common_Objects.Unit).UnitID = u.UnitID Then
+            If TypeOf dgr.Tag Is Common_Objects.Unit AndAlso CType(dgr.Tag, Common_Objects.Unit).UnitID = u.UnitID Then
                 CType(dgr.Tag, Common_Objects.Unit).Selected = u.Selected
                 dgr.Cells(0).Value = u.Selected
                 Exit For
@@ -656,17 +661,19 @@ Private Class ColumnSettings
 
 
         For Each un As Unit In curGroup.Units
-            Dim p() As Point = un.MappedArea.Poly
+            Dim p() As Point = un.MappedArea?.Poly
             If Not p Is Nothing Then
                 ' FillPolygon needs at least two points; one-point areas are skipped.
                 If p.Length > 1 And un.Selected Then
-                    g.FillPolygon(New SolidBrush(colorBlue), p)
-                    Dim pn As New Pen(Color.Black, 4)
-                    g.DrawPolygon(pn, p)
+                    Using br As New SolidBrush(colorBlue), pn As New Pen(Color.Black, 4)
+                        g.FillPolygon(br, p)
+                        g.DrawPolygon(pn, p)
+                    End Using
 
                 End If
             End If
         Next
+        g.Dispose()
 
         pbPlat.Image = bmnew
     End Sub
@@ -850,6 +857,7 @@ Private Class ColumnSettings
                     ' were cleared above.
                     If Not RunChrono(Function() curGroup.LoadRentalGroupUnit(sRentalMsg), "curGroup.LoadRentalGroupUnit") Then
                         MsgBox(sRentalMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
                 End If
@@ -941,6 +949,11 @@ Private Class ColumnSettings
         bSuppressDraw = True
 
         For Each dgr As DataGridViewRow In dgMain.Rows
+            If TypeOf dgr.Tag Is RentalGroupUnitAccount Then
+                CType(dgr.Tag, RentalGroupUnitAccount).Selected = True
+                dgr.Cells(0).Value = True
+                Continue For
+            End If
             Dim u As Unit = CType(dgr.Tag, Unit)
             Dim bSelectable As Boolean = True
 
@@ -966,7 +979,7 @@ Private Class ColumnSettings
     ''' colSelect.
     ''' </summary>
     Private Sub dgMain_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgMain.CellContentClick
-        If e.ColumnIndex <> 0 Then Exit Sub
+        If e.ColumnIndex <> 0 OrElse e.RowIndex < 0 Then Exit Sub
         If bReadonly And Not SharedObjects.Globals.gUsr.CheckRoleProperty("Add Billing Record Unit Assignments") Then Exit Sub
 
         ' The value is read before it is flipped, so True means the user is clearing the unit,
@@ -1356,7 +1369,11 @@ Private Class ColumnSettings
         bSuppressDraw = True
 
         For Each dgr As DataGridViewRow In dgMain.Rows
-            CType(dgr.Tag, Unit).Selected = False
+            If TypeOf dgr.Tag Is RentalGroupUnitAccount Then
+                CType(dgr.Tag, RentalGroupUnitAccount).Selected = False
+            Else
+                CType(dgr.Tag, Unit).Selected = False
+            End If
             dgr.Cells(0).Value = False
         Next
 
@@ -1388,6 +1405,7 @@ Private Class ColumnSettings
                 SetColumns()
                 SaveSettings()
             End If
+            .Dispose()
         End With
     End Sub
 
