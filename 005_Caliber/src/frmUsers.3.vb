@@ -287,10 +287,6 @@ Partial Public Class frmUsers
                     Next
 
                     bCancel = False
-                    State = FormStates.Unchanged
-                    tsbSave.Enabled = False
-                    btnCancel.Enabled = False
-                    tsbNew.Enabled = True
                     Return False
 
                 Case MsgBoxResult.Yes
@@ -323,6 +319,9 @@ Partial Public Class frmUsers
     Private Sub dgUsers_SelectionChanged(sender As Object, e As EventArgs) Handles dgUsers.SelectionChanged
 
         If bCancel Then Exit Sub
+        ' The grid raises this again for the row whose edits are still on screen (after a
+        ' cancelled prompt); that row is neither prompted for nor reloaded.
+        If State <> FormStates.Unchanged AndAlso dgUsers.SelectedRows.Count > 0 AndAlso dgUsers.SelectedRows(0).Tag Is CurrentEmployee Then Exit Sub
         If Not SaveOrCancel() Then Exit Sub
         bIsLoading = True
 
@@ -591,7 +590,7 @@ Partial Public Class frmUsers
                 ' neither listed twice nor inserted twice.
                 For i As Integer = 0 To lstAssigned.Items.Count - 1
                     Dim li2 As Common_Objects.ListItem = lstAssigned.Items.Item(i)
-                    If li2.Text = li.Text And li2.Value = li.Value Then
+                    If li2.Text = li.Text And (CStr(li2.Value) = CStr(li.Value) Or CStr(li2.Value) = assignType & "," & CStr(li.Value)) Then
                         bCandidate = False
                     End If
                 Next
@@ -627,6 +626,7 @@ Partial Public Class frmUsers
         Me.Enabled = True
         Me.Cursor = Cursors.Default
         Cursor.Show()
+        pSelect.Dispose()
     End Sub
 
 End Class
