@@ -132,7 +132,9 @@ Partial Public Class frmUsers
             End If
         Else
             If MsgBox("Are you sure you want to remove this signature?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Confirm Delete") = MsgBoxResult.Yes Then
+                Dim oldSig As System.Drawing.Image = Me.pbSig.Image
                 Me.pbSig.Image = Nothing
+                If oldSig IsNot Nothing AndAlso oldSig IsNot CurrentEmployee.Signature Then oldSig.Dispose()
                 pbSig.Refresh()
                 ' The flag is set on load, remove and resize alike, so it means only that the
                 ' signature was touched.
@@ -167,9 +169,13 @@ Partial Public Class frmUsers
                     myCallBack = Nothing
                     ' The resize works on a copy of the current image. CInt rounds half to even,
                     ' so "120.5" becomes 120 and "121.5" becomes 122.
-                    objImage = New System.Drawing.Bitmap(Me.pbSig.Image).GetThumbnailImage(CInt(DT.txtNewWidth.Text), CInt(DT.txtNewHeight.Text), myCallBack, myCallBack2)
+                    Dim objCopy As New System.Drawing.Bitmap(Me.pbSig.Image)
+                    objImage = objCopy.GetThumbnailImage(CInt(DT.txtNewWidth.Text), CInt(DT.txtNewHeight.Text), myCallBack, myCallBack2)
+                    objCopy.Dispose()
 
+                    Dim oldImage As System.Drawing.Image = Me.pbSig.Image
                     Me.pbSig.Image = objImage
+                    If oldImage IsNot CurrentEmployee.Signature Then oldImage.Dispose()
 
                     pbSig.Refresh()
                     bSigChanged = True
@@ -183,6 +189,7 @@ Partial Public Class frmUsers
                     MsgBox("The values for new height and width must be numeric. Please try again.", MsgBoxStyle.Exclamation, "Entry Error")
                 End If
             End If
+            DT.Dispose()
         End If
 
     End Sub
@@ -241,6 +248,7 @@ Partial Public Class frmUsers
             If Not CurrentEmployee Is Nothing Then
                 Dim fOptions As New AP___Vendor_Management.frmSelectInvoicesOptions(CurrentEmployee.EmployeeID, AlmeVo.Enums.ObjectTypes.Employee, CurrentEmployee.DisplayNameFL)
                 fOptions.ShowDialog()
+                fOptions.Dispose()
 
             End If
 
@@ -331,7 +339,7 @@ Partial Public Class frmUsers
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             End Try
 
         End If
@@ -354,6 +362,7 @@ Partial Public Class frmUsers
             btnCancel.Enabled = True
             tsbNew.Enabled = False
         End If
+        bf.Dispose()
     End Sub
 
     Private Sub ClearForm()
