@@ -133,6 +133,10 @@ Partial Public Class frmUsers
         'Save
         If Not anEmployee.Save(gMgmtCO.AssignUsersBasedOnCostCenters, ErrMsg) Then
             MsgBox(ErrMsg)
+            fMain.StatusText = ""
+            Cursor.Current = Cursors.Default
+            Cursor.Show()
+            Exit Sub
         Else
             If anEmployee.AllData Then
                 ' This runs only after a successful save, when the user has access to all data.
@@ -141,7 +145,7 @@ Partial Public Class frmUsers
             End If
         End If
 
-        If gMgmtCO.AssignUsersBasedOnCostCenters Then
+        If gMgmtCO.AssignUsersBasedOnCostCenters And anEmployee.EmployeeID = gUsr.RefID Then
             gUsr.AllCostCenters = Not anEmployee.AssignByCostCenters
             If anEmployee.AssignByCostCenters Then
                 gUsr.AssignedCostCenters = anEmployee.AssignedCostCenters
@@ -162,15 +166,15 @@ Partial Public Class frmUsers
 
                 Dim supURL As String = System.Configuration.ConfigurationManager.AppSettings("supportAPIURL")
                 Dim updateURL As String = System.Configuration.ConfigurationManager.AppSettings("updateSupportUserURL")
-                ' Leaving here skips the form reset below. State, the buttons and the user list
-                ' stay as they were, even though the employee is already saved.
+                ' Leaving here skips only the support update. The form reset below still runs,
+                ' since the employee is already saved.
                 If String.IsNullOrWhiteSpace(supURL) Then
                     MsgBox("supportAPIURL key is missing from appSettings in app.config", vbOKOnly, gBrandName)
-                    Exit Sub
+                    Exit Try
                 End If
                 If String.IsNullOrWhiteSpace(updateURL) Then
                     MsgBox("updateSupportUserURL key is missing from appSettings in app.config", vbOKOnly, gBrandName)
-                    Exit Sub
+                    Exit Try
                 End If
 
 
@@ -207,6 +211,7 @@ Partial Public Class frmUsers
 
 
         Catch Ex As WebException
+            MsgBox("The support site could not be updated: " & Ex.Message, vbOKOnly, gBrandName)
         Catch Ex As Exception
 
         End Try
