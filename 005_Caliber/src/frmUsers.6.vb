@@ -33,9 +33,9 @@ Partial Public Class frmUsers
                 Loop
                 sFilePath = sDir & "\signature" & IIf(iInt > 0, "(" & iInt.ToString & ")", "") & ".jpg"
 
-                Dim bit As Bitmap = New Bitmap(CurrentEmployee.Signature)
-                bit.Save(sFilePath, ImageFormat.Jpeg)
-                bit.Dispose()
+                Using bit As Bitmap = New Bitmap(CurrentEmployee.Signature)
+                    bit.Save(sFilePath, ImageFormat.Jpeg)
+                End Using
 
                 ' Opens the chosen folder in the shell so the new file can be seen.
                 Process.Start(sDir)
