@@ -40,6 +40,8 @@ Public Class frmUsersList
                     clstUsers.Items.Add(combo, CType(combo.Tag, Boolean))
                 End If
             Next
+        Else
+            MsgBox("Error loading employees: " & sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End If
 
     End Sub
