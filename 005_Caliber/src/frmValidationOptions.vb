@@ -143,6 +143,7 @@ Public Class frmValidationOptions : Inherits DevExpress.XtraEditors.XtraForm
             chkNineDigit.Checked = False
             chk10Digit.Checked = True
             chkNineDigit.Visible = False
+            pnlCab.Visible = True
         ElseIf CType(cmbLockbox.SelectedItem, SharedObjects.ComboObj).ID = 6 Then
             chkIncludePrior.Checked = False
             chkIncludeCurrent.Checked = True
@@ -231,6 +232,10 @@ Public Class frmValidationOptions : Inherits DevExpress.XtraEditors.XtraForm
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+        If cmbLockbox.SelectedItem Is Nothing Then
+            MsgBox("You must select a type.", MsgBoxStyle.Information, "Error")
+            Exit Sub
+        End If
         mOuputType = CType(cmbLockbox.SelectedItem, SharedObjects.ComboObj).ID
 
         ' Only type 0 is validated. Each checked option among 9 digit, 10 digit, prior and second
