@@ -84,11 +84,16 @@ Public Class frmVehicleDetail
     If mCurUnitAccount IsNot Nothing Then
       sql = "EXEC LoadAllPossibleNamesFromUnitAccountID " & AlmeVo.xNullFunctions.iNull(mCurUnitAccount.ID, 1, True)
 
-      ' If the query fails, the list stays empty and no primary user can be chosen.
+      ' If the query fails, the message is shown and the list holds only the vehicle's current primary user, if any.
       If Globals.DT.SelectFill(sql, "Users", ds, msg) Then
         For Each r In ds.Tables("Users").Rows
           cboPrimaryUsers.Items.Add(New Common_Objects.VehiclePrimaryUser(r))
         Next
+      Else
+        MsgBox(msg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+        If mCurVehicle IsNot Nothing AndAlso mCurVehicle.PrimaryUser IsNot Nothing Then
+          cboPrimaryUsers.Items.Add(mCurVehicle.PrimaryUser)
+        End If
       End If
     End If
   End Sub
@@ -152,7 +157,7 @@ Public Class frmVehicleDetail
         ' With no selection, an empty primary user is stored rather than Nothing.
         .PrimaryUser = New Common_Objects.VehiclePrimaryUser
       End If
-      .Save(erMsg)
+      If Not .Save(erMsg) Then Exit Sub
     End With
     ' Setting DialogResult closes the dialog and returns OK to the caller.
     Me.DialogResult = Windows.Forms.DialogResult.OK
