@@ -108,12 +108,13 @@ Public Class frmVehicles
             Dim sw As Stopwatch = Stopwatch.StartNew
 
             Try
-                Dim frmVehicleDetail As New frmVehicleDetail(gCore.CurrentUnitAccount)
-                ' The list reloads only when the dialog closes with OK, so a cancelled add leaves
-                ' it untouched.
-                If frmVehicleDetail.ShowDialog = DialogResult.OK Then
-                    LoadRecords()
-                End If
+                Using frmVehicleDetail As New frmVehicleDetail(gCore.CurrentUnitAccount)
+                    ' The list reloads only when the dialog closes with OK, so a cancelled add leaves
+                    ' it untouched.
+                    If frmVehicleDetail.ShowDialog = DialogResult.OK Then
+                        LoadRecords()
+                    End If
+                End Using
 
             Catch
                 LoggingService.MethodTimeLogger.Fault(Reflection.MethodBase.GetCurrentMethod, Err)
@@ -131,11 +132,12 @@ Public Class frmVehicles
 
             Try
 
-                Dim frmVehicleDetail As New frmVehicleDetail(gCore.CurrentUnitAccount, dgMain.SelectedRows(0).Tag)
-                ' As with add, a cancelled edit skips the reload.
-                If frmVehicleDetail.ShowDialog = DialogResult.OK Then
-                    LoadRecords()
-                End If
+                Using frmVehicleDetail As New frmVehicleDetail(gCore.CurrentUnitAccount, dgMain.SelectedRows(0).Tag)
+                    ' As with add, a cancelled edit skips the reload.
+                    If frmVehicleDetail.ShowDialog = DialogResult.OK Then
+                        LoadRecords()
+                    End If
+                End Using
 
             Catch
                 LoggingService.MethodTimeLogger.Fault(Reflection.MethodBase.GetCurrentMethod, Err)
@@ -158,6 +160,9 @@ Public Class frmVehicles
                     Dim veh As Common_Objects.Vehicle = dgMain.SelectedRows(0).Tag
                     Dim cError As String = ""
                     veh.Delete(cError)
+                    If cError <> "" Then
+                        MsgBox(cError, MsgBoxStyle.Exclamation, "Delete Vehicle")
+                    End If
 
                     LoadRecords()
 
