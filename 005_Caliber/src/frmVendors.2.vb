@@ -228,6 +228,10 @@ Partial Public Class frmVendors
 
 		Dim stpwtch As Stopwatch = Stopwatch.StartNew
 		Try
+			If e.Error IsNot Nothing Then
+				MsgBox(e.Error.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Vendor Loading Error")
+			End If
+
 			dgMain.SetProperties()
 			dgMain.ClearSelection()
 
@@ -374,7 +378,7 @@ Partial Public Class frmVendors
 				End If
 			End If
 
-			If mOtherPayees Is Nothing Then
+			If mOtherPayees Is Nothing OrElse Not mOtherPayees.Tables.Contains("OP") Then
 				mOtherPayees = New DataSet
 
 				strSQL = "EXEC [LoadAllOtherPayees]"
