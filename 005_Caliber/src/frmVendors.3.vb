@@ -237,7 +237,7 @@ Partial Public Class frmVendors
                 ' The vendor is saved before the management form opens, so the form gets a real
                 ' VendorID. Cancelling that form therefore still leaves the new vendor saved and
                 ' listed.
-                NewVendor.Save(sErr)
+                If Not NewVendor.Save(sErr) Then Exit Sub
 
                 EventFactory.Factory.RaiseAddedNewVendorEvent()
                 ' The new-vendor event and the reload happen before the dialog, so the name
@@ -311,7 +311,12 @@ Partial Public Class frmVendors
                     ' DeleteObject takes the object type, the vendor ID and the acting user's
                     ' RefID, in that order.
                     sSQL = "EXEC DeleteObject " & AlmeVo.Enums.ObjectTypes.Vendor & ", " & xNullFunctions.iNull(iVendorID, 1, True) & ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
+                    sRet = ""
                     DT.ExecuteSQL(sSQL, sRet, Nothing)
+                    If sRet <> "" Then
+                        MsgBox(sRet, MsgBoxStyle.Exclamation, gBrandName)
+                        Exit Sub
+                    End If
                     ' The row is removed from the grid directly instead of reloading the whole
                     ' list.
                     dgMain.RemoveRow(dgMain.SelectedRows(0))
