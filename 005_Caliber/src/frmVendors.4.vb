@@ -32,6 +32,7 @@ Partial Public Class frmVendors
             Dim ins1 As APClasses.VendorInsurance
             Dim insNew1 As APClasses.VendorInsurance
             Dim sDate1 As String
+            Dim dExp As Date
 
             sSQL = ""
             Me.Cursor = Cursors.WaitCursor
@@ -136,7 +137,7 @@ Partial Public Class frmVendors
 
                     ' This save runs before the insurance blocks because each policy copies
                     ' cl.VendorID as its VendorID.
-                    cl.Save(sError)
+                    If Not cl.Save(sError) Then Continue For
                     If sNull(r("Liab Insur Co"), 0, True) <> "" Then
                         ins = New APClasses.VendorInsurance(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr.RefID)
                         ' insNew is another reference to the object in ins, so ins.Save persists
@@ -150,11 +151,10 @@ Partial Public Class frmVendors
                         sDate = sNull(r("Liab Insr Exp Date"), 0, True)
                         ' An all-zero date means no expiration date, and ExpirationDate keeps
                         ' whatever value the new object already holds.
-                        If sDate <> "00000000" Then
-                            ' The legacy field is yyyyMMdd. The substrings (4,2), (6,2) and (0,4)
-                            ' are rearranged into MM/dd/yyyy before CDate, so parsing follows the
-                            ' current culture's date order.
-                            insNew.ExpirationDate = CDate(sDate.Substring(4, 2) & "/" & sDate.Substring(6, 2) & "/" & sDate.Substring(0, 4))
+                        If sDate <> "00000000" AndAlso Date.TryParseExact(sDate, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dExp) Then
+                            ' The legacy field is yyyyMMdd and is parsed with that exact
+                            ' format. A blank or unreadable value is treated like no date.
+                            insNew.ExpirationDate = dExp
                         End If
                         ' Payment holding is on only when the expiration is strictly later than
                         ' tomorrow. A policy expiring today or tomorrow gets False.
@@ -175,8 +175,8 @@ Partial Public Class frmVendors
                         insNew1.InsuranceCompany = sNull(r("WRKC Insr Insur Co"), 0, True)
                         insNew1.PolicyNumber = sNull(r("WRKC Insr Policy Number"), 0, True)
                         sDate1 = sNull(r("WRKC Insr Exp Date"), 0, True)
-                        If sDate1 <> "00000000" Then
-                            insNew1.ExpirationDate = CDate(sDate1.Substring(4, 2) & "/" & sDate1.Substring(6, 2) & "/" & sDate1.Substring(0, 4))
+                        If sDate1 <> "00000000" AndAlso Date.TryParseExact(sDate1, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dExp) Then
+                            insNew1.ExpirationDate = dExp
                         End If
                         If insNew1.ExpirationDate > DateAdd(DateInterval.Day, 1, Today) Then
                             insNew1.HoldPaymentOnExpiration = True
@@ -317,7 +317,11 @@ Partial Public Class frmVendors
 
                 Dim sError As String = ""
                 r.RunReport(sError)
-                ReportGenUtility.Functions.ShowReportViewer(r, False)
+                If sError <> "" Then
+                    MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Else
+                    ReportGenUtility.Functions.ShowReportViewer(r, False)
+                End If
 
                 Me.Cursor = Cursors.Default
                 Cursor.Show()
