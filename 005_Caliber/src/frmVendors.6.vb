@@ -18,29 +18,30 @@ Partial Public Class frmVendors
             Dim sSQL As String
 
             If Not gCore.CurrentClient Is Nothing Then
-                Dim FormNew As New frmSelectVendors(String.Concat("Select Vendors for ", gCore.CurrentClient.Name))
+                Using FormNew As New frmSelectVendors(String.Concat("Select Vendors for ", gCore.CurrentClient.Name))
 
-                sErr = ""
-                sSQL = ""
+                    sErr = ""
+                    sSQL = ""
 
-                If FormNew.ShowDialog() Then
-                    ' Only this client's allowed rows (RefType 1, DoNotAllow null or 0) are
-                    ' removed, so do-not-allow assignments survive the reassignment.
-                    sSQL = "DELETE FROM VendorAssignments WHERE RefID = " & xNullFunctions.iNull(gCore.CurrentClient.ClientID, 1, True) & " AND RefType = 1 AND ISNULL(DoNotAllow, 0) = 0"
-                    ' Inserts run only after a successful delete, but each insert's own result is
-                    ' not checked.
-                    If DT.Delete(sSQL, sErr, 0) Then
-                        For Each li In FormNew.clstVendors.CheckedItems
-                            sSQL = "INSERT INTO VendorAssignments (VendorID, RefID, RefType, DoNotAllow) VALUES (" & xNullFunctions.iNull(li.Value, 1, True) & ", " & xNullFunctions.iNull(gCore.CurrentClient.ClientID, 1, True) & ", 1, 0)"
-                            DT.Insert(sSQL, sErr)
-                        Next
+                    If FormNew.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                        ' Only this client's allowed rows (RefType 1, DoNotAllow null or 0) are
+                        ' removed, so do-not-allow assignments survive the reassignment.
+                        sSQL = "DELETE FROM VendorAssignments WHERE RefID = " & xNullFunctions.iNull(gCore.CurrentClient.ClientID, 1, True) & " AND RefType = 1 AND ISNULL(DoNotAllow, 0) = 0"
+                        ' Inserts run only after a successful delete, but each insert's own result is
+                        ' not checked.
+                        If DT.Delete(sSQL, sErr, 0) Then
+                            For Each li In FormNew.clstVendors.CheckedItems
+                                sSQL = "INSERT INTO VendorAssignments (VendorID, RefID, RefType, DoNotAllow) VALUES (" & xNullFunctions.iNull(li.Value, 1, True) & ", " & xNullFunctions.iNull(gCore.CurrentClient.ClientID, 1, True) & ", 1, 0)"
+                                DT.Insert(sSQL, sErr)
+                            Next
+                        End If
+
+                        ' The cached list is cleared and reloaded even when the delete failed, so the
+                        ' panel shows what the database holds.
+                        gCore.CurrentClient.Vendors.Clear()
+                        LoadVendors()
                     End If
-
-                    ' The cached list is cleared and reloaded even when the delete failed, so the
-                    ' panel shows what the database holds.
-                    gCore.CurrentClient.Vendors.Clear()
-                    LoadVendors()
-                End If
+                End Using
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
