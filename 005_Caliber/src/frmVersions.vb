@@ -17,20 +17,24 @@ Public Class frmVersions
                     Dim lCount As Integer
                     Dim lStream As System.IO.Stream
                     Dim lReq = System.Net.WebRequest.Create(lVersion.URL)
-                    Dim lBinReader = New System.IO.BinaryReader(lReq.GetResponse.GetResponseStream)
-                    'create a temp name
-                    Dim lFileName As String = System.IO.Path.GetTempFileName
-                    lStream = System.IO.File.OpenWrite(lFileName)
-                    lCount = lBinReader.Read(lBytes, 0, lBytes.Length)
-                    Do While lCount > 0
-                        lStream.Write(lBytes, 0, lCount)
-                        lStream.Flush()
-                        lCount = lBinReader.Read(lBytes, 0, lBytes.Length)
-                    Loop
-                    lStream.Close()
-                    pdfView.LoadDocument(lFileName)
-                    wbMain.Visible = False
-                    pdfView.Visible = True
+                    Using lBinReader = New System.IO.BinaryReader(lReq.GetResponse.GetResponseStream)
+                        'create a temp name
+                        Dim lFileName As String = System.IO.Path.GetTempFileName
+                        lStream = System.IO.File.OpenWrite(lFileName)
+                        Try
+                            lCount = lBinReader.Read(lBytes, 0, lBytes.Length)
+                            Do While lCount > 0
+                                lStream.Write(lBytes, 0, lCount)
+                                lStream.Flush()
+                                lCount = lBinReader.Read(lBytes, 0, lBytes.Length)
+                            Loop
+                        Finally
+                            lStream.Close()
+                        End Try
+                        pdfView.LoadDocument(lFileName)
+                        wbMain.Visible = False
+                        pdfView.Visible = True
+                    End Using
                 Catch ex As Exception
                     ' If the download or the PDF load fails, the URL is shown in the browser
                     ' instead.
@@ -102,8 +106,8 @@ Public Class frmVersions
 
     Private Sub btnEmail_Click(sender As Object, e As EventArgs) Handles btnEmail.Click
         If cboVersions.SelectedItem Is Nothing Then Exit Sub
-        ' "%0a" is a URL-encoded line feed, so the text can sit in a mailto link as is; the other
-        ' paths turn it back into vbCrLf.
+        ' "%0a" stands for a line feed: the mailto link turns it into one and encodes the whole
+        ' text; the other paths turn it back into vbCrLf.
         Dim lBody As String = DirectCast(cboVersions.SelectedItem, CaliberVersion).Text("%0a")
         Dim lUsr As New UserLibrary.User
         Dim lErr As String = ""
@@ -123,7 +127,7 @@ Public Class frmVersions
                 '  like to 400MB for uploading and posting).
                 If lBody.Length > 2083 Then
                     Clipboard.SetText(lBody.Replace("%0a", vbCrLf))
-                    Process.Start("mailto:&subject=Version Changes&body=")
+                    Process.Start("mailto:?subject=Version Changes&body=")
                     ' The keystrokes go to whichever window has focus, so they reach the new
                     ' message only if the mail client opens within these two seconds.
                     System.Threading.Thread.Sleep(2000)
@@ -131,7 +135,7 @@ Public Class frmVersions
                     MsgBox("If the body of your email doesn't include a list of the version changes, then please click inside the body area of the email and select paste (or type CTRL-v)." _
                          & vbCrLf & vbCrLf & "Pasting is necessary because the maximum length of the message body using the 'mailto' function was exceeded.", MsgBoxStyle.Information, "Please Paste Into Body of Message")
                 Else
-                    Process.Start("mailto:&subject=Version Changes&body=" & lBody)
+                    Process.Start("mailto:?subject=Version Changes&body=" & Uri.EscapeDataString(lBody.Replace("%0a", vbLf)))
                 End If
             Catch ex As Exception
                 MsgBox("Email client failed to start.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
