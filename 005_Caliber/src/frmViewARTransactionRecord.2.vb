@@ -67,7 +67,7 @@ Partial Public Class frmViewARTransactionRecord
         End If
 
         'if we have docs
-        btnViewCheck.visible = IsBankDocumentAvailable(mCurTrans.ID, AlmeVo.Enums.LockboxDocumentTypes.CheckImage)
+        If mCurTrans IsNot Nothing Then btnViewCheck.visible = IsBankDocumentAvailable(mCurTrans.ID, AlmeVo.Enums.LockboxDocumentTypes.CheckImage)
         ' bIsLoading is cleared only on this path; the early Return False leaves it True.
         bIsLoading = False
         Return True
