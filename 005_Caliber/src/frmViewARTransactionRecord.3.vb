@@ -142,7 +142,8 @@ Partial Public Class frmViewARTransactionRecord
         Dim row As DataRow
         Dim count As Integer = 0
         Dim colwidth As Integer = 100
-        Dim g As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        Dim bmp As New Bitmap(1, 1)
+        Dim g As Graphics = Graphics.FromImage(bmp)
         Dim sSQL As String = ""
 
         dgGL.ClearDG()
@@ -182,6 +183,8 @@ Partial Public Class frmViewARTransactionRecord
                          IIf(xNullFunctions.bNull(row("Debit"), 0, True), FormatCurrency(xNullFunctions.decNull(row("Amount"), 0, True, Nothing)), ""),
                          IIf(Not xNullFunctions.bNull(row("Debit"), 0, True), FormatCurrency(xNullFunctions.decNull(row("Amount"), 0, True, Nothing)), ""))
         Next
+        g.Dispose()
+        bmp.Dispose()
         dgGL.SetProperties()
     End Sub
 
@@ -338,6 +341,7 @@ Partial Public Class frmViewARTransactionRecord
             If fInvoice.ShowDialog() = DialogResult.OK Then
                 bNeedToReload = True
             End If
+            fInvoice.Dispose()
         Else
             Dim iResult As Integer
             EventFactory.Factory.RaiseOpenNewAPInvoiceEntryFormAsDialog(CInt(llViewInvoice.Tag), iResult)
@@ -357,6 +361,7 @@ Partial Public Class frmViewARTransactionRecord
         End If
 
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
 End Class
