@@ -264,6 +264,7 @@ Partial Public Class frmViewARTransactionRecord
     ''' document or either credential is empty, the worker ends without showing anything.
     ''' </summary>
     Private Sub bwViewCheck_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwViewCheckQUAVENO.DoWork
+        AABCHeckSuccesss = True
         Dim ar = DirectCast(e.Argument, ARTransaction)
 
         'Get the ExternalTransactionID.
@@ -351,7 +352,9 @@ Partial Public Class frmViewARTransactionRecord
         End If
 
         ' A Nothing result means the error or PDF path has already handled the user.
-        If e.Result IsNot Nothing Then
+        If e.Error IsNot Nothing Then
+            XtraMessageBox.Show("Error retrieving check image: " & e.Error.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ElseIf e.Result IsNot Nothing Then
             Dim img = DirectCast(e.Result, Integrations.Banking.CheckImage)
             Dim f As New frmCheck({img})
             f.ShowDialog()
@@ -361,6 +364,7 @@ Partial Public Class frmViewARTransactionRecord
     Private Sub bwViewCheck_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwViewCheckQUAVENO.RunWorkerCompleted, bwViewCheckELMENIA.RunWorkerCompleted
         If fStatus IsNot Nothing Then
             fStatus.Close()
+            fStatus.Dispose()
         End If
 
         If AABCHeckSuccesss = False Then MsgBox(ELMENIACheckError, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
