@@ -93,7 +93,7 @@ Public Class frmViewMCBARTransactionRecord
         bIsLoading = True
         mCurTrans = art
         ClearForm()
-        Me.llViewBatch.Enabled = False
+        Me.llViewBatch.Enabled = True
 
         If Not mCurTrans Is Nothing Then
             If LoadCurrentTransaction() Then
@@ -121,7 +121,7 @@ Public Class frmViewMCBARTransactionRecord
             SetTextBoxText_THREADSAFE(txtPostingDate, mCurTrans.PostingDate.ToShortDateString)
             SetTextBoxText_THREADSAFE(txtRefNumber, mCurTrans.RefNumber)
 
-            txtPaymentType.Text = mCurTrans.PaymentType.ToString()
+            SetTextBoxText_THREADSAFE(txtPaymentType, mCurTrans.PaymentType.ToString())
             bIsRefund = mCurTrans.Refund
 
             ' The invoice link shows only for a nonzero RefundInvoiceID. The same ID goes into the
@@ -169,7 +169,7 @@ Public Class frmViewMCBARTransactionRecord
             If Not mCurTrans.IsReversed Then
                 If mCurTrans.TransactionType = Enums.MCBTransactionType.Payment OrElse
                 (mCurTrans.TransactionType = Enums.MCBTransactionType.NonBillable AndAlso DirectCast(mCurTrans, MCBTransactions.McbArNonBillableTransaction).PostingCodeType = Globals.iFinanceChargePostingCodeType) Then
-                    SetTextBoxText_THREADSAFE(txtOpenAmount, CDbl(mCurTrans.FormattedAmount).ToString("C2") - mAmountApplied)
+                    SetTextBoxText_THREADSAFE(txtOpenAmount, (CDbl(mCurTrans.FormattedAmount) - mAmountApplied).ToString("C2"))
                 End If
             End If
         Catch ex As Exception
@@ -340,7 +340,8 @@ Public Class frmViewMCBARTransactionRecord
             Dim row As ControlsLib.DJDataGridViewRow
             Dim lineCount As Integer = 0
             Dim descriptionWidth = 100
-            Dim g As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+            Dim bmp As New Bitmap(1, 1)
+            Dim g As Graphics = Graphics.FromImage(bmp)
             sTran = ""
 
             colGLDescriptioncl.MinimumWidth = 100
@@ -376,6 +377,8 @@ Public Class frmViewMCBARTransactionRecord
                 row.CreateCells(dgClientGeneralLedgerEntries, CDate(xNullFunctions.dNull(dr("PostingDate"))).ToShortDateString, xNullFunctions.sNull(dr("AccountName")), xNullFunctions.sNull(dr("CostCenterName")), xNullFunctions.sNull(dr("Description")), IIf(CBool(xNullFunctions.bNull(dr.Item("Debit"))), Functions.FormatCurrency(xNullFunctions.decNull(dr.Item("Amount"))), ""), IIf(Not CBool(xNullFunctions.bNull(dr.Item("Debit"))), Functions.FormatCurrency(xNullFunctions.decNull(dr.Item("Amount"))), ""))
             Next
             dgClientGeneralLedgerEntries.SetProperties()
+            g.Dispose()
+            bmp.Dispose()
         End If
     End Sub
 
@@ -383,7 +386,8 @@ Public Class frmViewMCBARTransactionRecord
         Dim sTranDesc As String = ""
         Dim tCount As Integer = 0
         Dim descriptionWidth = 100
-        Dim g As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        Dim bmp As New Bitmap(1, 1)
+        Dim g As Graphics = Graphics.FromImage(bmp)
         dgCorporateGeneralLedgerEntries.ClearDG()
         colGLDescription.MinimumWidth = 100
         colGLDescription.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
@@ -421,6 +425,8 @@ Public Class frmViewMCBARTransactionRecord
             row.CreateCells(dgCorporateGeneralLedgerEntries, CDate(xNullFunctions.dNull(dr("PostingDate"))).ToShortDateString, xNullFunctions.sNull(dr("AccountName")), xNullFunctions.sNull(dr("CostCenterName")), xNullFunctions.sNull(dr("Description")), IIf(CBool(xNullFunctions.bNull(dr.Item("Debit"))), Functions.FormatCurrency(xNullFunctions.decNull(dr.Item("Amount"))), ""), IIf(Not CBool(xNullFunctions.bNull(dr.Item("Debit"))), Functions.FormatCurrency(xNullFunctions.decNull(dr.Item("Amount"))), ""))
         Next
         dgCorporateGeneralLedgerEntries.SetProperties()
+        g.Dispose()
+        bmp.Dispose()
     End Sub
 
     Private Sub LoadLineItems()
