@@ -45,7 +45,7 @@ Public Class frmViewMCInvoices
 
         Dim sSQL As String = ""
         sSQL = "EXEC LoadMCInvoices " & AlmeVo.xNullFunctions.iNull(mProblemID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(mClientID, 1, True)
-        ' On failure the grid stays empty and sError is not shown.
+        ' On failure the grid stays empty and sError is shown.
         If Globals.DT.SelectFill(sSQL, "Invoices", ds, sError) Then
 
             For Each objRow As DataRow In ds.Tables("Invoices").Rows
@@ -61,6 +61,10 @@ Public Class frmViewMCInvoices
 
             dgMain.ClearSelection()
             dgMain.AutoResizeColumns()
+
+        Else
+
+            MsgBox(sError, MsgBoxStyle.Exclamation, "Load Invoices")
 
         End If
 
@@ -94,7 +98,7 @@ Public Class frmViewMCInvoices
 
                 If bResult Then
 
-                    ' A failed download or an empty document closes nothing and shows no message.
+                    ' An empty document closes nothing and shows no message.
                     If Not (bytDoc Is Nothing) Then
 
                         ' Invoice ID 42 gives "reprint_42_" plus the current date and time with
@@ -112,6 +116,10 @@ Public Class frmViewMCInvoices
                         End If
 
                     End If
+
+                Else
+
+                    MsgBox(sError, MsgBoxStyle.Exclamation, "Open Invoice Document")
 
                 End If
 
