@@ -35,6 +35,10 @@ Public Class frmViewNP
         arCSO.Clear()
         SQL = "EXEC LoadClientStageOverrides " & AlmeVo.xNullFunctions.iNull(ClientID, 1, True)
         Globals.DT.SelectFill(SQL, "OV", DT, ErrMsg)
+        If ErrMsg <> "" Then
+            MsgBox(ErrMsg, MsgBoxStyle.Critical, "Error")
+            Exit Sub
+        End If
         For Each r As DataRow In DT.Tables("OV").Rows
             Dim cso As New ClientStageOverride
 
@@ -102,6 +106,10 @@ Public Class frmViewNP
             SQL = "EXEC SaveClientStageOverrides " & AlmeVo.xNullFunctions.iNull(ClientID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(stage.StageID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(dgMain.GetCellValue(row, colNextActionDays.Index), 1, True) &
                   ", " & AlmeVo.xNullFunctions.sNull(dgMain.GetCellValue(row, colFineAmount.Index), 1, True) & ", " & AlmeVo.xNullFunctions.bNull(dgMain.GetCellValue(row, colAssessFine.Index), 1, True)
             Globals.DT.ExecuteSQL(SQL, ErrMsg, Nothing)
+            If ErrMsg <> "" Then
+                MsgBox(ErrMsg, MsgBoxStyle.Critical, "Error")
+                Exit Sub
+            End If
         Next
 
         State = AlmeVo.Enums.ObjectStates.ModeEdit
@@ -115,6 +123,7 @@ Public Class frmViewNP
     End Sub
 
     Private Sub btnReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReset.Click
+        If curNP Is Nothing Then Exit Sub
         dgMain.ClearDG()
 
         For Each stage As Common_Objects.NotificationStage In curNP.Stages
