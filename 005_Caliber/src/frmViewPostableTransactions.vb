@@ -157,6 +157,7 @@ Public Class frmViewPostableTransactions
                         it.ARTransactionID = ARTransID
                         it.Save(eMsg)
                         bPosted = True
+                        dgr.Cells(0).Value = False
                     Else
                         ' Answering No leaves without setting DialogResult, so the form stays
                         ' open, rows already posted stay posted and the account refresh is
@@ -274,7 +275,7 @@ Public Class frmViewPostableTransactions
                 .ACH = False
                 If .PostingCode.Type = Enums.PostingCodeTypes.Credit Then
                     For i As Integer = 0 To dgMain.Rows.Count - 1
-                        If xNullFunctions.decNull(dgMain.Rows(i).Cells(5).Value, 0, True, Nothing) <> 0 Then
+                        If TypeOf dgMain.Rows(i).Tag Is ARTransaction AndAlso xNullFunctions.decNull(dgMain.Rows(i).Cells(5).Value, 0, True, Nothing) <> 0 Then
                             Dim origPayment As ARTransaction = dgMain.Rows(i).Tag
                             Dim ap As New AppliedPayment(AppliedPayment.AppliedPaymentApplicationTypes.AppliedPayment)
                             ap.PostingDate = arTrans.PostingDate
