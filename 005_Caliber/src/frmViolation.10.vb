@@ -49,7 +49,7 @@ Partial Public Class frmViolation
                 'Setup the form
                 NewPictureForm.Text = "Edit Picture"
                 NewPictureForm.lblAuthor.Text = pr.Author
-                NewPictureForm.txtFilePath.Text = gUserSettingsPath & "PicRecs\" & pr.Filename
+                NewPictureForm.txtFilePath.Text = gUnifiedUserSettingsPath & "PicRecs\" & pr.Filename
                 NewPictureForm.txtCaption.Text = pr.Caption
                 ' The dialog gets its own copy of the bitmap, so it does not share the instance
                 ' shown in pbMain, which is cleared after the dialog closes.
@@ -74,7 +74,7 @@ Partial Public Class frmViolation
                     ' uploaded. Any other path is treated as a new file to upload. The prefill and
                     ' this comparison must build the path the same way, or an unchanged file would
                     ' be uploaded again.
-                    If NewPictureForm.txtFilePath.Text = gUserSettingsPath & "PicRecs\" & pr.Filename Then
+                    If NewPictureForm.txtFilePath.Text = gUnifiedUserSettingsPath & "PicRecs\" & pr.Filename Then
                         pr.Path = ""
                         pr.UploadPicRec = False
                     Else
@@ -97,6 +97,7 @@ Partial Public Class frmViolation
                     ' edited record.
                     lstPictures_SelectedIndexChanged(New Object, New EventArgs)
                 End If
+                NewPictureForm.Dispose()
 
             End If
 
@@ -158,9 +159,13 @@ Partial Public Class frmViolation
                     ' afterwards.
                     indx = lstPictures.SelectedIndex
                     eMsg = ""
-                    ' The item is removed from the list and from the violation whatever Delete
-                    ' reports in eMsg.
+                    ' The item is removed from the list and from the violation only when Delete
+                    ' reports no error in eMsg.
                     pr.Delete(eMsg)
+                    If eMsg <> "" Then
+                        MsgBox("There was an error deleting the picture." & Environment.NewLine & Environment.NewLine & "Details: " & eMsg, MsgBoxStyle.Exclamation, gBrandName)
+                        Exit Sub
+                    End If
                     lstPictures.Items.Remove(pr)
                     curViolation.Pictures.Remove(pr)
                     If lstPictures.Items.Count > 0 Then
@@ -280,8 +285,9 @@ Partial Public Class frmViolation
                             Dim tempBitmap As Bitmap = New Bitmap(pbMain.Image)
                             ' The output is always JPEG, whatever extension the user typed.
                             tempBitmap.Save(sfd.FileName, Imaging.ImageFormat.Jpeg)
+                            tempBitmap.Dispose()
+                            MsgBox("Image saved to " & sfd.FileName, MsgBoxStyle.Information, gBrandName)
                         End If
-                        MsgBox("Image saved to " & sfd.FileName, MsgBoxStyle.Information, gBrandName)
                     Catch ex As Exception
                         MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
                     End Try
@@ -420,6 +426,7 @@ Partial Public Class frmViolation
                     ' show the edited values.
                     lstRecs_SelectedIndexChanged(New Object, New EventArgs)
                 End If
+                NewRecordingForm.Dispose()
             End If
         Catch __ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), __ex)
