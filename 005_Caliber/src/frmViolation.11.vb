@@ -103,6 +103,10 @@ Partial Public Class frmViolation
                 Dim iIndex As Integer = lstRecs.SelectedIndex
                 Dim erMsg As String = ""
                 pr.Delete(erMsg)
+                If erMsg <> "" Then
+                    MsgBox(erMsg, MsgBoxStyle.Exclamation, "Delete Recording")
+                    Return
+                End If
                 lstRecs.Items.Remove(pr)
                 ' The recording is taken out of both the list and the violation's VoiceRecordings
                 ' so they stay in step.
