@@ -209,21 +209,22 @@ Partial Public Class frmViolation
                             ' With several links, the user picks which PDocs to drop. A failed
                             ' DeleteLink stops the loop, and links removed before it stay removed.
                             If ltr.Count > 1 Then
-                                Dim oLetterList As New frmLetterList(ltr.ActionLinks)
+                                Using oLetterList As New frmLetterList(ltr.ActionLinks)
 
-                                If oLetterList.ShowDialog() = DialogResult.OK Then
-                                    If oLetterList.SelectedList IsNot Nothing Then
-                                        For Each link As ActionLink In oLetterList.SelectedList
-                                            If Not ltr.DeleteLink(link.PDocID, sError) Then
-                                                MessageBox.Show(sError, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                                Exit Try
-                                            End If
-                                        Next
-                                    Else
-                                        MessageBox.Show("No letters selected.", AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                        Exit Try
+                                    If oLetterList.ShowDialog() = DialogResult.OK Then
+                                        If oLetterList.SelectedList IsNot Nothing Then
+                                            For Each link As ActionLink In oLetterList.SelectedList
+                                                If Not ltr.DeleteLink(link.PDocID, sError) Then
+                                                    MessageBox.Show(sError, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                    Exit Try
+                                                End If
+                                            Next
+                                        Else
+                                            MessageBox.Show("No letters selected.", AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                            Exit Try
+                                        End If
                                     End If
-                                End If
+                                End Using
                             ElseIf ltr.Count = 1 AndAlso
                                    MessageBox.Show("Are you sure you wish to delete this letter?", AlmeVo.Globals.gBrandName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                                 Dim link As ActionLink = ltr.ActionLinks(0)
@@ -277,7 +278,10 @@ Partial Public Class frmViolation
                             Next
 
                             If va IsNot Nothing Then
-                                va.Delete(sError)
+                                If Not va.Delete(sError) Then
+                                    MessageBox.Show(sError, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    Exit Try
+                                End If
 
                                 dgActions.RemoveRow(dgrActions)
 
@@ -444,6 +448,7 @@ Partial Public Class frmViolation
                             If listTest.ShowDialog = DialogResult.OK Then
                                 bIsValid = True
                             End If
+                            listTest.Dispose()
                         End If
                     End If
 
@@ -483,7 +488,10 @@ Partial Public Class frmViolation
                                 End If
                             End If
 
-                            va.Delete(sError)
+                            If Not va.Delete(sError) Then
+                                MessageBox.Show(sError, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Exit Try
+                            End If
 
                             dgActions.RemoveRow(dgActions.SelectedRows(0))
 
@@ -644,11 +652,20 @@ Partial Public Class frmViolation
 
                     'delete from ViolationFines
                     SQL = "EXEC DeleteFineFromViolationActionID " & xNullFunctions.iNull(va.ID, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
+                    sError = ""
                     Globals.DT.ExecuteSQL(SQL, sError, Nothing)
+                    If sError <> "" Then
+                        MsgBox(sError)
+                        Return False
+                    End If
+                Else
+                    Return False
                 End If
 
             Catch ex As Exception
                 Return False
+            Finally
+                selDate.Dispose()
             End Try
 
             Return True
