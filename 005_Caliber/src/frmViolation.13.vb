@@ -85,38 +85,39 @@ Partial Public Class frmViolation
                     ' More than one link shows a picker, exactly one opens that link directly, and
                     ' none is reported as an error.
                     If curLetter.ActionLinks.Count > 1 Then
-                        Dim frmLL As New frmLetterList(curLetter.ActionLinks)
-                        If frmLL.ShowDialog = Windows.Forms.DialogResult.OK Then
-                            If frmLL.SelectedList IsNot Nothing Then
-                                If frmLL.SelectedList.Count > 0 Then
-                                    'Can just pass the docids instead of the ActionLinks List since each
-                                    'ActionHistoryID is it's own unique logical document-
-                                    Dim arrDocs As New ArrayList
-                                    For Each curLink As ActionLink In frmLL.SelectedList
-                                        ' Several links can point at the same PDocID. Duplicates
-                                        ' are dropped so each document is passed only once.
-                                        If Not arrDocs.Contains(curLink.PDocID) Then
-                                            arrDocs.Add(curLink.PDocID)
+                        Using frmLL As New frmLetterList(curLetter.ActionLinks)
+                            If frmLL.ShowDialog = Windows.Forms.DialogResult.OK Then
+                                If frmLL.SelectedList IsNot Nothing Then
+                                    If frmLL.SelectedList.Count > 0 Then
+                                        'Can just pass the docids instead of the ActionLinks List since each
+                                        'ActionHistoryID is it's own unique logical document-
+                                        Dim arrDocs As New ArrayList
+                                        For Each curLink As ActionLink In frmLL.SelectedList
+                                            ' Several links can point at the same PDocID. Duplicates
+                                            ' are dropped so each document is passed only once.
+                                            If Not arrDocs.Contains(curLink.PDocID) Then
+                                                arrDocs.Add(curLink.PDocID)
+                                            End If
+                                        Next
+                                        Dim res As Boolean = curLetter.ViewDocument(arrDocs, errString)
+                                        If Not res Then
+                                            MessageBox.Show(errString, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                            ' The Finally block does not reset the cursor. Every early
+                                            ' return in this handler has to put the default cursor
+                                            ' back itself, or the wait cursor stays up.
+                                            Me.Cursor = Cursors.Default
+                                            Cursor.Show()
+                                            Exit Sub
                                         End If
-                                    Next
-                                    Dim res As Boolean = curLetter.ViewDocument(arrDocs, errString)
-                                    If Not res Then
-                                        MessageBox.Show(errString, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                        ' The Finally block does not reset the cursor. Every early
-                                        ' return in this handler has to put the default cursor
-                                        ' back itself, or the wait cursor stays up.
+                                    Else
+                                        MessageBox.Show("No letters selected.", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                                         Me.Cursor = Cursors.Default
                                         Cursor.Show()
                                         Exit Sub
                                     End If
-                                Else
-                                    MessageBox.Show("No letters selected.", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                    Me.Cursor = Cursors.Default
-                                    Cursor.Show()
-                                    Exit Sub
                                 End If
                             End If
-                        End If
+                        End Using
                     ElseIf curLetter.ActionLinks.Count = 1 Then
                         For Each curLink As ActionLink In curLetter.ActionLinks
 
@@ -331,89 +332,92 @@ Partial Public Class frmViolation
 
             ' Fines are checked for before this dialog is shown. The user's fine choice is asked
             ' only after units have been confirmed.
-            Dim frm As New frmUnitSelection(curClient.ClientID, arrDests, ObjectTypes.Violation, True, False, False)
-            'Check for fines-
-            If dgActions.AllRows.Count = 0 Then
-                LoadActions()
-            End If
-
-            For Each r As DataGridViewRow In dgActions.AllRows
-                Dim c As ViolationAction = CType(r.Tag, ViolationAction)
-                'Only look for fines assessed in the violation-
-                If c.ActionType = ViolationActions.Assessed And c.RefType = ViolationActionReferenceTypes.Fine And c.RefID > 0 Then
-                    bFines = True
-                    Exit For
-                End If
-            Next
-            'If the form successfully loaded-
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Using frm As New frmUnitSelection(curClient.ClientID, arrDests, ObjectTypes.Violation, True, False, False)
                 'Check for fines-
-                If bFines Then
-                    ' Cancel leaves before anything is saved or copied. When the violation has no
-                    ' fines, bPostFines stays False and no copy gets fines posted.
-                    Select Case MsgBox("This violation includes fines. Do you want to post fines on the newly created violations?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Violation Includes Fines")
-                        Case MsgBoxResult.Cancel
-                            Exit Sub
-                        Case MsgBoxResult.Yes
-                            bPostFines = True
-                        Case MsgBoxResult.No
-                            bPostFines = False
-                        Case Else
-                            'Do nothing and proceed-
-                    End Select
+                If dgActions.AllRows.Count = 0 Then
+                    LoadActions()
                 End If
 
-                ' These two lists are not filled here. The destinations go into arrDests.
-                Dim arrUnits As New ArrayList, arrGroups As New ArrayList
-
-                'Save to get the ViolationID-
-                Dim loadedGroups As ArrayList = frm.LoadedGroups
-
-                ' Selected units count only when their group's id is in LoadedGroups. Groups
-                ' outside that list are skipped whatever the Selected flag on their units says.
-                For Each groupRow As DataGridViewRow In frm.dgGroups.Rows
-                    Dim curGroup As Group = CType(groupRow.Tag, Group)
-                    If loadedGroups.Contains(curGroup.ID) Then
-                        For Each u As Unit In curGroup.Units
-                            If u.Selected Then
-                                ' Each destination is a three-item list: group id, unit id, unit
-                                ' account id. The reads further down depend on this order. A unit
-                                ' with no current account gets 0; for example, group 12 and unit
-                                ' 340 with no account gives {12, 340, 0}.
-                                Dim arr As New ArrayList
-                                arr.Add(curGroup.ID)
-                                arr.Add(u.UnitID)
-                                If u.CurrentUnitAccount IsNot Nothing Then
-                                    arr.Add(u.CurrentUnitAccount.ID)
-                                Else
-                                    arr.Add(0)
-                                End If
-                                arrDests.Add(arr)
-                            End If
-                        Next
+                For Each r As DataGridViewRow In dgActions.AllRows
+                    Dim c As ViolationAction = CType(r.Tag, ViolationAction)
+                    'Only look for fines assessed in the violation-
+                    If c.ActionType = ViolationActions.Assessed And c.RefType = ViolationActionReferenceTypes.Fine And c.RefID > 0 Then
+                        bFines = True
+                        Exit For
                     End If
                 Next
+                'If the form successfully loaded-
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    'Check for fines-
+                    If bFines Then
+                        ' Cancel leaves before anything is saved or copied. When the violation has no
+                        ' fines, bPostFines stays False and no copy gets fines posted.
+                        Select Case MsgBox("This violation includes fines. Do you want to post fines on the newly created violations?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Violation Includes Fines")
+                            Case MsgBoxResult.Cancel
+                                Exit Sub
+                            Case MsgBoxResult.Yes
+                                bPostFines = True
+                            Case MsgBoxResult.No
+                                bPostFines = False
+                            Case Else
+                                'Do nothing and proceed-
+                        End Select
+                    End If
 
-                ' Nothing is saved until the user has confirmed the unit selection and, where
-                ' asked, the fine choice. Cancelling either dialog leaves the violation unsaved
-                ' and creates no copies.
-                SaveViolation(False)
+                    ' These two lists are not filled here. The destinations go into arrDests.
+                    Dim arrUnits As New ArrayList, arrGroups As New ArrayList
 
-                ' Every destination gets its own Duplicate call with its own fresh errString. The
-                ' same saved violation is the source for each copy.
-                For Each ar As ArrayList In arrDests
-                    'Then duplicate-
-                    Dim curGroupID, curUnitID, curUnitAccountID As Integer
-                    curGroupID = CType(ar(0), Integer)
-                    curUnitID = CType(ar(1), Integer)
-                    curUnitAccountID = CType(ar(2), Integer)
+                    'Save to get the ViolationID-
+                    Dim loadedGroups As ArrayList = frm.LoadedGroups
 
-                    Dim errString As String = ""
-                    curViolation.Duplicate(curGroupID, curUnitID, curUnitAccountID, bPostFines, errString)
-                Next
+                    ' Selected units count only when their group's id is in LoadedGroups. Groups
+                    ' outside that list are skipped whatever the Selected flag on their units says.
+                    For Each groupRow As DataGridViewRow In frm.dgGroups.Rows
+                        Dim curGroup As Group = CType(groupRow.Tag, Group)
+                        If loadedGroups.Contains(curGroup.ID) Then
+                            For Each u As Unit In curGroup.Units
+                                If u.Selected Then
+                                    ' Each destination is a three-item list: group id, unit id, unit
+                                    ' account id. The reads further down depend on this order. A unit
+                                    ' with no current account gets 0; for example, group 12 and unit
+                                    ' 340 with no account gives {12, 340, 0}.
+                                    Dim arr As New ArrayList
+                                    arr.Add(curGroup.ID)
+                                    arr.Add(u.UnitID)
+                                    If u.CurrentUnitAccount IsNot Nothing Then
+                                        arr.Add(u.CurrentUnitAccount.ID)
+                                    Else
+                                        arr.Add(0)
+                                    End If
+                                    arrDests.Add(arr)
+                                End If
+                            Next
+                        End If
+                    Next
+
+                    ' Nothing is saved until the user has confirmed the unit selection and, where
+                    ' asked, the fine choice. Cancelling either dialog leaves the violation unsaved
+                    ' and creates no copies.
+                    SaveViolation(False)
+
+                    ' Every destination gets its own Duplicate call with its own fresh errString. The
+                    ' same saved violation is the source for each copy.
+                    For Each ar As ArrayList In arrDests
+                        'Then duplicate-
+                        Dim curGroupID, curUnitID, curUnitAccountID As Integer
+                        curGroupID = CType(ar(0), Integer)
+                        curUnitID = CType(ar(1), Integer)
+                        curUnitAccountID = CType(ar(2), Integer)
+
+                        Dim errString As String = ""
+                        If Not curViolation.Duplicate(curGroupID, curUnitID, curUnitAccountID, bPostFines, errString) Then
+                            MessageBox.Show(errString, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        End If
+                    Next
 
 
-            End If
+                End If
+            End Using
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
