@@ -25,10 +25,14 @@ Partial Public Class frmViolation
             Dim CaliberReport As New Reports.DataGridReport(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dgNotes, clientName, clientAddress, 0, clientID)
             Dim sError As String = ""
             CaliberReport.RunHTMLReport(sError)
+            If sError <> "" Then
+                MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
             Dim rview As New Reports.frmReportViewer(CaliberReport, False)
             rview.ShowDialog()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 
@@ -112,10 +116,10 @@ Partial Public Class frmViolation
                 Dim charIndex As Integer = extensionList.LastIndexOf(",")
                 extensionList = extensionList.Remove(charIndex, 1).Insert(charIndex, " or")
 
-                ' Only the text after the last dot is compared, and the match is exact.
-                ' "photo.JPG" fails against "jpg", and a name with no dot is compared whole. One
+                ' Only the text after the last dot is compared, ignoring case, so "photo.JPG"
+                ' matches "jpg", and a name with no dot is compared whole. One
                 ' rejected file ends the whole drop before anything is uploaded.
-                If Not imageExtensions.Contains(fileSplit.Last()) Then
+                If Not imageExtensions.Contains(fileSplit.Last(), StringComparer.OrdinalIgnoreCase) Then
                     Dim errorMsg = String.Format("Cannot upload the file. The file type is not allowed for '{0}'." &
                                                  "To attach a photo, please upload a {1} file type.", filePath, extensionList)
                     Dim errorTitle = "File Type Error"
@@ -188,10 +192,13 @@ Partial Public Class frmViolation
             ' index and the total.
             bwPicturesUpload.ReportProgress(0, String.Format(uploadPicturesMessage, i, oPics.Count))
 
-            If Not oPic.Save(sError) Then MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
-            ' This runs on the worker thread, so the list is updated through the marshalling
-            ' helper.
-            AddObjectToList_THREADSAFE(Me.lstPictures, oPic)
+            If Not oPic.Save(sError) Then
+                MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Else
+                ' This runs on the worker thread, so the list is updated through the marshalling
+                ' helper.
+                AddObjectToList_THREADSAFE(Me.lstPictures, oPic)
+            End If
         Next
     End Sub
 
