@@ -401,7 +401,10 @@ Partial Public Class frmViolation
          cboCategories.ClearItems()
 
          strSQL = "EXEC LoadClientKBCategories 0, " & xNullFunctions.iNull(curClient.ClientID, 1, True)
-         Globals.DT.SelectFill(strSQL, "KBC", ds, strMessage)
+         If Not Globals.DT.SelectFill(strSQL, "KBC", ds, strMessage) Then
+            MsgBox(strMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Try
+         End If
 
          ' A category is listed only when it is marked Assigned, whether or not it is inactive.
          For Each dr As DataRow In ds.Tables("KBC").Rows
