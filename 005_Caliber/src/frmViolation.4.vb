@@ -236,6 +236,7 @@ Partial Public Class frmViolation
 	    If IsValidated() = False Then Return False
 	    Dim sErMsg As String = ""
 	    Dim pAction As ViolationAction = Nothing
+	    Dim pCreatedAction As ViolationAction = Nothing
 	    ' The date part comes from the date picker and the time of day from the separate time
 	    ' picker.
 	    Dim datViolation As New DateTime(dpViolationDate.Value.Year, dpViolationDate.Value.Month, dpViolationDate.Value.Day, dpViolationTime.EditValue.Hour, dpViolationTime.EditValue.Minute, dpViolationTime.EditValue.Second)
@@ -313,8 +314,10 @@ Partial Public Class frmViolation
 	            pAction.TemplateID = 0
 	            pAction.TemplateName = ""
 	            .Actions.Insert(0, pAction)
+	            pCreatedAction = pAction
 	            Dim sViolationNumber As String = ""
 	            If Not GetNewViolationNumber(sViolationNumber, sErMsg) Then
+	                .Actions.Remove(pCreatedAction)
 	                MsgBox("Violation failed to save for the following reason:  " & sErMsg, MsgBoxStyle.Exclamation, "Save Failure")
 	                Return False
 	            End If
@@ -357,7 +360,6 @@ Partial Public Class frmViolation
 	                    Else
 	                        pAction.PDocID = 0
 	                    End If
-	                    .Actions.Insert(0, pAction)
 	                    lblFollowUpDate.Text = "Now"
 	                    chkPrint.Checked = False
 	                    .Print = False
@@ -385,6 +387,7 @@ Partial Public Class frmViolation
 	            pbHelpDuplicate.Visible = True
 	            Return True
 	        Else
+	            If pCreatedAction IsNot Nothing Then .Actions.Remove(pCreatedAction)
 	            MsgBox("Violation failed to save for the following reason:  " & sErMsg, MsgBoxStyle.Exclamation, "Save Failure")
 	            Return False
 	        End If
