@@ -158,7 +158,10 @@ Partial Public Class frmViolation
 
             '///Load the stages here
             strSql = "EXEC LoadStagesForViolationItem " & xNullFunctions.iNull(curClient.ClientID, , True) & ", " & xNullFunctions.iNull(CType(cboItems.SelectedItem, KBItem).KBItemID, , True)
-            DT.SelectFill(strSql, "VA", ds, sError)
+            If DT.SelectFill(strSql, "VA", ds, sError) = False Then
+                MsgBox("The stages for this violation item could not be loaded: " & sError, MsgBoxStyle.Exclamation, "Load Error")
+                Exit Sub
+            End If
 
             For Each curR As DataRow In ds.Tables("VA").Rows
                 Dim curStage As New ViolationActionShort(curR)
