@@ -90,6 +90,7 @@ Partial Public Class frmViolation
                                 If MsgBox("Posting the Fine to AR failed. " & vbCrLf & vbCrLf &
                                           "The error message is:  " & sError & vbCrLf & vbCrLf &
                                           "Do you want to continue with the notification process?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Transaction Failed") = MsgBoxResult.No Then Return
+                                fine = Nothing
                                 Exit Try
                             End If
                             fine.Amount = FineAmount
@@ -99,7 +100,10 @@ Partial Public Class frmViolation
                             fine.Author = gUsr.DisplayFL
                             fine.FineDate = Today
                             fine.ViolationID = curViolation.ViolationID
-                            fine.Save(Globals.DT, sError)
+                            If Not fine.Save(Globals.DT, sError) Then
+                                fine = Nothing
+                                Exit Try
+                            End If
 
                             ' Fines and actions are inserted at index 0, which keeps the newest
                             ' entry first.
@@ -128,7 +132,9 @@ Partial Public Class frmViolation
 
                             Me.SaveViolation(False)
                         Catch ex As Exception
-
+                            MsgBox("Recording the Fine failed. " & vbCrLf & vbCrLf &
+                                   "The error message is:  " & ex.Message, MsgBoxStyle.Exclamation, "Fine Not Recorded")
+                            Return
                         End Try
 
                     End If
