@@ -63,20 +63,21 @@ Partial Public Class frmViolation
 
                 'Check if History Mode is enabled
                 If chkHistoryMode.Checked Then
-                    Dim frm As New SharedObjects.frmSelectDate("Please enter the date for this action:")
-                    ' If the date dialog is cancelled, dtQ stays at today and the action still
-                    ' goes ahead.
-                    If frm.ShowDialog() = DialogResult.OK Then
-                        'User selected a date.  We need to do some validation:
-                        dtQ = New Date(frm.SelectedDate.Year, frm.SelectedDate.Month, frm.SelectedDate.Day, Microsoft.VisualBasic.DateAndTime.Now.Hour, Microsoft.VisualBasic.DateAndTime.Now.Minute, Microsoft.VisualBasic.DateAndTime.Now.Second)
+                    Using frm As New SharedObjects.frmSelectDate("Please enter the date for this action:")
+                        ' If the date dialog is cancelled, dtQ stays at today and the action still
+                        ' goes ahead.
+                        If frm.ShowDialog() = DialogResult.OK Then
+                            'User selected a date.  We need to do some validation:
+                            dtQ = New Date(frm.SelectedDate.Year, frm.SelectedDate.Month, frm.SelectedDate.Day, Microsoft.VisualBasic.DateAndTime.Now.Hour, Microsoft.VisualBasic.DateAndTime.Now.Minute, Microsoft.VisualBasic.DateAndTime.Now.Second)
 
-                        'Is the action date supposed to be earlier than the current inspection date?
-                        If dtQ < New Date(dpViolationDate.Value.Year, dpViolationDate.Value.Month, dpViolationDate.Value.Day) Then
-                            'Yep...don't allow the save...display a message.
-                            MsgBox("You cannot set an action date earlier than the violation inspection date. Either backdate the inspection date or select an action date that is after the current inspection date.", MsgBoxStyle.Exclamation, "Invalid Action Date")
-                            Exit Sub
+                            'Is the action date supposed to be earlier than the current inspection date?
+                            If dtQ < New Date(dpViolationDate.Value.Year, dpViolationDate.Value.Month, dpViolationDate.Value.Day) Then
+                                'Yep...don't allow the save...display a message.
+                                MsgBox("You cannot set an action date earlier than the violation inspection date. Either backdate the inspection date or select an action date that is after the current inspection date.", MsgBoxStyle.Exclamation, "Invalid Action Date")
+                                Exit Sub
+                            End If
                         End If
-                    End If
+                    End Using
                 End If
 
                 '******************************************************************************
@@ -228,6 +229,8 @@ Partial Public Class frmViolation
                                     bAssessFine = False
                                 End If
                             Catch ex As Exception
+                                MsgBox(String.Format("Posting the Fine to AR failed. {0}{0}The error message is:  {1}", vbCrLf, ex.Message), MsgBoxStyle.Exclamation, "Transaction Failed")
+                                bAssessFine = False
                             End Try
                         Else
                             'Ask user if they want to create an action regarding the assessment of a fine, despite
@@ -526,7 +529,7 @@ Partial Public Class frmViolation
                     bIsLoading = True
                     LastNotificationDate = Me.GetLastNotificationDateAndSetNextAction
                     If bLastNotificationExists Then
-                        lblFollowUpDate.Text = dtOnlyDate.ToShortDateString()
+                        lblFollowUpDate.Text = dpNextFollowUpDate.Value.ToShortDateString
                     Else
                         lblFollowUpDate.Text = "Now"
                     End If
