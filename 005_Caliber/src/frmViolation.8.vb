@@ -467,7 +467,7 @@ Partial Public Class frmViolation
                 ' violation. The hearing is then put at the front of curViolation.Hearings before
                 ' the grid reloads.
                 cHearing.ViolationID = curViolation.ViolationID
-                cHearing.Save(sMsg)
+                If Not cHearing.Save(sMsg) Then Return
                 curViolation.Hearings.Insert(0, cHearing)
                 LoadHearings()
             End If
@@ -536,6 +536,10 @@ Partial Public Class frmViolation
                     ' The hearing is deleted first, then removed from curViolation.Hearings so the
                     ' reloaded grid no longer lists it.
                     cHearing.Delete(sMsg)
+                    If sMsg <> "" Then
+                        MsgBox(sMsg, vbOKOnly + vbExclamation, AlmeVo.Globals.gBrandName)
+                        Return
+                    End If
                     curViolation.Hearings.Remove(cHearing)
                     LoadHearings()
                 End If
