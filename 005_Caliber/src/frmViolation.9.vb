@@ -276,6 +276,7 @@ Partial Public Class frmViolation
                     curPolyRect = New Rectangle(pbX, pbY, pbWidth, pbHeight)
 
                     g.DrawImage(drawBMP, curPolyRect)
+                    CType(drawBMP, IDisposable).Dispose()
 
                     ' The typed coordinates are the source of the marker. When both read as 0, no
                     ' marker is drawn, so (0,0) cannot be marked.
@@ -314,7 +315,9 @@ Partial Public Class frmViolation
 
                         ' CInt(13 / 2) rounds 6.5 to even, giving 6. The halo spans seX-9 to seX+9
                         ' and seY-8 to seY+9 around a cross of seX±6, seY±6.
-                        g.FillEllipse(New SolidBrush(Color.LightGoldenrodYellow), seX - CInt(dX / 2) - 3, seY - CInt(dY / 2) - 2, dX + 5, dY + 4)
+                        Using haloBrush As New SolidBrush(Color.LightGoldenrodYellow)
+                            g.FillEllipse(haloBrush, seX - CInt(dX / 2) - 3, seY - CInt(dY / 2) - 2, dX + 5, dY + 4)
+                        End Using
 
                         g.DrawLine(xPen, seX - CInt(dX / 2), seY - CInt(dY / 2), seX + CInt(dX / 2), seY + CInt(dY / 2))
                         g.DrawLine(xPen, seX - CInt(dX / 2), seY - CInt(dY / 2), seX + CInt(dX / 2), seY + CInt(dY / 2))
@@ -322,6 +325,7 @@ Partial Public Class frmViolation
                         g.DrawLine(xPen, seX - CInt(dX / 2), seY + CInt(dY / 2), seX + CInt(dX / 2), seY - CInt(dY / 2))
 
                         g.DrawEllipse(xPen, seX - CInt(dX / 2) - 3, seY - CInt(dY / 2) - 2, dX + 5, dY + 4)
+                        xPen.Dispose()
                     End If
 
                 Else
@@ -399,34 +403,35 @@ Partial Public Class frmViolation
 
                         ' Photos are read from the PicRecs folder under gUnifiedUserSettingsPath
                         ' by the record's Filename.
-                        Dim bmpStream As New FileStream(sPicRecPath & "PicRecs\" & pr.Filename, FileMode.Open, FileAccess.Read)
+                        Using bmpStream As New FileStream(sPicRecPath & "PicRecs\" & pr.Filename, FileMode.Open, FileAccess.Read)
 
-                        Dim pic As Image = Image.FromStream(bmpStream)
+                            Dim pic As Image = Image.FromStream(bmpStream)
 
-                        UtilityClasses.Imaging.ImageHelper.FixImageOrientation(pic)
+                            UtilityClasses.Imaging.ImageHelper.FixImageOrientation(pic)
 
-                        ' The picture is never enlarged past its own size along the side that is
-                        ' fitted.
-                        Dim maxWidth = Math.Min(pic.Width, .tbPictures.Right - .pbMain.Left - 8)
-                        Dim maxHeight = Math.Min(pic.Height, .tbPictures.Height - 22)
+                            ' The picture is never enlarged past its own size along the side that is
+                            ' fitted.
+                            Dim maxWidth = Math.Min(pic.Width, .tbPictures.Right - .pbMain.Left - 8)
+                            Dim maxHeight = Math.Min(pic.Height, .tbPictures.Height - 22)
 
-                        ' Landscape fits the width and portrait fits the height, keeping the
-                        ' ratio. Example: 1600x1200 with maxWidth 400 gives 400x300.
-                        If (pic.Width > pic.Height) Then
-                            .pbMain.Width = maxWidth
-                            .pbMain.Height = (pic.Height / pic.Width) * maxWidth
-                        Else
-                            .pbMain.Height = maxHeight
-                            .pbMain.Width = (pic.Width / pic.Height) * maxHeight
-                        End If
+                            ' Landscape fits the width and portrait fits the height, keeping the
+                            ' ratio. Example: 1600x1200 with maxWidth 400 gives 400x300.
+                            If (pic.Width > pic.Height) Then
+                                .pbMain.Width = maxWidth
+                                .pbMain.Height = (pic.Height / pic.Width) * maxWidth
+                            Else
+                                .pbMain.Height = maxHeight
+                                .pbMain.Width = (pic.Width / pic.Height) * maxHeight
+                            End If
 
-                        ' An Image from FromStream needs its stream open for its lifetime. The
-                        ' clone lets both be released here.
-                        .pbMain.Image = pic.Clone
-                        pic.Dispose()
-                        pic = Nothing
-                        bmpStream.Close()
-                        bmpStream.Dispose()
+                            ' An Image from FromStream needs its stream open for its lifetime. The
+                            ' clone lets both be released here.
+                            .pbMain.Image = pic.Clone
+                            pic.Dispose()
+                            pic = Nothing
+                            bmpStream.Close()
+                            bmpStream.Dispose()
+                        End Using
 
                         GCwrap.Collect()
                     Catch ex As Exception
@@ -484,21 +489,22 @@ Partial Public Class frmViolation
 
                         If Not pr.Save(sError) Then
                             MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+                        Else
+
+                            ' The worker receives a list, even for a single picture.
+                            continueUploadPicture = True
+                            bwPicturesUpload = New BackgroundWorker
+                            bwPicturesUpload.WorkerSupportsCancellation = False
+                            bwPicturesUpload.WorkerReportsProgress = True
+                            Dim d As List(Of PicRec) = New List(Of PicRec)
+                            d.Add(pr)
+                            bwPicturesUpload.RunWorkerAsync(d)
+
+                            ' The status form is modal and opened after the worker starts, so this
+                            ' handler does not return until the form closes.
+                            fPicturesUploadStatus = New frmStatus(String.Empty, True, True, False)
+                            fPicturesUploadStatus.ShowDialog()
                         End If
-
-                        ' The worker receives a list, even for a single picture.
-                        continueUploadPicture = True
-                        bwPicturesUpload = New BackgroundWorker
-                        bwPicturesUpload.WorkerSupportsCancellation = False
-                        bwPicturesUpload.WorkerReportsProgress = True
-                        Dim d As List(Of PicRec) = New List(Of PicRec)
-                        d.Add(pr)
-                        bwPicturesUpload.RunWorkerAsync(d)
-
-                        ' The status form is modal and opened after the worker starts, so this
-                        ' handler does not return until the form closes.
-                        fPicturesUploadStatus = New frmStatus(String.Empty, True, True, False)
-                        fPicturesUploadStatus.ShowDialog()
                     End If
                     ' The dialog is disposed whether it was confirmed or cancelled.
                     .Dispose()
