@@ -215,6 +215,10 @@ Public Class frmWorkLogOptions
 
         Dim err As String = ""
         wlDefinition.RunReport(err)
+        If err <> "" Then
+            MessageBox.Show(err, ReportTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
 
         ReportGenUtility.Functions.ShowReportViewer(wlDefinition, False)
 
