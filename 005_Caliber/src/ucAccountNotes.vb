@@ -269,10 +269,14 @@ Public Class ucAccountNotes
             If MsgBox("Are you sure you want to delete this note?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Confirm Delete") = MsgBoxResult.Yes Then
                 n.State = Enums.ObjectStates.Deleted
                 n.Delete(err)
-                ' The row is removed and the selection cleared, so the edit and delete buttons are
-                ' disabled again.
-                dgNotes.RemoveRow(dgr)
-                dgNotes.ClearSelection()
+                If err <> "" Then
+                    MsgBox(err, MsgBoxStyle.Exclamation, "Delete Error")
+                Else
+                    ' The row is removed and the selection cleared, so the edit and delete buttons are
+                    ' disabled again.
+                    dgNotes.RemoveRow(dgr)
+                    dgNotes.ClearSelection()
+                End If
             End If
         End If
     End Sub
@@ -418,13 +422,6 @@ Public Class ucAccountNotes
 
     Private Function GetFilters() As Integer Implements IAccountNotesView.GetFilters
 
-        ShowUnitNotesToolStripMenuItem.Checked = True
-        ShowUnitAccountNotesToolStripMenuItem.Checked = True
-        ShowViolationNotesToolStripMenuItem.Checked = True
-        ShowMaintenanceNotesToolStripMenuItem.Checked = True
-        ShowDelinquencyNotesToolStripMenuItem.Checked = True
-        ShowArchitecturalNotesToolStripMenuItem.Checked = True
-
         ' Each filter item is one bit: Unit 1, Unit Account 2, Violation 4, Maintenance 8,
         ' Delinquency 16, Architectural 32. A checked item converts to -1 in VB, so Math.Abs turns
         ' it into 1. For example, Unit and Violation alone give 1 + 4 = 5.
@@ -475,15 +472,19 @@ Public Class ucAccountNotes
             ' One file per user settings folder; it is rewritten whole on each save.
             Dim ffn As String = gUserSettingsPath & "\accountNotes.ini"
 
+            If mAccountNotesFormSettings Is Nothing Then
+                Return
+            End If
             If System.IO.File.Exists(ffn) Then
                 System.IO.File.Delete(ffn)
             End If
-            Dim fs As New System.IO.FileStream(ffn, IO.FileMode.Create, IO.FileAccess.ReadWrite)
-            Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-            formatter.Serialize(fs, mAccountNotesFormSettings)
-            fs.Flush()
-            fs.Close()
-            fs.Dispose()
+            Using fs As New System.IO.FileStream(ffn, IO.FileMode.Create, IO.FileAccess.ReadWrite)
+                Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                formatter.Serialize(fs, mAccountNotesFormSettings)
+                fs.Flush()
+                fs.Close()
+                fs.Dispose()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -500,13 +501,14 @@ Public Class ucAccountNotes
 
                 Dim ffn As String = gUserSettingsPath & "\accountNotes.ini"
                 If System.IO.File.Exists(ffn) Then
-                    Dim fs As New System.IO.FileStream(ffn, IO.FileMode.Open, IO.FileAccess.ReadWrite)
-                    Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                    formatter.Binder = New NotesSettingsBinder()
-                    mAccountNotesFormSettings = formatter.Deserialize(fs)
-                    fs.Flush()
-                    fs.Close()
-                    fs.Dispose()
+                    Using fs As New System.IO.FileStream(ffn, IO.FileMode.Open, IO.FileAccess.ReadWrite)
+                        Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                        formatter.Binder = New NotesSettingsBinder()
+                        mAccountNotesFormSettings = formatter.Deserialize(fs)
+                        fs.Flush()
+                        fs.Close()
+                        fs.Dispose()
+                    End Using
                 Else
                     ' With no saved file, only Unit and Unit Account notes are shown, the same as
                     ' the designer defaults.
