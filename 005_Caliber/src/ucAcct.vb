@@ -160,7 +160,7 @@ Public Class ucAcct
 
         If Not Globals.fMain.CheckRolePropertyForForm("Unit Owner Accounts", True) AndAlso
             Globals.fMain.OwnerAccountsToolStripMenuItem.Checked Then
-            ToggleToolbox1("Unit Owner Accounts", False)
+            ToggleToolbox1("Owner Accounts", False)
             Globals.fMain.OwnerAccountsToolStripMenuItem.Checked = False
         End If
 
@@ -490,7 +490,7 @@ Public Class ucAcct
                     If String.IsNullOrEmpty(fs.Field) Then
                         yPos = prevYPos + 16
                     ElseIf String.IsNullOrEmpty(sPrevFieldName) AndAlso prevYPos <> 0 Then
-                        yPos = prevYPos + 6
+                        yPos = prevYPos + maxVar1Height + 6
                     End If
 
                     'Write Field with Font8 at position xPos, yPos
@@ -502,7 +502,7 @@ Public Class ucAcct
                         If fsValue <> "" Then
                             For Each tLnk As LinkLabel In mARListLinkLabels
                                 If tLnk.Tag = fs.Field Then
-                                    tLnk.Font = fFont8
+                                    If Not fFont8.Equals(tLnk.Font) Then tLnk.Font = CType(fFont8.Clone(), Font)
                                     ' For the "tax id #" field the link text shows asterisks
                                     ' instead of the value.
                                     tLnk.Text = IIf(fs.Field.Trim.ToLower = "tax id #", "**********", fsValue)
@@ -548,6 +548,10 @@ Public Class ucAcct
             ' control. Moving this small panel to the furthest right and bottom extends scrolling
             ' over the whole fact sheet.
             pnlScroll.Location = New Point(xFurthestRight, yPos)
+
+            fFont8BoldUnderline.Dispose()
+            fFont8.Dispose()
+            fBrush.Dispose()
 
             g = Nothing
         Catch
@@ -633,7 +637,7 @@ Public Class ucAcct
         For Each p As DevExpress.XtraBars.Docking.DockPanel In newdockman.Panels
             If p.Text.Trim.ToLower.StartsWith("unit list") Then
                 If p.Visibility <> DevExpress.XtraBars.Docking.DockVisibility.AutoHide Then
-                    fPM.ChangeToggleState(ts)
+                    fUL.ChangeToggleState(ts)
                 End If
             End If
         Next
@@ -788,8 +792,14 @@ Public Class ucAcct
 
         Try
             Dim tbarDisplayFactSheetItems As New System.Collections.ArrayList
+            Dim tOldLinkLabels As List(Of LinkLabel) = mARListLinkLabels
             mARListLinkLabels = New List(Of LinkLabel)
             mFactSheetUnitAccount = 0
+            If tOldLinkLabels IsNot Nothing Then
+                For Each tOld As LinkLabel In tOldLinkLabels
+                    THREADED_Control_Remove(tOld)
+                Next
+            End If
 
             Dim ds As New DataSet
             Dim sError As String = ""
@@ -1579,6 +1589,15 @@ Public Class ucAcct
             Else
                 c.Parent = pc
             End If
+        End If
+    End Sub
+
+    Private Sub THREADED_Control_Remove(ByVal c As Control)
+        If pnlMain.InvokeRequired Then
+            pnlMain.Invoke(New Action(Of Control)(AddressOf THREADED_Control_Remove), c)
+        Else
+            pnlMain.Controls.Remove(c)
+            c.Dispose()
         End If
     End Sub
 
