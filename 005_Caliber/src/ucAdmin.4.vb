@@ -243,7 +243,10 @@ Partial Public Class ucAdmin
             mAcct.ResumeLayout()
             Me.ResumeLayout()
         Catch ex As Exception
-            'Do Nothing
+            If mAcct IsNot Nothing Then
+                mAcct.DontSelectUnit = False
+            End If
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
         End Try
     End Sub
 
