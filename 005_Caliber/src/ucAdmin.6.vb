@@ -255,6 +255,7 @@ Partial Public Class ucAdmin
                 lr.DoNotProcess = frm.DoNotProcess
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
         End Try
 
         Return False
