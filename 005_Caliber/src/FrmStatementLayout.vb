@@ -73,6 +73,7 @@ Public Class FrmStatementLayout
         idelta = 0
         ' A new bitmap sized to the picture box is made on each redraw. StretchImage then fits it
         ' to the control.
+        Dim oldBmp As Bitmap = bmpStatement
         bmpStatement = New Bitmap(w, h)
         Dim g As Graphics = Graphics.FromImage(bmpStatement)
 
@@ -87,6 +88,12 @@ Public Class FrmStatementLayout
             g.DrawString(li.DataText, li.DataFont, Brushes.Black, CType(li.DataTextPoint((idelta)), System.Drawing.PointF))
         Next
         pbStatement.Image = bmpStatement
+        If oldBmp IsNot Nothing Then oldBmp.Dispose()
+        g.Dispose()
+        aFont.Dispose()
+        aFont1.Dispose()
+        OCR.Dispose()
+        OCR2.Dispose()
 
     End Sub
 
