@@ -116,6 +116,31 @@ Public Class ShellJobTests2
         Assert.All(g.AllUnits.Cast(Of Common_Objects.Unit), Sub(u) Assert.Equal("Springfield", u.City))
     End Sub
 
+    ' Drive order (frmSetDriveOrder): with the numbers cleared, the first home clicked gets 1, a 1 typed
+    ' into the second pushes the first to 2, and the third home clicked then gets 3, not a second 2.
+    <Fact>
+    Public Sub DriveOrder_AHomeClickedAfterANumberWasTyped_GetsTheNextFreeNumber()
+        Dim core As DataCore.Core = Caliber.Globals.gCore
+        core.LoadStubs()
+        core.SetCurrentDataHierarchyObjects(core.GetObjectFromID(DataCore.Core.MainObjectTypes.Group, 1))
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmSetDriveOrder(1)
+                        f.Show()
+                        Dim grid = CType(Member(f, "dgMain"), DataGridView)
+                        Dim clickRow = Sub(i As Integer)
+                                           grid.Rows(i).Selected = True
+                                           Invoke(f, "dgMain_CellClick", grid, New DataGridViewCellEventArgs(0, i))
+                                       End Sub
+                        Click(f, "Button2")
+                        clickRow(0)
+                        grid.Rows(1).Cells(0).Value = 1
+                        Invoke(f, "dgMain_CellEndEdit", grid, New DataGridViewCellEventArgs(0, 1))
+                        clickRow(2)
+                        Assert.Equal({2, 1, 3}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells(0).Value)).ToArray())
+                    End Using
+                End Sub)
+    End Sub
+
     ' Labor, materials and services (frmMaintenanceCompany, AP menu): a saved material is listed by
     ' the form with its part number and price.
     <Fact>
