@@ -53,4 +53,29 @@ Public Class CouponLayoutSwitchTests
                 End Sub)
         Assert.Equal(before, Places(stub.ID))
     End Sub
+
+    ' The same in the statement coupon layouts (frmStatementLayouts): the stub layout saved after the moves keeps
+    ' each of its fields, the stub's among them, where it was.
+    <Fact>
+    Public Sub StatementLayouts_AStubLayoutSavedAfterMovingBetweenSizes_KeepsItsFieldsInPlace()
+        Dim er As String = ""
+        Dim stub As New Common_Objects.CouponSetting With {.Name = "Statement stub coupon", .CouponDimensions = AlmeVo.Enums.CouponSizes.SmallWithStub}
+        Assert.True(stub.Save(er), er)
+        Dim plain As New Common_Objects.CouponSetting With {.Name = "Statement plain coupon", .CouponDimensions = AlmeVo.Enums.CouponSizes.Small}
+        Assert.True(plain.Save(er), er)
+        Dim before = Places(stub.ID)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmStatementLayouts, closer As New Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToList().ForEach(Sub(d) d.Close())
+                        f.Show()
+                        Dim pick = Sub(name As String) f.cboCouponSettings.SelectedItem = f.cboCouponSettings.Items.OfType(Of Common_Objects.CouponSetting)().Single(Function(c) c.Name = name)
+                        pick("Statement stub coupon")
+                        f.cboCoupDimensions.SelectedIndex = 0
+                        pick("Statement plain coupon")
+                        pick("Statement stub coupon")
+                        f.btnSave.PerformClick()
+                    End Using
+                End Sub)
+        Assert.Equal(before, Places(stub.ID))
+    End Sub
 End Class
