@@ -283,8 +283,9 @@ Skip:
     Private Sub btnTruistCreds_Click(sender As Object, e As EventArgs) Handles btnTruistCreds.Click
         Try
             Dim bank As Bank = CommonFunctions.GetBank(lueBankTemplates.EditValue, Globals.DT)
-            Dim truistSettings As New frmTruistBankSettings(bank.IntegrationPartnerID)
-            truistSettings.ShowDialog()
+            Using truistSettings As New frmTruistBankSettings(bank.IntegrationPartnerID)
+                truistSettings.ShowDialog()
+            End Using
         Catch ex As Exception
             DevExpress.XtraEditors.XtraMessageBox.Show("Unable to open the bank settings. Please select a bank format." & Environment.NewLine & ex.Message, "Error Loading Bank", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
