@@ -325,8 +325,9 @@ Public Class frmTaskAgentValidationFileJob
     Private Sub btnTruistCreds_Click(sender As Object, e As EventArgs) Handles btnTruistCreds.Click
         Try
             Dim bank = GetBank(lueBankTemplates.EditValue, Globals.DT)
-            Dim frmTruistBankSettings As New frmTruistBankSettings(bank.IntegrationPartnerID)
-            frmTruistBankSettings.ShowDialog()
+            Using frmTruistBankSettings As New frmTruistBankSettings(bank.IntegrationPartnerID)
+                frmTruistBankSettings.ShowDialog()
+            End Using
         Catch ex As Exception
             XtraMessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
