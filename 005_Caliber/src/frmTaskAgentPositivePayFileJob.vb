@@ -192,6 +192,9 @@ Public Class frmTaskAgentPositivePayFileJob
         If bank.TaskAgentCredentialID > 0 Then
             Dim credential = TaskAgentClient.GetCredential(bank.TaskAgentCredentialID)
             Job.JobConfigurations.ElementAtOrDefault(0).ThirdPartyCredentialId = credential.ThirdPartyCredentialId
+        ElseIf cb.OldEditValue IsNot Nothing Then
+            ' Switched to a bank without credentials: the earlier bank's are dropped.
+            Job.JobConfigurations.ElementAtOrDefault(0).ThirdPartyCredentialId = Nothing
         End If
     End Sub
 
