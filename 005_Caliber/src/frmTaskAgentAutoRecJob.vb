@@ -226,10 +226,13 @@ Skip:
 
         Else
             Dim selectedBank As Bank = Common_Objects.CommonFunctions.GetBank(bankTemplateLookUp.EditValue, Globals.DT)
-            ' Only a bank with a positive TaskAgentCredentialID replaces the job's credential.
+            ' A bank with a positive TaskAgentCredentialID replaces the job's credential; switching
+            ' to a bank without one clears it.
             If selectedBank.TaskAgentCredentialID > 0 Then
                 Dim credential As TaskAgent.Models.ThirdPartyCredential = TaskAgentClient.GetCredential(selectedBank.TaskAgentCredentialID)
                 Job.JobConfigurations(0).ThirdPartyCredentialId = credential.ThirdPartyCredentialId
+            ElseIf bankTemplateLookUp.OldEditValue IsNot Nothing Then
+                Job.JobConfigurations(0).ThirdPartyCredentialId = Nothing
             End If
         End If
 
