@@ -120,6 +120,26 @@ Public Class LedgerJobTests2
         Exec("UPDATE ARTransactions SET DelinquencyID = NULL WHERE DelinquencyID = 77")
     End Sub
 
+    ' Transferring entries: unticking an entry of a delinquency unticks the other entries of that
+    ' delinquency too, so none of them moves alone.
+    <Fact>
+    Public Sub TransferTransactions_UntickingADelinquentEntry_UnticksTheOtherEntriesOfItsDelinquency()
+        Exec("UPDATE ARTransactions SET DelinquencyID = 77 WHERE ARTransactionID IN (3, 6)")
+        Dim ds As New System.Data.DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill("EXEC LoadUnitTransactionAccountDetails 3, 1", "D", ds, er), er)
+        Dim entries As New ArrayList({3, 6}.Select(Function(id) New Common_Objects.ARTransaction(ds.Tables("D").Select("ARTransactionID = " & id).Single(), 0)).ToList())
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmTransferTransactions(entries, New ArrayList, New ArrayList From {Drawing.Color.White, Drawing.Color.White}, 1)
+                        Dim grid = CType(Member(f, "_dgMain"), ControlsLib.DJDataGridView)
+                        Dim rows = grid.AllRows.Cast(Of DataGridViewRow).ToList()
+                        grid.SetCellValue(rows(0), 0, True)
+                        grid.SetCellValue(rows(0), 0, False)
+                        Assert.False(CBool(grid.GetCellValue(rows(1), 0)))
+                    End Using
+                End Sub)
+        Exec("UPDATE ARTransactions SET DelinquencyID = NULL WHERE DelinquencyID = 77")
+    End Sub
+
     ' Corporate accounting (the client dashboard's accounting summary): the association's corporate
     ' transaction accounts are listed with what it owes the management company in each, the
     ' default one starred.
