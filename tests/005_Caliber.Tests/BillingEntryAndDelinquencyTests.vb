@@ -105,6 +105,20 @@ Public Class BillingEntryAndDelinquencyTests
         Assert.Contains(lines, Function(l) l.Contains("WCH-0002-02"))
     End Sub
 
+    ' Validation file options (frmValidationOptions), Association Capital Bank's layout: Continue gives the 10-digit
+    ' account numbers, the one kind that layout offers.
+    <Fact>
+    Public Sub ValidationOptions_AssociationCapitalBank_GivesTenDigitNumbers()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmValidationOptions(False, AlmeVo.Enums.LockboxOutputTypes.AssociationCapitalBank, 0, False)
+                        f.Show()
+                        Sta.Click(f, "btnSave")
+                        Assert.True(f.IncludeTenDigit)
+                        Assert.False(f.IncludeNineDigit)
+                    End Using
+                End Sub)
+    End Sub
+
     ' Deposit entry's auto-application (ARAutomation.RunAutoApplicationOfPaymentsByPaymentID, as frmDepositEntry runs it
     ' for the payments it posted): applying WCH-0001's open payment moves it off its receivable and leaves the cash
     ' the deposit raised as it was.
