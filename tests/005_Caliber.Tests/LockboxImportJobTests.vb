@@ -42,6 +42,31 @@ Public Class LockboxImportJobTests
                 Next
             End Sub)
     End Sub
+
+    ' A lockbox job whose bank is switched from one with a stored login to one without keeps no login of the first bank.
+    <Fact>
+    Public Sub LockboxJob_SwitchedToABankWithoutALogin_KeepsNoLoginOfTheFirstBank()
+        Dim er As String = ""
+        TaskAgentJobForms.WithTaskAgent(mDB,
+            Sub(agent, boxes)
+                Dim login = agent.SaveCredential(New Caliber.TaskAgent.Models.ThirdPartyCredential With {.Username = "firstcommunity", .Password = "Secret1"})
+                Assert.True(mDB.Data.ExecuteSQL("UPDATE Banks SET TaskAgentCredentialId = " & login.ThirdPartyCredentialId & " WHERE BankID = 1", er), er)
+                Try
+                    Using f As New Caliber.frmTaskAgentLockboxJob(agent, 0, Caliber.TaskAgentJobType.ProcessLockboxTransactions)
+                        f.Show()
+                        TaskAgentJobForms.Ctl(f, "txtName").Text = "Lockbox Coastal"
+                        TaskAgentJobForms.Pick(f, "lueBanks", 1)
+                        TaskAgentJobForms.Pick(f, "lueBanks", 2)
+                        TaskAgentJobForms.Pick(f, "lueBankServices", 2)
+                        Sta.Click(f, "btnSave")
+                        Assert.Equal(DialogResult.OK, f.DialogResult)
+                    End Using
+                    Assert.Null(agent.GetScheduledJobs(0).Single().JobConfigurations(0).ThirdPartyCredentialId)
+                Finally
+                    mDB.Data.ExecuteSQL("UPDATE Banks SET TaskAgentCredentialId = 0 WHERE BankID = 1", er)
+                End Try
+            End Sub)
+    End Sub
 End Class
 
 ' What the task agent job tests share: the signed-in manager, the task agent stand-in at the address the task agent
