@@ -95,6 +95,9 @@ Partial Public Class frmRentalUnitTransactionAccount
                                 Dim ldisc As String = ""
                                 lSQL = "EXEC iColligoReversePosting " & xNullFunctions.iNull(oTr.RefNumber, 0, True)
                                 DT.ExecuteSQL(lSQL, ldisc, Nothing)
+                                If Not String.IsNullOrEmpty(ldisc) Then
+                                    MsgBox(ldisc, MsgBoxStyle.Exclamation, gBrandName)
+                                End If
                             End If
                             ' An alert is sent only when accounting requests exist for this entry.
                             If oTr.RequestCount > 0 Then SendResponseAlert(oTr.ID, AlmeVo.Enums.AccountingRequestTypes.Reversal)
