@@ -80,9 +80,9 @@ Partial Public Class frmRentalUnitTransactionAccount
         Dim sw As Stopwatch = Stopwatch.StartNew
 
         Try
-            ' A click whose hit-test row handle is -1 clears the selection, so the context menu
+            ' A click outside any row clears the selection, so the context menu
             ' then opens with selection-dependent items disabled.
-            If gvmain.CalcHitInfo(New Point(e.X, e.Y)).RowHandle = -1 Then
+            If gvmain.CalcHitInfo(New Point(e.X, e.Y)).RowHandle = DevExpress.XtraGrid.GridControl.InvalidRowHandle Then
                 gvmain.ClearSelection()
             End If
             ' Update repaints the invalidated rectangles at once instead of waiting for the next
