@@ -566,8 +566,8 @@ Partial Public Class frmMCBTransactionAccount
     End Sub
 
     Private Sub dgMain_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles dgMain.MouseClick
-        ' A click outside any row (handle -1) clears the selection.
-        If gvmain.CalcHitInfo(New Point(e.X, e.Y)).RowHandle = -1 Then
+        ' A click outside any row clears the selection.
+        If gvmain.CalcHitInfo(New Point(e.X, e.Y)).RowHandle = DevExpress.XtraGrid.GridControl.InvalidRowHandle Then
             gvmain.ClearSelection()
         End If
         Invalidate(lRect)
