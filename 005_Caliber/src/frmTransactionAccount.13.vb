@@ -35,8 +35,9 @@ Partial Public Class frmTransactionAccount
     Private Sub NewRefund()
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger", False)
         Dim sw1 = Stopwatch.StartNew()
+        Dim FormRefund As frmRefund = Nothing
         Try
-            Dim FormRefund As New frmRefund(mCurUnitAccount.ClientID, mCurUnitTransactionAccount.TAcctID, mCurUnitAccount.ID)
+            FormRefund = New frmRefund(mCurUnitAccount.ClientID, mCurUnitTransactionAccount.TAcctID, mCurUnitAccount.ID)
             Dim RefundPostingDate As Date = Today
             Dim SupportingText As String = ""
             Dim InvoiceList As New ArrayList
@@ -72,12 +73,12 @@ Partial Public Class frmTransactionAccount
                         If curARTrans.RequestCount > 0 AndAlso InvoiceList.Contains(curARTrans.ID) = False Then InvoiceList.Add(curARTrans.ID)
                         '5
                         For Each ABucket As Bucket In Buckets
-                            ' Refund lines are grouped by the posting code's DebitGLAcctID, so
-                            ' charges with different posting codes that share that account go into
-                            ' one bucket and one invoice. The bucket keeps the Tag of the first
-                            ' posting code seen, and that code supplies the expense account, the
+                            ' Refund lines are grouped by the posting code's DebitGLAcctID and by
+                            ' the posting code itself, so only charges with the same posting code go
+                            ' into one bucket and one invoice. The bucket keeps the Tag of that
+                            ' posting code, and that code supplies the expense account, the
                             ' fallback description and the inverse code for the whole group.
-                            If ABucket.UniqueID = curARTrans.PostingCode.DebitGLAcctID Then
+                            If ABucket.UniqueID = curARTrans.PostingCode.DebitGLAcctID AndAlso CType(ABucket.Tag, PostingCode).ID = curARTrans.PostingCode.ID Then
                                 curBucket = ABucket
                                 Exit For
                             End If
@@ -95,7 +96,7 @@ Partial Public Class frmTransactionAccount
                         If RefundAmount > 0 Then
                             ' Zero or negative lines add no payment, but the bucket was already
                             ' created above. A bucket whose lines are all zero still reaches the
-                            ' invoice loop with no payments and a total of 0.
+                            ' invoice loop with no payments and is skipped there.
                             Dim AppliedPayment As New Common_Objects.AppliedPayment(Common_Objects.AppliedPayment.AppliedPaymentApplicationTypes.Blanket) With {
                                 .Amount = RefundAmount,
                                 .ARTransPaymentID = curARTrans.ID,
@@ -107,6 +108,7 @@ Partial Public Class frmTransactionAccount
                     Next
 
                     For Each Bucket As Bucket In Buckets
+                        If Bucket.List.Count = 0 Then Continue For
                         '8
                         Dim APTrans As New Common_Objects.ARTransaction
                         ' This total is reset for each bucket and sums that bucket's applied
@@ -340,27 +342,28 @@ Partial Public Class frmTransactionAccount
                                 End If
                                 If CheckHelperAndDisplayError(ErrorHelper) = False Then Exit Sub
 
-                                Dim FormSelectPaymentAccount As New frmSelectPaymentAccount(RetDS)
-                                If FormSelectPaymentAccount.ShowDialog = DialogResult.OK Then
-                                    ' The chosen ID is resolved against the PaymentGLAccounts list
-                                    ' loaded earlier, not against the dataset shown in the dialog.
-                                    ' An account that is missing from that list stops the refund
-                                    ' here.
-                                    AP.Invoice.InvoiceDetails.PaymentGLAccount = PaymentGLAccounts.Find(Function(a) a.AccountID = FormSelectPaymentAccount.SelectedPaymentGL)
-                                    If AP.Invoice.InvoiceDetails.PaymentGLAccount Is Nothing Then
+                                Using FormSelectPaymentAccount As New frmSelectPaymentAccount(RetDS)
+                                    If FormSelectPaymentAccount.ShowDialog = DialogResult.OK Then
+                                        ' The chosen ID is resolved against the PaymentGLAccounts list
+                                        ' loaded earlier, not against the dataset shown in the dialog.
+                                        ' An account that is missing from that list stops the refund
+                                        ' here.
+                                        AP.Invoice.InvoiceDetails.PaymentGLAccount = PaymentGLAccounts.Find(Function(a) a.AccountID = FormSelectPaymentAccount.SelectedPaymentGL)
+                                        If AP.Invoice.InvoiceDetails.PaymentGLAccount Is Nothing Then
+                                            ErrorHelper.SomethingWrong = True
+                                            ErrorHelper.Message = "Could not load the details for the Payment GL Account."
+                                        ElseIf AP.Invoice.InvoiceDetails.PaymentGLAccount.BankID <= 0 Then
+                                            ErrorHelper.SomethingWrong = True
+                                            ErrorHelper.Message = "Selected Payment GL Account is not connected to a Bank."
+
+                                        End If
+                                        If CheckHelperAndDisplayError(ErrorHelper) = False Then Exit Sub
+                                    Else
                                         ErrorHelper.SomethingWrong = True
-                                        ErrorHelper.Message = "Could not load the details for the Payment GL Account."
-                                    ElseIf AP.Invoice.InvoiceDetails.PaymentGLAccount.BankID <= 0 Then
-                                        ErrorHelper.SomethingWrong = True
-                                        ErrorHelper.Message = "Selected Payment GL Account is not connected to a Bank."
+                                        ErrorHelper.Message = "Cannot make a Refund without a Payment GL Account."
 
                                     End If
-                                    If CheckHelperAndDisplayError(ErrorHelper) = False Then Exit Sub
-                                Else
-                                    ErrorHelper.SomethingWrong = True
-                                    ErrorHelper.Message = "Cannot make a Refund without a Payment GL Account."
-
-                                End If
+                                End Using
                             End If
                             If CheckHelperAndDisplayError(ErrorHelper) = False Then Exit Sub
                             Try
@@ -431,6 +434,7 @@ Partial Public Class frmTransactionAccount
             Throw
 
         Finally
+            If FormRefund IsNot Nothing Then FormRefund.Dispose()
             sw1.Stop()
 
             LoggingService.MethodTimeLogger.Log(System.Reflection.MethodInfo.GetCurrentMethod, sw1.ElapsedMilliseconds, "Shared.Transaction Account Ledger")
