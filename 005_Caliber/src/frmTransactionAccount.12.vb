@@ -70,9 +70,9 @@ Partial Public Class frmTransactionAccount
 
                 ' Do we already have a bucket for this AP account ID?
                 For Each Bucket As Bucket In BucketArray
-                    ' Buckets are keyed on the debit GL account, and each bucket becomes one
-                    ' payable invoice and one reversing receivable entry.
-                    If Bucket.UniqueID = ParentTransaction.PostingCode.DebitGLAcctID Then
+                    ' Buckets are keyed on the debit GL account and the posting code, and each
+                    ' bucket becomes one payable invoice and one reversing receivable entry.
+                    If Bucket.UniqueID = ParentTransaction.PostingCode.DebitGLAcctID AndAlso CType(Bucket.Tag, PostingCode).ID = ParentTransaction.PostingCode.ID Then
                         NewBucket = Bucket
                         Exit For
                     End If
@@ -81,9 +81,8 @@ Partial Public Class frmTransactionAccount
                     ' We need to create a new bucket.
                     NewBucket = New Bucket
                     NewBucket.UniqueID = ParentTransaction.PostingCode.DebitGLAcctID
-                    ' Only the first posting code seen for a debit account is kept. Later lines in
-                    ' the same bucket use that code's credit account, description and inverse
-                    ' code.
+                    ' The bucket's posting code supplies the credit account, description and
+                    ' inverse code for all its lines.
                     NewBucket.Tag = ParentTransaction.PostingCode
 
                     BucketArray.Add(NewBucket)
