@@ -75,12 +75,11 @@ Partial Public Class frmRentalUnitTransactionAccount
 							_unitsNeedingARResponse.Add(artrans.ID)
 						End If
 
-						' There is one bucket per debit GL account. The bucket's Tag keeps the
-						' first posting code seen for that account, so later lines with
-						' another posting code but the same debit GL use the first code's
-						' credit GL and descriptions.
+						' There is one bucket per debit GL account and posting code. The
+						' bucket's Tag keeps that posting code, whose credit GL and
+						' descriptions serve all the bucket's lines.
 						For Each b As Bucket In lstBuckets
-							If b.UniqueID = artrans.PostingCode.DebitGLAcctID Then
+							If b.UniqueID = artrans.PostingCode.DebitGLAcctID AndAlso CType(b.Tag, CaliberData.PostingCode).ID = artrans.PostingCode.ID Then
 								targetBucket = b
 								Exit For
 							End If
