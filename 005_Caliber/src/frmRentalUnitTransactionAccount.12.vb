@@ -62,10 +62,10 @@ Partial Public Class frmRentalUnitTransactionAccount
                             ' posted.
                             If tmpTrans.RequestCount > 0 AndAlso Not alRequestIDs.Contains(tmpTrans.ID) Then alRequestIDs.Add(tmpTrans.ID)
                             For Each bu As Bucket In alBuckets
-                                ' Buckets are keyed on the debit GL account alone. The Tag keeps
-                                ' the posting code of the first transaction seen, so its credit
-                                ' account and descriptions are used for the whole bucket.
-                                If bu.UniqueID = tmpTrans.PostingCode.DebitGLAcctID Then
+                                ' Buckets are keyed on the debit GL account and the posting code.
+                                ' The Tag keeps that posting code, so its credit account and
+                                ' descriptions are used for the whole bucket.
+                                If bu.UniqueID = tmpTrans.PostingCode.DebitGLAcctID AndAlso CType(bu.Tag, PostingCode).ID = tmpTrans.PostingCode.ID Then
                                     bup = bu
                                     Exit For
                                 End If
@@ -77,7 +77,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                                 alBuckets.Add(bup)
                             End If
                             ' A zero or negative line adds no applied payment. Its bucket is still
-                            ' created and still processed below.
+                            ' created, but skipped below while it holds no payment.
                             If decAmt > 0 Then
                                 Dim apmt As New AppliedPayment(AppliedPayment.AppliedPaymentApplicationTypes.Refund)
                                 apmt.Amount = decAmt
@@ -87,6 +87,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                             End If
                         Next
                         For Each bu As Bucket In alBuckets
+                            If bu.List.Count = 0 Then Continue For
                             ' This transaction gathers the bucket's applied payments and is posted
                             ' at the end of the loop as the offsetting ledger entry.
                             Dim tmpAPInvoice As New ARTransaction
