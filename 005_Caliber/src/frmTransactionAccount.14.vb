@@ -58,7 +58,7 @@ Partial Public Class frmTransactionAccount
                                 If ds.Tables("Inv").Select("InvoiceID = " & xNullFunctions.iNull(r.Item("InvoiceID"), 1, True)).Count = lLineItems.Count Then
 
                                     For Each lr In lLineItems
-                                        If ds.Tables("INV").Select("InvoiceID = " & xNullFunctions.iNull(r.Item("InvoiceID"), 1, True) & " AND ExpenseGLAccountID = " & xNullFunctions.iNull(lr.ExpenseGLAccount.AccountID, 1, True) & " AND LineItemAmount = " & xNullFunctions.decNull(lr.Amount, 1, True, Nothing)).Length <= 0 Then
+                                        If ds.Tables("INV").Select("InvoiceID = " & xNullFunctions.iNull(r.Item("InvoiceID"), 1, True) & " AND ExpenseGLAccountID = " & xNullFunctions.iNull(lr.ExpenseGLAccount.AccountID, 1, True) & " AND LineItemAmount = " & Convert.ToString(xNullFunctions.decNull(lr.Amount, 1, True, Nothing), System.Globalization.CultureInfo.InvariantCulture)).Length <= 0 Then
                                             b1 = False
                                             Exit For
                                         End If
@@ -82,11 +82,12 @@ Partial Public Class frmTransactionAccount
                                     Return True
                                 Else
                                     ' multiple invoices
-                                    Dim f As New frmSelectFromDatagrid(linvs, ds, True)
-                                    If f.ShowDialog() = DialogResult.OK Then
-                                        iInvoiceID = f.SelectedInvoiceID
-                                        Return True
-                                    End If
+                                    Using f As New frmSelectFromDatagrid(linvs, ds, True)
+                                        If f.ShowDialog() = DialogResult.OK Then
+                                            iInvoiceID = f.SelectedInvoiceID
+                                            Return True
+                                        End If
+                                    End Using
                                 End If
                             End If
                         End If
@@ -183,6 +184,9 @@ Partial Public Class frmTransactionAccount
                 LoadDetailsThreaded()
 
             Catch ex As Exception
+                Me.Cursor = Cursors.Default
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
             End Try
 
             Try
