@@ -160,7 +160,7 @@ Partial Public Class frmTransactionAccount
                                     ' Do the line items match?
                                     If InvDS.Tables("Inv").Select("InvoiceID = " & xNullFunctions.iNull(row("InvoiceID"), 1)).Count = BlankInvoice.LineItems.Count Then
                                         For Each Row2 As InvoiceLineItem In BlankInvoice.LineItems
-                                            If InvDS.Tables("INV").Select("InvoiceID = " & xNullFunctions.iNull(row("InvoiceID"), 1) & " AND ExpenseGLAccountID = " & xNullFunctions.iNull(Row2.ExpenseGLAccountID, 1) & " AND LineItemAmount = " & xNullFunctions.decNull(Row2.Amount, 1)).Length <= 0 Then
+                                            If InvDS.Tables("INV").Select("InvoiceID = " & xNullFunctions.iNull(row("InvoiceID"), 1) & " AND ExpenseGLAccountID = " & xNullFunctions.iNull(Row2.ExpenseGLAccountID, 1) & " AND LineItemAmount = " & Convert.ToString(xNullFunctions.decNull(Row2.Amount, 1), System.Globalization.CultureInfo.InvariantCulture)).Length <= 0 Then
                                                 IsMatch = False
                                                 Exit For
                                             End If
