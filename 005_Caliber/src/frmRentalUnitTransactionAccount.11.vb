@@ -173,7 +173,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 											If ds.Tables("Inv").Select("InvoiceID = " & xNullFunctions.iNull((dr.Item("InvoiceID")), 1, True)).Count = inv.LineItems.Count Then
 												'loop through all the line items now
 												For Each li As APClasses.InvoiceLineItem In inv.LineItems
-													If ds.Tables("INV").Select("InvoiceID = " & xNullFunctions.iNull(dr.Item("InvoiceID"), 1, True) & " AND ExpenseGLAccountID = " & xNullFunctions.iNull(li.ExpenseGLAccountID, 1, True) & " AND LineItemAmount = " & xNullFunctions.decNull(li.Amount, 1, True)).Length <= 0 Then
+													If ds.Tables("INV").Select("InvoiceID = " & xNullFunctions.iNull(dr.Item("InvoiceID"), 1, True) & " AND ExpenseGLAccountID = " & xNullFunctions.iNull(li.ExpenseGLAccountID, 1, True) & " AND LineItemAmount = " & Convert.ToString(xNullFunctions.decNull(li.Amount, 1, True), System.Globalization.CultureInfo.InvariantCulture)).Length <= 0 Then
 														invidLineItemMatch = False
 														Exit For
 													End If
