@@ -75,7 +75,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 								'if the refund has line items, check that their corresponding GL accounts are on this invoice, and check that the amounts are all matching
 								If ds.Tables("Inv").Select("InvoiceID = " & iNull(r("InvoiceID"), 1, True)).Count = lLineItems.Count Then
 									For Each l As Abstracts.AP.APInvoiceLineItemAbs In lLineItems
-										If ds.Tables("INV").Select("InvoiceID = " & iNull(r("InvoiceID"), 1, True) & " AND ExpenseGLAccountID = " & iNull(l.ExpenseGLAccount.AccountID, 1, True) & " AND LineItemAmount = " & decNull(l.Amount, 1, True, Nothing)).Length = 0 Then bAdd = False : Exit For
+										If ds.Tables("INV").Select("InvoiceID = " & iNull(r("InvoiceID"), 1, True) & " AND ExpenseGLAccountID = " & iNull(l.ExpenseGLAccount.AccountID, 1, True) & " AND LineItemAmount = " & Convert.ToString(decNull(l.Amount, 1, True, Nothing), System.Globalization.CultureInfo.InvariantCulture)).Length = 0 Then bAdd = False : Exit For
 									Next
 								Else
 									bAdd = False
