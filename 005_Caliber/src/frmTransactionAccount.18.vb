@@ -105,15 +105,16 @@ Partial Public Class frmTransactionAccount
                         lHideRow = True
                     End If
 
-                    ' This relies on the grid row handle matching the transaction's position in
-                    ' ARTCollection.
-                    gvmain.GetRow(ARTCollection.IndexOf(a))("Hidden") = lHideRow
+                    ' The source table's rows match the transaction's position in ARTCollection.
+                    SourceDT.Rows(ARTCollection.IndexOf(a))("Hidden") = lHideRow
                 Next
 
                 Dim result As String = ""
                 Dim rpt As New Reports.TransactionHistoryReport(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dgMain, 0, Today(), "Homeowner Open Charge Report", lUnitNumber, lUserName, lAddress1, lAddress2, CAddress1, CAddress2, CUnitNumber, CCityStateZip, lCityStateZip, lTAcct, mClientName, "")
                 If Not rpt.RunHTMLReport(result) Then
                     MsgBox(result, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    If SourceDT.Columns.Contains("Hidden") Then SourceDT.Columns.Remove("Hidden")
+                    dgMain.ResumeLayout()
                     Exit Sub
                 End If
 
@@ -124,10 +125,10 @@ Partial Public Class frmTransactionAccount
                 Dim html As String = rpt.ReportHTML
 
                 ' When SRV is Nothing the shared viewer is used. Otherwise a modal viewer opens.
-                If ReportGenUtility.Functions.SRV Is Nothing Then ReportGenUtility.Functions.ShowReportViewer(rpt, False) Else Dim rptForm As New Reports.frmReportViewer(rpt, False) : rptForm.ShowDialog()
+                If ReportGenUtility.Functions.SRV Is Nothing Then ReportGenUtility.Functions.ShowReportViewer(rpt, False) Else Dim rptForm As New Reports.frmReportViewer(rpt, False) : rptForm.ShowDialog() : rptForm.Dispose()
 
-                dgMain.ResumeLayout()
             End If
+            dgMain.ResumeLayout()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
