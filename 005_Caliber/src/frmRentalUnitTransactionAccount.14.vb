@@ -118,9 +118,9 @@ Partial Public Class frmRentalUnitTransactionAccount
                         ' Each earlier row overwrites the value, so the opening balance is the
                         ' running balance of the last hidden transaction. This relies on the
                         ' collection being in posting order and on collection indexes matching
-                        ' grid row indexes.
-                        vStartBalance = gvmain.GetRow(ARTCollection.IndexOf(aRT))("Balance")
-                        gvmain.GetRow(ARTCollection.IndexOf(aRT))("Hidden") = True
+                        ' the source table's rows.
+                        vStartBalance = SourceDT.Rows(ARTCollection.IndexOf(aRT))("Balance")
+                        SourceDT.Rows(ARTCollection.IndexOf(aRT))("Hidden") = True
                     End If
                 Next
 
