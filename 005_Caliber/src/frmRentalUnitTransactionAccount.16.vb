@@ -396,7 +396,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                         If CType(Amount, Double) = 0 Then HideTransaction = True
                     End If
 
-                    gvmain.GetRow(ARTCollection.IndexOf(art))("Hidden") = HideTransaction
+                    SourceDT.Rows(ARTCollection.IndexOf(art))("Hidden") = HideTransaction
                 Next
                 Dim errStr As String = ""
 
