@@ -110,7 +110,6 @@ Partial Public Class frmRentalUnitTransactionAccount
 						' collected is the one extended.
 						Dim alQCoupons As New ArrayList
 						If alQueuedCoupons.Count > 0 Then
-							Dim eFrequency As AlmeVo.Enums.StatementFrequencies = DirectCast(alQueuedCoupons.Item(0), BelteLin.QueuedCoupon).Frequency
 							Dim iAmount As Decimal = DirectCast(alQueuedCoupons.Item(0), BelteLin.QueuedCoupon).Amount
 							Dim cqCoup As BelteLin.QueuedCoupon
 							For Each cq As BelteLin.QueuedCoupon In alQueuedCoupons
@@ -120,10 +119,10 @@ Partial Public Class frmRentalUnitTransactionAccount
 										cqCoup = q
 									End If
 								Next
-								' The period used to push the end date out comes from the first
-								' queued coupon's frequency. Values outside 0 to 3 leave the end
+								' The period used to push the end date out comes from each queued
+								' coupon's own frequency. Values outside 0 to 3 leave the end
 								' date untouched.
-								Select Case eFrequency
+								Select Case cq.Frequency
 									Case 3 ' Annual
 										If cqCoup.EndDate < cq.CouponDate.AddMonths(12) Then
 											cqCoup.EndDate = cq.CouponDate.AddMonths(12)
@@ -371,10 +370,11 @@ Partial Public Class frmRentalUnitTransactionAccount
 							End If
 
 
+							Dim dCouponLateFee As Decimal = dLateFee
 							If dLateFeePercentage > 0 And dLateFee = 0 Then
-								' With no fixed fee, the percentage applies to the coupon amount;
-								' 5 percent of 1250.00 gives 62.50.
-								dLateFee = Math.Round(co.Amount * (dLateFeePercentage / 100), 2)
+								' With no fixed fee, the percentage applies to each coupon's own
+								' amount; 5 percent of 1250.00 gives 62.50.
+								dCouponLateFee = Math.Round(co.Amount * (dLateFeePercentage / 100), 2)
 
 							End If
 
@@ -403,7 +403,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 
 							Dim cl1 As Common_Objects.Client = DirectCast(Globals.gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Client, mCurUnitAccount.ClientID), Common_Objects.Client)
 
-							If cp.PrintCoupon(bmp, oBank.MgmtCoID, sClientCode, sLockBoxCode, sAccountNumberForCoupon, mCurUnitAccount.PrimaryContact.DisplayName, mCurUnitAccount.PrimaryContact.LastName1, mCurUnitAccount.PrimaryContact.FirstName1, sClientpBillingName, sClientBillingAddress, co.Amount, drCS, co.CouponDate, dLateFee, dPrintLateFeeDate, sRemitBlock, sBankName, iCounter, oBank.ScanLineType, sBankName, note, sErr, False, "") = False Then
+							If cp.PrintCoupon(bmp, oBank.MgmtCoID, sClientCode, sLockBoxCode, sAccountNumberForCoupon, mCurUnitAccount.PrimaryContact.DisplayName, mCurUnitAccount.PrimaryContact.LastName1, mCurUnitAccount.PrimaryContact.FirstName1, sClientpBillingName, sClientBillingAddress, co.Amount, drCS, co.CouponDate, dCouponLateFee, dPrintLateFeeDate, sRemitBlock, sBankName, iCounter, oBank.ScanLineType, sBankName, note, sErr, False, "") = False Then
 								MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 								Exit Sub
 							End If
