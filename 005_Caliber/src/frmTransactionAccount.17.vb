@@ -39,13 +39,16 @@ Partial Public Class frmTransactionAccount
                 If LoadFromDb Then
                     save_bIsLoading = bIsLoading
                     bIsLoading = True
-                    _transactionAccountPresenter.Value.LoadData(True)
-                    ' This requires at least one selected grid row after the reload. The current
-                    ' transaction account is taken from the first selected row's Tag.
-                    mCurUnitTransactionAccount = dgTAccts.SelectedRows(0).Tag
-                    ReloadThisTransactionAccount()
-                    RefreshAccountBoxDetails()
-                    bIsLoading = save_bIsLoading
+                    Try
+                        _transactionAccountPresenter.Value.LoadData(True)
+                        ' This requires at least one selected grid row after the reload. The current
+                        ' transaction account is taken from the first selected row's Tag.
+                        mCurUnitTransactionAccount = dgTAccts.SelectedRows(0).Tag
+                        ReloadThisTransactionAccount()
+                        RefreshAccountBoxDetails()
+                    Finally
+                        bIsLoading = save_bIsLoading
+                    End Try
                 Else
                     ' On this path the grid balances are adjusted in place instead of being
                     ' re-queried.
@@ -240,6 +243,7 @@ Partial Public Class frmTransactionAccount
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodInfo.GetCurrentMethod, ex)
             Throw
         Finally
+            Cursor = Cursors.Default
             stopwatch.Stop()
             LoggingService.MethodTimeLogger.Log(Reflection.MethodInfo.GetCurrentMethod, stopwatch.ElapsedMilliseconds, "AR.Apply Payments")
         End Try
