@@ -293,6 +293,13 @@ Partial Public Class frmTransactionAccount
                                                                        " on " & Date.Today.ToShortDateString & " by " & gUsr.DisplayFL & ".  Reason: " & userReason
 
 
+                        ' The original entry is reversed before the notes are saved and the copy is
+                        ' posted on the target account. If the reversal fails, nothing is recorded.
+                        If Not curARTrans.ReverseEntryForTransfer(curARTrans.PostingDate, "TRANSFER TO " & targetAccountNumber & " ON " & Date.Today.ToShortDateString & " by " & gUsr.DisplayFL, strError) Then
+                            MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+                            Exit Sub
+                        End If
+
                         newNote.Save(strError)
                         ' Resetting NoteID makes the second Save write a separate note on the
                         ' source account. The first Save put the note on the target account.
@@ -303,13 +310,6 @@ Partial Public Class frmTransactionAccount
 
                     End If
 
-
-                    ' The original entry is reversed before the copy is posted on the target
-                    ' account. If the reversal fails, nothing is posted to the target.
-                    If Not curARTrans.ReverseEntryForTransfer(curARTrans.PostingDate, "TRANSFER TO " & targetAccountNumber & " ON " & Date.Today.ToShortDateString & " by " & gUsr.DisplayFL, strError) Then
-                        MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
-                        Exit Sub
-                    End If
 
                     If Not curARTrans Is Nothing Then
                         If Not NewARTrans.Post(strError, DT) Then
