@@ -81,6 +81,13 @@ Partial Public Class frmRentalUnitTransactionAccount
                     ' transaction.
                     cNote.NoteText = "Payment transaction dated " & newTran.PostingDate.ToShortDateString & " in the amount of " & FormatCurrency(Math.Abs(newTran.Amount), , TriState.UseDefault, , TriState.UseDefault, "$") & " was transferred from unit account # " & mCurUnitAccount.AccountNumber & " to unit account # " & sToAccountNumber & " on " & Date.Today.ToShortDateString & " by " & gUsr.DisplayFL & ".  Reason: " & sReason
 
+                    ' The original is reversed before the notes are saved and the copy is posted,
+                    ' so a failed reversal returns without recording anything.
+                    If tran.ReverseEntryForTransfer(tran.PostingDate, "TRANSFER TO " & sToAccountNumber & " ON " & Date.Today.ToShortDateString & " by " & gUsr.DisplayFL, sError) = False Then
+                        MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+                        Return
+                    End If
+
                     ' The first save attaches the note to the target account.
                     cNote.Save(sError, 0)
 
@@ -89,13 +96,6 @@ Partial Public Class frmRentalUnitTransactionAccount
                     cNote.NoteID = 0
                     cNote.RefID = tran.UnitAccountID
                     cNote.Save(sError, 0)
-                End If
-
-                ' The original is reversed before the copy is posted, so a failed reversal returns
-                ' without posting anything to the target account.
-                If tran.ReverseEntryForTransfer(tran.PostingDate, "TRANSFER TO " & sToAccountNumber & " ON " & Date.Today.ToShortDateString & " by " & gUsr.DisplayFL, sError) = False Then
-                    MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
-                    Return
                 End If
 
                 If tran IsNot Nothing Then
