@@ -368,14 +368,16 @@ Partial Public Class frmRentalUnitTransactionAccount
                 Try
                     checkImage = integratedBank.GetArCheckImage(partner.CustomerId, lockboxRecord.LockboxCode, lockboxRecord.BankAccountNumber.ToString, lockboxRecord.PostingDate, lockboxRecord.GetExternalId)
                 Catch ex As Exception
-                    XtraMessageBox.Show($"Error getting check image for check number {lockboxRecord.RefNumber}.", "Error Downloading Check Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    dgMain.Invoke(New MethodInvoker(Sub() XtraMessageBox.Show($"Error getting check image for check number {lockboxRecord.RefNumber}.", "Error Downloading Check Image", MessageBoxButtons.OK, MessageBoxIcon.Error)))
                     Exit Sub
                 End Try
 
                 ' A Nothing image from the bank shows no dialog and no message.
                 If checkImage IsNot Nothing Then
-                    Dim f As New frmCheck(checkImage)
-                    f.ShowDialog()
+                    dgMain.Invoke(New MethodInvoker(Sub()
+                                                        Dim f As New frmCheck(checkImage)
+                                                        f.ShowDialog()
+                                                    End Sub))
                 End If
             End If
         Catch ex As Exception
