@@ -129,7 +129,7 @@ Partial Public Class frmTransactionAccount
                         CommonFunctions.GetAABAPIInfo(0, ART.ID, sMgmtCoID, sPassword)
                         If sPassword <> "" Then
                             elmenia = New ZalnoTia.AllianceAPI(sMgmtCoID, sPassword, SharedObjects.Globals.gUsr.RefID)
-                            elmenia.GetLockboxDocument(iDocumentID, sMgmtCoID, sAssnID, sMemberID, Nothing, Nothing, sErrorMessage, True, "Check")
+                            elmenia.GetLockboxDocument(iDocumentID, sMgmtCoID, sAssnID, sMemberID, Nothing, Nothing, sErrorMessage, True, "Coupon")
                         End If
                     End If
                 End If
@@ -354,7 +354,9 @@ Partial Public Class frmTransactionAccount
                     e.Graphics.DrawString("Client: " & mClientName, bMain, bbrush, New RectangleF(6, y, MaxWidth - 4, 18))
                     y = y + 18
                 End If
-                e.Graphics.DrawString("Unit Information", New Font(fMain, FontStyle.Bold Or FontStyle.Underline), bbrush, 6, y)
+                Using uFont As New Font(fMain, FontStyle.Bold Or FontStyle.Underline)
+                    e.Graphics.DrawString("Unit Information", uFont, bbrush, 6, y)
+                End Using
                 y = y + 20
                 e.Graphics.DrawString("Unit Number:", fMain, bbrush, x, y)
                 e.Graphics.DrawString(uInfo.UnitNumber, bMain, bbrush, 120, y)
@@ -441,12 +443,16 @@ Partial Public Class frmTransactionAccount
             If Not (bIsNormal) And TAcctName <> "" Then
                 Dim mWidth As Integer = CInt(Math.Max(174, e.Graphics.MeasureString(TAcctName, bMain).Width))
                 e.Graphics.DrawString("Transaction Account Name:", fMain, bbrush, pnlMain.Width - mWidth - 12, 6)
-                e.Graphics.DrawString(TAcctName, bMain, New SolidBrush(Me.pnlMain.ForeColor), pnlMain.Width - mWidth - 12, 22)
+                e.Graphics.DrawString(TAcctName, bMain, bbrush, pnlMain.Width - mWidth - 12, 22)
                 If mCurUnitAccount IsNot Nothing Then
                     ' The account number sits below the name in 9 pt bold of the same family.
-                    e.Graphics.DrawString(Me.mTAcctNumber, New Font(bMain.FontFamily, 9, FontStyle.Bold), New SolidBrush(Me.pnlMain.ForeColor), pnlMain.Width - mWidth - 12, 42)
+                    Using nFont As New Font(bMain.FontFamily, 9, FontStyle.Bold)
+                        e.Graphics.DrawString(Me.mTAcctNumber, nFont, bbrush, pnlMain.Width - mWidth - 12, 42)
+                    End Using
                 End If
             End If
+            bMain.Dispose()
+            bbrush.Dispose()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod, ex)
             Throw
