@@ -90,7 +90,7 @@ Partial Public Class frmRentalUnitTransactionAccount
      Common_Objects.CommonFunctions.GetAABAPIInfo(0, at.ID, MgmtCoID, sToken)
      If sToken <> "" Then
       elmenia = New ZalnoTia.AllianceAPI(MgmtCoID, sToken, gUsr.RefID)
-      elmenia.GetLockboxDocument(iLockboxID, MgmtCoID, AssociationID, MemberID, Nothing, Nothing, sErr, True, "Check")
+      elmenia.GetLockboxDocument(iLockboxID, MgmtCoID, AssociationID, MemberID, Nothing, Nothing, sErr, True, "Coupon")
      End If
     End If
    End If
