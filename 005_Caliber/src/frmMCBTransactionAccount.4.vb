@@ -549,8 +549,10 @@ Partial Public Class frmMCBTransactionAccount
             Dim intlength As Integer = e.Graphics.MeasureString(TAcctName, fb).Width
             intlength = Math.Max(174, intlength)
             e.Graphics.DrawString("Transaction Account Name:", f, stringbrush, pnlMain.Width - intlength - 12, 6)
-            e.Graphics.DrawString(TAcctName, fb, New SolidBrush(pnlMain.ForeColor), pnlMain.Width - intlength - 12, 22)
+            e.Graphics.DrawString(TAcctName, fb, stringbrush, pnlMain.Width - intlength - 12, 22)
         End If
+        fb.Dispose()
+        stringbrush.Dispose()
     End Sub
 
     Private Sub dgMain_CellDoubleClick(sender As Object, e As EventArgs) Handles gvmain.DoubleClick
