@@ -77,6 +77,69 @@ Public Class HomeAccountLedgerTests
         Assert.Equal({"Quarterly Assessment 150 red", "Payment -150 green"}, shown)
     End Sub
 
+    ' One Accounting Summary showing a rental home (Harbor View Rentals, HVR-0102), then WCH-0001: View on WCH-0001's
+    ' first account opens the homeowner's ledger, not the rental owner ledger.
+    <Fact>
+    Public Sub View_AfterARentalHome_OpensTheHomeownersLedger()
+        Dim opened As String = Nothing
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                          closer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler closer.Tick, Sub()
+                                                    Dim d As Form = If(CType(LoadedLedger(Of Caliber.frmTransactionAccount)(), Form), LoadedLedger(Of Caliber.frmRentalUnitTransactionAccount)())
+                                                    If d Is Nothing Then Return
+                                                    d.Close()
+                                                    opened = d.GetType().Name
+                                                End Sub
+                        host.Controls.Add(summary)
+                        host.Show()
+                        For Each home In {(Client:=2, Account:=5), (Client:=1, Account:=1)}
+                            Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = home.Client))
+                            Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(home.Account)
+                            summary.SelectUnitAccount()
+                        Next
+                        Dim grid = CType(Member(summary, "dgMain"), ControlsLib.DJDataGridView)
+                        grid.SelectRow(grid.AllRows(0))
+                        Click(summary, "bbiView")
+                    End Using
+                End Sub)
+        Assert.Equal("frmTransactionAccount", opened)
+    End Sub
+
+    ' WCH-0001's Assessments ledger with its payment selected: a click on the grid below its rows clears the selection.
+    <Fact>
+    Public Sub Ledger_ClickBelowTheRows_ClearsTheSelection()
+        Dim selected As Integer = -1
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 1))
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(1)
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                          closer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler closer.Tick, Sub()
+                                                    Dim d = LoadedLedger(Of Caliber.frmTransactionAccount)()
+                                                    If d Is Nothing Then Return
+                                                    Try
+                                                        Dim gv = CType(Member(d, "gvmain"), DevExpress.XtraGrid.Views.Grid.GridView), grid = CType(Member(d, "dgMain"), Control)
+                                                        gv.SelectRow(1)
+                                                        Invoke(d, "dgMain_MouseClick", grid, New MouseEventArgs(MouseButtons.Left, 1, 20, grid.Height - 30, 0))
+                                                        selected = gv.SelectedRowsCount
+                                                    Finally
+                                                        d.Close()
+                                                    End Try
+                                                End Sub
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        summary.OpenAccount(1)
+                    End Using
+                End Sub)
+        Assert.Equal(0, selected)
+    End Sub
+
     ' A charge's record, Application Timeline: the timeline of a charge posted today opens.
     <Fact>
     Public Sub ApplicationTimeline_OfAChargePostedToday_Opens()
