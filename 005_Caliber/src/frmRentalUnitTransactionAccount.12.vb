@@ -293,27 +293,28 @@ Partial Public Class frmRentalUnitTransactionAccount
                                         myHelper.Message = "Unable to load Payment GL Accounts for selection."
                                     End If
                                     If Not CheckHelperAndDisplayError(myHelper) Then Exit Sub
-                                    Dim frmSelPG As New frmSelectPaymentAccount(mDS)
-                                    If frmSelPG.ShowDialog = Windows.Forms.DialogResult.OK Then
-                                        ' The dialog lists bank GL accounts by AccountID, so the
-                                        ' selected ID is compared with AccountID. gls2 is not Nothing
-                                        ' here, because the earlier check exits when it is.
-                                        PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount = gls2.Find(Function(p As Abstracts.General.AccountDisplayObjABS) p.AccountID = frmSelPG.SelectedPaymentGL)
-                                        ' The bank check runs before the Nothing check. Each one
-                                        ' stops the refund on its own.
-                                        If PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount IsNot Nothing AndAlso PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount.BankID <= 0 Then
+                                    Using frmSelPG As New frmSelectPaymentAccount(mDS)
+                                        If frmSelPG.ShowDialog = Windows.Forms.DialogResult.OK Then
+                                            ' The dialog lists bank GL accounts by AccountID, so the
+                                            ' selected ID is compared with AccountID. gls2 is not Nothing
+                                            ' here, because the earlier check exits when it is.
+                                            PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount = gls2.Find(Function(p As Abstracts.General.AccountDisplayObjABS) p.AccountID = frmSelPG.SelectedPaymentGL)
+                                            ' The bank check runs before the Nothing check. Each one
+                                            ' stops the refund on its own.
+                                            If PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount IsNot Nothing AndAlso PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount.BankID <= 0 Then
+                                                myHelper.SomethingWrong = True
+                                                myHelper.Message = "Selected Payment GL Account is not connected to a Bank."
+                                            End If
+                                            If Not CheckHelperAndDisplayError(myHelper) Then Exit Sub
+                                            If PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount Is Nothing Then
+                                                myHelper.SomethingWrong = True
+                                                myHelper.Message = "Could not load the details for the Payment GL Account."
+                                            End If
+                                        Else
                                             myHelper.SomethingWrong = True
-                                            myHelper.Message = "Selected Payment GL Account is not connected to a Bank."
+                                            myHelper.Message = "Cannot make a Refund without a Payment GL Account."
                                         End If
-                                        If Not CheckHelperAndDisplayError(myHelper) Then Exit Sub
-                                        If PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount Is Nothing Then
-                                            myHelper.SomethingWrong = True
-                                            myHelper.Message = "Could not load the details for the Payment GL Account."
-                                        End If
-                                    Else
-                                        myHelper.SomethingWrong = True
-                                        myHelper.Message = "Cannot make a Refund without a Payment GL Account."
-                                    End If
+                                    End Using
                                 End If
                                 If Not CheckHelperAndDisplayError(myHelper) Then Exit Sub
                                 ' Only errors reported through myHelper stop the refund here. An
