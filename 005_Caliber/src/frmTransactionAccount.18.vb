@@ -53,9 +53,8 @@ Partial Public Class frmTransactionAccount
             End If
 
             If dgTAccts.Visible Then
-                ' The first column of the first selected row holds the account. At least one row
-                ' must be selected.
-                lTAcct = dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 0)
+                ' The first column of the first selected row, if there is one, holds the account.
+                If dgTAccts.SelectedRows.Count > 0 Then lTAcct = dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 0)
             Else
                 lTAcct = TAcctName
             End If
