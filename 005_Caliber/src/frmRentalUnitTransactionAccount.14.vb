@@ -74,8 +74,8 @@ Partial Public Class frmRentalUnitTransactionAccount
             End If
             If dgTAccts.Visible Then
                 ' When the account grid is shown, the number comes from the first column of the
-                ' first selected row.
-                vCont = xNullFunctions.sNull(dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 0), 0, True)
+                ' first selected row, if there is one.
+                If dgTAccts.SelectedRows.Count > 0 Then vCont = xNullFunctions.sNull(dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 0), 0, True)
             Else
                 vCont = mTAcctNumber
             End If
