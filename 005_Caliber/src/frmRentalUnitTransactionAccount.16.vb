@@ -349,7 +349,7 @@ Partial Public Class frmRentalUnitTransactionAccount
             ' With the account grid shown, the name comes from column 0 of its selected row.
             ' Otherwise the stored account name is used.
             If dgTAccts.Visible Then
-                TAStr = CStr(dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 0))
+                If dgTAccts.SelectedRows.Count > 0 Then TAStr = CStr(dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 0))
             Else
                 TAStr = CStr(TAcctName)
             End If
