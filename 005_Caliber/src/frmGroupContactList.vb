@@ -501,6 +501,7 @@ Public Class frmGroupContactList
             strSQL = "EXEC GetUnitAccountFromUnitID " & iNull(unitID, 1, True)
             'load the accounts that have the unitid (should only be one)
             Caliber.Globals.DT.SelectFill(strSQL, "UA", ds, strError)
+            If Not String.IsNullOrEmpty(strError) Then Throw New Exception(strError)
 
             'look through account(s) associated with unit (even though there is normally always one)
             For Each dr As System.Data.DataRow In ds.Tables("UA").Rows
