@@ -524,6 +524,7 @@ Public Class frmContactList
             sSQL = "EXEC GetUnitAccountFromUnitID " & xNullFunctions.iNull(unitID, 1, True)
 
             DT.SelectFill(sSQL, "UA", ds, sError)
+            If Not String.IsNullOrEmpty(sError) Then Throw New Exception(sError)
 
             For Each dr As DataRow In ds.Tables("UA").Rows
                 uA = New UnitAccount(dr, False)
