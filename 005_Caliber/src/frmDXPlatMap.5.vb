@@ -80,6 +80,7 @@ Partial Public Class frmDXPlatMap
 
 			ecmd = "EXEC GetUnitAccountFromUnitID " & xNullFunctions.iNull(unitID, 1, True)
 			DT.SelectFill(ecmd, "UA", data, erMsg)
+			If Not String.IsNullOrEmpty(erMsg) Then Throw New Exception(erMsg)
 
 			' Only the first returned row is used; extra rows are ignored and no rows leaves the
 			' result Nothing.
