@@ -141,6 +141,27 @@ Public Class BillingJobTests
         Assert.Equal({"Please enter an amount for this billing record."}, shown)
         Assert.Equal(0L, CLng(mDB.Read("SELECT count(*) FROM BillingRecords WHERE Name = ?", "Pool Fee").Rows(0)(0)))
     End Sub
+    ' A billing record's units for a rental client by its groups (frmUnitSelection, as frmBillingRecord
+    ' opens it with Rental Groups): Select All checks Harbor View Units' owner account, Clear All clears it.
+    <Fact>
+    Public Sub UnitSelection_RentalGroups_SelectAllAndClearAll()
+        SharedObjects.Globals.gUsr.AddProp("Manage Billing Record Unit Assignments")
+        Dim selected As New List(Of Boolean)
+        Sta.Run(Sub()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Using f As New Caliber.frmUnitSelection(2, New ArrayList, AlmeVo.Enums.ObjectTypes.Client, True, True, True)
+                        f.Show()
+                        Dim grid = CType(Member(f, "dgMain"), DataGridView)
+                        WaitFor(Function() grid.Rows.Count > 0)
+                        Dim account = CType(grid.Rows(0).Tag, Common_Objects.RentalGroupUnitAccount)
+                        Click(f, "bbiSelectAll")
+                        selected.Add(account.Selected)
+                        Click(f, "bbiClearAll")
+                        selected.Add(account.Selected)
+                    End Using
+                End Sub)
+        Assert.Equal({True, False}, selected.ToArray())
+    End Sub
     ' Coupons (FrmPendingCouponQueue): the queued coupon books are listed with their association,
     ' account and amount.
     <Fact>
