@@ -133,6 +133,29 @@ Public Class LedgerRequestsAndTaxFormTests
         Assert.Equal(0, linked)
     End Sub
 
+    ' A Willow Creek review request under review (AccountRequestStatuses.InProgress, which the dialog's
+    ' status list doesn't offer), opened to act on it, its note changed and Update: the note is saved
+    ' and the request stays under review.
+    <Fact>
+    Public Sub AccountingRequest_UnderReview_UpdateSavesTheNote()
+        Dim request As New Caliber.AccountingRequest With {.ClientID = 1, .UnitID = 3, .UnitAccountID = 3, .RequestDate = Today,
+                                                          .RequestType = AlmeVo.Enums.AccountingRequestTypes.Review, .RequestText = "Please check the May dues.",
+                                                          .Status = AlmeVo.Enums.AccountRequestStatuses.InProgress}
+        Dim er As String = ""
+        Assert.True(request.Save(er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmUnitAccountingRequest()
+                        f.LoadForm(request, True, False, True)
+                        f.Show()
+                        CType(Member(f, "txtNote"), Control).Text = "May dues checked: they are right."
+                        Click(f, "btnUpdate")
+                    End Using
+                End Sub)
+        Dim saved = mDB.Read("SELECT RequestText, Status FROM AccountingRequests WHERE AccountingRequestID = ?", request.AccountingRequestID).Rows(0)
+        Assert.Equal("May dues checked: they are right.", CStr(saved(0)))
+        Assert.Equal(CInt(AlmeVo.Enums.AccountRequestStatuses.InProgress), CInt(saved(1)))
+    End Sub
+
     ' Harbor View Rentals' corporate Management Fees account: View Details on the January management
     ' fee (a non-billable entry, tested as MCBTransactionType.AR_Interest) lists its general ledger
     ' lines, from the entry's own GL transaction.
