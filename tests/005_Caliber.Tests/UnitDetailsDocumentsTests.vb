@@ -95,4 +95,29 @@ Public Class UnitDetailsDocumentsTests
         Assert.True(mDB.Data.SelectFill("SELECT DocTitle FROM Documents WHERE ItemType = 3 AND ItemID = 3 ORDER BY DocumentID", "D", ds, er), er)
         Assert.Equal({"Pool Rules 2026"}, ds.Tables("D").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("DocTitle"))).ToArray())
     End Sub
+
+    ' The Attributes tab of a Harbor View home (home 4) with two top-level categories, Interior (Kitchen under it)
+    ' and Exterior: both stand at the top of the tree.
+    <Fact>
+    Public Sub UnitDetails_AttributeCategories_StandAtTheirLevels()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO AttributeCategories (ObjectType, ParentID, CategoryName, DisplayOrder) VALUES (3, 0, 'Interior', 1), (3, 0, 'Exterior', 2)", er), er)
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO AttributeCategories (ObjectType, ParentID, CategoryName, DisplayOrder) SELECT 3, CategoryID, 'Kitchen', 1 FROM AttributeCategories WHERE CategoryName = 'Interior'", er), er)
+        Dim tree As New List(Of String)
+        Sta.Run(Sub()
+                    Dim core = Caliber.Globals.gCore
+                    core.LoadStubs()
+                    Dim g = core.Groups.Cast(Of Common_Objects.Group)().Single(Function(x) x.ID = 2)
+                    core.SetCurrentDataHierarchyObjects(g)
+                    core.Units.LoadStubs(g)
+                    core.CurrentUnit = g.AllUnits.Cast(Of Common_Objects.Unit)().Single(Function(u) u.UnitID = 4)
+                    Using details As New Caliber.frmUnitDetailsNew()
+                        Invoke(details, "LoadAttributeData")
+                        For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In Field(Of DevExpress.XtraTreeList.TreeList)(details, "tvAttrib").Nodes
+                            tree.Add(CStr(n.GetValue(0)) & " (" & n.Nodes.Count & ")")
+                        Next
+                    End Using
+                End Sub)
+        Assert.Equal({"Interior (1)", "Exterior (0)"}, tree.ToArray())
+    End Sub
 End Class
