@@ -368,7 +368,7 @@ Partial Public Class frmVendors
 
 			' Clients and other payees are fetched once per panel and reused on later loads. Only
 			' the filtering below runs again.
-			If mDSClients Is Nothing Then
+			If mDSClients Is Nothing OrElse Not mDSClients.Tables.Contains("Clients") Then
 				mDSClients = New DataSet
 
 				strSQL = "EXEC [LoadAllClients]"
