@@ -668,7 +668,8 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- frmSelectVendors: "EXEC LoadVendorsForClientWithAssignment <ClientID>" -> every vendor with Assigned.
-CREATE OR REPLACE FUNCTION LoadVendorsForClientWithAssignment(ClientID integer) RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
+DROP FUNCTION IF EXISTS LoadVendorsForClientWithAssignment(integer);
+CREATE OR REPLACE FUNCTION LoadVendorsForClientWithAssignment(ClientID integer) RETURNS TABLE (VendorID integer, Name varchar, VendorCode varchar,
   Assigned boolean, DoNotAllow boolean)
 LANGUAGE sql STABLE AS $$
   SELECT v.VendorID, v.CompanyName, v.VendorCode, va.VendorID IS NOT NULL, coalesce(va.DoNotAllow, false)
