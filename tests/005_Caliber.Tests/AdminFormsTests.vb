@@ -177,6 +177,29 @@ Public Class AdminFormsTests
                 End Sub)
     End Sub
 
+    ' Users (frmUsers): when another user is picked after an edit and the save prompt is cancelled,
+    ' the edited user stays with the edit, and Save stays on to save it.
+    <Fact>
+    Public Sub Users_CancelledSavePrompt_KeepsTheEditToSave()
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using closer As Timer = CloseDialogsAsTheyCome()
+                        ' Not disposed: after rows are picked, the grid's Dispose throws (DataGridView.ClearSelection).
+                        Dim f As New Caliber.frmUsers()
+                        f.LoadForm()
+                        f.Show()
+                        Dim grid As ControlsLib.DJDataGridView = Member(f, "dgUsers")
+                        Dim rows = grid.AllRows.Cast(Of DataGridViewRow)().ToArray()
+                        grid.SelectRow(rows(0))
+                        Member(f, "txtTitle").Text = "Treasurer"
+                        grid.SelectRow(rows(1))
+                        Assert.Equal("Treasurer", Member(f, "txtTitle").Text)
+                        Assert.True(Member(f, "tsbSave").Enabled)
+                        f.Hide()
+                    End Using
+                End Sub)
+    End Sub
+
     ' Management Company settings (frmManagementCompanySettings): saved, the company's phone and
     ' the languages checked are kept, and the settings the automation and lockbox jobs read load.
     <Fact>
