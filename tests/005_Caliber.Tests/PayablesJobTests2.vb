@@ -58,4 +58,33 @@ Public Class PayablesJobTests2
         Assert.Equal({1}, listed(1))
         Assert.Equal({1, 2, 3}, listed(-1))
     End Sub
+
+    ' Assigning vendors to an association (frmVendors' Assign, frmSelectVendors): a vendor ticked in
+    ' the dialog that is then closed with Close is not assigned, and the assigned one stays.
+    <Fact>
+    Public Sub AssignVendors_DialogClosedWithoutSaving_KeepsTheAssignments()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM VendorAssignments WHERE RefType = 1 AND RefID = 1; INSERT INTO VendorAssignments (VendorID, RefType, RefID) VALUES (1, 1, 1)", er), er)
+        Sta.Run(Sub()
+                    Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
+                    Using answering As New System.Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler answering.Tick, Sub()
+                                                       For Each d In System.Windows.Forms.Application.OpenForms.OfType(Of Caliber.frmSelectVendors)().Where(Function(x) x.Visible).ToArray()
+                                                           Dim list = Field(Of ControlsLib.TGCheckedListBox)(d, "clstVendors")
+                                                           For i = 0 To list.Items.Count - 1
+                                                               If CInt(CType(list.Items(i), Common_Objects.ListItem).Value) = 2 Then list.SetItemChecked(i, True)
+                                                           Next
+                                                           Field(Of ControlsLib.DJButton)(d, "btnClose").PerformClick()
+                                                       Next
+                                                   End Sub
+                        ' Not disposed: its Dispose raises SelectionChanged, which needs the main window.
+                        Dim f As New Caliber.frmVendors()
+                        Invoke(f, "tsbAssignVendor_Click")
+                    End Using
+                End Sub)
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("SELECT VendorID FROM VendorAssignments WHERE RefType = 1 AND RefID = 1", "A", ds, er), er)
+        Assert.Equal({1}, ds.Tables("A").Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).ToArray())
+    End Sub
 End Class
