@@ -152,6 +152,17 @@ Public Class HomeAccountLedgerTests
                 End Sub)
     End Sub
 
+    ' A record asked for an entry that isn't found (a linked entry double-clicked in a record, whose
+    ' lookup gives none): the record loads empty.
+    <Fact>
+    Public Sub EntryRecord_OfNoEntry_LoadsEmpty()
+        Sta.Run(Sub()
+                    Using v As New Caliber.frmViewARTransactionRecord(800, Drawing.Point.Empty)
+                        Assert.True(v.LoadForm(Nothing))
+                    End Using
+                End Sub)
+    End Sub
+
     ' WCH-0001's payment, applied to its assessment by the auto-application, opened from its Assessments ledger with
     ' Edit Entry (frmAREntry): Unapply All on the original posting dates reverses the payment's applications.
     <Fact>
