@@ -188,6 +188,21 @@ Public Class LedgerRequestsAndTaxFormTests
         Assert.Equal(2, lines)
     End Sub
 
+    ' A corporate entry's record (View Details): its general ledger lines fill their tab, as the
+    ' tab control lays out its pages once the record is set up.
+    <Fact>
+    Public Sub CorporateEntryRecord_GLLinesFillTheirTab()
+        Sta.Run(Sub()
+                    Using v As New Caliber.frmViewMCBARTransactionRecord(800, Drawing.Point.Empty)
+                        v.Show()
+                        Application.DoEvents()
+                        Dim page = CType(Member(v, "tabCorporateGeneralEntries"), Control).DisplayRectangle.Size
+                        Assert.False(page.IsEmpty)
+                        Assert.Equal(page, CType(Member(v, "dgCorporateGeneralLedgerEntries"), Control).Size)
+                    End Using
+                End Sub)
+    End Sub
+
     ' AP > Output 1096's (TaxFormOutputTypes.Standard): the client selection offers to output 1096's,
     ' not 1099's, for Central Disbursing.
     <Fact>
