@@ -158,7 +158,10 @@ Public Class frmConfigClientArchitectural
         Dim sSQL As String = ""
 
         sSQL = "EXEC LoadClientStageOverrides " & iNull(mClientID, 1, True)
-        Globals.DT.SelectFill(sSQL, "OV", ds, sOut)
+        If Not Globals.DT.SelectFill(sSQL, "OV", ds, sOut) Then
+            MsgBox(sOut, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         For Each dr As DataRow In ds.Tables("OV").Rows
             Dim csoClient As New ClientStageOverride
