@@ -261,7 +261,10 @@ Public Class frmConfigDelinquency
         Dim SQL As String = ""
         Dim errMsg As String = ""
         SQL = "EXEC LoadClientStageOverrides " & iNull(mClientID)
-        DT.SelectFill(SQL, "OV", ds, errMsg)
+        If Not DT.SelectFill(SQL, "OV", ds, errMsg) Then
+            MsgBox(errMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
         For Each dr As DataRow In ds.Tables("OV").Rows
             Dim c As New ClientStageOverride
             c.ClientID = mClientID
