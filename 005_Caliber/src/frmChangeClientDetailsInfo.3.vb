@@ -331,7 +331,10 @@ Partial Public Class frmChangeClientDetailsInfo
         Me.cboStages.Items.Clear()
 
         sSQL = "EXEC LoadClientStageOverrides " & xNullFunctions.iNull(gCore.CurrentClientFull.ClientID, 1, True)
-        DT.SelectFill(sSQL, "OV", ds, sErMsg)
+        If Not DT.SelectFill(sSQL, "OV", ds, sErMsg) Then
+            MsgBox(sErMsg, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
+        End If
 
         For Each dr As DataRow In ds.Tables("OV").Rows
             Dim o As New ClientStageOverride
