@@ -451,7 +451,7 @@ Partial Public Class frmProblem
                 errMsg = ""
                 f.Text = "Edit Picture"
                 f.lblAuthor.Text = p.Author
-                f.txtFilePath.Text = String.Format("{0}PicRecs\{1}", Globals.gUserSettingsPath, p.Filename)
+                f.txtFilePath.Text = String.Format("{0}PicRecs\{1}", gUnifiedUserSettingsPath, p.Filename)
                 f.txtCaption.Text = p.Caption
                 f.Image = CType(Me.pbMain.Image.Clone, Bitmap)
                 f.chkPicture.Checked = True
@@ -472,7 +472,7 @@ Partial Public Class frmProblem
                     f.pbMain.Image = Nothing
 
                     ' Update UploadPicRec property
-                    If f.txtFilePath.Text = String.Format("{0}PicRecs\{1}", Globals.gUserSettingsPath, p.Filename) Then
+                    If f.txtFilePath.Text = String.Format("{0}PicRecs\{1}", gUnifiedUserSettingsPath, p.Filename) Then
                         ' Make sure path stays blank on object on returning
                         ' from the pic rec form if nothing has changed.
                         p.Path = ""
@@ -498,6 +498,7 @@ Partial Public Class frmProblem
                     '   Raise SelectedIndexChanged event
                     Me.lstPictures_SelectedIndexChanged(New Object, New System.EventArgs)
                 End If
+                f.Dispose()
             End If
 
         Catch ex As Exception
