@@ -68,8 +68,8 @@ Partial Public Class frmProblem
                         Using tmpBitmap As New Bitmap(pbMain.Image)
                             tmpBitmap.Save(savefile.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
                         End Using
+                        MsgBox("Image saved to " & savefile.FileName, MsgBoxStyle.Information, gBrandName)
                     End If
-                    MsgBox("Image saved to " & savefile.FileName, MsgBoxStyle.Information, gBrandName)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
                 End Try
