@@ -16,7 +16,7 @@ Partial Public Class frmProblem
 
             For Each item As String In MyFiles
                 ' The text after the last dot is the extension. It is matched against
-                ' imageExtensions exactly as written, and a name with no dot compares its whole
+                ' imageExtensions ignoring case, and a name with no dot compares its whole
                 ' path.
                 Dim validFile As String() = item.Split(".")
                 Dim def_patterns = ", "
@@ -26,7 +26,7 @@ Partial Public Class frmProblem
                 ' Replaces the last comma with " or", so ".jpg, .png, .gif" becomes ".jpg, .png or
                 ' .gif" in the message.
                 definitionsStr = definitionsStr.Remove(index, 1).Insert(index, " or")
-                If imageExtensions.Contains(validFile.Last) = False Then
+                If imageExtensions.Contains(validFile.Last, StringComparer.OrdinalIgnoreCase) = False Then
 
                     Dim Message As String = $"Cannot upload the file. The file type is not allowed for '{item}'.To attach a photo, please upload a {definitionsStr} file type."
                     Dim detectedInvalidFileTitle As String = "File Type Error"
@@ -130,10 +130,10 @@ Partial Public Class frmProblem
 
                 MsgBox(sMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 
+            Else
+                ' The picture is listed only when its save succeeded.
+                Me.AddObjectToList_THREADSAFE(Me.lstPictures, p)
             End If
-
-            ' The picture is listed whether or not its save succeeded.
-            Me.AddObjectToList_THREADSAFE(Me.lstPictures, p)
         Next i
 
     End Sub
