@@ -158,6 +158,7 @@ Partial Public Class frmProblem
                 ' Refreshes the detail text boxes from the edited record.
                 Call lstRecs_SelectedIndexChanged(New Object, New System.EventArgs())
             End If
+            pr.Dispose()
         End If
         End Using
     End Sub
