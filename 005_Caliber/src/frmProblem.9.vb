@@ -210,6 +210,10 @@ Partial Public Class frmProblem
                 Dim curIdx As Integer = lstRecs.SelectedIndex
                 Dim strRes As String = ""
                 Call sel_Rec.Delete(strRes)
+                If strRes <> "" Then
+                    MsgBox(strRes, MsgBoxStyle.Exclamation, "Delete Recording")
+                    Return
+                End If
                 lstRecs.Items.Remove(sel_Rec)
                 curProblem.VoiceRecordings.Remove(sel_Rec)
                 ' Clear the details first. If the list is now empty, no selection change refills
