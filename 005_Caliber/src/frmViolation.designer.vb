@@ -60,8 +60,8 @@ Partial Class frmViolation
 
     Private bUseNewProcess As Boolean
 
-    Private uploadPicturesMessage As String
-    Private imageExtensions() As String
+    Private uploadPicturesMessage As String = "Uploading pictures: (picture {0} of {1})."
+    Private imageExtensions() As String = {"bmp", "jpg", "jpeg", "gif"}
     Private continueUploadPicture As Boolean
     Friend WithEvents dpViolationTime As ControlsLib.DJTimePicker
     Friend WithEvents tsHearingContainer As XtraBars.StandaloneBarDockControl
