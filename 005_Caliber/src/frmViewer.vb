@@ -53,6 +53,7 @@ Public Class frmViewer
             Dim strPDFFile As String = sfd.FileName
 
 			EO.Pdf.Runtime.AddLicense("YOUR_EO_PDF_LICENSE_KEY")
+            Dim imgs As New System.Collections.Generic.List(Of Image)
             Try
                 ' The PDF uses the same header and footer as browser printing. The current user's
                 ' page setup is read first, then the machine-wide one.
@@ -60,12 +61,19 @@ Public Class frmViewer
                 If key Is Nothing Then
                     key = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", False)
                 End If
-                footer = key.GetValue("footer")
-                header = key.GetValue("header")
+                footer = ""
+                header = ""
+                If key IsNot Nothing Then
+                    Try
+                        footer = CStr(key.GetValue("footer", ""))
+                        header = CStr(key.GetValue("header", ""))
+                    Finally
+                        key.Close()
+                        key.Dispose()
+                    End Try
+                End If
                 SetHeaderFooter(footer)
                 SetHeaderFooter(header)
-                key.Close()
-                key.Dispose()
                 Dim doc As PdfDocument = New PdfDocument()
                 ' Images are hidden so the converter only lays them out. The loop below draws each
                 ' one again at its laid-out page and position.
@@ -83,6 +91,7 @@ Public Class frmViewer
                     Dim pic As HtmlElement = r.HtmlDocument.GetElementById("pic" & pk)
                     If Not pic Is Nothing Then
                         Dim origImg As Image = Image.FromFile(pic.Src.Replace("file://", ""))
+                        imgs.Add(origImg)
                         Dim img As New AcmImage(origImg)
                         img.Style.Width = pic.Size.Width
                         img.Style.Height = pic.Size.Height
@@ -104,6 +113,10 @@ Public Class frmViewer
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Error Generating PDF File")
+            Finally
+                For Each loadedImg As Image In imgs
+                    loadedImg.Dispose()
+                Next
             End Try
         End If
 	End Sub
@@ -129,7 +142,7 @@ Public Class frmViewer
         str = str.Replace("&T", Format(DateTime.Now, "HH:mm"))
         str = str.Replace("&D", DateTime.Today.ToShortDateString)
         str = str.Replace("&d", DateTime.Today.ToLongDateString)
-        str = str.Replace("&t", DateTime.Today.ToShortTimeString)
+        str = str.Replace("&t", DateTime.Now.ToShortTimeString)
 	End Sub
 
 	Private Function ExportToExcel(ByRef erMsg As String) As Boolean
