@@ -729,7 +729,7 @@ Public Class ucRentalGrp
         End If
 
         If Not Globals.fMain.CheckRolePropertyForForm("Unit Owner Accounts", True) AndAlso Globals.fMain.OwnerAccountsToolStripMenuItem.Checked Then
-            ToggleToolbox1("Unit Owner Accounts", False)
+            ToggleToolbox1("Owner Accounts", False)
             Globals.fMain.OwnerAccountsToolStripMenuItem.Checked = False
         End If
 
