@@ -124,4 +124,20 @@ Public Class DashboardToolWindowTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Notes window of an account (frmNotesHolder's notes of home 1): the note types left unchecked
+    ' stay unchecked as the notes load, and so does one the user unchecks.
+    <Fact>
+    Public Sub AccountNotes_KeepTheNoteTypesTheUserLeftUnchecked()
+        Sta.Run(Sub()
+                    Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(1)
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(1)
+                    Using notes As New Caliber.ucAccountNotes()
+                        notes.LoadForm(False)
+                        notes.ShowUnitNotesToolStripMenuItem.PerformClick()
+                        Assert.False(notes.ShowUnitNotesToolStripMenuItem.Checked)
+                        Assert.False(notes.ShowViolationNotesToolStripMenuItem.Checked)
+                    End Using
+                End Sub)
+    End Sub
 End Class
