@@ -91,4 +91,29 @@ Public Class TemplateEditorTests
         Assert.True(mDB.Data.DownloadObject(bin, "Templates", "TemplateID", "DocBLOB", t.TemplateID, er), er)
         Assert.Contains("Escrow status for [OwnerName\v fc:", Text.Encoding.Default.GetString(bin))
     End Sub
+
+    ' Templates (grouped by usage), a violation letter template renamed and a second usage ticked, then Save: the copy
+    ' listed under the new usage shows the new name.
+    <Fact>
+    Public Sub TemplatesSave_RenamedWithANewUsage_ListsTheNewNameUnderIt()
+        Dim t As New Common_Objects.Template(SharedObjects.Globals.gUsr) With {.Name = "Gate notice", .Usage = 1}
+        Dim er As String = ""
+        Assert.True(t.Save(er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmTemplatesCE(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Answer("")
+                        f.Show()
+                        Dim tree = Field(Of ControlsLib.DJTreeView)(f, "tvMain")
+                        For Each n In Nodes(tree.Nodes).ToArray() : n.Expand(False) : Next
+                        tree.SelectedNode = Nodes(tree.Nodes).First(Function(n) CStr(n.GetValue(0)) = "Gate notice")
+                        Field(Of Control)(f, "txtName").Text = "Gate and fence notice"
+                        Dim usage = Field(Of ControlsLib.TGCheckedListBox)(f, "clstUsage")
+                        Dim misc = usage.Items.Cast(Of Common_Objects.ListItem)().ToList().FindIndex(Function(i) i.Text = "Miscellaneous Letter")
+                        DirectCast(usage.Controls(0), CheckedListBox).SetItemChecked(misc, True)
+                        Field(Of DevExpress.XtraEditors.SimpleButton)(f, "btnSave").PerformClick()
+                        Dim letters = Nodes(tree.Nodes).First(Function(n) CStr(n.GetValue(0)) = "Miscellaneous Letters")
+                        Assert.Contains("Gate and fence notice", Nodes(letters.Nodes).Select(Function(n) CStr(n.GetValue(0))))
+                    End Using
+                End Sub)
+    End Sub
 End Class
