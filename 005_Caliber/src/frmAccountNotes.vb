@@ -335,8 +335,12 @@ Public Class frmAccountNotes
             If MsgBox("Are you sure you want to delete this note?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm Delete") = MsgBoxResult.Yes Then
                 nNote.State = AlmeVo.Enums.ObjectStates.Deleted
                 nNote.Delete(sError)
-                dgNotes.RemoveRow(dgRow)
-                dgNotes.ClearSelection()
+                If sError <> "" Then
+                    MsgBox(sError, MsgBoxStyle.Exclamation, "Delete Error")
+                Else
+                    dgNotes.RemoveRow(dgRow)
+                    dgNotes.ClearSelection()
+                End If
             End If
         End If
 
