@@ -519,15 +519,19 @@ Public Class frmAccountNotes
         Dim sf As String = Globals.gUserSettingsPath & "\accountNotes.ini"
 
         Try
+            If mAccountNotesFormSettings Is Nothing Then
+                Return
+            End If
             If System.IO.File.Exists(sf) = True Then
                 System.IO.File.Delete(sf)
             End If
-            Dim fs As New System.IO.FileStream(sf, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-            Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            bf.Serialize(fs, mAccountNotesFormSettings)
-            fs.Flush()
-            fs.Close()
-            fs.Dispose()
+            Using fs As New System.IO.FileStream(sf, IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                bf.Serialize(fs, mAccountNotesFormSettings)
+                fs.Flush()
+                fs.Close()
+                fs.Dispose()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -541,13 +545,14 @@ Public Class frmAccountNotes
                 Dim sf As String = Globals.gUserSettingsPath & "\accountNotes.ini"
 
                 If System.IO.File.Exists(sf) Then
-                    Dim fs As New System.IO.FileStream(sf, IO.FileMode.Open, System.IO.FileAccess.ReadWrite)
-                    Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                    bf.Binder = New SettingsBinder
-                    mAccountNotesFormSettings = bf.Deserialize(fs)
-                    fs.Flush()
-                    fs.Close()
-                    fs.Dispose()
+                    Using fs As New System.IO.FileStream(sf, IO.FileMode.Open, System.IO.FileAccess.ReadWrite)
+                        Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                        bf.Binder = New SettingsBinder
+                        mAccountNotesFormSettings = bf.Deserialize(fs)
+                        fs.Flush()
+                        fs.Close()
+                        fs.Dispose()
+                    End Using
                 Else
                     ' With no saved file, only unit and unit account notes are shown.
                     mAccountNotesFormSettings = New NotesHolderSettings
