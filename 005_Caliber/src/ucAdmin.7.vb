@@ -122,9 +122,10 @@ Partial Public Class ucAdmin
                 ' Type 0 makes AlertOpen treat cID as a client. On failure erMsg carries the
                 ' reason, such as missing access to that client.
                 If Not fs.AlertOpen(cID, 0, erMsg) Then
+                    fs.Dispose()
                     MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
                 Else
-                    ' The search form is closed and disposed only after AlertOpen succeeded.
+                    ' The search form is closed and disposed once AlertOpen has succeeded.
                     fs.Close()
                     fs.Dispose()
                     ' The account itself is opened only when the client dashboard is active and
@@ -149,6 +150,8 @@ Partial Public Class ucAdmin
             Dim sql As String = ""
             sql = "EXEC GetAccountingRequestDetail " & iNull(RequestID)
             If Not DT.SelectFill(sql, "ARD", DS, erMsg) Then
+                Cursor = Cursors.Default
+                Cursor.Current = Cursors.Default
                 MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
                 Exit Sub
             End If
@@ -186,6 +189,10 @@ Partial Public Class ucAdmin
     Private Sub fAlerts_OpenUnit(UnitID As Integer) Handles fAlerts.OpenUnit
         Dim ds As New DataSet()
         Dim elem As Common_Objects.Unit = CType(gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Unit, UnitID), Common_Objects.Unit)
+        If elem Is Nothing Then
+            MsgBox("Unable to open the unit because it is not available.", MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
+        End If
         Dim ClientID As Integer = elem.ClientID
         Dim GroupID As Integer = elem.GroupID
 
@@ -212,6 +219,9 @@ Partial Public Class ucAdmin
                 ar = New Common_Objects.ARTransaction(r, 0)
                 Exit For
             Next
+        Else
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
         End If
         If Not ar Is Nothing Then
             cID = ar.ClientID
@@ -231,6 +241,10 @@ Partial Public Class ucAdmin
         If gCore.CurrentUnit Is Nothing Then
             gCore.Units.LoadStubs(gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Group, gID), "")
             gCore.CurrentUnit = gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Unit, uID)
+        End If
+        If gCore.CurrentUnit Is Nothing Then
+            MsgBox("Unable to open the transaction because its unit is not available.", MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
         End If
         OpenAccountDashboard()
         ' A failure to select the unit account is ignored, so the transaction still opens.
@@ -263,6 +277,7 @@ Partial Public Class ucAdmin
                         ' Modal: this handler does not return until the architectural form is
                         ' closed. Only the first row is shown.
                         fac.ShowDialog()
+                        fac.Dispose()
                         Exit For
                     Next
                 End If
@@ -345,15 +360,18 @@ Partial Public Class ucAdmin
     ''' becomes erMsg.
     ''' </summary>
     Private Function SearchForItem(refID As Integer, refType As Integer, ByRef erMsg As String) As Boolean
+        Dim fs As frmSearchResults = Nothing
         Try
-            Dim fs As New frmSearchResults
+            fs = New frmSearchResults
             If Not fs.AlertOpen(refID, refType, erMsg) Then
+                fs.Dispose()
                 Return False
             End If
             fs.Close()
             fs.Dispose()
         Catch ex As Exception
             erMsg = ex.Message
+            If fs IsNot Nothing Then fs.Dispose()
             Return False
         End Try
         Return True
