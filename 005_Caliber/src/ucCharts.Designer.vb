@@ -55,6 +55,7 @@ Partial Class ucCharts
         Me.tsIconMenu.SuspendLayout()
         CType(Me.chartViolations, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.chartMaintenance, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chartArchitectures, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnlEmpty.SuspendLayout()
         Me.SuspendLayout()
         '
