@@ -10,6 +10,7 @@ Partial Public Class ucCharts
     Inherits ToolboxBase
 
     Private _logger As Serilog.ILogger
+    Private _chartToolTip As ToolTip
 
     Public Sub New()
         MyBase.New()
@@ -48,15 +49,20 @@ Partial Public Class ucCharts
 
             ' The series factory runs only inside InitChart, after the visibility check. A
             ' chart that is switched off therefore never runs its stored procedure.
-            InitChart(chartViolations, "Violations", Function() CreatePieSeries(GetViolationsTable(eMsg), "Violations Count"), eMsg)
+            InitChart(chartViolations, "Violations", Function() CreatePieSeries(GetViolationsTable(eMsg), "Violations Count"), Nothing)
+            If eMsg IsNot Nothing Then chartViolations.EmptyChartText.Text = eMsg
 
-            InitChart(chartMaintenance, "Maintenance", Function() CreatePieSeries(GetMaintenancesTable(eMsg), "Maintenance Count"), eMsg)
+            InitChart(chartMaintenance, "Maintenance", Function() CreatePieSeries(GetMaintenancesTable(eMsg), "Maintenance Count"), Nothing)
+            If eMsg IsNot Nothing Then chartMaintenance.EmptyChartText.Text = eMsg
 
-            InitChart(chartArchitectures, "Architecture", Function() CreatePieSeries(GetArchitecturesTable(eMsg), "Architecture Count"), eMsg)
+            InitChart(chartArchitectures, "Architecture", Function() CreatePieSeries(GetArchitecturesTable(eMsg), "Architecture Count"), Nothing)
+            If eMsg IsNot Nothing Then chartArchitectures.EmptyChartText.Text = eMsg
 
-            InitChart(chartDelinquencies, "Delinquencies", Function() CreatePieSeries(GetDelinquenciesTable(eMsg), "Delinquencies Count"), eMsg, "Double clicking chart will open Delinquency Viewer in Simple View mode.")
+            InitChart(chartDelinquencies, "Delinquencies", Function() CreatePieSeries(GetDelinquenciesTable(eMsg), "Delinquencies Count"), Nothing, "Double clicking chart will open Delinquency Viewer in Simple View mode.")
+            If eMsg IsNot Nothing Then chartDelinquencies.EmptyChartText.Text = eMsg
 
-            InitChart(chartInvoices, "Invoices", Function() CreatePieSeries(GetInvoicesTable(eMsg), "Invoices Count"), eMsg)
+            InitChart(chartInvoices, "Invoices", Function() CreatePieSeries(GetInvoicesTable(eMsg), "Invoices Count"), Nothing)
+            If eMsg IsNot Nothing Then chartInvoices.EmptyChartText.Text = eMsg
         Catch ex As Exception
             MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -237,6 +243,8 @@ Partial Public Class ucCharts
                         Return
                     End If
 
+                    RemoveHandler .MouseEnter, AddressOf charts_MouseEvents
+                    RemoveHandler .MouseLeave, AddressOf charts_MouseLeave
                     AddHandler .MouseEnter, AddressOf charts_MouseEvents
                     AddHandler .MouseLeave, AddressOf charts_MouseLeave
                     .Visible = True
@@ -262,8 +270,8 @@ Partial Public Class ucCharts
                     ' testing to find the slice under the cursor.
                     .RuntimeHitTesting = True
                     If Not String.IsNullOrEmpty(generalToolTip) Then
-                        Dim charttooltip = New ToolTip()
-                        charttooltip.SetToolTip(chart, generalToolTip)
+                        If _chartToolTip Is Nothing Then _chartToolTip = New ToolTip()
+                        _chartToolTip.SetToolTip(chart, generalToolTip)
                     End If
                 End With
             Catch ex As Exception
@@ -677,6 +685,7 @@ Partial Public Class ucCharts
         Try
             Dim setSubForm = New frmChartsSettings()
             Dim dlgResult = setSubForm.ShowDialog()
+            setSubForm.Dispose()
             ' Charts are rebuilt only when the dialog returns OK. Cancelling keeps the current
             ' charts.
             If dlgResult = DialogResult.OK Then
