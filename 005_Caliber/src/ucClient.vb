@@ -606,7 +606,7 @@ Public Class ucClient
                     Exit Sub
                 End If
                 dp.Show()
-                dp.Dock = mDockstateAppl
+                dp.Visibility = mDockstateAppl
                 Exit Sub
             End If
         Next
@@ -615,7 +615,7 @@ Public Class ucClient
 
     Private Sub bwLoadFS_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadFS.DoWork
 
-        LoadDisplayFactSheetItems()
+        Me.Invoke(New MethodInvoker(AddressOf LoadDisplayFactSheetItems))
 
     End Sub
 
@@ -687,7 +687,7 @@ Public Class ucClient
     ''' <summary>
     ''' There is one link label per Field; a later linkable item with the same Field reuses the
     ''' existing label. Each label starts hidden and is placed and shown by pnlMain_Paint. Parenting
-    ''' goes through THREADED_Control_Add because this can run on the bwLoadFS worker.
+    ''' goes through THREADED_Control_Add so it is safe from any thread.
     ''' </summary>
     Private Sub CreateLinkLabel(ByVal fsi As FactSheetItem)
         Dim ll As LinkLabel
@@ -1384,7 +1384,10 @@ Public Class ucClient
             gCore.CurrentClient.EmployeeAssignments = fChangeInfo.EmployeeAssignments
             gCore.CurrentClient.IsTrainingClient = fChangeInfo.IsTrainingClient
             gCore.CurrentClient.MaxUnits = fChangeInfo.MaxUnits
-            gCore.CurrentClient.Save(sMsg)
+            If Not gCore.CurrentClient.Save(sMsg) Then
+                fChangeInfo.Dispose()
+                Exit Sub
+            End If
 
             If Renamed Then
                 RaiseEvent SavedClientNameChange(gCore.CurrentClient)
@@ -1411,6 +1414,7 @@ Public Class ucClient
             End If
 
         End If
+        fChangeInfo.Dispose()
     End Sub
 
 
@@ -1808,7 +1812,7 @@ Public Class ucClient
                         If value <> String.Empty Then
                             For Each ll As LinkLabel In Me.listLinkLabels
                                 If ll.Tag = fsi.Field Then
-                                    ll.Font = fLbl
+                                    If Not fLbl.Equals(ll.Font) Then ll.Font = New Font(fLbl, fLbl.Style)
                                     ' A linkable tax ID shows asterisks as its link text, while
                                     ' the copy target below keeps the real value.
                                     ll.Text = IIf(fsi.Field.Trim.ToLower = "tax id #", "**********", value)
@@ -1865,6 +1869,9 @@ Public Class ucClient
                 Me.pnlScroll.Location = New Point(iStartV, iStartH)
 
                 g = Nothing
+                fVal.Dispose()
+                fLbl.Dispose()
+                br.Dispose()
             Catch ex As Exception
 
             End Try
