@@ -211,6 +211,7 @@ Public Class ucCombobox
                 curPopUp.SelectItem(ItemID)
                 curPopUp.BringToFront()
             End If
+            If curCI Is Nothing Then curPopUp.curCI = Nothing
         End If
     End Sub
 
@@ -219,7 +220,7 @@ Public Class ucCombobox
         Dim ascCode As Integer = Asc(e.KeyChar)
         If ascCode = 13 Then    'enter key, so go to next tag only if user selected something
             e.Handled = True    'matches tbox_keyup where we handled the enter key
-            If Me.ButtonIsDown Then
+            If Me.ButtonIsDown AndAlso curPopUp.curCI IsNot Nothing Then
                 tbox.Text = curPopUp.curCI.ToString
                 PopUpRowItemClicked(curPopUp.curCI)
                 searchText = ""
@@ -235,8 +236,6 @@ Public Class ucCombobox
                 searchText = searchText.Substring(0, searchText.Length - 1)
                 ' Removing the last search character also empties the textbox.
                 If searchText = "" Then tbox.Text = ""
-            ElseIf ascCode = 37 Or ascCode = 39 Or ascCode = 38 Or ascCode = 40 Then    'left or right pressed
-                searchText = ""
             Else
                 searchText &= Chr(ascCode)
             End If
@@ -452,9 +451,6 @@ Public Class ucCombobox
                     Next
                 End If
             End If
-            ' Pending window messages, including further key events for this control, can run here
-            ' before the search below finishes.
-            System.Windows.Forms.Application.DoEvents()
             'now search thru the list and find which item contains 'temptext' beginning the string
             If temptext <> "" Then
                 For Each ci As cboxItem In List
@@ -549,6 +545,7 @@ Public Class ucCombobox
             'create a cboxItem using the values associated with one item
             mItemID = acctID
             mIsSubItem = isSub
+            mItemType = acctType
             'now that our acct table has a 'title' field, let's create the title field of each account here and display it
             'or leave it here?  when we have acct numbers that are EXACTLY like 202.0, what would the title field be?
             'we could add the 'accts' as part of the column separator along with the 'header', but then what if the value
@@ -761,8 +758,11 @@ Public Class ucCombobox
                 End If
                 ' The popup width grows to the widest display string plus item type, plus 100
                 ' pixels. Rows anchored left and right follow it.
-                maxWidth = CInt(Math.Max(maxWidth, g.MeasureString(ci.DisplayString & ci.ItemType,
-                        New System.Drawing.Font("Microsoft Sans Serif", 8.25, System.Drawing.FontStyle.Regular)).Width + 100))
+                Using measureFont As New System.Drawing.Font("Microsoft Sans Serif", 8.25, System.Drawing.FontStyle.Regular)
+                    maxWidth = CInt(Math.Max(maxWidth, g.MeasureString(ci.DisplayString & ci.ItemType,
+                            measureFont).Width + 100))
+                End Using
+                g.Dispose()
                 With prow
                     .Size = New System.Drawing.Size(Me.Width, rowheight)
                     .Location = New System.Drawing.Point(0, top)
@@ -928,8 +928,11 @@ Public Class ucCombobox
                 If DirectCast(Me.Tag, cboxItem).Columns.Count > 0 _
                         AndAlso DirectCast(DirectCast(Me.Tag, cboxItem).Columns.Item(0), cboxColumn).Text = "<New Entry>" Then
                     'then this is the new Account row, so let's make this a special one and draw a line at the bottom
-                    e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black), 0, Me.Height - 1, Me.Width, Me.Height - 1)
+                    Using linePen As New System.Drawing.Pen(System.Drawing.Color.Black)
+                        e.Graphics.DrawLine(linePen, 0, Me.Height - 1, Me.Width, Me.Height - 1)
+                    End Using
                 End If
+                myFont.Dispose()
             End Sub
         End Class
 
