@@ -83,6 +83,10 @@ Public Class ucDXAPIChangeLog
         Dim strError As String = ""
 
         report.RunHTMLReport(strError)
+        If strError <> "" Then
+            DevExpress.XtraEditors.XtraMessageBox.Show(strError)
+            Return
+        End If
         ReportGenUtility.Functions.ShowReportViewer(report, False)
     End Sub
 
