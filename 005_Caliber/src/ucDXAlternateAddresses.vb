@@ -86,8 +86,9 @@ Public Class ucDXAlternateAddresses
     Private Sub tsbView_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbView.ItemClick
         If gvMain.FocusedRowHandle >= 0 Then
             Dim a As AlternateAddress = gvMain.GetRow(gvMain.FocusedRowHandle)
-            Dim alt As New frmAlternateAddress(a, _Unit, True)
-            alt.ShowDialog()
+            Using alt As New frmAlternateAddress(a, _Unit, True)
+                alt.ShowDialog()
+            End Using
         End If
     End Sub
 
