@@ -28,7 +28,7 @@ Partial Public Class ucDXContact
                 LastNameIdentical = True
             End If
         Else
-            If txtLastName2.Text.Substring(0, txtLastName1.Text.Length) = txtLastName1.Text Then
+            If txtLastName2.Text.Substring(0, txtLastName1.Text.Length) = txtLastName1.Text And txtLastName1.Text <> "" Then
                 LastNameIdentical = True
             End If
         End If

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ' E-mail files dropped on the main window's e-mail drop button (pbEmailDrop), as the OS raises the drag on frmMain;
-' the owner's login on an owner account's Security page (ucDXContact).
+' the owner's login on an owner account's Security page, and the joint names of a contact's two people (ucDXContact).
 Public Class EmailDropAndOwnerLoginTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -70,5 +70,23 @@ Public Class EmailDropAndOwnerLoginTests
                         Assert.Equal("manager1", uc.txtOwnerUserID.Text)
                     End Using
                 End Sub)
+    End Sub
+
+    ' Two people on one contact, the first (John) without a last name, the second Jane Doe: their last names are not
+    ' taken as shared, so the joint names keep Jane's last name.
+    <Fact>
+    Public Sub JointNames_FirstPersonWithoutLastName_KeepTheSecondPersonsLastName()
+        Dim joint As String = ""
+        Sta.Run(Sub()
+                    Using host As New Form(), uc As New Caliber.ucDXContact()
+                        host.Controls.Add(uc)
+                        host.Show()
+                        uc.txtFirstName1.Text = "John"
+                        uc.txtFirstName2.Text = "Jane"
+                        uc.txtLastName2.Text = "Doe"
+                        joint = uc.rFFL.Text
+                    End Using
+                End Sub)
+        Assert.EndsWith("Jane Doe", joint)
     End Sub
 End Class
