@@ -212,7 +212,7 @@ Partial Public Class ucDXContact
                 Me.txtZip.Text = _Contact.ZipCode
                 Me.txtCountry.Text = _Contact.Country
 
-                If _Contact.PreferredLanguageId.HasValue Then
+                If _Contact.PreferredLanguageId.HasValue AndAlso _PreferredLanguages IsNot Nothing Then
                     Dim l As DataRow() = _PreferredLanguages.Select("LanguageId=" & _Contact.PreferredLanguageId)
                     If l.Length = 1 Then
                         cmbPreferredLanguage.SelectedItem = l(0).Item("Name")
@@ -371,7 +371,9 @@ Partial Public Class ucDXContact
             If _Contact.LoginID1 > 0 Then
                 sql = "EXEC GetCaliberWebLoginLog " & AlmeVo.xNullFunctions.iNull(_Contact.LoginID1, 1, True)
                 DT.SelectFill(sql, "L1", ds, errStr)
-                If (ds.Tables("L1").Rows.Count > 0) Then
+                If ds.Tables("L1") Is Nothing Then
+                    hx = errStr
+                ElseIf (ds.Tables("L1").Rows.Count > 0) Then
                     For Each row As DataRow In ds.Tables("L1").Rows
                         If hx = "" Then
                             hx = Strings.Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
@@ -388,7 +390,9 @@ Partial Public Class ucDXContact
             If _Contact.LoginID2 > 0 Then
                 sql = "EXEC GetCaliberWebLoginLog " & AlmeVo.xNullFunctions.iNull(_Contact.LoginID2, 1, True)
                 DT.SelectFill(sql, "L2", ds, errStr)
-                If (ds.Tables("L2").Rows.Count > 0) Then
+                If ds.Tables("L2") Is Nothing Then
+                    hx = errStr
+                ElseIf (ds.Tables("L2").Rows.Count > 0) Then
                     For Each row As DataRow In ds.Tables("L2").Rows
                         If hx = "" Then
                             hx = Strings.Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
