@@ -7,6 +7,7 @@ Public Class ucDXEmail
     Private _ListOfNames As New List(Of ListItem)
     Private _RefType As ObjectTypes = ObjectTypes.Contact
     Private _IsLoading As Boolean = False
+    Private _MailBrowser As WebBrowser = Nothing
 
     Public Event SomethingChanged()
 
@@ -190,6 +191,11 @@ Public Class ucDXEmail
         RaiseEvent SomethingChanged()
     End Sub
 
+    Private Sub ucDXEmail_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If _MailBrowser IsNot Nothing Then _MailBrowser.Dispose()
+        _MailBrowser = Nothing
+    End Sub
+
     Private Function GetParams(iContactID As Integer) As OleDb.OleDbParameter()
         Dim p1 As OleDb.OleDbParameter = AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, iContactID, "@ContactID", ParameterDirection.Input, 0)
         Dim params() As OleDb.OleDbParameter = {p1}
@@ -249,7 +255,8 @@ Public Class ucDXEmail
                                                                                                    False, -1, 0, lFieldCodes)
             eMailForm.Show()
         Else
-            Dim eMail As New WebBrowser
+            If _MailBrowser Is Nothing Then _MailBrowser = New WebBrowser
+            Dim eMail As WebBrowser = _MailBrowser
             eMail.Navigate("MailTo:" & emailAddress.Email)
         End If
 
