@@ -282,7 +282,7 @@ Public Class ucDivision
             curDivision.DivisionType = CType(fChangeDivision.DivisionType.Value, Integer)
             curDivision.DivisionTypeText = fChangeDivision.DivisionType.Text
 
-            curDivision.Save(errMsg)
+            If Not curDivision.Save(errMsg) Then Exit Sub
 
             If bNameChange Then RaiseEvent SavedDivisionNameChange(curDivision)
             pnlMain.Refresh()
@@ -360,6 +360,9 @@ Public Class ucDivision
                 listDashboardLabel.Add(dl)
             End If
         End With
+        fBold.Dispose()
+        f.Dispose()
+        sBrush.Dispose()
 
         btnChange.Visible = bCanEditDivisionInfo
 
