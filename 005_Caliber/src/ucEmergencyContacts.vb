@@ -118,14 +118,16 @@ Public Class ucEmergencyContacts
 
     Private Sub tsbUp_ItemClick(sender As Object, e As ItemClickEventArgs) Handles tsbUp.ItemClick
         If gvMain.FocusedRowHandle >= 0 Then
-            Dim ec As EmergencyContact = gvMain.GetRow(gvMain.FocusedRowHandle)
+            Dim iRow As Integer = gvMain.FocusedRowHandle
+            Dim ec As EmergencyContact = gvMain.GetRow(iRow)
             ' This index is in the full list, which still holds deleted contacts.
             Dim iIndex As Integer = _EmergencyContacts.IndexOf(ec)
-            If iIndex > 0 Then
+            If iRow > 0 Then
+                iIndex = _EmergencyContacts.IndexOf(gvMain.GetRow(iRow - 1)) + 1
                 _EmergencyContacts.Remove(ec)
                 _EmergencyContacts.Insert(iIndex - 1, ec)
                 gvMain.RefreshData()
-                gvMain.FocusedRowHandle = iIndex - 1
+                gvMain.FocusedRowHandle = iRow - 1
                 ReorderEmergencyContacts()
                 TriggerSomethingChanged()
             End If
@@ -134,13 +136,15 @@ Public Class ucEmergencyContacts
 
     Private Sub tsbDown_ItemClick(sender As Object, e As ItemClickEventArgs) Handles tsbDown.ItemClick
         If gvMain.FocusedRowHandle >= 0 Then
-            Dim ec As EmergencyContact = gvMain.GetRow(gvMain.FocusedRowHandle)
+            Dim iRow As Integer = gvMain.FocusedRowHandle
+            Dim ec As EmergencyContact = gvMain.GetRow(iRow)
             Dim iIndex As Integer = _EmergencyContacts.IndexOf(ec)
-            If iIndex < _EmergencyContacts.Count - 1 Then
+            If iRow < gvMain.RowCount - 1 Then
+                iIndex = _EmergencyContacts.IndexOf(gvMain.GetRow(iRow + 1)) - 1
                 _EmergencyContacts.Remove(ec)
                 _EmergencyContacts.Insert(iIndex + 1, ec)
                 gvMain.RefreshData()
-                gvMain.FocusedRowHandle = iIndex + 1
+                gvMain.FocusedRowHandle = iRow + 1
                 ReorderEmergencyContacts()
                 TriggerSomethingChanged()
             End If
