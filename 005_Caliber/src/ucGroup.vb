@@ -252,9 +252,9 @@ Public Class ucGroup
         End If
 
         If fMain.CheckRolePropertyForForm("Group Contacts", True) = False Then
-            If fMain.ContactsToolStripMenuItem.Checked = True Then
+            If fMain.ContactListToolStripMenuItem.Checked = True Then
                 ToggleToolbox1("Contact List", False)
-                fMain.ContactsToolStripMenuItem.Checked = False
+                fMain.ContactListToolStripMenuItem.Checked = False
 
             End If
         End If
@@ -492,6 +492,9 @@ Public Class ucGroup
     Private Sub bwLoadToolboxes_WorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadToolboxes.RunWorkerCompleted
         If fStatus IsNot Nothing Then
             fStatus.Close()
+        End If
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
         End If
     End Sub
 
@@ -1042,6 +1045,9 @@ Public Class ucGroup
 
         End With
 
+        sb.Dispose()
+        fontBold.Dispose()
+        font.Dispose()
     End Sub
 
     ''' <summary>
@@ -1220,11 +1226,11 @@ Public Class ucGroup
         If subs.Count > 0 Then
 
             Dim cmnu As New ContextMenuStrip
+            AddHandler cmnu.ItemClicked, AddressOf cmnu_Clicked
             For Each gg As Common_Objects.Group In subs
                 Dim tmi As New ToolStripMenuItem
                 tmi.Tag = gg
                 tmi.Text = gg.Name
-                AddHandler cmnu.ItemClicked, AddressOf cmnu_Clicked
                 cmnu.Items.Add(tmi)
             Next
             ' "Cancel" carries no Group tag, so cmnu_Clicked ignores it and the menu just closes.
