@@ -9,13 +9,14 @@ Public Class ucHRuler
             Return mX
         End Get
         Set(ByVal value As Integer)
-            ' The strip saved at the previous setting is repainted now, then the strip around the
-            ' new position is saved for the next change.
+            ' The strip saved at the previous setting and the strip around the new position are
+            ' repainted now, and the new strip is saved for the next change.
             mX = value
             'Invalidate does not take effect until refresh (or update)
             Invalidate(rectX)
-            Update()
             rectX = New Rectangle(mX - 1, 0, 3, Height)
+            Invalidate(rectX)
+            Update()
         End Set
     End Property
 
@@ -59,6 +60,7 @@ Public Class ucHRuler
                 e.Graphics.DrawLine(Pens.Black, CSng(i * scale + mStartX), 5, CSng(i * scale + mStartX), Height - 5)
             End If
         Next
+        f.Dispose()
     End Sub
 
     Private Sub ucHRuler_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
