@@ -210,6 +210,7 @@ Public Class ucMGMTGroup
         End If
 
         pnlMain.ResumeLayout()
+        ResumeLayout()
         mConstructor = False
     End Sub
 
@@ -559,6 +560,12 @@ Public Class ucMGMTGroup
                 .DrawString(Globals.gCore.CurrentGroup.ManagerName, fb, solidBrush1, offset, 50 + 31)
             End If
         End With
+        ft.Dispose()
+        fb.Dispose()
+        solidBrush1.Dispose()
+        fontbig.Dispose()
+        shadowBrush.Dispose()
+        foreBrush.Dispose()
     End Sub
 
     Public Sub ToggleToolbox1(ByVal tbox As String, ByVal bVisible As Boolean)
