@@ -66,22 +66,28 @@ Public Class ucMgmtClient
                 ' keep their designer layout.
                 Dim s As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & ".DEMgmtClient.xml")
                 If Not s Is Nothing Then
-                    Dim fStream = New System.IO.FileStream(gUserSettingsPath & "\DECorpMgmtClient.xml", IO.FileMode.Create)
+                    Dim fStream As System.IO.FileStream = Nothing
+                    Try
+                        fStream = New System.IO.FileStream(gUserSettingsPath & "\DECorpMgmtClient.xml", IO.FileMode.Create)
 
-                    Dim i As Integer = 0
-                    ' Copies exactly s.Length bytes one at a time, so the file on disk matches the
-                    ' embedded default byte for byte.
-                    For i = 0 To s.Length - 1
-                        fStream.WriteByte(CByte(s.ReadByte))
-                    Next
-                    fStream.Flush()
-                    fStream.Close()
-                    fStream.Dispose()
-                    fStream = Nothing
-                    s.Flush()
-                    s.Close()
-                    s.Dispose()
-                    s = Nothing
+                        Dim i As Integer = 0
+                        ' Copies exactly s.Length bytes one at a time, so the file on disk matches the
+                        ' embedded default byte for byte.
+                        For i = 0 To s.Length - 1
+                            fStream.WriteByte(CByte(s.ReadByte))
+                        Next
+                        fStream.Flush()
+                        fStream.Close()
+                        fStream.Dispose()
+                        fStream = Nothing
+                        s.Flush()
+                        s.Close()
+                        s.Dispose()
+                        s = Nothing
+                    Finally
+                        If fStream IsNot Nothing Then fStream.Dispose()
+                        If s IsNot Nothing Then s.Dispose()
+                    End Try
                     Try
                         Me.newdockman.RestoreLayoutFromXml(gUserSettingsPath & "\DECorpMgmtClient.xml")
                     Catch ex As Exception
@@ -110,6 +116,7 @@ Public Class ucMgmtClient
         DockWindow(Me.ftacct, DevExpress.XtraBars.Docking.DockingStyle.Bottom, "Accounting Summary", True)
 
         Me.pnlMain.ResumeLayout()
+        Me.ResumeLayout()
     End Sub
 
 
@@ -273,6 +280,13 @@ Public Class ucMgmtClient
                     Me.pnlScroll.Location = New Point(x, y)
                 End With
 
+                gridHeaderFont.Dispose()
+                gridFont.Dispose()
+                foreColor.Dispose()
+                clntHdrFont.Dispose()
+                clntHdrShadowBrush.Dispose()
+                clntHdrBrush.Dispose()
+
             Catch ex As Exception
 
             End Try
@@ -318,6 +332,10 @@ Public Class ucMgmtClient
 
 
         If Not fStatus Is Nothing Then fStatus.Close()
+
+        If Not e.Error Is Nothing Then
+            MsgBox("An error occurred while loading the Account Dashboard.  The error was:  " & e.Error.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Dashboard Loading Error")
+        End If
 
     End Sub
     ''' <summary>
