@@ -60,7 +60,7 @@ Partial Class ucRegisterEntry
       '
       'txtPayment
       '
-      Me.txtPayment.AcceptsTab = True
+      Me.txtPayment.AcceptsTab = False
       Me.txtPayment.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
       Me.txtPayment.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
       Me.txtPayment.Location = New System.Drawing.Point(512, 5)
