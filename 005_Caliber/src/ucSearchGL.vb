@@ -275,6 +275,8 @@ Public Class ucSearchGL
             End If
 
             gvMain.BestFitColumns()
+        Else
+            gcMain.Text = ""
         End If
 
         gvMain.ClearSelection()
@@ -363,7 +365,9 @@ Public Class ucSearchGL
             LoadData()
             LoadDataGrid()
 
-            gcMain.Text = ""
+            If gvMain.RowCount > 0 Then
+                gcMain.Text = ""
+            End If
 
             Search()
         End If
