@@ -114,6 +114,12 @@ Public Class ucSearchOwner
 
         LoadViewSettings()
 
+        If bSuccess AndAlso mDS.Tables("Contacts") IsNot Nothing Then
+            For Each gc As GridColumn In gvMain.Columns
+                gc.Visible = mOSSettings.ColumnList.Contains(gc.FieldName)
+            Next
+        End If
+
         bIsLoading = False
     End Sub
 
@@ -249,6 +255,8 @@ Public Class ucSearchOwner
                     If cboClients.EditValue IsNot Nothing Then
                         If TypeOf cboClients.EditValue Is Client Then
                             ClientID = CType(cboClients.EditValue, Client).ClientID
+                        ElseIf TypeOf cboClients.EditValue Is Integer Then
+                            ClientID = CInt(cboClients.EditValue)
                         End If
                     End If
                 End If
@@ -276,6 +284,7 @@ Public Class ucSearchOwner
             Dim iSBIndex As Integer = 0
             Dim iTopRow As Integer = 0
             Dim bFirstBoxInRow As Boolean = False
+            Dim iMaxRow As Integer = 1
             Dim iLeftStartIndex As Integer = 0
             Dim iIndex As Integer
             ' Each box takes a 106 px slot: 100 px wide plus a 6 px gap, starting at 11. For
@@ -330,10 +339,13 @@ Public Class ucSearchOwner
                     lbl.Left = 11 + ((iSBIndex + iLeftStartIndex) * 106)
                 Else
                     bFirstBoxInRow = True
-                    txt.Top = 25 + 43
-                    txt.Left = 11 + (((iSBIndex + iLeftStartIndex) - iNumberOfColumns) * 106)
-                    lbl.Top = 9 + 43
-                    lbl.Left = 11 + (((iSBIndex + iLeftStartIndex) - iNumberOfColumns) * 106)
+                    Dim iRow As Integer = (iSBIndex + iLeftStartIndex) \ Math.Max(iNumberOfColumns, 1)
+                    Dim iCol As Integer = (iSBIndex + iLeftStartIndex) Mod Math.Max(iNumberOfColumns, 1)
+                    If iRow > iMaxRow Then iMaxRow = iRow
+                    txt.Top = 25 + (43 * iRow)
+                    txt.Left = 11 + (iCol * 106)
+                    lbl.Top = 9 + (43 * iRow)
+                    lbl.Left = 11 + (iCol * 106)
                 End If
                 If FirstControl Is Nothing Then
                     FirstControl = txt
@@ -346,7 +358,7 @@ Public Class ucSearchOwner
             Next
 
             If bFirstBoxInRow Then
-                pnlAR.Height = 100
+                pnlAR.Height = 100 + ((iMaxRow - 1) * 43)
             Else
                 ' One row of boxes leaves the panel 64 px high; a second row needs the full 100.
                 pnlAR.Height = 100 - 36

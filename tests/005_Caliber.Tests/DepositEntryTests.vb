@@ -83,4 +83,41 @@ Public Class DepositEntryTests
         Assert.True(batch)
     End Sub
 
+    ' The owner search's settings (gear): client selector on with Willow Creek HOA chosen, then off,
+    ' then on again with the association still shown in the selector. The search lists that
+    ' association's owners.
+    <Fact>
+    Public Sub OwnerSearch_ClientSelectorBackOn_ListsTheChosenAssociationsOwners()
+        Dim settings As String = Common_Objects.Globals.gUserItemsPath & "frmDepositEntry_ownersearch.bin"
+        Dim clients As New List(Of String)
+        IO.File.Delete(settings)
+        Try
+            Sta.Run(Sub()
+                        Dim selectorOn As Boolean
+                        Using f As New Caliber.frmDepositEntry(), answerer = Answer(Sub(d)
+                                                                                      If TypeOf d Is Caliber.frmConfigureOwnerSearch Then
+                                                                                          Member(d, "chkShowClientSelector").Checked = selectorOn
+                                                                                          Click(d, "btnSave")
+                                                                                      End If
+                                                                                  End Sub)
+                            f.Show()
+                            Invoke(f, "frmDepositEntry_Activated", f, EventArgs.Empty)
+                            Dim uSO As Caliber.ucSearchOwner = Field(Of Caliber.ucSearchOwner)(f, "uSO")
+                            selectorOn = True
+                            Invoke(uSO, "pbGear_Click")
+                            Member(uSO, "cboClients").EditValue = 1
+                            selectorOn = False
+                            Invoke(uSO, "pbGear_Click")
+                            selectorOn = True
+                            Invoke(uSO, "pbGear_Click")
+                            Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(uSO, "gvMain")
+                            clients.AddRange(Enumerable.Range(0, gv.RowCount).Select(Function(i) CStr(gv.GetRowCellValue(i, "ClientName"))).Distinct())
+                        End Using
+                    End Sub)
+        Finally
+            IO.File.Delete(settings)
+        End Try
+        Assert.Equal({"Willow Creek HOA"}, clients)
+    End Sub
+
 End Class
