@@ -10,12 +10,13 @@ Public Class ucVRuler
         End Get
         Set(ByVal value As Integer)
             ' The strip saved at the previous setting is repainted now, then the strip around the
-            ' new position is saved for the next change.
+            ' new position is saved for the next change and marked for repainting.
             mY = value
             'Invalidate does not take effect until refresh (or update)
             Invalidate(rectY)
             Update()
             rectY = New Rectangle(0, mY - 1, Width, 3)
+            Invalidate(rectY)
         End Set
     End Property
 
@@ -59,6 +60,7 @@ Public Class ucVRuler
                 e.Graphics.DrawLine(Pens.Black, 5, CSng(i * scale + mStartY), Width - 5, CSng(i * scale + mStartY))
             End If
         Next
+        f.Dispose()
     End Sub
 
     Private Sub ucHRuler_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
