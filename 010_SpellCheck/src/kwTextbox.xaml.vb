@@ -68,7 +68,7 @@ Partial Public Class kwTextbox
 
         End Get
         Set(ByVal value As System.Drawing.Color)
-            CType(txtMain.Background, System.Windows.Media.SolidColorBrush).Color = System.Windows.Media.Color.FromArgb(value.A, value.R, value.G, value.B)
+            txtMain.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.Color.FromArgb(value.A, value.R, value.G, value.B))
         End Set
     End Property
 
