@@ -407,14 +407,14 @@ Public Class Core
                     Return mDivisions.GetDivisionFromID(id)
                 Case MainObjectTypes.Client
                     Dim c As Common_Objects.Client = mClients.GetClientFromID(id)
-                    If Not c.IsFullyLoaded Then
+                    If c IsNot Nothing AndAlso Not c.IsFullyLoaded Then
                         c.LoadFull(eMsg)
                     End If
                     Return c
 
                 Case MainObjectTypes.Group
                     Dim g As Common_Objects.Group = mGroups.GetGroupFromID(id)
-                    If Not g.IsFullyLoaded Then
+                    If g IsNot Nothing AndAlso Not g.IsFullyLoaded Then
                         g.LoadFull(eMsg)
                     End If
                     Return g
@@ -428,7 +428,7 @@ Public Class Core
                         Units.GetUnitsForGroup(g)
                         u = mUnits.GetUnitFromID(id)
                     End If
-                    If Not u.IsFullyLoaded Then
+                    If u IsNot Nothing AndAlso Not u.IsFullyLoaded Then
                         u.LoadFull(eMsg)
                     End If
                     Return u
@@ -612,7 +612,11 @@ Public Class Core
             If Logo IsNot Nothing Then
                 Dim ms As New MemoryStream
                 ms.Write(Logo, 0, Logo.Length)
-                Dim lb As New Bitmap(ms)
+                ms.Position = 0
+                Dim lb As Bitmap
+                Using src As New Bitmap(ms)
+                    lb = New Bitmap(src)
+                End Using
 
                 ms.Flush()
                 ms.Close()

@@ -74,4 +74,30 @@ Public Class CoreTests
         Assert.Equal({3}, core.Clients.GetClientsForClientID(2).Cast(Of Client).Select(Function(x) x.ClientID))
         Assert.Equal({"Birch"}, core.Clients.GetClientFromID(2).Clients.Cast(Of Client).Select(Function(x) x.Name))
     End Sub
+
+    <Fact>
+    Public Sub DeletingASubDivision_RemovesOnlyItsOwnClients()
+        Dim core As New Core(Nothing)
+        Dim parent As New Division With {.DivisionID = 1}
+        Dim child As New Division With {.DivisionID = 2, .ParentID = 1}
+        parent.Divisions.Add(child)
+        core.Divisions.Add(parent)
+        core.Divisions.Add(child)
+        Dim own = NewClient(10, "Oak Hills", ObjectTypes.Division, 1)
+        core.Clients.Add(own)
+        Dim sub1 = NewClient(11, "Pine Ridge", ObjectTypes.Division, 2)
+        core.Clients.Add(sub1)
+
+        core.Divisions.Remove(child)
+        Assert.Null(core.Clients.GetClientFromID(11))
+        Assert.Same(own, core.Clients.GetClientFromID(10))
+        Assert.Empty(parent.Divisions)
+    End Sub
+
+    <Fact>
+    Public Sub AClientNotInTheBook_IsNothing()
+        Dim core As New Core(Nothing)
+        core.Clients.Add(NewClient(10, "Oak Hills", ObjectTypes.Division, 1))
+        Assert.Null(core.GetObjectFromIDFull(Core.MainObjectTypes.Client, 11))
+    End Sub
 End Class
