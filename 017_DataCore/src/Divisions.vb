@@ -120,9 +120,7 @@ Public Class Divisions
 	
 	Private Sub RemoveFromLists(ByRef sd As Common_Objects.Division, ByRef origD As Common_Objects.Division)
 		sd.Divisions.Remove(origD)
-		' Fires with the division being searched, not the one removed, even when it never held
-		' origD.
-		RaiseEvent DivisionDeleted(sd)
+		' Remove has already raised DivisionDeleted for origD, so none is raised here.
 
 
 		For Each div As Common_Objects.Division In sd.Divisions
