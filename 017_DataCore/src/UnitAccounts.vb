@@ -168,8 +168,11 @@ Public Class UnitAccounts
         Next
         Dim eMsg As String = ""
         Dim SQLStr = "SELECT GroupID FROM UnitAccounts WHERE UnitAccountID = " & iNull(UnitAccountID, 1, True)
-        ' eMsg is not checked, so a failed query is not reported to the caller.
+        ' A failed query is reported to the caller as an exception carrying eMsg.
         Common_Objects.Globals.DT.SelectScalarInteger(SQLStr, Result, eMsg)
+        If eMsg <> "" Then
+            Throw New ApplicationException(eMsg)
+        End If
         Return Result
     End Function
 
