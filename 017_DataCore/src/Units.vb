@@ -239,7 +239,7 @@ Public Class Units
                 ' difference decides the result, and later ones only break ties.
                 For Each sd In mSortList
                     Dim multiplier As Integer = If(sd.dir = SortDirections.ASC, 1, -1)
-                    Dim rc As Integer = -2
+                    Dim rc As Integer = 0
 
                     ' IMPORTANT NOTE: When adding columns to support SortColumns, the case label in the Select statement
                     '                 must be the same value as the enumeration constant.  This allows legacy code to

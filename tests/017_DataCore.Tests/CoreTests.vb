@@ -100,4 +100,17 @@ Public Class CoreTests
         core.Clients.Add(NewClient(10, "Oak Hills", ObjectTypes.Division, 1))
         Assert.Null(core.GetObjectFromIDFull(Core.MainObjectTypes.Client, 11))
     End Sub
+
+    <Fact>
+    Public Sub UnitsSortedByDisplayNameThenLot_ComeInLotOrder()
+        Dim t As New DataTable
+        t.Columns.Add("LotNumber", GetType(String))
+        For Each lot In {"3", "1", "4", "2"}
+            t.Rows.Add(lot)
+        Next
+        Dim rows = t.Select()
+        Array.Sort(rows, New Units.Sorter(New List(Of (sc As Units.Sorter.SortColumns, dir As Units.Sorter.SortDirections)) From {
+            (Units.Sorter.SortColumns.DisplayName, Units.Sorter.SortDirections.ASC), (Units.Sorter.SortColumns.LotNumber, Units.Sorter.SortDirections.ASC)}))
+        Assert.Equal({"1", "2", "3", "4"}, rows.Select(Function(r) CStr(r("LotNumber"))))
+    End Sub
 End Class
