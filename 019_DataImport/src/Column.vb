@@ -714,6 +714,11 @@ Public Class Column
                     'Unit Accounts.
                     If Not getTAcct And mComboTableName.Trim.ToLower = "unitaccounts" And (mComboTableDataField.Trim.ToLower = "prioraccountnumber" Or mComboTableDataField.Trim.ToLower = "accountnumber2") Then
 
+                        If dr.Table.Columns.Contains("ClientID") And mComboTable.Columns.Contains("ClientID") Then
+                            If iNull(dr("ClientID"), 0) <> 0 Then
+                                getClient = True
+                            End If
+                        End If
                         Dim search As String = mComboTableDataField & "=" & sNull(dataoutput)
                         If getClient Then
                             search = search & " AND ClientID = " & iNull(dr("ClientID"))
@@ -763,10 +768,12 @@ Public Class Column
                         If Not dr.Table.Columns.Contains("ClientID") Then
                             dr.Table.Columns.Add("ClientID", GetType(System.Int32))
                         End If
-                        ' Setting -1 here makes the "less than or equal to zero" test below
-                        ' take the matched lockbox row's ClientID. The lockbox code therefore
-                        ' decides the client even when the import already carried one.
-                        dr("ClientID") = -1    'just set in case not set
+                        ' A missing or non-positive ClientID is set to -1, so the "less than
+                        ' or equal to zero" test below takes the matched lockbox row's
+                        ' ClientID. A positive imported ClientID is kept.
+                        If iNull(dr("ClientID"), 0) <= 0 Then
+                            dr("ClientID") = -1    'just set in case not set
+                        End If
 
                         ' Tries the code as given, then drops one leading space or zero after
                         ' each miss. It stops at a hit, at the first other leading character,
@@ -811,7 +818,7 @@ Public Class Column
                         ' Tries the row's own client first. The "CLientID" spelling still
                         ' finds the ClientID column because DataTable column names are matched
                         ' without regard to case.
-                        Dim search As String = "ClientID = " & iNull(dr("CLientID"), 0) & " AND " & mComboTableDataField & "=" & sNull(dataoutput)
+                        Dim search As String = "ClientID = " & iNull(If(dr.Table.Columns.Contains("ClientID"), dr("ClientID"), 0), 0) & " AND " & mComboTableDataField & "=" & sNull(dataoutput)
                         Dim r As DataRow() = mComboTable.Select(search)
                         For Each myRow As DataRow In r
                             dataoutput = iNull(myRow.Item(mComboTableIDField), 0)
@@ -1524,7 +1531,7 @@ Public Class Column
                 dataoutput = mTransformCompleteOutput
                 Dim ok As TransformOutput
                 For Each ok In al
-                    If dataoutput.Trim.ToLower = "output" Then
+                    If mTransformCompleteOutput.Trim.ToLower = "output" Then
                         dataoutput = ok.Result
                     Else
                         dataoutput = dataoutput.Replace(ok.OutputName, ok.Result)

@@ -48,7 +48,7 @@ Public Class ImportParsingTests
 
     <Theory>
     <InlineData("Col1_Output-Col2_Output", "AB-12")>
-    <InlineData("output", "AB")>
+    <InlineData("output", "12")>
     <InlineData("", "12")>
     Public Sub TheCompletedOutputJoinsTheTransformResults(template As String, expected As String)
         Dim table As New DataTable
@@ -89,6 +89,33 @@ Public Class ImportParsingTests
         def.ConfigureTableBasedOnOptions(True, 1, 2, specific, fromRow, toRow, ignoreLast, lastRows, t)
         Assert.Equal({"Unit_No", "Owner_Name"}, t.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
         Assert.Equal(expected, String.Join("|", t.Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1))))
+    End Sub
+
+    <Fact>
+    Public Sub APriorAccountNumberIsLookedUpAmongTheAccountsOfTheRowsClient()
+        Dim accounts As New DataTable("UnitAccounts")
+        accounts.Columns.Add("UnitAccountID", GetType(Integer)) : accounts.Columns.Add("PriorAccountNumber", GetType(Integer)) : accounts.Columns.Add("ClientID", GetType(Integer))
+        accounts.Rows.Add(10, 4711, 1) : accounts.Rows.Add(20, 4711, 2)
+        Dim table As New DataTable
+        table.Columns.Add("Acct") : table.Columns.Add("ClientID", GetType(Integer))
+        Dim row = table.Rows.Add("4711", 2)
+        Dim col As New Column With {.IsCombo = True, .ComboTableName = "UnitAccounts", .ComboTableDataField = "PriorAccountNumber", .ComboTableIDField = "UnitAccountID", .ComboTable = accounts}
+        col.SourceCols.Add(New Column With {.SystemColName = "Acct"})
+        Assert.Equal("20", col.GetDataForThisColumn(row))
+    End Sub
+
+    <Fact>
+    Public Sub ALockboxCodeKeepsTheClientTheRowAlreadyCarries()
+        Dim boxes As New DataTable("LockBoxes")
+        boxes.Columns.Add("LockBoxID", GetType(Integer)) : boxes.Columns.Add("LockBoxCode", GetType(Integer)) : boxes.Columns.Add("ClientID", GetType(Integer))
+        boxes.Rows.Add(3, 42, 7)
+        Dim table As New DataTable
+        table.Columns.Add("Code") : table.Columns.Add("ClientID", GetType(Integer))
+        Dim row = table.Rows.Add("42", 5)
+        Dim col As New Column With {.IsCombo = True, .ComboTableName = "LockBoxes", .ComboTableDataField = "LockBoxCode", .ComboTableIDField = "LockBoxID", .ComboTable = boxes}
+        col.SourceCols.Add(New Column With {.SystemColName = "Code"})
+        Assert.Equal("3", col.GetDataForThisColumn(row))
+        Assert.Equal(5, row("ClientID"))
     End Sub
 
 End Class
