@@ -173,6 +173,7 @@ Partial Public Class Import
                 sDestTable = ""
                 sSourceTable = ""
                 sDestIDCol = ""
+                sSQL = ""
 
                 'Loop through and fill in each destination column value
                 For Each Column As Column In mArDestCols
@@ -240,8 +241,8 @@ Partial Public Class Import
                                 If Not sParentName = "" Then
                                     Dim iNewParentID As Integer
                                     '1st we add the new parent
-                                    sSQL = "INSERT INTO " & Column.ComboTableName & "(" & Column.ComboTableDataField & ") VALUES (" & xNullFunctions.sNull(sParentName, 1) & ")"
-                                    If Not DT.InsertUnique(sSQL, erMsg, iNewParentID) Then Return False
+                                    Dim sComboSQL As String = "INSERT INTO " & Column.ComboTableName & "(" & Column.ComboTableDataField & ") VALUES (" & xNullFunctions.sNull(sParentName, 1) & ")"
+                                    If Not DT.InsertUnique(sComboSQL, erMsg, iNewParentID) Then Return False
                                     Row(Column.SystemColName) = iNewParentID
 
                                     Dim dr As DataRow
