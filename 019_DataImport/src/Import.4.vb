@@ -158,11 +158,13 @@ Partial Public Class Import
                                         'Insert/ID Success. Save the new ID to the input table.
                                         inRow(curCol.SystemColName) = iToBeTableID
                                         'Added 11/05/2004
-                                        Dim aNewRow As DataRow = curCol.ComboTable.NewRow
-                                        aNewRow(curCol.ComboTableDataField) = xNullFunctions.sNull(curCol.GetDisplayDataForThisColumn(inRow), 0)
-                                        aNewRow(curCol.ComboTableIDField) = iToBeTableID
-                                        curCol.ComboTable.Rows.Add(aNewRow)
-                                        curCol.ComboTable.AcceptChanges()
+                                        If Not curCol.ComboTable Is Nothing Then
+                                            Dim aNewRow As DataRow = curCol.ComboTable.NewRow
+                                            aNewRow(curCol.ComboTableDataField) = xNullFunctions.sNull(curCol.GetDisplayDataForThisColumn(inRow), 0)
+                                            aNewRow(curCol.ComboTableIDField) = iToBeTableID
+                                            curCol.ComboTable.Rows.Add(aNewRow)
+                                            curCol.ComboTable.AcceptChanges()
+                                        End If
                                     End If
                                 End If
                             End If
@@ -257,7 +259,7 @@ Partial Public Class Import
                     End If
                 End If
 
-                If bDoInsert AndAlso bHasLinkTable And iInsertID > 0 Then
+                If bHasLinkTable And iInsertID > 0 Then
                     'arDest contains other tables that are involved- Load them up.
                     For Each lCol As Column In arDestLinks
                         'The destCol passed to this function is obviously the table and column
