@@ -265,7 +265,10 @@ Partial Public Class Import
                                             Try
                                                 sNew = AlmeVo.xNullFunctions.sNull(dr(col.DisplayColumnName), 0, True)
                                             Catch ex As Exception
-
+                                                If col.IsRequired Then
+                                                    LogRowAsError(dr, "", "Column: " & col.DisplayColumnName & " has invalid data and is a required field. Row cannot be imported.")
+                                                    bGoToNextRow = True
+                                                End If
                                             End Try
 
                                             If Not sNew = "" Then
@@ -323,6 +326,8 @@ Partial Public Class Import
                         sqlInsertCols &= IIf(sqlInsertCols = "", "(", ",") & "ClientID"
                         sqlInsertVals &= IIf(sqlInsertVals = "", "(", ",") & ClientID
 
+                        Dim bHasKey As Boolean = Not sqlUpdateWhereClause = ""
+
                         If sqlUpdateWhereClause = "" Then
                             sqlUpdateWhereClause = " WHERE ClientID = " & AlmeVo.xNullFunctions.iNull(ClientID, 1, True) & " AND (IsDeleted = 0 OR IsDeleted IS NULL)"
                         Else
@@ -332,7 +337,7 @@ Partial Public Class Import
                         Dim iRA As Integer = 0
                         Dim iNew As Integer = 0
 
-                        If Not sqlUpdateWhereClause = "" And bAllowUpdates Then
+                        If bHasKey And bAllowUpdates Then
 
                             sql = "UPDATE " & tblName & sqlUpdateCols & sqlUpdateWhereClause
                             If Globals.DT.UpdateRA(sql, iRA, erMsg) = False Then
