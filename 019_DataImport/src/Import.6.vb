@@ -154,12 +154,12 @@ Partial Public Class Import
 
                 ' Ensure it is a valid date
                 Dim parsedDate As DateTime
-                ' Passing Nothing uses the current culture, whose date separator replaces "/" in
+                ' The invariant culture keeps "/" as the date separator in
                 ' these formats. A value like "2/30/2024" passes the shape check but fails here.
-                If Not DateTime.TryParseExact(startDate, "M/d/yy", Nothing, DateTimeStyles.None, parsedDate) AndAlso
-                   Not DateTime.TryParseExact(startDate, "M/d/yyyy", Nothing, DateTimeStyles.None, parsedDate) AndAlso
-                   Not DateTime.TryParseExact(startDate, "MM/dd/yy", Nothing, DateTimeStyles.None, parsedDate) AndAlso
-                   Not DateTime.TryParseExact(startDate, "MM/dd/yyyy", Nothing, DateTimeStyles.None, parsedDate) Then
+                If Not DateTime.TryParseExact(startDate, "M/d/yy", CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) AndAlso
+                   Not DateTime.TryParseExact(startDate, "M/d/yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) AndAlso
+                   Not DateTime.TryParseExact(startDate, "MM/dd/yy", CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) AndAlso
+                   Not DateTime.TryParseExact(startDate, "MM/dd/yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) Then
                     sbError.Append($"StartDate '{startDate}' could not be parsed as a valid date in MM/DD/YY format.").Append("Error found in row ").Append(iRowCount)
                 End If
             End If
