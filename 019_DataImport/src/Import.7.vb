@@ -37,7 +37,15 @@ Partial Public Class Import
                 mmMDS = New DataSet
                 Dim erMsg = ""
                 Globals.DT.ExecuteSPFill("GetContactMailMatrixDefaults", "MM", mmMDS, erMsg)
+                If erMsg <> "" Then
+                    mmMDS = Nothing
+                    Return False
+                End If
                 Globals.DT.ExecuteSPFill("GetDefaultMailMatrix", "MMDefault", mmMDS, erMsg)
+                If erMsg <> "" Then
+                    mmMDS = Nothing
+                    Return False
+                End If
             End If
             Dim cMailingMatrixDefault As MailingMatrixDefault
             ' One setting is appended per MMDefault row. The next loop then updates every setting
@@ -51,6 +59,7 @@ Partial Public Class Import
             Next
             For Each setting As MailingMatrixSetting In cnt.MailingMatrices
                 Dim statmm = 0
+                cMailingMatrixDefault = Nothing
                 Dim cMailMatrixDefaultByType As MailMatrixDefaultByType = Nothing
                 ' Only the first matching default row is used. If none matches, statmm stays 0 and
                 ' that value goes into the type lookup below.
@@ -106,7 +115,8 @@ Partial Public Class Import
             Next
 
         Catch ex As Exception
-
+            mmMDS = Nothing
+            Return False
         End Try
         Return True
     End Function
