@@ -156,7 +156,8 @@ Partial Public Class Import
                         nC.PostingCode = sNull(rr("PostingCode"))
                         nC.LineItemDescription = sNull(rr("LineItemDescription"))
 
-                        If rr.Table.Columns.Contains("AutoApply") Then nC.AutoApplyPayment = bNull(rr("AutoApplyFlag"))
+                        If rr.Table.Columns.Contains("AutoApplyFlag") Then nC.AutoApplyPayment = bNull(rr("AutoApplyFlag"))
+                        If rr.Table.Columns.Contains("AutoApply") Then nC.AutoApplyPayment = bNull(rr("AutoApply"))
 
                         nC.Type = iNull(rr("Type"))
 
