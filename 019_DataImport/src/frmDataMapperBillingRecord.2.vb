@@ -213,7 +213,7 @@ Partial Public Class frmDataMapperBillingRecord
             MsgBox("You have not entered a path to a file to evaluate.", MsgBoxStyle.Information, gBrandName)
             Exit Sub
         End If
-        ' On failure the message is shown and evaluation carries on. The DataSet was just
+        ' On failure the message is shown and evaluation stops. The DataSet was just
         ' replaced, so a load that adds no tables leaves the source grid empty.
         Dim ed As New ExcelData(txtExcelPath.Text.Trim)
         Dim errStr As String = ""
@@ -221,6 +221,7 @@ Partial Public Class frmDataMapperBillingRecord
         mExDS = New DataSet
         If Not ed.GetDataSet(mExDS, errStr) Then
             MsgBox(errStr)
+            Exit Sub
         End If
 
         Dim dgv As DataGridView = dgExcelSource
