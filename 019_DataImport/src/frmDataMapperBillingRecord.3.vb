@@ -3,6 +3,8 @@ Imports AlmeVo
 Partial Public Class frmDataMapperBillingRecord
     Inherits DevExpress.XtraEditors.XtraForm
 
+    Private mSelCenterSet As Boolean
+
     Private Sub ReconcileSourcesAndDests()
         Dim Col As Column, SourceCol As Column, intSourceIdx As Integer, SourceIdx As Integer
         Dim Trans As Transform
@@ -272,6 +274,13 @@ Partial Public Class frmDataMapperBillingRecord
     Private Sub pnlLines_Paint(ByVal sender As Object, _
                                ByVal e As System.Windows.Forms.PaintEventArgs) _
                                Handles pnlLines.Paint
+        For Each dgr As DataGridViewRow In dgExcelSource.Rows
+            CType(dgr.Tag, Column).LineRects.Clear()
+        Next
+        For Each dgr As DataGridViewRow In dgDestination.Rows
+            CType(dgr.Tag, Column).LineRects.Clear()
+        Next
+        mSelCenterSet = False
         If dgExcelSource.Rows.Count = 0 Then Return
         mLineRegion = New Rectangle(dgExcelSource.Right, dgExcelSource.Top, dgDestination.Left - dgExcelSource.Right, dgExcelSource.Height + mRectHt)
 
@@ -335,7 +344,10 @@ Partial Public Class frmDataMapperBillingRecord
 
         If srcDGVR Is mCurrentSelection Then
             p = mHighlightPen
-            mSelCenterX = mCenterX
+            If Not mSelCenterSet Then
+                mSelCenterX = mCenterX
+                mSelCenterSet = True
+            End If
         End If
 
         If mCenterX > 0 Then
@@ -455,39 +467,40 @@ Partial Public Class frmDataMapperBillingRecord
             Button1.Width = 64
             Button1.Location = New Point(Button1.Location.X - 2, Button1.Location.Y)
         ElseIf mbForceSelect Then
-            Dim dlg As New frmSelectProcess(mArImportDefinitions)
-            Dim erMsg As String = ""
+            Using dlg As New frmSelectProcess(mArImportDefinitions)
+                Dim erMsg As String = ""
 
 
-            If dlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                If Not dlg.SelectedProcess Is Nothing Then
-                    EnableForm(True)
-                    ' An ImportDefinitionID of -1 from the picker means the user asked for a new
-                    ' process.
-                    If dlg.SelectedProcess.ImportDefinitionID = -1 Then
-                        bbiNew.PerformClick()
-                    Else
-                        mImportProcess = dlg.SelectedProcess
-                        ' Processes load only when first picked. On a load failure the form stays
-                        ' open with nothing loaded.
-                        If Not mImportProcess.Loaded Then
-                            If Not mImportProcess.LoadProcess(erMsg) Then
-                                MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
-                                Return
+                If dlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    If Not dlg.SelectedProcess Is Nothing Then
+                        EnableForm(True)
+                        ' An ImportDefinitionID of -1 from the picker means the user asked for a new
+                        ' process.
+                        If dlg.SelectedProcess.ImportDefinitionID = -1 Then
+                            bbiNew.PerformClick()
+                        Else
+                            mImportProcess = dlg.SelectedProcess
+                            ' Processes load only when first picked. On a load failure the form stays
+                            ' open with nothing loaded.
+                            If Not mImportProcess.Loaded Then
+                                If Not mImportProcess.LoadProcess(erMsg) Then
+                                    MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
+                                    Return
+                                End If
+
                             End If
 
+                            LoadImportProcess()
                         End If
-
-                        LoadImportProcess()
+                    Else 'user clicked cancel
+                        ' Setting DialogResult on a form shown with ShowDialog closes it with Cancel.
+                        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
                     End If
-                Else 'user clicked cancel
-                    ' Setting DialogResult on a form shown with ShowDialog closes it with Cancel.
+
+                Else
                     Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
                 End If
-
-            Else
-                Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-            End If
+            End Using
         End If
 
     End Sub
