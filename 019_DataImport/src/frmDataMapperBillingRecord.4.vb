@@ -158,6 +158,7 @@ Partial Public Class frmDataMapperBillingRecord
 
             ptClientDragDropPoint = dgDestination.PointToClient(New Point(e.X, e.Y))
             SelectedCell = dgDestination.HitTest(ptClientDragDropPoint.X, ptClientDragDropPoint.Y)
+            If dgDestination.FirstDisplayedScrollingRowIndex < 0 Then Exit Sub
             tmpRow = dgDestination.Rows(dgDestination.FirstDisplayedScrollingRowIndex)
             If SelectedCell.RowIndex = dgDestination.FirstDisplayedScrollingRowIndex Then
                 tmpRow.Cells(0).Selected = True
@@ -250,6 +251,7 @@ Partial Public Class frmDataMapperBillingRecord
                         MsgBox("A source must be specified for all required columns." & vbNewLine & _
                                "The destination column '" & destCol.DisplayColumnName & _
                                "' has no source specified.", vbInformation, gBrandName)
+                        mImport = Nothing
                         Return False
                     End If
                 End If
@@ -301,6 +303,7 @@ Partial Public Class frmDataMapperBillingRecord
             End If
         Catch ex As Exception
             erMsg = ex.Message
+            mImport = Nothing
             Return False
         End Try
     End Function
