@@ -155,7 +155,7 @@ Public Class frmDataMapperChartOfAccounts
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         ofd.Filter = "Excel Workbook (*.xlsx)|*.xlsx|Excel 97-2003 Workbook (*.xls)|*.xls|Comma Delimited File (*.csv)|*.csv|Text File (*.txt)|*.txt|All Files *|*.*"
-        If ofd.ShowDialog() Then
+        If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
             txtExcelPath.Text = ofd.FileName
         End If
     End Sub
@@ -444,6 +444,7 @@ Public Class frmDataMapperChartOfAccounts
         ' The first lane starts one increment plus one connector width right of the source grid.
         ' In the example above that is 228 + 65 + 6 = 299, so the lanes fall at 299, 364 and 429.
         mCenterX = dgExcelSource.Right + mCenterIncrement + mRectWid
+        mSelCenterX = 0
         For Each sDgvr As DataGridViewRow In dgExcelSource.Rows
             If sDgvr.Visible = False Then
                 Continue For
@@ -478,11 +479,11 @@ Public Class frmDataMapperChartOfAccounts
         End If
         Dim p As Pen = srcCol.DrawPen
         Dim b As Brush = srcCol.FillBrush
-        ' A link from the selected source row is drawn with the highlight pen. The lane it uses is
-        ' kept so the second pass in pnlLines_Paint reuses it.
+        ' A link from the selected source row is drawn with the highlight pen. The first lane it
+        ' uses is kept so the second pass in pnlLines_Paint starts there.
         If srcDGVR Is mCurrentSelection Then
             p = mHighlightPen
-            mSelCenterX = mCenterX
+            If mSelCenterX = 0 Then mSelCenterX = mCenterX
         End If
         ' LineRects holds the 4-pixel-thick strips that pnlLines_MouseDown tests for clicks on a
         ' line. They are rebuilt on every draw, so they only match what was last painted.
@@ -643,6 +644,7 @@ Public Class frmDataMapperChartOfAccounts
             Else
                 Dim mypoint As Point = dgExcelSource.PointToClient(New Point(e.X, e.Y))
                 Dim index As DataGridView.HitTestInfo = dgExcelSource.HitTest(mypoint.X, mypoint.Y)
+                If dgExcelSource.FirstDisplayedScrollingRowIndex < 0 Then Exit Sub
                 Dim dgVrow1 As DataGridViewRow = dgExcelSource.Rows(dgExcelSource.FirstDisplayedScrollingRowIndex)
                 ' When the pointer is over the first visible row, or over the header while the
                 ' grid is scrolled, the row at or just above the top of the view is selected
@@ -796,6 +798,7 @@ Public Class frmDataMapperChartOfAccounts
                     Next
                     If Not bHasLink Then
                         MsgBox("A source must be specified for all required columns." & vbNewLine & "The destination column '" & iCol.DisplayColumnName & "' has no source specified.", MsgBoxStyle.Information, gBrandName)
+                        mImport = Nothing
                         Return False
                     End If
                 End If
@@ -819,19 +822,14 @@ Public Class frmDataMapperChartOfAccounts
             'Configure the destination
             Dim dtDest As DataTable = mDS.Tables(0).Clone()
             'Populate the destination from the rows in the destination rows while doing any translations
+            ' The table was sliced when the file was evaluated, so the copy is tested as it is.
             Dim dtSource As DataTable = mExDS.Tables(0).Copy()
-            ' When the file has already been evaluated, the table was sliced then. Otherwise it is
-            ' sliced here on a copy, with the ignore-last-rows option passed as off.
-            If mbEvaluated = False Then
-                'Not Evaluated, slice and dice it now for configuration
-                mImportProcess.ConfigureTableBasedOnOptions(chkIncludesHeader.Checked, ndHeaderRow.Value, ndFirstDataRow.Value, chkImportSpecific.Checked, ndStartingRow.Value, ndEndingRow.Value, False, 0, dtSource)
-            End If
 
             Me.StepPBMain()
             If Not mImport.TestImport(mClientID, mImportProcess.DestinationCols, dtDest, dtSource, erMsg) Then
                 erMsg = "Test Failed: " & erMsg
-                ' mImport is cleared only when mImport.TestImport fails. btnRunImport_Click runs a
-                ' new test only when mImport is Nothing.
+                ' mImport is cleared when a required column has no source or mImport.TestImport
+                ' fails. btnRunImport_Click clears it and runs a new test before every run.
                 mImport = Nothing
                 Return False
             End If
@@ -930,7 +928,8 @@ Public Class frmDataMapperChartOfAccounts
         Me.sbMain1.Visible = True
         Me.pbMain.Visible = True
         Me.StepPBMain()
-        ' An Import kept from an earlier successful test is reused rather than tested again.
+        ' The import is tested again before every run, so the current links, options and data are used.
+        mImport = Nothing
         If mImport Is Nothing Then
             If Not TestImport(erMsg) Then
                 Windows.Forms.Cursor.Current = Cursors.Default
@@ -1116,9 +1115,8 @@ Public Class frmDataMapperChartOfAccounts
         Me.ndFirstDataRow.Value = mImportProcess.NDFirstDataRow
         Me.ndHeaderRow.Value = mImportProcess.NDHeaderRow
         Me.ndStartingRow.Value = mImportProcess.NDStartingRow
-        ' The larger of the current and the saved value is kept. A saved 0 with the designer's 1
-        ' leaves 1.
-        Me.ndIgnoreLast.Value = Math.Max(Me.ndIgnoreLast.Value, mImportProcess.NDIgnoreLastRowCount)
+        ' The saved ignore-last count is restored.
+        Me.ndIgnoreLast.Value = mImportProcess.NDIgnoreLastRowCount
         Me.rdoAllowUpdate.Checked = mImportProcess.RDOAllowUpdate
         Me.rdoInsertOnly.Checked = mImportProcess.RDOInsertOnly
         Me.rdoInsertAny.Checked = mImportProcess.RDOInsertAny
@@ -1149,8 +1147,10 @@ Public Class frmDataMapperChartOfAccounts
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
-        ' Saving goes through menuSave, and the form closes with OK whatever the save outcome.
+        ' Saving goes through menuSave. If changes are still unsaved, the user is asked before the
+        ' form closes with OK.
         bbiSave.PerformClick()
+        If Not CheckForChanges() Then Exit Sub
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -1167,6 +1167,7 @@ Public Class frmDataMapperChartOfAccounts
         If Not Me.mImportProcess Is Nothing Then
             ' All links of the selected source row are removed, and the row is also taken out of
             ' every destination's source list.
+            mLinkCount -= CType(mCurrentSelection.Tag, Column).DestinationCols.Count
             CType(mCurrentSelection.Tag, Column).DestinationCols.Clear()
             'Destination Columns don't know about the source cols
             For Each dgvr As DataGridViewRow In dgDestination.Rows
@@ -1185,6 +1186,7 @@ Public Class frmDataMapperChartOfAccounts
             For Each dgvr As DataGridViewRow In dgExcelSource.Rows
                 CType(dgvr.Tag, Column).DestinationCols.Clear()
             Next
+            mLinkCount = 0
             'Destination Columns don't know about the source cols
             For Each dgvr As DataGridViewRow In dgDestination.Rows
                 Dim col As Column = dgvr.Tag
