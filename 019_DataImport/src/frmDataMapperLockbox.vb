@@ -509,6 +509,12 @@ Public Class frmDataMapperLockbox
     End Sub
     Private Sub pnlLines_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlLines.Paint
 
+        For Each dgvrClr As DataGridViewRow In dgExcelSource.Rows
+            DirectCast(dgvrClr.Tag, Column).LineRects.Clear()
+        Next
+        For Each dgvrClr As DataGridViewRow In dgDestination.Rows
+            DirectCast(dgvrClr.Tag, Column).LineRects.Clear()
+        Next
         If dgExcelSource.Rows.Count = 0 Then Return
         mLineRegion = New Rectangle(dgExcelSource.Right, dgExcelSource.Top, dgDestination.Left - dgExcelSource.Right, dgExcelSource.Height + mRectHt)
         ' Each link gets its own vertical lane, spaced evenly across the gap between the grids.
@@ -517,6 +523,7 @@ Public Class frmDataMapperLockbox
         ' to Integer, so the lanes fall at x = 228 + 65 + 6 = 299, then 364 and 429.
         mCenterIncrement = (dgDestination.Left - dgExcelSource.Right) / Math.Max(mLinkCount + 1, 2)
         mCenterX = dgExcelSource.Right + mCenterIncrement + mRectWid
+        mSelCenterX = -1
 
         For Each dgvr As DataGridViewRow In dgExcelSource.Rows
             If Not dgvr.Visible Then Continue For
@@ -560,7 +567,7 @@ Public Class frmDataMapperLockbox
 
         If srcDGVR Is mCurrentSelection Then
             pen = mHighlightPen
-            mSelCenterX = mCenterX
+            If mSelCenterX < 0 Then mSelCenterX = mCenterX
         End If
 
         ' Draws an elbow: horizontal to the lane, vertical to the destination row, then horizontal
@@ -728,6 +735,10 @@ Public Class frmDataMapperLockbox
             Dim clientPoint As Point = dgExcelSource.PointToClient(New Point(e.X, e.Y))
             Dim ht As DataGridView.HitTestInfo = dgExcelSource.HitTest(clientPoint.X, clientPoint.Y)
 
+            If dgExcelSource.FirstDisplayedScrollingRowIndex < 0 Then
+                e.Effect = DragDropEffects.None
+                Return
+            End If
             Dim currentDgvr As DataGridViewRow = dgExcelSource.Rows(dgExcelSource.FirstDisplayedScrollingRowIndex)
 
             If ht.RowIndex = dgExcelSource.FirstDisplayedScrollingRowIndex Then
@@ -902,14 +913,14 @@ Public Class frmDataMapperLockbox
             ' mExDS is Nothing until the file has been evaluated. The resulting exception comes
             ' back through erMsg.
             Dim dtDest As DataTable = mDS.Tables(0).Clone()
-            ' The source table is copied so the row options are applied to the copy.
-            ' mExDS.Tables(0) keeps the rows as evaluated, and repeated tests do not trim it
-            ' twice. Clone gives the destination schema with no rows.
+            ' Evaluating already named the columns from the header row and dropped the rows above
+            ' the first data row in mExDS.Tables(0), so only the row range and the ignore-last-rows
+            ' options are applied here, to a copy. Clone gives the destination schema with no rows.
             Dim dtSource As DataTable = mExDS.Tables(0).Copy()
             mImportProcess.ConfigureTableBasedOnOptions( _
-                chkIncludesHeader.Checked, _
+                False, _
                 Convert.ToInt32(ndHeaderRow.Value), _
-                Convert.ToInt32(ndFirstDataRow.Value), _
+                1, _
                 chkImportSpecific.Checked, _
                 Convert.ToInt32(ndStartingRow.Value), _
                 Convert.ToInt32(ndEndingRow.Value), _
@@ -1209,9 +1220,8 @@ Public Class frmDataMapperLockbox
         ndFirstDataRow.Value = mImportProcess.NDFirstDataRow
         ndHeaderRow.Value = mImportProcess.NDHeaderRow
         ndStartingRow.Value = mImportProcess.NDStartingRow
-        ' A stored count lower than the current value is raised to it. With the default of 1, a
-        ' stored 0 loads as 1 and a stored 3 loads as 3.
-        ndIgnoreLast.Value = Math.Max(ndIgnoreLast.Value, mImportProcess.NDIgnoreLastRowCount)
+        ' The stored count is loaded as it was saved.
+        ndIgnoreLast.Value = mImportProcess.NDIgnoreLastRowCount
         Application.DoEvents()
 
         ' A saved file path is evaluated at once, which rebuilds the source grid and rebinds the
