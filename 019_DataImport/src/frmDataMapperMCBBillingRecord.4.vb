@@ -166,6 +166,12 @@ Partial Public Class frmDataMapperMCBBillingRecord
 
     Private Sub pnlLines_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlLines.Paint
         If dgExcelSource.Rows.Count = 0 Then Exit Sub
+        For Each clearDGVR As DataGridViewRow In dgExcelSource.Rows
+            CType(clearDGVR.Tag, Column).LineRects.Clear()
+        Next
+        For Each clearDGVR As DataGridViewRow In dgDestination.Rows
+            CType(clearDGVR.Tag, Column).LineRects.Clear()
+        Next
         'redo the center calcs for new realistic data
         mLineRegion = New Rectangle(dgExcelSource.Right, dgExcelSource.Top, dgDestination.Left - dgExcelSource.Right, dgExcelSource.Height + mRectHt)
         ' Each link gets its own vertical lane, so the gap between the grids is split into link
@@ -176,6 +182,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
 
         For Each sourceDGVR As DataGridViewRow In dgExcelSource.Rows
             If sourceDGVR.Visible Then
+                Dim firstCenterX As Integer = mCenterX
                 For Each destDGVR As DataGridViewRow In dgDestination.Rows
                     Dim tempSourceCol As Column = CType(sourceDGVR.Tag, Column)
                     If tempSourceCol.DestinationCols.Contains(destDGVR.Tag) Then
@@ -183,11 +190,12 @@ Partial Public Class frmDataMapperMCBBillingRecord
                         mCenterX += mCenterIncrement
                     End If
                 Next
+                If sourceDGVR Is mCurrentSelection Then mSelCenterX = firstCenterX
             End If
         Next
         ' The selected source is drawn again after all other links so its highlight pen sits on
-        ' top. It starts from mSelCenterX, which DrawLink stored while drawing that source in the
-        ' pass above.
+        ' top. It starts from mSelCenterX, the lane of that source's first link in the pass
+        ' above.
         If Not mCurrentSelection Is Nothing Then
             mCenterX = mSelCenterX
             For Each destDGVR As DataGridViewRow In dgDestination.Rows
@@ -222,7 +230,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
             g.DrawLine(drawPen, srcCol.CenterPoint, New Point(mCenterX, srcCol.CenterPoint.Y))
             col.LineRects.Add(New Rectangle(srcCol.CenterPoint.X, srcCol.CenterPoint.Y - 2, mCenterX - srcCol.CenterPoint.X, 4))
             g.DrawLine(drawPen, New Point(mCenterX, srcCol.CenterPoint.Y), New Point(mCenterX, destCol.CenterPoint.Y))
-            col.LineRects.Add(New Rectangle(mCenterX - 2, srcCol.CenterPoint.Y, 4, destCol.CenterPoint.Y - srcCol.CenterPoint.Y))
+            col.LineRects.Add(New Rectangle(mCenterX - 2, Math.Min(srcCol.CenterPoint.Y, destCol.CenterPoint.Y), 4, Math.Abs(destCol.CenterPoint.Y - srcCol.CenterPoint.Y)))
             g.DrawLine(drawPen, New Point(mCenterX, destCol.CenterPoint.Y), destCol.CenterPoint)
             col.LineRects.Add(New Rectangle(mCenterX, destCol.CenterPoint.Y - 2, destCol.CenterPoint.X - mCenterX, 4))
         Else
@@ -417,6 +425,10 @@ Partial Public Class frmDataMapperMCBBillingRecord
             'go from the screen coords to the grid coords
             Dim hti As DataGridView.HitTestInfo = dgExcelSource.HitTest(cp.X, cp.Y)
 
+            If dgExcelSource.FirstDisplayedScrollingRowIndex < 0 Then
+                e.Effect = DragDropEffects.None
+                Exit Sub
+            End If
             Dim topDGVR As DataGridViewRow = dgExcelSource.Rows(dgExcelSource.FirstDisplayedScrollingRowIndex)
 
             If hti.RowIndex = dgExcelSource.FirstDisplayedScrollingRowIndex Then
