@@ -170,6 +170,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
                     If Not hasSource Then
                         MsgBox("A source must be specified for all required columns." & vbCrLf & _
                                "The destination column '" & col.DisplayColumnName & "' has no source specified.", MsgBoxStyle.Information, Globals.gBrandName)
+                        mImport = Nothing
                         Return False
                     End If
                 End If
@@ -218,6 +219,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
 
         Catch ex As Exception
             erMsg = ex.Message
+            mImport = Nothing
             Return False
         End Try
 
