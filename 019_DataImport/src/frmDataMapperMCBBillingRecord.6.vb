@@ -150,7 +150,13 @@ Partial Public Class frmDataMapperMCBBillingRecord
 
             proccessError = True
             errorDetail = "You need to configure at least one client."
-            Me.clientDefaultsgv.Focus()
+            If Me.clientDefaultsdgv.InvokeRequired Then
+                Me.clientDefaultsdgv.Invoke(Sub()
+                                                Me.clientDefaultsgv.Focus()
+                                            End Sub)
+            Else
+                Me.clientDefaultsgv.Focus()
+            End If
 
             If tabControlMain.InvokeRequired Then
                 tabControlMain.Invoke(Sub()
@@ -185,9 +191,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
                 ' caller reads the definition through ImportDef.
                 If mSingleUse Then
 
-                    'need to close here
-                    DialogResult = DialogResult.OK
-                    Me.Close()
+                    'RunWorkerCompleted sets DialogResult to OK and closes the form on the UI thread.
                 Else
                     If mImportProcess.SaveProcess(msg) Then
                         ' The client defaults are saved after the process so they carry the
@@ -473,6 +477,11 @@ Partial Public Class frmDataMapperMCBBillingRecord
     ''' </summary>
     Private Sub bwSaveProcess_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwSaveProcess.RunWorkerCompleted
         Me.fSTatus.Close()
+
+        If e.Error IsNot Nothing Then
+            Me.proccessError = True
+            Me.errorDetail = e.Error.Message
+        End If
 
         If Not Me.proccessError Then
             'All is good
