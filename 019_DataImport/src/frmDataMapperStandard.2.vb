@@ -267,9 +267,9 @@ Partial Public Class frmDataMapperStandard
                     Next
                     For Each tran As Transform In dcolDest.DestinationTransforms
                         tran.DestCol = dcolDest
-                        ' Only transforms not yet bound are filled, so a transform already
-                        ' pointing at a source keeps it.
-                        If tran.SourceCol Is Nothing AndAlso tran.SourceColName = dcolSource.SystemColName Then
+                        ' Every transform is bound to the grid row's Column object whose
+                        ' SystemColName matches its SourceColName.
+                        If tran.SourceColName = dcolSource.SystemColName Then
                             tran.SourceCol = dcolSource
                         End If
                     Next
