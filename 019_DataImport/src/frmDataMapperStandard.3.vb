@@ -101,6 +101,10 @@ Partial Public Class frmDataMapperStandard
                 Me.nudBudgYear.Visible = False
                 Me.lblBudgName.Visible = False
                 Me.txtBudgName.Visible = False
+            Else
+                Me.rdoAllowUpdate.Visible = True
+                Me.rdoInsertAny.Visible = True
+                Me.rdoInsertOnly.Visible = True
             End If
 
         End If
