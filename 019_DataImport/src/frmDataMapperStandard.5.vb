@@ -259,6 +259,13 @@ Partial Public Class frmDataMapperStandard
         ' The first vertical segment starts one increment past the source boxes, which are
         ' mRectWid wide.
         mCenterX = dgExcelSource.Right + mCenterIncrement + mRectWid
+        mSelCenterX = 0
+        For Each cRow As DataGridViewRow In dgExcelSource.Rows
+            DirectCast(cRow.Tag, Column).LineRects.Clear()
+        Next
+        For Each cRow As DataGridViewRow In dgDestination.Rows
+            DirectCast(cRow.Tag, Column).LineRects.Clear()
+        Next
 
         For Each Srow As DataGridViewRow In dgExcelSource.Rows
             If Not Srow.Visible Then Continue For
@@ -309,7 +316,7 @@ Partial Public Class frmDataMapperStandard
             drawpen = mHighlightPen
             ' Records the centre X of this source's first link. The Paint pass for the selection
             ' starts from it.
-            mSelCenterX = mCenterX
+            If mSelCenterX = 0 Then mSelCenterX = mCenterX
         End If
 
         ' Draws an elbow made of horizontal, vertical and horizontal segments. A straight line is
