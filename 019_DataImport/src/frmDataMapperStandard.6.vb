@@ -227,6 +227,10 @@ Partial Public Class frmDataMapperStandard
 
 
       Dim dgRow As DataGridViewRow
+      If dgDestination.FirstDisplayedScrollingRowIndex < 0 Then
+        e.Effect = DragDropEffects.None
+        Exit Sub
+      End If
       dgRow = dgDestination.Rows.Item(dgDestination.FirstDisplayedScrollingRowIndex)
 
       If hit.RowIndex = dgDestination.FirstDisplayedScrollingRowIndex Then 'Scroll Down
@@ -366,9 +370,11 @@ Partial Public Class frmDataMapperStandard
       For Each rSource As DataGridViewRow In Me.dgDestination.Rows
         Dim ColDestination As Column = CType(rSource.Tag, Column)
         ColDestination.SourceCols.Clear()
+        i = 0
         For Each rx As DataGridViewRow In Me.dgExcelSource.Rows
           SbMainTextChanged("Evaluating row " & (i + 1).ToString & " of " & dgExcelSource.Rows.Count.ToString & "...")
           StepPBMain()
+          i += 1
           Dim ColSource As Column = CType(rx.Tag, Column)
           If ColSource.DestinationCols.Contains(ColDestination) Then
             If Not ColDestination.SourceCols.Contains(ColSource) Then
@@ -542,12 +548,16 @@ Partial Public Class frmDataMapperStandard
       ' a budget name, which other import types here do not check for.
       If importType.ImportTypeEnum = Globals.ImportTypes.Budget Then
         If MsgBox("It is important to note that the budget import will only allow a single line for each unique account number and cost center combination.  Multiple rows for a single account will not be imported.  Do you wish to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Confirm") = MsgBoxResult.No Then
+          sbMain1.Visible = False
+          pbMain.Visible = False
           Exit Sub
         End If
 
         If txtBudgName.Text.Trim = "" Then
           MsgBox("You must first enter a budget name before processing this data import.", MsgBoxStyle.Information, gBrandName)
           txtBudgName.Focus()
+          sbMain1.Visible = False
+          pbMain.Visible = False
           Exit Sub
         End If
       End If
