@@ -59,7 +59,7 @@ Public Class frmDefaultImports
 
     Private Sub SimpleButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton2.Click
         Dim xDoc As Xml.XmlDocument = Nothing
-        Dim ofd As OpenFileDialog
+        Dim ofd As OpenFileDialog = Nothing
 
         Try
             'browse for the file path
@@ -130,6 +130,8 @@ Public Class frmDefaultImports
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+        Finally
+            If ofd IsNot Nothing Then ofd.Dispose()
         End Try
 
     End Sub
