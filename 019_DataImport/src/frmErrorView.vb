@@ -36,10 +36,15 @@ Public Class frmErrorView
 
             ErrMsg = ""
             rpt.RunReport(ErrMsg)
+            If ErrMsg <> "" Then
+                MessageBox.Show(ErrMsg, "Failed Items", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
 
             ReportGenUtility.ShowReportViewer(rpt, False)
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Failed Items", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
