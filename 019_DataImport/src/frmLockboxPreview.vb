@@ -224,6 +224,7 @@ Public Class frmLockboxPreview
                         r.DefaultCellStyle.ForeColor = Color.White
                     End If
                 Next
+                bSelect = False
 
             End If
 
@@ -239,7 +240,7 @@ Public Class frmLockboxPreview
 
     Private Sub dgSource_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgSource.ColumnHeaderMouseClick
         Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
-            If e.ColumnIndex = 0 Then
+            If e.ColumnIndex = 0 AndAlso AllowSelection Then
                 dgSource.ClearSelection()
                 ' EndEdit commits a pending checkbox edit first, so the end of that edit cannot
                 ' overwrite the values set below.
