@@ -47,8 +47,8 @@ Public Class frmShowTestData
 				End While
 			ElseIf bIgnoreLast Then
 				Dim iRow As Integer = 0	'datatable is zero based
-				' With 10 rows and 2 to ignore, indices 0 through 8 are copied.
-				While iRow <= dtExcel.Rows.Count - iIgnoreLastXRows
+				' With 10 rows and 2 to ignore, indices 0 through 7 are copied.
+				While iRow < dtExcel.Rows.Count - iIgnoreLastXRows
 					Try
 						dtNewInput.Rows.Add(dtInput.Rows(iRow).ItemArray)
 						dtNewExcel.Rows.Add(dtExcel.Rows(iRow).ItemArray)
@@ -69,6 +69,7 @@ Public Class frmShowTestData
         dgSource.Rows.Clear()
         dgDestination.ClearDG()
         dgSource.ClearDG()
+        If dr Is Nothing Then Exit Sub
 
         'DESTINATION
         For Each col As Column In mARDestCols

@@ -118,4 +118,22 @@ Public Class ImportParsingTests
         Assert.Equal(5, row("ClientID"))
     End Sub
 
+    <Fact>
+    Public Sub TheTestDataViewerShowsRowsUpToTheIgnoredLastRows()
+        Dim input As New DataTable : input.Columns.Add("Name")
+        Dim sheet As New DataTable : sheet.Columns.Add("F1")
+        For i = 0 To 9
+            input.Rows.Add("n" & i) : sheet.Rows.Add("r" & i)
+        Next
+        Dim dest As New Column With {.DisplayColumnName = "Name", .SystemColName = "Name"}
+        dest.SourceCols.Add(New Column With {.SystemColName = "F1"})
+        Using frm As New frmShowTestData(New ArrayList From {dest}, New ArrayList, input, sheet, False, 0, 0, True, 2, Nothing)
+            frm.Show()
+            CType(frm.Controls.Find("btnLast", True)(0), Windows.Forms.Button).PerformClick()
+            Dim shown = Function(name As String) String.Join("|", CType(CType(frm.Controls.Find(name, True)(0), Object).DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) Convert.ToString(r(1))))
+            Assert.Contains("r7", shown("dgSource"))
+            Assert.Contains("n7", shown("dgDestination"))
+        End Using
+    End Sub
+
 End Class
