@@ -185,8 +185,8 @@ Public Class frmTransform
                     Me.ndDecimalPlaces.Value = mTR.DecimalPlaces
                 End If
             End If
-            ' A stored complete-output format always overrides whatever the box holds.
-            If mCol.TransformCompleteOutput <> "" Then
+            ' A stored complete-output format fills the box only while the box is empty.
+            If mCol.TransformCompleteOutput <> "" AndAlso Me.txtCompletedOutput.Text = "" Then
                 Me.txtCompletedOutput.Text = mCol.TransformCompleteOutput
             End If
 
@@ -317,6 +317,7 @@ Public Class frmTransform
         Me.ndDayIndex.Value = Me.ndDayIndex.Minimum
         Me.ndYearIndex.Value = Me.ndYearIndex.Minimum
         Me.chkFourDigitYear.Checked = False
+        Me.chkAddDecimals.Checked = False
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
