@@ -219,7 +219,7 @@ Public Class TypeConverter
     ''' Copies only the address, ID, display name and type. oPayee.Address must not be Nothing.
     ''' </summary>
     Public Shared Function ConvertedPayee(oPayee As Abstracts.AP.APPayeeAbs, iUserID As Integer) As Payee
-        Dim oReturn As New Payee(Globals.DT.ConnectionString, Globals.DT.ConnectionString, Globals.DT.ConnectionType, iUserID)
+        Dim oReturn As New Payee(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, iUserID)
 
         oReturn.Address = New CommonClasses.Address
         With oReturn.Address
