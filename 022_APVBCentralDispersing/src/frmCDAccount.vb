@@ -211,9 +211,9 @@ Public Class frmCDAccount
         If mCurAccount IsNot Nothing Then
             LoadCurrentAccount()
         End If
-        ' Load runs after the constructor's read-only pass, so this button ends up enabled in both
-        ' modes.
-        btnChangeStartingCheckNumber.Enabled = True
+        ' Load runs after the constructor's read-only pass, so this button's state is set here from
+        ' the read-only flag.
+        btnChangeStartingCheckNumber.Enabled = Not bReadOnly
     End Sub
 
     Private Sub LoadAccountTypes()
@@ -273,11 +273,11 @@ Public Class frmCDAccount
     End Sub
 
     Private Function IsValidated() As Boolean
-        If txtAccountName.Text = "" Then
+        If txtAccountName.Text.Trim = "" Then
             MsgBox("You must first enter an Account Name.  Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
             txtAccountName.Focus()
             Return False
-        ElseIf txtAccountNumber.Text = "" Then
+        ElseIf txtAccountNumber.Text.Trim = "" Then
             MsgBox("You must first enter an Account Number.  Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
             txtAccountNumber.Focus()
             Return False
