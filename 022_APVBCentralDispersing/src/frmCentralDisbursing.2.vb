@@ -106,6 +106,9 @@ Partial Public Class frmCentralDisbursing
         Dim iBnk As Bank
 
         If dgMain.SelectedRows.Count > 0 Then
+            If fAcct IsNot Nothing Then
+                fAcct.Dispose()
+            End If
             fAcct = New frmCDAccount(bReadOnly)
             iAccount = CType(dgMain.SelectedRows(0).Tag, Account)
             AddHandler fAcct.SelectBank, AddressOf SelectBank
