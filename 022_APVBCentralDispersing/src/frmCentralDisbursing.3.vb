@@ -332,11 +332,15 @@ Partial Public Class frmCentralDisbursing
                             'Yes it does, Save/Insert and Post the APInvoice
                             If Not piTmp.PostAndSave(Token, alglEntries, strError) Then
                                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                                If Token > 0 Then
+                                    err = "EXEC RollbackGLTransactions " & xNullFunctions.iNull(Token, 1, True)
+                                    Globals.DT.ExecuteSQL(err, strError, Nothing)
+                                End If
                                 Me.Cursor = Cursors.Default
                                 Application.DoEvents()
                                 ' A failed invoice ends the run before any GL entries are combined
-                                ' or posted. Invoices already handled in this loop are not undone
-                                ' here, and LoadAccounts is skipped.
+                                ' or posted. Everything recorded under the token, if one was
+                                ' taken, is rolled back here, and LoadAccounts is skipped.
                                 Exit Sub
                             End If
                         End If
@@ -368,10 +372,12 @@ Partial Public Class frmCentralDisbursing
                         ' Only the combined list is posted, so each key appears once in the ledger
                         ' posting.
                         alglEntries = alglCombined
-                        ' If posting fails, the run ends without validating or rolling back the
-                        ' token, and the accounts are not reloaded.
+                        ' If posting fails, the token is rolled back and the run ends without
+                        ' validating, and the accounts are not reloaded.
                         If Not Globals.DT.PostGLEntries(alglEntries, strError) Then
                             MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                            err = "EXEC RollbackGLTransactions " & xNullFunctions.iNull(Token, 1, True)
+                            Globals.DT.ExecuteSQL(err, strError, Nothing)
                             Exit Sub
                         Else
                             ' Validation runs only after a successful GL post. On failure,
