@@ -354,13 +354,14 @@ Public Class ViewerImagePage
                             ' Clearing the field is what lets the Page getter reload from the
                             ' saved file on next access.
                             mPage = Nothing
+                            Return True
                         ' PDF pages are left as they are and keep their bitmap in memory.
                         Case DocumentTypes.PDF
                     End Select
 
                 End If
-                ' Nothing converts to False for a Boolean, so every normal return yields False
-                ' whatever was saved.
+                ' Nothing converts to False for a Boolean, so reaching here yields False when
+                ' no TIFF page was saved.
                 Return Nothing
             Catch ex As Exception
                 _scopedMethodTimeLogger.LogException("SaveToTempFolder", ex)
