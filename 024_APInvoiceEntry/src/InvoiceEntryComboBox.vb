@@ -147,7 +147,11 @@ Public Class InvoiceEntryComboBox
             If Not DidFindCharacter Then
                 SelectedIndex = -1
 
-                If mMustMatch = True Then
+                If mMustMatch = True AndAlso Asc(e.KeyChar) = Keys.Back Then
+                    theString = ""
+                    Text = ""
+                    e.Handled = True
+                ElseIf mMustMatch = True Then
                     theString = e.KeyChar & ""
                     Text = theString
                     e.Handled = True
@@ -180,7 +184,11 @@ Public Class InvoiceEntryComboBox
                 Else
                     ' e is left unhandled here, so the key goes on to the control as typed
                     ' text.
-                    theString = Text
+                    If Asc(e.KeyChar) = Keys.Back Then
+                        theString = Text
+                    Else
+                        theString = Text & e.KeyChar
+                    End If
                 End If
             End If
 

@@ -318,4 +318,55 @@ Public Class PayablesInvoiceEntryFormTests
         t.Join()
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
+
+    ' Picking a vendor by name (cboVendors) puts the code list (cboVendorCode) on the same vendor, by position.
+    <Fact>
+    Public Sub AVendorPickedByName_IsPickedInTheCodeListToo()
+        Dim picked As String = ""
+        RunOnSta(Sub()
+                     Using byName As New AP___Invoice_Entry.InvoiceEntryGridLookup, byCode As New AP___Invoice_Entry.InvoiceEntryGridLookup
+                         Dim vendors As New List(Of Object) From {New APClasses.InvoiceEntry.Vendor With {.Id = 1, .Name = "Greenway Landscaping", .Code = "GREEN"},
+                                                                  New APClasses.InvoiceEntry.Vendor With {.Id = 2, .Name = "Bright Spark Electric", .Code = "BRIGHT"}}
+                         byName.Items = vendors
+                         byCode.Items = vendors
+                         byName.EditValue = 2
+                         byCode.Selectedindex = byName.Selectedindex
+                         picked = byName.Selectedindex & "|" & byCode.EditValue
+                     End Using
+                 End Sub)
+        Assert.Equal("1|2", picked)
+    End Sub
+
+    ' Type-ahead in a list that must match: typing "g" picks the first item holding it; Backspace then clears the box.
+    <Fact>
+    Public Sub BackspaceAfterTypeAhead_ClearsTheBox()
+        Dim shown As New List(Of String)
+        RunOnSta(Sub()
+                     Using host As New Form, cb As New AP___Invoice_Entry.InvoiceEntryComboBox
+                         cb.Items.AddRange({"Greenway Landscaping", "Bright Spark Electric"})
+                         host.Controls.Add(cb)
+                         host.Show()
+                         For Each key In {"g"c, ChrW(8)}
+                             GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cb, {New KeyPressEventArgs(key)})
+                             shown.Add(cb.Text)
+                         Next
+                     End Using
+                 End Sub)
+        Assert.Equal({"Greenway Landscaping", ""}, shown)
+    End Sub
+
+    Private Shared Sub RunOnSta(work As Action)
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              work()
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                      End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
 End Class
