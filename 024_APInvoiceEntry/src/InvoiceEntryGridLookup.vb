@@ -122,6 +122,10 @@ Public Class InvoiceEntryGridLookup
                             If DirectCast(L, GLAccountObj).ID = EditValue Then
                                 Return cntr
                             End If
+                        ElseIf TypeOf L Is APClasses.InvoiceEntry.Vendor Then
+                            If DirectCast(L, APClasses.InvoiceEntry.Vendor).Id = EditValue Then
+                                Return cntr
+                            End If
                         ElseIf TypeOf L Is SharedObjects.ComboObj Then
                             If DirectCast(L, SharedObjects.ComboObj).ID = EditValue Then
                                 Return cntr
@@ -150,6 +154,8 @@ Public Class InvoiceEntryGridLookup
                                 EditValue = DirectCast(L, InvoicePayee).ID
                             ElseIf TypeOf L Is GLAccountObj Then
                                 EditValue = DirectCast(L, GLAccountObj).ID
+                            ElseIf TypeOf L Is APClasses.InvoiceEntry.Vendor Then
+                                EditValue = DirectCast(L, APClasses.InvoiceEntry.Vendor).Id
                             ElseIf TypeOf L Is SharedObjects.ComboObj Then
                                 EditValue = DirectCast(L, SharedObjects.ComboObj).ID
                             End If

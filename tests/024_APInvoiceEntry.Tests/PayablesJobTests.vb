@@ -1,5 +1,6 @@
 Imports System.Data
 Imports APClasses
+Imports System.Windows.Forms
 Imports Xunit
 
 ' AP invoice entry on the local database: an invoice with lines coded to GL accounts and cost
