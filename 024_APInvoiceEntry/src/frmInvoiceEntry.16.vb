@@ -526,54 +526,55 @@ Partial Public Class frmInvoiceEntry
 
                     If continueSave Then
                         '-- show message to enter reverse posting date
-                        Dim formSelDate = New SharedObjects.frmSelectDate(curInvoice.PostingDate)
-                        Dim getDate As Boolean = True
-                        ' Repeats until a valid reversal date is chosen or the user cancels. Each
-                        ' cancel or failed check re-checks Post to GL so the posting is not
-                        ' reversed.
-                        Do While getDate
-                            If formSelDate.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                                ' The chosen date is stored before any check. A date rejected
-                                ' below therefore stays in RevPostingDate when the method returns
-                                ' False.
-                                curInvoice.RevPostingDate = formSelDate.SelectedDate
-                                ' A closed AP period needs approval through the closed period
-                                ' prompt. Declining re-checks Post to GL and cancels.
-                                If SharedObjects.Globals.CCSettings.AllowPostingToThisPeriod(curClientID, ClosingTypes.APClosing, formSelDate.SelectedDate) = False Then
-                                    If SharedObjects.Globals.ClosedPeriodMsgBox(Me, SharedObjects.Globals.gUsr, False, "") = False Then
+                        Using formSelDate = New SharedObjects.frmSelectDate(curInvoice.PostingDate)
+                            Dim getDate As Boolean = True
+                            ' Repeats until a valid reversal date is chosen or the user cancels. Each
+                            ' cancel or failed check re-checks Post to GL so the posting is not
+                            ' reversed.
+                            Do While getDate
+                                If formSelDate.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                    ' The chosen date is stored before any check. A date rejected
+                                    ' below therefore stays in RevPostingDate when the method returns
+                                    ' False.
+                                    curInvoice.RevPostingDate = formSelDate.SelectedDate
+                                    ' A closed AP period needs approval through the closed period
+                                    ' prompt. Declining re-checks Post to GL and cancels.
+                                    If SharedObjects.Globals.CCSettings.AllowPostingToThisPeriod(curClientID, ClosingTypes.APClosing, formSelDate.SelectedDate) = False Then
+                                        If SharedObjects.Globals.ClosedPeriodMsgBox(Me, SharedObjects.Globals.gUsr, False, "") = False Then
+                                            SetCheckBoxValue_THREADSAFE(chkPostToGL, True)
+                                            MessageBox_THREADSAFE(Me, "Transaction Canceled", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                            getDate = False
+                                            FsThemeFix()
+                                            Return False
+                                        End If
+                                    End If
+                                    Dim MCF As New APClasses.MgmtCoFunctions
+                                    Dim pdMsg As String = ""
+                                    If MCF.CheckVoidPostingDate(curInvoice.PostingDate, formSelDate.SelectedDate, pdMsg, False, SharedObjects.Globals.gUsr) = False Then
                                         SetCheckBoxValue_THREADSAFE(chkPostToGL, True)
-                                        MessageBox_THREADSAFE(Me, "Transaction Canceled", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                                        getDate = False
+                                        MessageBox_THREADSAFE(Me, pdMsg, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                         FsThemeFix()
                                         Return False
-                                    End If
-                                End If
-                                Dim MCF As New APClasses.MgmtCoFunctions
-                                Dim pdMsg As String = ""
-                                If MCF.CheckVoidPostingDate(curInvoice.PostingDate, formSelDate.SelectedDate, pdMsg, False, SharedObjects.Globals.gUsr) = False Then
-                                    SetCheckBoxValue_THREADSAFE(chkPostToGL, True)
-                                    MessageBox_THREADSAFE(Me, pdMsg, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                                    FsThemeFix()
-                                    Return False
-                                Else
-                                    ' Compares against midnight of the original posting date. A
-                                    ' reversal on the same calendar day therefore passes even when
-                                    ' the original posting carried a time of day. An earlier date
-                                    ' shows the message and reopens the date dialog.
-                                    If curInvoice.RevPostingDate < New Date(curInvoice.PostingDate.Year, curInvoice.PostingDate.Month, curInvoice.PostingDate.Day) Then
-                                        MessageBox_THREADSAFE(Me, "You cannot select a reversal posting date that is less than the original posting date of this invoice.", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     Else
-                                        getDate = False
+                                        ' Compares against midnight of the original posting date. A
+                                        ' reversal on the same calendar day therefore passes even when
+                                        ' the original posting carried a time of day. An earlier date
+                                        ' shows the message and reopens the date dialog.
+                                        If curInvoice.RevPostingDate < New Date(curInvoice.PostingDate.Year, curInvoice.PostingDate.Month, curInvoice.PostingDate.Day) Then
+                                            MessageBox_THREADSAFE(Me, "You cannot select a reversal posting date that is less than the original posting date of this invoice.", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                        Else
+                                            getDate = False
+                                        End If
                                     End If
+                                Else
+                                    MessageBox_THREADSAFE(Me, "Transaction Canceled", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                    SetCheckBoxValue_THREADSAFE(chkPostToGL, True)
+                                    FsThemeFix()
+                                    getDate = False
+                                    Return False
                                 End If
-                            Else
-                                MessageBox_THREADSAFE(Me, "Transaction Canceled", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                                SetCheckBoxValue_THREADSAFE(chkPostToGL, True)
-                                FsThemeFix()
-                                getDate = False
-                                Return False
-                            End If
-                        Loop
+                            Loop
+                        End Using
                     End If
                 End If
                 ' A new accrual posting into a closed AP period goes ahead only if the closed
