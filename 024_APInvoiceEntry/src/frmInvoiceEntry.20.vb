@@ -203,11 +203,11 @@ Partial Public Class frmInvoiceEntry
             If cmb.InvokeRequired Then
                 Try
                     del = New DEL_SetComboBoxText(AddressOf SetComboBoxTextTHREADSAFE)
-                    ' If marshalling throws, the catch below sets the text from the calling thread
-                    ' instead. That exception is neither logged nor rethrown.
+                    ' If marshalling throws, the catch below passes the exception on to the outer
+                    ' handler, which logs and rethrows it.
                     Me.Invoke(del, New Object() {cmb, txt})
                 Catch ex As Exception
-                    cmb.Text = txt
+                    Throw
                 End Try
             Else
                 cmb.Text = txt
