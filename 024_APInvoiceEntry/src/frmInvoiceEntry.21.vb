@@ -29,14 +29,19 @@ Partial Public Class frmInvoiceEntry
 #Region "Delegate and Thread Safe Routines"
 
     ''' <summary>
-    ''' Enabled is written on the calling thread. Unlike the helpers below, this one makes no
-    ''' InvokeRequired check and does no marshalling.
+    ''' Enabled is written on the UI thread. The bar item is not a control, so the dock control
+    ''' that holds the bars decides whether the call is marshalled through its Invoke.
     ''' </summary>
     Private Sub SetToolstripItemEnable_THREADSAFE(ts As Bar, tsi As BarButtonItem, bEnabled As Boolean)
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", New Object() {ts, tsi, bEnabled}, False)
         Dim swMethod As Stopwatch = Stopwatch.StartNew()
         Try
-            tsi.Enabled = bEnabled
+            If barDockControlTop.InvokeRequired Then
+                Dim d As New DEL_SetToolstripItemEnable(AddressOf SetToolstripItemEnable_THREADSAFE)
+                barDockControlTop.Invoke(d, New Object() {ts, tsi, bEnabled})
+            Else
+                tsi.Enabled = bEnabled
+            End If
         Catch ex As Exception
             ' The fault is logged before the bare Throw, which rethrows the original exception
             ' with its stack intact. The helpers never swallow errors.
