@@ -47,6 +47,7 @@ Partial Public Class frmInvoiceEntry
                     Exit For
                 End If
             Next
+            cboOtherPayees.SelectedIndex = iOPayeeIndex
         Catch ex As Exception
             _logger.ForContext("MethodName", Reflection.MethodBase.GetCurrentMethod().Name).Error(ex, ex.Message)
         End Try
