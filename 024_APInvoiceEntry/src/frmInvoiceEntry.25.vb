@@ -173,23 +173,24 @@ Partial Public Class frmInvoiceEntry
             If e.Column.FieldName = "Search" Then
                 ' This is meant to search one of the rental contacts
                 Try
-                    Dim frm As New frmSearchRentalContacts(Me.mDSOwners)
-                    Dim curResponse As DialogResult
+                    Using frm As New frmSearchRentalContacts(Me.mDSOwners)
+                        Dim curResponse As DialogResult
 
-                    curResponse = frm.ShowDialog
+                        curResponse = frm.ShowDialog
 
-                    If curResponse = Windows.Forms.DialogResult.OK Then
-                        ' CInt throws if the selection is not numeric; the inner Catch logs it and
-                        ' the row is left unchanged.
-                        Dim iRentalOnwer As Integer = CInt(frm.SelectedItem)
+                        If curResponse = Windows.Forms.DialogResult.OK Then
+                            ' CInt throws if the selection is not numeric; the inner Catch logs it and
+                            ' the row is left unchanged.
+                            Dim iRentalOnwer As Integer = CInt(frm.SelectedItem)
 
-                        '-- At this point, based on what was selected, we have to update the correct
-                        '  record in the list of currently selected line items
-                        Me(e.RowHandle).RentalOwnerID = iRentalOnwer
+                            '-- At this point, based on what was selected, we have to update the correct
+                            '  record in the list of currently selected line items
+                            Me(e.RowHandle).RentalOwnerID = iRentalOnwer
 
-                        '-- And then update the row 
-                        LoadCell(e.RowHandle + 1, "Rental Address", iRentalOnwer)
-                    End If
+                            '-- And then update the row 
+                            LoadCell(e.RowHandle + 1, "Rental Address", iRentalOnwer)
+                        End If
+                    End Using
                 Catch ex As Exception
                     _logger.ForContext("MethodName", MethodBase.GetCurrentMethod.Name, False).Warning(ex, ex.Message)
                 End Try
