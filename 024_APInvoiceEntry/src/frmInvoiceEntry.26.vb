@@ -52,7 +52,10 @@ Partial Public Class frmInvoiceEntry
                         sSQL = "EXEC LoadExpenseGLAccounts " & xNullFunctions.iNull(curClientID, 1, True)
                     End If
 
-                    DT.SelectFill(sSQL, "GL", ds, sError)
+                    If Not DT.SelectFill(sSQL, "GL", ds, sError) Then
+                        _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod().Name).Error("{Error}", sError)
+                        MessageBox_THREADSAFE(Me, "Unable to load GL accounts. " & sError, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End If
 
                     ' The two lists are kept parallel: arGLExpenseIDS(i) holds the integer Value
                     ' of arGLExpense(i).
@@ -62,16 +65,18 @@ Partial Public Class frmInvoiceEntry
                     ' The text is "number - name", and the dash appears only when both parts are
                     ' present. For example, number 5000 with name Rent gives "5000 - Rent", and an
                     ' empty number gives "Rent".
-                    For Each dr In ds.Tables("GL").Rows
-                        'If the next 100% starts messing with us, and we want to show EVERYTHING, but only show amounts to budgeted, um, just don't include the 
-                        'first expression indicator...
-                        li = New ListItem(xNullFunctions.sNull(dr("AccountNumber"), 0, True) & IIf(xNullFunctions.sNull(dr("AccountNumber"), 0, True) = "" Or xNullFunctions.sNull(dr("AccountName"), 0, True) = "", "", " - ") & xNullFunctions.sNull(dr("AccountName"), 0, True), xNullFunctions.iNull(dr("AccountID"), 0, True))
-                        ' Tag is True only when Budgeted is greater than zero.
-                        li.Tag = xNullFunctions.bNull(xNullFunctions.iNull(dr("Budgeted"), 0, True) > 0, 0, True)
-                        li.ClientID = curClientID
-                        arGLExpense.Add(li)
-                        arGLExpenseIDS.Add(xNullFunctions.iNull(li.Value, 0, True))
-                    Next
+                    If ds.Tables.Contains("GL") Then
+                        For Each dr In ds.Tables("GL").Rows
+                            'If the next 100% starts messing with us, and we want to show EVERYTHING, but only show amounts to budgeted, um, just don't include the 
+                            'first expression indicator...
+                            li = New ListItem(xNullFunctions.sNull(dr("AccountNumber"), 0, True) & IIf(xNullFunctions.sNull(dr("AccountNumber"), 0, True) = "" Or xNullFunctions.sNull(dr("AccountName"), 0, True) = "", "", " - ") & xNullFunctions.sNull(dr("AccountName"), 0, True), xNullFunctions.iNull(dr("AccountID"), 0, True))
+                            ' Tag is True only when Budgeted is greater than zero.
+                            li.Tag = xNullFunctions.bNull(xNullFunctions.iNull(dr("Budgeted"), 0, True) > 0, 0, True)
+                            li.ClientID = curClientID
+                            arGLExpense.Add(li)
+                            arGLExpenseIDS.Add(xNullFunctions.iNull(li.Value, 0, True))
+                        Next
+                    End If
 
                     ' The lookup editor is rebuilt on every load so the grid column shows the list
                     ' just filled.
@@ -191,10 +196,14 @@ Partial Public Class frmInvoiceEntry
         Dim curClient As Client
 
         Dim updateClient = LoadClients()
-        ' One loaded client must have MainModule 4 and one must match curClientID, because their
-        ' fields are read below without a Nothing check.
+        ' One loaded client must have MainModule 4 and one must match curClientID, otherwise no
+        ' PDF is created.
         corpClient = updateClient.FirstOrDefault(Function(cl) cl.MainModule = 4)
         curClient = updateClient.FirstOrDefault(Function(cl) cl.ClientID = curClientID)
+        If corpClient Is Nothing OrElse curClient Is Nothing Then
+            MessageBox.Show(Me, "Unable to load the client information for the invoice.", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
 
         Dim printEngine As PrintEngine = New PrintEngine()
         Dim customValues = New List(Of CustomFieldCode)
@@ -256,7 +265,7 @@ Partial Public Class frmInvoiceEntry
                 customValues.Add(cust)
                 cust = New CustomFieldCode
                 cust.Code = "ItemQ" & countString
-                cust.CurrentValue = invoiceLine.Quantity + 1
+                cust.CurrentValue = invoiceLine.Quantity
                 customValues.Add(cust)
                 cust = New CustomFieldCode
                 cust.Code = "ItemP" & countString
@@ -264,9 +273,9 @@ Partial Public Class frmInvoiceEntry
                 customValues.Add(cust)
                 cust = New CustomFieldCode
                 cust.Code = "ItemT" & countString
-                cust.CurrentValue = (invoiceLine.Quantity + 1) * invoiceLine.Amount
+                cust.CurrentValue = invoiceLine.Quantity * invoiceLine.Amount
                 customValues.Add(cust)
-                totalAmount += (invoiceLine.Quantity + 1) * invoiceLine.Amount
+                totalAmount += invoiceLine.Quantity * invoiceLine.Amount
             Else
                 cust = New CustomFieldCode
                 cust.Code = "ItemDesc" & countString
@@ -302,7 +311,10 @@ Partial Public Class frmInvoiceEntry
         rtfPath = Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "temp\" & Guid.NewGuid.ToString & ".rtf"
         File.WriteAllText(rtfPath, sInvoiceTemplate)
         pdfPath = Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "temp\" & Guid.NewGuid.ToString & ".pdf"
-        ConvertRTFToPDF(rtfPath, pdfPath)
+        If ConvertRTFToPDF(rtfPath, pdfPath) = String.Empty Then
+            MessageBox.Show(Me, "Unable to create the invoice PDF.", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
         docName = "CorporateInvoice.pdf"
 
         Dim sError As String = ""
@@ -334,20 +346,25 @@ Partial Public Class frmInvoiceEntry
     ''' </summary>
     Public Function ConvertRTFToPDF(ByVal rtfPath As String, ByRef pdfPath As String) As String
         Try
-            Dim rtfServer = New RichEditDocumentServer()
-            rtfServer.LoadDocument(rtfPath, DocumentFormat.Rtf)
-            Dim newLink As DevExpress.XtraPrinting.PrintableComponentLink = New DevExpress.XtraPrinting.PrintableComponentLink(New DevExpress.XtraPrinting.PrintingSystem)
-            newLink.Component = rtfServer
-            newLink.ExportToPdf(pdfPath)
+            Using rtfServer = New RichEditDocumentServer()
+                rtfServer.LoadDocument(rtfPath, DocumentFormat.Rtf)
+                Using ps As New DevExpress.XtraPrinting.PrintingSystem
+                    Using newLink As DevExpress.XtraPrinting.PrintableComponentLink = New DevExpress.XtraPrinting.PrintableComponentLink(ps)
+                        newLink.Component = rtfServer
+                        newLink.ExportToPdf(pdfPath)
+                    End Using
+                End Using
+            End Using
             Return pdfPath
         Catch ex As Exception
+            _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod().Name).Error(ex, ex.Message)
             Return String.Empty
         End Try
     End Function
 
     ''' <summary>
     ''' Always returns a list, never Nothing. It is empty when the query fails or throws, and the
-    ''' error text stays local.
+    ''' error is logged when the query throws.
     ''' </summary>
     Public Function LoadClients() As List(Of Client)
         Dim ds As New DataSet
@@ -370,6 +387,7 @@ Partial Public Class frmInvoiceEntry
             End If
         Catch ex As Exception
             sError = ex.Message
+            _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod().Name).Error(ex, ex.Message)
             Return clients
         End Try
     End Function
