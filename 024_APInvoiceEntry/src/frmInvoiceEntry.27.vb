@@ -105,6 +105,8 @@ Partial Public Class frmInvoiceEntry
 
             If rVendor.Checked Then
                 If Not ValidateVendors() Then
+                    btnNext.Enabled = True
+                    btnSaveNext.Enabled = True
                     Exit Sub
                 End If
             End If

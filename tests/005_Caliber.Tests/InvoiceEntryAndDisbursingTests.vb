@@ -199,6 +199,72 @@ Public Class InvoiceEntryAndDisbursingTests
         Assert.NotEqual(0, accounts)
     End Sub
 
+    ' New Invoice Entry paid to an other payee of Willow Creek HOA: the payee's name typed into the other payee box picks that
+    ' payee when the box is left, and the email button is offered for it.
+    <Fact>
+    Public Sub InvoiceEntry_OtherPayeeTypedByName_IsPicked_AndCanBeEmailed()
+        Dim er As String = ""
+        Dim payee = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@PayeeID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, AlmeVo.Enums.ObjectTypes.OtherPayee, "@PayeeType"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "Lakeside Water District", "@PayeeName"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@ClientID"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "5 Dam Rd", "@Address1"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "", "@Address2"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "Springfield", "@City"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "IL", "@State"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "62701", "@Zip"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "", "@Country"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@UserID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Boolean, False, "@IsDeleted"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@NewID", ParameterDirection.Output)}
+        Assert.True(mDB.Data.ExecuteSP("SaveOtherPayee", payee, er), er)
+        Dim picked As String = Nothing, emailShown As Boolean
+        Sta.Run(Sub()
+                    Using f As New AP___Invoice_Entry.frmInvoiceEntry(AP___Invoice_Entry.frmInvoiceEntry.EntryType.Invoice, 0, 0, SharedObjects.Globals.gUsr, False, Nothing)
+                        f.Show()
+                        Dim clients = CType(f.GetType().GetProperty("cboClients", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim others = CType(f.GetType().GetProperty("cboOtherPayees", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryComboBox)
+                        WaitFor(Function() clients.Properties.DataSource IsNot Nothing)
+                        clients.EditValue = 1
+                        WaitFor(Function() CInt(f.GetType().GetField("curClientID", Any).GetValue(f)) = 1 AndAlso Not CBool(f.GetType().GetField("bSelecting", Any).GetValue(f)))
+                        CType(f.GetType().GetProperty("rdoOtherPayee", Any).GetValue(f), RadioButton).Checked = True
+                        WaitFor(Function() others.Items.Cast(Of Object)().Any(Function(p) p.ToString() = "Lakeside Water District"))
+                        others.Text = "Lakeside Water District"
+                        GetType(Control).GetMethod("OnLeave", Any).Invoke(others, {EventArgs.Empty})
+                        picked = If(others.SelectedItem Is Nothing, Nothing, others.SelectedItem.ToString())
+                        emailShown = CType(f.GetType().GetProperty("bbiEmailVendor", Any).GetValue(f), DevExpress.XtraBars.BarButtonItem).Visibility = DevExpress.XtraBars.BarItemVisibility.Always
+                    End Using
+                End Sub)
+        Assert.Equal("Lakeside Water District", picked)
+        Assert.True(emailShown)
+    End Sub
+
+    ' Approving a batch of invoices (Save & Next) of a vendor that has since been made inactive: the save is refused with its
+    ' message, and Next and Save & Next stay usable, so the approver can go on through the batch.
+    <Fact>
+    Public Sub ApprovalBatch_InactiveVendorsInvoice_RefusedSaveLeavesNextUsable()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim er As String = ""
+        ' The vendor as the vendor window leaves it once made inactive (stored directly: a vendor saved through the program tells
+        ' every open entry window of this test run to reload its vendors).
+        Dim vendorID As Integer = CInt(mDB.Read("INSERT INTO Vendors (CompanyName, VendorCode, IsActive) VALUES (?, ?, false) RETURNING VendorID", "Closed Pools Co", "CLOSED").Rows(0)(0))
+        Dim ids As New ArrayList
+        For Each number In {"CP-1", "CP-2"}
+            Dim inv As New APClasses.Invoice(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = 1, .PayeeType = AlmeVo.Enums.ObjectTypes.Vendor, .PayeeID = vendorID,
+                .InvoiceNumber = number, .InvoiceDate = New Date(2026, 3, 2), .DueDate = New Date(2026, 4, 1), .PaymentGLAccountID1 = 1}
+            inv.LineItems.Add(New APClasses.InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.Description = "Pool check", .Amount = 60D,
+                .Quantity = 1, .UnitPrice = 60D, .ExpenseGLAccountID = 8, .CostCenterID = 1, .PostingDate = inv.InvoiceDate})
+            Assert.True(inv.Save(er), er)
+            ids.Add(inv.InvoiceID)
+        Next
+        Dim buttons As String = Nothing
+        Sta.Run(Sub()
+                    Using f As New AP___Invoice_Entry.frmInvoiceEntry(0, 1, CInt(ids(0)), SharedObjects.Globals.gUsr, True, ids), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Answer()
+                        f.Show()
+                        Dim vendors = CType(f.GetType().GetProperty("cboVendors", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        WaitFor(Function() vendors.SelectedItem IsNot Nothing AndAlso Not CBool(f.GetType().GetField("bSelecting", Any).GetValue(f)))
+                        CType(f.GetType().GetProperty("btnSaveNext", Any).GetValue(f), Button).PerformClick()
+                        buttons = CType(f.GetType().GetProperty("btnNext", Any).GetValue(f), Button).Enabled & "|" & CType(f.GetType().GetProperty("btnSaveNext", Any).GetValue(f), Button).Enabled
+                    End Using
+                End Sub)
+        Assert.Equal("True|True", buttons)
+    End Sub
+
     ' AP workflow: a stage saved with no name (the AP setup's save) is loaded back with its process, with an empty name.
     <Fact>
     Public Sub WorkflowStage_SavedWithNoName_LoadsWithItsProcess()
