@@ -386,6 +386,7 @@ Partial Public Class frmInvoiceEntry
             ' The dialog is modal. Payments, the invoice, the edit state and the saved event are
             ' all refreshed afterwards whatever the dialog result was.
             frm.ShowDialog()
+            frm.Dispose()
 
 
             LoadPayments()
