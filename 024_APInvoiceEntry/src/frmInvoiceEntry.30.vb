@@ -255,6 +255,7 @@ Partial Public Class frmInvoiceEntry
             If _frmPaymentHistory.NeedToReloadLineItems = True Then
                 LoadCurrentInvoiceLineItems()
             End If
+            _frmPaymentHistory.Dispose()
 
             UpdatePanel_THREADSAFE(pnlStatus)
 
@@ -312,6 +313,7 @@ Partial Public Class frmInvoiceEntry
                     .DrawString(mStatus.ToUpper, font, Brushes.DarkRed, CInt((Me.pnlStatus.Width - .MeasureString(mStatus.ToUpper, font, 0).Width) / 2), CInt((Me.pnlStatus.Height - .MeasureString(mStatus.ToUpper, font, 0).Height) / 2))
                 End With
             End If
+            font.Dispose()
 
             ' A Paid status hides the board override and locks ready to pay. Nothing in this
             ' handler turns them back on.
