@@ -116,6 +116,7 @@ Partial Public Class frmInvoiceEntry
             Dim strError As String
             Dim dsResults As System.Data.DataSet
             Dim strSQL As String
+            Dim strPayeeName As String = Nothing
 
             Dim i As Int32
             Dim iItemCount As Int32
@@ -167,15 +168,18 @@ Partial Public Class frmInvoiceEntry
                     ' FindRecurringInvoices 12, <vendor type>, 340".
                     If Me.rVendor.Checked = True And Me.cboVendors.SelectedItem IsNot Nothing Then
                         strSQL = "EXEC FindRecurringInvoices " & xNullFunctions.iNull(CType(Me.cboClients.SelectedItem, InvoiceClient).ClientID, 1, True) & ", " & xNullFunctions.iNull(Enums.ObjectTypes.Vendor, 1, True) & ", " & xNullFunctions.iNull(CType(Me.cboVendors.SelectedItem, Invoiceentry.Vendor).Id, 1, True)
+                        strPayeeName = CType(Me.cboVendors.SelectedItem, Invoiceentry.Vendor).Name
                     ElseIf Me.rEmployee.Checked = True And Me.cboEmployees.SelectedItem IsNot Nothing Then
                         ' The employee box may hold Employee objects or ListItems whose Value is
                         ' the employee ID. Each form reads its ID differently.
                         If TypeOf (Me.cboEmployees.SelectedItem) Is Employee Then
                             strSQL = "EXEC FindRecurringInvoices " & xNullFunctions.iNull(CType(Me.cboClients.SelectedItem, InvoiceClient).ClientID, 1, True) & ", " & xNullFunctions.iNull(Enums.ObjectTypes.Employee, 1, True) & ", " & xNullFunctions.iNull(CType(Me.cboEmployees.SelectedItem, Employee).EmployeeID, 1, True)
+                            strPayeeName = CType(Me.cboEmployees.SelectedItem, Employee).DisplayNameFL
 
                         ElseIf TypeOf (Me.cboEmployees.SelectedItem) Is ListItem Then
 
                             strSQL = "EXEC FindRecurringInvoices " & xNullFunctions.iNull(CType(Me.cboClients.SelectedItem, InvoiceClient).ClientID, 1, True) & ", " & xNullFunctions.iNull(Enums.ObjectTypes.Employee, 1, True) & ", " & xNullFunctions.iNull(CType(Me.cboEmployees.SelectedItem, ListItem).Value, 1, True)
+                            strPayeeName = CType(Me.cboEmployees.SelectedItem, ListItem).Text
 
                         End If
                     ElseIf Me.rdoOtherPayee.Checked = True And Me.cboOtherPayees.SelectedItem IsNot Nothing Then
@@ -184,11 +188,13 @@ Partial Public Class frmInvoiceEntry
                             ' lookup is run for it.
                             If CType(Me.cboOtherPayees.SelectedItem, ListItem).Text <> "<new payee>" Then
                                 strSQL = "EXEC FindRecurringInvoices " & xNullFunctions.iNull(CType(Me.cboClients.SelectedItem, InvoiceClient).ClientID, 1, True) & ", " & xNullFunctions.iNull(Enums.ObjectTypes.OtherPayee, 1, True) & ", " & xNullFunctions.iNull(CType(Me.cboOtherPayees.SelectedItem, ListItem).Value, 1, True)
+                                strPayeeName = CType(Me.cboOtherPayees.SelectedItem, ListItem).Text
                             End If
                         ElseIf TypeOf (Me.cboOtherPayees.SelectedItem) Is Payee Then
                             ' The same placeholder check applies when the box holds Payee objects.
                             If CType(cboOtherPayees.SelectedItem, Payee).PayeeName <> "<new payee>" Then
                                 strSQL = "EXEC FindRecurringInvoices " & xNullFunctions.iNull(CType(Me.cboClients.SelectedItem, InvoiceClient).ClientID, 1, True) & ", " & xNullFunctions.iNull(Enums.ObjectTypes.OtherPayee, 1, True) & ", " & xNullFunctions.iNull(CType(Me.cboOtherPayees.SelectedItem, Payee).PayeeID, 1, True)
+                                strPayeeName = CType(Me.cboOtherPayees.SelectedItem, Payee).PayeeName
                             End If
                         End If
 
@@ -204,8 +210,8 @@ Partial Public Class frmInvoiceEntry
                             If dsResults.Tables("RI").Rows.Count > 0 Then
                                 'OK...WAAAAY too much duplicated code here, but it is almost 10 pm
                                 'and I am really, really tired of all this...
-                                If cboVendors.SelectedItem IsNot Nothing Then
-                                    Dim frmSRI As New frmSelectRecurringInvoice(dsResults.Tables("RI").Rows, CType(cboClients.SelectedItem, InvoiceClient).ClientName, CType(cboVendors.SelectedItem, Invoiceentry.Vendor).Name)
+                                If strPayeeName IsNot Nothing Then
+                                    Dim frmSRI As New frmSelectRecurringInvoice(dsResults.Tables("RI").Rows, CType(cboClients.SelectedItem, InvoiceClient).ClientName, strPayeeName)
 
                                     If frmSRI.ShowDialog() = DialogResult.OK Then
                                         ' OK with no invoice picked loads nothing.
