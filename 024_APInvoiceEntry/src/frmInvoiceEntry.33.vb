@@ -144,8 +144,8 @@ Partial Public Class frmInvoiceEntry
                     If curBasis = Enums.AccountingBasis.Accrual Then dtpPaymentDate.Value = dtpInvoiceDate.Value
 
                     ' Approvals are ticked only when their box is enabled, so the role checks in
-                    ' the EnabledChanged handlers still apply. Ready-to-pay is ticked whether or
-                    ' not its box is enabled.
+                    ' the EnabledChanged handlers still apply. Ready-to-pay is handled the same
+                    ' way.
                     If chkAPApproved.Enabled Then
                         chkAPApproved.Checked = True
                         bAutoCheckedAPA = True
@@ -158,7 +158,7 @@ Partial Public Class frmInvoiceEntry
                         chkBoardApproved.Checked = True
                         bAutoCheckedBoardA = True
                     End If
-                    If chkReadyToPay.Checked = False Then
+                    If chkReadyToPay.Enabled AndAlso chkReadyToPay.Checked = False Then
                         chkReadyToPay.Checked = True
                         bAutoCheckedReadyToPay = True
                     End If
@@ -372,8 +372,9 @@ Partial Public Class frmInvoiceEntry
                         fTV = New frmTiffViewer
                     ElseIf fTV.IsDisposed Then
                         fTV = New frmTiffViewer
+                        mbUsedtIFFViewer = False
                     End If
-                    ' The ClosedTiffViewer handler is attached only on the first show. The flag
+                    ' The ClosedTiffViewer handler is attached on the first show of each viewer. The flag
                     ' tells FormClosing that there is a handler to detach.
                     If mbUsedtIFFViewer = False Then
                         AddHandler fTV.ClosedTiffViewer, AddressOf ClosedTiffViewer
@@ -412,9 +413,10 @@ Partial Public Class frmInvoiceEntry
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
-            ' Cancelling does not stop the steps below; they run even while a save is in progress.
+            ' While a save is in progress the close is cancelled and the steps below are skipped.
             If _Saving Then
                 e.Cancel = True
+                Return
             End If
             ' In approval mode, listeners are told about the save only if one happened during this
             ' session.
