@@ -125,6 +125,11 @@ Partial Public Class frmInvoiceEntry
                             'Add the new cat
                             sSQL = "INSERT INTO RecurringInvoiceCategories(Category) VALUES (" & sNull(sCategory, 1, True) & ")"
                             DT.Insert(sSQL, sError)
+                            If sError <> "" Then
+                                MessageBox_THREADSAFE(Me, sError, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                .SelectedIndex = 1
+                                Exit Sub
+                            End If
 
                             'Load up the categories
                             LoadRecInvCategories()
@@ -170,6 +175,7 @@ Partial Public Class frmInvoiceEntry
                     curInvoice.SchEndDate = .EndDate
                 End With
             End If
+            fSchedule.Dispose()
 
             FsThemeFix()
         Catch ex As Exception
@@ -316,10 +322,11 @@ Partial Public Class frmInvoiceEntry
                     Dim x As New frmMultiApproval(curInvoice, i.PaymentWorkflowDef, Approval.ApproverTypes.AP)
                     x.lblStage.Text = "AP Approved"
                     x.ShowDialog()
+                    x.Dispose()
 
 
                     'See if this enabled the button
-                    SetToolTipText_THREADSAFE(ToolTip1, btnAPApproved, i.PaymentWorkflowDef.APApprovedNum & " required AP approvals have been obtained.")
+                    SetToolTipText_THREADSAFE(ToolTip1, btnAPApproved, i.PaymentWorkflowDef.APApprovals & " of " & i.PaymentWorkflowDef.APApprovedNum & " required AP approvals have been obtained.")
                     If chkAPApproved.Checked = True And i.PaymentWorkflowDef.APApprovals < i.PaymentWorkflowDef.APApprovedNum Then
                         chkAPApproved.Checked = False
                     Else
@@ -386,6 +393,7 @@ Partial Public Class frmInvoiceEntry
                     Dim x As New frmMultiApproval(curInvoice, i.PaymentWorkflowDef, Approval.ApproverTypes.Manager)
                     x.lblStage.Text = "Mgr Approved"
                     x.ShowDialog()
+                    x.Dispose()
 
                     'See if this enabled the button
                     SetToolTipText_THREADSAFE(ToolTip1, btnMgrApproved, i.PaymentWorkflowDef.MgrApprovals & " of " & i.PaymentWorkflowDef.MgrApprovedNum & " required manager approvals have been obtained.")
