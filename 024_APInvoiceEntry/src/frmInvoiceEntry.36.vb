@@ -51,8 +51,8 @@ Partial Public Class frmInvoiceEntry
         Try
             Dim iID As Integer = 0
             Dim oType As AlmeVo.Enums.ObjectTypes
-            ' The vendor list gives its id through Vendor.Id. The employee, other-payee and owner
-            ' lists give it through ListItem.Value.
+            ' The vendor list gives its id through Vendor.Id and a payee of the other-payee list
+            ' through Payee.PayeeID. The employee and owner lists give it through ListItem.Value.
             If rVendor.Checked And Not (cboVendors.SelectedItem Is Nothing) Then
                 iID = CType(cboVendors.SelectedItem, InvoiceEntry.Vendor).Id
                 oType = Enums.ObjectTypes.Vendor
@@ -60,7 +60,7 @@ Partial Public Class frmInvoiceEntry
                 iID = CInt(CType(cboEmployees.SelectedItem, Common_Objects.ListItem).Value)
                 oType = Enums.ObjectTypes.Employee
             ElseIf rdoOtherPayee.Checked And Not (cboOtherPayees.SelectedItem Is Nothing) Then
-                iID = CInt(CType(cboOtherPayees.SelectedItem, Common_Objects.ListItem).Value)
+                iID = If(TypeOf cboOtherPayees.SelectedItem Is APClasses.Payee, CType(cboOtherPayees.SelectedItem, APClasses.Payee).PayeeID, CInt(CType(cboOtherPayees.SelectedItem, Common_Objects.ListItem).Value))
                 oType = Enums.ObjectTypes.OtherPayee
             ElseIf rdoHomeowner.Checked And Not (cboOwners.SelectedItem Is Nothing) Then
                 iID = CInt(CType(cboOwners.SelectedItem, Common_Objects.ListItem).Value)
@@ -154,10 +154,11 @@ Partial Public Class frmInvoiceEntry
                 End If
             End If
             Try
-                ' Other payees never make the email button visible here, even though the email
-                ' handler can resolve them.
+                ' Each payee type that the email handler can resolve makes the email button
+                ' visible once a payee is selected.
                 If (rVendor.Checked And cboVendors.SelectedItem IsNot Nothing) _
                 Or (rEmployee.Checked And cboEmployees.SelectedItem IsNot Nothing) _
+                Or (rdoOtherPayee.Checked And cboOtherPayees.SelectedItem IsNot Nothing) _
                 Or (rdoHomeowner.Checked And cboOwners.SelectedItem IsNot Nothing) Then
                     bbiEmailVendor.Visibility = BarItemVisibility.Always
                 Else
@@ -351,7 +352,7 @@ Partial Public Class frmInvoiceEntry
                 Try
                     ' The file names are gathered into a list before any are deleted.
                     Dim existingFiles As New ArrayList
-                    For Each existingFile As System.IO.FileInfo In New System.IO.DirectoryInfo(Globals.gUserSettingsPath & "Documents").GetFiles()
+                    For Each existingFile As System.IO.FileInfo In New System.IO.DirectoryInfo(existingDirPath & "Documents").GetFiles()
                         existingFiles.Add(existingFile.FullName)
                     Next
                     For Each existingFile As String In existingFiles
@@ -415,9 +416,12 @@ Partial Public Class frmInvoiceEntry
                                 browserFileEx += 1
                             End Try
                         End While
-                        browserStream.Write(fileBytes, 0, fileBytes.Length)
-                        browserStream.Close()
-                        browserStream.Dispose()
+                        Try
+                            browserStream.Write(fileBytes, 0, fileBytes.Length)
+                            browserStream.Close()
+                        Finally
+                            browserStream.Dispose()
+                        End Try
                         ' Explorer opens the file with its associated program. The quotes keep
                         ' paths with spaces intact.
                         Shell("Explorer.exe " & """" & sSaveTo & """", AppWinStyle.NormalFocus)
