@@ -233,12 +233,15 @@ End Class
             sSettingsPath = Globals.gUserSettingsPath & sFormName & "_settings.bin"
             If System.IO.File.Exists(sSettingsPath) = True Then
                 Dim stream As New System.IO.FileStream(sSettingsPath, IO.FileMode.Open)
-                Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                fSettings = formatter.Deserialize(stream)
-                stream.Flush()
-                stream.Close()
-                stream.Dispose()
-                stream = Nothing
+                Try
+                    Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                    fSettings = formatter.Deserialize(stream)
+                    stream.Flush()
+                Finally
+                    stream.Close()
+                    stream.Dispose()
+                    stream = Nothing
+                End Try
             End If
         Catch ex As Exception
 
@@ -258,13 +261,18 @@ End Class
                 sFormName = sFormName.Substring(0, sFormName.LastIndexOf("+")).Replace("Caliber.", "") 'the plus version comes from the Nested classes in the Correspondence form code. And the Replace code was for InvoiceEntryForms
             End If
             sSettingsPath = Globals.gUserSettingsPath & sFormName & "_settings.bin"
-            Dim stream As New System.IO.FileStream(sSettingsPath, IO.FileMode.Create)
             Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            formatter.Serialize(stream, fSettings)
-            stream.Flush()
-            stream.Close()
-            stream.Dispose()
-            stream = Nothing
+            Dim buffer As New System.IO.MemoryStream()
+            formatter.Serialize(buffer, fSettings)
+            Dim stream As New System.IO.FileStream(sSettingsPath, IO.FileMode.Create)
+            Try
+                buffer.WriteTo(stream)
+                stream.Flush()
+            Finally
+                stream.Close()
+                stream.Dispose()
+                stream = Nothing
+            End Try
         Catch ex As Exception
             If ex.Message.IndexOf("since the data was loaded", System.StringComparison.OrdinalIgnoreCase) < 0 AndAlso ex.Message.IndexOf("being used by another process", System.StringComparison.OrdinalIgnoreCase) < 0 Then
                 _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod().Name, False).Error(ex, ex.Message)

@@ -371,3 +371,167 @@ Public Class PayablesInvoiceEntryFormTests
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 End Class
+
+' The rental contact search of the invoice entry form (rental remittance): opened on the association's rental
+' owners as the entry form loads them (LoadRentalOwnersForAP), it narrows its list to what is typed.
+Public Class PayablesRentalContactSearchTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub TypingAnAddress_NarrowsTheContactsToThoseThatHoldIt()
+        Dim ds As New DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill("EXEC [LoadRentalOwnersForAP] 1", "OWNERS", ds, er), er)
+        Dim owners As DataTable = ds.Tables("OWNERS")
+        Dim typed As String = CStr(owners.Rows(owners.Rows.Count - 1)("Address1"))
+        Dim expected As Integer = owners.Rows.Cast(Of DataRow).Count(Function(r) CStr(r("Address1")).IndexOf(typed, StringComparison.OrdinalIgnoreCase) >= 0)
+        Assert.InRange(expected, 1, owners.Rows.Count - 1)
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Using f As New AP___Invoice_Entry.frmSearchRentalContacts(ds)
+                                                  Dim ctl = Function(name As String) GetType(AP___Invoice_Entry.frmSearchRentalContacts).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+                                                  f.Show()
+                                                  Dim gv = CType(ctl("gvSearch"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                  Assert.Equal(owners.Rows.Count, gv.RowCount)
+                                                  CType(ctl("txtSearch"), ControlsLib.DJTextBox).Text = typed
+                                                  Assert.Equal(expected, gv.RowCount)
+                                              End Using
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                      End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+End Class
+
+' The approval dialog of the invoice entry form (AP, manager and board approvals): an approval taken back before the
+' invoice is saved is not saved with it.
+Public Class PayablesApprovalDialogTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub UnapprovingAnUnsavedApproval_LeavesNothingToSave()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim inv As New Invoice(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = 1}
+        Dim pwod As New Common_Objects.PaymentWorkflowDefinition() With {.APApprovedNum = 2}
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Dim ctl = Function(f As AP___Invoice_Entry.frmMultiApproval, name As String) GetType(AP___Invoice_Entry.frmMultiApproval).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+                                              Using f As New AP___Invoice_Entry.frmMultiApproval(inv, pwod, Approval.ApproverTypes.AP)
+                                                  f.Show()
+                                                  CType(ctl(f, "btnApprove"), Windows.Forms.Button).PerformClick()
+                                              End Using
+                                              Using f As New AP___Invoice_Entry.frmMultiApproval(inv, pwod, Approval.ApproverTypes.AP)
+                                                  f.Show()
+                                                  CType(ctl(f, "dgMain"), Windows.Forms.DataGridView).Rows(0).Selected = True
+                                                  CType(ctl(f, "UnapproveToolStripMenuItem"), Windows.Forms.ToolStripMenuItem).PerformClick()
+                                              End Using
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                      End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        Assert.Equal(0, pwod.APApprovals)
+        Assert.Empty(inv.PendingApprovals.Cast(Of Approval).Where(Function(a) a.State = AlmeVo.Enums.ObjectStates.New_ Or a.State = AlmeVo.Enums.ObjectStates.Modified))
+    End Sub
+End Class
+
+' The line item details of the invoice entry form (a line's double-click): on an accrual book, a line with its own
+' posting date opened while everything is editable lets that date be changed, unless the invoice is held.
+Public Class PayablesLineItemDetailsTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+    End Sub
+
+    Private Function PostingDateEditable(onHold As Boolean) As Boolean
+        Dim d As CaliberData.Data = mDB.Data
+        Dim li As New InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.Description = "Mowing", .Amount = 300D, .PostingDate = New Date(2026, 3, 2)}
+        Dim editable As Boolean, failure As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Using f As New AP___Invoice_Entry.frmLineItemDetails(li, New ArrayList, New ArrayList, AlmeVo.Enums.AccountingBasis.Accrual_Basis, AP___Invoice_Entry.frmInvoiceEntry.EditStatuses.UnlockEverything, False, onHold)
+                                                  f.Show()
+                                                  editable = CType(GetType(AP___Invoice_Entry.frmLineItemDetails).GetField("_dtpPostingDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Windows.Forms.Control).Enabled
+                                              End Using
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                      End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        Return editable
+    End Function
+
+    <Fact>
+    Public Sub ALineWithItsPostingDate_CanHaveItChanged_UnlessTheInvoiceIsHeld()
+        Assert.True(PostingDateEditable(False))
+        Assert.False(PostingDateEditable(True))
+    End Sub
+End Class
+
+' The invoice entry window's settings (size, place, options), kept in the user's settings folder: a file cut short, as a
+' stopped program leaves it, is read as no settings, and the settings saved after it are read back.
+Public Class PayablesInvoiceEntrySettingsTests
+
+    Public Sub New()
+        If Not LoggingService.LogService.IsInitialized Then LoggingService.LogService.InitSerilog("test", Function(k) Nothing)
+    End Sub
+
+    ' What the window does with its settings object: LoadFormSettings(mFS) at its start, SaveFormSettings(mFS) on a resize.
+    Private Shared Function Run(settings As Object, method As String) As Object
+        Dim args As Object() = {settings}
+        settings.GetType().GetMethod(method).Invoke(settings, args)
+        Return args(0)
+    End Function
+
+    <Fact>
+    Public Sub SettingsSavedAfterAFileCutShort_AreReadBack()
+        Dim settingsType As Type = GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.InvoiceFormSettings")
+        Dim folder As String = CStr(GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.Globals").GetField("gUserSettingsPath").GetValue(Nothing))
+        IO.Directory.CreateDirectory(folder)
+        Dim file As String = folder & settingsType.FullName & "_settings.bin"
+        Dim saved As Object = Activator.CreateInstance(settingsType, True)
+        Run(saved, "SaveFormSettings")
+        Dim whole As Byte() = IO.File.ReadAllBytes(file)
+        IO.File.WriteAllBytes(file, whole.Take(whole.Length \ 2).ToArray())
+
+        Run(Activator.CreateInstance(settingsType, True), "LoadFormSettings")
+        settingsType.GetProperty("FormSize").SetValue(saved, New Drawing.Size(900, 640))
+        settingsType.GetProperty("ShowVendorAddress").SetValue(saved, False)
+        Run(saved, "SaveFormSettings")
+
+        Dim back As Object = Run(Activator.CreateInstance(settingsType, True), "LoadFormSettings")
+        Assert.Equal(New Drawing.Size(900, 640), CType(settingsType.GetProperty("FormSize").GetValue(back), Drawing.Size))
+        Assert.False(CBool(settingsType.GetProperty("ShowVendorAddress").GetValue(back)))
+    End Sub
+End Class
