@@ -152,6 +152,9 @@ Partial Public Class frmInvoiceEntry
             ' The ID is placed directly into the statement text as its only argument.
             sql = "EXEC LoadInvoiceFromID " & iNull(iid)
             DT.SelectFill(sql, "Inv", ds, err)
+            If Not String.IsNullOrEmpty(err) Then
+                Throw New Exception(err)
+            End If
 
             For Each dr As DataRow In ds.Tables("Inv").Rows
                 i = New Invoice(dr, DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
