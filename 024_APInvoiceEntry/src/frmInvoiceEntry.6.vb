@@ -110,12 +110,13 @@ Partial Public Class frmInvoiceEntry
   Private Sub LoadCurrentInvoiceLineItems()
     LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "AP.New Invoice Entry", False)
     Dim sw = Stopwatch.StartNew()
+    Dim g As System.Drawing.Graphics = Nothing
     Try
 
             Dim ds As New DataSet
       Dim strerror As String = ""
       Dim col As Integer = 100
-      Dim g As System.Drawing.Graphics = dgILIS.CreateGraphics()
+      g = dgILIS.CreateGraphics()
       ' Reset before reloading, then summed from each line's Amount.
       ExtendedTotal = 0
       Dim strSQL As String = ""
@@ -199,6 +200,7 @@ Partial Public Class frmInvoiceEntry
       Throw
     Finally
       sw.Stop()
+      If g IsNot Nothing Then g.Dispose()
       LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod, sw.ElapsedMilliseconds, "AP.New Invoice Entry")
     End Try
   End Sub
@@ -315,10 +317,11 @@ Partial Public Class frmInvoiceEntry
                     Next
                 End If
             Catch ex As Exception
-                ' This inner catch logs and swallows the error, so the outer Fault and rethrow
-                ' never see setup failures. The caller carries on with the combo only partly set
-                ' up.
+                ' This inner catch logs the error and rethrows it, so the outer Fault and rethrow
+                ' also see setup failures and the caller does not carry on with a partly set up
+                ' combo.
                 _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod.Name).Error(ex, ex.Message)
+                Throw
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
