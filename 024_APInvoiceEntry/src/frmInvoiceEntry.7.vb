@@ -429,7 +429,7 @@ Partial Public Class frmInvoiceEntry
                 ' An existing table with this name is removed first, because adding a duplicate
                 ' table name throws DuplicateNameException.
                 If mLISource.Tables.Contains(dtSource.TableName) Then mLISource.Tables.Remove(dtSource.TableName)
-                mLISource.Tables.Add(dtSource.TableName)
+                mLISource.Tables.Add(dtSource)
 
                 retval.DataSource = dtSource
             End If
