@@ -75,9 +75,12 @@ Partial Public Class frmInvoiceEntry
                 AlmeVo.BuildParam.BuildParam(OleDbType.LongVarChar, err, "@Text", ParameterDirection.Input, 0)
             }.ToArray(GetType(OleDbParameter)), OleDbParameter())
             Dim db As New CaliberData.Data(cnSTRING, wsURL, cnType)
-            errMsg = ""
-            db.ExecuteSP("[InsertErrorLog]", params, errMsg)
-            db.Dispose()
+            Try
+                errMsg = ""
+                db.ExecuteSP("[InsertErrorLog]", params, errMsg)
+            Finally
+                db.Dispose()
+            End Try
             ' This line is skipped when the database call throws, so the original exception then
             ' reaches Serilog only through the catch below.
             _logger.ForContext("ErrorLogMessage", err).ForContext("MethodName", methodName).Error(generatedEx, generatedEx.Message)
@@ -125,14 +128,21 @@ Partial Public Class frmInvoiceEntry
         sql = ""
         errMsg = ""
         Dim db As New CaliberData.Data(cnSTRING, wsURL, cnType)
-        ds = New DataSet()
-        client = CType(GetInvoiceEntryComboBoxSelectedItemTHREADSAFE(cboClients), InvoiceClient)
-        If Not usrAllCostCenters Then
-            sql = CStr("EXEC LoadAssignedCostCenters " & AlmeVo.xNullFunctions.iNull(client.ClientID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(usrRefID, 1, True))
-        Else
-            sql = CStr("EXEC LoadCostCenters " & AlmeVo.xNullFunctions.iNull(client.ClientID, 1, True))
+        Try
+            ds = New DataSet()
+            client = CType(GetInvoiceEntryComboBoxSelectedItemTHREADSAFE(cboClients), InvoiceClient)
+            If Not usrAllCostCenters Then
+                sql = CStr("EXEC LoadAssignedCostCenters " & AlmeVo.xNullFunctions.iNull(client.ClientID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(usrRefID, 1, True))
+            Else
+                sql = CStr("EXEC LoadCostCenters " & AlmeVo.xNullFunctions.iNull(client.ClientID, 1, True))
+            End If
+            db.SelectFill(sql, "CC", ds, errMsg)
+        Finally
+            db.Dispose()
+        End Try
+        If errMsg <> "" Then
+            AddItemToLog(errMsg, New Exception(errMsg), MethodBase.GetCurrentMethod().Name)
         End If
-        db.SelectFill(sql, "CC", ds, errMsg)
         ' On cancellation bSelecting is cleared and no item is selected. A later cancel can leave
         ' the combo only partly filled.
         If CType(sender, BackgroundWorker).CancellationPending Then
@@ -155,15 +165,17 @@ Partial Public Class frmInvoiceEntry
         End If
         ' The -1 "Use Line Item Cost Center" entry is the default selection.
         selectedCC = cc
-        For Each row As DataRow In ds.Tables("CC").Rows
-            ' The text is number-name. For example, number 100 and name Admin give "100-Admin".
-            cc = New SharedObjects.ComboObj(CInt(AlmeVo.xNullFunctions.iNull(row("CostCenterID"), 0, True)), AlmeVo.xNullFunctions.sNull(row("CostCenterNumber"), 0, True) & "-" & AlmeVo.xNullFunctions.sNull(row("CostCenterName"), 0, True))
-            AddObjectToComboBox_THREADSAFE(cmbCostCenter, cc)
-            ' Only a saved invoice (InvoiceID > 0) overrides the default with its PaymentCCID.
-            If curInvoice IsNot Nothing AndAlso curInvoice.InvoiceID > 0 AndAlso curInvoice.PaymentCCID = cc.ID Then
-                selectedCC = cc
-            End If
-        Next
+        If ds.Tables.Contains("CC") Then
+            For Each row As DataRow In ds.Tables("CC").Rows
+                ' The text is number-name. For example, number 100 and name Admin give "100-Admin".
+                cc = New SharedObjects.ComboObj(CInt(AlmeVo.xNullFunctions.iNull(row("CostCenterID"), 0, True)), AlmeVo.xNullFunctions.sNull(row("CostCenterNumber"), 0, True) & "-" & AlmeVo.xNullFunctions.sNull(row("CostCenterName"), 0, True))
+                AddObjectToComboBox_THREADSAFE(cmbCostCenter, cc)
+                ' Only a saved invoice (InvoiceID > 0) overrides the default with its PaymentCCID.
+                If curInvoice IsNot Nothing AndAlso curInvoice.InvoiceID > 0 AndAlso curInvoice.PaymentCCID = cc.ID Then
+                    selectedCC = cc
+                End If
+            Next
+        End If
         If CType(sender, BackgroundWorker).CancellationPending Then
             bSelecting = False
             Exit Sub
