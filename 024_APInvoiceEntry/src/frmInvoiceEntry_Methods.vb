@@ -197,6 +197,7 @@ Partial Public Class frmInvoiceEntry
                 End Try
             Catch ex As Exception
                 _logger.ForContext("MethodName", System.Reflection.MethodInfo.GetCurrentMethod.Name).Warning(ex, ex.Message)
+                XtraMessageBox.Show("The recurring invoice could not be fully loaded." & vbCrLf & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End Try
             FsThemeFix()
         Catch ex As Exception
@@ -298,6 +299,7 @@ Partial Public Class frmInvoiceEntry
                 Windows.Forms.SendKeys.Send("{TAB}")
                 Return True
             End If
+            Return MyBase.ProcessCmdKey(msg, keyData)
         Catch ex As Exception
             MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
             Throw
