@@ -210,7 +210,7 @@ Public Class frmInvoiceLineItemConfiguration
 
             ' This move relies on an item being selected, since the selected index and item are
             ' used directly below.
-            If clstFields.SelectedIndex < clstFields.Items.Count - 1 Then
+            If clstFields.SelectedIndex >= 0 AndAlso clstFields.SelectedIndex < clstFields.Items.Count - 1 Then
                 Dim ndxItem As Integer = clstFields.SelectedIndex
                 Dim cliStandard As Common_Objects.ListItem = CType(clstFields.SelectedItem, Common_Objects.ListItem)
 
