@@ -174,7 +174,7 @@ Public Class frmInvoiceLog
             Me.DialogResult = Windows.Forms.DialogResult.None
 
             ' Errors from building, running or showing the report end in this block. They are
-            ' neither logged nor rethrown.
+            ' logged and shown to the user, not rethrown.
             Try
                 Dim rptToOpen As Reports.InvoiceLog
                 ' The report receives the grids themselves, so it prints exactly the rows shown.
@@ -184,6 +184,8 @@ Public Class frmInvoiceLog
                 rptToOpen.RunReport(sErr)
                 ReportGenUtility.Functions.ShowReportViewer(rptToOpen, False)
             Catch ex As Exception
+                LoggingService.MethodTimeLogger.Fault(Reflection.MethodInfo.GetCurrentMethod, ex)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodInfo.GetCurrentMethod, ex)
