@@ -97,12 +97,12 @@ Public Class frmLineItemDetails
 	Private Sub SetSettingsBasedOnEditStatus()
 		Select Case mEditStatus
 			Case frmInvoiceEntry.EditStatuses.UnlockEverything
-				' Each expression here reduces to the hold flag, so a held invoice locks every
+				' Each expression here depends on the hold flag, so a held invoice locks every
 				' field in this case.
 				cboCostCenters.Enabled = True And (Not bOnHold)
 				cboExpenseGLAccounts.Enabled = True And (Not bOnHold)
 				txtAmount.ReadOnly = False Or bOnHold
-				dtpPostingDate.Enabled = False And (Not bOnHold)
+				dtpPostingDate.Enabled = dtpPostingDate.Enabled And (Not bOnHold)
 				txtQuantity.ReadOnly = False Or bOnHold
 				txtUnitPrice.ReadOnly = False Or bOnHold
 				txtAdjustment.ReadOnly = False Or bOnHold
