@@ -123,6 +123,7 @@ Public Class frmMultiApproval
 
                     For Each dr As DataRow In ds.Tables("App").Rows
                         Dim appr As New APClasses.Approval(dr, Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr.RefID)
+                        If IsQueuedForDelete(appr) Then Continue For
 
                         Dim row As New DataGridViewRow
                         ' Every row carries its Approval in Tag. Unapprove and the menu's Opening
@@ -163,6 +164,13 @@ Public Class frmMultiApproval
                 LoggingService.MethodTimeLogger.Log(Reflection.MethodBase.GetCurrentMethod(), sw.ElapsedMilliseconds, "AP.New Invoice Entry")
             End Try
         End Sub
+
+        Private Function IsQueuedForDelete(ByVal appr As APClasses.Approval) As Boolean
+            For Each p As APClasses.Approval In mInvoice.PendingApprovals
+                If p.State = AlmeVo.Enums.ObjectStates.Deleted And p.ApprovalID = appr.ApprovalID Then Return True
+            Next
+            Return False
+        End Function
 
         Private Sub SetButtons()
             LoggingService.MethodTimeLogger.Enter(Reflection.MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", False)
@@ -333,10 +341,12 @@ Public Class frmMultiApproval
                     Dim Appr As APClasses.Approval = dgMain.SelectedRows(0).Tag
                     Dim nextApprovalType As AlmeVo.Enums.WorkFlowActionTypes
                     ' Only an approval with an ApprovalID above zero is queued as Deleted. For any
-                    ' other row, only the count, the history and the grid row change.
+                    ' other row, the unsaved approval is taken out of the pending list.
                     If Appr.ApprovalID > 0 Then
                         Appr.State = AlmeVo.Enums.ObjectStates.Deleted
                         mInvoice.PendingApprovals.Add(Appr)
+                    Else
+                        mInvoice.PendingApprovals.Remove(Appr)
                     End If
                     ' The history entry reuses the stage's approve action type. The Notes text is
                     ' the only thing that marks it as an unapproval.
