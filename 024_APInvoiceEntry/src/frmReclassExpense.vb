@@ -129,6 +129,7 @@ Public Class frmReclassExpense
             Next
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
         Finally
             sw.Stop()
             If LoggingService.CreateIDBasedMethodLoggingCode Then
@@ -222,6 +223,7 @@ Public Class frmReclassExpense
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
         Finally
             sw.Stop()
             If LoggingService.CreateIDBasedMethodLoggingCode Then
@@ -323,10 +325,11 @@ Public Class frmReclassExpense
             ' The note uses the display number for each account ID as returned by GetAccountInfo.
             action.Notes = "Expense Line Item Reclassed from " & GetAccountDisplayNumber(mOrigGLAccountID) & " to " & GetAccountDisplayNumber(cmbGLAccounts.SelectedItem.ID)
 
-            ' By this point the ledger entries are already posted. A failure here exits without
+            ' By this point the ledger entries are already posted. A failure here closes the dialog without
             ' the workflow note and without the invoice link row, and the posted entries stay.
             If Not action.Save(Globals.DT, sMsg) Then
                 MsgBox(sMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Exit Try
             End If
 
@@ -334,13 +337,13 @@ Public Class frmReclassExpense
             ' ActionType is written as 0. ActionDate is today with the time cut to midnight, while
             ' DateCreated comes from the database server's clock.
             Dim sSQL As String = "INSERT INTO LinkGLTransactionToInvoice (InvoiceID, GLTransactionID, ActionType, ActionDate, CreatedBy, DateCreated) VALUES (" & xNullFunctions.iNull(mINvoiceID, 1, True) & "," & xNullFunctions.iNull(action.GLTransactionID, 1, True) & "," & xNullFunctions.iNull(0, 1, True) & "," & xNullFunctions.dNull(New Date(Date.Today.Year, Date.Today.Month, Date.Today.Day), 1, True) & "," & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & ", GETDATE())"
-            Globals.DT.ExecuteSQL(sSQL, sMsg, Nothing)
+            If Not Globals.DT.ExecuteSQL(sSQL, sMsg, Nothing) Then MsgBox(sMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
 
 
             MsgBox("General Ledger Transaction has been posted.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
 
 
-            ' This is reached only after every earlier step succeeded. Setting DialogResult closes
+            ' This is reached only after the ledger entries and the workflow action were saved. Setting DialogResult closes
             ' a dialog opened with ShowDialog and reports OK to the caller.
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
@@ -366,9 +369,12 @@ Public Class frmReclassExpense
         End If
         Dim sw As Stopwatch = Stopwatch.StartNew
         Try
-            ' Only the account is required. The cost center always has at least the NONE entry.
+            ' The account and the cost center are required. The cost center list offers a NONE entry.
             If cmbGLAccounts.SelectedItem Is Nothing Then
                 MsgBox("A GL Account must be specified.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                Return False
+            ElseIf cmbCostCenter.SelectedItem Is Nothing Then
+                MsgBox("A Cost Center must be specified.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                 Return False
             Else
 
@@ -535,7 +541,7 @@ Public Class frmReclassExpense
             ' The text is rebuilt from mOriginalDescription each time, so picking several accounts
             ' in a row never stacks "Reclass" prefixes. Any text the user typed is replaced. Each
             ' change makes two database calls.
-            txtDescription.Text = "Reclass " & GetAccountDisplayNumber(mOrigGLAccountID) & " to " & GetAccountDisplayNumber(cmbGLAccounts.SelectedItem.ID) & " " & mOriginalDescription
+            If cmbGLAccounts.SelectedItem IsNot Nothing Then txtDescription.Text = "Reclass " & GetAccountDisplayNumber(mOrigGLAccountID) & " to " & GetAccountDisplayNumber(cmbGLAccounts.SelectedItem.ID) & " " & mOriginalDescription
         Catch ex As Exception
             If LoggingService.CreateIDBasedMethodLoggingCode Then
                 LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
