@@ -101,11 +101,11 @@ Public Class frmSearchRentalContacts
                     ' Set other visible properties
                     dgSearch.DataSource = tbl
 
-                    ' Hiding matches on col.Name. Only columns left visible are added to the
+                    ' Hiding matches on col.FieldName. Only columns left visible are added to the
                     ' search list, so UnitAccountID and Tenant are never searched.
                     For Each col As DevExpress.XtraGrid.Columns.GridColumn In gvSearch.Columns
 
-                        Select Case col.Name
+                        Select Case col.FieldName
                             Case "UnitAccountID"
                                 col.Visible = False
                             Case "Tenant"
@@ -113,10 +113,10 @@ Public Class frmSearchRentalContacts
                         End Select
 
                         If col.Visible = True Then
-                            ' Tag ends up as a pipe-delimited list of the visible columns' Names,
+                            ' Tag ends up as a pipe-delimited list of the visible columns' FieldNames,
                             ' each followed by "|". For example, columns A and B give "A|B|".
                             ' Search splits on "|" and skips the empty last entry.
-                            txtSearch.Tag = txtSearch.Tag.ToString & col.Name & "|"
+                            txtSearch.Tag = txtSearch.Tag.ToString & col.FieldName & "|"
                         End If
                     Next
 
@@ -252,6 +252,10 @@ Public Class frmSearchRentalContacts
                     End If
 
 
+                End If
+
+                If mDS.Tables("OWNERS") IsNot Nothing Then
+                    mDS.Tables("OWNERS").DefaultView.RowFilter = sSearchSQL.ToString
                 End If
 
             Catch ex As Exception
