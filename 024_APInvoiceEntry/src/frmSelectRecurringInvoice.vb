@@ -259,6 +259,7 @@ Public Class frmSelectRecurringInvoice
                 ' Closing this modal dialog makes the current form active again, which raises
                 ' Activated; bIsFirst stops that from resizing the columns again.
                 f.ShowDialog()
+                f.Dispose()
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("ViewLineItemsToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), ex)
