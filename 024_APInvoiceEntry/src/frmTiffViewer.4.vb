@@ -353,24 +353,27 @@ Partial Public Class frmTiffViewer
                         'next tif page
                         '-----------
                         tsOptionsNextPage.PerformClick()
+                        Return True
 
                     Case Keys.Left
                         '---------------
                         'previous tif page
                         '---------------
                         tsOptionsPreviousPage.PerformClick()
+                        Return True
 
                     Case Keys.Space
                         '-------------
                         'select current tif page
                         '-------------
                         tsOptionsSelectCurrentPage.PerformClick()
+                        Return True
 
                 End Select
             End If
 
-            ' The key is never marked as handled here. It always reaches the base processing as
-            ' well, even after a page action has run.
+            ' A key that ran a page action is marked as handled above. Any other key reaches the
+            ' base processing.
             Return MyBase.ProcessCmdKey(msg, keyData)
 
 
