@@ -97,6 +97,7 @@ Partial Public Class frmTiffViewer
         Dim method As MethodBase = GetType(frmTiffViewer).GetMethod("btnAttachToInvoice_Click", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing)
         MethodTimeLogger.Enter(method, "AP.New Invoice Entry", New Object() {sender, e}, False)
         Dim listenerTime As Stopwatch = Stopwatch.StartNew()
+        Dim fsWrite As System.IO.FileStream = Nothing
         Try
             If AnyPagesSelected() Then
                 Dim temppath As String = UnifiedUserSettingsPath.gUnifiedUserSettingsPath
@@ -118,7 +119,6 @@ Partial Public Class frmTiffViewer
                     savedPath = savedPathBase & baseName & "_" & CStr(counter) & ".pdf"
                 End While
 
-                Dim fsWrite As System.IO.FileStream = Nothing
                 ' FileMode.Create truncates any file at this path. The name was just chosen to be
                 ' unused.
                 fsWrite = New FileStream(savedPath, FileMode.Create, FileAccess.ReadWrite)
@@ -199,6 +199,7 @@ Partial Public Class frmTiffViewer
                                                 firstfile = False
                                                 mdoc.Open()
                                             End If
+                                            If reader IsNot Nothing Then reader.Close()
                                             reader = New iTextSharp.text.pdf.PdfReader(page.Filename)
                                             Dim pdfr As Integer
                                             ' PdfReader page numbers start at 1, hence pdfr + 1.
@@ -267,6 +268,7 @@ Partial Public Class frmTiffViewer
             MethodTimeLogger.Fault(method, exc)
             Throw
         Finally
+            If fsWrite IsNot Nothing Then fsWrite.Dispose()
             listenerTime.Stop()
             MethodTimeLogger.Log(method, listenerTime.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
