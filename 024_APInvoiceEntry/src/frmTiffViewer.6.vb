@@ -263,6 +263,7 @@ Public Class NotePanel
 
         ' Lines drawn through CreateGraphics are not persisted. Any repaint erases them, and
         ' ClearEdges depends on that.
+        If Me.g IsNot Nothing Then Me.g.Dispose()
         Me.g = Me.CreateGraphics
 
         Me.g.DrawRectangle(Pens.DarkGray, 2, 2, Me.InnerPanel.Width + 4, Me.InnerPanel.Height + 4)
