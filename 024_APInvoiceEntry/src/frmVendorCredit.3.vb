@@ -386,8 +386,10 @@ Partial Public Class frmVendorCredit
             If keyData = System.Windows.Forms.Keys.Tab Then
                 If dtpEntryDate.Focused = True And dtpPostingDate.Visible = False Then
                     dgMain.Focus()
+                    Return True
                 ElseIf dtpPostingDate.Focused = True Then
                     dgMain.Focus()
+                    Return True
                 Else
                     Return MyBase.ProcessCmdKey(msg, keyData)
                 End If
