@@ -177,10 +177,13 @@ Partial Public Class frmVendorCredit
                     Dim sSQL As String = ""
                     sSQL = "EXEC LoadPaymentGLAccounts " & xNullFunctions.iNull(curClientID, 1, True)
                     ' A failure here returns early. Vendors and other payees are already reloaded,
-                    ' but arAPDebitAccount stays empty, and the expense accounts, cost centres,
-                    ' grid row choices and the post-to-GL box are left as they were.
+                    ' but arAPDebitAccount stays empty. The expense accounts, cost centres and
+                    ' grid row choices are reloaded; the post-to-GL box is left as it was.
                     If Not Globals.DT.SelectFill(sSQL, "G", dataSet, errorString) Then
                         MsgBox("Payment Accounts Failed to Load." & vbNewLine & errorString, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        LoadExpenseGLAccounts()
+                        LoadCostCenters()
+                        Call LoadComboRows()
                         Exit Sub
                     End If
 
@@ -289,10 +292,15 @@ Partial Public Class frmVendorCredit
             Dim Item As Common_Objects.ListItem
             Dim isValid As Boolean
             sSQL = "EXEC LoadVendorsForClientShort " & xNullFunctions.iNull(curClientID, 1, True)
-            Globals.DT.SelectFill(sSQL, "V", dataSet, errorString)
+            Dim bLoaded As Boolean = Globals.DT.SelectFill(sSQL, "V", dataSet, errorString)
             cboVendors.Items.Clear()
             cboVendorCode.Items.Clear()
             cboVendors.Text = ""
+            If Not bLoaded Then
+                MsgBox("Vendors Failed to Load." & vbNewLine & errorString, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Call LoadOtherPayees()
+                Exit Sub
+            End If
             For Each dr As DataRow In dataSet.Tables("V").Rows
                 isValid = True
                 If xNullFunctions.bNull(dr("IsActive"), 0, True) = False Then
@@ -363,7 +371,7 @@ Partial Public Class frmVendorCredit
             End If
             Dim sSQL As String = ""
             sSQL = "EXEC LoadOtherPayees " & xNullFunctions.iNull(selectedClientID, 1, True) & ",1"
-            Globals.DT.SelectFill(sSQL, "V", dataSet, errorString)
+            Dim bLoaded As Boolean = Globals.DT.SelectFill(sSQL, "V", dataSet, errorString)
             cboOtherPayee.Items.Clear()
             cboOtherPayee.Text = ""
             ' "<new payee>" with Value -1 is always the first entry, even when no client is
@@ -372,6 +380,10 @@ Partial Public Class frmVendorCredit
             oItem.Text = "<new payee>"
             oItem.Value = -1
             cboOtherPayee.Items.Add(oItem)
+            If Not bLoaded Then
+                MsgBox("Other Payees Failed to Load." & vbNewLine & errorString, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
 
             For Each dr As DataRow In dataSet.Tables("V").Rows
                 oItem = New Common_Objects.ListItem
