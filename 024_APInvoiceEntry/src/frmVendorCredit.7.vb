@@ -435,7 +435,7 @@ Partial Public Class frmVendorCredit
         End Try
     End Sub
 
-    Private Sub cb_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub cb_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cb.Leave
         Const methodName As String = NameOf(cb_Leave)
 
         MethodTimeLogger.Enter(GetType(frmVendorCredit).GetMethod(methodName, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(EventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
