@@ -135,22 +135,23 @@ Partial Public Class frmVendorCredit
             ' the payee dialog instead of selecting a payee.
             If Me.cboOtherPayee.SelectedItem IsNot Nothing AndAlso TypeOf Me.cboOtherPayee.SelectedItem Is ListItem AndAlso CType(Me.cboOtherPayee.SelectedItem, ListItem).Value = -1 Then
                 ' curClientID scopes the new payee to the current client.
-                Dim frm As New frmPayee(Nothing, Nothing, False, False, Me.curClientID)
-                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Dim newPayeeID As Integer = frm.Payee.PayeeID
-                    ' The list is reloaded so it includes the payee just saved before that payee
-                    ' is searched for by ID.
-                    Me.LoadOtherPayees()
-                    Dim newIdx As Integer
-                    ' The search starts at index 1, so an entry at index 0 is never matched. Every
-                    ' later item must be a ListItem, because the cast is unchecked.
-                    For newIdx = 1 To Me.cboOtherPayee.Items.Count - 1
-                        If CType(Me.cboOtherPayee.Items(newIdx), ListItem).Value = newPayeeID Then
-                            Me.cboOtherPayee.SelectedIndex = newIdx
-                            Exit For
-                        End If
-                    Next
-                End If
+                Using frm As New frmPayee(Nothing, Nothing, False, False, Me.curClientID)
+                    If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        Dim newPayeeID As Integer = frm.Payee.PayeeID
+                        ' The list is reloaded so it includes the payee just saved before that payee
+                        ' is searched for by ID.
+                        Me.LoadOtherPayees()
+                        Dim newIdx As Integer
+                        ' The search starts at index 1, so an entry at index 0 is never matched. Every
+                        ' later item must be a ListItem, because the cast is unchecked.
+                        For newIdx = 1 To Me.cboOtherPayee.Items.Count - 1
+                            If CType(Me.cboOtherPayee.Items(newIdx), ListItem).Value = newPayeeID Then
+                                Me.cboOtherPayee.SelectedIndex = newIdx
+                                Exit For
+                            End If
+                        Next
+                    End If
+                End Using
             End If
         Catch ex As Exception
             Call LoggingService.MethodTimeLogger.Fault(Reflection.MethodBase.GetCurrentMethod(), ex)
