@@ -268,7 +268,7 @@ Public Class frmVendorCredits
                 ' colSelected is visible only in apply mode.
                 If Me.colSelected.Visible Then
                     dgr.Cells(Me.colSelected.Index).Value = True
-                    dgr.Cells(Me.colAppliedAmount.Index).Value = vendorCredit.Amount
+                    dgr.Cells(Me.colAmountToApply.Index).Value = FormatCurrency(vendorCredit.Amount, 2)
                 End If
 
                 dgCredits.Rows.Add(dgr)
@@ -332,7 +332,7 @@ Public Class frmVendorCredits
                     UpdateDGR(dgr, dr)
                     If Me.colSelected.Visible Then
                         dgr.Cells(Me.colSelected.Index).Value = True
-                        dgr.Cells(Me.colAppliedAmount.Index).Value = vendorCredit.Amount
+                        dgr.Cells(Me.colAmountToApply.Index).Value = FormatCurrency(vendorCredit.Amount - vendorCredit.AppliedAmount, 2)
                     End If
                 ElseIf res = DialogResult.Abort Then
                     ' Delete marks the row Deleted. AcceptChanges then removes it from the table
@@ -417,6 +417,8 @@ Public Class frmVendorCredits
                 Cursor = Cursors.Default
                 Application.DoEvents()
                 MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Me.Close()
+                Exit Sub
             End If
             Me.SuspendLayout()
             ' Setting the radio button and filling the combo boxes below raises CheckedChanged and
