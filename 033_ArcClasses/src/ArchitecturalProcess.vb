@@ -256,21 +256,23 @@ Public Class ArchitecturalProcess
                         stage.TemplateName = xNullFunctions.sNull(override("TemplateName"))
                     End If
                 End If
-                ' Fee overrides are matched by StageID for every stage, including stages marked
-                ' for removal.
-                Dim feerows() As DataRow = dsOver.Tables("FeeOverrides").Select("StageID = " & xNullFunctions.iNull(stage.StageID, 1))
-                For Each row As DataRow In feerows
-                    For Each fee As Common_Objects.DelinquencyFee In stage.DelinquencyFees
-                        If fee.FeeID = xNullFunctions.iNull(row("FeeID")) Then
-                            ' A fee marked not included is removed. Otherwise its Amount is
-                            ' replaced by the override amount.
-                            If Not xNullFunctions.bNull(row("Included")) Then
-                                FeesToRemove.Add(fee)
-                            Else
-                                fee.Amount = xNullFunctions.decNull(row("Amount"))
-                            End If
+            Next
+        Next
+        For Each stage As Common_Objects.DelinquencyStage In mStages
+            ' Fee overrides are matched by StageID for every stage, including stages marked
+            ' for removal.
+            Dim feerows() As DataRow = dsOver.Tables("FeeOverrides").Select("StageID = " & xNullFunctions.iNull(stage.StageID, 1))
+            For Each row As DataRow In feerows
+                For Each fee As Common_Objects.DelinquencyFee In stage.DelinquencyFees
+                    If fee.FeeID = xNullFunctions.iNull(row("FeeID")) Then
+                        ' A fee marked not included is removed. Otherwise its Amount is
+                        ' replaced by the override amount.
+                        If Not xNullFunctions.bNull(row("Included")) Then
+                            FeesToRemove.Add(fee)
+                        Else
+                            fee.Amount = xNullFunctions.decNull(row("Amount"))
                         End If
-                    Next
+                    End If
                 Next
             Next
         Next
