@@ -133,7 +133,7 @@ Public Class ArchitecturalRequiredItem
                 ' The new ID is read from the last parameter, so @NewID has to stay last in
                 ' LoadOverrideDBParams. A null output becomes 0.
                 mOverrideID = xNullFunctions.iNull(pc(pc.Length - 1).Value, 0, True)
-                ' Changed is cleared on this branch only; the base branch leaves it as it was.
+                ' Changed is cleared after a successful save, on either branch.
                 mChanged = False
                 Return True
             Else
@@ -142,6 +142,7 @@ Public Class ArchitecturalRequiredItem
                 ' Same positional read as above, against the last entry of LoadDBParams. The
                 ' output becomes this item's RequiredItemID.
                 mID = xNullFunctions.iNull(pc(pc.Length - 1).Value, 0, True)
+                mChanged = False
                 Return True
             End If
         Catch ex As Exception
