@@ -505,11 +505,11 @@ Public Class ArchitecturalStage
                 ' Filtering applies only when both a client and a request type are set. Otherwise
                 ' every step returned is kept.
                 If mClientID <> 0 And mRequestTypeID <> 0 Then
-                    ' A step with link rows for any client is restricted. It is kept only if a row
-                    ' exists for this client and this request type. For example, step 7 with links
-                    ' (client 0, type 3) is dropped for client 5 with type 3, because no client 5
-                    ' row exists.
-                    Dim rri() As DataRow = ds.Tables("TypeLinks").Select("StepID = " & xNullFunctions.iNull(stp.StepID, 1))
+                    ' A step with link rows for this client is restricted. It is kept only if a row
+                    ' exists for this client and this request type. Otherwise its client 0 links
+                    ' apply. For example, step 7 with links (client 0, type 3) is kept for client 5
+                    ' with type 3, because no client 5 row exists and the default link matches.
+                    Dim rri() As DataRow = ds.Tables("TypeLinks").Select("StepID = " & xNullFunctions.iNull(stp.StepID, 1) & " AND ClientID = " & xNullFunctions.iNull(mClientID, 1))
                     If rri.Count > 0 Then
                         Dim rrs() As DataRow = ds.Tables("TypeLinks").Select("ClientID = " & xNullFunctions.iNull(mClientID, 1) & " AND StepID = " & xNullFunctions.iNull(stp.StepID, 1) & " AND ArcTypeID = " & xNullFunctions.iNull(mRequestTypeID, 1))
                         If rrs.Count = 0 Then Include = False

@@ -39,3 +39,38 @@ Public Class ArcStepTests
     End Sub
 
 End Class
+
+' A stage's steps as a request of one type sees them, on the local database.
+Public Class ArcStageStepsTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, UserTypes.Employee, "manager", "")
+    End Sub
+
+    ' Steps linked to request types for every association (client 0) only: an association of its
+    ' own gets the steps linked to its request's type.
+    <Fact>
+    Public Sub StepsLinkedForEveryAssociation_AreKeptForTheirRequestType()
+        Dim stageID As Integer = CInt(mDB.Read("SELECT ID FROM ArchitecturalStages WHERE StageCode = 'REV'").Rows(0)(0))
+        Dim stepIDs = mDB.Read("SELECT StepID FROM ArcSteps WHERE StageID = ? ORDER BY DisplayOrder", stageID).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray()
+        Dim clientID As Integer = CInt(mDB.Read("SELECT min(ClientID) FROM Clients").Rows(0)(0))
+        Using cn As New OleDb.OleDbConnection(mDB.Data.ConnectionString), cmd As New OleDb.OleDbCommand("INSERT INTO ArcStepTypeLinks (StepID, ClientID, ArcTypeID) VALUES (?, 0, 3), (?, 0, 4)", cn)
+            cmd.Parameters.AddWithValue("?", stepIDs(0))
+            cmd.Parameters.AddWithValue("?", stepIDs(1))
+            cn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+
+        For Each type In {3, 4}
+            Dim stage As New ArchitecturalStage(clientID, 0, type) With {.StageID = stageID}
+            Dim er As String = ""
+            Assert.True(stage.LoadSteps(er), er)
+            Assert.Equal({stepIDs(type - 3)}, stage.Steps.Select(Function(s) s.StepID))
+        Next
+    End Sub
+End Class
