@@ -7,6 +7,7 @@ Imports Common_Objects
 Public Class ArchitecturalTemplate
     Private mClientBased As Boolean = False, mTemplateID As Integer = 0, mOverrideID As Integer = 0, mClientID As Integer = 0, mProcessID As Integer = 0, mStageID As Integer = 0, mDeleted As Boolean = False, mExcluded As Boolean = False, mChanged As Boolean = False
     Private mTemplate As Template
+    Private mTemplateError As Exception
 #Region "Constructors/Destructors"
     Public Sub New()
     End Sub
@@ -22,11 +23,12 @@ Public Class ArchitecturalTemplate
         End If
         mTemplateID = xNullFunctions.iNull(dr("TemplateID"), 0, True)
         mStageID = xNullFunctions.iNull(dr("StageID"), 0, True)
-        ' Any exception while building the template is swallowed, leaving mTemplate as Nothing.
+        ' Any exception while building the template is kept, leaving mTemplate as Nothing; it is
+        ' reported when the template name is read.
         Try
             mTemplate = New Common_Objects.Template(dr, SharedObjects.Globals.gUsr)
         Catch ex As Exception
-
+            mTemplateError = ex
         End Try
 
 
@@ -55,6 +57,9 @@ Public Class ArchitecturalTemplate
     ''' </summary>
     Public ReadOnly Property TemplateName As String
         Get
+            If mTemplate Is Nothing AndAlso mTemplateError IsNot Nothing Then
+                Throw New InvalidOperationException("The template could not be built from the data row.", mTemplateError)
+            End If
             Return mTemplate.Name
         End Get
     End Property
