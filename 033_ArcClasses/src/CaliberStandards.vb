@@ -533,7 +533,7 @@ Public Class ArchitecturalFeeOverride
       If Not DT.ExecuteSP("[SaveArchitecturalStageFeeOverride]", pa, erMsg) Then
         Return False
       Else
-        mFeeID = xNullFunctions.iNull(pa(pa.Length - 1).Value, 0, True)
+        If mOverrideID = 0 Then mOverrideID = xNullFunctions.iNull(pa(pa.Length - 1).Value, 0, True)
       End If
     Catch ex As Exception
       erMsg = ex.Message
