@@ -60,7 +60,7 @@ Public Class ClientArchitectural
             mARFeeTypeLinks = New ArrayList
             ' A failed load only shows a message. The list is already non-Nothing, so later calls
             ' do not retry.
-            If Not Common_Objects.Globals.DT.SelectFillDataset(sql, "Links", ds, erMsg) Then MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            If Not Common_Objects.Globals.DT.SelectFillDataset(sql, "Links", ds, erMsg) Then MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName) : Return 0
             Dim drw As DataRow
             For Each drw In ds.Tables("Links").Rows
                 Dim cafl As New ClientArchitecturalFeeTypeLink(drw)
