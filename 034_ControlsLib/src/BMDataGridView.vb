@@ -107,6 +107,9 @@ Public Class BMDataGridView
             ' An empty caption makes the grid show a name from FieldName, so a space keeps the
             ' header blank.
             If headertext = "" Then headertext = " "
+            If gv Is Nothing Then
+                gv = MainView
+            End If
             gv.Columns(colIndex).Caption = headertext
         Catch ex As Exception
 

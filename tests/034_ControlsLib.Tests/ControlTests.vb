@@ -77,6 +77,15 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub GridHeaderText_SetBeforeTheGridIsShown_IsKept()
+        Dim g As New BMDataGridView()
+        Dim gv = DirectCast(g.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+        gv.Columns.AddVisible("Code")
+        g.SetColumnHeaderText(0, "Field Code")
+        Assert.Equal("Field Code", gv.Columns(0).Caption)
+    End Sub
+
+    <Fact>
     Public Sub TreeView_ListsAllNodesAndKeepsOneSelected()
         Dim tv As New DJTreeView()
         Dim root = tv.AppendNode(New Object() {"root"}, -1)
