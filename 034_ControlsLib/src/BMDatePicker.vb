@@ -61,7 +61,7 @@ Public Class BMDatePicker
         End Get
         Set(ByVal Value As Object)
 
-            If Value Is Nothing Then
+            If Value Is Nothing OrElse TypeOf Value Is DBNull Then
                 Value = Properties.NullDate
             End If
 
@@ -77,7 +77,7 @@ Public Class BMDatePicker
                             SetChecked_THREADSAFE(True)
                         End If
                     Else
-                        ' Nothing was already turned into NullDate above, so only an explicit
+                        ' Nothing and DBNull were already turned into NullDate above, so only an explicit
                         ' DateTime.MinValue becomes today.
                         If CDate(Value) = DateTime.MinValue Then
                             Value = Date.Today

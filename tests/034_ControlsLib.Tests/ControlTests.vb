@@ -61,6 +61,19 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub DatePicker_BoundToAnEmptyDateField_ShowsNoDate()
+        Dim t As New DataTable()
+        t.Columns.Add("DueDate", GetType(Date))
+        t.Rows.Add(DBNull.Value)
+        Dim f As New Form()
+        Dim dp As New BMDatePicker()
+        f.Controls.Add(dp)
+        dp.DataBindings.Add("EditValue", t, "DueDate")
+        Assert.Equal(New Date(1900, 1, 1), dp.Value)
+        Assert.Equal("", dp.Text.Trim())
+    End Sub
+
+    <Fact>
     Public Sub CheckedList_KeepsOneCheckFlagPerItem()
         Dim clb As New TGCheckedListBox()
         clb.Items.Add("a", False)
