@@ -29,14 +29,15 @@ Public Class BMMultiLineTextBox
     Public Sub me_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
         Try
             Dim vi As MemoEditViewInfo = TryCast(Me.GetViewInfo(), MemoEditViewInfo)
-            Dim g As New GraphicsCache(Me.CreateGraphics())
+            Dim r As System.Drawing.Rectangle
+            Using gr As System.Drawing.Graphics = Me.CreateGraphics(), g As New GraphicsCache(gr)
 
-            Dim cm As Integer = CType(vi, IHeightAdaptable).CalcHeight(g, vi.MaskBoxRect.Width)
-            Dim ai As New ObjectInfoArgs()
-            ai.Bounds = New System.Drawing.Rectangle(0, 0, vi.ClientRect.Width, cm)
-            Dim r As System.Drawing.Rectangle = vi.BorderPainter.CalcBoundsByClientRectangle(ai)
+                Dim cm As Integer = CType(vi, IHeightAdaptable).CalcHeight(g, vi.MaskBoxRect.Width)
+                Dim ai As New ObjectInfoArgs()
+                ai.Bounds = New System.Drawing.Rectangle(0, 0, vi.ClientRect.Width, cm)
+                r = vi.BorderPainter.CalcBoundsByClientRectangle(ai)
 
-            g.Dispose()
+            End Using
 
             If r.Height > Me.Height Then
                 Properties.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
