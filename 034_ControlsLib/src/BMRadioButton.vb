@@ -61,18 +61,21 @@ Public Class BMRadioButton
         Dim outerCircle As New RectangleF(0.0F, 1.7F, Me.ClientRectangle.Height - outerCircleMargin, Me.ClientRectangle.Height - outerCircleMargin)
 
         ' for drawing  
-        Dim thePen As New System.Drawing.Pen((New System.Drawing.SolidBrush(Me.ForeColor)), 1)
+        Dim thePen As New System.Drawing.Pen(Me.ForeColor, 1)
 
         ' obtain backcolor for fill in the inside of the circle
-        Dim backColor As Color = Me.FindForm.BackColor
+        Dim theForm As Form = Me.FindForm
+        Dim backColor As Color = If(theForm IsNot Nothing, theForm.BackColor, If(Me.Parent IsNot Nothing, Me.Parent.BackColor, SystemColors.Control))
+        Dim backBrush As New System.Drawing.SolidBrush(backColor)
+        Dim foreBrush As New System.Drawing.SolidBrush(Me.ForeColor)
 
         ' draw outer circle with background color (not transparent)
         If Me.Checked Then
             ' draw outer ring and fill with backcolor to outer circle
-            g.FillEllipse(New System.Drawing.SolidBrush(backColor), outerCircle)
+            g.FillEllipse(backBrush, outerCircle)
 
             ' draw inner filled circle 
-            g.FillEllipse(New System.Drawing.SolidBrush(Me.ForeColor), innerCircle)
+            g.FillEllipse(foreBrush, innerCircle)
 
             ' draw circle line around inner circle
             g.DrawEllipse(thePen, innerCircle)
@@ -80,12 +83,16 @@ Public Class BMRadioButton
             ' draw circle line around outer circle
             g.DrawEllipse(thePen, outerCircle)
         Else
-            g.FillEllipse(New System.Drawing.SolidBrush(backColor), outerCircle)
+            g.FillEllipse(backBrush, outerCircle)
 
             ' draw circle line around outer circle
             g.DrawEllipse(thePen, outerCircle)
 
         End If
+
+        thePen.Dispose()
+        backBrush.Dispose()
+        foreBrush.Dispose()
     End Sub
 
 End Class
