@@ -26,6 +26,8 @@ Partial Public Class DJDataGridView
     Public Event ViewSettingsSaving As ViewSettingsSavingEventHandler
     Public Event ViewSettingsLoading As ViewSettingsLoadingEventHandler
 
+    Private ReadOnly mLazyLoadLock As New Object()
+
 
 
 
@@ -254,7 +256,10 @@ Partial Public Class DJDataGridView
     ''' mTotalRowCount before MoreRows reads it.
     ''' </summary>
     Private Sub virtualServerModeSource_ConfigurationChanged(ByVal sender As Object, ByVal e As VirtualServerModeRowsEventArgs)
-        e.UserData = GetLazyLoadRows(0, e, mTotalRowCount)
+        SyncLock mLazyLoadLock
+            mFilteredAndSortedRows = Nothing
+            e.UserData = GetLazyLoadRows(0, e, mTotalRowCount)
+        End SyncLock
     End Sub
 
     Public Sub ScrollToBottom()
@@ -302,87 +307,88 @@ Partial Public Class DJDataGridView
         '           10JUN19 - DO NOT mess with this code. It fixed a bug when more than 100 rows is returned and the
         '                     filter was being changed which caused the grid to display incorrect rows.
         ' ***************************************************************************************************************
-        If mSource Is Nothing Then
-            Return New ArrayList
-        End If
-        Dim rowList As ArrayList = New ArrayList()
-
-        If e.ConfigurationInfo.Filter Is Nothing Then
-            Dim EndRowCount As Integer
-            If mLoadInBatchSizes Then
-                ' The end index is inclusive and clamped to the last row. For example, start 200,
-                ' batch 100 and 250 rows give rows 200 to 249. With an empty table it is -1, and
-                ' the loop does not run.
-                EndRowCount = Math.Min(startRowIndex + Me.mLazyLoadBatchSize - 1, mSource.Rows.Count - 1)
-            Else
-                EndRowCount = mSource.Rows.Count - 1
+        SyncLock mLazyLoadLock
+            If mSource Is Nothing Then
+                Return New ArrayList
             End If
-            For i As Integer = startRowIndex To EndRowCount
-                Dim dr As DataRow = mSource.Rows(i)
+            Dim rowList As ArrayList = New ArrayList()
 
-                ' The built row object is cached in mCompiledTypeObjectColumn, so later loads of
-                ' the same DataRow reuse it instead of building it again. That column must exist
-                ' in mSource.
-                If dr(mCompiledTypeObjectColumn) IsNot DBNull.Value AndAlso dr(mCompiledTypeObjectColumn) IsNot Nothing Then
-                    rowList.Add(dr(mCompiledTypeObjectColumn))
+            If e.ConfigurationInfo.Filter Is Nothing Then
+                Dim EndRowCount As Integer
+                If mLoadInBatchSizes Then
+                    ' The end index is inclusive and clamped to the last row. For example, start 200,
+                    ' batch 100 and 250 rows give rows 200 to 249. With an empty table it is -1, and
+                    ' the loop does not run.
+                    EndRowCount = Math.Min(startRowIndex + Me.mLazyLoadBatchSize - 1, mSource.Rows.Count - 1)
                 Else
-                    Dim Row As Object = mCompiledTypeResult.CreateObjectFromDataRow(dr)
-                    rowList.Add(Row)
-                    dr(mCompiledTypeObjectColumn) = Row
+                    EndRowCount = mSource.Rows.Count - 1
                 End If
-            Next
-            ' Dropping the filtered cache means the next filtered request always rebuilds it with
-            ' Select.
-            mFilteredAndSortedRows = Nothing
-            ' ByRef output. It leaves mTotalRowCount at the full table size when no filter
-            ' applies.
-            totalRowCount = mSource.Rows.Count
-        Else
+                For i As Integer = startRowIndex To EndRowCount
+                    Dim dr As DataRow = mSource.Rows(i)
 
-            ' Sort descriptors are joined with commas and the trailing comma is cut off, giving
-            ' the sort argument for DataTable.Select.
-            Dim sorts As String = String.Empty
-            If e.ConfigurationInfo.SortInfo IsNot Nothing Then
-                For Each si As ServerModeOrderDescriptor In e.ConfigurationInfo.SortInfo
-                    sorts &= si.ToString() & ","
+                    ' The built row object is cached in mCompiledTypeObjectColumn, so later loads of
+                    ' the same DataRow reuse it instead of building it again. That column must exist
+                    ' in mSource.
+                    If dr(mCompiledTypeObjectColumn) IsNot DBNull.Value AndAlso dr(mCompiledTypeObjectColumn) IsNot Nothing Then
+                        rowList.Add(dr(mCompiledTypeObjectColumn))
+                    Else
+                        Dim Row As Object = mCompiledTypeResult.CreateObjectFromDataRow(dr)
+                        rowList.Add(Row)
+                        dr(mCompiledTypeObjectColumn) = Row
+                    End If
                 Next
-
-                If sorts <> String.Empty Then sorts = sorts.Substring(0, sorts.Length - 1)
-            End If
-
-            ' The DevExpress criteria text is rewritten into the DataTable expression syntax that
-            ' Select accepts.
-            Dim currFilterSentence As String = ReplaceDevExpressTokens(e.ConfigurationInfo.Filter.LegacyToString)
-            ' DataTable.Select is rerun only when the filter text or sort text has changed, or
-            ' when no cached result exists. Otherwise the cached array is reused across batches.
-            If (mFilterSentence <> currFilterSentence) Or (mOrderSentence <> sorts) Or (mFilteredAndSortedRows Is Nothing) Then
-                mFilterSentence = ReplaceDevExpressTokens(e.ConfigurationInfo.Filter.LegacyToString)
-                mOrderSentence = sorts
-                mFilteredAndSortedRows = mSource.Select(mFilterSentence, mOrderSentence)
-            End If
-            Dim EndRowCount As Integer
-            If mLoadInBatchSizes Then
-                EndRowCount = Math.Min(startRowIndex + Me.mLazyLoadBatchSize - 1, mFilteredAndSortedRows.Count - 1)
+                ' Dropping the filtered cache means the next filtered request always rebuilds it with
+                ' Select.
+                mFilteredAndSortedRows = Nothing
+                ' ByRef output. It leaves mTotalRowCount at the full table size when no filter
+                ' applies.
+                totalRowCount = mSource.Rows.Count
             Else
-                EndRowCount = mFilteredAndSortedRows.Count - 1
-            End If
-            ' This loop always starts at the first filtered row, whatever startRowIndex is, so
-            ' each call returns rows 0 through EndRowCount. For example, start 100 and batch 100
-            ' give rows 0 to 199.
-            For i As Integer = 0 To EndRowCount
-                Dim dr As DataRow = mFilteredAndSortedRows(i)
-                If dr(mCompiledTypeObjectColumn) IsNot DBNull.Value AndAlso dr(mCompiledTypeObjectColumn) IsNot Nothing Then
-                    rowList.Add(dr(mCompiledTypeObjectColumn))
-                Else
-                    Dim Row As Object = mCompiledTypeResult.CreateObjectFromDataRow(dr)
-                    rowList.Add(Row)
-                    dr(mCompiledTypeObjectColumn) = Row
-                End If
-            Next
-            totalRowCount = mFilteredAndSortedRows.Count
-        End If
 
-        Return rowList
+                ' Sort descriptors are joined with commas and the trailing comma is cut off, giving
+                ' the sort argument for DataTable.Select.
+                Dim sorts As String = String.Empty
+                If e.ConfigurationInfo.SortInfo IsNot Nothing Then
+                    For Each si As ServerModeOrderDescriptor In e.ConfigurationInfo.SortInfo
+                        sorts &= si.ToString() & ","
+                    Next
+
+                    If sorts <> String.Empty Then sorts = sorts.Substring(0, sorts.Length - 1)
+                End If
+
+                ' The DevExpress criteria text is rewritten into the DataTable expression syntax that
+                ' Select accepts.
+                Dim currFilterSentence As String = ReplaceDevExpressTokens(e.ConfigurationInfo.Filter.LegacyToString)
+                ' DataTable.Select is rerun only when the filter text or sort text has changed, or
+                ' when no cached result exists. Otherwise the cached array is reused across batches.
+                If (mFilterSentence <> currFilterSentence) Or (mOrderSentence <> sorts) Or (mFilteredAndSortedRows Is Nothing) Then
+                    mFilterSentence = ReplaceDevExpressTokens(e.ConfigurationInfo.Filter.LegacyToString)
+                    mOrderSentence = sorts
+                    mFilteredAndSortedRows = mSource.Select(mFilterSentence, mOrderSentence)
+                End If
+                Dim EndRowCount As Integer
+                If mLoadInBatchSizes Then
+                    EndRowCount = Math.Min(startRowIndex + Me.mLazyLoadBatchSize - 1, mFilteredAndSortedRows.Count - 1)
+                Else
+                    EndRowCount = mFilteredAndSortedRows.Count - 1
+                End If
+                ' This loop starts at startRowIndex, so each call returns rows startRowIndex through
+                ' EndRowCount. For example, start 100 and batch 100 give rows 100 to 199.
+                For i As Integer = startRowIndex To EndRowCount
+                    Dim dr As DataRow = mFilteredAndSortedRows(i)
+                    If dr(mCompiledTypeObjectColumn) IsNot DBNull.Value AndAlso dr(mCompiledTypeObjectColumn) IsNot Nothing Then
+                        rowList.Add(dr(mCompiledTypeObjectColumn))
+                    Else
+                        Dim Row As Object = mCompiledTypeResult.CreateObjectFromDataRow(dr)
+                        rowList.Add(Row)
+                        dr(mCompiledTypeObjectColumn) = Row
+                    End If
+                Next
+                totalRowCount = mFilteredAndSortedRows.Count
+            End If
+
+            Return rowList
+        End SyncLock
     End Function
 
     ''' <summary>

@@ -60,6 +60,24 @@ Public Class GridTests
         Assert.Equal({"1 A St", "13 C St"}, Enumerable.Range(0, gv.RowCount).Select(Function(i) CStr(gv.GetRowCellValue(i, "Address"))))
     End Sub
 
+    <Fact>
+    Public Sub LazyLoad_InBatches_ShowsEachFilteredRowOnce()
+        Dim f As New Form With {.Name = "frmLazyBatch"}
+        Dim g As New DJDataGridView With {.Name = "grdLazyBatch", .LazyLoadBatchSize = 2}
+        f.Controls.Add(g)
+        g.UseLazyLoad = True
+        g.Columns.Add(New DataGridViewTextBoxColumn With {.HeaderText = "Address", .Name = "Address"})
+        For Each a In {"1 A St", "2 B St", "13 C St", "14 D St", "3 E St"}
+            g.CreateRow(New Object() {a}, New DJDataGridViewRow())
+        Next
+        g.UpdateLazyLoadGrid(loadInBatchSizes:=True)
+        Dim gv = DirectCast(g.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+        gv.ActiveFilterString = "StartsWith([Address], '1')"
+        gv.MoveLast()
+        gv.MoveLast()
+        Assert.Equal({"1 A St", "13 C St", "14 D St"}, Enumerable.Range(0, gv.RowCount).Select(Function(i) CStr(gv.GetRowCellValue(i, "Address"))))
+    End Sub
+
     <Theory>
     <InlineData("StartsWith([Name], 'Ab')", "Abe,Abby")>
     <InlineData("EndsWith([Name], 'by')", "Abby,Toby")>
