@@ -150,7 +150,7 @@ Partial Public Class DJDataGridView
 
             ' Get the content within parentheses after the search string
             Dim startIndex As Integer = currentIndex + searchString.Length
-            Dim endIndex As Integer = filter.IndexOf(")", currentIndex)
+            Dim endIndex As Integer = FindClosingParenOutsideQuotes(filter, startIndex)
 
             If endIndex = -1 Then
                 ' Unmatched open parenthesis, exit loop
@@ -160,10 +160,10 @@ Partial Public Class DJDataGridView
             Dim content As String = filter.Substring(startIndex, endIndex - startIndex)
 
             ' Perform your transformation or processing on the content here
-            Dim parameters As String() = content.Split(","c)
+            Dim parameters As String() = content.Split(New Char() {","c}, 2)
             Dim searchParam1 As String = parameters(0).Trim()
-            ' Only quotes at the two ends are stripped. A comma inside the value splits it, and
-            ' everything after that comma is dropped.
+            ' Only quotes at the two ends are stripped. The value is everything after the first
+            ' comma, so commas inside it are kept.
             Dim searchValue As String = parameters(1).Trim().Trim("'"c)
 
             ' Step 4: Convert to a wildcard query and advance current char to end of search query
@@ -196,6 +196,18 @@ Partial Public Class DJDataGridView
         End While
 
         Return filter
+    End Function
+    Private Function FindClosingParenOutsideQuotes(text As String, fromIndex As Integer) As Integer
+        Dim inQuote As Boolean = False
+        For i As Integer = fromIndex To text.Length - 1
+            Dim c As Char = text(i)
+            If c = "'"c Then
+                inQuote = Not inQuote
+            ElseIf c = ")"c AndAlso Not inQuote Then
+                Return i
+            End If
+        Next
+        Return -1
     End Function
     ''' <summary>
     ''' Turns IsNullOrEmpty(col) into (col IS NULL OR col = ''). "Not IsNullOrEmpty(" holds this

@@ -96,6 +96,18 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub FilterCriteria_KeepCommasAndParenthesesInTheValue()
+        Dim t As New DataTable()
+        t.Columns.Add("Name", GetType(String))
+        For Each n In {"Smith, Ann", "Smith", "Lot (2)", "Lot 2"}
+            t.Rows.Add(n)
+        Next
+        Dim g As New DJDataGridView()
+        Assert.Equal({"Smith, Ann"}, t.Select(g.ReplaceDevExpressTokens("StartsWith([Name], 'Smith, A')")).Select(Function(r) CStr(r("Name"))))
+        Assert.Equal({"Lot (2)"}, t.Select(g.ReplaceDevExpressTokens("Contains([Name], '(2)')")).Select(Function(r) CStr(r("Name"))))
+    End Sub
+
+    <Fact>
     Public Sub DateCriteria_SelectRowsOfThePeriodOnly()
         Dim t As New DataTable()
         t.Columns.Add("D", GetType(DateTime))
