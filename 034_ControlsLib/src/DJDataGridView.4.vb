@@ -149,7 +149,7 @@ Partial Public Class DJDataGridView
 
             ' The index is applied after removal. With rows A B C D E, moving C (index 2) by
             ' +1 removes it to give A B D E, then inserts at 3 to give A B D C E.
-            mSource.Rows.InsertAt(newrow, currpos + stepval)
+            mSource.Rows.InsertAt(newrow, Math.Max(0, currpos + stepval))
 
         Catch ex As Exception
         End Try
@@ -317,8 +317,9 @@ Partial Public Class DJDataGridView
             End Try
 
 
-            mbCreatingSource = False
         Catch ex As Exception
+        Finally
+            mbCreatingSource = False
         End Try
     End Sub
 
@@ -346,7 +347,7 @@ Partial Public Class DJDataGridView
 
     Public Sub SelectNextRow()
         Dim rowhandle As Integer = gv.FocusedRowHandle
-        If gv.FocusedRowHandle < gv.RowCount Then
+        If gv.FocusedRowHandle < gv.RowCount - 1 Then
             gv.SelectRow(rowhandle + 1)
             gv.FocusedRowHandle = rowhandle + 1
         End If

@@ -44,6 +44,13 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub MoveRow_UpFromTheFirstRow_KeepsTheRowFirst()
+        Dim g = AddressGrid("1 A St", "2 B St", "3 C St")
+        g.MoveRow(g.AllRows(0), -1)
+        Assert.Equal({"1 A St", "2 B St", "3 C St"}, g.SourceTable.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Address"))))
+    End Sub
+
+    <Fact>
     Public Sub LazyLoad_RunsTheGridFilterOnTheTable()
         Dim f As New Form With {.Name = "frmLazy"}
         Dim g As New DJDataGridView With {.Name = "grdLazy"}
