@@ -63,7 +63,8 @@ Partial Public Class DJDataGridView
             mbCreatingRow = False
 
         Catch ex As Exception
-
+            mbCreatingRow = False
+            If Me.DesignMode = False And Me.IsDesignMode = False Then Throw
         End Try
 
     End Sub
@@ -224,17 +225,17 @@ Partial Public Class DJDataGridView
                         End If
                         If dgc.HasDefaultCellStyle Then
                             If dgc.DefaultCellStyle.Format.ToLower = "c2" Then
-                                mCustomSorters(dgc.Index) = New MoneySorter
+                                mCustomSorters(mSource.Columns.IndexOf(dgc.HeaderText)) = New MoneySorter
                                 SetCustomSortByColumn(dgc.Index, True)
                                 gv.Columns(GetDGThreadSafe(Me).Columns.IndexOf(dgc)).DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
                                 gv.Columns(GetDGThreadSafe(Me).Columns.IndexOf(dgc)).DisplayFormat.FormatString = "c2"
                             ElseIf dgc.DefaultCellStyle.Format.ToLower = "d" Then
-                                mCustomSorters(dgc.Index) = New DateSorter
+                                mCustomSorters(mSource.Columns.IndexOf(dgc.HeaderText)) = New DateSorter
                                 SetCustomSortByColumn(dgc.Index, True)
                                 gv.Columns(GetDGThreadSafe(Me).Columns.IndexOf(dgc)).DisplayFormat.FormatType = DevExpress.Utils.FormatType.DateTime
                                 gv.Columns(GetDGThreadSafe(Me).Columns.IndexOf(dgc)).DisplayFormat.FormatString = "d"
                             ElseIf dgc.DefaultCellStyle.Format.ToLower = "g" Then
-                                mCustomSorters(dgc.Index) = New DateSorter
+                                mCustomSorters(mSource.Columns.IndexOf(dgc.HeaderText)) = New DateSorter
                                 SetCustomSortByColumn(dgc.Index, True)
                                 gv.Columns(GetDGThreadSafe(Me).Columns.IndexOf(dgc)).DisplayFormat.FormatType = DevExpress.Utils.FormatType.DateTime
                                 gv.Columns(GetDGThreadSafe(Me).Columns.IndexOf(dgc)).DisplayFormat.FormatString = "M/d/yyyy"
@@ -305,6 +306,9 @@ Partial Public Class DJDataGridView
             ' Any failure here leaves mSource Nothing, so the next CreateRow call tries to
             ' build the table again from the start.
             mSource = Nothing
+            mbCreatingSource = False
+            If mUseLazyLoad AndAlso gv IsNot Nothing Then gv.Columns.Clear()
+            Throw
         End Try
 
     End Sub

@@ -27,6 +27,18 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub CreateRow_WithAnUntitledColumnBeforeAMoneyColumn_KeepsTheRows()
+        Dim g As New DJDataGridView()
+        g.Columns.Add(New DataGridViewTextBoxColumn With {.HeaderText = "", .Name = "Blank"})
+        Dim money As New DataGridViewTextBoxColumn With {.HeaderText = "Amount", .Name = "Amount"}
+        money.DefaultCellStyle.Format = "c2"
+        g.Columns.Add(money)
+        g.CreateRow(New Object() {"$9.00"}, New DJDataGridViewRow())
+        g.CreateRow(New Object() {"$10.00"}, New DJDataGridViewRow())
+        Assert.Equal({"$9.00", "$10.00"}, g.SourceTable.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Amount"))))
+    End Sub
+
+    <Fact>
     Public Sub AddressSort_GoesByStreetName_ThenDirection_ThenHouseNumber()
         Dim g = AddressGrid("20 Oak St", "5 N Elm St", "3 Oak St", "9 Elm St", "1 S Elm St")
         g.SetCustomSortByColumn(0, True)
