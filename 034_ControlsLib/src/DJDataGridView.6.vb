@@ -141,9 +141,9 @@ Partial Public Class DJDataGridView
         If e.Column.ColumnType Is GetType(String) Then
 
         Else
-            ' In non-string columns only values equal to True or False, that is checkbox edits,
+            ' In non-string columns only Boolean values, that is checkbox edits,
             ' are written back and committed.
-            If e.Value = True Or e.Value = False Then
+            If TypeOf e.Value Is Boolean Then
 
                 ' While mbManualSetValue is set, the value is not copied to the row, but the
                 ' editor is still closed and the event still raised.
@@ -282,6 +282,7 @@ Partial Public Class DJDataGridView
         ' addition to the grid's own selection event.
         RaiseEvent SelectionChangedByUser(Me, e.RowHandle)
     End Sub
+    Private mStrikeFont As Font
     Private Sub gv_RowStyle(sender As Object, e As RowStyleEventArgs) Handles gv.RowStyle
         If mCustomDraw = True Then
             Try
@@ -310,7 +311,11 @@ Partial Public Class DJDataGridView
                         Dim f As Font = e.Appearance.Font
                         ' The new font carries only Strikeout, so bold or italic from the original
                         ' style is dropped.
-                        e.Appearance.Font = New Font(f.FontFamily, f.Size, FontStyle.Strikeout)
+                        If mStrikeFont Is Nothing OrElse mStrikeFont.Name <> f.Name OrElse mStrikeFont.Size <> f.Size Then
+                            If mStrikeFont IsNot Nothing Then mStrikeFont.Dispose()
+                            mStrikeFont = New Font(f.FontFamily, f.Size, FontStyle.Strikeout)
+                        End If
+                        e.Appearance.Font = mStrikeFont
                     End If
                 End If
             Catch ex As Exception
@@ -376,6 +381,10 @@ Partial Public Class DJDataGridView
             If Not gv Is Nothing Then
                 gv.Dispose()
                 gv = Nothing
+            End If
+            If mStrikeFont IsNot Nothing Then
+                mStrikeFont.Dispose()
+                mStrikeFont = Nothing
             End If
         Catch ex As Exception
 
