@@ -44,10 +44,9 @@ Partial Public Class DJDataGridView
                     Dim num2 As Integer
                     Dim str2 As String = ""
                     Dim dir2 As String = ""
-                    ' A null cell throws here or in Regex.Match. The outer handler then reports
-                    ' the two rows as equal.
-                    Dim st1 As String = e.Value1
-                    Dim st2 As String = e.Value2
+                    ' A null cell is read as an empty string.
+                    Dim st1 As String = xNullFunctions.sNull(e.Value1, 0, True)
+                    Dim st2 As String = xNullFunctions.sNull(e.Value2, 0, True)
                     ' The lazy Dir group takes the shortest text that still leaves a space before
                     ' the street name. For "123 N Main St" this gives 123, "N", "Main St". For
                     ' "123 Main St" it gives 123, "Main", "St", and the Select below joins "Main"
@@ -211,8 +210,8 @@ Partial Public Class DJDataGridView
                                         ' units to parse as integers. A parse failure or an empty
                                         ' unit on either side drops to the text branch.
                                         If e.RowObject1("Unit #") <> "" Then
-                                            unitnum1 = Integer.Parse(e.RowObject1("Unit #"))
                                             unitalpha1 = e.RowObject1("Unit #")
+                                            unitnum1 = Integer.Parse(e.RowObject1("Unit #"))
                                         Else
                                             unitnumber = False
                                         End If
@@ -221,8 +220,8 @@ Partial Public Class DJDataGridView
                                     End Try
                                     Try
                                         If e.RowObject2("Unit #") <> "" Then
-                                            unitnum2 = Integer.Parse(e.RowObject2("Unit #"))
                                             unitalpha2 = e.RowObject2("Unit #")
+                                            unitnum2 = Integer.Parse(e.RowObject2("Unit #"))
                                         Else
                                             unitnumber = False
                                         End If
@@ -338,8 +337,8 @@ Partial Public Class DJDataGridView
                     Dim intRow1 As Integer = 0
                     Dim intRow2 As Integer = 0
 
-                    Dim st1 As String = e.Value1
-                    Dim st2 As String = e.Value2
+                    Dim st1 As String = xNullFunctions.sNull(e.Value1, 0, True)
+                    Dim st2 As String = xNullFunctions.sNull(e.Value2, 0, True)
 
                     ' Only the first run of digits counts, so "Blk 12A" sorts as 12. Equal numbers
                     ' fall back to comparing the full text.
@@ -456,10 +455,10 @@ Partial Public Class DJDataGridView
         ' A value of -1 turns off check-all header drawing for every column.
         If Me.mCheckAllColumn <> -1 Then
             Try
-                ' AndAlso binds looser than And, so all the And tests run only after the column is
+                ' Every test uses AndAlso, so the later tests run only after the column is
                 ' known to exist. The check box shows only on an editable Boolean column whose
                 ' caption is hidden and whose filtering is off.
-                If Not e.Column Is Nothing AndAlso e.Column.ColumnType Is GetType(Boolean) And Not e.Column.ReadOnly And Not e.Column.OptionsColumn.ShowCaption And Not e.Column.OptionsFilter.AllowFilter Then
+                If Not e.Column Is Nothing AndAlso e.Column.ColumnType Is GetType(Boolean) AndAlso Not e.Column.ReadOnly AndAlso Not e.Column.OptionsColumn.ShowCaption AndAlso Not e.Column.OptionsFilter.AllowFilter Then
                     'draw a checkbox with the value of checkallformat
                     Me.DrawCheckBox(e.Graphics, e.Bounds, CBool(e.Column.Tag))
                 End If
