@@ -32,8 +32,8 @@ Public Class DJTextBox
             End If
         End Get
         Set(ByVal value As String)
-            ' Only an empty string turns masking off.
-            If value.ToString = "" Then
+            ' Only an empty or null string turns masking off.
+            If String.IsNullOrEmpty(value) Then
                 Me.Properties.UseSystemPasswordChar = False
             Else
                 Me.Properties.UseSystemPasswordChar = True
