@@ -258,9 +258,9 @@ Public Class ucMGMTGroup
             End If
         End If
         If fMain.CheckRolePropertyForForm("Group Contacts", True) = False Then
-            If fMain.ContactsToolStripMenuItem.Checked Then
+            If fMain.ContactListToolStripMenuItem.Checked Then
                 ToggleToolbox1("Contact List", False)
-                fMain.ContactsToolStripMenuItem.Checked = False
+                fMain.ContactListToolStripMenuItem.Checked = False
             End If
         End If
         If fMain.CheckRolePropertyForForm("Group Info", False) = False Then
