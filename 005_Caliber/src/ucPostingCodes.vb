@@ -58,6 +58,7 @@ Public Class ucPostingCodes
             mClientID = _clientId
             mClientName = _clientName
             mReadOnly = _ReadOnly
+            bIsReadOnly = _ReadOnly
             mClientMainModule = _clientMainModule
 
             'tell the user what is happening
@@ -159,6 +160,11 @@ Public Class ucPostingCodes
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodInfo.GetCurrentMethod, "GL.Master Posting Codes", sender, e)
         Dim methodTimer As Stopwatch = Stopwatch.StartNew()
         Try
+            If e.Error IsNot Nothing Then
+                lblProgress.Visible = False
+                MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Try
+            End If
             ' The order of this array is the display order. Fields not listed are hidden.
             Dim cols As String() = {"PostingCode", "Type", "CostCenterName", "IsACH", "DebitGLAcctName", "CreditGLAcctName"}
             Dim centerColumns As String() = {"Type", "IsACH"}
@@ -537,7 +543,10 @@ Public Class ucPostingCodes
             dictionary.Add("@IDValues", SharedObjects.Functions.BuildIdValueListDatatable(idValues))
             ' An empty parameter array; the table of IDs is the procedure's only input.
             Dim params As OleDbParameter() = New ArrayList().ToArray(GetType(OleDbParameter))
-            If Not Globals.DT.ExecuteSPWithTableInputs(dictionary, params, "ChangePostingCodePrecedence_v2", strError) Then MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            If Not Globals.DT.ExecuteSPWithTableInputs(dictionary, params, "ChangePostingCodePrecedence_v2", strError) Then
+                MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                LoadPostingCodes()
+            End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod, ex)
             Throw
