@@ -140,6 +140,7 @@ Public Class ucRentalGrp
         DockWindow(fD, DevExpress.XtraBars.Docking.DockingStyle.Bottom, "Documents", True)
 
         pnlMain.ResumeLayout()
+        ResumeLayout()
     End Sub
 
     ''' <summary>
@@ -303,6 +304,12 @@ Public Class ucRentalGrp
                 .DrawString(Globals.gCore.CurrentGroup.ManagerName, p9b, foreBrushTouchscreen, sAdjustX, 81)
             End If
         End With
+        fontTitle.Dispose()
+        shadowBrush.Dispose()
+        foreBrush.Dispose()
+        p9b.Dispose()
+        p9.Dispose()
+        foreBrushTouchscreen.Dispose()
 
 
     End Sub
@@ -330,11 +337,14 @@ Public Class ucRentalGrp
             ' The employee assignments are saved first, and the manager is copied from them, so
             ' the group save below stores the new manager.
             If Globals.gCore.CurrentGroup.EmployeeAssignments IsNot Nothing Then
-                Globals.gCore.CurrentGroup.EmployeeAssignments.Save(Globals.gCore.CurrentGroup.ID, sError)
+                If Not Globals.gCore.CurrentGroup.EmployeeAssignments.Save(Globals.gCore.CurrentGroup.ID, sError) Then
+                    MsgBox("An error occurred while saving the group.  The error was:  " + sError, MsgBoxStyle.Exclamation, "Save Error")
+                    Exit Sub
+                End If
                 Globals.gCore.CurrentGroup.ManagerID = Globals.gCore.CurrentGroup.EmployeeAssignments.Manager.EmployeeID
                 Globals.gCore.CurrentGroup.ManagerName = Globals.gCore.CurrentGroup.EmployeeAssignments.Manager.EmployeeName
             End If
-            Globals.gCore.CurrentGroup.Save(sError)
+            If Not Globals.gCore.CurrentGroup.Save(sError) Then Exit Sub
             If bNameChanged Then
                 ' Raised only when the name or code changed. Other edits just repaint the header.
                 RaiseEvent SavedGroupNameChange(Globals.gCore.CurrentGroup)
@@ -356,7 +366,7 @@ Public Class ucRentalGrp
             Dim x = fUL.ToggleState
             Globals.fMain.uAdmin.OpenAccountDashboardFromAdmin()
         Catch ex As Exception
-
+            MsgBox("An error occurred while opening the Account Dashboard.  The error was:  " + ex.Message, MsgBoxStyle.Exclamation, "Dashboard Loading Error")
         End Try
     End Sub
     Private Sub fUL_UnitSelected() Handles fUL.UnitSelected
@@ -419,6 +429,9 @@ Public Class ucRentalGrp
     Private Sub bwLoadToolboxes_WorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadToolboxes.RunWorkerCompleted
         If fStatus IsNot Nothing Then
             fStatus.Close()
+        End If
+        If e.Error IsNot Nothing Then
+            MsgBox("An error occurred while loading the Account Dashboard.  The error was:  " + e.Error.Message, MsgBoxStyle.Exclamation, "Dashboard Loading Error")
         End If
     End Sub
     ''' <summary>
