@@ -938,12 +938,15 @@ Public Class ucGroup
             ' the manager fields keep their old values.
             gCore.CurrentGroup.EmployeeAssignments = frmNew.EmployeeAssignments
             If gCore.CurrentGroup.EmployeeAssignments IsNot Nothing Then
-                gCore.CurrentGroup.EmployeeAssignments.Save(gCore.CurrentGroup.ID, sMsg)
+                If Not gCore.CurrentGroup.EmployeeAssignments.Save(gCore.CurrentGroup.ID, sMsg) Then
+                    MsgBox(sMsg, MsgBoxStyle.Exclamation, "Save Error")
+                    Exit Sub
+                End If
                 gCore.CurrentGroup.ManagerID = gCore.CurrentGroup.EmployeeAssignments.Manager.EmployeeID
                 gCore.CurrentGroup.ManagerName = gCore.CurrentGroup.EmployeeAssignments.Manager.EmployeeName
             End If
 
-            gCore.CurrentGroup.Save(sMsg)
+            If Not gCore.CurrentGroup.Save(sMsg) Then Exit Sub
 
             If bNameChanged Then
                 RaiseEvent SavedGroupNameChange(gCore.CurrentGroup)
