@@ -482,11 +482,14 @@ Public Class ucMGMTGroup
             ' Assignments are saved under the group's ID first. The manager is then copied from
             ' them, so Manager must be set whenever assignments are returned.
             If Globals.gCore.CurrentGroup.EmployeeAssignments IsNot Nothing Then
-                Globals.gCore.CurrentGroup.EmployeeAssignments.Save(Globals.gCore.CurrentGroup.ID, msg)
+                If Not Globals.gCore.CurrentGroup.EmployeeAssignments.Save(Globals.gCore.CurrentGroup.ID, msg) Then
+                    MsgBox(msg, MsgBoxStyle.Exclamation, "Save Error")
+                    Exit Sub
+                End If
                 Globals.gCore.CurrentGroup.ManagerID = Globals.gCore.CurrentGroup.EmployeeAssignments.Manager.EmployeeID
                 Globals.gCore.CurrentGroup.ManagerName = Globals.gCore.CurrentGroup.EmployeeAssignments.Manager.EmployeeName
             End If
-            Globals.gCore.CurrentGroup.Save(msg)
+            If Not Globals.gCore.CurrentGroup.Save(msg) Then Exit Sub
             If tempbool Then
                 RaiseEvent SavedGroupNameChange(Globals.gCore.CurrentGroup)
             End If
