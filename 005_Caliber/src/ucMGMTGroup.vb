@@ -360,6 +360,9 @@ Public Class ucMGMTGroup
         If fStatus IsNot Nothing Then
             fStatus.Close()
         End If
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+        End If
     End Sub
     Private Sub LoadToolboxes()
         '8-18 removed all toolboxes but contact List
