@@ -283,8 +283,14 @@ Public Class ucSearchGL
         gvMain.OptionsSelection.EnableAppearanceFocusedCell = False
         lblRows.Text = "Rows = " & gvMain.RowCount
 
-        ' Applied last, so a saved layout wins over the order, visibility and widths set above.
+        ' A saved layout wins over the order and widths set above; visibility follows ColumnList.
         LoadViewSettings()
+
+        If bSuccess And mDS.Tables("COA") IsNot Nothing Then
+            For Each cl As DevExpress.XtraGrid.Columns.GridColumn In gvMain.Columns
+                cl.Visible = mGLSettings.ColumnList.Contains(cl.FieldName)
+            Next
+        End If
 
         bIsLoading = False
     End Sub
