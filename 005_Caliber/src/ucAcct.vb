@@ -1001,6 +1001,9 @@ Public Class ucAcct
         If fStatus IsNot Nothing Then
             fStatus.Close()
         End If
+        If e.Error IsNot Nothing Then
+            MsgBox("An error occurred while loading the Account Dashboard.  The error was:  " & e.Error.Message, MsgBoxStyle.Exclamation, "Dashboard Loading Error")
+        End If
 
 
     End Sub
