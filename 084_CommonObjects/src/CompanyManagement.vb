@@ -2296,6 +2296,7 @@ Public Class CompanyManagement
           If Not fb Is Nothing Then
             Dim ms As New MemoryStream
             ms.Write(fb, 0, fb.Length)
+            ms.Position = 0
             Dim src As Bitmap = New Bitmap(ms)
             Dim bm As Bitmap = New Bitmap(src)
             src.Dispose()
