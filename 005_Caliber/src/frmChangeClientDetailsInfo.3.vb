@@ -482,7 +482,11 @@ Partial Public Class frmChangeClientDetailsInfo
                 'create memory stream
                 Dim ms As New System.IO.MemoryStream
                 ms.Write(bData, 0, bData.Length)
-                Dim bm As New System.Drawing.Bitmap(ms)
+                ms.Position = 0
+                Dim bm As System.Drawing.Bitmap
+                Using src As New System.Drawing.Bitmap(ms)
+                    bm = New System.Drawing.Bitmap(src)
+                End Using
 
                 ms.Flush()
                 ms.Close()
