@@ -72,7 +72,7 @@ Partial Class frmDataMapperLockbox
         Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.BarMain = New DevExpress.XtraBars.Bar()
         Me.bbiFile = New DevExpress.XtraBars.BarButtonItem()
-        Me.pumFile = New DevExpress.XtraBars.PopupMenu()
+        Me.pumFile = New DevExpress.XtraBars.PopupMenu(Me.components)
         Me.bbiSave = New DevExpress.XtraBars.BarButtonItem()
         Me.mniImport = New DevExpress.XtraBars.BarSubItem()
         Me.mniExport = New DevExpress.XtraBars.BarSubItem()
