@@ -74,7 +74,7 @@ Partial Class frmDataMapperChartOfAccounts
         Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.BarMain = New DevExpress.XtraBars.Bar()
         Me.bbiFile = New DevExpress.XtraBars.BarButtonItem()
-        Me.pumFile = New DevExpress.XtraBars.PopupMenu()
+        Me.pumFile = New DevExpress.XtraBars.PopupMenu(Me.components)
         Me.bbiNew = New DevExpress.XtraBars.BarButtonItem()
         Me.bbiOpen = New DevExpress.XtraBars.BarButtonItem()
         Me.bbiSave = New DevExpress.XtraBars.BarButtonItem()
