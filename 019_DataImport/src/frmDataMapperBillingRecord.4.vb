@@ -67,6 +67,7 @@ Partial Public Class frmDataMapperBillingRecord
             ' Dragging over the column header marks the row just above the first visible one and
             ' hit-tests again. When no row ends up under the pointer, the effect is not set in
             ' this call.
+            If dgExcelSource.FirstDisplayedScrollingRowIndex < 0 Then Exit Sub
             tmpRow = dgExcelSource.Rows(dgExcelSource.FirstDisplayedScrollingRowIndex)
             If SelectedCell.RowIndex = dgExcelSource.FirstDisplayedScrollingRowIndex Then
                 tmpRow.Cells(0).Selected = True
