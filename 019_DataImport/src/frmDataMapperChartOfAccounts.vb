@@ -725,6 +725,7 @@ Public Class frmDataMapperChartOfAccounts
             Else
                 Dim mypoint As Point = dgDestination.PointToClient(New Point(e.X, e.Y))
                 Dim index As DataGridView.HitTestInfo = dgDestination.HitTest(mypoint.X, mypoint.Y)
+                If dgDestination.FirstDisplayedScrollingRowIndex < 0 Then Exit Sub
                 Dim dgVrow1 As DataGridViewRow = dgDestination.Rows(dgDestination.FirstDisplayedScrollingRowIndex)
                 If index.RowIndex = dgDestination.FirstDisplayedScrollingRowIndex Then
                     dgVrow1.Cells(0).Selected = True
