@@ -814,6 +814,10 @@ Public Class frmDataMapperLockbox
             Dim clientPoint As Point = dgDestination.PointToClient(New Point(e.X, e.Y))
             Dim ht As DataGridView.HitTestInfo = dgDestination.HitTest(clientPoint.X, clientPoint.Y)
 
+            If dgDestination.FirstDisplayedScrollingRowIndex < 0 Then
+                e.Effect = DragDropEffects.None
+                Return
+            End If
             Dim currentDgvr As DataGridViewRow = dgDestination.Rows(dgDestination.FirstDisplayedScrollingRowIndex)
 
             If ht.RowIndex = dgDestination.FirstDisplayedScrollingRowIndex Then
