@@ -77,6 +77,10 @@ Partial Public Class frmDataMapperMCBBillingRecord
 
             ' Get the row index of the user under the mouse pointer.  
             Dim hti As DataGridView.HitTestInfo = dgDestination.HitTest(clientPoint.X, clientPoint.Y)
+            If dgDestination.FirstDisplayedScrollingRowIndex < 0 Then
+                e.Effect = DragDropEffects.None
+                Exit Sub
+            End If
             Dim dr As DataGridViewRow = dgDestination.Rows(dgDestination.FirstDisplayedScrollingRowIndex)
             If ((hti.RowIndex = dgDestination.FirstDisplayedScrollingRowIndex)) Then
 
