@@ -139,6 +139,10 @@ Partial Public Class frmDataMapperStandard
       ' Selecting a cell in the first visible row scrolls the grid down. Selecting the row above
       ' it while the cursor is over the header scrolls up one row. The hit test is then repeated
       ' because the rows have moved under the cursor.
+      If dgExcelSource.FirstDisplayedScrollingRowIndex < 0 Then
+        e.Effect = DragDropEffects.None
+        Exit Sub
+      End If
       dgRow = dgExcelSource.Rows.Item(dgExcelSource.FirstDisplayedScrollingRowIndex)
 
       If hit.RowIndex = dgExcelSource.FirstDisplayedScrollingRowIndex Then 'Scroll Down
