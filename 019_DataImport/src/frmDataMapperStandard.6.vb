@@ -323,6 +323,7 @@ Partial Public Class frmDataMapperStandard
           MsgBox("You must first select a client in order to process this data import.", MsgBoxStyle.Information, gBrandName)
           ' These early returns show their own message and leave erMsg empty. btnTest_Click
           ' therefore skips its second message box when err is "".
+          mImport = Nothing
           Return False
         Else
           useClientID = CType(cmbClients.SelectedItem, ComboObj).ID
@@ -332,6 +333,7 @@ Partial Public Class frmDataMapperStandard
         If txtBudgName.Text.Trim = "" Then
           MsgBox("You must first enter a budget name before processing this data import.", MsgBoxStyle.Information, gBrandName)
           txtBudgName.Focus()
+          mImport = Nothing
           Return False
         End If
       End If
@@ -363,6 +365,7 @@ Partial Public Class frmDataMapperStandard
             SbMainTextChanged("")
             StepPBMain()
             MsgBox("A source must be specified for all required columns." & VB.ChrW(13) & VB.ChrW(10) & "The destination column '" & thisCol.DisplayColumnName & "' has no source specified.", MsgBoxStyle.Information, gBrandName)
+            mImport = Nothing
             Return False
           End If
         End If
@@ -417,6 +420,7 @@ Partial Public Class frmDataMapperStandard
       Return True
     Catch ex As Exception
       erMsg = ex.Message
+      mImport = Nothing
       Return False
     End Try
   End Function
