@@ -893,6 +893,7 @@ Public Class frmDataMapperLockbox
                         MsgBox("A source must be specified for all required columns." & vbNewLine & _
                             "The destination column '" & destCol.DisplayColumnName & "' has no source specified.", _
                             MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                        mImport = Nothing
                         Return False
                     End If
                 End If
@@ -941,6 +942,7 @@ Public Class frmDataMapperLockbox
 
         Catch ex As Exception
             erMsg = ex.Message
+            mImport = Nothing
             Return False
         End Try
 
