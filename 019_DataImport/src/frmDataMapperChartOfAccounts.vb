@@ -176,6 +176,7 @@ Public Class frmDataMapperChartOfAccounts
         mExDS = New DataSet
         If Not exData.GetDataSet(mExDS, erMsg) Then
             MsgBox(erMsg)
+            Exit Sub
         End If
         Dim dgv As DataGridView = dgExcelSource
         'Process the first table only
