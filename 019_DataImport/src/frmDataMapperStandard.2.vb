@@ -171,10 +171,10 @@ Partial Public Class frmDataMapperStandard
 
         xf.FirstRowIsHeader = chkIncludesHeader.Checked
 
-        ' A read failure is reported, but the method carries on with whatever the new DataSet
-        ' holds, which can be no tables at all.
+        ' A read failure is reported and evaluation stops.
         If Not xf.GetDataSet(mExDS, sErr) Then
             MsgBox(sErr, MsgBoxStyle.OkOnly, Nothing)
+            Return
         End If
 
         With Me.dgExcelSource
