@@ -303,9 +303,10 @@ Partial Public Class frmDataMapperMCBBillingRecord
         dgExcelSource.Rows.Clear()
 
         mExDS = New DataSet
-        ' On failure the message is shown but processing goes on with whatever mExDS holds.
+        ' On failure the message is shown and evaluation stops.
         If Not ed.GetDataSet(mExDS, sError) Then
             MsgBox(sError)
+            Return
         End If
         With dgExcelSource
             For Each dt As DataTable In mExDS.Tables
