@@ -193,10 +193,10 @@ Public Class frmDataMapperLockbox
 
         mExDS = New DataSet()
 
-        ' On failure the message is shown but processing continues with whatever tables mExDS
-        ' holds. If it holds none, the loop adds nothing.
+        ' On failure the message is shown and evaluation stops.
         If Not ed.GetDataSet(mExDS, erMsg) Then
             MsgBox(erMsg)
+            Return
         End If
 
         With dgExcelSource
