@@ -324,7 +324,7 @@ Partial Public Class Import
                 End If
 
                 'now we are going to add the linktable data into the table
-                If bInsertData AndAlso bIsLinkTableData And iNewID > 0 Then
+                If bIsLinkTableData And iNewID > 0 Then
                     'Now we are going to copy the linktable data into the linktable
                     For Each colLinkTable In ColLinkTables
                         'Update first just in case the parentid already exists
