@@ -380,7 +380,7 @@ Partial Public Class Import
                             End If
                         End If
 
-                        If bInsertRec And bImportLinkTables And iNew > 0 Then
+                        If bImportLinkTables And iNew > 0 Then
                             For Each col As Column In arLinkTables
                                 sql = "UPDATE " & col.LinkTableName & " SET " & col.LinkTableMyKeyField & " = " & iNew & " WHERE " & col.LinkTableMyKeyField & " = " & iNew & " AND " & col.LinkTableForeignKeyField & " = " & AlmeVo.xNullFunctions.iNull(dr.Item(col.SystemColName), 1, True)
                                 Globals.DT.UpdateRA(sql, iRA, erMsg)
