@@ -354,7 +354,7 @@ Partial Public Class frmDataMapperBillingRecord
             g.DrawLine(p, src.CenterPoint, New Point(mCenterX, src.CenterPoint.Y))
             col.LineRects.Add(New Rectangle(src.CenterPoint.X, src.CenterPoint.Y - 2, mCenterX - src.CenterPoint.X, 4))
             g.DrawLine(p, New Point(mCenterX, src.CenterPoint.Y), New Point(mCenterX, dest.CenterPoint.Y))
-            col.LineRects.Add(New Rectangle(mCenterX - 2, src.CenterPoint.Y, 4, dest.CenterPoint.Y - src.CenterPoint.Y))
+            col.LineRects.Add(New Rectangle(mCenterX - 2, Math.Min(src.CenterPoint.Y, dest.CenterPoint.Y), 4, Math.Abs(dest.CenterPoint.Y - src.CenterPoint.Y)))
             g.DrawLine(p, New Point(mCenterX, dest.CenterPoint.Y), dest.CenterPoint)
             col.LineRects.Add(New Rectangle(mCenterX, dest.CenterPoint.Y - 2, dest.CenterPoint.X - mCenterX, 4))
         Else
