@@ -327,7 +327,7 @@ Partial Public Class frmDataMapperStandard
             ' line select it.
             col.LineRects.Add(New Rectangle(srcCol.CenterPoint.X, srcCol.CenterPoint.Y - 2, mCenterX - srcCol.CenterPoint.X, 4))
             g.DrawLine(drawpen, New Point(mCenterX, srcCol.CenterPoint.Y), New Point(mCenterX, destCol.CenterPoint.Y))
-            col.LineRects.Add(New Rectangle(mCenterX - 2, srcCol.CenterPoint.Y, 4, destCol.CenterPoint.Y - srcCol.CenterPoint.Y))
+            col.LineRects.Add(New Rectangle(mCenterX - 2, Math.Min(srcCol.CenterPoint.Y, destCol.CenterPoint.Y), 4, Math.Abs(destCol.CenterPoint.Y - srcCol.CenterPoint.Y)))
             g.DrawLine(drawpen, New Point(mCenterX, destCol.CenterPoint.Y), destCol.CenterPoint)
             col.LineRects.Add(New Rectangle(mCenterX, destCol.CenterPoint.Y - 2, destCol.CenterPoint.X - mCenterX, 4))
         Else
