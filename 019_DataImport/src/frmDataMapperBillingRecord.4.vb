@@ -406,8 +406,8 @@ Partial Public Class frmDataMapperBillingRecord
 
         Cursor.Current = Cursors.WaitCursor
         Application.DoEvents()
-        ' The run reuses the Import built by the last successful test and only tests again when
-        ' there is none.
+        ' The import is tested again before every run, so the current links, options and data are used.
+        mImport = Nothing
         If mImport Is Nothing Then
             If Not TestImport(erMsg) Then
                 Cursor.Current = Cursors.Default
