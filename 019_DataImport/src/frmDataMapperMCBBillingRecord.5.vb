@@ -513,8 +513,8 @@ Partial Public Class frmDataMapperMCBBillingRecord
         Cursor.Current = Cursors.WaitCursor
         Application.DoEvents()
 
-        ' A successful earlier test leaves mImport set and is reused without retesting; a failed
-        ' test sets mImport to Nothing, so the test always runs again before importing.
+        ' The import is tested again before every run, so the current links, options and data are used.
+        mImport = Nothing
         If mImport Is Nothing AndAlso Not TestImport(erMsg) Then
             Cursor.Current = Cursors.Default
             Application.DoEvents()
