@@ -30,8 +30,9 @@ Partial Public Class frmDataMapperStandard
         ' DoEvents lets the wait cursor paint before the import call blocks the UI thread.
         Application.DoEvents()
 
-        ' A test runs only when no import object exists yet. Once one exists, later runs reuse it
-        ' without retesting, so every branch below relies on mImport being set by this point.
+        ' The import is tested again before every run, so the current links, options and data are
+        ' used. Every branch below relies on mImport being set by this point.
+        mImport = Nothing
         If mImport Is Nothing Then
             If Not TestImport(sTestError) Then
                 Windows.Forms.Cursor.Current = Cursors.Default
