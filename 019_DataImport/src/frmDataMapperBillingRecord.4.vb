@@ -273,25 +273,11 @@ Partial Public Class frmDataMapperBillingRecord
                 Next
             Next
 
-            ' Clone takes only the schema, with no rows. Copy takes rows too, so that trimming by
-            ' the row options works on the copy and mExDS keeps the full sheet for previews and
-            ' transforms.
+            ' Clone takes only the schema, with no rows. Copy takes rows too. The header and
+            ' first-data-row options were applied to the sheet when it was evaluated, so the copy
+            ' is passed on as it is.
             tmpDT = mDS.Tables(0).Clone
             tmpExDT = mExDS.Tables(0).Copy
-
-            ' When mbEvaluated is set, the copied sheet is passed on without applying the header
-            ' and row-range options.
-            If Not mbEvaluated Then
-                mImportProcess.ConfigureTableBasedOnOptions(chkIncludesHeader.Checked, _
-                                                            ndHeaderRow.Value, _
-                                                            ndFirstDataRow.Value, _
-                                                            chkImportSpecific.Checked, _
-                                                            ndStartingRow.Value, _
-                                                            ndEndingRow.Value, _
-                                                            False, _
-                                                            0, _
-                                                            tmpExDT)
-            End If
 
             If Not mImport.TestImport((mImportProcess.DestinationCols), tmpDT, tmpExDT, erMsg, mImportProcess, False, 0) Then
                 erMsg = "Test Failed: " & erMsg
