@@ -198,19 +198,10 @@ Partial Public Class frmDataMapperMCBBillingRecord
             Next
 
             ' Clone copies only the structure, so the destination starts with no rows; Copy gives
-            ' the source its own rows, and trimming them leaves mExDS untouched.
+            ' the source its own rows. The header and first-data-row options were applied to the
+            ' sheet when it was evaluated, so the copy is passed on as it is.
             Dim destTata As DataTable = mDS.Tables(0).Clone
             Dim srcData As DataTable = mExDS.Tables(0).Copy
-
-            ' Header and row range options trim the source only while mbEvaluated is False.
-            If Not mbEvaluated Then
-                mImportProcess.ConfigureTableBasedOnOptions(chkIncludesHeader.Checked,
-                                                   CType(ndHeaderRow.Value, Integer),
-                                                   CType(ndFirstDataRow.Value, Integer), chkImportSpecific.Checked,
-                                                   CType(ndStartingRow.Value, Integer),
-                                                   CType(ndEndingRow.Value, Integer),
-                                                   False, 0, srcData)
-            End If
 
             If Not mImport.TestImport(mImportProcess.DestinationCols, destTata, srcData, erMsg, mImportProcess,
                                       False, 0) Then
