@@ -393,12 +393,9 @@ Partial Public Class frmDataMapperStandard
 
       'Test the import!
       Dim DTTestAgainst As DataTable = mDS.Tables(0).Clone
+      ' The header and first-data-row options were applied to the sheet when it was evaluated.
       Dim DTExDataTable As DataTable = mExDS.Tables(0).Copy
 
-      'Configure our table to make sure stuff gets inserted in proper order...
-      If Not mbEvaluated Then 'If it was already evaluated then you are just processing the information not testing it again.
-        mImportProcess.ConfigureTableBasedOnOptions(Me.chkIncludesHeader.Checked, CInt(Me.ndHeaderRow.Value), CInt(Me.ndFirstDataRow.Value), Me.chkImportSpecific.Checked, CInt(Me.ndStartingRow.Value), CInt(Me.ndEndingRow.Value), False, 0, DTExDataTable)
-      End If
       ' Posting code imports take the form's own client ID instead of the combo. The combo value
       ' may be 0 if cmbClients is hidden.
       If Me.mBaseImportType = Globals.ImportTypes.PostingCodes Then useClientID = mClientID
