@@ -1255,8 +1255,10 @@ Public Class frmDataMapperLockbox
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
-        ' menuSave reports its own errors. The form closes with OK regardless.
+        ' menuSave reports its own errors. If changes are still unsaved, the user is asked before
+        ' the form closes with OK.
         bbiSave.PerformClick()
+        If Not CheckForChanges() Then Return
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
