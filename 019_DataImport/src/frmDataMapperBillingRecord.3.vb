@@ -29,11 +29,8 @@ Partial Public Class frmDataMapperBillingRecord
                     Next
                     For Each Trans In Col.DestinationTransforms
                         Trans.DestCol = Col
-                        ' A transform already bound to a source is left alone, so the first source
-                        ' whose name matches wins.
-                        If Not Trans.SourceCol Is Nothing Then
-                            Continue For
-                        End If
+                        ' Every transform is bound to the grid row's Column object whose
+                        ' SystemColName matches its SourceColName.
                         If Trans.SourceColName = SourceCol.SystemColName Then
                             Trans.SourceCol = SourceCol
 
