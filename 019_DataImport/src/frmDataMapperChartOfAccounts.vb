@@ -229,13 +229,11 @@ Public Class frmDataMapperChartOfAccounts
                 Next
                 'Check for Transforms
                 For Each trnsfrm As Transform In destCol.DestinationTransforms
-                    ' Each transform gets its destination back-reference, and its source is found
-                    ' by name only if it is not already set.
+                    ' Each transform gets its destination back-reference and is bound to the grid
+                    ' row's Column object whose name matches its SourceColName.
                     trnsfrm.DestCol = destCol
-                    If trnsfrm.SourceCol Is Nothing Then
-                        If trnsfrm.SourceColName = srcClm.SystemColName Then
-                            trnsfrm.SourceCol = srcClm
-                        End If
+                    If trnsfrm.SourceColName = srcClm.SystemColName Then
+                        trnsfrm.SourceCol = srcClm
                     End If
                 Next
             Next
