@@ -275,13 +275,12 @@ Public Class frmDataMapperLockbox
                     End If
                 Next
 
-                ' A transform is bound to a source column by name only while it is still unbound,
-                ' so an existing binding is never replaced.
+                ' Every transform is bound to the grid row's Column object whose SystemColName
+                ' matches its SourceColName.
                 For Each trans As Transform In col.DestinationTransforms
                     trans.DestCol = col
 
-                    If trans.SourceCol Is Nothing AndAlso _
-                        trans.SourceColName = scol.SystemColName Then
+                    If trans.SourceColName = scol.SystemColName Then
                         trans.SourceCol = scol
 
                     End If
