@@ -373,13 +373,11 @@ Partial Public Class frmDataMapperMCBBillingRecord
                     ' imagine a series of transforms that references the same dest col 
                     For Each trans As Transform In c.DestinationTransforms
                         trans.DestCol = c
-                        ' Only transforms with no source column yet are bound, so the first
-                        ' matching row wins.
-                        If trans.SourceCol Is Nothing Then
-                            If trans.SourceColName = col.SystemColName Then
-                                'or intializing the source col.
-                                trans.SourceCol = col
-                            End If
+                        ' Every transform is bound to the grid row's Column object whose
+                        ' SystemColName matches its SourceColName.
+                        If trans.SourceColName = col.SystemColName Then
+                            'or intializing the source col.
+                            trans.SourceCol = col
                         End If
                     Next
                 Next
