@@ -35,8 +35,8 @@ Partial Public Class frmCentralDisbursing
 
                 'Go Ahead and Reverse Each Disbursement
                 For Each tCD As CDPayment In tCDList
-                    ' Set as soon as one transfer is attempted. The Return and Exit Sub paths
-                    ' below leave the method before the reload.
+                    ' Set as soon as one transfer is attempted. The Exit For paths below
+                    ' leave the loop, so the reload still runs.
                     tReloadAccounts = True
 
                     'Create Reversing Entry
@@ -50,7 +50,7 @@ Partial Public Class frmCentralDisbursing
                     Dim tEntries As New DataSet
                     If DT.ExecuteSPFill("[LoadGLEntries]", tParams2Array, "GLE", tEntries, tRevError) = False Then
                         MsgBox(tRevError, vbExclamation, AlmeVo.Globals.gBrandName)
-                        Return
+                        Exit For
                     End If
 
                     ' The token returned here becomes the transaction id of both reversing
@@ -58,7 +58,7 @@ Partial Public Class frmCentralDisbursing
                     tSQL = "EXEC GetTransactionConfirmationToken"
                     If Not DT.SelectScalarInteger(tSQL, tGLTransactionID, tRevError) Then
                         MsgBox(tRevError, vbExclamation, AlmeVo.Globals.gBrandName)
-                        Exit Sub
+                        Exit For
                     End If
 
                     'Find the Transfer From Entry First
@@ -89,7 +89,7 @@ Partial Public Class frmCentralDisbursing
                         End If
                     Next
 
-                    If Not tOriginalCredit Is Nothing Or Not tOriginalDebit Is Nothing Then
+                    If Not tOriginalDebit Is Nothing Then
                         'Do Reversing Entry
                         Dim tEntriesToPost As New ArrayList()
                         Dim tCreditEntry As New GeneralLedgerEntry
@@ -123,7 +123,7 @@ Partial Public Class frmCentralDisbursing
                         ' Both lines go out together under one transaction id.
                         If DT.PostGLEntries(tEntriesToPost, tRevError) = False Then
                             MsgBox(tRevError, vbExclamation, AlmeVo.Globals.gBrandName)
-                            Exit Sub
+                            Exit For
                         End If
 
                         ' Posting is not final until the token is confirmed. If confirmation
@@ -133,10 +133,10 @@ Partial Public Class frmCentralDisbursing
                             tSQL = "EXEC RollbackGLTransactions " & xNullFunctions.iNull(tGLTransactionID, 1, True)
                             If Not DT.ExecuteSQL(tSQL, tRevError, Nothing) Then
                                 MsgBox("There was an error validating this transaction and it could not be rolled back.  " & tRevError, vbExclamation, AlmeVo.Globals.gBrandName)
-                                Exit Sub
+                                Exit For
                             End If
                             MsgBox("There was an error validating this transaction and it has been rolled back.  The process will be aborted.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
-                            Exit Sub
+                            Exit For
                         End If
 
                         'Rollback CD Invoice in database
@@ -152,7 +152,7 @@ Partial Public Class frmCentralDisbursing
                         ' this call fails, the confirmed reversal remains.
                         If DT.ExecuteSP("[RollBackCDInvoice]", tParamsArray, tDeleteError) = False Then
                             MsgBox(tDeleteError, vbExclamation, AlmeVo.Globals.gBrandName)
-                            Return
+                            Exit For
                         End If
                     End If
                 Next
