@@ -290,10 +290,13 @@ Partial Public Class frmCentralDisbursing
 
                     For Each Phantom As PhantomInvoice In PhantomInvoices
                         ' Every phantom gets the same iTokenID and the same alTransactionEntries
-                        ' list. The loop stops at the first failure, and PostGLEntries is never
-                        ' reached in that case.
+                        ' list. The loop stops at the first failure, rolls back what the token
+                        ' holds, and PostGLEntries is never reached in that case.
                         If Not Phantom.PostAndSave(iTokenID, alTransactionEntries, Err_Str) Then
                             MsgBox(Err_Str, vbExclamation, gBrandName)
+                            If iTokenID > 0 Then
+                                Globals.DT.ExecuteSQL("EXEC RollbackGLTransactions " & xNullFunctions.iNull(iTokenID), Err_Str)
+                            End If
                             Me.Cursor = Cursors.Default
                             Application.DoEvents()
                             Exit Sub
@@ -326,6 +329,7 @@ Partial Public Class frmCentralDisbursing
                         'GL entries
                         If Not Globals.DT.PostGLEntries(alTransactionEntries, Err_Str) Then
                             MsgBox(Err_Str, vbExclamation, gBrandName)
+                            Globals.DT.ExecuteSQL("EXEC RollbackGLTransactions " & xNullFunctions.iNull(iTokenID), Err_Str)
                             Exit Sub
                         End If
 
