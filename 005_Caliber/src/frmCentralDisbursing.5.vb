@@ -50,7 +50,7 @@ Partial Public Class frmCentralDisbursing
                         Dim ds As New DataSet
                         If Not Globals.DT.ExecuteSPFill("[LoadGLEntries]", Params, "GLE", ds, sError) Then
                             MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
-                            ' Jumps past the rest of the selection and past LoadAccounts. Payments
+                            ' Jumps past the rest of the selection to LoadAccounts. Payments
                             ' already handled earlier in the loop stay reversed.
                             GoTo Outahere
                         End If
@@ -173,13 +173,12 @@ Partial Public Class frmCentralDisbursing
                         End If
 
                     Next
-
+Outahere:
                     If bPostedTransfers Then
                         ' Refreshes the screen so reversed transfers no longer show as processed.
                         LoadAccounts()
                     End If
                 End If
-Outahere:
 
             Catch ex As Exception
                 ' Errors inside the reversal are shown to the user and not rethrown. The outer
