@@ -14,6 +14,8 @@ Public Class frmEditDocument
         curDoc.DocTitle = txtDocTitle.Text
         If curDoc.Save(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), strErr) Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
+        Else
+            MsgBox("Document failed to save.  The error message was:  " & strErr, MsgBoxStyle.Exclamation, "Save Failed")
         End If
     End Sub
 
@@ -31,19 +33,31 @@ Public Class frmEditDocument
         If res = Windows.Forms.DialogResult.Cancel Then Exit Sub
         If System.IO.File.Exists(ofd.FileName) = False Then Exit Sub
 
+        Dim oldPath As String = curDoc.DocPath
+        Dim oldExtension As String = curDoc.Extension
         curDoc.DocPath = ofd.FileName
         ' Takes the text after the last dot of the file name, e.g. "scan.v2.pdf" gives "pdf". With
         ' no dot the extension is empty.
         curDoc.Extension = System.IO.Path.GetExtension(curDoc.DocPath).TrimStart("."c)
-        ' Runs the save handler first so the new path and extension are stored. A successful save
-        ' sets DialogResult to OK, so a modal dialog closes after this handler whatever the upload
-        ' result.
+        ' Runs the save handler first so the new path and extension are stored. A failed save
+        ' restores them and uploads nothing. A successful save sets DialogResult to OK, so a modal
+        ' dialog closes after this handler whatever the upload result.
+        Me.DialogResult = Windows.Forms.DialogResult.None
         btnSave.PerformClick()
+        If Me.DialogResult <> Windows.Forms.DialogResult.OK Then
+            curDoc.DocPath = oldPath
+            curDoc.Extension = oldExtension
+            Exit Sub
+        End If
         If curDoc.UploadFile(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), ofd.FileName, strErr, True) Then
             MsgBox("Document was successfully uploaded.", MsgBoxStyle.Information, "Upload Complete")
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
             MsgBox("Document failed to upload properly.  The error message was:  " & strErr, MsgBoxStyle.Exclamation, "Upload Failed")
+            ' The stored path and extension go back to the file that was uploaded before.
+            curDoc.DocPath = oldPath
+            curDoc.Extension = oldExtension
+            btnSave.PerformClick()
         End If
     End Sub
 
