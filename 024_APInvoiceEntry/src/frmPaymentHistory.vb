@@ -259,7 +259,9 @@ Public Class frmPaymentHistory
             End If
             ' The message is drawn over the empty grid on every paint while no row is visible.
             If Not bShowVoids Then
-                e.Graphics.DrawString("No Payments Have Been Made On This Invoice", New System.Drawing.Font("Tahoma", 10, System.Drawing.FontStyle.Regular), System.Drawing.Brushes.Blue, 6, 26)
+                Using fntMessage As New System.Drawing.Font("Tahoma", 10, System.Drawing.FontStyle.Regular)
+                    e.Graphics.DrawString("No Payments Have Been Made On This Invoice", fntMessage, System.Drawing.Brushes.Blue, 6, 26)
+                End Using
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
