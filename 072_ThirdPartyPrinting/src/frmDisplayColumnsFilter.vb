@@ -83,7 +83,7 @@ Public Class frmDisplayColumnsFilter
 
     Private Sub btnDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDown.Click
         'move an item down in the list
-        If clstFields.SelectedIndex < clstFields.Items.Count - 1 Then
+        If clstFields.SelectedIndex >= 0 AndAlso clstFields.SelectedIndex < clstFields.Items.Count - 1 Then
             Dim iIndex As Integer = clstFields.SelectedIndex
             Dim sltext As String = CStr(clstFields.SelectedItem)
             Dim isselected As Boolean = clstFields.GetItemChecked(clstFields.SelectedIndex)
