@@ -116,7 +116,7 @@ Public Class frmDisplayColumnsFilter
         '==============================================================
         ' Move Down...
         '==============================================================
-        If clstFields.SelectedIndex < clstFields.Items.Count - 1 Then
+        If clstFields.SelectedIndex >= 0 AndAlso clstFields.SelectedIndex < clstFields.Items.Count - 1 Then
             Dim idx As Integer = clstFields.SelectedIndex
             Dim li As ListItem = CType(clstFields.SelectedItem, ListItem)
             Dim bSel As Boolean = clstFields.GetItemChecked(clstFields.SelectedIndex)
