@@ -682,16 +682,19 @@ Public Class frmTiffViewer
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
-        ' Page keys are ignored while a menu drop-down is open or a note is being edited. The base
-        ' call still runs, so the focused control also gets the key.
+        ' Page keys are ignored while a menu drop-down is open or a note is being edited. A key that
+        ' ran a page action is handled here; any other key reaches the focused control.
         If Not (tsMainFile.Down Or tsMainPages.Down Or IsANoteBeingEdited()) Then
             Select Case keyData
                 Case System.Windows.Forms.Keys.Left
                     tsOptionsPreviousPage.PerformClick()
+                    Return True
                 Case System.Windows.Forms.Keys.Right
                     tsOptionsNextPage.PerformClick()
+                    Return True
                 Case System.Windows.Forms.Keys.Space
                     tsOptionsSelectCurrentPage.PerformClick()
+                    Return True
                 Case Else
                     'Do nothing
             End Select
@@ -788,121 +791,126 @@ Public Class frmTiffViewer
         Dim doc As iTextSharp.text.Document = Nothing
 
         fileStream = New FileStream(filename, FileMode.Create, FileAccess.ReadWrite)
-        If Not fileStream Is Nothing Then
-            Select Case fileType
-                Case ViewerImagePage.DocumentTypes.TIFF
-                    doc = New iTextSharp.text.Document()
-                    ' Every TIFF page is stretched to a full Letter page (612x792 points) whatever
-                    ' its own aspect ratio, and re-encoded as JPEG. Example: a 1700x2200 image is
-                    ' drawn at 612x792.
-                    doc = New iTextSharp.text.Document(PageSize.LETTER)
-                    Dim writer As PdfWriter = PdfWriter.GetInstance(doc, fileStream)
-                    doc.Open()
-                    Dim cb As PdfContentByte = writer.DirectContent
-
-                    For Each pg As ViewerImagePage In Pages
-                        If pg.Selected Then
-                            Using ms As New MemoryStream()
-                                pg.Page.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
-                                Dim img As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(ms.ToArray)
-                                img.ScaleAbsolute(doc.PageSize.Width, doc.PageSize.Height)
-                                img.SetAbsolutePosition(0, 0)
-                                cb.AddImage(img)
-                                If Pages.IndexOf(pg) < Pages.Count - 1 Then doc.NewPage()
-                            End Using
-                            'Remove the page from the main page collection.
-                            attachedPages.Add(pg)
-                        End If
-                    Next
-
-                    doc.Close()
-                    writer.Close()
-                    doc = Nothing
-                    writer = Nothing
-
-                Case ViewerImagePage.DocumentTypes.PDF
-                    Select Case SelectedCount()
-                        Case 0
-                            'Not gonna happen
-                            Exit Sub
-                        ' The stream is closed first so File.Copy can overwrite the empty file
-                        ' that FileMode.Create made.
-                        Case 1
-                            For Each pg As ViewerImagePage In Pages
-                                If pg.Selected Then
-                                    fileStream.Close()
-                                    System.IO.File.Copy(pg.Filename, filename, True)
-                                    attachedPages.Add(pg)
-                                End If
-                            Next
-                        ' Several PDF pages are merged in Pages order, not in the order they were
-                        ' selected. The same holds for TIFF and for the single-page case.
-                        Case Else
-                            Dim reader As PdfReader = Nothing
-                            Dim ms As New MemoryStream
-                            Dim finish As Boolean = True
-                            Dim document As Document
-                            Dim copy As PdfCopy
-                            For Each pg As ViewerImagePage In Pages
-                                If pg.Selected Then
-                                    If finish Then
-                                        reader = New PdfReader(pg.Filename)
-                                        document = New Document()
-                                        copy = New PdfSmartCopy(document, fileStream)
-                                        finish = False
-                                        document.Open()
-                                    End If
-
-                                    reader = New PdfReader(pg.Filename)
-                                    For pageIndex As Integer = 0 To reader.NumberOfPages - 1
-                                        copy.AddPage(copy.GetImportedPage(reader, pageIndex + 1))
-                                    Next
-                                    copy.FreeReader(reader)
-                                    attachedPages.Add(pg)
-                                End If
-                            Next
-                            reader.Close()
-                            copy.Close()
-                            document.Close()
-                    End Select
-            End Select
-            fileStream.Close()
-            fileStream.Dispose()
-            fileStream = Nothing
-
-            'Remove the selected pages from the viewer.
-            For Each pg As ViewerImagePage In attachedPages
-                If pg.Page IsNot Nothing Then pg.Page.Dispose()
-                Pages.Remove(pg)
-            Next
-
-            If Pages.Count > 0 Then
-                currentPage = 0
+        Try
+            If Not fileStream Is Nothing Then
                 Select Case fileType
                     Case ViewerImagePage.DocumentTypes.TIFF
-                        pbMain.Visible = True
-                        wbMain.Visible = False
+                        doc = New iTextSharp.text.Document()
+                        ' Every TIFF page is stretched to a full Letter page (612x792 points) whatever
+                        ' its own aspect ratio, and re-encoded as JPEG. Example: a 1700x2200 image is
+                        ' drawn at 612x792.
+                        doc = New iTextSharp.text.Document(PageSize.LETTER)
+                        Dim writer As PdfWriter = PdfWriter.GetInstance(doc, fileStream)
+                        doc.Open()
+                        Dim cb As PdfContentByte = writer.DirectContent
+
+                        For Each pg As ViewerImagePage In Pages
+                            If pg.Selected Then
+                                Using ms As New MemoryStream()
+                                    pg.Page.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
+                                    Dim img As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(ms.ToArray)
+                                    img.ScaleAbsolute(doc.PageSize.Width, doc.PageSize.Height)
+                                    img.SetAbsolutePosition(0, 0)
+                                    cb.AddImage(img)
+                                    If Pages.IndexOf(pg) < Pages.Count - 1 Then doc.NewPage()
+                                End Using
+                                'Remove the page from the main page collection.
+                                attachedPages.Add(pg)
+                            End If
+                        Next
+
+                        doc.Close()
+                        writer.Close()
+                        doc = Nothing
+                        writer = Nothing
+
                     Case ViewerImagePage.DocumentTypes.PDF
-                        wbMain.Visible = True
-                        pbMain.Visible = False
-                    Case Else
-                        pbMain.Visible = False
-                        wbMain.Visible = False
+                        Select Case SelectedCount()
+                            Case 0
+                                'Not gonna happen
+                                Exit Sub
+                            ' The stream is closed first so File.Copy can overwrite the empty file
+                            ' that FileMode.Create made.
+                            Case 1
+                                For Each pg As ViewerImagePage In Pages
+                                    If pg.Selected Then
+                                        fileStream.Close()
+                                        System.IO.File.Copy(pg.Filename, filename, True)
+                                        attachedPages.Add(pg)
+                                    End If
+                                Next
+                            ' Several PDF pages are merged in Pages order, not in the order they were
+                            ' selected. The same holds for TIFF and for the single-page case.
+                            Case Else
+                                Dim reader As PdfReader = Nothing
+                                Dim ms As New MemoryStream
+                                Dim finish As Boolean = True
+                                Dim document As Document
+                                Dim copy As PdfCopy
+                                For Each pg As ViewerImagePage In Pages
+                                    If pg.Selected Then
+                                        If finish Then
+                                            reader = New PdfReader(pg.Filename)
+                                            document = New Document()
+                                            copy = New PdfSmartCopy(document, fileStream)
+                                            finish = False
+                                            document.Open()
+                                        End If
 
+                                        If reader IsNot Nothing Then reader.Close()
+                                        reader = New PdfReader(pg.Filename)
+                                        For pageIndex As Integer = 0 To reader.NumberOfPages - 1
+                                            copy.AddPage(copy.GetImportedPage(reader, pageIndex + 1))
+                                        Next
+                                        copy.FreeReader(reader)
+                                        attachedPages.Add(pg)
+                                    End If
+                                Next
+                                reader.Close()
+                                copy.Close()
+                                document.Close()
+                        End Select
                 End Select
-                tsOptionsContainer.Enabled = True
-                tsOptionsContainer.Focus()
-                ShowPage()
-            Else
-                ResetForm()
+                fileStream.Close()
+                fileStream.Dispose()
+                fileStream = Nothing
+
+                'Remove the selected pages from the viewer.
+                For Each pg As ViewerImagePage In attachedPages
+                    If pg.Page IsNot Nothing Then pg.Page.Dispose()
+                    Pages.Remove(pg)
+                Next
+
+                If Pages.Count > 0 Then
+                    currentPage = 0
+                    Select Case fileType
+                        Case ViewerImagePage.DocumentTypes.TIFF
+                            pbMain.Visible = True
+                            wbMain.Visible = False
+                        Case ViewerImagePage.DocumentTypes.PDF
+                            wbMain.Visible = True
+                            pbMain.Visible = False
+                        Case Else
+                            pbMain.Visible = False
+                            wbMain.Visible = False
+
+                    End Select
+                    tsOptionsContainer.Enabled = True
+                    tsOptionsContainer.Focus()
+                    ShowPage()
+                Else
+                    ResetForm()
+                End If
+
+                ' Both notifications are raised after the file is closed, so listeners can open it.
+                ' The shared factory event carries the creator guid; the form event does not.
+                EventFactory.Factory.RaiseAttachToInvoice(_creatorGuid, filename)
+                RaiseEvent AttachedInvoice(filename)
+
             End If
-
-            ' Both notifications are raised after the file is closed, so listeners can open it.
-            ' The shared factory event carries the creator guid; the form event does not.
-            EventFactory.Factory.RaiseAttachToInvoice(_creatorGuid, filename)
-            RaiseEvent AttachedInvoice(filename)
-
-        End If
+        Finally
+            If fileStream IsNot Nothing Then fileStream.Dispose()
+        End Try
     End Sub
 
 #End Region
