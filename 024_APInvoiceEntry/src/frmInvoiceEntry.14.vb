@@ -25,28 +25,33 @@ Partial Public Class frmInvoiceEntry
                 Dim item As ListItem
 
                 selstr = "EXEC LoadAllGLAccounts " & xNullFunctions.iNull(curClientID, 1, True)
-                DT.SelectFill(selstr, "GL", CurDS, errstr)
+                If Not DT.SelectFill(selstr, "GL", CurDS, errstr) Then
+                    _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod().Name).Error("{Error}", errstr)
+                    MessageBox_THREADSAFE(Me, "Unable to load GL accounts. " & errstr, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
 
                 ' Both lists are cleared in place, so any holder of these ArrayList references
                 ' sees the new contents.
                 arGLExpense.Clear()
                 arGLExpenseIDS.Clear()
 
-                For Each row In CurDS.Tables("GL").Rows
-                    ' The separator appears only when both parts are present: "6100" and "Rent"
-                    ' give "6100 - Rent", while "6100" with no name gives just "6100".
-                    item = New ListItem(xNullFunctions.sNull(row("AccountNumber"), 0, True) &
-                                       IIf(xNullFunctions.sNull(row("AccountNumber"), 0, True) = "" Or xNullFunctions.sNull(row("AccountName"), 0, True) = "", "", " - ") &
-                                       xNullFunctions.sNull(row("AccountName"), 0, True), xNullFunctions.iNull(row("AccountID"), 0, True))
+                If CurDS.Tables.Contains("GL") Then
+                    For Each row In CurDS.Tables("GL").Rows
+                        ' The separator appears only when both parts are present: "6100" and "Rent"
+                        ' give "6100 - Rent", while "6100" with no name gives just "6100".
+                        item = New ListItem(xNullFunctions.sNull(row("AccountNumber"), 0, True) &
+                                           IIf(xNullFunctions.sNull(row("AccountNumber"), 0, True) = "" Or xNullFunctions.sNull(row("AccountName"), 0, True) = "", "", " - ") &
+                                           xNullFunctions.sNull(row("AccountName"), 0, True), xNullFunctions.iNull(row("AccountID"), 0, True))
 
-                    ' The tag marks the account as budgeted when the Budgeted value is above 0.
-                    item.Tag = xNullFunctions.bNull(xNullFunctions.iNull(row("Budgeted"), 0, True) > 0, 0, True) 'Budgeted
-                    item.ClientID = curClientID
-                    arGLExpense.Add(item)
-                    ' The ID list runs parallel to the item list, one ID per item in the same
-                    ' order.
-                    arGLExpenseIDS.Add(xNullFunctions.iNull(item.Value.ToString, 0, True))
-                Next
+                        ' The tag marks the account as budgeted when the Budgeted value is above 0.
+                        item.Tag = xNullFunctions.bNull(xNullFunctions.iNull(row("Budgeted"), 0, True) > 0, 0, True) 'Budgeted
+                        item.ClientID = curClientID
+                        arGLExpense.Add(item)
+                        ' The ID list runs parallel to the item list, one ID per item in the same
+                        ' order.
+                        arGLExpenseIDS.Add(xNullFunctions.iNull(item.Value.ToString, 0, True))
+                    Next
+                End If
 
                 Me.gvILIS.Columns("Expense GL Account").ColumnEdit = BuildRepositoryLookupItem(arGLExpense, "Text", "Value", "GL Account", False)
             End If
@@ -75,21 +80,26 @@ Partial Public Class frmInvoiceEntry
                     SelStr = "EXEC LoadExpenseGLAccounts " & xNullFunctions.iNull(curClientID, 1, True)
                 End If
 
-                DT.SelectFill(SelStr, "GL", CurDS, errstr)
+                If Not DT.SelectFill(SelStr, "GL", CurDS, errstr) Then
+                    _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod().Name).Error("{Error}", errstr)
+                    MessageBox_THREADSAFE(Me, "Unable to load GL accounts. " & errstr, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
 
                 arGLExpense.Clear()
                 arGLExpenseIDS.Clear()
                 Dim item As ListItem
-                For Each row As DataRow In CurDS.Tables("GL").Rows
-                    item = New ListItem(xNullFunctions.sNull(row("AccountNumber"), 0, True) &
-                                   IIf(xNullFunctions.sNull(row("AccountNumber"), 0, True) = "" Or xNullFunctions.sNull(row("AccountName"), 0, True) = "", "", " - ") &
-                                   xNullFunctions.sNull(row("AccountName"), 0, True), xNullFunctions.iNull(row("AccountID"), 0, True))
+                If CurDS.Tables.Contains("GL") Then
+                    For Each row As DataRow In CurDS.Tables("GL").Rows
+                        item = New ListItem(xNullFunctions.sNull(row("AccountNumber"), 0, True) &
+                                       IIf(xNullFunctions.sNull(row("AccountNumber"), 0, True) = "" Or xNullFunctions.sNull(row("AccountName"), 0, True) = "", "", " - ") &
+                                       xNullFunctions.sNull(row("AccountName"), 0, True), xNullFunctions.iNull(row("AccountID"), 0, True))
 
-                    item.Tag = xNullFunctions.bNull(xNullFunctions.iNull(row("Budgeted"), 0, True) > 0, 0, True) 'Budgeted
+                        item.Tag = xNullFunctions.bNull(xNullFunctions.iNull(row("Budgeted"), 0, True) > 0, 0, True) 'Budgeted
 
-                    arGLExpense.Add(item)
-                    arGLExpenseIDS.Add(xNullFunctions.iNull(item.Value, 0, True))
-                Next
+                        arGLExpense.Add(item)
+                        arGLExpenseIDS.Add(xNullFunctions.iNull(item.Value, 0, True))
+                    Next
+                End If
 
                 Me.gvILIS.Columns("Expense GL Account").ColumnEdit = BuildRepositoryLookupItem(arGLExpense, "Text", "Value", "GL Account", False)
             End If
