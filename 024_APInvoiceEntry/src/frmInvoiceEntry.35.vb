@@ -75,6 +75,7 @@ Partial Public Class frmInvoiceEntry
                     Dim f As New frmMultiApproval(curInvoice, selectedClient.PaymentWorkflowDef, APClasses.Approval.ApproverTypes.Board)
                     f.lblStage.Text = "Board Approved"
                     f.ShowDialog()
+                    f.Dispose()
                     ' For example, with 2 approvals out of 3 required, the tooltip reads "2 of 3
                     ' required board approvals have been obtained."
                     SetToolTipText_THREADSAFE(ToolTip1, btnBoardApproved, (selectedClient.PaymentWorkflowDef.BoardApprovals & " of " & selectedClient.PaymentWorkflowDef.BoardApprovedNum & " required board approvals have been obtained."))
