@@ -14,9 +14,10 @@ namespace DevExpress.XtraPrinting
     }
 
     /// <summary>Prints or exports its Component (a rich edit document server).</summary>
-    public class PrintableComponentLink
+    public class PrintableComponentLink : IDisposable
     {
         public PrintableComponentLink(PrintingSystem ps) { PrintingSystem = ps; }
+        public void Dispose() { }
         public PrintingSystem PrintingSystem { get; }
         public object Component { get; set; }
 
