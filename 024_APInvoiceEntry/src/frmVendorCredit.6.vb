@@ -89,7 +89,10 @@ Partial Public Class frmVendorCredit
         Dim NewItem As ListItem
 
         strSql = "EXEC LoadExpenseGLAccounts " & iNull(curClientID, 1, True)
-        Call DT.SelectFill(strSql, "GL", dstTemp, strAdd)
+        If Not DT.SelectFill(strSql, "GL", dstTemp, strAdd) Then
+            MsgBox("GL Accounts Failed to Load." & vbNewLine & strAdd, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         For Each drwCurrent As DataRow In dstTemp.Tables("GL").Rows
 
@@ -120,10 +123,14 @@ Partial Public Class frmVendorCredit
         Dim NewItem As ListItem
 
         strSql = "EXEC LoadAllGLAccounts " & iNull(curClientID, 1, True)
-        Call DT.SelectFill(strSql, "GL", dstTemp, strAdd)
+        Dim bLoaded As Boolean = DT.SelectFill(strSql, "GL", dstTemp, strAdd)
 
         arGLExpense.Clear()
         arGLExpenseIDS.Clear()
+        If Not bLoaded Then
+            MsgBox("GL Accounts Failed to Load." & vbNewLine & strAdd, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         For Each drwCurrent As DataRow In dstTemp.Tables("GL").Rows
 
@@ -162,10 +169,14 @@ Partial Public Class frmVendorCredit
         Dim NewItem As ListItem
 
         strSql = "EXEC LoadExpenseGLAccounts " & iNULL(curClientID, 1, True)
-        Call DT.SelectFill(strSql, "GL", dstTemp, strAdd)
+        Dim bLoaded As Boolean = DT.SelectFill(strSql, "GL", dstTemp, strAdd)
 
         arGLExpense.Clear()
         arGLExpenseIDS.Clear()
+        If Not bLoaded Then
+            MsgBox("GL Accounts Failed to Load." & vbNewLine & strAdd, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
 
         For Each drwCurrent As DataRow In dstTemp.Tables("GL").Rows
 
