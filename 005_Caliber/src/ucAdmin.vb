@@ -69,7 +69,7 @@ Partial Public Class ucAdmin
 		Me.imageList1 = New System.Windows.Forms.ImageList(Me.components)
 		Me.BackgroundWorker1 = New System.ComponentModel.BackgroundWorker()
 		Me.pnlMain2 = New DevExpress.XtraEditors.PanelControl()
-		Me.dockman = New DevExpress.XtraBars.Docking.DockManager()
+		Me.dockman = New DevExpress.XtraBars.Docking.DockManager(Me.components)
 		Me.ContextMenuStrip1.SuspendLayout()
 		CType(Me.dockman, System.ComponentModel.ISupportInitialize).BeginInit()
 		Me.SuspendLayout()
