@@ -481,7 +481,7 @@ Public Class ucCompany
 
     Private Sub bwLoadFS_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadFS.DoWork
 
-        LoadDisplayFactSheetItems()
+        Me.Invoke(New MethodInvoker(AddressOf LoadDisplayFactSheetItems))
 
     End Sub
 
@@ -490,8 +490,8 @@ Public Class ucCompany
     End Sub
 
     ''' <summary>
-    ''' Rebuilds the fact sheet list from the LoadFactSheetItems procedure. It runs on the bwLoadFS
-    ''' worker from LoadForm and on the UI thread after the settings dialog closes. Nothing is
+    ''' Rebuilds the fact sheet list from the LoadFactSheetItems procedure. It runs on the UI thread,
+    ''' through the bwLoadFS worker from LoadForm and after the settings dialog closes. Nothing is
     ''' loaded when the corporate accounting client is Nothing.
     ''' </summary>
     Public Sub LoadDisplayFactSheetItems()
