@@ -1338,7 +1338,7 @@ Public Class ucCompany
                         '--- position linklabels
                         For Each lbl As LinkLabel In Me.listLinkLabels
                             If lbl.Tag = fsi.Field Then
-                                lbl.Font = fnt
+                                If Not fnt.Equals(lbl.Font) Then lbl.Font = CType(fnt.Clone(), Font)
                                 ' A linkable tax ID always shows the mask in its label. The hover
                                 ' reveal applies only to the drawn, non-linkable value.
                                 lbl.Text = IIf(fsi.Field.Trim.ToLower = "tax id #", "**********", sValue)
@@ -1382,6 +1382,9 @@ Public Class ucCompany
             ' are drawn rather than hosted as controls.
             Me.pnlScroll.Location = New Point(xScroll, yScroll)
             gr = Nothing
+            fntBold.Dispose()
+            fnt.Dispose()
+            brushClient.Dispose()
             If Not Me.pnlMain.Controls.Contains(Me.btnChange) Then
                 Me.pnlMain.Controls.Add(Me.btnChange)
             End If
