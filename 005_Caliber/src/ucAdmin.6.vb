@@ -355,12 +355,14 @@ Partial Public Class ucAdmin
 
         sQ = "EXEC LoadARTransactionDetail " & iNull(ARTransactionID)
         If DT.SelectFill(sQ, "AR", ds, erMsg) Then
-            ' Only the first row returned is used. If there is none, or the query fails, every ID
-            ' below stays 0 and the dashboard and wizard are still opened with those zeros.
+            ' Only the first row returned is used. If there is none, every ID below stays 0.
             For Each vDr As DataRow In ds.Tables("AR").Rows
                 ara = New Common_Objects.ARTransaction(vDr)
                 Exit For
             Next
+        Else
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
         End If
 
         Dim ClientID As Integer
@@ -387,6 +389,10 @@ Partial Public Class ucAdmin
         If gCore.CurrentUnit Is Nothing Then
             gCore.Units.LoadStubs(gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Groups, GroupID), erMsg)
             gCore.CurrentUnit = gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Units, UnitID)
+        End If
+        If gCore.CurrentUnit Is Nothing Then
+            MsgBox("Unable to open the returned item because its unit is not available.", MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
         End If
 
         Me.OpenAccountDashboard()
