@@ -201,6 +201,7 @@ Public Class ucClient
 
 
             pnlMain.ResumeLayout()
+            ResumeLayout()
         End If
     End Sub
 
@@ -558,9 +559,12 @@ Public Class ucClient
     Private Sub bwLoadToolboxes_WorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadToolboxes.RunWorkerCompleted
 
         ' RunWorkerCompleted fires after success and also after a loader rethrows, so the modal
-        ' status dialog from LoadForm closes either way. The error in e.Error is not read here.
+        ' status dialog from LoadForm closes either way; then the error in e.Error is shown.
         If Not fStatus Is Nothing Then
             fStatus.Close()
+        End If
+        If e.Error IsNot Nothing Then
+            MsgBox("An error occurred while loading the Account Dashboard.  The error was:  " + e.Error.Message, MsgBoxStyle.Exclamation, "Dashboard Loading Error")
         End If
 
     End Sub
