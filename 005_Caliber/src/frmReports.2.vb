@@ -291,7 +291,7 @@ Partial Public Class frmReports
                 LoadedInitial = True
             Catch ex As Exception
                 LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
-                MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Throw
             End Try
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
@@ -315,6 +315,8 @@ Partial Public Class frmReports
         Try
             dgMain.SetProperties()
             lblProgress.Visible = False
+            ' A failed load is shown here, on the window's thread.
+            If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
             Throw
