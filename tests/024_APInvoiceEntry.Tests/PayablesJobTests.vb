@@ -356,7 +356,7 @@ Public Class PayablesInvoiceEntryFormTests
         Assert.Equal({"Greenway Landscaping", ""}, shown)
     End Sub
 
-    Private Shared Sub RunOnSta(work As Action)
+    Friend Shared Sub RunOnSta(work As Action)
         Dim failure As Exception = Nothing
         Dim t As New Threading.Thread(Sub()
                                           Try
@@ -393,25 +393,16 @@ Public Class PayablesRentalContactSearchTests
         Dim typed As String = CStr(owners.Rows(owners.Rows.Count - 1)("Address1"))
         Dim expected As Integer = owners.Rows.Cast(Of DataRow).Count(Function(r) CStr(r("Address1")).IndexOf(typed, StringComparison.OrdinalIgnoreCase) >= 0)
         Assert.InRange(expected, 1, owners.Rows.Count - 1)
-        Dim failure As Exception = Nothing
-        Dim t As New Threading.Thread(Sub()
-                                          Try
-                                              Using f As New AP___Invoice_Entry.frmSearchRentalContacts(ds)
-                                                  Dim ctl = Function(name As String) GetType(AP___Invoice_Entry.frmSearchRentalContacts).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
-                                                  f.Show()
-                                                  Dim gv = CType(ctl("gvSearch"), DevExpress.XtraGrid.Views.Grid.GridView)
-                                                  Assert.Equal(owners.Rows.Count, gv.RowCount)
-                                                  CType(ctl("txtSearch"), ControlsLib.DJTextBox).Text = typed
-                                                  Assert.Equal(expected, gv.RowCount)
-                                              End Using
-                                          Catch ex As Exception
-                                              failure = ex
-                                          End Try
-                                      End Sub)
-        t.SetApartmentState(Threading.ApartmentState.STA)
-        t.Start()
-        t.Join()
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        PayablesInvoiceEntryFormTests.RunOnSta(Sub()
+                                                   Using f As New AP___Invoice_Entry.frmSearchRentalContacts(ds)
+                                                       Dim ctl = Function(name As String) GetType(AP___Invoice_Entry.frmSearchRentalContacts).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+                                                       f.Show()
+                                                       Dim gv = CType(ctl("gvSearch"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                       Assert.Equal(owners.Rows.Count, gv.RowCount)
+                                                       CType(ctl("txtSearch"), ControlsLib.DJTextBox).Text = typed
+                                                       Assert.Equal(expected, gv.RowCount)
+                                                   End Using
+                                               End Sub)
     End Sub
 End Class
 
@@ -434,27 +425,18 @@ Public Class PayablesApprovalDialogTests
         Dim d As CaliberData.Data = mDB.Data
         Dim inv As New Invoice(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = 1}
         Dim pwod As New Common_Objects.PaymentWorkflowDefinition() With {.APApprovedNum = 2}
-        Dim failure As Exception = Nothing
-        Dim t As New Threading.Thread(Sub()
-                                          Try
-                                              Dim ctl = Function(f As AP___Invoice_Entry.frmMultiApproval, name As String) GetType(AP___Invoice_Entry.frmMultiApproval).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
-                                              Using f As New AP___Invoice_Entry.frmMultiApproval(inv, pwod, Approval.ApproverTypes.AP)
-                                                  f.Show()
-                                                  CType(ctl(f, "btnApprove"), Windows.Forms.Button).PerformClick()
-                                              End Using
-                                              Using f As New AP___Invoice_Entry.frmMultiApproval(inv, pwod, Approval.ApproverTypes.AP)
-                                                  f.Show()
-                                                  CType(ctl(f, "dgMain"), Windows.Forms.DataGridView).Rows(0).Selected = True
-                                                  CType(ctl(f, "UnapproveToolStripMenuItem"), Windows.Forms.ToolStripMenuItem).PerformClick()
-                                              End Using
-                                          Catch ex As Exception
-                                              failure = ex
-                                          End Try
-                                      End Sub)
-        t.SetApartmentState(Threading.ApartmentState.STA)
-        t.Start()
-        t.Join()
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        PayablesInvoiceEntryFormTests.RunOnSta(Sub()
+                                                   Dim ctl = Function(f As AP___Invoice_Entry.frmMultiApproval, name As String) GetType(AP___Invoice_Entry.frmMultiApproval).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+                                                   Using f As New AP___Invoice_Entry.frmMultiApproval(inv, pwod, Approval.ApproverTypes.AP)
+                                                       f.Show()
+                                                       CType(ctl(f, "btnApprove"), Windows.Forms.Button).PerformClick()
+                                                   End Using
+                                                   Using f As New AP___Invoice_Entry.frmMultiApproval(inv, pwod, Approval.ApproverTypes.AP)
+                                                       f.Show()
+                                                       CType(ctl(f, "dgMain"), Windows.Forms.DataGridView).Rows(0).Selected = True
+                                                       CType(ctl(f, "UnapproveToolStripMenuItem"), Windows.Forms.ToolStripMenuItem).PerformClick()
+                                                   End Using
+                                               End Sub)
         Assert.Equal(0, pwod.APApprovals)
         Assert.Empty(inv.PendingApprovals.Cast(Of Approval).Where(Function(a) a.State = AlmeVo.Enums.ObjectStates.New_ Or a.State = AlmeVo.Enums.ObjectStates.Modified))
     End Sub
@@ -474,21 +456,13 @@ Public Class PayablesLineItemDetailsTests
     Private Function PostingDateEditable(onHold As Boolean) As Boolean
         Dim d As CaliberData.Data = mDB.Data
         Dim li As New InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.Description = "Mowing", .Amount = 300D, .PostingDate = New Date(2026, 3, 2)}
-        Dim editable As Boolean, failure As Exception = Nothing
-        Dim t As New Threading.Thread(Sub()
-                                          Try
-                                              Using f As New AP___Invoice_Entry.frmLineItemDetails(li, New ArrayList, New ArrayList, AlmeVo.Enums.AccountingBasis.Accrual_Basis, AP___Invoice_Entry.frmInvoiceEntry.EditStatuses.UnlockEverything, False, onHold)
-                                                  f.Show()
-                                                  editable = CType(GetType(AP___Invoice_Entry.frmLineItemDetails).GetField("_dtpPostingDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Windows.Forms.Control).Enabled
-                                              End Using
-                                          Catch ex As Exception
-                                              failure = ex
-                                          End Try
-                                      End Sub)
-        t.SetApartmentState(Threading.ApartmentState.STA)
-        t.Start()
-        t.Join()
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        Dim editable As Boolean
+        PayablesInvoiceEntryFormTests.RunOnSta(Sub()
+                                                   Using f As New AP___Invoice_Entry.frmLineItemDetails(li, New ArrayList, New ArrayList, AlmeVo.Enums.AccountingBasis.Accrual_Basis, AP___Invoice_Entry.frmInvoiceEntry.EditStatuses.UnlockEverything, False, onHold)
+                                                       f.Show()
+                                                       editable = CType(GetType(AP___Invoice_Entry.frmLineItemDetails).GetField("_dtpPostingDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Windows.Forms.Control).Enabled
+                                                   End Using
+                                               End Sub)
         Return editable
     End Function
 
