@@ -77,11 +77,6 @@ Public Class FrmStatementLayout
         bmpStatement = New Bitmap(w, h)
         Dim g As Graphics = Graphics.FromImage(bmpStatement)
 
-        Dim aFont As New Font("Arial", 9, FontStyle.Regular)
-        Dim aFont1 As New Font("Arial", 7, FontStyle.Regular)
-        Dim OCR As New Font("Arial", 10, FontStyle.Regular)
-        Dim OCR2 As New Font("OCRA", 11.5, FontStyle.Regular)
-
         g.FillRectangle(Brushes.White, New RectangleF(0, 0, bmpStatement.Width, bmpStatement.Height))
         Dim li As LayoutItem
         For Each li In arLI
@@ -90,10 +85,6 @@ Public Class FrmStatementLayout
         pbStatement.Image = bmpStatement
         If oldBmp IsNot Nothing Then oldBmp.Dispose()
         g.Dispose()
-        aFont.Dispose()
-        aFont1.Dispose()
-        OCR.Dispose()
-        OCR2.Dispose()
 
     End Sub
 

@@ -529,8 +529,6 @@ Public Class frmAccountNotes
                 Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                 bf.Serialize(fs, mAccountNotesFormSettings)
                 fs.Flush()
-                fs.Close()
-                fs.Dispose()
             End Using
         Catch ex As Exception
 
@@ -550,8 +548,6 @@ Public Class frmAccountNotes
                         bf.Binder = New SettingsBinder
                         mAccountNotesFormSettings = bf.Deserialize(fs)
                         fs.Flush()
-                        fs.Close()
-                        fs.Dispose()
                     End Using
                 Else
                     ' With no saved file, only unit and unit account notes are shown.

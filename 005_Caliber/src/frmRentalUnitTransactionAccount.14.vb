@@ -119,8 +119,9 @@ Partial Public Class frmRentalUnitTransactionAccount
                         ' running balance of the last hidden transaction. This relies on the
                         ' collection being in posting order and on collection indexes matching
                         ' the source table's rows.
-                        vStartBalance = SourceDT.Rows(ARTCollection.IndexOf(aRT))("Balance")
-                        SourceDT.Rows(ARTCollection.IndexOf(aRT))("Hidden") = True
+                        Dim dr As DataRow = SourceDT.Rows(ARTCollection.IndexOf(aRT))
+                        vStartBalance = dr("Balance")
+                        dr("Hidden") = True
                     End If
                 Next
 

@@ -96,9 +96,6 @@ Partial Public Class frmRentalUnitTransactionAccount
                     cNote.NoteID = 0
                     cNote.RefID = tran.UnitAccountID
                     cNote.Save(sError, 0)
-                End If
-
-                If tran IsNot Nothing Then
                     If newTran.Post(sError, DT) = False Then
                         MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
                         Return

@@ -256,43 +256,38 @@ Partial Public Class frmReports
 
         Dim sw = Stopwatch.StartNew()
         Try
-            Try
-                ' Reset before the branch, so only CorpAccountingLevel leaves this True after a
-                ' load.
-                mCorpAccounting = False
-                If mTBoxLevel = ReportsToolboxTypes.HomeLevel Then
-                    ' The home level always loads with client ID 0, whatever was set before.
-                    mClientID = 0
-                    LoadHomeLevelReports()
-                    SetSetupButtonsVisible_THREADSAFE(False, False, False)
-                ElseIf mTBoxLevel = ReportsToolboxTypes.ClientLevel Then
-                    Reports.Globals.LoadReportsDataGrid(Me, bwLoad, dgMain, Globals.gMgmtCO.UseCaliberWeb2, Globals.CustomerID, mClientID, False)
-                    SetSetupButtonsVisible_THREADSAFE(True, True, True)
-                    ' Without the "Manage Client Reports" role only Define is hidden. Configure
-                    ' and Report Groups stay visible.
-                    If Not SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Client Reports") Then
-                        SetSetupButtonsVisible_THREADSAFE(False, True, True)
-                    End If
-                ElseIf mTBoxLevel = ReportsToolboxTypes.ManagementCompanyLevel Then
-                    Reports.Globals.LoadReportsDataGrid(Me, bwLoad, dgMain, Globals.gMgmtCO.UseCaliberWeb2, Globals.CustomerID, mClientID, False)
-                    SetSetupButtonsVisible_THREADSAFE(True, True, True)
-                    If Not SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Client Reports") Then
-                        SetSetupButtonsVisible_THREADSAFE(False, True, True)
-                    End If
-                ElseIf mTBoxLevel = ReportsToolboxTypes.CorpAccountingLevel Then
-                    ' This call differs from the client and management branches only in the final
-                    ' True, which matches mCorpAccounting being set below.
-                    Reports.Globals.LoadReportsDataGrid(Me, bwLoad, dgMain, Globals.gMgmtCO.UseCaliberWeb2, Globals.CustomerID, mClientID, True)
-                    mCorpAccounting = True
-                    SetSetupButtonsVisible_THREADSAFE(False, False, False)
+            ' Reset before the branch, so only CorpAccountingLevel leaves this True after a
+            ' load.
+            mCorpAccounting = False
+            If mTBoxLevel = ReportsToolboxTypes.HomeLevel Then
+                ' The home level always loads with client ID 0, whatever was set before.
+                mClientID = 0
+                LoadHomeLevelReports()
+                SetSetupButtonsVisible_THREADSAFE(False, False, False)
+            ElseIf mTBoxLevel = ReportsToolboxTypes.ClientLevel Then
+                Reports.Globals.LoadReportsDataGrid(Me, bwLoad, dgMain, Globals.gMgmtCO.UseCaliberWeb2, Globals.CustomerID, mClientID, False)
+                SetSetupButtonsVisible_THREADSAFE(True, True, True)
+                ' Without the "Manage Client Reports" role only Define is hidden. Configure
+                ' and Report Groups stay visible.
+                If Not SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Client Reports") Then
+                    SetSetupButtonsVisible_THREADSAFE(False, True, True)
                 End If
-                ' This is reached only when the branch above completes. If it throws, the inner
-                ' Catch skips this line and LoadedInitial keeps its earlier value.
-                LoadedInitial = True
-            Catch ex As Exception
-                LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
-                Throw
-            End Try
+            ElseIf mTBoxLevel = ReportsToolboxTypes.ManagementCompanyLevel Then
+                Reports.Globals.LoadReportsDataGrid(Me, bwLoad, dgMain, Globals.gMgmtCO.UseCaliberWeb2, Globals.CustomerID, mClientID, False)
+                SetSetupButtonsVisible_THREADSAFE(True, True, True)
+                If Not SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Client Reports") Then
+                    SetSetupButtonsVisible_THREADSAFE(False, True, True)
+                End If
+            ElseIf mTBoxLevel = ReportsToolboxTypes.CorpAccountingLevel Then
+                ' This call differs from the client and management branches only in the final
+                ' True, which matches mCorpAccounting being set below.
+                Reports.Globals.LoadReportsDataGrid(Me, bwLoad, dgMain, Globals.gMgmtCO.UseCaliberWeb2, Globals.CustomerID, mClientID, True)
+                mCorpAccounting = True
+                SetSetupButtonsVisible_THREADSAFE(False, False, False)
+            End If
+            ' This is reached only when the branch above completes. If it throws, this line is
+            ' skipped and LoadedInitial keeps its earlier value.
+            LoadedInitial = True
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodInfo.GetCurrentMethod(), ex)
             Throw
