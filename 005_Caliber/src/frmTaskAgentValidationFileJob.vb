@@ -65,7 +65,7 @@ Public Class frmTaskAgentValidationFileJob
 
 
         ' The bank lookup sits at the same location and takes over this label. The hidden template
-        ' editor is checked in IsTaskValid only while it is visible.
+        ' editor is not validated in IsTaskValid.
         lueFileTemplates.Visible = False
         lblFileTemplates.Text = "Bank"
 
@@ -313,12 +313,11 @@ Public Class frmTaskAgentValidationFileJob
         ' Marking the editors as modified forces DoValidate to raise Validating even for editors
         ' the user never touched.
         lueBankProviders.IsModified = True
-        Me.lueFileTemplates.IsModified = True
         lueBankTemplates.IsModified = True
 
         ' And, not AndAlso, makes every editor validate and show its own error, instead of
         ' stopping at the first failure.
-        Return MyBase.IsTaskValid() And lueBankProviders.DoValidate() And (Not Me.lueFileTemplates.Visible OrElse Me.lueFileTemplates.DoValidate()) And lueBankTemplates.DoValidate()
+        Return MyBase.IsTaskValid() And lueBankProviders.DoValidate() And lueBankTemplates.DoValidate()
     End Function
 
 

@@ -100,20 +100,16 @@ Partial Public Class frmTemplatesCE
     ''' </summary>
     Private Sub tvAssign_Paint(sender As Object, e As PaintEventArgs) Handles tvAssign.Paint
         bIsPainting = True
-        ' FirstOrDefault and LastOrDefault return Nothing on an empty tree, which skips the
-        ' walk.
+        ' FirstOrDefault returns Nothing on an empty tree, which skips the walk.
         Dim nNode1 As DevExpress.XtraTreeList.Nodes.TreeListNode = tvAssign.Nodes.FirstOrDefault
-        Dim nNode2 As DevExpress.XtraTreeList.Nodes.TreeListNode = tvAssign.Nodes.LastOrDefault
         Dim curNode As DevExpress.XtraTreeList.Nodes.TreeListNode = nNode1
         If curNode IsNot Nothing Then
             ' The walk starts at the first root and follows NextVisibleNode until it returns
-            ' Nothing, so the last root and its visible children are covered. With several
-            ' roots the last root is set once more after the loop, to the same state.
+            ' Nothing, so the last root and its visible children are covered.
             Do
                 SetNodeChecked(curNode)
                 curNode = curNode.NextVisibleNode
             Loop Until (curNode Is Nothing)
-            If nNode2 IsNot nNode1 Then SetNodeChecked(nNode2)
         End If
         bIsPainting = False
     End Sub

@@ -435,20 +435,19 @@ Partial Public Class frmTransactionAccount
                 If sender Is pnlRight Then
                     If SourceDT IsNot Nothing Then
                         If SourceDT.Rows.Count > 0 Then
-                            For Each art As ARTransaction In ARTCollection
+                            Dim iHiddenBefore As Integer = 0
+                            For iArt As Integer = 0 To ARTCollection.Count - 1
+                                Dim art As ARTransaction = CType(ARTCollection(iArt), ARTransaction)
                                 If art.Delinquent Then
                                     Dim iOffset As Integer
                                     ' Same row arithmetic as the reversal line, with hidden rows
                                     ' above subtracted. Example: RowHeight 20, index 2, no hidden
                                     ' rows, TopRowIndex 1: 3 * 21 + 10.5 - 21 = 52.5, stored as 52.
-                                    Dim iHiddenBefore As Integer = 0
-                                    For iRow = 0 To ARTCollection.IndexOf(art) - 1
-                                        If Not RowVisibility(iRow) Then iHiddenBefore += 1
-                                    Next
-                                    iOffset = (ARTCollection.IndexOf(art) + 1 - iHiddenBefore) * (gvmain.RowHeight + 1)
+                                    iOffset = (iArt + 1 - iHiddenBefore) * (gvmain.RowHeight + 1)
                                     iOffset = iOffset + ((gvmain.RowHeight + 1) / 2) - (gvmain.TopRowIndex * (gvmain.RowHeight + 1))
                                     e.Graphics.DrawString("*", lblAsterisk.Font, System.Drawing.Brushes.DarkRed, 1, iOffset)
                                 End If
+                                If Not RowVisibility(iArt) Then iHiddenBefore += 1
                             Next
                         End If
                     End If
