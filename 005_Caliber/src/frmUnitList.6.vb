@@ -440,10 +440,6 @@ Partial Public Class frmUnitList
                 dgMain.ClearSelection()
             End If
 
-            ' This is reset here and again in Finally, so an exception does not leave
-            ' bSuppressEvents set.
-            bSuppressEvents = False
-
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(sMethod, ex)
             Throw

@@ -287,7 +287,6 @@ Partial Public Class frmUnitList
                             GCwrap.WaitForPendingFinalizers()
                         End If
                     End If
-                    bSuppressEvents = False
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message)

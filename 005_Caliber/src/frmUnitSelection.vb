@@ -229,22 +229,15 @@ Private Class ColumnSettings
 
             Dim filepath As String = Globals.gUserSettingsPath & "\unitsel.ini"
             If IO.File.Exists(filepath) Then
-                Dim fs As New IO.FileStream(filepath, IO.FileMode.Open, IO.FileAccess.ReadWrite)
                 Dim bf As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
                 bf.Binder = New SettingsBinder
 
                 ' Deserialize returns Object and is converted on assignment. A root of another
                 ' allowed type, such as an ArrayList, fails the conversion, and the catch falls
                 ' back to an empty ColumnSettings.
-                Try
+                Using fs As New IO.FileStream(filepath, IO.FileMode.Open, IO.FileAccess.ReadWrite)
                     mCSUnitSelSettings = bf.Deserialize(fs)
-                Catch
-                    fs.Dispose()
-                    Throw
-                End Try
-                fs.Flush()
-                fs.Close()
-                fs.Dispose()
+                End Using
 
                 '     the col list might have changed - add to mCS if not added (since old mCS might not have)
                 Dim ct As Integer = 1

@@ -15,22 +15,17 @@ Public Class frmVersions
                     ' VB gives the upper bound here, so this buffer holds 1025 bytes.
                     Dim lBytes(1024) As Byte
                     Dim lCount As Integer
-                    Dim lStream As System.IO.Stream
                     Dim lReq = System.Net.WebRequest.Create(lVersion.URL)
                     Using lBinReader = New System.IO.BinaryReader(lReq.GetResponse.GetResponseStream)
                         'create a temp name
                         Dim lFileName As String = System.IO.Path.GetTempFileName
-                        lStream = System.IO.File.OpenWrite(lFileName)
-                        Try
+                        Using lStream As System.IO.Stream = System.IO.File.OpenWrite(lFileName)
                             lCount = lBinReader.Read(lBytes, 0, lBytes.Length)
                             Do While lCount > 0
                                 lStream.Write(lBytes, 0, lCount)
-                                lStream.Flush()
                                 lCount = lBinReader.Read(lBytes, 0, lBytes.Length)
                             Loop
-                        Finally
-                            lStream.Close()
-                        End Try
+                        End Using
                         pdfView.LoadDocument(lFileName)
                         wbMain.Visible = False
                         pdfView.Visible = True

@@ -141,9 +141,6 @@ Partial Public Class frmViewARTransactionRecord
         Dim sErrRet As String = ""
         Dim row As DataRow
         Dim count As Integer = 0
-        Dim colwidth As Integer = 100
-        Dim bmp As New Bitmap(1, 1)
-        Dim g As Graphics = Graphics.FromImage(bmp)
         Dim sSQL As String = ""
 
         dgGL.ClearDG()
@@ -174,8 +171,6 @@ Partial Public Class frmViewARTransactionRecord
                 drrow.DefaultCellStyle.BackColor = System.Drawing.Color.AliceBlue
             End If
 
-            colwidth = Math.Max(colwidth, g.MeasureString(xNullFunctions.sNull(row("Description"), 0, True), dgGL.Font, 0).Width)
-
             drrow.Tag = row
             drrow.CreateCells(dgGL,
                          CDate(xNullFunctions.dNull(row("PostingDate"), 0, True)).ToShortDateString(), xNullFunctions.sNull(row("AccountName"), 0, True), xNullFunctions.sNull(row("CostCenterName"), 0, True),
@@ -183,8 +178,6 @@ Partial Public Class frmViewARTransactionRecord
                          IIf(xNullFunctions.bNull(row("Debit"), 0, True), FormatCurrency(xNullFunctions.decNull(row("Amount"), 0, True, Nothing)), ""),
                          IIf(Not xNullFunctions.bNull(row("Debit"), 0, True), FormatCurrency(xNullFunctions.decNull(row("Amount"), 0, True, Nothing)), ""))
         Next
-        g.Dispose()
-        bmp.Dispose()
         dgGL.SetProperties()
     End Sub
 

@@ -339,9 +339,6 @@ Public Class frmViewMCBARTransactionRecord
             Dim sTran As String
             Dim row As ControlsLib.DJDataGridViewRow
             Dim lineCount As Integer = 0
-            Dim descriptionWidth = 100
-            Dim bmp As New Bitmap(1, 1)
-            Dim g As Graphics = Graphics.FromImage(bmp)
             sTran = ""
 
             colGLDescriptioncl.MinimumWidth = 100
@@ -367,7 +364,6 @@ Public Class frmViewMCBARTransactionRecord
                 If lineCount Mod 2 = 0 Then
                     row.DefaultCellStyle.BackColor = Color.AliceBlue
                 End If
-                descriptionWidth = Math.Max(descriptionWidth, g.MeasureString(xNullFunctions.sNull(dr("Description")), dgClientGeneralLedgerEntries.Font).Width)
 
                 row.Tag = dr
                 ' Cells follow the grid's column order: date, account, cost center, description,
@@ -377,17 +373,12 @@ Public Class frmViewMCBARTransactionRecord
                 row.CreateCells(dgClientGeneralLedgerEntries, CDate(xNullFunctions.dNull(dr("PostingDate"))).ToShortDateString, xNullFunctions.sNull(dr("AccountName")), xNullFunctions.sNull(dr("CostCenterName")), xNullFunctions.sNull(dr("Description")), IIf(CBool(xNullFunctions.bNull(dr.Item("Debit"))), Functions.FormatCurrency(xNullFunctions.decNull(dr.Item("Amount"))), ""), IIf(Not CBool(xNullFunctions.bNull(dr.Item("Debit"))), Functions.FormatCurrency(xNullFunctions.decNull(dr.Item("Amount"))), ""))
             Next
             dgClientGeneralLedgerEntries.SetProperties()
-            g.Dispose()
-            bmp.Dispose()
         End If
     End Sub
 
     Private Sub LoadCorporateGLEntries()
         Dim sTranDesc As String = ""
         Dim tCount As Integer = 0
-        Dim descriptionWidth = 100
-        Dim bmp As New Bitmap(1, 1)
-        Dim g As Graphics = Graphics.FromImage(bmp)
         dgCorporateGeneralLedgerEntries.ClearDG()
         colGLDescription.MinimumWidth = 100
         colGLDescription.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
@@ -419,14 +410,11 @@ Public Class frmViewMCBARTransactionRecord
             If tCount Mod 2 = 0 Then
                 row.DefaultCellStyle.BackColor = Color.AliceBlue
             End If
-            descriptionWidth = Math.Max(descriptionWidth, g.MeasureString(xNullFunctions.sNull(dr("Description")), dgCorporateGeneralLedgerEntries.Font).Width)
 
             row.Tag = dr
             row.CreateCells(dgCorporateGeneralLedgerEntries, CDate(xNullFunctions.dNull(dr("PostingDate"))).ToShortDateString, xNullFunctions.sNull(dr("AccountName")), xNullFunctions.sNull(dr("CostCenterName")), xNullFunctions.sNull(dr("Description")), IIf(CBool(xNullFunctions.bNull(dr.Item("Debit"))), Functions.FormatCurrency(xNullFunctions.decNull(dr.Item("Amount"))), ""), IIf(Not CBool(xNullFunctions.bNull(dr.Item("Debit"))), Functions.FormatCurrency(xNullFunctions.decNull(dr.Item("Amount"))), ""))
         Next
         dgCorporateGeneralLedgerEntries.SetProperties()
-        g.Dispose()
-        bmp.Dispose()
     End Sub
 
     Private Sub LoadLineItems()

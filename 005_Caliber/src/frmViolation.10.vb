@@ -45,11 +45,12 @@ Partial Public Class frmViolation
                 pr = DirectCast(lstPictures.SelectedItem, PicRec)
                 NewPictureForm = New frmPicRec(Enums.ObjectTypes.Violation)
                 eMsg = ""
+                Dim sStoredPath As String = gUnifiedUserSettingsPath & "PicRecs\" & pr.Filename
 
                 'Setup the form
                 NewPictureForm.Text = "Edit Picture"
                 NewPictureForm.lblAuthor.Text = pr.Author
-                NewPictureForm.txtFilePath.Text = gUnifiedUserSettingsPath & "PicRecs\" & pr.Filename
+                NewPictureForm.txtFilePath.Text = sStoredPath
                 NewPictureForm.txtCaption.Text = pr.Caption
                 ' The dialog gets its own copy of the bitmap, so it does not share the instance
                 ' shown in pbMain, which is cleared after the dialog closes.
@@ -69,12 +70,10 @@ Partial Public Class frmViolation
                     pbMain.Image = Nothing
                     NewPictureForm.pbMain.Image = Nothing
 
-                    ' The dialog was prefilled with this exact string, so an unchanged path means
-                    ' the user kept the stored file. Path is then left empty and nothing is
-                    ' uploaded. Any other path is treated as a new file to upload. The prefill and
-                    ' this comparison must build the path the same way, or an unchanged file would
-                    ' be uploaded again.
-                    If NewPictureForm.txtFilePath.Text = gUnifiedUserSettingsPath & "PicRecs\" & pr.Filename Then
+                    ' The dialog was prefilled with sStoredPath, so an unchanged path means the user
+                    ' kept the stored file. Path is then left empty and nothing is uploaded. Any other
+                    ' path is treated as a new file to upload.
+                    If NewPictureForm.txtFilePath.Text = sStoredPath Then
                         pr.Path = ""
                         pr.UploadPicRec = False
                     Else
