@@ -429,8 +429,6 @@ Partial Public Class frmViolation
                             .pbMain.Image = pic.Clone
                             pic.Dispose()
                             pic = Nothing
-                            bmpStream.Close()
-                            bmpStream.Dispose()
                         End Using
 
                         GCwrap.Collect()

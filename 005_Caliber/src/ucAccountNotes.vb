@@ -481,9 +481,6 @@ Public Class ucAccountNotes
             Using fs As New System.IO.FileStream(ffn, IO.FileMode.Create, IO.FileAccess.ReadWrite)
                 Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
                 formatter.Serialize(fs, mAccountNotesFormSettings)
-                fs.Flush()
-                fs.Close()
-                fs.Dispose()
             End Using
         Catch ex As Exception
 
@@ -505,9 +502,6 @@ Public Class ucAccountNotes
                         Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
                         formatter.Binder = New NotesSettingsBinder()
                         mAccountNotesFormSettings = formatter.Deserialize(fs)
-                        fs.Flush()
-                        fs.Close()
-                        fs.Dispose()
                     End Using
                 Else
                     ' With no saved file, only Unit and Unit Account notes are shown, the same as

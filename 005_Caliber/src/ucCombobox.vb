@@ -742,8 +742,9 @@ Public Class ucCombobox
             Me.Controls.Add(prow)
 
             top = 0
+            Dim g As System.Drawing.Graphics = pnlMain.CreateGraphics()
+            Dim measureFont As New System.Drawing.Font("Microsoft Sans Serif", 8.25, System.Drawing.FontStyle.Regular)
             For Each ci As cboxItem In Items
-                Dim g As System.Drawing.Graphics = pnlMain.CreateGraphics()
                 prow = New PopupRow
                 ' The expense row reached after maxRow - 1 earlier expense items (the tenth one
                 ' when maxRow is 10) is scrolled into view. It is not marked Selected.
@@ -758,11 +759,7 @@ Public Class ucCombobox
                 End If
                 ' The popup width grows to the widest display string plus item type, plus 100
                 ' pixels. Rows anchored left and right follow it.
-                Using measureFont As New System.Drawing.Font("Microsoft Sans Serif", 8.25, System.Drawing.FontStyle.Regular)
-                    maxWidth = CInt(Math.Max(maxWidth, g.MeasureString(ci.DisplayString & ci.ItemType,
-                            measureFont).Width + 100))
-                End Using
-                g.Dispose()
+                maxWidth = CInt(Math.Max(maxWidth, g.MeasureString(ci.DisplayString & ci.ItemType, measureFont).Width + 100))
                 With prow
                     .Size = New System.Drawing.Size(Me.Width, rowheight)
                     .Location = New System.Drawing.Point(0, top)
@@ -775,6 +772,8 @@ Public Class ucCombobox
                 pnlMain.Controls.Add(prow)
                 top += rowheight
             Next
+            measureFont.Dispose()
+            g.Dispose()
             Me.Width = maxWidth
             If Not curRow Is Nothing Then pnlMain.ScrollControlIntoView(curRow)    'scroll to the first expense item on the page
         End Sub

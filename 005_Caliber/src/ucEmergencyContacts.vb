@@ -121,11 +121,11 @@ Public Class ucEmergencyContacts
             Dim iRow As Integer = gvMain.FocusedRowHandle
             Dim ec As EmergencyContact = gvMain.GetRow(iRow)
             ' This index is in the full list, which still holds deleted contacts.
-            Dim iIndex As Integer = _EmergencyContacts.IndexOf(ec)
+            Dim iIndex As Integer
             If iRow > 0 Then
-                iIndex = _EmergencyContacts.IndexOf(gvMain.GetRow(iRow - 1)) + 1
+                iIndex = _EmergencyContacts.IndexOf(gvMain.GetRow(iRow - 1))
                 _EmergencyContacts.Remove(ec)
-                _EmergencyContacts.Insert(iIndex - 1, ec)
+                _EmergencyContacts.Insert(iIndex, ec)
                 gvMain.RefreshData()
                 gvMain.FocusedRowHandle = iRow - 1
                 ReorderEmergencyContacts()
@@ -138,11 +138,11 @@ Public Class ucEmergencyContacts
         If gvMain.FocusedRowHandle >= 0 Then
             Dim iRow As Integer = gvMain.FocusedRowHandle
             Dim ec As EmergencyContact = gvMain.GetRow(iRow)
-            Dim iIndex As Integer = _EmergencyContacts.IndexOf(ec)
+            Dim iIndex As Integer
             If iRow < gvMain.RowCount - 1 Then
-                iIndex = _EmergencyContacts.IndexOf(gvMain.GetRow(iRow + 1)) - 1
+                iIndex = _EmergencyContacts.IndexOf(gvMain.GetRow(iRow + 1))
                 _EmergencyContacts.Remove(ec)
-                _EmergencyContacts.Insert(iIndex + 1, ec)
+                _EmergencyContacts.Insert(iIndex, ec)
                 gvMain.RefreshData()
                 gvMain.FocusedRowHandle = iRow + 1
                 ReorderEmergencyContacts()

@@ -76,14 +76,6 @@ Public Class ucMgmtClient
                         For i = 0 To s.Length - 1
                             fStream.WriteByte(CByte(s.ReadByte))
                         Next
-                        fStream.Flush()
-                        fStream.Close()
-                        fStream.Dispose()
-                        fStream = Nothing
-                        s.Flush()
-                        s.Close()
-                        s.Dispose()
-                        s = Nothing
                     Finally
                         If fStream IsNot Nothing Then fStream.Dispose()
                         If s IsNot Nothing Then s.Dispose()

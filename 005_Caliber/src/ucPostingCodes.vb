@@ -19,7 +19,6 @@ Imports SharedObjects
 Public Class ucPostingCodes
     Private mClientID% = 0
     Private mClientName$
-    Private mReadOnly As Boolean = False
     Private mClientMainModule As Enums.CaliberMainModules
     Private WithEvents bwLoad As BackgroundWorker
     ''' <summary>
@@ -57,7 +56,6 @@ Public Class ucPostingCodes
             'get variables from parent form
             mClientID = _clientId
             mClientName = _clientName
-            mReadOnly = _ReadOnly
             bIsReadOnly = _ReadOnly
             mClientMainModule = _clientMainModule
 

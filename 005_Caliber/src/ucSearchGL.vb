@@ -371,10 +371,6 @@ Public Class ucSearchGL
             LoadData()
             LoadDataGrid()
 
-            If gvMain.RowCount > 0 Then
-                gcMain.Text = ""
-            End If
-
             Search()
         End If
     End Sub
