@@ -28,7 +28,6 @@ Partial Public Class frmDataMapperBillingRecord
     Private mArImportDefinitions As New ArrayList
     Private mClientID As Integer = 0
     Private mbForceSelect As Boolean = True 'forces the selction of an import config
-    Private mbEvaluated As Boolean = False
     Private mBaseImportType As ImportTypes = ImportTypes.StandardData
     Private mSingleUse As Boolean = False
     Private mMultipleImportBilling As Boolean = False
@@ -261,9 +260,6 @@ Partial Public Class frmDataMapperBillingRecord
         ' The handler runs as if the grid were scrolled to the top, so scroll-dependent handling
         ' sees the refilled grid.
         dgExcelSource_Scroll(dgv, New System.Windows.Forms.ScrollEventArgs(ScrollEventType.First, 0))
-        ' The flag is set only after a run gets past the empty-path check. An early exit leaves
-        ' its previous value in place.
-        mbEvaluated = True
     End Sub
 
 #End Region

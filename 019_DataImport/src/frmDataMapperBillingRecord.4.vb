@@ -393,14 +393,11 @@ Partial Public Class frmDataMapperBillingRecord
         Cursor.Current = Cursors.WaitCursor
         Application.DoEvents()
         ' The import is tested again before every run, so the current links, options and data are used.
-        mImport = Nothing
-        If mImport Is Nothing Then
-            If Not TestImport(erMsg) Then
-                Cursor.Current = Cursors.Default
-                Application.DoEvents()
-                MsgBox("The import process cannot continue, please run the test operation first to check for issues.", vbInformation, gBrandName)
-                Exit Sub
-            End If
+        If Not TestImport(erMsg) Then
+            Cursor.Current = Cursors.Default
+            Application.DoEvents()
+            MsgBox("The import process cannot continue, please run the test operation first to check for issues.", vbInformation, gBrandName)
+            Exit Sub
         End If
 
         If Not mImport.RunImport(False, True, chkImportSpecific.Checked, ndStartingRow.Value, ndEndingRow.Value, False, 0, erMsg) Then

@@ -80,11 +80,6 @@ Partial Public Class frmDataMapperBillingRecord
             mImportProcess.Changed = True
         End If
 
-        ' A new path makes the current evaluation stale.
-        If sender Is txtExcelPath Then
-            mbEvaluated = False
-        End If
-
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click

@@ -30,7 +30,6 @@ Public Class frmDataMapperChartOfAccounts
     Private mSelCenterX As Integer = 0
 
     Private mImport As Import
-    Private mbEvaluated As Boolean = False 'used to prevent re-evaluations for testing and importing, saves time when config hasn't changed.
     Private mImportProcess As ImportDefinition
     Private mImportTypeObject As ImportTypeObject
     Private mClientID As Integer = 0
@@ -207,8 +206,6 @@ Public Class frmDataMapperChartOfAccounts
         Next
         ReconcileSourcesAndDests()
         Me.dgExcelSource_Scroll(dgv, New System.Windows.Forms.ScrollEventArgs(ScrollEventType.First, 0))
-        ' A later test skips slicing the table again until the path changes.
-        mbEvaluated = True
     End Sub
     Private Sub ReconcileSourcesAndDests()
         'Go through the destCols, reconcile them with the source cols
@@ -929,14 +926,11 @@ Public Class frmDataMapperChartOfAccounts
         Me.pbMain.Visible = True
         Me.StepPBMain()
         ' The import is tested again before every run, so the current links, options and data are used.
-        mImport = Nothing
-        If mImport Is Nothing Then
-            If Not TestImport(erMsg) Then
-                Windows.Forms.Cursor.Current = Cursors.Default
-                Application.DoEvents()
-                MsgBox("The import process cannot continue, please run the test operation first to check for issues.", MsgBoxStyle.Information, gBrandName)
-                Exit Sub
-            End If
+        If Not TestImport(erMsg) Then
+            Windows.Forms.Cursor.Current = Cursors.Default
+            Application.DoEvents()
+            MsgBox("The import process cannot continue, please run the test operation first to check for issues.", MsgBoxStyle.Information, gBrandName)
+            Exit Sub
         End If
         If Not mImport.RunImport(mClientID, Me.rdoAllowUpdate.Checked, Me.rdoInsertOnly.Checked, chkImportSpecific.Checked, ndStartingRow.Value, ndEndingRow.Value, chkIgnoreLastRows.Checked, ndIgnoreLast.Value, erMsg) Then
             Windows.Forms.Cursor.Current = Cursors.Default
@@ -1137,10 +1131,6 @@ Public Class frmDataMapperChartOfAccounts
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtProcessName.TextChanged, txtExcelPath.TextChanged, ndStartingRow.ValueChanged, ndHeaderRow.ValueChanged, ndFirstDataRow.ValueChanged, ndEndingRow.ValueChanged, chkIncludesHeader.CheckedChanged, chkImportAll.CheckedChanged, chkImportSpecific.CheckedChanged, ndIgnoreLast.ValueChanged, chkIgnoreLastRows.CheckedChanged, rdoInsertOnly.CheckedChanged, rdoInsertAny.CheckedChanged, rdoAllowUpdate.CheckedChanged
         If Not mImportProcess Is Nothing Then
             mImportProcess.Changed = True
-        End If
-        ' Only a new path clears the evaluated flag. Changing the row options leaves it as it is.
-        If sender Is txtExcelPath Then
-            mbEvaluated = False
         End If
 
 

@@ -19,7 +19,6 @@ Partial Public Class frmDataMapperMCBBillingRecord
 
     'show open and save ,options
     Private mbForceSelect As Boolean = True  'force people to pick an option
-    Private mbEvaluated As Boolean = False  'have we validated our columns
     Private mBaseImportType As Globals.ImportTypes = Globals.ImportTypes.MCBBillingRecords
 
 

@@ -341,10 +341,6 @@ Partial Public Class frmDataMapperMCBBillingRecord
 
         ' The scroll handler is rerun with a first-position event once the rows are rebuilt.
         dgExcelSource_Scroll(dgExcelSource, New ScrollEventArgs(ScrollEventType.First, 0))
-
-
-        ' This is set even when reading the file failed.
-        mbEvaluated = True
     End Sub
 
     Private Sub ReconcileSourcesAndDests()

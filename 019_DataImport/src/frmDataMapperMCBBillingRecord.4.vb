@@ -221,7 +221,6 @@ Partial Public Class frmDataMapperMCBBillingRecord
         Dim fillBrush As Brush = srcCol.FillBrush
         If srcDGVR Is mCurrentSelection Then
             drawPen = mHighlightPen
-            mSelCenterX = mCenterX
         End If
         ' When mCenterX is positive, the link is drawn as a three-segment elbow through its lane.
         ' Each segment also records a 4 px wide hit strip centred on the line for mouse hit

@@ -505,8 +505,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
         Application.DoEvents()
 
         ' The import is tested again before every run, so the current links, options and data are used.
-        mImport = Nothing
-        If mImport Is Nothing AndAlso Not TestImport(erMsg) Then
+        If Not TestImport(erMsg) Then
             Cursor.Current = Cursors.Default
             Application.DoEvents()
             MsgBox("The import process cannot continue, please run the test operation first to check for issues.", vbInformation + MsgBoxStyle.OkOnly, Globals.gBrandName)

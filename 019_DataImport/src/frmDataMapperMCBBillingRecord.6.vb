@@ -187,12 +187,10 @@ Partial Public Class frmDataMapperMCBBillingRecord
 
                 Dim msg As String = ""
 
-                ' In single-use mode nothing is persisted here. The form closes with OK, and the
-                ' caller reads the definition through ImportDef.
-                If mSingleUse Then
-
-                    'RunWorkerCompleted sets DialogResult to OK and closes the form on the UI thread.
-                Else
+                ' In single-use mode nothing is persisted here. RunWorkerCompleted sets DialogResult to
+                ' OK and closes the form on the UI thread, and the caller reads the definition through
+                ' ImportDef.
+                If Not mSingleUse Then
                     If mImportProcess.SaveProcess(msg) Then
                         ' The client defaults are saved after the process so they carry the
                         ' definition ID as it stands after SaveProcess.
@@ -320,15 +318,11 @@ Partial Public Class frmDataMapperMCBBillingRecord
     End Sub
 
     ''' <summary>
-    ''' All header controls share this handler. Only a new Excel path makes the previous evaluation
-    ''' stale.
+    ''' All header controls share this handler. Any change marks the loaded process as changed.
     ''' </summary>
     Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles txtExcelPath.TextChanged, chkIncludesHeader.CheckedChanged, ndHeaderRow.ValueChanged, ndFirstDataRow.ValueChanged, chkImportAll.CheckedChanged, chkImportSpecific.CheckedChanged, ndStartingRow.ValueChanged, ndEndingRow.ValueChanged, txtProcessName.TextChanged, cmbImporttype.SelectedIndexChanged
         If mImportProcess IsNot Nothing Then
             mImportProcess.Changed = True
-        End If
-        If sender Is txtExcelPath Then
-            mbEvaluated = False
         End If
     End Sub
 

@@ -21,7 +21,6 @@ Partial Public Class frmDataMapperStandard
     Private mClientID As Integer = 0
     Private mGroupID As Integer = 0
     Private mbForceSelect As Boolean = True
-    Private mbEvaluated As Boolean = False
     Private mBaseImportType As Globals.ImportTypes = Globals.ImportTypes.StandardData
     Private mOwnerLotImportHasBeenRun As Boolean = False
     Public ReadOnly Property OwnerLotImportHasBeenRun() As Boolean
@@ -234,10 +233,6 @@ Partial Public Class frmDataMapperStandard
         ' Runs the grid's scroll handler as if scrolled to the first position with offset 0, so it
         ' runs once for the newly filled rows.
         dgExcelSource_Scroll(Me.dgExcelSource, New ScrollEventArgs(ScrollEventType.First, 0))
-
-        ' Set on every pass past the empty-path check, including when reading the file reported an
-        ' error.
-        mbEvaluated = True
 
     End Sub
 

@@ -32,14 +32,11 @@ Partial Public Class frmDataMapperStandard
 
         ' The import is tested again before every run, so the current links, options and data are
         ' used. Every branch below relies on mImport being set by this point.
-        mImport = Nothing
-        If mImport Is Nothing Then
-            If Not TestImport(sTestError) Then
-                Windows.Forms.Cursor.Current = Cursors.Default
-                Application.DoEvents()
-                MsgBox("The import process cannot continue, please run the test operation first to check for issues.", vbInformation, gBrandName)
-                Exit Sub
-            End If
+        If Not TestImport(sTestError) Then
+            Windows.Forms.Cursor.Current = Cursors.Default
+            Application.DoEvents()
+            MsgBox("The import process cannot continue, please run the test operation first to check for issues.", vbInformation, gBrandName)
+            Exit Sub
         End If
 
         If DirectCast(cmbImporttype.SelectedItem, ImportTypeObject).ImportTypeEnum = Globals.ImportTypes.UnitsAndOwners Then
@@ -450,12 +447,6 @@ Partial Public Class frmDataMapperStandard
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtExcelPath.TextChanged, cmbImporttype.SelectedIndexChanged, chkIncludesHeader.CheckedChanged, ndHeaderRow.ValueChanged, ndFirstDataRow.ValueChanged, chkImportAll.CheckedChanged, chkImportSpecific.CheckedChanged, ndStartingRow.ValueChanged, ndEndingRow.ValueChanged, rdoAllowUpdate.CheckedChanged, rdoInsertOnly.CheckedChanged, txtProcessName.TextChanged
         If mImportProcess IsNot Nothing Then
             mImportProcess.Changed = True
-        End If
-
-        If sender Is txtExcelPath Then
-            ' Changing the path marks the spreadsheet as not evaluated. Other edits only mark the
-            ' process as changed.
-            mbEvaluated = False
         End If
     End Sub
 

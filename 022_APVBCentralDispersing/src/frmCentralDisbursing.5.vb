@@ -102,7 +102,7 @@ Partial Public Class frmCentralDisbursing
                         If Not tOriginalCredit Is Nothing Then
                             tCreditEntry.Description = "[REVERSAL] - " & tOriginalCredit.Description
                             tCreditEntry.PostingDate = tOriginalCredit.PostingDate
-                        ElseIf Not tOriginalDebit Is Nothing Then
+                        Else
                             tCreditEntry.Description = tOriginalDebit.Description
                             tCreditEntry.PostingDate = tOriginalDebit.PostingDate
                         End If
