@@ -201,14 +201,9 @@ Partial Public Class frmInvoiceEntry
         Dim t1 As Stopwatch = Stopwatch.StartNew
         Try
             If cmb.InvokeRequired Then
-                Try
-                    del = New DEL_SetComboBoxText(AddressOf SetComboBoxTextTHREADSAFE)
-                    ' If marshalling throws, the catch below passes the exception on to the outer
-                    ' handler, which logs and rethrows it.
-                    Me.Invoke(del, New Object() {cmb, txt})
-                Catch ex As Exception
-                    Throw
-                End Try
+                del = New DEL_SetComboBoxText(AddressOf SetComboBoxTextTHREADSAFE)
+                ' If marshalling throws, the outer handler logs and rethrows it.
+                Me.Invoke(del, New Object() {cmb, txt})
             Else
                 cmb.Text = txt
             End If

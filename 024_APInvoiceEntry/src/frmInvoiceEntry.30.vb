@@ -277,7 +277,6 @@ Partial Public Class frmInvoiceEntry
         Dim _stopwatch As Stopwatch = Stopwatch.StartNew()
         Try
             Dim mStatus As String = ""
-            Dim font As New Font("Arial", 18, System.Drawing.FontStyle.Regular)
             ' InvoiceStatus caches the banner text and must not be Nothing here, because Trim is
             ' called on it. While ready to pay is checked, a status that starts with "Ready to pay
             ' since" or "Rejected by" is neither shown nor cached. A voided invoice shows its
@@ -309,11 +308,12 @@ Partial Public Class frmInvoiceEntry
                 ' The text is centred on the panel. For example, a panel 600 wide and text 200
                 ' wide gives x = (600 - 200) / 2 = 200.
                 mStatus = "*** " & mStatus & " ***"
-                With e.Graphics
-                    .DrawString(mStatus.ToUpper, font, Brushes.DarkRed, CInt((Me.pnlStatus.Width - .MeasureString(mStatus.ToUpper, font, 0).Width) / 2), CInt((Me.pnlStatus.Height - .MeasureString(mStatus.ToUpper, font, 0).Height) / 2))
-                End With
+                Using font As New Font("Arial", 18, System.Drawing.FontStyle.Regular)
+                    With e.Graphics
+                        .DrawString(mStatus.ToUpper, font, Brushes.DarkRed, CInt((Me.pnlStatus.Width - .MeasureString(mStatus.ToUpper, font, 0).Width) / 2), CInt((Me.pnlStatus.Height - .MeasureString(mStatus.ToUpper, font, 0).Height) / 2))
+                    End With
+                End Using
             End If
-            font.Dispose()
 
             ' A Paid status hides the board override and locks ready to pay. Nothing in this
             ' handler turns them back on.

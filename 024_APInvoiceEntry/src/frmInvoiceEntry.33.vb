@@ -368,9 +368,7 @@ Partial Public Class frmInvoiceEntry
                 bbiTiffViewer.ButtonStyle = DevExpress.XtraBars.BarButtonStyle.Check
                 If bbiTiffViewer.Down Then
                     ' A new viewer is created on first use or after the old one was disposed.
-                    If fTV Is Nothing Then
-                        fTV = New frmTiffViewer
-                    ElseIf fTV.IsDisposed Then
+                    If fTV Is Nothing OrElse fTV.IsDisposed Then
                         fTV = New frmTiffViewer
                         mbUsedtIFFViewer = False
                     End If

@@ -110,13 +110,10 @@ Partial Public Class frmInvoiceEntry
   Private Sub LoadCurrentInvoiceLineItems()
     LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "AP.New Invoice Entry", False)
     Dim sw = Stopwatch.StartNew()
-    Dim g As System.Drawing.Graphics = Nothing
     Try
 
             Dim ds As New DataSet
       Dim strerror As String = ""
-      Dim col As Integer = 100
-      g = dgILIS.CreateGraphics()
       ' Reset before reloading, then summed from each line's Amount.
       ExtendedTotal = 0
       Dim strSQL As String = ""
@@ -186,8 +183,6 @@ Partial Public Class frmInvoiceEntry
                             Exit For
                         End If
                     Next
-
-                    col = CInt(Math.Max(col, g.MeasureString(.Description, dgILIS.Font, 0).Width + 10))
                 End With
 
         curInvoice.LineItems.Add(li)
@@ -200,7 +195,6 @@ Partial Public Class frmInvoiceEntry
       Throw
     Finally
       sw.Stop()
-      If g IsNot Nothing Then g.Dispose()
       LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod, sw.ElapsedMilliseconds, "AP.New Invoice Entry")
     End Try
   End Sub
