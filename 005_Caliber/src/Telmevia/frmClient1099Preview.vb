@@ -1157,7 +1157,7 @@ Public Class frmClient1099Preview
 
             'Remove things that aren't filled out correctly
             Dim removereason As New List(Of String)
-            For Each f10 As Form1099 In CType(mARPrintableItems, ArrayList)
+            For Each f10 As Form1099 In mARPrintableItems
                 Dim reasonstring As String = ""
                 ' Each failing form adds one reason, from its first failed check, and is held in
                 ' pb.

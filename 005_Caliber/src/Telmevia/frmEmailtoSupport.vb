@@ -109,7 +109,7 @@ Public Class frmEmailtoSupport
             Try
                 ' The constructor throws on a malformed address; the object serves only as a
                 ' format check and is discarded.
-                Dim aaa As New MailAddress(txtFrom.Text)
+                Dim fromAddress As New MailAddress(txtFrom.Text)
             Catch x As Exception
                 MsgBox("You must enter a valid email address in the 'FROM' field. Please try again.", MsgBoxStyle.Exclamation, "Validation Error")
                 txtFrom.Focus()

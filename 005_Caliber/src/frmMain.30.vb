@@ -262,7 +262,7 @@ Partial Public Class frmMain
         dlg.ShowDialog()
     End Sub
 
-    Private Sub BarLargeButtonItem2_ItemClick(sender As Object, e As ItemClickEventArgs) Handles barSupportHelp.ItemClick
+    Private Sub barSupportHelp_ItemClick(sender As Object, e As ItemClickEventArgs) Handles barSupportHelp.ItemClick
         Dim _URL As String = ""
 
         _URL = "http://support.vendor.example"

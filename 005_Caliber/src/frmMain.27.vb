@@ -193,11 +193,11 @@ Partial Public Class frmMain
     End Sub
     'variables/events added to frmMain and frmCentralDisbursing
     Public Sub SelectedABank(sender As APVBCentralDispersing.frmCentralDisbursing)
-        Dim ff As New frmBankManagement(True)
-        ff.LoadForm(True)
+        Dim bankForm As New frmBankManagement(True)
+        bankForm.LoadForm(True)
         ' The bank goes back to the disbursing form only when the user confirms with OK.
-        If ff.ShowDialog = Windows.Forms.DialogResult.OK Then
-            sender.SetBank(ff.Bank)
+        If bankForm.ShowDialog = Windows.Forms.DialogResult.OK Then
+            sender.SetBank(bankForm.Bank)
         End If
     End Sub
 
@@ -326,8 +326,8 @@ Partial Public Class frmMain
                     ' The caption is "Name (Branch)", or just Name when Branch is empty.
                     Dim b1 As New DevExpress.XtraBars.BarButtonItem(BarManager1, xNullFunctions.sNull(dr.Item("Name"), 0, True) & IIf(xNullFunctions.sNull(dr.Item("Branch"), 0, True) = "", "", " (" & xNullFunctions.sNull(dr.Item("Branch"), 0, True) & ")"))
                     ' The click handler rebuilds a Bank from this DataRow.
-                    DirectCast(b1, DevExpress.XtraBars.BarButtonItem).Tag = dr
-                    AddHandler DirectCast(b1, DevExpress.XtraBars.BarButtonItem).ItemClick, AddressOf ValidationMenuItemClick
+                    b1.Tag = dr
+                    AddHandler b1.ItemClick, AddressOf ValidationMenuItemClick
                     Me.tsbCreateValidation.ItemLinks.Add(b1)
                 Next
             End If
