@@ -80,8 +80,7 @@ Public Class ActionLink
         'Try to delete the action row
         Try
             If mPDocID > 0 Then
-                Dim sSql As String = "EXEC [DeleteObject] " & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.ObjectTypes.PDOC_ACTN_LINK, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(mPDocID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-                If Not Globals.DT.ExecuteSQL(sSql, erMsg, Nothing) Then
+                If Not Globals.DT.ExecuteSQL("EXEC [DeleteObject] " & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.ObjectTypes.PDOC_ACTN_LINK, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(mPDocID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True), erMsg, Nothing) Then
                     Return False
                 End If
             End If

@@ -1883,7 +1883,7 @@ Public Class ArchitecturalProcessing
 
                 If sType = Enums.DeliveryMethods.Print Or sType = Enums.DeliveryMethods.Both Or (sType = Enums.DeliveryMethods.Email And bSuccess) Then
 
-                    'PRINTING DOCUMENT LOGIC 07/09/2018 ticket #5543
+                    'PRINTING DOCUMENT LOGIC
 
                     Dim lr As New SendLetterResult(Enums.ObjectTypes.AccountContact, tID)
                     lr.DeliveryMethod = Enums.DeliveryMethods.Print
@@ -1962,7 +1962,7 @@ Public Class ArchitecturalProcessing
         Dim watch As Stopwatch = Stopwatch.StartNew()
 
         Try
-            Dim arb2 As Enums.AccountingBasis = 1
+            Dim arb2 As Enums.AccountingBasis = Enums.AccountingBasis.Accrual
             If Not DT.SelectScalarInteger("SELECT ARBasis FROM Clients WHERE ClientID = " & xNullFunctions.iNull(uap.ClientID, 1, True), arb2, erMsg) Then
                 Return False
             End If
@@ -2147,23 +2147,23 @@ Public Class ArchitecturalProcessing
                             End Try
                         End If
 
-                        Dim aaa = New ArcClasses.ArchitecturalAction
-                        aaa.Action = "Sent '" & arcDoc.Description & "'"
-                        aaa.ActionDate = arcDisplayDate
-                        aaa.ActionType = Enums.ArchitecturalActions.ArchitecturalDocumentSent
-                        aaa.ArchitecturalID = uap.ID
-                        aaa.StageID = arcS.StageID
-                        aaa.DocID = arcDoc.DocumentID
-                        aaa.DocName = arcDoc.Description
+                        Dim sentAction = New ArcClasses.ArchitecturalAction
+                        sentAction.Action = "Sent '" & arcDoc.Description & "'"
+                        sentAction.ActionDate = arcDisplayDate
+                        sentAction.ActionType = Enums.ArchitecturalActions.ArchitecturalDocumentSent
+                        sentAction.ArchitecturalID = uap.ID
+                        sentAction.StageID = arcS.StageID
+                        sentAction.DocID = arcDoc.DocumentID
+                        sentAction.DocName = arcDoc.Description
 
-                        If aaa.Save(erMsg) = False Then
+                        If sentAction.Save(erMsg) = False Then
                             Return False
                         Else
-                            uap.StandardActions.Add(aaa)
+                            uap.StandardActions.Add(sentAction)
                         End If
 
                         ' Code added due to the centralize move to server.  On the workstation side the whole file is moved to the server via the upload. Before it was only the blob field that was being saved
-                        ' Not the whole file. We have to read this file that we just sent to the server wnd save the file to the blob field. trac #2739
+                        ' Not the whole file. We have to read this file that we just sent to the server wnd save the file to the blob field.
                         If File.Exists(tempDir & fileTemp) Then
                             Try
                                 Dim fStream As FileStream = New FileStream(tempDir & fileTemp, FileMode.Open, FileAccess.Read)

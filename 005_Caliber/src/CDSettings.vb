@@ -206,8 +206,7 @@ Public Class CDSettings
     ''' </summary>
     Public Function Save(ByRef erMsg As String) As Boolean
         Try
-            Dim params As OleDb.OleDbParameter() = LoadDBParams()
-            If Not Globals.DT.ExecuteSP("[SaveCDSettings]", params, erMsg) Then
+            If Not Globals.DT.ExecuteSP("[SaveCDSettings]", LoadDBParams(), erMsg) Then
                 Return False
             End If
         Catch ex As Exception

@@ -229,7 +229,7 @@ Partial Public Class DelinquencyProcessing
                                                     [oR].Item("ChargeDate") = CDate(xNullFunctions.dNull(r.Item("PostingDate"))).ToShortDateString
                                                     [oR].Item("ChargeAmount") = Functions.FormatCurrency(xNullFunctions.decNull(r.Item("Amount")), 2, , , , "$")
                                                     [oR].Item("Amount") = inter
-                                                    [oR].Item("Amount") = Math.Truncate(inter * 100) / 100 ' DD 697
+                                                    [oR].Item("Amount") = Math.Truncate(inter * 100) / 100
 
                                                     ' A leading asterisk marks an account that does not
                                                     ' belong to the current owner.

@@ -196,7 +196,7 @@ Partial Public Class DelinquencyProcessing
                             ' minimum of 200, a balance of 150 gives False, and 200 or more gives
                             ' True.
                             If cNoActMin > cTotBal Then
-                                ProcessThisExistingDelinquency = False   '#3369
+                                ProcessThisExistingDelinquency = False
                                 Exit For
                             Else
                                 ProcessThisExistingDelinquency = True
@@ -290,7 +290,7 @@ Partial Public Class DelinquencyProcessing
                             Exit For
                         ElseIf de.NoActionIf Then
                             If cNoActMin > cTotBal Then
-                                ProcessThisExistingDelinquencyByCharge = False   '#3369
+                                ProcessThisExistingDelinquencyByCharge = False
                                 Exit For
                             Else
                                 ProcessThisExistingDelinquencyByCharge = True

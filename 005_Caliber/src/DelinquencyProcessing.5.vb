@@ -283,7 +283,7 @@ Partial Public Class DelinquencyProcessing
                                                 ' charged.
                                                 Dim decAmount As Decimal = DF.Amount
                                                 Dim decEnteredAMount As Decimal = DF.Amount
-                                                Dim decPercent As Boolean = DF.Percentage
+                                                Dim bPercent As Boolean = DF.Percentage
                                                 Dim decPercentAmount As Decimal = DF.PercentageAmount
 
                                                 'Check for Balance Percentage Fee
@@ -316,7 +316,7 @@ Partial Public Class DelinquencyProcessing
                                                     If dfo.StageID = gstage.StageID AndAlso dfo.FeeID = DF.FeeID Then
                                                         decAmount = dfo.Amount
                                                         decEnteredAMount = dfo.Amount
-                                                        decPercent = dfo.Percentage
+                                                        bPercent = dfo.Percentage
                                                         decPercentAmount = dfo.PercentageAmount
                                                         If dfo.Percentage Then
                                                             decAmount = dfo.Amount / 100 * du.ChargesTotal
@@ -367,7 +367,7 @@ Partial Public Class DelinquencyProcessing
                                                     Dim pcid As Integer = cdp.GetPostingCodeIDByFeeType(DF.FeeTypeID)
 
                                                     Dim pfee As New PostableDelinquencyFee(pcid, decAmount, DF.Description, DF.FeeTypeID, DF.FeeTypeName, PostingDate, du.TAcctID, cdp.DelinquencyProcessID, gstage.ProcessDisplayOrder, DF.OptionalItem, icstr)
-                                                    pfee.SetFeeDefinition(DF.FeeID, decEnteredAMount, decPercent, decPercentAmount, du.ChargesTotal)
+                                                    pfee.SetFeeDefinition(DF.FeeID, decEnteredAMount, bPercent, decPercentAmount, du.ChargesTotal)
                                                     'Test to see if the matching fine has already been posted 
                                                     Dim bCreateAndpostThisFee As Boolean = True
                                                     For Each pf As PostableDelinquencyFee In du.GetDelinquencyFees

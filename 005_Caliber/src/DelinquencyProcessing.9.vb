@@ -234,7 +234,7 @@ Partial Public Class DelinquencyProcessing
                                 File.WriteAllText(doc.FilePathRTF, rtf)
                                 ' The lookup searches only the batch being processed
                                 ' (mCurrentPJItems) and yields Nothing when no job matches.
-                                pjj = GetJobItemFromID(CType(iLi, Integer))
+                                pjj = GetJobItemFromID(iLi)
 
                                 'The PDF doesn't exist yet and the RTF does.
                                 If Functions.SaveRTFDocumentAs(doc.FilePathRTF, doc.FilePathPDF, 2, erMsg) AndAlso pjj IsNot Nothing Then

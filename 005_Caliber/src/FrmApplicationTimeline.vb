@@ -325,7 +325,7 @@ Public Class FrmApplicationTimeline
         End If
     End Sub
 
-    Private Sub Panel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlTimeline.Paint
+    Private Sub pnlTimeline_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlTimeline.Paint
         Try
             e.Graphics.FillRectangle(Brushes.White, pnlTimeline.ClientRectangle)
             If mARDateItems Is Nothing Then Exit Sub

@@ -182,9 +182,7 @@ Partial Public Class FrmDelinquencyEntry
                                 ' The actions below need newDEL.DelinquencyID, so they are created
                                 ' only after this save succeeds. A failed save leaves the row in
                                 ' the grid.
-                                Dim success As Boolean = newDEL.Save(error_message)
-
-                                If Not success Then
+                                If Not newDEL.Save(error_message) Then
                                     mARErrors.Add(error_message)
                                 Else
                                     ' Each case gets two actions, an Approval that records the

@@ -236,7 +236,7 @@ Partial Public Class FrmDelinquencyEntry
                 End If
                 ' Character code 8 is Backspace. It shortens the buffer only when the selection
                 ' does not cover the whole text.
-                If Asc(e.KeyChar) = 8 And cb.SelectedText <> cb.Text Then
+                If Asc(e.KeyChar) = Keys.Back And cb.SelectedText <> cb.Text Then
                     If theString.Length > 0 Then
                         theString = theString.Substring(0, theString.Length - 1)
                     End If

@@ -37,7 +37,7 @@ Partial Public Class FrmDelinquencyEntry
     Dim mCurClientID As Int32
 
     Dim mPostPaymentsForDoNotAcceptAccounts As Boolean
-    Dim mPostPaymentsForAccountingHoldAccounts As Boolean 'CAL-2584
+    Dim mPostPaymentsForAccountingHoldAccounts As Boolean
 
     Dim mDSDel As DataSet
 

@@ -15,7 +15,6 @@ Partial Public Class FrmGroupedDelinquency
     ''' <summary>
     ''' Allow users to close all selected delinquencies attached to this grouped delinquency item
     ''' </summary>
-    ''' <remarks>6/28/05 (LW 1693)</remarks>
     Private Sub btnCloseDelinquencies_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCloseDelinquencies.Click
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "Toolboxes.Delinquency Viewer.Grouped Delinquency", New Object() {sender, e}, False)
         Dim stMethodProcessingTime As Stopwatch = Stopwatch.StartNew()
@@ -213,7 +212,7 @@ Partial Public Class FrmGroupedDelinquency
         End Try
     End Function
 
-    Public Sub SetProperties(ByVal gv As DevExpress.XtraGrid.Views.Grid.GridView, ByVal dg As DevExpress.XtraGrid.GridControl) ' 6/17/2015 Case:35892
+    Public Sub SetProperties(ByVal gv As DevExpress.XtraGrid.Views.Grid.GridView, ByVal dg As DevExpress.XtraGrid.GridControl)
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "Toolboxes.Delinquency Viewer.Grouped Delinquency", New Object() {gv, dg}, False)
         Dim stMethodProcessingTime As Stopwatch = Stopwatch.StartNew()
         Try
@@ -254,7 +253,7 @@ Partial Public Class FrmGroupedDelinquency
                 ' it.
                 Dim iVerticalLineWidth As Integer = If(gv.OptionsView.ShowVerticalLines <> DevExpress.Utils.DefaultBoolean.False, 1, 0)
                 For Each gcCol As DevExpress.XtraGrid.Columns.GridColumn In gv.VisibleColumns
-                    ' 7/16/2012 Case:28440 Add 1 pixel to the column width (a line that separates the columns)
+                    ' Add 1 pixel to the column width (a line that separates the columns)
                     iCurrentVisibleWidth += (gcCol.GetBestWidth() + iVerticalLineWidth)
                 Next
                 ' If the data is all smaller than the view, then set the column auto width to true. It doesn't 

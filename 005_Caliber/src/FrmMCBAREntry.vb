@@ -274,8 +274,7 @@ Public Class frmMCBAREntry
 
         If dg.InvokeRequired Then
             Dim d As New DEL_GetDGRowCount(AddressOf GetDGRowCount_THREADSAFE)
-            Dim iRows As Integer = dg.Invoke(d, New Object() {dg})
-            Return iRows
+            Return dg.Invoke(d, New Object() {dg})
         Else
             Return dg.Rows.Count
         End If

@@ -316,8 +316,7 @@ Partial Module Functions
           emlMsg.Body = LocalEmailBody
           'enable Return Receipt
           If LocalEmailReturnReceipt = True AndAlso emlMsg.ReplyToList.Count > 0 Then
-            Dim rcptTo As MailAddress = emlMsg.ReplyToList.Item(0)
-            emlMsg.Headers.Add("Disposition-Notification-To", rcptTo.Address)
+            emlMsg.Headers.Add("Disposition-Notification-To", emlMsg.ReplyToList.Item(0).Address)
           End If
 
           ' All mail variables are in place at this point

@@ -172,7 +172,6 @@ Partial Module Functions
                     End If
 
                     'Do not merge intro letters into the main letter.
-                    'Ticket:  86413
                     If pDoc.MailingType = AlmeVo.Enums.DelinquencyMailingTypes.ArmIntroductoryLetter And bGoCoding = True Then bGoCoding = False
 
                     If bGoCoding Then
@@ -281,7 +280,6 @@ Partial Module Functions
     ''' next row definition.
     ''' </summary>
     Public Function IsFieldCodeInsideATable(rtf As String, tfc As Common_Objects.TemplateFieldCode) As Boolean
-        '16416
         Dim FCWithIdentifier As String = tfc.Code.Insert(tfc.Code.Length - 1, "\v fc:" & tfc.ID & "\v0")
         Dim findFC As Integer = rtf.IndexOf(FCWithIdentifier)
         If findFC = -1 Then Return False

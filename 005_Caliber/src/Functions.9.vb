@@ -357,7 +357,7 @@ Partial Module Functions
         If gErrorLoggingIsOn Then
             ' Each line looks like "timestamp:  (MethodName)  message", and the method part is
             ' left out when methodName is empty.
-            Dim errString As String = CStr(Now.ToString) & ":  " & IIf(methodName <> "", "(" & methodName & ")  ", "") & errorString & vbCrLf
+            Dim errString As String = Now.ToString & ":  " & IIf(methodName <> "", "(" & methodName & ")  ", "") & errorString & vbCrLf
             ' gUserSettingsPath is joined directly to the file name, so it must end with a path
             ' separator. AppendAllText creates the file if it does not exist.
             File.AppendAllText(gUserSettingsPath & "CaliberErrors.log", errString)

@@ -483,8 +483,7 @@ FinishedLooking:
          Optional CurrencySymbol As String = "$") As String
 
 
-        Dim isNum As Boolean = IsNumeric(Expression)
-        If isNum Then
+        If IsNumeric(Expression) Then
             Dim formattedString As String = Microsoft.VisualBasic.Strings.FormatCurrency(Expression, NumDigitsAfterDecimal, IncludeLeadingDigit, UseParensForNegativeNumbers, GroupDigits)
             ' The symbol swap only changes the output when the current culture's format uses "$".
             ' For example, 1234.5 with "€" under en-US gives "€1,234.50".

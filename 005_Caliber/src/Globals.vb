@@ -15,7 +15,7 @@ Imports ArcClasses
 Module Globals
     Private mg As MiniGlobals
 
-    'AC2020-122- Office 2019 write performance issues.
+    'Office 2019 write performance issues.
     Public gWordVersion As Enums.OfficeVersions
     Public gExcelVersion As Enums.OfficeVersions
 

@@ -23,76 +23,76 @@ Friend Class IrisValidator
 			' upper case only, so "tx" fails. The phone pattern makes its whole group optional, so
 			' an empty phone passes.
 			rules = New List(Of IrisValidationRule) From {
-			 New IrisValidationRule("1099-NEC", CInt(4), "Payer Taxpayer ID Number*", "123-23-1234", "Digits and dashes only. Business TINs (EIN) must be in XX-XXXXXXX format. Caliber does not " &
+			 New IrisValidationRule("1099-NEC", 4, "Payer Taxpayer ID Number*", "123-23-1234", "Digits and dashes only. Business TINs (EIN) must be in XX-XXXXXXX format. Caliber does not " &
 				"support other Payer types", "^\d{2}-\d{7}$"),
-			 New IrisValidationRule("1099-NEC", CInt(6), "Payer Business or Entity Name Line 1", "Pat Rivera Company", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 6, "Payer Business or Entity Name Line 1", "Pat Rivera Company", "•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses 0, ampersand (&), and apostrophe (')<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 #()&'-]{0,40}$"),
-			 New IrisValidationRule("1099-NEC", CInt(7), "Payer Business or Entity Name Line 2", "", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 7, "Payer Business or Entity Name Line 2", "", "•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses (), ampersand (&), apostrophe ('), slash (/), and percent (%)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 #()&'/%-]{0,40}$"),
-			 New IrisValidationRule("1099-NEC", CInt(13), "Payer Address Line 1*", "1234 Midway Rd", "•Length: Max 35 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 13, "Payer Address Line 1*", "1234 Midway Rd", "•Length: Max 35 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) ampersand (&)<br />" &
 				"apostrophe ( ' )<br />" &
 				"period ( . ) hash ( # )<br />" &
 				"space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 &'.#-]{1,35}$"),
-			 New IrisValidationRule("1099-NEC", CInt(14), "Payer Address Line 2", "", "•Length: Max 35 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 14, "Payer Address Line 2", "", "•Length: Max 35 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) ampersand (&)<br />" &
 				"apostrophe ( ' )<br />" &
 				"period ( . ) hash ( # )<br />" &
 				"space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 &'.#-]{0,35}$"),
-			 New IrisValidationRule("1099-NEC", CInt(15), "Payer City/Town*", "Dallas", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 15, "Payer City/Town*", "Dallas", "•Length: Max 40 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) ampersand (&)<br />" &
 				"apostrophe ( ' )<br />" &
 				"period ( . ) space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 &'.-]{1,40}$"),
-			 New IrisValidationRule("1099-NEC", CInt(16), "Payer State/Province/Territory *", "Texas (TX)", "•Must be entered as their 2 letter abbreviation<br />" &
+			 New IrisValidationRule("1099-NEC", 16, "Payer State/Province/Territory *", "Texas (TX)", "•Must be entered as their 2 letter abbreviation<br />" &
 				"•Link to 2 letter abbreviation: https://www.irs.gov/pub/irsutl/zip_code_and_state_abbreviations.pdf",
 				"^(AL|AK|AZ|AR|CA|CO|CT|DE|DC|FL|GA|HI|ID|IL|IN|IA|KS|KY|LA|ME|MD|MA|MI|MN|MS|MO|MT|NE|NV|NH|NJ|NM|NY|NC|ND|OH|OK|OR|PA|RI|SC|SD|TN|TX|UT|VT|VA|WA|WV|WI|WY|AS|FM|GU|MH|MP|PW|PR|VI|AA|AE|AP)$"),
-			 New IrisValidationRule("1099-NEC", CInt(17), "Payer ZIP/Postal Code*", "12309", "ZIP/Postal Code must be exactly 5, 9 or 12 digits<br />", "^\d{5}(\d{4})?(\d{3})?$"),
-			 New IrisValidationRule("1099-NEC", CInt(19), "Payer Phone", "2145555555", "•Domestic Phone must be in one of the following formats: 1231231234, 123-123-1234, (123) 123-1234<br />" &
+			 New IrisValidationRule("1099-NEC", 17, "Payer ZIP/Postal Code*", "12309", "ZIP/Postal Code must be exactly 5, 9 or 12 digits<br />", "^\d{5}(\d{4})?(\d{3})?$"),
+			 New IrisValidationRule("1099-NEC", 19, "Payer Phone", "2145555555", "•Domestic Phone must be in one of the following formats: 1231231234, 123-123-1234, (123) 123-1234<br />" &
 				"•International Phone must be 15 digits or less and may only include the " & Chr(34) & "+" & Chr(34) & " symbol at the beginning",
 				"^(?:\d{10}|\d{3}-\d{3}-\d{4}|\(\d{3}\) \d{3}-\d{4}|\+?\d{1,15})?$"),
-			 New IrisValidationRule("1099-NEC", CInt(22), "Recipient Taxpayer ID Number", "123-23-1234", "•Business TINs (EIN, QI-EIN) must be in XX-XXXXXXX format<br />" &
+			 New IrisValidationRule("1099-NEC", 22, "Recipient Taxpayer ID Number", "123-23-1234", "•Business TINs (EIN, QI-EIN) must be in XX-XXXXXXX format<br />" &
 				"•Individual TINs (SSN, ITIN, ATIN) must be in XXX-XX-XXXX format<br />" &
 				"•Undeterminable TINs (UND) must be in XXXXXXXXX format", "^(?:\d{2}-\d{7}|\d{3}-\d{2}-\d{4}|\d{9})$"),
-			 New IrisValidationRule("1099-NEC", CInt(24), "Recipient Business or Entity Name Line 1", "ABC123", "•Required if Name Type = " & Chr(34) & "B" & Chr(34) & " (Business)<br />" &
+			 New IrisValidationRule("1099-NEC", 24, "Recipient Business or Entity Name Line 1", "ABC123", "•Required if Name Type = " & Chr(34) & "B" & Chr(34) & " (Business)<br />" &
 				"•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses 0, ampersand (&), and apostrophe (')<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 #()&'-]{0,40}$"),
-			 New IrisValidationRule("1099-NEC", CInt(25), "Recipient Business or Entity Name Line 2", "", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 25, "Recipient Business or Entity Name Line 2", "", "•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses (), ampersand (&), apostrophe ('), slash (/), and percent (%)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 #()&'/%-]{0,40}$"),
-			 New IrisValidationRule("1099-NEC", CInt(26), "Recipient First Name", "Alex", "•Required if Name Type = " & Chr(34) & "I" & Chr(34) & " (Indiviual)<br />" &
+			 New IrisValidationRule("1099-NEC", 26, "Recipient First Name", "Alex", "•Required if Name Type = " & Chr(34) & "I" & Chr(34) & " (Indiviual)<br />" &
 				"•Required if Last Name is filled out<br />" &
 				"•Length: Max 20 characters<br />" &
 				"•May only contain alphabet letters, blanks ( ) and hyphens (-)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z -]{0,20}$"),
-			 New IrisValidationRule("1099-NEC", CInt(27), "Recipient Middle Name", "Morgan", "•Length: Max 20 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 27, "Recipient Middle Name", "Morgan", "•Length: Max 20 characters<br />" &
 				"•May only contain alphabet letters, blanks ( ) and hyphens (-)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z -]{0,20}$"),
-			 New IrisValidationRule("1099-NEC", CInt(28), "Recipient Last Name (Surname)", "Rivera", "•Required if Name Type = " & Chr(34) & "I" & Chr(34) & " (Individual)<br />" &
+			 New IrisValidationRule("1099-NEC", 28, "Recipient Last Name (Surname)", "Rivera", "•Required if Name Type = " & Chr(34) & "I" & Chr(34) & " (Individual)<br />" &
 				"•Required if First Name is filled out<br />" &
 				"•Length: Max 20 characters<br />" &
 				"•May only contain alphabet letters, blanks ( ) and hyphens (-)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z -]{0,20}$"),
-			 New IrisValidationRule("1099-NEC", CInt(29), "Recipient Suffix", "", "•Length: Max 20 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 29, "Recipient Suffix", "", "•Length: Max 20 characters<br />" &
 				"•May only contain alphabet letters, blanks ( ) and hyphens (-)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z -]{0,20}$"),
-			 New IrisValidationRule("1099-NEC", CInt(31), "Recipient Address Line 1*", "1234 Midway Rd", "•Length: Max 35 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 31, "Recipient Address Line 1*", "1234 Midway Rd", "•Length: Max 35 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) slash ( / )<br />" &
 				"space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 /-]{1,35}$"),
-			 New IrisValidationRule("1099-NEC", CInt(32), "Recipient Address Line 2", "", "•Length: Max 35 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 32, "Recipient Address Line 2", "", "•Length: Max 35 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) slash ( / )<br />" &
 				"space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 /-]{0,35}$"),
-			 New IrisValidationRule("1099-NEC", CInt(33), "Recipient City/Town*", "Dallas", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-NEC", 33, "Recipient City/Town*", "Dallas", "•Length: Max 40 characters<br />" &
 				"•May only be alphabet characters and the following special characters: space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 ]{1,40}$"),
-			 New IrisValidationRule("1099-NEC", CInt(34), "Recipient State/Province/Territory *", "TX", "[Domestic]<br />" &
+			 New IrisValidationRule("1099-NEC", 34, "Recipient State/Province/Territory *", "TX", "[Domestic]<br />" &
 				"•Must be entered as their 2 letter abbreviation<br />" &
 				"•Link to 2 letter abbreviation: https://www.irs.gov/pub/irsutl/zip_code_and_state_abbreviations.pdf<br />" &
 				"<br />" &
@@ -101,7 +101,7 @@ Friend Class IrisValidator
 				"•Alpha-numeric characters (A-Z, 0-9) and spaces only<br />" &
 				"•May not contain leading, trailing, and adjacent spaces",
 				"^(AL|AK|AZ|AR|CA|CO|CT|DE|DC|FL|GA|HI|ID|IL|IN|IA|KS|KY|LA|ME|MD|MA|MI|MN|MS|MO|MT|NE|NV|NH|NJ|NM|NY|NC|ND|OH|OK|OR|PA|RI|SC|SD|TN|TX|UT|VT|VA|WA|WV|WI|WY|AS|FM|GU|MH|MP|PW|PR|VI|AA|AE|AP)$"),
-			 New IrisValidationRule("1099-NEC", CInt(35), "Recipient ZIP/Postal Code*", "12309", "[Domestic]<br />" &
+			 New IrisValidationRule("1099-NEC", 35, "Recipient ZIP/Postal Code*", "12309", "[Domestic]<br />" &
 				"•Length: Exactly 5, 9 or 12 characters<br />" &
 				"•Digits only<br />" &
 				"<br />" &
@@ -109,76 +109,76 @@ Friend Class IrisValidator
 				"[Foreign]<br />" &
 				"•Length: Max 9 characters<br />" &
 				"•Alpha-numeric characters only (A-Z, 0-9)", "^\d{5}(\d{4})?(\d{3})?$"),
-			 New IrisValidationRule("1099-MISC", CInt(4), "Payer Taxpayer ID Number*", "123-23-1234", "Digits and dashes only. Business TINs (EIN) must be in XX-XXXXXXX format. Caliber does not " &
+			 New IrisValidationRule("1099-MISC", 4, "Payer Taxpayer ID Number*", "123-23-1234", "Digits and dashes only. Business TINs (EIN) must be in XX-XXXXXXX format. Caliber does not " &
 				"support other Payer types", "^\d{2}-\d{7}$"),
-			 New IrisValidationRule("1099-MISC", CInt(6), "Payer Business or Entity Name Line 1", "Pat Rivera Company", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 6, "Payer Business or Entity Name Line 1", "Pat Rivera Company", "•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses 0, ampersand (&), and apostrophe (')<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 #()&'-]{0,40}$"),
-			 New IrisValidationRule("1099-MISC", CInt(7), "Payer Business or Entity Name Line 2", "", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 7, "Payer Business or Entity Name Line 2", "", "•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses (), ampersand (&), apostrophe ('), slash (/), and percent (%)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 #()&'/%-]{0,40}$"),
-			 New IrisValidationRule("1099-MISC", CInt(13), "Payer Address Line 1*", "1234 Midway Rd", "•Length: Max 35 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 13, "Payer Address Line 1*", "1234 Midway Rd", "•Length: Max 35 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) ampersand (&)<br />" &
 				"apostrophe ( ' )<br />" &
 				"period ( . ) hash ( # )<br />" &
 				"space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 &'.#-]{1,35}$"),
-			 New IrisValidationRule("1099-MISC", CInt(14), "Payer Address Line 2", "", "•Length: Max 35 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 14, "Payer Address Line 2", "", "•Length: Max 35 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) ampersand (&)<br />" &
 				"apostrophe ( ' )<br />" &
 				"period ( . ) hash ( # )<br />" &
 				"space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 &'.#-]{0,35}$"),
-			 New IrisValidationRule("1099-MISC", CInt(15), "Payer City/Town*", "Dallas", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 15, "Payer City/Town*", "Dallas", "•Length: Max 40 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) ampersand (&)<br />" &
 				"apostrophe ( ' )<br />" &
 				"period ( . ) space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 &'.-]{1,40}$"),
-			 New IrisValidationRule("1099-MISC", CInt(16), "Payer State/Province/Territory *", "Texas (TX)", "•Must be entered as their 2 letter abbreviation<br />" &
+			 New IrisValidationRule("1099-MISC", 16, "Payer State/Province/Territory *", "Texas (TX)", "•Must be entered as their 2 letter abbreviation<br />" &
 				"•Link to 2 letter abbreviation: https://www.irs.gov/pub/irsutl/zip_code_and_state_abbreviations.pdf",
 				"^(AL|AK|AZ|AR|CA|CO|CT|DE|DC|FL|GA|HI|ID|IL|IN|IA|KS|KY|LA|ME|MD|MA|MI|MN|MS|MO|MT|NE|NV|NH|NJ|NM|NY|NC|ND|OH|OK|OR|PA|RI|SC|SD|TN|TX|UT|VT|VA|WA|WV|WI|WY|AS|FM|GU|MH|MP|PW|PR|VI|AA|AE|AP)$"),
-			 New IrisValidationRule("1099-MISC", CInt(17), "Payer ZIP/Postal Code*", "12309", "ZIP/Postal Code must be exactly 5, 9 or 12 digits<br />", "^\d{5}(\d{4})?(\d{3})?$"),
-			 New IrisValidationRule("1099-MISC", CInt(19), "Payer Phone", "2145555555", "•Domestic Phone must be in one of the following formats: 1231231234, 123-123-1234, (123) 123-1234<br />" &
+			 New IrisValidationRule("1099-MISC", 17, "Payer ZIP/Postal Code*", "12309", "ZIP/Postal Code must be exactly 5, 9 or 12 digits<br />", "^\d{5}(\d{4})?(\d{3})?$"),
+			 New IrisValidationRule("1099-MISC", 19, "Payer Phone", "2145555555", "•Domestic Phone must be in one of the following formats: 1231231234, 123-123-1234, (123) 123-1234<br />" &
 				"•International Phone must be 15 digits or less and may only include the " & Chr(34) & "+" & Chr(34) & " symbol at the beginning",
 				"^(?:\d{10}|\d{3}-\d{3}-\d{4}|\(\d{3}\) \d{3}-\d{4}|\+?\d{1,15})?$"),
-			 New IrisValidationRule("1099-MISC", CInt(22), "Recipient Taxpayer ID Number", "123-23-1234", "•Business TINs (EIN, QI-EIN) must be in XX-XXXXXXX format<br />" &
+			 New IrisValidationRule("1099-MISC", 22, "Recipient Taxpayer ID Number", "123-23-1234", "•Business TINs (EIN, QI-EIN) must be in XX-XXXXXXX format<br />" &
 				"•Individual TINs (SSN, ITIN, ATIN) must be in XXX-XX-XXXX format<br />" &
 				"•Undeterminable TINs (UND) must be in XXXXXXXXX format", "^(?:\d{2}-\d{7}|\d{3}-\d{2}-\d{4}|\d{9})$"),
-			 New IrisValidationRule("1099-MISC", CInt(24), "Recipient Business or Entity Name Line 1", "ABC123", "•Required if Name Type = " & Chr(34) & "B" & Chr(34) & " (Business)<br />" &
+			 New IrisValidationRule("1099-MISC", 24, "Recipient Business or Entity Name Line 1", "ABC123", "•Required if Name Type = " & Chr(34) & "B" & Chr(34) & " (Business)<br />" &
 				"•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses 0, ampersand (&), and apostrophe (')<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 #()&'-]{0,40}$"),
-			 New IrisValidationRule("1099-MISC", CInt(25), "Recipient Business or Entity Name Line 2", "", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 25, "Recipient Business or Entity Name Line 2", "", "•Length: Max 40 characters<br />" &
 				"•May only contain alphabet letters, numbers, blank space (), and the following special characters: hyphen (-), pound (#), parentheses (), ampersand (&), apostrophe ('), slash (/), and percent (%)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 #()&'/%-]{0,40}$"),
-			 New IrisValidationRule("1099-MISC", CInt(26), "Recipient First Name", "Alex", "•Required if Name Type = " & Chr(34) & "I" & Chr(34) & " (Indiviual)<br />" &
+			 New IrisValidationRule("1099-MISC", 26, "Recipient First Name", "Alex", "•Required if Name Type = " & Chr(34) & "I" & Chr(34) & " (Indiviual)<br />" &
 				"•Required if Last Name is filled out<br />" &
 				"•Length: Max 20 characters<br />" &
 				"•May only contain alphabet letters, blanks ( ) and hyphens (-)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z -]{0,20}$"),
-			 New IrisValidationRule("1099-MISC", CInt(27), "Recipient Middle Name", "Morgan", "•Length: Max 20 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 27, "Recipient Middle Name", "Morgan", "•Length: Max 20 characters<br />" &
 				"•May only contain alphabet letters, blanks ( ) and hyphens (-)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z -]{0,20}$"),
-			 New IrisValidationRule("1099-MISC", CInt(28), "Recipient Last Name (Surname)", "Rivera", "•Required if Name Type = " & Chr(34) & "I" & Chr(34) & " (Individual)<br />" &
+			 New IrisValidationRule("1099-MISC", 28, "Recipient Last Name (Surname)", "Rivera", "•Required if Name Type = " & Chr(34) & "I" & Chr(34) & " (Individual)<br />" &
 				"•Required if First Name is filled out<br />" &
 				"•Length: Max 20 characters<br />" &
 				"•May only contain alphabet letters, blanks ( ) and hyphens (-)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z -]{0,20}$"),
-			 New IrisValidationRule("1099-MISC", CInt(29), "Recipient Suffix", "", "•Length: Max 20 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 29, "Recipient Suffix", "", "•Length: Max 20 characters<br />" &
 				"•May only contain alphabet letters, blanks ( ) and hyphens (-)<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z -]{0,20}$"),
-			 New IrisValidationRule("1099-MISC", CInt(31), "Recipient Address Line 1*", "1234 Midway Rd", "•Length: Max 35 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 31, "Recipient Address Line 1*", "1234 Midway Rd", "•Length: Max 35 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) slash ( / )<br />" &
 				"space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 /-]{1,35}$"),
-			 New IrisValidationRule("1099-MISC", CInt(32), "Recipient Address Line 2", "", "•Length: Max 35 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 32, "Recipient Address Line 2", "", "•Length: Max 35 characters<br />" &
 				"•May only be alpha-numeric characters and the following special characters: hyphen ( - ) slash ( / )<br />" &
 				"space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 /-]{0,35}$"),
-			 New IrisValidationRule("1099-MISC", CInt(33), "Recipient City/Town*", "Dallas", "•Length: Max 40 characters<br />" &
+			 New IrisValidationRule("1099-MISC", 33, "Recipient City/Town*", "Dallas", "•Length: Max 40 characters<br />" &
 				"•May only be alphabet characters and the following special characters: space ( )<br />" &
 				"•May not contain leading, trailing, and adjacent spaces", "^[a-zA-Z0-9 ]{1,40}$"),
-			 New IrisValidationRule("1099-MISC", CInt(34), "Recipient State/Province/Territory *", "TX", "[Domestic]<br />" &
+			 New IrisValidationRule("1099-MISC", 34, "Recipient State/Province/Territory *", "TX", "[Domestic]<br />" &
 				"•Must be entered as their 2 letter abbreviation<br />" &
 				"•Link to 2 letter abbreviation: https://www.irs.gov/pub/irsutl/zip_code_and_state_abbreviations.pdf<br />" &
 				"<br />" &
@@ -187,7 +187,7 @@ Friend Class IrisValidator
 				"•Alpha-numeric characters (A-Z, 0-9) and spaces only<br />" &
 				"•May not contain leading, trailing, and adjacent spaces",
 				"^(AL|AK|AZ|AR|CA|CO|CT|DE|DC|FL|GA|HI|ID|IL|IN|IA|KS|KY|LA|ME|MD|MA|MI|MN|MS|MO|MT|NE|NV|NH|NJ|NM|NY|NC|ND|OH|OK|OR|PA|RI|SC|SD|TN|TX|UT|VT|VA|WA|WV|WI|WY|AS|FM|GU|MH|MP|PW|PR|VI|AA|AE|AP)$"),
-			 New IrisValidationRule("1099-MISC", CInt(35), "Recipient ZIP/Postal Code*", "12309", "[Domestic]<br />" &
+			 New IrisValidationRule("1099-MISC", 35, "Recipient ZIP/Postal Code*", "12309", "[Domestic]<br />" &
 				"•Length: Exactly 5, 9 or 12 characters<br />" &
 				"•Digits only<br />" &
 				"<br />" &

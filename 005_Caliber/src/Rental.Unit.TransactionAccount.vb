@@ -167,7 +167,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 			' The running balance starts at zero and adds each transaction in collection order.
 			' For example, 100 then -40 gives balances of 100 and 60.
 			bal += tx.Amount
-			html &= "<tr><td>" & tx.PostingDate.ToShortDateString & "</td><td>" & System.Net.WebUtility.HtmlEncode(tx.PostingCode.PostingCode) & "</td><td>" & System.Net.WebUtility.HtmlEncode(tx.Description) & "</td><td>" & System.Net.WebUtility.HtmlEncode(CStr(tx.RefNumber)) &
+			html &= "<tr><td>" & tx.PostingDate.ToShortDateString & "</td><td>" & System.Net.WebUtility.HtmlEncode(tx.PostingCode.PostingCode) & "</td><td>" & System.Net.WebUtility.HtmlEncode(tx.Description) & "</td><td>" & System.Net.WebUtility.HtmlEncode(tx.RefNumber) &
 				"</td><td style=""text-align: right"">" & FormatCurrency(tx.Amount, -1, , , , "$") &
 				"</td><td style=""text-align: right"">" & FormatCurrency(bal, -1, , , , "$") & "</td></tr>"
 		Next

@@ -252,13 +252,13 @@ Partial Public Class Statements
                         For Each curTrans As TransactionItem In objTransList
                             Dim rowString As String = ""
 
-                            rowString = CStr(curTrans.TransactionDate.ToShortDateString()) & " "
+                            rowString = curTrans.TransactionDate.ToShortDateString() & " "
                             ' The type and the description each get a trailing space only when
                             ' non-empty, so the Previous Balance line has no double space.
                             rowString &= curTrans.LineType & IIf(curTrans.LineType = "", "", " ")
                             rowString &= curTrans.Description & IIf(curTrans.Description = "", "", " ")
 
-                            rowString += Functions.FormatCurrency(CDec(curTrans.Amount), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$")
+                            rowString += Functions.FormatCurrency(curTrans.Amount, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$")
                             arFileItems.Add(rowString)
                             iItemsPrinted += 1
 
@@ -267,7 +267,7 @@ Partial Public Class Statements
                         'Add in the QR Code
                         If AlmeVo.sNull(UnitRow.Item("IncludeQRCodeStatements"), 0, True).ToLower = "true" AndAlso bIsACHAccount = False Then
                             ' The QR Code could not be calculated earlier if it was based on the account balance...
-                            'Adding this as a fix for Bug 9015, but requesting an INI setting to make sure this has no effect on any internal processes.
+                            'Adding this as a fix, but requesting an INI setting to make sure this has no effect on any internal processes.
                             While arFileItems.Count < 21
                                 ' This padding puts the QR link at index 21 only when fewer than
                                 ' two lines were printed. Otherwise the link lands right after the

@@ -243,8 +243,7 @@ Partial Public Class Statements
                         For Each entry As TransactionItem In tlProcessList
                             Dim tLineRec As String = ""
 
-                            Dim dt As Date = entry.TransactionDate
-                            tLineRec = dt.ToShortDateString() & " "
+                            tLineRec = entry.TransactionDate.ToShortDateString() & " "
 
                             tLineRec = tLineRec & entry.LineType & IIf(entry.LineType = "", "", " ")
                             tLineRec = tLineRec & entry.Description & IIf(entry.Description = "", "", " ")

@@ -391,12 +391,12 @@ Partial Public Class Statements
 					ProcessDateAndMemberNumber.TotalWidth = CType(lmargin * 0.3, Single)
 
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Due Date", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Due Date", fontHeaderTextBold))
 					cell.Border = iTextSharp.text.Rectangle.BOX
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					ProcessDateAndMemberNumber.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Account Number", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Account Number", fontHeaderTextBold))
 					cell.Border = iTextSharp.text.Rectangle.BOX
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					ProcessDateAndMemberNumber.AddCell(cell)
@@ -404,9 +404,9 @@ Partial Public Class Statements
 					' Any due date before 2001 is treated as unset and prints "Upon Receipt". The
 					' coupon applies the same rule.
 					If ddueDate < #1/1/2001# Then
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Upon Receipt", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Upon Receipt", fontHeaderText))
 					Else
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(ddueDate.ToShortDateString(), fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(ddueDate.ToShortDateString(), fontHeaderText))
 					End If
 					cell.Border = iTextSharp.text.Rectangle.BOX
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
@@ -414,7 +414,7 @@ Partial Public Class Statements
 
 					Dim sAcctNumber As String = GetAccountNumber(iClientID, CurBank, ssAcctNum, iTAcct, btestMode)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(sAcctNumber, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(sAcctNumber, fontHeaderText))
 					cell.Border = iTextSharp.text.Rectangle.BOX
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					ProcessDateAndMemberNumber.AddCell(cell)
@@ -429,7 +429,7 @@ Partial Public Class Statements
 						Dim tAch As New iTextSharp.text.pdf.PdfPTable(widths5)
 						tAch.TotalWidth = CType(lmargin * 0.3, Single)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(gMgmtCO.AchStatementNote, fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(gMgmtCO.AchStatementNote, fontHeaderTextBold))
 						cell.Border = iTextSharp.text.Rectangle.BOX
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						tAch.AddCell(cell)
@@ -454,7 +454,7 @@ Partial Public Class Statements
 					Dim DocTypeHeaderTable As New iTextSharp.text.pdf.PdfPTable(1)	'New Table for months column
 					DocTypeHeaderTable.TotalWidth = lmargin
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Statement", fontDocTypeHeader)), iTextSharp.text.pdf.PdfPCell)	'	Create Cell & Add Content
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Statement", fontDocTypeHeader))	'	Create Cell & Add Content
 					cell.Border = 0																				'	Zero out border setting
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER												'	Center the content
 					DocTypeHeaderTable.AddCell(cell)															'	Add New Cell
@@ -494,7 +494,7 @@ Partial Public Class Statements
 
 					objContentByte.SetFontAndSize(bf, 9)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_DisplayName")), fontDeliveryAddressAND)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_DisplayName")), fontDeliveryAddressAND))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					table2ColOwner.AddCell(cell)
@@ -502,29 +502,29 @@ Partial Public Class Statements
 					' tableBody cells go in pairs, with an owner line on the left and an empty
 					' cell on the right. An unpaired cell would shift every later line into the
 					' other column.
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_DisplayName")), fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_DisplayName")), fontDeliveryAddressOwner))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					tableBody.AddCell(cell)
 
 
 					If xNullFunctions.sNull(dr("r_InCareOf")) <> "" Then
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						table2ColAddress.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("C/O " & xNullFunctions.sNull(dr("r_InCareOf")), fontDeliveryAddressAND)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("C/O " & xNullFunctions.sNull(dr("r_InCareOf")), fontDeliveryAddressAND))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						table2ColOwner.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						tableBody.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("C/O " & xNullFunctions.sNull(dr("r_InCareOf")), fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("C/O " & xNullFunctions.sNull(dr("r_InCareOf")), fontDeliveryAddressOwner))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						tableBody.AddCell(cell)
@@ -546,34 +546,34 @@ Partial Public Class Statements
 					RE = "RE: " & xNullFunctions.sNull(dr("u_Address1")) &
 						IIf(xNullFunctions.sNull(dr("u_UnitNumber")) = "", "", " # " & xNullFunctions.sNull(dr("u_UnitNumber")))
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(RE, fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(RE, fontDeliveryAddressOwner))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					table2ColAddress.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					tableBody.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(CType(xNullFunctions.sNull(dr("r_Address1")) &
-										 CType(IIf(xNullFunctions.sNull(dr("r_UnitNumber")) <> "", " # " & xNullFunctions.sNull(dr("r_UnitNumber")), ""), String), String), fontDeliveryAddressAND)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Address1")) &
+										 CType(IIf(xNullFunctions.sNull(dr("r_UnitNumber")) <> "", " # " & xNullFunctions.sNull(dr("r_UnitNumber")), ""), String), fontDeliveryAddressAND))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					table2ColOwner.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(CType(xNullFunctions.sNull(dr("r_Address1")) &
-										 CType(IIf(xNullFunctions.sNull(dr("r_UnitNumber")) <> "", " # " & xNullFunctions.sNull(dr("r_UnitNumber")), ""), String), String), fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Address1")) &
+										 CType(IIf(xNullFunctions.sNull(dr("r_UnitNumber")) <> "", " # " & xNullFunctions.sNull(dr("r_UnitNumber")), ""), String), fontDeliveryAddressOwner))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					tableBody.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("       " & PropAddress, fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("       " & PropAddress, fontDeliveryAddressOwner))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					table2ColAddress.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 					tableBody.AddCell(cell)
@@ -588,64 +588,64 @@ Partial Public Class Statements
 					paymentAdrs = paymentAdrs & CType(IIf(paymentAdrs = "", "", " "), String) & xNullFunctions.sNull(dr("r_ZipCode"))
 
 					If xNullFunctions.sNull(dr("r_Address2")) <> "" Then
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Address2")), fontDeliveryAddressAND)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Address2")), fontDeliveryAddressAND))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						table2ColOwner.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 						table2ColAddress.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Address2")), fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Address2")), fontDeliveryAddressOwner))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						tableBody.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 						tableBody.AddCell(cell)
 					End If
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(paymentAdrs, fontDeliveryAddressAND)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(paymentAdrs, fontDeliveryAddressAND))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					table2ColOwner.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(paymentAdrs, fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(paymentAdrs, fontDeliveryAddressOwner))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					tableBody.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 					table2ColAddress.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 					cell.Border = 0
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 					tableBody.AddCell(cell)
 
 					If xNullFunctions.sNull(dr("r_Country")) <> "" Then
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Country")), fontDeliveryAddressAND)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Country")), fontDeliveryAddressAND))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						table2ColOwner.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Country")), fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(xNullFunctions.sNull(dr("r_Country")), fontDeliveryAddressOwner))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						tableBody.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 						table2ColAddress.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontDeliveryAddressOwner))
 						cell.Border = 0
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 						tableBody.AddCell(cell)
@@ -660,16 +660,16 @@ Partial Public Class Statements
 					SNtable.TotalWidth = lmargin
 
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(sClientNoteString, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(sClientNoteString, fontHeaderText))
 					cell.Border = 0
 					SNtable.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("")), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(""))
 					cell.Border = 0
 					cell.MinimumHeight = 2
 					SNtable.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(gMgmtCO.StatementNote, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(gMgmtCO.StatementNote, fontHeaderText))
 					cell.Border = 0
 					SNtable.AddCell(cell)
 
@@ -693,41 +693,40 @@ Partial Public Class Statements
 					widths(5) = 60
 
 					Dim table As New iTextSharp.text.pdf.PdfPTable(widths)
-					Dim myEvent As MyTableEvent = New MyTableEvent()
-					table.TableEvent = myEvent
+					table.TableEvent = New MyTableEvent()
 					table.DefaultCell.Border = 0
 					table.TotalWidth = CType(lmargin, Single)
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Date", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Date", fontHeaderText))
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Description", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Description", fontHeaderText))
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Ref#", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Ref#", fontHeaderText))
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Charges", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Charges", fontHeaderText))
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Payment", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Payment", fontHeaderText))
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Balance", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Balance", fontHeaderText))
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
@@ -779,7 +778,7 @@ Partial Public Class Statements
 									Next
 								End If
 							End If
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(fieldData, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(fieldData, fontHeaderText))
 							cell.Colspan = 6
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
@@ -848,32 +847,32 @@ Partial Public Class Statements
 						If talbeTini Then
 							manyRowsStart += 1
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(dateString, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(dateString, fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(description, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(description, fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 							cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(refNumber, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(refNumber, fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(chargesString, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(chargesString, fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 							cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(paymentsString, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(paymentsString, fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 							cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(balanceString, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(balanceString, fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 							cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
@@ -891,33 +890,33 @@ Partial Public Class Statements
 
 						'ADD CONTINUED ON NEXT PAGE SECTION (this is important because it loops to the next TAcct)
 						If (manyRowsStart + 1 > rowsPerPageOne And manyRowsFlag = False) Or (manyRowsStart + 1 > rowsPerPageMany And manyRowsFlag = True) Then
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							cell.MinimumHeight = 12
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Continued on Next Page", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Continued on Next Page", fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							table.AddCell(cell)
@@ -953,37 +952,37 @@ Partial Public Class Statements
 							ProcessDateAndMemberNumber.WriteSelectedRows(0, -1, myDoc.PageSize.Width - myDoc.RightMargin - ProcessDateAndMemberNumber.TotalWidth, myDoc.PageSize.Height - myDoc.TopMargin - 16, objContentByte)
 
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Date", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Date", fontHeaderTextBold))
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Description", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Description", fontHeaderTextBold))
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Ref#", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Ref#", fontHeaderTextBold))
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Charges", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Charges", fontHeaderTextBold))
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Payment", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Payment", fontHeaderTextBold))
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
 							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
-							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Balance", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
+							cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Balance", fontHeaderTextBold))
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
@@ -997,33 +996,33 @@ Partial Public Class Statements
 					Dim addBlankLines As Integer = CType(IIf(manyRowsFlag = True, rowsPerPageMany, rowsPerPageOne), Integer)
 					Dim blankLineCountStart As Integer = 1
 					Do While manyRowsStart < addBlankLines
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 						cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 						cell.MinimumHeight = 12
 						table.AddCell(cell)
 						blankLineCountStart += 1
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 						cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 						table.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 						cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 						table.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 						cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 						table.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 						cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 						table.AddCell(cell)
 
-						cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+						cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))
 						cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 						cell.Border = iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 						table.AddCell(cell)
@@ -1031,33 +1030,33 @@ Partial Public Class Statements
 					Loop
 
 					'LAST ROW WITH TOTAL
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(curDate.ToShortDateString, fontHeaderText)), iTextSharp.text.pdf.PdfPCell)	 ' New cell
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(curDate.ToShortDateString, fontHeaderText))	 ' New cell
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 					cell.MinimumHeight = 12
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Current Account Balance", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Current Account Balance", fontHeaderText))
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)     ' New cell
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))     ' New cell
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)     ' New cell
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))     ' New cell
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)     ' New cell
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("", fontHeaderText))     ' New cell
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 					table.AddCell(cell)
 
-					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(FormatCurrency(dGrandTotal, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"), fontHeaderText)), iTextSharp.text.pdf.PdfPCell) ' New cell
+					cell = New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase(FormatCurrency(dGrandTotal, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"), fontHeaderText)) ' New cell
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
 					table.AddCell(cell)
@@ -1143,10 +1142,10 @@ Partial Public Class Statements
 						xNullFunctions.sNull(dr("r_City")) & CType(IIf(xNullFunctions.sNull(dr("r_City")) = "", "", ", "), String) & xNullFunctions.sNull(dr("r_State")) & " " & xNullFunctions.sNull(dr("r_ZipCode")), String)
 
 						' ******************************************************************************************************
-						m_OwnerAddress = CType(xNullFunctions.sNull(dr("u_Address1")) &
+						m_OwnerAddress = xNullFunctions.sNull(dr("u_Address1")) &
 						CType(IIf(xNullFunctions.sNull(dr("u_UnitNumber")) = "", "", " # " & xNullFunctions.sNull(dr("u_UnitNumber"))), String) & vbCrLf &
 						CType(IIf(xNullFunctions.sNull(dr("u_Address2")) = "", "", xNullFunctions.sNull(dr("u_Address2")) & vbCrLf), String) &
-						xNullFunctions.sNull(dr("u_City")) & CType(IIf(xNullFunctions.sNull(dr("u_City")) = "", "", ", "), String) & xNullFunctions.sNull(dr("u_State")) & " " & xNullFunctions.sNull(dr("u_ZipCode")), String)
+						xNullFunctions.sNull(dr("u_City")) & CType(IIf(xNullFunctions.sNull(dr("u_City")) = "", "", ", "), String) & xNullFunctions.sNull(dr("u_State")) & " " & xNullFunctions.sNull(dr("u_ZipCode"))
 
 						' ******************************************************************************************************
 						Dim PropAddress1 As String = xNullFunctions.sNull(dr("u_Address1"))

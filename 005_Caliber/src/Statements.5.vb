@@ -1082,7 +1082,7 @@ Partial Public Class Statements
                         If FeeDate.Year = 2000 Then
                             sFeeDate = ""
                         Else
-                            sFeeDate = CStr(FeeDate.ToShortDateString)
+                            sFeeDate = FeeDate.ToShortDateString
                         End If
 
                         Dim RRname As String = ""

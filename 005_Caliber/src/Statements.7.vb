@@ -163,8 +163,8 @@ Partial Public Class Statements
                     arFileItems.Add("")
 
                     'batchID = BillingLockbox
-                    'track 144 -- changed to lockbox.code per lockdown testing
-                    arFileItems.Add(LockboxCode) '3/14/2016, lockbox.code per track 18836
+                    'changed to lockbox.code per lockdown testing
+                    arFileItems.Add(LockboxCode)
 
                     arFileItems.Add(iClientBranchID)
 
@@ -180,7 +180,7 @@ Partial Public Class Statements
 
                     Dim datMostRecent As Date = prevDate
 
-                    'determine if we need to condense numbers instead of showing each and every transaction (track 3637)
+                    'determine if we need to condense numbers instead of showing each and every transaction
                     Dim iTransactionCount As Integer = 0
 
                     ' The column is added to the shared table and stays there. Rows marked "X"
@@ -214,7 +214,7 @@ Partial Public Class Statements
                             If xNullFunctions.dNull(trow("Date")) > datMostRecent Then
                                 datMostRecent = xNullFunctions.dNull(trow("Date"))
                             End If
-                            'track 6261, only load first 20 DELINQUENT records
+                            'only load first 20 DELINQUENT records
 
                             If iTransactionCount <= 20 Then
                                 Exit For
@@ -224,7 +224,7 @@ Partial Public Class Statements
                     End If
                     decAmount = decFoldedTotal
                     Dim decBalance As Decimal = 0
-                    Dim datBeginningBalance As Date = datMostRecent 'set for X dates earlier now. track 6261
+                    Dim datBeginningBalance As Date = datMostRecent 'set for X dates earlier now.
 
                     Dim PreviousBalanceItem As TransactionItem = Nothing
 
@@ -237,7 +237,6 @@ Partial Public Class Statements
                             Case 1
                                 'the previous BALANCE
                                 bAdded = True
-                                'track 5249
                                 If Not pPrintAsInvoice Then
                                     ' This assigns rather than adds, so the previous balance
                                     ' plus any folded amounts starts the running total. In
@@ -250,7 +249,6 @@ Partial Public Class Statements
 
                             Case 2
 
-                                'track 5249
 
                                 Dim decTempAmount As Decimal = IIf(pPrintAsInvoice, xNullFunctions.decNull(Row("OpenAmount")), xNullFunctions.decNull(Row("Amount")))
 
@@ -276,7 +274,6 @@ Partial Public Class Statements
                                     bAdded = True
                                 ElseIf decTempAmount < 0 Then
                                     PreviousBalanceItem.LineType = "PAYMENT"
-                                    'track 5249
                                     bAdded = Not pPrintAsInvoice
                                 End If
 
@@ -425,7 +422,7 @@ Partial Public Class Statements
                     End If
                     ' The legal name is preferred. The client name is used only when the legal
                     ' name is empty.
-                    arFileItems.Add(IIf(xNullFunctions.sNull(drUnit("ClientLegalName")) = "", xNullFunctions.sNull(drUnit("ClientName")), xNullFunctions.sNull(drUnit("ClientLegalName"))).ToString()) 'FROM COMPANY; SUBSTITUTED FROM NAME TO COMPANY TRACK 2037 082108
+                    arFileItems.Add(IIf(xNullFunctions.sNull(drUnit("ClientLegalName")) = "", xNullFunctions.sNull(drUnit("ClientName")), xNullFunctions.sNull(drUnit("ClientLegalName"))).ToString()) 'FROM COMPANY; SUBSTITUTED FROM NAME TO COMPANY
 
                     arFileItems.Add(RemitAddress1) 'from address 1
                     arFileItems.Add(RemitAddress2) 'from address 2
@@ -454,7 +451,6 @@ Partial Public Class Statements
                         bAddStatement = False
                     End If
 
-                    'track 5249 
                     If bLimit AndAlso ((decAmount < dMin) Or decAmount > dMax) Then 'Lower Limit logic is done in main gets cleared but due to outside balance balance here may be 0 if outside balance, set back if not
                         ' Both bounds are inclusive. With dMin 5 and dMax 10000, a total of
                         ' 4.99 is dropped and 5.00 is kept.

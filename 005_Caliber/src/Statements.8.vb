@@ -304,11 +304,9 @@ Partial Public Class Statements
                         arFileItems.Add("")
                     End If
 
-                    Dim couponNoteString As String = sClientNoteString
-                    arFileItems.Add(couponNoteString)                                                                                               'arfileitems38
+                    arFileItems.Add(sClientNoteString)                                                                                              'arfileitems38
 
-                    Dim couponNoteText As String = couponNote
-                    arFileItems.Add(couponNoteText)                                                                                                 'arfileitems39
+                    arFileItems.Add(couponNote)                                                                                                     'arfileitems39
 
                     ' The flag is compared as text, so only a value reading "true" (any case)
                     ' turns the link on. Accounts paying by ACH never get one. With no entry in

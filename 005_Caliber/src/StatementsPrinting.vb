@@ -206,9 +206,9 @@ Partial Public Class Statements
 								' skipped and the total starts at 0.
 								If pPrintAsInvoice = False Then
 									decTransRunningTotal = AlmeVo.xNullFunctions.decNull(drNewData("Amount"), 0, True)
-									'CAL-4762 we don't want the opening balance as a current transaction, we only want the new running date
+									'we don't want the opening balance as a current transaction, we only want the new running date
 									'It'll be culled from our later grouping.
-									'CAL-4762 re-implemting this, for no reason, because product opted not to actually implement the change
+									're-implemting this, for no reason, because product opted not to actually implement the change
 									'Opted to not create ARABs that aligned with what we were showing, so everything needs to continue
 									'to operate as it currently does (v5.4 beta 5 at last article onsave)
 									curTransaction = New TransactionItem

@@ -25,8 +25,7 @@ Public Class StoredVersionManager
         If _storedVersion.Version <> String.Empty Then
             savedVersion = _storedVersion.Version.Substring(0, _storedVersion.Version.LastIndexOf("."))
         End If
-        Dim versToComp = versionToCompare.Substring(0, versionToCompare.LastIndexOf("."))
-        Return savedVersion = versToComp
+        Return savedVersion = versionToCompare.Substring(0, versionToCompare.LastIndexOf("."))
     End Function
 
     ''' <summary>

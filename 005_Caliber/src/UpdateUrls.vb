@@ -43,8 +43,7 @@ Public Class UpdateUrls
             If IO.File.Exists(legacyFilePath) Then
                 IO.File.Copy(legacyFilePath, FilePath)
             Else
-                Dim jsonText = UpdateUrls.DefaultJson
-                IO.File.WriteAllText(FilePath, jsonText)
+                IO.File.WriteAllText(FilePath, UpdateUrls.DefaultJson)
             End If
 
             Return IO.File.Exists(FilePath)

@@ -44,7 +44,6 @@ Partial Public Class frmDelinquency
                 pAction = dgLetters.SelectedRows(0).Tag
                 If pAction.ActionType = AlmeVo.Enums.DelinquencyActions.Letter Or pAction.ActionType = AlmeVo.Enums.DelinquencyActions.LetterMassGenerated Then
 
-                    'D4921
                     If ViewThisLetter(pAction.TemplateID, pAction.DelinquencyID, AlmeVo.Enums.ObjectTypes.Delinquency, pAction.PDocID) = False Then
                         ' The cursor is reset and shown before the message so the box does not
                         ' appear under a busy or hidden cursor.
@@ -52,7 +51,6 @@ Partial Public Class frmDelinquency
                         Cursor.Show()
                         MsgBox("This letter is not available in the database.  The letter was not properly saved upon generation.", vbExclamation + vbOKOnly, "Letter Not Available")
                     End If
-                    'D4921
 
                 ElseIf pAction.ActionType = AlmeVo.Enums.DelinquencyActions.PrintStatement _
                     Or pAction.ActionType = AlmeVo.Enums.DelinquencyActions.SendStatement _
@@ -65,7 +63,6 @@ Partial Public Class frmDelinquency
                     Dim pFilePath As String = ""
                     Dim ErrMsg As String = ""
 
-                    'Os-1120
                     'Here we are using pAction.ActionDate because in the database Statement Blob is saved with message date instead of file date
                     Dim PrintDate = pAction.ActionDate
                     ' pFilePath and ErrMsg start empty and are read after this call, so the call

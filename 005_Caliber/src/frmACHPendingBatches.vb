@@ -734,21 +734,15 @@ Public Class frmACHPendingBatches
                     ' read the response body
                     Dim json = response.Content.ReadAsStringAsync().Result
                     ' no response expected, but you could set return content here
-                    Dim postACHResponse As String = String.Empty
-
-                    Return postACHResponse
+                    Return String.Empty
                 Else
                     ' StatusCode is formatted by its enum name. For example, a 404 gives "Request
                     ' failed with status code: NotFound. Reason: Not Found".
-                    Dim postACHResponse = $"Request failed with status code: {response.StatusCode}. Reason: {response.ReasonPhrase}"
-
-                    Return postACHResponse
+                    Return $"Request failed with status code: {response.StatusCode}. Reason: {response.ReasonPhrase}"
                 End If
             End Using
         Catch ex As Exception
-            Dim postACHResponse = $"Error posting tasked job request: {ex.Message}"
-
-            Return postACHResponse
+            Return $"Error posting tasked job request: {ex.Message}"
         End Try
     End Function
 End Class

@@ -102,11 +102,11 @@ Partial Public Class frmAREntry
                         Dim newAmount As Decimal = 0
                         newAmount = CDec(AlmeVo.xNullFunctions.decNull(dgMain.Rows(i).Cells(5).Value))
                         If Not origAppliedPayment Is Nothing Then
-                            If origAppliedPayment.AppliedAmount <> newAmount AndAlso CDec(newAmount) <> 0 Then
+                            If origAppliedPayment.AppliedAmount <> newAmount AndAlso newAmount <> 0 Then
                                 ' Only rows with an original application whose amount changed to a
                                 ' nonzero value count. The latest of their charge posting dates is
                                 ' kept.
-                                If CDate(dFirstPostingDate) < CType(dgMain.Rows(i).Tag, Common_Objects.ARTransaction).PostingDate Then
+                                If dFirstPostingDate < CType(dgMain.Rows(i).Tag, Common_Objects.ARTransaction).PostingDate Then
                                     dFirstPostingDate = CType(dgMain.Rows(i).Tag, Common_Objects.ARTransaction).PostingDate
                                 End If
                             End If
@@ -265,7 +265,7 @@ Partial Public Class frmAREntry
 
                                 ' A row changed to zero is only cleared. It then falls through to
                                 ' the unposted record at the end of the loop.
-                                If CDec(newAmount) > 0 Then
+                                If newAmount > 0 Then
                                     Dim bIsManuallyApplied As Boolean = False
                                     If rManual.Checked Then
                                         bIsManuallyApplied = True
@@ -321,7 +321,7 @@ Partial Public Class frmAREntry
                             End If
 
                         Else
-                            If CDec(newAmount) > 0 Then
+                            If newAmount > 0 Then
                                 Dim bIsManuallyApplied As Boolean = False
                                 If rManual.Checked Then
                                     bIsManuallyApplied = True
@@ -452,7 +452,7 @@ Partial Public Class frmAREntry
                             .DepositID = iOpenDepositID
                             ' The stored payment amount is negative, so it is flipped to a
                             ' positive deposit amount.
-                            .Amount = CDec(mCurTrans.Amount) * -1
+                            .Amount = mCurTrans.Amount * -1
                             .CheckNumber = mCurTrans.RefNumber
                             .GLTransactionID = mCurTrans.GLTransactionID
                             .Payer = mCurUnitAccount.PrimaryContact.DisplayName

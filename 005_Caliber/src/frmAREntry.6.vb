@@ -213,8 +213,7 @@ Partial Public Class frmAREntry
 
 				' Applications for this charge are attached newest reversal first.
 				For Each ap As DataRow In results.Tables("AP").Select(arTransIDFilter, "LastReversalDate DESC")
-					Dim objAP As AppliedPaymentObject = New AppliedPaymentObject(ap)
-					ar.AppliedPaymentObjects.Add(objAP)
+					ar.AppliedPaymentObjects.Add(New AppliedPaymentObject(ap))
 				Next
 
 				'Don't worry about AutoApplyPayment if InDispute

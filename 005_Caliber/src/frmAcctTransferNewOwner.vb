@@ -61,7 +61,7 @@ Public Class frmAcctTransferNewOwner
     ''' </summary>
     Public Property OriginalAmountLabel() As String
         Get
-            Return CType(lblOriginalAmount.Text.Trim, String)
+            Return lblOriginalAmount.Text.Trim
         End Get
         Set(ByVal value As String)
             lblOriginalAmount.Text = value

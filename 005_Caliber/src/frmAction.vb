@@ -95,8 +95,7 @@ Public Class frmAction
 
                 ' Counts from today, not from the caller's date, and overwrites any date already
                 ' picked. For example, 30 default days from the 1st gives the 31st.
-                Dim fuDate As Date = Date.Today.AddDays(temp.DefaultFollowUpDays)
-                dpFollowUp.Value = fuDate
+                dpFollowUp.Value = Date.Today.AddDays(temp.DefaultFollowUpDays)
 
                 If temp.DefaultAssessFine = True Then
 

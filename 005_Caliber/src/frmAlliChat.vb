@@ -335,8 +335,7 @@ Public Class frmAlliChat
                 ' bytes is 976.6 KB, which is over 900, so the user sees 0.95MB against a maximum
                 ' of 0.87890625MB.
                 If sizeInKB > MAX_SCREENSHOT_SIZE_KB Then
-                    Dim errorMessage As String = $"Upload failed. Screenshot size ({Math.Round(sizeInMB, 2)}MB) exceeds maximum of {MAX_SCREENSHOT_SIZE_KB / 1024.0}MB. Please reduce the screenshot area."
-                    Throw New Exception(errorMessage)
+                    Throw New Exception($"Upload failed. Screenshot size ({Math.Round(sizeInMB, 2)}MB) exceeds maximum of {MAX_SCREENSHOT_SIZE_KB / 1024.0}MB. Please reduce the screenshot area.")
                 End If
 
                 Return Convert.ToBase64String(imageBytes)

@@ -182,8 +182,7 @@ Partial Public Class frmArchitectural
     Private Function GetLastStageID() As Integer
         Using Timer As New LoggingService.PerfTimer(enums.ModuleTitles.Architectural, enums.ModuleNames.ArchitecturalRequest)
             Try
-                Dim lLastID As Integer = 0
-                Return lLastID
+                Return 0
             Catch ex As Exception
                 Throw
             End Try

@@ -329,9 +329,7 @@ Partial Public Class frmArchitectural
 
             ' One call per recipient, since RecipientsEmail holds only toAddr. The settings above
             ' are re-read each time but come from the cache after the first success.
-            Dim returnMessage = hydraClient.SendNotification(n)
-
-            Return returnMessage
+            Return hydraClient.SendNotification(n)
 
         Catch ex As Exception
             Throw

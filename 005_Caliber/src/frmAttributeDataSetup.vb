@@ -343,7 +343,7 @@ Public Class frmAttributeDataSetup
     End Sub
 
 #Region "Context Menus"
-    Private Sub RadContextMenu1_DropDownOpening(sender As Object, e As ComponentModel.CancelEventArgs) Handles CategoryContextMenu.Opening
+    Private Sub CategoryContextMenu_Opening(sender As Object, e As ComponentModel.CancelEventArgs) Handles CategoryContextMenu.Opening
         ' Move Up and Move Down are always disabled here. Edit and delete are enabled only for a
         ' category below the root.
         cmnuDeleteCategory.Enabled = False

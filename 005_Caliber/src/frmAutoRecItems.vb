@@ -589,7 +589,7 @@ ll1:
 
     End Sub
 
-    Private Sub NoPaintPanel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlCenter.Paint
+    Private Sub pnlCenter_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlCenter.Paint
         e.Graphics.FillRectangle(Brushes.WhiteSmoke, pnlCenter.ClientRectangle)
         ' The line is drawn only while a drag is in progress.
         If mbMouseDown Then

@@ -7,7 +7,7 @@ Partial Public Class frmBankManagement
     Inherits DevExpress.XtraEditors.XtraForm
 
 #Region "Private Members"
-    Private mState As AlmeVo.Enums.ObjectStates = 0
+    Private mState As AlmeVo.Enums.ObjectStates = AlmeVo.Enums.ObjectStates.NoChange
     Private bIsFirst As Boolean = True
     Private bCancel As Boolean = False
     Private mbFromClient As Boolean = False

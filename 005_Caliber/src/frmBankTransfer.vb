@@ -153,7 +153,7 @@ Public Class frmBankTransfer
         Dim xGLTransactionID As Integer
         Dim xBankTransfer As BankTransfer
         Dim eMsg As String = ""
-        Dim xBankType As Enums.AdvancedIntegrationBanks = 0
+        Dim xBankType As Enums.AdvancedIntegrationBanks = Enums.AdvancedIntegrationBanks.None
         Dim xAccountNumber As String
         Dim balanceReq As LanbeDex.Models.GetBalanceAllRequest
         Dim xSourceBalance As Decimal
@@ -894,8 +894,7 @@ Public Class frmBankTransfer
             Dim request As New BankingIntegration.Models.BalanceRequest
             request.AccountNumber = accountNumber
             ' Runs on the thread pool so blocking on Result does not wait on the UI thread.
-            Dim balance = Task.Run(Function() provider.GetBalanceAsync(request)).Result
-            Return balance
+            Return Task.Run(Function() provider.GetBalanceAsync(request)).Result
         Catch ex As Exception
             ' Handle any exceptions that may occur during the process
             Return Nothing

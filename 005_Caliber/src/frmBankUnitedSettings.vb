@@ -141,9 +141,7 @@ Public Class frmBankUnitedSettings
                     _tokenInfo = _bankUnitedClient.GetTokenAsync(authCode)
                     ' The refresh token from the exchange is passed as authCode, and an empty
                     ' management company ID is passed.
-                    Dim res = ProcessCredentials(_tokenInfo.RefreshToken, _taskAgentClient, "")
-
-                    lblAuthSuccess.Visible = res
+                    lblAuthSuccess.Visible = ProcessCredentials(_tokenInfo.RefreshToken, _taskAgentClient, "")
 
                     AdaptForm(Me, "default")
                 End If
@@ -195,9 +193,7 @@ Public Class frmBankUnitedSettings
 
             AdaptForm(Me, "browser")
 
-            Dim authenticationUrl As String = $"{_baseUrl}{_apiUrlAuth}"
-
-            wvMain.CoreWebView2.Navigate(authenticationUrl)
+            wvMain.CoreWebView2.Navigate($"{_baseUrl}{_apiUrlAuth}")
         Catch ex As Exception
             lblAuthError.Visible = True
             btnAuthorize.Enabled = True

@@ -68,7 +68,6 @@ Partial Public Class frmBatchViewer
                 checkSpace = checkStubY
             End If
 
-            'Change in Print area for TFS - 11613
             TempS = $"EXEC GetPrinterAdjustments {AlmeVo.Enums.PrinterSettingsDocTypes.Check:d}," & xNullFunctions.sNull(pd1.PrinterSettings.PrinterName, 1, True)
             DT.SelectFill(TempS, "PS", tds, msg)
             ' With several rows the last one wins. With none, all adjustments stay 0 and the
@@ -98,7 +97,6 @@ Partial Public Class frmBatchViewer
             ' The stub bitmap is drawn twice, at both stub offsets.
             e.Graphics.DrawImage(bmpStub, checkX, stubSpace, stubSize.Width, stubSize.Height)
             e.Graphics.DrawImage(bmpStub, checkX, checkStubSpace, stubSize.Width, stubSize.Height)
-            'End Change in Print area for TFS - 11613
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)
             Throw

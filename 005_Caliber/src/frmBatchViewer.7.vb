@@ -138,7 +138,7 @@ Partial Public Class frmBatchViewer
                         rowIndexes.Add(CType(gcMain.DataSource, List(Of BatchDetail)).IndexOf(detail))
                     Next
                 Else
-                    MsgBox("The batch reversal call failed: " + errorMessage, 48, gBrandName)
+                    MsgBox("The batch reversal call failed: " + errorMessage, MsgBoxStyle.Exclamation, gBrandName)
                     Return
                 End If
 
@@ -151,7 +151,7 @@ Partial Public Class frmBatchViewer
                 For Each reversalError In reversalErrors
                     errorMessage.AppendLine($"ARTransactionID {reversalError.Key}: {reversalError.Value}")
                 Next
-                MsgBox(errorMessage.ToString(), 48, gBrandName)
+                MsgBox(errorMessage.ToString(), MsgBoxStyle.Exclamation, gBrandName)
             End If
 
             For Each rowIndex In rowIndexes
@@ -191,7 +191,7 @@ Partial Public Class frmBatchViewer
                     ' it stay posted, the batch is reloaded to show that state, and the same-day
                     ' cleanup and count update are skipped.
                     If Not tp.PostBatchReversalAREnhanced(DT, sErrMsg) Then
-                        MsgBox(sErrMsg, 48, gBrandName)
+                        MsgBox(sErrMsg, MsgBoxStyle.Exclamation, gBrandName)
                         If curBatch IsNot Nothing Then
                             fBVH_BatchSelected(curBatch)
                         End If
@@ -204,7 +204,7 @@ Partial Public Class frmBatchViewer
             Dim sError As String = ""
             ' The same-day reversal cleanup runs only after every process has posted.
             DT.ExecuteSQL("EXEC CleanUpSameDayReversalApplications", sError, Nothing)
-            If sError <> "" Then MsgBox(sError, 48, gBrandName)
+            If sError <> "" Then MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
 
             UpdateCountsAndAmounts()
         Catch ex As Exception

@@ -205,8 +205,7 @@ Partial Public Class frmBatchViewer
 		Dim stopWatch As Stopwatch = Stopwatch.StartNew
 
 		Try
-			Dim hitPoint As Point = e.Location
-			Dim hInfo As DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo = gvMain.CalcHitInfo(hitPoint)
+			Dim hInfo As DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo = gvMain.CalcHitInfo(e.Location)
 
 			' Only hits on a data row open anything. Headers and empty grid space are ignored.
 			If hInfo.InRow = True Then

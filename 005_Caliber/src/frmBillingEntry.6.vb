@@ -206,7 +206,6 @@ Partial Public Class frmBillingEntry
                                 CostCenterId = CInt(costcenters.Value)
                                 CostCenterText = costcenters.Text
                             End If
-                            'defect 2199
                             Dim PostingCodeGroupId As Integer = gCore.UnitAccounts.GetGroupIDByUnitAccountID(UnitAccountID)
                             ' The default cost center comes from the posting code for the unit
                             ' account's group. Any cost center picked in the grid (ID > 0)

@@ -444,7 +444,7 @@ Partial Public Class frmBillingEntry
 
     Private Sub cb_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cb.KeyDown
         ' The Down arrow opens the drop-down list when it is closed.
-        If e.KeyValue = 40 And Not cb.DroppedDown Then
+        If e.KeyValue = Keys.Down And Not cb.DroppedDown Then
             cb.DroppedDown = True
             e.Handled = True
         End If
@@ -470,7 +470,7 @@ Partial Public Class frmBillingEntry
                 End If
             End If
 
-            If Asc(e.KeyChar) = 8 And cb.SelectedText <> cb.Text Then
+            If Asc(e.KeyChar) = Keys.Back And cb.SelectedText <> cb.Text Then
                 If theString.Length > 0 Then theString = theString.Substring(0, theString.Length - 1)
             Else
                 theString &= e.KeyChar.ToString

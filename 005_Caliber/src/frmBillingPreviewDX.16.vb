@@ -104,9 +104,7 @@ Partial Public Class frmBillingPreviewDX
                     If PCResult = 0 Then
                         Dim GroupKey As String = VarOne.Cells(mGroupIndex).Value
                         SecondClientId = VarTwo.Cells(mGroupIndex).Value
-                        Dim GroupResult As Integer = String.Compare(GroupKey, SecondClientId)
-
-                        result = GroupResult
+                        result = String.Compare(GroupKey, SecondClientId)
 
                     Else
                         result = PCResult

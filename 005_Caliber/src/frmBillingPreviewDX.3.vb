@@ -22,7 +22,6 @@ Partial Public Class frmBillingPreviewDX
     ''' </summary>
     Private Sub fBST_RemoveAllBillingRecordRows() Handles Me.RemoveAllBillingRecordRows
         '   fRemoveAllBillingRecordRows function will remove all rows relative to a billing record
-        '   Fix #16641
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AR.Billing Preview", False)
         Dim timer As Stopwatch = Stopwatch.StartNew()
         Try
@@ -282,7 +281,7 @@ Partial Public Class frmBillingPreviewDX
         Try
             If ValidateInput() Then
                 Try
-                    'Fix #15192 not able to execute the post button, when nothing showing on DG.
+                    'Not able to execute the post button, when nothing showing on DG.
                     If dgMain.AllRows.Count > 0 Then
                         Cursor = Cursors.WaitCursor
                         Application.DoEvents()

@@ -77,7 +77,6 @@ Partial Public Class frmBillingPreviewDX
                             liTmp.Text = v(0)
                             liTmp.Value = True
                             liTmp.Tag = strTmp(0)
-                            'CR18858
                             If liTmp.Tag = colAddToDeposit.Name Then
                                 If Globals.gDepositSettings.UseDepositSlips Then
                                 End If

@@ -50,7 +50,7 @@ Partial Public Class frmBillingPreviewDX
     Private Sub cb_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cb.KeyDown
         ' Key code 40 is Down Arrow; it opens the list and is consumed so the selection does not
         ' also move.
-        If e.KeyValue = 40 And Not cb.DroppedDown Then
+        If e.KeyValue = Keys.Down And Not cb.DroppedDown Then
             cb.DroppedDown = True
             e.Handled = True
         End If
@@ -69,7 +69,7 @@ Partial Public Class frmBillingPreviewDX
             End If
         End If
 
-        If Asc(e.KeyChar) = 8 And cb.SelectedText <> cb.Text Then
+        If Asc(e.KeyChar) = Keys.Back And cb.SelectedText <> cb.Text Then
             If theString.Length > 0 Then
                 theString = theString.Substring(0, theString.Length - 1)
             End If

@@ -19,7 +19,7 @@ Partial Public Class frmBillingRecord
     Private mbIsReadOnly As Boolean = True
     Private bIsEligible As Boolean = False
     Private NotEligibleReason As String = ""
-    Private mState As AlmeVo.Enums.ObjectStates = 0
+    Private mState As AlmeVo.Enums.ObjectStates = AlmeVo.Enums.ObjectStates.NoChange
     Private bIsLoading As Boolean = True
     Private arAddedCols As New ArrayList
     Private mManualDate As Boolean = False

@@ -185,7 +185,7 @@ Partial Public Class frmBillingRecord
         Try
             Dim eMainModule As Enums.CaliberMainModules
             mCurClient = clnt
-            eMainModule = CType(mCurClient.MainModule, Enums.CaliberMainModules)
+            eMainModule = mCurClient.MainModule
             If eMainModule = Enums.CaliberMainModules.Rental Then
                 mRentalClient = True
                 colRentalAmount.Visible = True

@@ -140,7 +140,7 @@ Partial Public Class frmBillingRecord
                     ' With no candidate date yet, try the next period date if it lies in the
                     ' range. If it has already run, the period after it is shown as a future date
                     ' and the record is not eligible.
-                    If LastExecDate = dNull(Nothing, 0, True) And CDate(nextdate) >= dtpStart.Value And CDate(nextdate) <= dtpEnd.Value Then
+                    If LastExecDate = dNull(Nothing, 0, True) And nextdate >= dtpStart.Value And nextdate <= dtpEnd.Value Then
                         lCount = 0
                         sql = "EXEC GetBillingRunCount " & iNull(mCurBR.BillingRecordID, 1, True) & ", " & dNull(nextdate, 1, True)
                         DT.SelectScalarInteger(sql, lCount, ErrMsg)
@@ -161,14 +161,14 @@ Partial Public Class frmBillingRecord
                             End If
                         End If
 
-                    ElseIf lCount = 0 And LastExecDate = dNull(Nothing, 0, True) And CDate(nextdate) > dtpEnd.Value Then
+                    ElseIf lCount = 0 And LastExecDate = dNull(Nothing, 0, True) And nextdate > dtpEnd.Value Then
                         LastExecDate = lookbackdate
                         bIsEligible = False
                     End If
 
                     If bIsEligible Then Return LastExecDate.ToShortDateString
 
-                    If LastExecDate = dNull(Nothing, 0, True) And CDate(nextdate) > dtpEnd.Value Then
+                    If LastExecDate = dNull(Nothing, 0, True) And nextdate > dtpEnd.Value Then
                         NotEligibleReason = "The last run for this billing record has occurred."
                         Return "Last Run Complete"
                     ElseIf LastExecDate = dNull(Nothing, 0, True) Then

@@ -239,8 +239,7 @@ Partial Public Class frmBillingRecord
 
                         ' A blank amount becomes 0 here, which passes the non-negative charge
                         ' check.
-                        Dim sAmount As Object = xNullFunctions.decNull(txtAmount.Text, 0, True, Nothing)
-                        Dim d As Decimal = sAmount
+                        Dim d As Decimal = xNullFunctions.decNull(txtAmount.Text, 0, True, Nothing)
 
                         Dim pc As CaliberData.PostingCode = cboPostingCodes.SelectedItem
                         ' Only Charges posting codes reject negative amounts; other posting code

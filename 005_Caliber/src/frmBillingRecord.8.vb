@@ -347,7 +347,7 @@ Partial Public Class frmBillingRecord
 
                                     Catch ex2 As Exception
 
-                                        .NextPostingDate = CDate(Date.Today)
+                                        .NextPostingDate = Date.Today
 
                                     End Try
                                 End Try
@@ -382,7 +382,7 @@ Partial Public Class frmBillingRecord
 
                                     Catch ex2 As Exception
 
-                                        .NextPostingDate = CDate(Date.Today)
+                                        .NextPostingDate = Date.Today
 
                                     End Try
                                 End Try

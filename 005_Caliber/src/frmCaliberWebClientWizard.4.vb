@@ -325,7 +325,7 @@ Partial Public Class frmCaliberWebClientWizard
             XtraMessageBox.Show(lErrText, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
-    Private Sub TextEdit1_Properties_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_Settings_ServiceRequest_Email.KeyDown
+    Private Sub txt_Settings_ServiceRequest_Email_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_Settings_ServiceRequest_Email.KeyDown
         ' Return adds the typed address. Any other key, including arrows, enables the add button.
         If e.KeyCode = Keys.Return Then
             btn_Settings_ServiceRequest_AddNewEmail.PerformClick()
@@ -347,7 +347,7 @@ Partial Public Class frmCaliberWebClientWizard
             XtraMessageBox.Show(ex.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
-    Private Sub SimpleButton1_Click(sender As Object, e As EventArgs) Handles btn_Settings_ServiceRequest_AddNewEmail.Click
+    Private Sub btn_Settings_ServiceRequest_AddNewEmail_Click(sender As Object, e As EventArgs) Handles btn_Settings_ServiceRequest_AddNewEmail.Click
         addNewEmailToEmailList()
     End Sub
     Private Sub brBtn_DeleteEmail_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles brBtn_DeleteEmail.ItemClick

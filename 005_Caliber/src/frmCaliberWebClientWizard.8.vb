@@ -140,8 +140,7 @@ Partial Public Class frmCaliberWebClientWizard
                 ' After a cut, display orders are recalculated for the moved category within the
                 ' current client.
                 If bCut Then
-                    Dim strSql As String = "EXEC ReCalcDisplayOrdersForCaliberWebHierarchyAndFiles " & AlmeVo.xNullFunctions.iNull(CType(mSour.Tag, DataRow)!CategoryID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(mCurClient.ClientID, 1, True)
-                    Globals.DT.ExecuteSQL(strSql, sTmp, Nothing)
+                    Globals.DT.ExecuteSQL("EXEC ReCalcDisplayOrdersForCaliberWebHierarchyAndFiles " & AlmeVo.xNullFunctions.iNull(CType(mSour.Tag, DataRow)!CategoryID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(mCurClient.ClientID, 1, True), sTmp, Nothing)
                 End If
             End If
         End If

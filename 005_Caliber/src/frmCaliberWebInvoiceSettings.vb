@@ -150,7 +150,6 @@ Public Class frmCaliberWebInvoiceSettings
             MemoEdit1.Enabled = False
             MsgBox(finError)
         End If
-        result = CType(result, String)
         ' A missing note loads as an empty memo.
         If result Is Nothing Then result = ""
         MemoEdit1.Text = result.ToString()

@@ -365,7 +365,7 @@ Partial Public Class frmCaliberWebMaster
         Return True
     End Function
 
-    Private Sub ToolStripMenuItem6_Click(sender As Object, e As EventArgs) Handles CopyDocumentToolStripMenuItem.Click
+    Private Sub CopyDocumentToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyDocumentToolStripMenuItem.Click
         FilesCopyDocument()
     End Sub
 End Class

@@ -371,7 +371,7 @@ Partial Public Class frmCaliberWebMaster
             ' Client exception rows are only touched after the main row has been updated
             ' successfully.
             If DT.Update(sSQL, sMsg) Then
-                'PTID #12863 - Only updates exceptions if "apply to all clients" flag is true. An end user reported that it shouldn't update clients unless that flag is selected/true.
+                'Only updates exceptions if "apply to all clients" flag is true. An end user reported that it shouldn't update clients unless that flag is selected/true.
                 If bApplyToClients Then
                     sSQL = "UPDATE CaliberWebHierarchy_ClientExceptions SET AuthType = " & iNull(AuthType, ,
                         True) & " WHERE CategoryID = " & iNull(CategoryID,

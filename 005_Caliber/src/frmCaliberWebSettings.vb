@@ -3,7 +3,7 @@ Imports DevExpress.Utils
 Imports AlmeVo
 Public Class frmCaliberWebSettings
 
-    Private ans As AlmeVo.Enums.AccountNumberSettings = 0
+    Private ans As AlmeVo.Enums.AccountNumberSettings = AlmeVo.Enums.AccountNumberSettings.Global
 
     Dim arAPAccounts As New ArrayList
     Dim mCS As ClientCouponSetting = Nothing

@@ -1,7 +1,7 @@
 Partial Public Class frmChangeClientDetailsInfo
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private ans As AlmeVo.Enums.AccountNumberSettings = 0
+    Private ans As AlmeVo.Enums.AccountNumberSettings = AlmeVo.Enums.AccountNumberSettings.Global
     Private arAPAccounts As ArrayList = New ArrayList 'an array of Account
     Private bReadOnly As Boolean = False
     Private bIsFirst As Boolean = True

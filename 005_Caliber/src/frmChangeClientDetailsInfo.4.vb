@@ -306,12 +306,12 @@ Partial Public Class frmChangeClientDetailsInfo
             ' No selection (-1) is stored as 0, the first option.
             cli.ReopenViolationFrom = Math.Max(0, cboReopenViolation.SelectedIndex) 'so beginning of code is at 0
 
-            'POM-366 added checkbox for GPS integration
+            'Added checkbox for GPS integration
             cli.EnableGPS = chkEnableGPS.Checked
 
             cli.TrackInspectorRoutes = chkTrackInspectorRoutes.Checked
 
-            'POM-436 capture appeals settings
+            'Capture appeals settings
             cli.AppealDays = Convert.ToInt32(nudAppealDays.Value)
             cli.TrackUnitMaintenance = chkTrackUnitMaintenance.Checked
             cli.AllowAdHoc = chkAllowAdHoc.Checked

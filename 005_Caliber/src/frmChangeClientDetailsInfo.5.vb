@@ -322,7 +322,7 @@ Partial Public Class frmChangeClientDetailsInfo
         End Try
     End Sub
 
-    Private Sub RadioGroup1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles rdoAddressTypes.SelectedIndexChanged
+    Private Sub rdoAddressTypes_SelectedIndexChanged(sender As Object, e As EventArgs) Handles rdoAddressTypes.SelectedIndexChanged
         rOfficialAddress_CheckedChanged(sender, e)
     End Sub
 

@@ -156,8 +156,7 @@ Partial Public Class frmChangeOwnerWizard
             Dim bReturned As Boolean
             Dim problemStatuses As New List(Of ProblemStatus)
             Dim ds As New DataSet
-            Dim sqlToLoad As String = "EXEC [LoadProblemStatuses]"
-            bReturned = DT.SelectFill(sqlToLoad, "s", ds, strError)
+            bReturned = DT.SelectFill("EXEC [LoadProblemStatuses]", "s", ds, strError)
 
             If Not bReturned Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)

@@ -354,8 +354,8 @@ Public Class frmChangeUnitInformation
     Private Sub pnlLoad_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlLoad.Paint
         If txtCity.Text = "" And txtState.Text = "" And txtZip.Text = "" And txtCountry.Text = "" Then
             Dim x1 As Integer = 4
-            Dim y1 As Integer = 68
-            Dim y2 As Integer = 82
+            Dim xStub As Integer = 68
+            Dim xJoin As Integer = 82
             Dim x2 As Integer = 96
             Dim y11 As Integer = 10
             Dim y12 As Integer = 37
@@ -371,17 +371,17 @@ Public Class frmChangeUnitInformation
             ' the text size plus 4 px. The text is drawn 2 px inside it.
             rectLoad = New Rectangle(x2 + 2, midY - 9, CInt(e.Graphics.MeasureString(strText, fontDisplay, 0).Width + 4), CInt(e.Graphics.MeasureString(strText, fontDisplay, 0).Height + 4))
             With e.Graphics
-                ' y1 and y2 hold x positions here (68 and 82). Adding the panel's top of 62 to the
+                ' xStub and xJoin are x positions (68 and 82). Adding the panel's top of 62 to the
                 ' four offsets gives 72, 99, 126 and 153. Those are ten pixels below the tops of
                 ' the City, State, Zip and Country boxes, so each stroke meets the middle of a 20
                 ' px box.
-                .DrawLine(gPen, y1, y11, y2, y11)
-                .DrawLine(gPen, y1, y12, y2, y12)
-                .DrawLine(gPen, x1, y13, y2, y13)
-                .DrawLine(gPen, y1, y14, y2, y14)
+                .DrawLine(gPen, xStub, y11, xJoin, y11)
+                .DrawLine(gPen, xStub, y12, xJoin, y12)
+                .DrawLine(gPen, x1, y13, xJoin, y13)
+                .DrawLine(gPen, xStub, y14, xJoin, y14)
 
-                .DrawLine(gPen, y2, midY, x2, midY)
-                .DrawLine(gPen, y2, y11, y2, y14)
+                .DrawLine(gPen, xJoin, midY, x2, midY)
+                .DrawLine(gPen, xJoin, y11, xJoin, y14)
                 .DrawString(strText, fontDisplay, brushDisplay, rectLoad.Left + 2, rectLoad.Top + 2)
             End With
             gPen.Dispose()

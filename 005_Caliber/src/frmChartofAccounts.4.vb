@@ -144,7 +144,6 @@ Partial Public Class frmChartofAccounts
                         .CheckNumberSeries = f.CurrentAccount.CheckNumberSeries
                     End If
 
-                    'BWOD-366 04/05/2024
                     Try
                         .StartingCheckNumber = f.StartingCheckNumber
                     Catch ex As Exception

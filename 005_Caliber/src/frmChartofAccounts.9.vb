@@ -127,9 +127,9 @@ Partial Public Class frmChartofAccounts
                         For Each statement In statementList
                             ' Entries that IsDate rejects are skipped rather than shown.
                             If IsDate(statement) Then
-                                Dim StatementDisplayText As Date = CType(statement, Date)
-                                Dim itm As New ToolStripMenuItem(StatementDisplayText.ToShortDateString)
-                                itm.Tag = {BA.BankAccountNumber, StatementDisplayText}
+                                Dim statementDate As Date = CType(statement, Date)
+                                Dim itm As New ToolStripMenuItem(statementDate.ToShortDateString)
+                                itm.Tag = {BA.BankAccountNumber, statementDate}
                                 AddHandler itm.Click, AddressOf GetELMENIAStatement
                                 ViewBankStatementToolStripMenuItem.DropDownItems.Add(itm)
                             End If

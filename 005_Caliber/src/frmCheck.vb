@@ -61,7 +61,7 @@ Public Class frmCheck
         Me.Height = pbMain.Height + Panel1.Height + (Me.Height - Me.ClientRectangle.Height)
     End Sub
 
-    Private Sub btnStub_Click(sender As Object, e As EventArgs) Handles btnBack.Click
+    Private Sub btnBack_Click(sender As Object, e As EventArgs) Handles btnBack.Click
         If listCheckImages.Count > 0 Then
             ' The caption doubles as the record of which side is shown, so it must match the
             ' designer text, leading space included.

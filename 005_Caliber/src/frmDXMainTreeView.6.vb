@@ -369,7 +369,7 @@ Partial Public Class frmDXMainTreeView
                 ' A division with an ID of 0 or less leaves both lists empty, so the recipient
                 ' form below never opens.
                 If node_division IsNot Nothing AndAlso node_division.DivisionID > 0 Then
-                    GetClientIDsAndGroupIDsFromDivisionID(DirectCast(node_division, Common_Objects.Division).DivisionID, client_list, group_list, sErrorMsg)
+                    GetClientIDsAndGroupIDsFromDivisionID(node_division.DivisionID, client_list, group_list, sErrorMsg)
                 End If
             ElseIf TypeOf tvMain.FocusedNode.Tag Is Common_Objects.Client Then
                 If TypeOf tvMain.FocusedNode.Tag Is Common_Objects.Client Then

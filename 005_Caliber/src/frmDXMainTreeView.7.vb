@@ -416,8 +416,7 @@ Partial Public Class frmDXMainTreeView
             Dim sError As String = ""
             Dim iRows As Integer = 0
 
-            Dim sSQL = "SELECT * FROM CommInfo"
-            da.SelectCommand.CommandText = sSQL
+            da.SelectCommand.CommandText = "SELECT * FROM CommInfo"
             ' The connection is never opened here. Fill opens a closed connection itself and
             ' closes it again.
             da.Fill(ds, "Clients")

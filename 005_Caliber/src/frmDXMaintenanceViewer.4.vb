@@ -143,7 +143,6 @@ Partial Public Class frmDXMaintenanceViewer
                                     dr("StatusText") = mp.ProblemStatusText
                                 End If
                                 dr("ProblemStatusID") = mp.ProblemStatusID
-                                'CR 37931
                                 If dr("StatusText") <> "Past Due" And dr("StatusText") <> "Open" Then
                                     dr("DeadlineDate") = DBNull.Value
                                 Else

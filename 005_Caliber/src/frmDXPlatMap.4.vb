@@ -175,7 +175,7 @@ Partial Public Class frmDXPlatMap
             ' = 480. CInt rounds the quotient.
             Dim x = CInt((e.X * gCore.CurrentGroup.PlatImage.Width) / pbPlat.Width)
             Dim y = CInt((e.Y * gCore.CurrentGroup.PlatImage.Height) / pbPlat.Height)
-            Dim tmpBol As Boolean = False
+            Dim bAreaFound As Boolean = False
             MouseOverUnit = Nothing
             MouseOverCommonArea = Nothing
             ' Units are checked first, then common areas, then sub-groups, and the first hit wins,
@@ -204,12 +204,12 @@ Partial Public Class frmDXPlatMap
                         ' MouseOverIndex is the position in whichever collection was hit, so read
                         ' it together with the MouseOver field that is set.
                         MouseOverIndex = i
-                        tmpBol = True
+                        bAreaFound = True
                         Exit For
                     End If
                 End If
             Next i
-            If Not tmpBol Then
+            If Not bAreaFound Then
                 'Find Common Areas
                 For i As Integer = 0 To gCore.CurrentGroup.CommonAreas.Count - 1
                     'Find Common Area
@@ -218,13 +218,12 @@ Partial Public Class frmDXPlatMap
                         If Not tCommonArea.MappedArea Is Nothing Then
                             If tCommonArea.MappedArea.Region IsNot Nothing AndAlso
                                     tCommonArea.MappedArea.Region.IsVisible(x, y) Then
-                                Dim s = tCommonArea.Name
-                                ToolTip1.SetToolTip(pbPlat, s)
+                                ToolTip1.SetToolTip(pbPlat, tCommonArea.Name)
                                 MouseOverUnit = Nothing
                                 MouseOverSubGroup = Nothing
                                 MouseOverCommonArea = tCommonArea
                                 MouseOverIndex = i
-                                tmpBol = True
+                                bAreaFound = True
                                 Exit For
                             End If
                         End If
@@ -232,7 +231,7 @@ Partial Public Class frmDXPlatMap
                 Next i
             End If
 
-            If Not tmpBol Then
+            If Not bAreaFound Then
                 'Find SubGroups
                 For i As Integer = 0 To gCore.CurrentGroup.Groups.Count - 1
                     'Find SubGroup
@@ -245,14 +244,14 @@ Partial Public Class frmDXPlatMap
                             MouseOverCommonArea = Nothing
                             MouseOverSubGroup = tGroup
                             MouseOverIndex = i
-                            tmpBol = True
+                            bAreaFound = True
                             Exit For
                         End If
                     End If
                 Next i
             End If
 
-            If Not tmpBol Then
+            If Not bAreaFound Then
                 ToolTip1.SetToolTip(pbPlat, "")
                 MouseOverUnit = Nothing
                 MouseOverCommonArea = Nothing

@@ -260,7 +260,7 @@ Partial Public Class frmDXViolationViewer
                 If gCore.CurrentUnit Is Nothing = False Then : UnitID = gCore.CurrentUnit.UnitID : End If
                 If gCore.CurrentGroup Is Nothing = False Then : GroupID = gCore.CurrentGroup.ID : End If
                 If gCore.CurrentClient Is Nothing = False Then : ClientID = gCore.CurrentClient.ClientID : End If
-                If gCore.CurrentDivision Is Nothing = False Then : DivisionID = gCore.CurrentDivision.DivisionID : End If 'D-03279 [08/29/16]
+                If gCore.CurrentDivision Is Nothing = False Then : DivisionID = gCore.CurrentDivision.DivisionID : End If
 
                 Dim fViolationLogOptions As New frmViewerLogOptions(AlmeVo.Enums.ReportTypes.CSViolation)
                 Dim dr As DialogResult = fViolationLogOptions.ShowDialog()

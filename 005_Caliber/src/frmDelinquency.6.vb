@@ -106,7 +106,7 @@ Partial Public Class frmDelinquency
             Dim defaultPrinter As String = pd.PrinterSettings.PrinterName
 
             SaveDelinquency(False)
-            ' CAL-1037 if an error is gotten while attempting to create the letter then errRTFMergeDoc is returned
+            ' If an error is gotten while attempting to create the letter then errRTFMergeDoc is returned
             Dim errRTFMergeDoc As ArrayList = Nothing
 
             If PreviouslyPrinted(da.TemplateID, mCurDelinquency.DelinquencyID, AlmeVo.Enums.ObjectTypes.Delinquency, bHadErrors, True, Nothing, errRTFMergeDoc) = False Then

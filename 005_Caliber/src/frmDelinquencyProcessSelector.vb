@@ -2,7 +2,6 @@ Imports AlmeVo
 Imports SharedObjects
 
 Public Class frmDelinquencyProcessSelector
-    'AZ-698
     Private mClientID As Integer = 0
     Private mSelectedProcID As Integer = 0
 

@@ -403,8 +403,7 @@ Partial Public Class frmDelinquencyViewer
         Try
             If dg.InvokeRequired Then
                 Dim x As New GetDG_Delegate(AddressOf GetDG_ThreadSafe)
-                Dim dgR As DevExpress.XtraGrid.GridControl = Me.Invoke(x, New Object() {dg})
-                Return dgR
+                Return Me.Invoke(x, New Object() {dg})
             Else
                 Return dg
             End If
@@ -428,8 +427,7 @@ Partial Public Class frmDelinquencyViewer
         Try
             If dg.InvokeRequired Then
                 Dim x As New GetDGVisible_Delegate(AddressOf GetDGVisible_ThreadSafe)
-                Dim bVisible As Boolean = Me.Invoke(x, New Object() {dg})
-                Return bVisible
+                Return Me.Invoke(x, New Object() {dg})
             Else
                 Return dg.Visible
             End If

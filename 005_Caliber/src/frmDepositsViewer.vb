@@ -302,9 +302,9 @@ Public Class frmDepositsViewer
                                 dgRow.Cells = New Object() {True,
                                                             dep.ClientName,
                                                             dep.AccountName,
-                                                           CObj(IIf(dep.IsOpen, "Open", "Closed")),
+                                                           IIf(dep.IsOpen, "Open", "Closed"),
                                                           dep.OpenDate.ToShortDateString,
-                                                          CObj(IIf(dep.DepositDate < #2/2/2000#, "", dep.DepositDate)),
+                                                          IIf(dep.DepositDate < #2/2/2000#, "", dep.DepositDate),
                                                           AlmeVo.xNullFunctions.iNull(row("ItemCount"), 0),
                                                           AlmeVo.xNullFunctions.decNull(row("Amount"))}
                                 smallerSetResulting.Add(dgRow)

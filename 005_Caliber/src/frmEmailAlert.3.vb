@@ -145,10 +145,10 @@ Partial Public Class frmEmailAlert
         End If
 
         'check for parse tags in message BEFORE loop
-        Dim bSubject As Boolean = (CType(GetTextBoxText_THREADSAFE(txtSubject), String).Contains("[") And CType(GetTextBoxText_THREADSAFE(txtSubject), String).Contains("]"))
+        Dim bSubject As Boolean = (GetTextBoxText_THREADSAFE(txtSubject).Contains("[") And GetTextBoxText_THREADSAFE(txtSubject).Contains("]"))
         ' Tags are detected once, before the loop. Both "[" and "]" must appear somewhere in the
         ' text; otherwise Parse is skipped for every recipient.
-        Dim bBody As Boolean = (CType(GetTextBoxText_THREADSAFE(txtBody), String).Contains("[") And CType(GetTextBoxText_THREADSAFE(txtBody), String).Contains("]"))
+        Dim bBody As Boolean = (GetTextBoxText_THREADSAFE(txtBody).Contains("[") And GetTextBoxText_THREADSAFE(txtBody).Contains("]"))
 
         'send e-mail
         For n As Integer = 0 To mSendList.Count - 1

@@ -102,7 +102,7 @@ Public Class frmEmployeeUsageReport
         strSQL = "EXEC LoadRoles"
         If DT.SelectFill(strSQL, "Roles", ds, strEr) Then
             For Each dr As DataRow In ds.Tables("Roles").Rows
-                cboRoles.Items.Add(New ListItem(xNullFunctions.sNull(dr("RoleName")), CObj(xNullFunctions.iNull(dr("RoleID")))))
+                cboRoles.Items.Add(New ListItem(xNullFunctions.sNull(dr("RoleName")), xNullFunctions.iNull(dr("RoleID"))))
             Next
 
         Else
@@ -120,7 +120,7 @@ Public Class frmEmployeeUsageReport
         strSQL = "EXEC LoadAllEmployees"
         If DT.SelectFill(strSQL, "Emp", ds, strEr) Then
             For Each dr As DataRow In ds.Tables("Emp").Rows
-                cboEmployees.Items.Add(New ListItem(xNullFunctions.sNull(dr("FirstName")) & " " & xNullFunctions.sNull(dr("LastName")), CObj(xNullFunctions.iNull(dr("EmployeeID")))))
+                cboEmployees.Items.Add(New ListItem(xNullFunctions.sNull(dr("FirstName")) & " " & xNullFunctions.sNull(dr("LastName")), xNullFunctions.iNull(dr("EmployeeID"))))
             Next
 
         Else

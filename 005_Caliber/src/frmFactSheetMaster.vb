@@ -210,7 +210,7 @@ Public Class frmFactSheetMaster
         If frm IsNot Nothing Then
             Try
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    cf = CType(frm.CustomDataField, Common_Objects.CFType)
+                    cf = frm.CustomDataField
                     Dim pr As Boolean = True
                     ' IsValidated returns False when any row's CFField matches the new name,
                     ' ignoring case. The user may still go ahead.

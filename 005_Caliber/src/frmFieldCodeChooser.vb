@@ -339,8 +339,8 @@ Public Class frmFieldCodeChooser
     Private Sub dgFC_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dgFC.SelectionChanged
         ' Copy and Edit Demo Data both act on the selected row, so they are enabled only while one
         ' exists.
-        tsbCopyNew.Enabled = CBool(dgFC.SelectedRows.Count > 0)
-        tsbEditDemoDataNew.Enabled = CBool(dgFC.SelectedRows.Count > 0)
+        tsbCopyNew.Enabled = dgFC.SelectedRows.Count > 0
+        tsbEditDemoDataNew.Enabled = dgFC.SelectedRows.Count > 0
     End Sub
 
 End Class

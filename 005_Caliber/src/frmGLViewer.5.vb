@@ -297,9 +297,7 @@ Partial Public Class frmGLViewer
                     BankAbbr = "ConnectLive!"
                 End If
 
-                Dim tFstr As String = "Loading check(s) from " & RetStr
-
-                fStatus = New Common_Objects.frmStatus(tFstr, True, False, False)
+                fStatus = New Common_Objects.frmStatus("Loading check(s) from " & RetStr, True, False, False)
                 fStatus.ShowDialog()
                 bDemoMode = False
 

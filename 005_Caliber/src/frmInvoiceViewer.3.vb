@@ -102,7 +102,7 @@ Partial Public Class frmInvoiceViewer
         Using LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod())
             Dim sw As Stopwatch = Stopwatch.StartNew
             Try
-                If False = SharedObjects.Globals.gUsr.CheckRoleProperty("Create Invoices", True) Then 'AP-183
+                If False = SharedObjects.Globals.gUsr.CheckRoleProperty("Create Invoices", True) Then
                     bbNew.Enabled = False
                 Else
                     bbNew.Enabled = True

@@ -80,7 +80,7 @@ Public Class frmInvoiceViewerConfig
             If Not IVC Is Nothing Then
                 ' The stored filter is matched by item text, so it must equal one of the
                 ' cboFilters strings exactly.
-                cboFilters.SelectedItem = CType(IVC.DefaultFilter, String)
+                cboFilters.SelectedItem = IVC.DefaultFilter
                 If IVC.SelectionType = 0 Then
                     rAll.Checked = True
                     ' "Show All" ignores the date, so the picker is reset to today rather than

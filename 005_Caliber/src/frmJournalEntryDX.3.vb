@@ -16,13 +16,13 @@ Partial Public Class frmJournalEntryDX
 			' millisecond, then ".dat". JournalEntryFileExists reads dates back by fixed offsets,
 			' so the order and two-digit padding of the first five fields must not change.
 			sPath = "~tmp_JE" _
-									& MakeTwoDigit(CInt(Date.Now.Day)) _
-									& MakeTwoDigit(CInt(Date.Now.Month)) _
+									& MakeTwoDigit(Date.Now.Day) _
+									& MakeTwoDigit(Date.Now.Month) _
 									& Date.Now.Year _
-									& MakeTwoDigit(CInt(Date.Now.Hour)) _
-									& MakeTwoDigit(CInt(Date.Now.Minute)) _
-									& MakeTwoDigit(CInt(Date.Now.Second)) _
-									& MakeTwoDigit(CInt(Date.Now.Millisecond)) _
+									& MakeTwoDigit(Date.Now.Hour) _
+									& MakeTwoDigit(Date.Now.Minute) _
+									& MakeTwoDigit(Date.Now.Second) _
+									& MakeTwoDigit(Date.Now.Millisecond) _
 									& ".dat"
 
 			'extra check for Enterprise Application - Start

@@ -351,7 +351,7 @@ Partial Public Class frmJournalEntryDX
             End If
 
             'If backspace remove last character
-            If Asc(e.KeyChar) = 8 And cb.SelectedText <> cb.Text Then 'backspace
+            If Asc(e.KeyChar) = Keys.Back And cb.SelectedText <> cb.Text Then 'backspace
                 If theString.Length > 0 Then
                     theString = theString.Substring(0, theString.Length - 1)
                 End If

@@ -236,7 +236,7 @@ Public Class frmLockboxReports
 
                         ' The title uses the report's DateCreated, not the posting date shown in
                         ' the grid.
-                        Dim rTitle As String = "Lockbox Import Result " & CType(rDate, Date).ToShortDateString & " " & CType(rDate, Date).ToShortTimeString
+                        Dim rTitle As String = "Lockbox Import Result " & rDate.ToShortDateString & " " & rDate.ToShortTimeString
                         Dim report As New Reports.LockboxReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), ds.Tables(1), rTitle)
                         If Not report.RunReport(tTable) Then
                             MsgBox(tTable, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)

@@ -135,7 +135,7 @@ Partial Public Class frmMCBTransactionAccount
                         trans.PartialCreditReversal = True
                         ' Links this credit to the charge it partly reverses.
                         trans.PartialReversalID = curtrans.ID
-                        trans.PaymentType = 8
+                        trans.PaymentType = AlmeVo.Enums.PaymentTypes.SystemCredit
                         trans.SupportingText = fReverse.Reason
                         Dim sQ As String
                         Dim al As New ArrayList

@@ -27,7 +27,7 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Sub AsdfToolStripMenuItem_Click_2(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImportRenterContactsFromExcel(ByVal sender As Object, ByVal e As EventArgs)
         Try
             Dim dlg = New OpenFileDialog()
             If dlg.ShowDialog = DialogResult.Cancel Then
@@ -176,7 +176,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub AsdfToolStripMenuItem_Click_3(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImportVendorStateTaxIDsFromExcel(ByVal sender As Object, ByVal e As EventArgs)
         Try
             Dim sql As String = ""
             Dim dlg = New OpenFileDialog()
@@ -231,8 +231,7 @@ Partial Public Class frmMain
         ' The wait cursor covers the time the invoice form takes to open and is reset afterwards.
         Me.Cursor = Cursors.WaitCursor
         Cursor.Show()
-        Dim invid As Guid = Guid.Empty
-        OpenNewInvoiceForm(invid, 0)
+        OpenNewInvoiceForm(Guid.Empty, 0)
         Me.Cursor = Cursors.Default
         Cursor.Show()
     End Sub

@@ -504,8 +504,7 @@ Partial Public Class frmMain
             data = Encryption.AsymmetricRSA.RSAEncrypt(data, pubkey)
         End If
 
-        Dim request = WebUtility.UrlEncode(Convert.ToBase64String(data))
-        Return request
+        Return WebUtility.UrlEncode(Convert.ToBase64String(data))
     End Function
 
     ''' <summary>

@@ -121,8 +121,7 @@ Partial Public Class frmMain
         Dim configOverridesPath As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Caliber", "dev-info.json")
         If IO.File.Exists(configOverridesPath) Then
             Try
-                Dim jsonText As String = System.IO.File.ReadAllText(configOverridesPath)
-                configOverride = JsonConvert.DeserializeObject(Of ConfigOverride)(jsonText)
+                configOverride = JsonConvert.DeserializeObject(Of ConfigOverride)(System.IO.File.ReadAllText(configOverridesPath))
             Catch ex As Exception
                 ' ignore
             End Try
@@ -146,8 +145,7 @@ Partial Public Class frmMain
 
         Try
             If (updateUrlsExistAlready) Then
-                Dim jsonText As String = System.IO.File.ReadAllText(UpdateUrls.FilePath)
-                updateUrls = JsonConvert.DeserializeObject(Of UpdateUrls)(jsonText)
+                updateUrls = JsonConvert.DeserializeObject(Of UpdateUrls)(System.IO.File.ReadAllText(UpdateUrls.FilePath))
             End If
         Catch ex As Exception
             LoggingService.LogService.GetLogger(GetType(frmMain)).ForContext("eventName", "update.urls.unreadable").ForContext("FilePath", UpdateUrls.FilePath).Warning(ex, "update-urls.json exists but could not be read")

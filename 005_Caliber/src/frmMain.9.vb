@@ -331,7 +331,7 @@ Partial Public Class frmMain
                 ' clients 12, 12, 15 run two queries, not three.
                 For Each row As DataRow In dtImportData.Select("", "ClientID")
                     Try
-                        'SPR32123 continue to fill in the PostingDate if none was provided by the import
+                        'Continue to fill in the PostingDate if none was provided by the import
                         Dim dDate As Date = xNullFunctions.dNull(row.Item("PostingDate"), 0, True)
                         ' A post date chosen in the dialog overrides every row. Otherwise only the
                         ' date part of the imported value is kept, e.g. 14:20 on a day becomes

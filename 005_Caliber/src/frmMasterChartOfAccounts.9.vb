@@ -170,7 +170,7 @@ Partial Public Class frmMasterChartOfAccounts
 
     Private Sub gvSearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles gvSearch.KeyPress
         Try
-            If gvSearch.FocusedRowHandle >= 0 And e.KeyChar = ChrW(13) Then
+            If gvSearch.FocusedRowHandle >= 0 And e.KeyChar = ChrW(Keys.Enter) Then
                 ' Search rows are DataRowViews because gcSearch is bound to the Accounts
                 ' DataTable. The table must have an AccountID column.
                 Dim kDataRow As DataRowView = CType(gvSearch.GetRow(gvSearch.FocusedRowHandle), DataRowView)

@@ -36,9 +36,7 @@ Partial Public Class frmMemorizedInvoices
                 ' changed. ParentInvoiceID is read from InvoiceID before it is zeroed, so this
                 ' order must stay.
                 nApp.Invoice = nInvoice
-                'Case 016888
                 nApp.Invoice.ParentInvoiceID = nApp.Invoice.InvoiceID
-                'End Case 016888
                 nInvoice.InvoiceID = 0
                 nInvoice.InvoiceDetails.InvoiceID = 0
                 ' Amount is rebuilt from the line items below. Starting at zero keeps it from
@@ -56,7 +54,6 @@ Partial Public Class frmMemorizedInvoices
                 nInvoice.InvoiceDates.InvoiceDate = postingDate
                 nInvoice.InvoiceDates.DueDate = postingDate
 
-                'Case 017892
                 If nInvoice.InvoiceDetails.PaymentType = AlmeVo.Enums.PaymentTypes.ACHPayment_AnylineOLB Or nInvoice.InvoiceDetails.PaymentType = AlmeVo.Enums.PaymentTypes.Check Then
                     ' For check and ACH payments, the copied manual payment date is replaced with
                     ' the posting date and the check number is cleared. GetWorkflowActions and
@@ -64,13 +61,10 @@ Partial Public Class frmMemorizedInvoices
                     nInvoice.InvoiceDetails.ManualPaymentDate = postingDate
                     nInvoice.InvoiceDetails.ManualCheckNumber = 0
                 End If
-                'End Case 017892
 
-                'Case #00008989
                 If Not recur.UseAmounts Then
                     nInvoice.InvoiceDetails.Amount = 0
                 End If
-                'End Case #00008989
 
                 nInvoice.InvoiceDetails.InvoiceNumber = AutoGenerateInvoiceNumber(clientID, postingDate)
                 ' Each line keeps its account data but drops the template's IDs. Vendor credits
@@ -83,9 +77,8 @@ Partial Public Class frmMemorizedInvoices
                     If Not recur.UseAmounts Then
                         ln.Amount = 0
                     Else
-                        'Case #00008989; If exists, rec will post template amount.
+                        'If exists, rec will post template amount.
                         ln.Amount = CDec(IIf(ln.RecNextAmount <> 0, ln.RecNextAmount, ln.Amount))
-                        'End Case #00008989
                     End If
 
                     If Not ln.VendorCredit Then

@@ -24,8 +24,7 @@ Partial Public Class frmPaymentViewer
             If e.Column Is colPaymentDate Then
                 Dim d1 As Date = e.CellValue1
                 Dim d2 As Date = e.CellValue2
-                Dim iResult As Integer = Date.Compare(d1, d2)
-                e.SortResult = iResult
+                e.SortResult = Date.Compare(d1, d2)
                 ' Without Handled the grid ignores SortResult. All other columns keep the default
                 ' text comparison.
                 e.Handled = True

@@ -30,7 +30,7 @@ Public Class frmPicRec
                         bmp.Dispose()
                         bmp = Nothing
                     Catch ex As ArgumentException
-                        MsgBox("The selected file could not be loaded as a picture.  The error was:  " & ex.Message, 48, "Picture Error")
+                        MsgBox("The selected file could not be loaded as a picture.  The error was:  " & ex.Message, MsgBoxStyle.Exclamation, "Picture Error")
                     Finally
                         fs.Close()
                         fs.Dispose()
@@ -116,7 +116,7 @@ Public Class frmPicRec
                     ' this call does not wait for it.
                     Shell("explorer.exe """ & txtFilePath.Text & """", AppWinStyle.NormalFocus)
                 Catch ex As Exception
-                    MsgBox("An error occurred while trying to play this .wav file.  The error was:  " & ex.Message, 48, "Voice Recording Error")
+                    MsgBox("An error occurred while trying to play this .wav file.  The error was:  " & ex.Message, MsgBoxStyle.Exclamation, "Voice Recording Error")
                 End Try
             End If
         End If

@@ -279,7 +279,7 @@ Partial Class frmProblem
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Maintenance Viewer.Maintenance Problem", New Object() {ClientID, VendorID, bThisWOOnly}, False)
         Dim methodTimer = Stopwatch.StartNew()
         Try
-            Dim sSql As String = ""
+            Dim errMsg As String = ""
             Dim Amt As Decimal = 0
             Dim whereClause As String = ""
             Dim query As String = ""
@@ -288,7 +288,7 @@ Partial Class frmProblem
                 whereClause = " AND PONumber = " & sNull(Me.txtWorkOrderNumber.Text, 1, True)
             End If
             query = "SELECT SUM(Amount) FROM Invoices WHERE Voided = 0 AND IsDeleted = 0 AND ClientID = " & iNull(ClientID, 1, True) & " AND PayeeType = " & AlmeVo.Enums.ObjectTypes.Vendor & " AND PayeeID = " & iNull(VendorID, 1, True) & whereClause
-            If Globals.DT.SelectScalarObject(query, Amt, "dec", sSql) Then
+            If Globals.DT.SelectScalarObject(query, Amt, "dec", errMsg) Then
                 Return Amt
             Else
                 Return 0

@@ -125,7 +125,6 @@ Partial Public Class frmProblem
             Dim len As Integer = 1
             Dim lead As String = ""
             Dim sSQL As String = ""
-            Dim maxInvoiceNumber As String
 
 
             ' Existing numbers that start with the prefix (client code and dash if any, year,
@@ -155,9 +154,7 @@ Partial Public Class frmProblem
 
             ' The prefix is built the same way as in the query, so the next call will find this
             ' number.
-            maxInvoiceNumber = clientCode & IIf(clientCode <> "", "-", "") & invDate.Year & "-" & lead & id
-
-            Return maxInvoiceNumber
+            Return clientCode & IIf(clientCode <> "", "-", "") & invDate.Year & "-" & lead & id
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)

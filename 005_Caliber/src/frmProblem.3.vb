@@ -203,8 +203,7 @@ Partial Public Class frmProblem
                                         MsgBox(err, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                                     Else
                                         For Each dr As DataRow In ds.Tables("ca").Rows
-                                            Dim CA As New CommonArea(dr, False)
-                                            curCommonArea = CA
+                                            curCommonArea = New CommonArea(dr, False)
                                         Next
                                     End If
                                 End If

@@ -176,7 +176,7 @@ Partial Class frmProblem
                     For Each row As DataRow In DS.Tables("V").Rows
                         Dim CV As New ClientVendor(row, DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr.RefID)
 
-                        'DE22442 Inactive vendors attached to client can be used
+                        'Inactive vendors attached to client can be used
                         Dim intializeVendor As Boolean = False
                         Dim isActive As Boolean = bNull(row("IsActive"))
                         If isActive Then

@@ -78,7 +78,7 @@ Partial Public Class frmProblem
 								' Action type 5 marks a resend, e.g. "Initial Notice" becomes
 								' "Initial Notice (resent from archive)" when the action text
 								' contains "from archive" (case-sensitive).
-								letter.TemplateName &= IIf(aactId.ActionType = 5, " (resent" & IIf(aactId.Action.Contains("from archive"), " from archive", "") & ")", "")
+								letter.TemplateName &= IIf(aactId.ActionType = Enums.MaintenanceActions.ReprintedWorkOrder, " (resent" & IIf(aactId.Action.Contains("from archive"), " from archive", "") & ")", "")
 
 							Next
 
@@ -145,11 +145,11 @@ Partial Public Class frmProblem
 				dgr.Tag = pa
 				dgr.CreateCells(Me.dgActions, pa.ActionDateString, pa.Action, pa.Author)
 				If Not Me.bUseNewProcess Then
-					If pa.ActionType = 3 Or pa.ActionType = 5 Then
+					If pa.ActionType = Enums.MaintenanceActions.PrintedWorkOrder Or pa.ActionType = Enums.MaintenanceActions.ReprintedWorkOrder Then
 						Dim dgrActLetter As New ControlsLib.DJDataGridViewRow
 						dgrActLetter.Tag = pa
 						' Same resend suffix rule as in LoadLetters.
-						dgrActLetter.CreateCells(Me.dgLetters, pa.ActionDateString, pa.TemplateName & IIf(pa.ActionType = 5, " (resent" & IIf(pa.Action.Contains("from archive"), " from archive", "") & ")", ""), pa.Author)
+						dgrActLetter.CreateCells(Me.dgLetters, pa.ActionDateString, pa.TemplateName & IIf(pa.ActionType = Enums.MaintenanceActions.ReprintedWorkOrder, " (resent" & IIf(pa.Action.Contains("from archive"), " from archive", "") & ")", ""), pa.Author)
 					End If
 				End If
 			Next

@@ -144,7 +144,7 @@ Partial Public Class frmProblem
         Try
             Dim g As Graphics
             Try
-                g = CType(e.Graphics, Graphics)
+                g = e.Graphics
 
                 If platBMP IsNot Nothing Then
                     ' Initialize vars

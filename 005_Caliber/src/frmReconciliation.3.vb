@@ -268,7 +268,7 @@ Partial Public Class frmReconciliation
                     Next
 
 
-                    'RECON-GL-06 If the check is void, set the row color to tomato
+                    'If the check is void, set the row color to tomato
                     If rd.Voided Then
                         dgChecks.SetCustomColor(dgr, Color.Tomato)
                     End If

@@ -259,7 +259,7 @@ Public Class frmRecurringGLEntries
             ' bIsLoading stays true until Load has filled both lists and the grid. Filling the
             ' lists therefore does not trigger a reload for every item.
             If Not bIsLoading Then
-                Dim nameVal = CType(sender, Object).name
+                Dim nameVal = sender.name
                 If nameVal = "clstClients" Then
                     curCIdx = e.Index - 1
                     curCIdxCheckedValue = IIf(e.NewValue = CheckState.Checked, True, False)

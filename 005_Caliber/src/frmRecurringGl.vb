@@ -91,7 +91,7 @@ Public Class frmRecurringGL
 
             row = dgMain.SelectedRows(0)
             ' 36 gives Yes/No buttons with a question icon.
-            If MsgBox("Are you sure you want to delete this Recurring GL Entry?", 36, "Confirm Delete") = vbYes Then
+            If MsgBox("Are you sure you want to delete this Recurring GL Entry?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm Delete") = vbYes Then
                 dr = row.Tag
                 sSQL = "EXEC DeleteRecurringEntry " & iNull(dr("SettingID"), , True)
                 Globals.DT.ExecuteSQL(sSQL, Server, Nothing)

@@ -43,7 +43,7 @@ Partial Public Class frmRecurringInvoices
                     ' Manual (-1) and online (-2) payment types are pushed to the last workflow
                     ' level, whatever level was passed in. The client's flags can then carry them
                     ' through to ReadyToPay, so they get paid right after the save.
-                    If inv.PaymentTypeID = -1 Or inv.PaymentTypeID = -2 Then WorkFlowLevel = "Ready to Pay" 'Reference: Task 27889
+                    If inv.PaymentTypeID = -1 Or inv.PaymentTypeID = -2 Then WorkFlowLevel = "Ready to Pay"
                     If inv.PaymentTypeID = -8 Then bCreditRefund = True
                     ' Posting to the GL at creation is allowed only for cash-basis invoices at
                     ' "Post to GL" or a later level. An accrual-basis template never gets APPosted
@@ -315,7 +315,7 @@ Partial Public Class frmRecurringInvoices
                         ' For manual and online payments, the manual payment, posting and
                         ' ready-to-pay dates all equal the invoice date. Since InvoiceDate is
                         ' PostingDate, a posting date of 3/1 gives 3/1 for all three.
-                        If NewInv.PaymentTypeID = -1 Or NewInv.PaymentTypeID = -2 Then 'Reference: Task 27889
+                        If NewInv.PaymentTypeID = -1 Or NewInv.PaymentTypeID = -2 Then
                             NewInv.ManualPaymentDate = NewInv.InvoiceDate
                             NewInv.PostingDate = NewInv.ManualPaymentDate 'Workaround: Currently unable to send multiple dates to Workflow table, posting date is set same as manual payment date.
                             NewInv.ReadyToPayDate = NewInv.ManualPaymentDate

@@ -222,7 +222,7 @@ Public Class frmRemitFundsForRentalOwners
             For Each Cl As Common_Objects.Client In clnt.Clients
                 If Cl.MainModule = AlmeVo.Enums.CaliberMainModules.PropertyManagement Then BuildClientNode(Cl, nd)
             Next
-            For Each grp As Common_Objects.Group In CType(clnt, Common_Objects.Client).Groups
+            For Each grp As Common_Objects.Group In clnt.Groups
                 BuildGroupNode(grp, nd)
             Next
 

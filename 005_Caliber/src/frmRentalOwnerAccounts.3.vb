@@ -88,12 +88,12 @@ Partial Public Class frmRentalOwnerAccounts
                                     "Rental Group Dashboard.Owner Accounts", False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
-            Dim SQL As String = ""
-            Dim User As DataSet = New DataSet
+            Dim errMsg As String = ""
+            Dim ds As DataSet = New DataSet
             ' Stays 0 when nothing was selected, so the restore check further down matches no
             ' account.
             Dim SelectedID As Integer = 0
-            Dim preSQL As String = ""
+            Dim sSQL As String = ""
             Dim SelectedRow As DataGridViewRow = Nothing
 
 
@@ -115,15 +115,15 @@ Partial Public Class frmRentalOwnerAccounts
             colAltStatus.Visible = False
 
             If gCore.CurrentGroup IsNot Nothing Then
-                preSQL = "EXEC LoadGroupUnitAccounts " & iNull(gCore.CurrentGroup.ID, 1) & ", " & iNull(Common_Objects.UnitAccount.AccountTypes.noType, 1)
-                DT.SelectFill(preSQL, "UA", User, SQL)
-                For Each dr As DataRow In User.Tables("UA").Rows
+                sSQL = "EXEC LoadGroupUnitAccounts " & iNull(gCore.CurrentGroup.ID, 1) & ", " & iNull(Common_Objects.UnitAccount.AccountTypes.noType, 1)
+                DT.SelectFill(sSQL, "UA", ds, errMsg)
+                For Each dr As DataRow In ds.Tables("UA").Rows
                     Dim UA As New Common_Objects.UnitAccount(dr, False)
                     Dim dgr As New ControlsLib.DJDataGridViewRow
 
                     Dim StartEnd As String = ""
                     Dim PrimaryContact As String = ""
-                    UA.LoadPrimaryContact(SQL)
+                    UA.LoadPrimaryContact(errMsg)
                     If UA.PrimaryContact IsNot Nothing Then
                         PrimaryContact = UA.PrimaryContact.DisplayName
                     End If
@@ -157,8 +157,8 @@ Partial Public Class frmRentalOwnerAccounts
 
                     If UA.ID = SelectedID Then SelectedRow = dgr
                 Next
-                User.Dispose()
-                User = Nothing
+                ds.Dispose()
+                ds = Nothing
                 GCwrap.Collect()
                 GCwrap.WaitForPendingFinalizers()
             End If
@@ -198,13 +198,13 @@ Partial Public Class frmRentalOwnerAccounts
             End If
 
             If gCore.CurrentGroup IsNot Nothing Then
-            User = New DataSet
-            preSQL = "EXEC [LoadRentalUnitAccounts] " & iNull(gCore.CurrentGroup.ID, 1)
+            ds = New DataSet
+            sSQL = "EXEC [LoadRentalUnitAccounts] " & iNull(gCore.CurrentGroup.ID, 1)
             ' The rental grid is cleared and refilled only when the fill succeeds. Otherwise its
             ' previous rows remain.
-            If DT.SelectFill(preSQL, "RA", User, SQL) Then
+            If DT.SelectFill(sSQL, "RA", ds, errMsg) Then
                 dgRentalAccounts.ClearDG()
-                For Each dr As DataRow In User.Tables("RA").Rows
+                For Each dr As DataRow In ds.Tables("RA").Rows
                     ' Rental rows carry the UnitID in their Tag, not a UnitAccount.
                     Dim dgr As New ControlsLib.DJDataGridViewRow With {.Tag = iNull(dr("UnitID"), 0)}
                     dgr.CreateCells(dgRentalAccounts, GetDGArray(dr))

@@ -123,22 +123,22 @@ Partial Public Class frmRentalUnitTransactionAccount
 								' coupon's own frequency. Values outside 0 to 3 leave the end
 								' date untouched.
 								Select Case cq.Frequency
-									Case 3 ' Annual
+									Case AlmeVo.Enums.StatementFrequencies.Annual
 										If cqCoup.EndDate < cq.CouponDate.AddMonths(12) Then
 											cqCoup.EndDate = cq.CouponDate.AddMonths(12)
 										End If
 
-									Case 0 ' Month To Month
+									Case AlmeVo.Enums.StatementFrequencies.Monthly
 										If cqCoup.EndDate < cq.CouponDate.AddMonths(1) Then
 											cqCoup.EndDate = cq.CouponDate.AddMonths(1)
 										End If
 
-									Case 1 ' Quarter
+									Case AlmeVo.Enums.StatementFrequencies.Quarterly
 										If cqCoup.EndDate < cq.CouponDate.AddMonths(3) Then
 											cqCoup.EndDate = cq.CouponDate.AddMonths(3)
 										End If
 
-									Case 2 ' Semi-Annual
+									Case AlmeVo.Enums.StatementFrequencies.SemiAnnual
 										If cqCoup.EndDate < cq.CouponDate.AddMonths(6) Then
 											cqCoup.EndDate = cq.CouponDate.AddMonths(6)
 										End If

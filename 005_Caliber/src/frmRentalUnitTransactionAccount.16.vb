@@ -351,7 +351,7 @@ Partial Public Class frmRentalUnitTransactionAccount
             If dgTAccts.Visible Then
                 If dgTAccts.SelectedRows.Count > 0 Then TAStr = CStr(dgTAccts.GetCellValue(dgTAccts.SelectedRows(0), 0))
             Else
-                TAStr = CStr(TAcctName)
+                TAStr = TAcctName
             End If
 
             dgMain.SuspendLayout()

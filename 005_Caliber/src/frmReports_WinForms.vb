@@ -390,8 +390,7 @@ Partial Public Class frmReports
                   ElseIf LocalFYStartMonth > month Then  'need to go back last year
                     dtEndDatePriorPreviousPeriod = New Date(dtEndDatePriorPeriod.Year - 1, LocalFYStartMonth, 1)
                   End If
-                  Dim dtTo As Date = dtEndDatePriorPreviousPeriod.AddDays(-1)
-                  MyForm.dtpTo.Value = dtTo
+                  MyForm.dtpTo.Value = dtEndDatePriorPreviousPeriod.AddDays(-1)
 
                   ' The same form instance is shown again after a rejected entry, so the dates the
                   ' user picked stay in place. Equal dates are accepted; only a current date
@@ -847,8 +846,7 @@ Partial Public Class frmReports
               ElseIf LocalFYStartMonth > month Then  'need to go back last year
                 dtEndDatePriorPreviousPeriod = New Date(dtEndDatePriorPeriod.Year - 1, LocalFYStartMonth, 1)
               End If
-              Dim dtTo As Date = dtEndDatePriorPreviousPeriod.AddDays(-1)
-              MyForm.dtpTo.Value = dtTo
+              MyForm.dtpTo.Value = dtEndDatePriorPreviousPeriod.AddDays(-1)
 
               While bIncomplete
                 If MyForm.ShowDialog = DialogResult.Cancel Then Exit Sub

@@ -771,7 +771,7 @@ Partial Public Class frmRoles
         ' Suppresses the selection handler while prevRole is reselected, so the role is reloaded
         ' once below.
         bCancel = True
-        lstRoles.SelectedItem = CType(prevRole, Common_Objects.ListItem)
+        lstRoles.SelectedItem = prevRole
         bCancel = False
         bIsLoading = True
         ClearForm()

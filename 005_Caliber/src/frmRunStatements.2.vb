@@ -52,7 +52,7 @@ Partial Public Class frmRunStatements
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
 
-            'set the appropriate tooltips for the new radio options. Prd-04108/04109
+            'set the appropriate tooltips for the new radio options.
             ttMain.SetToolTip(rdoOutput,
                               "This feature will output a file to be manually uploaded at" & vbCrLf &
                               "the website for the selected 3rd-Party Printer vendor selected" & vbCrLf &

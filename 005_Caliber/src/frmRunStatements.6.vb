@@ -234,7 +234,7 @@ Partial Public Class frmRunStatements
                             attachments.Add(New AttachmentHelper(path))
                         Next
 
-                        'ARP-1166 - Email PDF Export - multiple email addresses
+                        'Email PDF Export - multiple email addresses
                         For Each _eahM As EmailLibrary.Classes.EmailAlertHelper In helperSendList.FindAll(Function(eah) eah.Email = EmailAddr).ToList
                             SyncLock _syncLock
                                 ' Attempted is tested and set under the lock, so each helper is

@@ -1416,10 +1416,10 @@ Public Class frmSearchResults
                             For Each dr As DataRow In ds.Tables("Problem").Rows
                                 Dim groupID As Integer = xNullFunctions.iNull(dr("GroupID"))
                                 Dim refType2 As Integer = xNullFunctions.iNull(dr("RefType"))
-                                ' When RefType is 3, RefID is passed as the unit ID and the
+                                ' When RefType is Unit, RefID is passed as the unit ID and the
                                 ' account dashboard opens. Any other RefType opens the group
                                 ' dashboard.
-                                If refType2 = 3 Then
+                                If refType2 = ObjectTypes.Unit Then
                                     Dim unitID As Integer = xNullFunctions.iNull(dr("RefID"))
                                     OpenAccountDashboard(groupID, unitID)
                                 Else

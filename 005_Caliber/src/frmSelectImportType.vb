@@ -5,7 +5,7 @@ Public Class frmSelectImportType
         LotNumber
     End Enum
 
-    Public ReadOnly Property ImportOption() As ImportOptions ' DT 2985
+    Public ReadOnly Property ImportOption() As ImportOptions
         Get
             ' Always returns Caliber. Neither rSpreadsheet nor rTops is read, so what the user
             ' picks on this form does not change the result.

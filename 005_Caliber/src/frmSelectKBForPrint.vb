@@ -19,7 +19,7 @@ Public Class frmSelectKBForPrint
         End Get
     End Property
 
-    'CR 3066 - added to allow user to print or not RA
+    'Lets the user choose whether RA is printed
     Private bIncludeRA As Boolean = False
     Public ReadOnly Property IncludeRA() As Boolean
         Get
@@ -75,7 +75,6 @@ Public Class frmSelectKBForPrint
         ElseIf rM.Checked Then
             bIncludeMP = True
         End If
-        'CR 3066
         bIncludeRA = chkIncludeRA.Checked
 
         ' When the checkbox is hidden, ShowInactive stays False whatever its state.

@@ -14,11 +14,11 @@ Public Class frmSelectOrAddVendor
     Private Sub LoadVendors()
         cmbItems.ClearItems()
 
-        Dim Sql As String = ""
+        Dim errMsg As String = ""
         Dim ds As New DataSet
         ' The table is filled as "v" and read as "V"; DataSet table lookup falls back to a
         ' case-insensitive match, so both find it.
-        Globals.DT.ExecuteSPFill("[MCB_LoadVendors]", "v", ds, Sql)
+        Globals.DT.ExecuteSPFill("[MCB_LoadVendors]", "v", ds, errMsg)
 
         For Each dr As DataRow In ds.Tables("V").Rows()
             Dim iCO As New ComboObj(dr.FieldOrDefault(Of Integer)("VendorID"), dr.FieldOrDefault(Of String)("Name"))

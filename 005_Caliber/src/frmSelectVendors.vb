@@ -69,7 +69,7 @@ Public Class frmSelectVendors
             For i As Integer = 0 To clstVendors.Items.Count - 1
                 ' Unticking all leaves vendors with invoices ticked and skips them. Ticking all
                 ' ticks every vendor with no test.
-                If bCheck = CBool(False) Then
+                If bCheck = False Then
                     If AmIAllowedToUncheck(clstVendors.Items(i)) = False Then
                         bIssuePresent = True
                     Else
@@ -131,7 +131,7 @@ Public Class frmSelectVendors
     Private Sub clstVendors_ItemChecking(sender As Object, e As DevExpress.XtraEditors.Controls.ItemCheckingEventArgs) Handles clstVendors.ItemChecking
         Dim bIssuePresent As Boolean = False
         If mCheckingAll = False Then
-            If CBool(e.NewValue) = CBool(False) Then
+            If CBool(e.NewValue) = False Then
                 If AmIAllowedToUncheck(clstVendors.Items(e.Index)) = False Then
                     ' Putting back OldValue cancels the untick, so a vendor with invoices stays
                     ' assigned.

@@ -88,7 +88,6 @@ Partial Public Class frmSendLetter2
         Dim sw As Stopwatch = Stopwatch.StartNew()
 
         Try
-            Dim bReturn As Boolean
             Dim intCount As Integer = 0
             Dim strMsg As String
 
@@ -125,8 +124,7 @@ Partial Public Class frmSendLetter2
                 If MsgBox(strMsg, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Confirm Action") = MsgBoxResult.No Then Return False
             End If
 
-            bReturn = True
-            Return bReturn
+            Return True
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmSendLetter2).GetMethod(methodName, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {}, Nothing), ex)

@@ -534,7 +534,7 @@ Public Class frmSetDriveOrder
 
         ElseIf e.Column.HeaderText = "Lot #" Then
 
-            '#53396 Sort Lot column both numerically and alphabetically
+            'Sort Lot column both numerically and alphabetically
             Dim iRes As Integer = 0
             Dim iNumericalPart1 As Decimal = 0
             Dim strAlphabeticalPart1 As String = ""

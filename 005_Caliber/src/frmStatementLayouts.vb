@@ -688,7 +688,7 @@ Public Class frmStatementLayouts
 
 				For Each LI As LayoutItem In curCoupon.LayoutItems
 					If (bchk4Stub Or (Not bchk4Stub And Not LI.IsStubItem)) Then
-						If LI.Rectangle(iSmallWithStubOffset).Contains(e.X * f * screenFactor, e.Y * f * screenFactor) And LI.Show And Not LI.ItemType = 10 Then
+						If LI.Rectangle(iSmallWithStubOffset).Contains(e.X * f * screenFactor, e.Y * f * screenFactor) And LI.Show And Not LI.ItemType = LayoutItem.LayoutItemTypes.OCRLine Then
 							curLI = LI
 
 							movPanel = New Panel
@@ -738,7 +738,7 @@ Public Class frmStatementLayouts
 						If LI.Rectangle(iSmallWithStubOffset).Contains(e.X * f * screenFactor, e.Y * f * screenFactor) And LI.Show And Not LI Is curLI Then
 							curLI = LI
 							bIn = True
-							If LI.ItemType = 10 Then
+							If LI.ItemType = LayoutItem.LayoutItemTypes.OCRLine Then
 								Label4.Text = "centered"
 								' FromBottomUnits is 0-based and Choose is 1-based: 0 = in., 1 =
 								' mm, 2 = px.
@@ -820,7 +820,7 @@ Public Class frmStatementLayouts
 			.txtLeft.Text = curLI.Location.X
 			.txtTop.Text = curLI.Location.Y
 
-			If curLI.ItemType = 10 Then
+			If curLI.ItemType = LayoutItem.LayoutItemTypes.OCRLine Then
 				.nudOCR.Value = curLI.FromBottom
 				.cboOCR.SelectedIndex = curLI.FromBottomUnits
 			End If
@@ -833,7 +833,7 @@ Public Class frmStatementLayouts
 				curLI.LabelFont = .lblLabelFont.Font
 				curLI.DataFont = .lblDataFont.Font
 
-				If curLI.ItemType = 10 Then
+				If curLI.ItemType = LayoutItem.LayoutItemTypes.OCRLine Then
 					curLI.FromBottom = .nudOCR.Value
 					curLI.FromBottomUnits = CType(.cboOCR.SelectedIndex, LayoutItem.FromBottomUnitsOfMeasure)
 				Else
@@ -1106,39 +1106,39 @@ Public Class frmStatementLayouts
 
 					Select Case LI.ItemType
 
-						Case 1 'Account Number
+						Case LayoutItem.LayoutItemTypes.AccountNumber
 							liAccountNumber = LI
 							chkAccountNumber.Checked = LI.Show
 
-						Case 11 'Lockbox Account Number
+						Case LayoutItem.LayoutItemTypes.LockboxAccountNumber
 							liLockboxAccountNumber = LI
 							chkLockboxAccountNumber.Checked = LI.Show
 
-						Case 3 'Amount Due
+						Case LayoutItem.LayoutItemTypes.AmountDue
 							liAmountDue = LI
 							chkAmountDue.Checked = LI.Show
 
-						Case 8 'ARC Statement
+						Case LayoutItem.LayoutItemTypes.ARCCheck21
 							liARCCheck21 = LI
 							chkARCCheck21.Checked = LI.Show
 
-						Case 2 'Due Date
+						Case LayoutItem.LayoutItemTypes.DueDate
 							liDueDate = LI
 							chkDueDate.Checked = LI.Show
 
-						Case 5 'Late Amount
+						Case LayoutItem.LayoutItemTypes.LateAmount
 							liLateAmount = LI
 							chkLateAmount.Checked = LI.Show
 
-						Case 4 'Late Date
+						Case LayoutItem.LayoutItemTypes.LateDate
 							liLateDate = LI
 							chkLateDate.Checked = LI.Show
 
-						Case 9 'Lockbox Address
+						Case LayoutItem.LayoutItemTypes.LockboxAddr
 							liLockboxAddr = LI
 							chkRemitAddress.Checked = LI.Show
 
-						Case 12 'Mailing Address
+						Case LayoutItem.LayoutItemTypes.MailingAddress
 							chkMailingIncludeOwnerName.Checked = False
 							liMailingAddress = LI
 							chkMailingAddress.Checked = LI.Show
@@ -1149,7 +1149,7 @@ Public Class frmStatementLayouts
 								chkMailingIncludeOwnerName.Enabled = True
 							End If
 
-						Case 13 'Unit Address
+						Case LayoutItem.LayoutItemTypes.LotAddress
 							chkUnitIncludeOwnerName.Checked = False
 							liUnitAddress = LI
 							chkUnitAddress.Checked = LI.Show
@@ -1160,39 +1160,39 @@ Public Class frmStatementLayouts
 								chkUnitIncludeOwnerName.Enabled = True
 							End If
 
-						Case 6 'Payable Name
+						Case LayoutItem.LayoutItemTypes.MakeCheckPayableTo
 							liMakeCheckPayableTo = LI
 							chkMakeCheckPayableTo.Checked = LI.Show
 
-						Case 10 'OCR Line
+						Case LayoutItem.LayoutItemTypes.OCRLine
 							liOCRLine = LI
 							chkOCRLine.Checked = LI.Show
 
-						Case 0 'Sequence Number
+						Case LayoutItem.LayoutItemTypes.SequenceNumber
 							liSequenceNumber = LI
 							chkSequenceNumber.Checked = LI.Show
-						Case 14
+						Case LayoutItem.LayoutItemTypes.StubAccountNum
 							liStubAccountNum = LI
 							chkStubAccountNum.Checked = liStubAccountNum.Show
-						Case 15
+						Case LayoutItem.LayoutItemTypes.StubAmount
 							liStubAmount = LI
 							chkStubAmount.Checked = liStubAmount.Show
-						Case 16
+						Case LayoutItem.LayoutItemTypes.StubAmountPaidLn
 							liStubAmountPaidLn = LI
 							chkStubAmountPaidLn.Checked = liStubAmountPaidLn.Show
-						Case 17
+						Case LayoutItem.LayoutItemTypes.StubCheckNumLine
 							liStubCheckNumLin = LI
 							chkStubCheckNumLin.Checked = liStubCheckNumLin.Show
-						Case 18
+						Case LayoutItem.LayoutItemTypes.StubClientName
 							liStubClientName = LI
 							chkStubClientName.Checked = liStubClientName.Show
-						Case 19
+						Case LayoutItem.LayoutItemTypes.StubDueDate
 							liStubDueDate = LI
 							chkStubDueDate.Checked = liStubDueDate.Show
-						Case 20
+						Case LayoutItem.LayoutItemTypes.StubSequenceNum
 							liStubSequenceNumber = LI
 							chkStubSequenceNumber.Checked = liStubSequenceNumber.Show
-						Case 21
+						Case LayoutItem.LayoutItemTypes.CouponNote
 							liNote = LI
 							chkNote.Checked = liNote.Show
 					End Select
@@ -1207,14 +1207,14 @@ Public Class frmStatementLayouts
 			End With
 		End If
 
-		' A layout with no type-11 item gets a hidden default one, so the lockbox checkbox always
+		' A layout with no LockboxAccountNumber item gets a hidden default one, so the lockbox checkbox always
 		' has an item to show or hide.
 		If liLockboxAccountNumber Is Nothing Then
 			liLockboxAccountNumber = New LayoutItem
 			With liLockboxAccountNumber
 				.Location = New Point(465, 50)
 				.Show = False
-				.ItemType = 11 'Lockbox Account Number
+				.ItemType = LayoutItem.LayoutItemTypes.LockboxAccountNumber
 				.LabelText = "Account Number"
 				.LabelFont = New Font("Arial", 9, FontStyle.Regular)
 				.DataText = "12341010001011"

@@ -67,8 +67,7 @@ Public Class frmTALBERONewAccountRequest
 
         ' First day of next month as the default live date, e.g. 15 March gives 1 April. AddMonths
         ' rolls December over to January of the next year.
-        Dim eStartDate As Date = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(1)
-        dtpLockboxLiveDate.EditValue = eStartDate
+        dtpLockboxLiveDate.EditValue = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(1)
 
         LoadTermLengths()
 

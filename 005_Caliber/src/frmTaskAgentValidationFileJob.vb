@@ -58,7 +58,6 @@ Public Class frmTaskAgentValidationFileJob
         dl.Wait()
         Dim fileTemp As IEnumerable(Of FileTemplate) = dl.Result
 
-        'FLUX 13015
         Dim fileTemplatesFILTER As IEnumerable(Of FileTemplate) = fileTemp.Where(Function(x) x.TemplateTypeId = 4)
         lueFileTemplates.Properties.DataSource = fileTemplatesFILTER.ToDictionary(Function(x) x.FileTemplateId, Function(y) y.DisplayName)
         lueFileTemplates.Properties.DropDownRows = fileTemplatesFILTER.Count
@@ -89,7 +88,7 @@ Public Class frmTaskAgentValidationFileJob
             If changing IsNot Nothing Then
                 Dim providerJob = changing.ProviderJobs.FirstOrDefault()
                 If providerJob IsNot Nothing Then
-                    If Job.JobConfigurations(0).JobName = "Validation File" Then ' this is so we populate the DET for old jobs, see case 1531
+                    If Job.JobConfigurations(0).JobName = "Validation File" Then ' this is so we populate the DET for old jobs
                         Dim existingVal = changing.ProviderJobs.Where(Function(x) x.JobType = TaskAgentJobType.GenerateValidationFileJob.ToString())
                         If existingVal IsNot Nothing Then
                             lueDataExchangeType.EditValue = existingVal.FirstOrDefault().DataExchangeType

@@ -36,7 +36,7 @@ Public Class frmTaskAgentValidationFileOptions
 
         Call Common_Objects.Globals.LoadLockboxTypes(cmbLockbox)
 
-        'SSP-911 - Moved code up here to enable chkIncludeSecondOwner and it needs to be always available
+        'Moved code up here to enable chkIncludeSecondOwner and it needs to be always available
         Dim valFile = Job.JobConfigurations.ElementAtOrDefault(0).ValidationFile
 
         chkNineDigit.Visible = True

@@ -155,7 +155,7 @@ Partial Class frmTemplatesCE
                     Dim sUsage As String = sUsageTypes(iUsageType)
 
                     iTemplateCount = CInt(dr("Count"))
-                    AppendNode(tvMain, sUsage, mHomeNodeMain, CInt(iUsageType), iTemplateCount > 0)
+                    AppendNode(tvMain, sUsage, mHomeNodeMain, iUsageType, iTemplateCount > 0)
                 Next
             End If
         Else
@@ -200,7 +200,7 @@ Partial Class frmTemplatesCE
             iParentNodeId = nParNode.Id
         End If
 
-        Dim nNode As DevExpress.XtraTreeList.Nodes.TreeListNode = tv.AppendNode(sNodeText, CInt(iParentNodeId), oTag)
+        Dim nNode As DevExpress.XtraTreeList.Nodes.TreeListNode = tv.AppendNode(sNodeText, iParentNodeId, oTag)
         nNode.HasChildren = bHasChildren
         nNode.SetValue(mColTextIndex, sNodeText)
         Return nNode

@@ -228,7 +228,7 @@ Partial Public Class frmTemplatesCE
         Dim reEnable As Boolean = False
 
 
-        ' it is possible that the tv is disabled at this point.  If this is so, set enabled true for the load and then disable after the load. (BFAID#5004)
+        ' it is possible that the tv is disabled at this point.  If this is so, set enabled true for the load and then disable after the load.
         If Not tvAssign.Enabled Then reEnable = True
         ' The tree is enabled only for the load, then set back to disabled before EndUnboundLoad.
         If reEnable Then tvAssign.Enabled = True

@@ -101,8 +101,7 @@ Partial Public Class frmTemplatesCE
     Private Sub tvAssign_Paint(sender As Object, e As PaintEventArgs) Handles tvAssign.Paint
         bIsPainting = True
         ' FirstOrDefault returns Nothing on an empty tree, which skips the walk.
-        Dim nNode1 As DevExpress.XtraTreeList.Nodes.TreeListNode = tvAssign.Nodes.FirstOrDefault
-        Dim curNode As DevExpress.XtraTreeList.Nodes.TreeListNode = nNode1
+        Dim curNode As DevExpress.XtraTreeList.Nodes.TreeListNode = tvAssign.Nodes.FirstOrDefault
         If curNode IsNot Nothing Then
             ' The walk starts at the first root and follows NextVisibleNode until it returns
             ' Nothing, so the last root and its visible children are covered.

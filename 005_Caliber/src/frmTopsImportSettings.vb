@@ -57,13 +57,13 @@ Public Class frmTopsImportSettings
         Next
 
         Dim ds As DataSet = New DataSet
-        Dim sSQL As String = ""
+        Dim errMsg As String = ""
         Dim sCrit As String = ""
 
         ' Rows with RefID 0 are included alongside this client's own rows. Ordering by
         ' TargetRefType groups the custom fields as unit, owner account, then contact.
         sCrit = "SELECT * FROM CFTypes t INNER JOIN CFLinks l ON t.ID = l.CFTypeID WHERE t.IsDeleted = 0 AND l.IsDeleted = 0 AND (l.RefID = 0 OR l.RefID = " & xNullFunctions.iNull(ClientID, 1, True) & ") AND (t.TargetRefType = 3 OR t.TargetRefType = 13 OR t.TargetRefType = 24) ORDER BY t.TargetRefType"
-        Globals.DT.SelectFill(sCrit, "CF", ds, sSQL)
+        Globals.DT.SelectFill(sCrit, "CF", ds, errMsg)
         For Each dr As DataRow In ds.Tables("CF").Rows
             Dim sAdd As String = ""
             ' Only types 3, 13 and 24 can come back from the query, so any other value would

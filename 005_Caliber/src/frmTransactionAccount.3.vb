@@ -352,8 +352,6 @@ Partial Public Class frmTransactionAccount
         Dim swTimer As Stopwatch = Stopwatch.StartNew()
         Try
 
-            '------------Start R5412-------------
-
             gvmain.RowHeight = 22
             gvmain.OptionsFind.AllowFindPanel = False
             gvmain.OptionsFilter.AllowFilterEditor = False
@@ -377,8 +375,6 @@ Partial Public Class frmTransactionAccount
             mClientName = SharedObjects.Globals.GetClientNameFromID(mCurUnitAccount.ClientID)
 
             bIsLoading = False
-
-            '-------------End R5412--------------
 
         Catch logEx As Exception
             LoggingService.MethodTimeLogger.Fault(thisMethod, logEx)

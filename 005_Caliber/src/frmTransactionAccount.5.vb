@@ -28,8 +28,6 @@ Partial Public Class frmTransactionAccount
 #Region " Utility Functions "
 
     Private Function IsBankDocumentAvailable(ARTransactionID As Integer, DocType As Enums.LockboxDocumentTypes) As Boolean
-        Dim Res As Boolean
-
         Dim SQL As String = ""
         Dim HasDocument As Boolean = False
 
@@ -43,9 +41,7 @@ Partial Public Class frmTransactionAccount
             Return False
         End Try
 
-        Res = HasDocument
-
-        Return Res
+        Return HasDocument
     End Function
 
     ''' <summary>

@@ -138,7 +138,7 @@ Partial Public Class frmTransactionAccount
                 Dim dlg As New DEL_RefreshMe(AddressOf RefreshForm_THREADSAFE)
                 Me.Invoke(dlg)
             Else
-                Try        ' <- 20100422 #153 Wrapped next 3 lines in a Try-Catch block because the last few bugs in production were related to this
+                Try        ' <- Wrapped next 3 lines in a Try-Catch block because the last few bugs in production were related to this
                     Me.dgMain.ResumeLayout()
                     Me.dgMain.Refresh()
                     Me.Refresh()    '<- Called Me.Refresh in case object called from External 

@@ -59,7 +59,7 @@ Public Class frmTransferTransactions
             aT.BoundTransactions = New ArrayList
 
             ErrMsg = ""
-            If aT.PostingCode.Type = 1 Then
+            If aT.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Credit Then
 
                 tSQL = "EXEC [LoadAppliedPaymentsByPaymentTransaction] " & xNullFunctions.iNull(aT.ID, 1, True)
                 If Not Globals.DT.SelectFill(tSQL, "APDetail", rDS, ErrMsg) Then
@@ -142,7 +142,7 @@ Public Class frmTransferTransactions
             'Get the detail rows where this charge or payment is part of the detail
             If tDS.Tables("APDetail") IsNot Nothing Then
 
-                If tART.PostingCode.Type = 0 Then
+                If tART.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Charge Then
 
                     Dim rDRs() As DataRow = tDS.Tables("APDetail").Select("ARTransChargeID = " & xNullFunctions.iNull(tART.ID, 0, True))
 
@@ -150,7 +150,7 @@ Public Class frmTransferTransactions
                         tART.BoundTransactions.Add(xNullFunctions.iNull(rDR("ARTransPaymentID"), 0, True))
                     Next rDR
 
-                ElseIf tART.PostingCode.Type = 1 Then
+                ElseIf tART.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Credit Then
 
                     Dim rDRs() As DataRow = tDS.Tables("APDetail").Select("ARTransPaymentID = " & xNullFunctions.iNull(tART.ID, 0, True))
 
@@ -264,9 +264,9 @@ Public Class frmTransferTransactions
                 ' Type 0 adds and Type 1 subtracts; other types do not change the total. For
                 ' example, a 100.00 charge and a 40.00 payment give +60.00. The total is
                 ' accumulated only after the procedure call succeeds.
-                If tAT.PostingCode.Type = 1 Then
+                If tAT.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Credit Then
                     mNetChangeAmount -= tAT.Amount
-                ElseIf tAT.PostingCode.Type = 0 Then
+                ElseIf tAT.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Charge Then
                     mNetChangeAmount += tAT.Amount
                 End If
 

@@ -118,7 +118,7 @@ Partial Public Class frmUnitDetailsNew
 
             If Not DT.ExecuteSP("[SaveRentalUnitProperties]", Parameters, errorString) Then
                 ' 64 is MsgBoxStyle.Information.
-                MsgBox(errorString, 64, gBrandName)
+                MsgBox(errorString, MsgBoxStyle.Information, gBrandName)
                 Return
             End If
 
@@ -129,7 +129,7 @@ Partial Public Class frmUnitDetailsNew
                 gCore.CurrentUnit.RentalUnitIdentifier = rentalUnitIdentifier
             End If
 
-            MsgBox("Rental Properties Saved", 64, gBrandName)
+            MsgBox("Rental Properties Saved", MsgBoxStyle.Information, gBrandName)
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -156,7 +156,7 @@ Partial Public Class frmUnitDetailsNew
                 Dim rmf As RentalMgmtFee = frm.RentalMgmtFee
                 Dim errorString As String = ""
                 If Not rmf.Save(errorString) Then
-                    MsgBox(errorString, 64, gBrandName)
+                    MsgBox(errorString, MsgBoxStyle.Information, gBrandName)
                     Exit Sub
                 End If
                 AddRentalFeeToGrid(rmf, -1)
@@ -275,7 +275,7 @@ Partial Public Class frmUnitDetailsNew
                     ' the one taken from the row's Tag.
                     fee = frm.RentalMgmtFee()
                     If Not fee.Save(errorString) Then
-                        MsgBox(errorString, 64, gBrandName)
+                        MsgBox(errorString, MsgBoxStyle.Information, gBrandName)
                         Exit Sub
                     End If
 
@@ -312,7 +312,7 @@ Partial Public Class frmUnitDetailsNew
                     Dim errorString As String = ""
                     If Not fee.Save(errorString) Then
                         fee.IsDeleted = False
-                        MsgBox(errorString, 64, gBrandName)
+                        MsgBox(errorString, MsgBoxStyle.Information, gBrandName)
                         Exit Sub
                     End If
 

@@ -472,12 +472,12 @@ Partial Public Class frmUnitList
                                                      newphone.AreaCode,
                                                      newphone.Number, newphone.Extension)
                                     GetPhoneTypeID("Home", newphone.PhoneType, newphone.PhoneTypeName)
-                                    newphone.NameOption = 0
-                                    ' 24 is the same reference type the custom-field code below uses for "
+                                    newphone.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                    ' Contact is the same reference type the custom-field code below uses for "
                                     ' (contact)" targets.
-                                    newphone.RefType = 24
+                                    newphone.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                     newphone.RefID = .ContactID
-                                    newphone.State = 1
+                                    newphone.State = AlmeVo.Enums.ObjectStates.[New]
                                     .Phones.Add(newphone)
                                 End If
                                 If xNullFunctions.sNull(drwOwner("Work Phone"), 0, True).Trim <> "" Then
@@ -486,10 +486,10 @@ Partial Public Class frmUnitList
                                                      newphone.AreaCode,
                                                      newphone.Number, newphone.Extension)
                                     GetPhoneTypeID("Work", newphone.PhoneType, newphone.PhoneTypeName)
-                                    newphone.NameOption = 0
-                                    newphone.RefType = 24
+                                    newphone.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                    newphone.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                     newphone.RefID = .ContactID
-                                    newphone.State = 1
+                                    newphone.State = AlmeVo.Enums.ObjectStates.[New]
                                     .Phones.Add(newphone)
                                 End If
                                 If xNullFunctions.sNull(drwOwner("Addl Phone"), 0, True).Trim <> "" Then
@@ -498,10 +498,10 @@ Partial Public Class frmUnitList
                                                      newphone.AreaCode,
                                                      newphone.Number, newphone.Extension)
                                     GetPhoneTypeID("Cell", newphone.PhoneType, newphone.PhoneTypeName)
-                                    newphone.NameOption = 0
-                                    newphone.RefType = 24
+                                    newphone.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                    newphone.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                     newphone.RefID = .ContactID
-                                    newphone.State = 1
+                                    newphone.State = AlmeVo.Enums.ObjectStates.[New]
                                     .Phones.Add(newphone)
                                 End If
                                 If xNullFunctions.sNull(drwOwner("PersFaxNo"), 0, True).Trim <> "" Then
@@ -510,10 +510,10 @@ Partial Public Class frmUnitList
                                                      newphone.AreaCode,
                                                      newphone.Number, newphone.Extension)
                                     GetPhoneTypeID("Fax", newphone.PhoneType, newphone.PhoneTypeName)
-                                    newphone.NameOption = 0
-                                    newphone.RefType = 24
+                                    newphone.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                    newphone.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                     newphone.RefID = .ContactID
-                                    newphone.State = 1
+                                    newphone.State = AlmeVo.Enums.ObjectStates.[New]
                                     .Phones.Add(newphone)
                                 End If
 
@@ -521,10 +521,10 @@ Partial Public Class frmUnitList
                                     Dim newemail As New CommonClasses.EmailAddress
                                     newemail.Email = xNullFunctions.sNull(drwOwner("PersemailAddr"), 0, True).Trim
                                     newemail.EmailType = 0
-                                    newemail.NameOption = 0
-                                    newemail.RefType = 24
+                                    newemail.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                    newemail.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                     newemail.RefID = .ContactID
-                                    newemail.State = 1
+                                    newemail.State = AlmeVo.Enums.ObjectStates.[New]
                                     newemail.UseInMailMatrix = True
                                     .EmailAddresses.Add(newemail)
                                 End If
@@ -1368,10 +1368,10 @@ Partial Public Class frmUnitList
                                             ParsePhoneNumber(xNullFunctions.sNull(drwPrev("Home Phone"), 0, True).Trim, newphone.AreaCode, newphone.Number, newphone.Extension)
 
                                             GetPhoneTypeID("Home", newphone.PhoneType, newphone.PhoneTypeName)
-                                            newphone.NameOption = 0
-                                            newphone.RefType = 24
+                                            newphone.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                            newphone.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                             newphone.RefID = .ContactID
-                                            newphone.State = 1
+                                            newphone.State = AlmeVo.Enums.ObjectStates.[New]
                                             .Phones.Add(newphone)
                                         End If
                                         If xNullFunctions.sNull(drwPrev("Work Phone"), 0, True).Trim <> "" Then
@@ -1379,10 +1379,10 @@ Partial Public Class frmUnitList
                                             ParsePhoneNumber(xNullFunctions.sNull(drwPrev("Work Phone"), 0, True).Trim, newphone.AreaCode, newphone.Number, newphone.Extension)
 
                                             GetPhoneTypeID("Work", newphone.PhoneType, newphone.PhoneTypeName)
-                                            newphone.NameOption = 0
-                                            newphone.RefType = 24
+                                            newphone.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                            newphone.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                             newphone.RefID = .ContactID
-                                            newphone.State = 1
+                                            newphone.State = AlmeVo.Enums.ObjectStates.[New]
                                             .Phones.Add(newphone)
                                         End If
                                         If xNullFunctions.sNull(drwPrev("Addl Phone"), 0, True).Trim <> "" Then
@@ -1390,10 +1390,10 @@ Partial Public Class frmUnitList
                                             ParsePhoneNumber(xNullFunctions.sNull(drwPrev("Addl Phone"), 0, True).Trim, newphone.AreaCode, newphone.Number, newphone.Extension)
 
                                             GetPhoneTypeID("Cell", newphone.PhoneType, newphone.PhoneTypeName)
-                                            newphone.NameOption = 0
-                                            newphone.RefType = 24
+                                            newphone.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                            newphone.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                             newphone.RefID = .ContactID
-                                            newphone.State = 1
+                                            newphone.State = AlmeVo.Enums.ObjectStates.[New]
                                             .Phones.Add(newphone)
                                         End If
                                         If xNullFunctions.sNull(drwPrev("PersFaxNo"), 0, True).Trim <> "" Then
@@ -1401,20 +1401,20 @@ Partial Public Class frmUnitList
                                             ParsePhoneNumber(xNullFunctions.sNull(drwPrev("PersFaxNo"), 0, True).Trim, newphone.AreaCode, newphone.Number, newphone.Extension)
 
                                             GetPhoneTypeID("Fax", newphone.PhoneType, newphone.PhoneTypeName)
-                                            newphone.NameOption = 0
-                                            newphone.RefType = 24
+                                            newphone.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                            newphone.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                             newphone.RefID = .ContactID
-                                            newphone.State = 1
+                                            newphone.State = AlmeVo.Enums.ObjectStates.[New]
                                             .Phones.Add(newphone)
                                         End If
                                         If xNullFunctions.sNull(drwPrev("PersemailAddr"), 0, True).Trim <> "" Then
                                             Dim newemail As New CommonClasses.EmailAddress
                                             newemail.Email = xNullFunctions.sNull(drwPrev("PersemailAddr"), 0, True).Trim
                                             newemail.EmailType = 0
-                                            newemail.NameOption = 0
-                                            newemail.RefType = 24
+                                            newemail.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+                                            newemail.RefType = AlmeVo.Enums.ObjectTypes.Contact
                                             newemail.RefID = .ContactID
-                                            newemail.State = 1
+                                            newemail.State = AlmeVo.Enums.ObjectStates.[New]
                                             newemail.UseInMailMatrix = True
                                             .EmailAddresses.Add(newemail)
                                         End If

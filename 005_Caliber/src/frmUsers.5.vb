@@ -96,7 +96,7 @@ Partial Public Class frmUsers
             .Username = txtUserName.Text.Trim
             .Password = txtPassword.Text.Trim
             .Title = txtTitle.Text.Trim
-            .AuthCheckSigner = CBool(chkAuthCheckSigner.Checked)
+            .AuthCheckSigner = chkAuthCheckSigner.Checked
             .RoleID = CType(cboRoles.SelectedItem, ListItem).Value
             .AllData = rAll.Checked
             .AssignedDivisions = chkAssignedDivisions.Checked

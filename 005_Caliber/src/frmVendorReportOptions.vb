@@ -29,13 +29,13 @@ Public Class frmVendorReportOptions
 
     Private Sub LoadClients()
         Dim ds As New DataSet
+        Dim errMsg As String = ""
         Dim sSQL As String = ""
-        Dim s2 As String = ""
 
         cboClients.Items.Clear()
 
-        s2 = "EXEC LoadAssignedClients " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-        If DT.SelectFill(s2, "Clients", ds, sSQL) Then
+        sSQL = "EXEC LoadAssignedClients " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
+        If DT.SelectFill(sSQL, "Clients", ds, errMsg) Then
             For Each dr As DataRow In ds.Tables("Clients").Rows
                 If Not AlmeVo.xNullFunctions.bNull(dr("Inactive"), 0, True) Then
                     Dim li = New Common_Objects.ListItem(AlmeVo.xNullFunctions.sNull(dr("ClientName"), 0, True),
@@ -49,13 +49,13 @@ Public Class frmVendorReportOptions
 
     Private Sub LoadActivityTypes()
         Dim ds As New DataSet
+        Dim errMsg As String = ""
         Dim sSQL As String = ""
-        Dim s2 As String = ""
 
         cboActivityTypes.Items.Clear()
 
-        s2 = "EXEC LoadVendorActivityTypes"
-        If DT.SelectFill(s2, "AT", ds, sSQL) Then
+        sSQL = "EXEC LoadVendorActivityTypes"
+        If DT.SelectFill(sSQL, "AT", ds, errMsg) Then
             For Each dr As DataRow In ds.Tables("AT").Rows
                 Dim li = New Common_Objects.ListItem(AlmeVo.xNullFunctions.sNull(dr("VendorType"), 0, True),
                                       AlmeVo.xNullFunctions.sNull(dr("VendorTypeID"), 0, True))

@@ -126,7 +126,7 @@ Partial Public Class frmVendors
         Dim MTLStopwatch As Stopwatch = Stopwatch.StartNew
         Try
 
-            'rev 3519 handle keypress on datagridview so that selection moves down in list if existing
+            'handle keypress on datagridview so that selection moves down in list if existing
             'selection.
             Dim sChar As Char = e.KeyChar
             Dim sString As String = sChar.ToString.ToLower

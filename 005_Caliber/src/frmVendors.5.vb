@@ -357,8 +357,8 @@ Partial Public Class frmVendors
                     Exit Sub
                 End If
 
-                Dim SQL$
-                SQL = ""
+                Dim errMsg$
+                errMsg = ""
                 ' The vendor selected in dgMain is the one that survives. Column 0 of dgMain holds
                 ' the vendor name shown to the merge selector.
                 Dim newVendorID As Integer = CInt(CType(dgMain.SelectedRows(0).Tag, DataRow).Item("VendorID"))
@@ -383,10 +383,9 @@ Partial Public Class frmVendors
                                                                                      BuildParam.BuildParam(OleDb.OleDbType.Integer, gUsr.RefID, "@UserID")
                                                                                      }.ToArray(GetType(OleDb.OleDbParameter)), OleDb.OleDbParameter())
 
-                    ' The SQL variable holds only the error text returned by the call, never a
-                    ' statement.
-                    If Not DT.ExecuteSP("[MergeVendor]", params, SQL) Then
-                        MsgBox(SQL, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    ' errMsg receives only the error text returned by the call.
+                    If Not DT.ExecuteSP("[MergeVendor]", params, errMsg) Then
+                        MsgBox(errMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                         Exit Sub
                     End If
 

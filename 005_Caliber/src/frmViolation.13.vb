@@ -200,15 +200,15 @@ Partial Public Class frmViolation
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
-            Dim str As String = ""
+            Dim strSQL As String = ""
             If cboItems.SelectedItem Is Nothing = False Then
-                Dim strTemp, strSQL As String
-                strTemp = "" : strSQL = ""
+                Dim strTemp, errMsg As String
+                strTemp = "" : errMsg = ""
                 ' This reads the client-specific text for the selected item, keyed by both item
                 ' and client. It needs curClient set. If the query does not succeed, the current
                 ' text is left as it is.
-                str = String.Format("SELECT RequiredAction FROM KBItemOverrides WHERE KBItemID = {0} AND ClientID = {1}", iNull((CType(cboItems.SelectedItem, KBItem)).KBItemID, 1, True), iNull(curClient.ClientID, 1, True))
-                If DT.SelectScalarString(str, strTemp, strSQL) Then
+                strSQL = String.Format("SELECT RequiredAction FROM KBItemOverrides WHERE KBItemID = {0} AND ClientID = {1}", iNull((CType(cboItems.SelectedItem, KBItem)).KBItemID, 1, True), iNull(curClient.ClientID, 1, True))
+                If DT.SelectScalarString(strSQL, strTemp, errMsg) Then
                     txtRequiredAction.Text = strTemp
                 End If
             End If

@@ -114,8 +114,7 @@ Partial Public Class frmViolation
             Me.LoadNextActions()
          Else
 
-            Dim newText As String = String.Format("Violation ({0})", curViolation.ViolationNumber)
-            Me.Text = newText
+            Me.Text = String.Format("Violation ({0})", curViolation.ViolationNumber)
 
             Me.btnDuplicate.Visible = True
             Me.pbHelpDuplicate.Visible = True

@@ -393,7 +393,7 @@ Partial Public Class frmViolation
                         LoadActions()
                     End If
 
-                    ' FB 29524 log althe PDoc IDs the printed letter
+                    ' log all the PDoc IDs of the printed letter
                     Dim pdocIDList = New ArrayList()
                     Dim deliverySuccess = False
                     If bPrintLetter Then

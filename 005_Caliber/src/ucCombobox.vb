@@ -218,7 +218,7 @@ Public Class ucCombobox
     Private Sub tbox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) _
                 Handles tbox.KeyPress
         Dim ascCode As Integer = Asc(e.KeyChar)
-        If ascCode = 13 Then    'enter key, so go to next tag only if user selected something
+        If ascCode = Keys.Enter Then    'enter key, so go to next tag only if user selected something
             e.Handled = True    'matches tbox_keyup where we handled the enter key
             If Me.ButtonIsDown AndAlso curPopUp.curCI IsNot Nothing Then
                 tbox.Text = curPopUp.curCI.ToString
@@ -232,7 +232,7 @@ Public Class ucCombobox
         ' Characters are appended only once a search is already running. The first character of a
         ' search is stored by SearchForString on KeyUp.
         If searchText <> "" Then
-            If ascCode = 8 Then 'backspace
+            If ascCode = Keys.Back Then 'backspace
                 searchText = searchText.Substring(0, searchText.Length - 1)
                 ' Removing the last search character also empties the textbox.
                 If searchText = "" Then tbox.Text = ""

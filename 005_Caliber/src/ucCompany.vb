@@ -287,8 +287,7 @@ Public Class ucCompany
     ''' ToggleToolbox changes nothing and only the check mark is cleared.
     ''' </summary>
     Private Sub CheckRolePropertiesForToolboxes()
-        '==================change per ticket #474=========================
-        'Tickets # 442 & 460 --> If user can view the info we dont' want to remove the toolbox
+        'If user can view the info we dont' want to remove the toolbox
         'If user doesn't have "client info" or "client accounting info" property, uncheck and toggle toolbox accordingly
         If Not SharedObjects.Globals.gUsr.CheckRoleProperty("Client Info") And Not SharedObjects.Globals.gUsr.CheckRoleProperty("Client Accounting Info") Then
             If Globals.fMain.ClientInfoToolStripMenuItem.Checked = True Then
@@ -387,7 +386,7 @@ Public Class ucCompany
                 System.Windows.Forms.Application.DoEvents()
             End If
         End If
-        'Check the "Edit Client Info" ticket #102 - fix, display the button so user can go to "View Client" either way.
+        'Check the "Edit Client Info" - display the button so user can go to "View Client" either way.
         If SharedObjects.Globals.gUsr.CheckRoleProperty("Client Info") Or SharedObjects.Globals.gUsr.CheckRoleProperty("Edit Clients") Or SharedObjects.Globals.gUsr.CheckRoleProperty("Add/Delete Clients") Then
             ' Any of the three rights shows the button. The edit rights label it "Settings";
             ' "Client Info" alone labels it "View".
@@ -1264,8 +1263,7 @@ Public Class ucCompany
     Private Function GetControl_THREADSAFE(c As Control) As Control
         If c.InvokeRequired Then
             Dim d As New DEL_GetControl(AddressOf GetControl_THREADSAFE)
-            Dim ctrl As Control = c.Invoke(d, New Object() {c})
-            Return ctrl
+            Return c.Invoke(d, New Object() {c})
         Else
             Return c
         End If

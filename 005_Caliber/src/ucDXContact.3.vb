@@ -109,7 +109,7 @@ Partial Public Class ucDXContact
         End Get
     End Property
 
-    'Get/Set Textbox value for suffix(es) (DM 18936)
+    'Get/Set Textbox value for suffix(es)
     Public Property Suffix1() As String
         Get
             Return xNullFunctions.sNull(cbiSuffix1st.Text, 0, True)

@@ -260,14 +260,14 @@ Public Class ucGroup
         End If
 
         If fMain.CheckRolePropertyForForm("Group Info", False) = False Then
-            If CBool(fMain.GroupInfoToolStripMenuItem.Checked) = True Then
+            If fMain.GroupInfoToolStripMenuItem.Checked = True Then
                 ToggleToolbox1("Group Settings", False)
                 fMain.GroupInfoToolStripMenuItem.Checked = False
             End If
         End If
 
         If fMain.CheckRolePropertyForForm("Manage Client Posting Codes", False) = False Then
-            If CBool(fMain.GroupLockboxSettingsToolStripMenuItem.Checked) = True Then
+            If fMain.GroupLockboxSettingsToolStripMenuItem.Checked = True Then
                 ToggleToolbox1("Group Lockbox Settings", False)
                 fMain.GroupLockboxSettingsToolStripMenuItem.Checked = False
             End If

@@ -89,11 +89,11 @@ Public Class ucHome
         For Each dpanel As DockPanel In Me.dockman.Panels
             If dpanel.Text = Me.fV.Text Then
                 ' AutoHide counts as shown here; only Hidden leaves the menu item unchecked.
-                Globals.fMain.VendorsToolStripMenuItem1.Checked = CBool(dpanel.Visibility <> DockVisibility.Hidden)
+                Globals.fMain.VendorsToolStripMenuItem1.Checked = dpanel.Visibility <> DockVisibility.Hidden
             ElseIf dpanel.Text = Me.fR.Text Then
-                Globals.fMain.HomeReportsToolStripMenuItem.Checked = CBool(dpanel.Visibility <> DockVisibility.Hidden)
+                Globals.fMain.HomeReportsToolStripMenuItem.Checked = dpanel.Visibility <> DockVisibility.Hidden
             ElseIf dpanel.Text = Me.ucCharts.Name Then
-                Globals.fMain.ChartsHomeToolStripMenuItem.Checked = CBool(dpanel.Visibility <> DockVisibility.Hidden)
+                Globals.fMain.ChartsHomeToolStripMenuItem.Checked = dpanel.Visibility <> DockVisibility.Hidden
             End If
         Next
         mBLoading = False

@@ -261,8 +261,8 @@ Public Class ucRentalGrp
         Dim shadowBrush As New SolidBrush(gDashboardShadowColor)
         Dim foreBrush As New SolidBrush(gDashboardForeColor)
 
-        Dim p9 As New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
-        Dim p9b As New Font(p9, FontStyle.Bold)
+        Dim p10 As New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
+        Dim p10b As New Font(p10, FontStyle.Bold)
 
         Dim sk As DevExpress.Skins.SkinElement = DevExpress.Skins.CommonSkins.GetSkin(pnlMain.LookAndFeel)(DevExpress.Skins.CommonSkins.SkinForm)
 
@@ -288,27 +288,27 @@ Public Class ucRentalGrp
             ' Values start 14 px past the measured label. The first row measures the group type
             ' label, so a long type pushes the name to the right. Rows sit 23 px apart, at y = 35,
             ' 58 and 81.
-            sAdjustX = CInt(.MeasureString(sGroupType + ":", p9, Me.Width).Width + 14)
-            .DrawString(sGroupType + ":", p9, foreBrushTouchscreen, 10, 35)
-            .DrawString(sGroupName, p9b, foreBrushTouchscreen, sAdjustX, 35)
+            sAdjustX = CInt(.MeasureString(sGroupType + ":", p10, Me.Width).Width + 14)
+            .DrawString(sGroupType + ":", p10, foreBrushTouchscreen, 10, 35)
+            .DrawString(sGroupName, p10b, foreBrushTouchscreen, sAdjustX, 35)
 
             ' Code and manager share one offset, measured from "Manager:", the longer of the two
             ' labels, so their values line up.
-            sAdjustX = CInt(.MeasureString("Manager:", p9, Me.Width).Width + 14)
-            .DrawString("Code:", p9, foreBrushTouchscreen, 10, 58)
+            sAdjustX = CInt(.MeasureString("Manager:", p10, Me.Width).Width + 14)
+            .DrawString("Code:", p10, foreBrushTouchscreen, 10, 58)
             If Not Globals.gCore.CurrentGroup Is Nothing Then
-                .DrawString(Globals.gCore.CurrentGroup.Code, p9b, foreBrushTouchscreen, sAdjustX, 58)
+                .DrawString(Globals.gCore.CurrentGroup.Code, p10b, foreBrushTouchscreen, sAdjustX, 58)
             End If
-            .DrawString("Manager:", p9, foreBrushTouchscreen, 10, 81)
+            .DrawString("Manager:", p10, foreBrushTouchscreen, 10, 81)
             If Not Globals.gCore.CurrentGroup Is Nothing Then
-                .DrawString(Globals.gCore.CurrentGroup.ManagerName, p9b, foreBrushTouchscreen, sAdjustX, 81)
+                .DrawString(Globals.gCore.CurrentGroup.ManagerName, p10b, foreBrushTouchscreen, sAdjustX, 81)
             End If
         End With
         fontTitle.Dispose()
         shadowBrush.Dispose()
         foreBrush.Dispose()
-        p9b.Dispose()
-        p9.Dispose()
+        p10b.Dispose()
+        p10.Dispose()
         foreBrushTouchscreen.Dispose()
 
 
@@ -322,8 +322,8 @@ Public Class ucRentalGrp
         If f.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' This must be computed before the assignments below overwrite the name and code. A
             ' change to either one counts as a name change.
-            Dim bNameChanged As Boolean = CBool(Globals.gCore.CurrentGroup.Name <> f.GroupName) Or _
-                CBool(Globals.gCore.CurrentGroup.Code <> f.GroupCode)
+            Dim bNameChanged As Boolean = Globals.gCore.CurrentGroup.Name <> f.GroupName Or _
+                Globals.gCore.CurrentGroup.Code <> f.GroupCode
             Globals.gCore.CurrentGroup.Name = f.GroupName
             Globals.gCore.CurrentGroup.Code = f.GroupCode
             Globals.gCore.CurrentGroup.CostCenterID = f.CostCenterID

@@ -264,8 +264,7 @@ Public Class ucSearchGL
 
             ' Columns outside ColumnList stay in the table but are hidden.
             For Each cl As DevExpress.XtraGrid.Columns.GridColumn In gvMain.Columns
-                Dim bShow As Boolean = mGLSettings.ColumnList.Contains(cl.FieldName)
-                cl.Visible = bShow
+                cl.Visible = mGLSettings.ColumnList.Contains(cl.FieldName)
             Next
 
             If gvMain.RowCount > 0 Then
