@@ -190,8 +190,7 @@ namespace APApplicationLayer
             try
             {
                 InvoiceFunctions functions = new InvoiceFunctions();
-                GLTransactionABS oEntries = functions.ReclassTransaction(dtPostingDate, dAmount, sDescription, iClientID, oOldCostCenter, oNewCostCenter, oOriginalAccount, oNewAccount, bVendorCredit);
-                return oEntries;
+                return functions.ReclassTransaction(dtPostingDate, dAmount, sDescription, iClientID, oOldCostCenter, oNewCostCenter, oOriginalAccount, oNewAccount, bVendorCredit);
             }
             catch (Exception exception)
             {
@@ -337,8 +336,7 @@ namespace APApplicationLayer
                 {
                     // ID 0 marks an action that has not been saved yet. Any failure while creating
                     // it returns null, so callers must handle a null action.
-                    APInvoiceActionABS invoice = APFactory.CreateInvoiceAction(0, oStage, APConn.UserID, APConn.DisplayName, actionType, dtActionDate);
-                    return invoice;
+                    return APFactory.CreateInvoiceAction(0, oStage, APConn.UserID, APConn.DisplayName, actionType, dtActionDate);
                 }
                 catch (Exception ex)
                 {

@@ -229,7 +229,7 @@ namespace APForms.Forms
                 APStageAbs pendStage = _invoiceEntry.GetProcess().Stages.FirstOrDefault(s => s.Type == APEnums.WorkFlowTypes.APPayment);
                 if (pendStage != null && _invoiceEntry.Invoice != null && _invoiceEntry.Invoice.Actions != null)
                 {
-                    var foo = _invoiceEntry.Invoice.Actions.NetActions(pendStage.StageID).Count();
+                    var netActionCount = _invoiceEntry.Invoice.Actions.NetActions(pendStage.StageID).Count();
                 }
 
                 // The payment button follows the workflow rule in PaymentButtonEnabled, not the

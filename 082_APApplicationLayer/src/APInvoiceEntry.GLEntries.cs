@@ -619,8 +619,7 @@ namespace APApplicationLayer
                     throw;
                 }
 
-                var payment = GetPayment(oClient, oPayee, oAccount, oCostCenter, dtPaymentDate, invoices.ToArray());
-                return payment;
+                return GetPayment(oClient, oPayee, oAccount, oCostCenter, dtPaymentDate, invoices.ToArray());
             }
             catch (Exception ex)
             {

@@ -451,8 +451,7 @@ namespace APApplicationLayer
                 // Entries whose merged total nets to exactly zero are dropped, so a cost center
                 // where payments and vendor credits cancel out produces no GL record. The list may
                 // come back empty.
-                var totalCreditAmount = accGLEntries.ToList().Where(entry => entry.Amount != 0).ToList();
-                return totalCreditAmount;
+                return accGLEntries.ToList().Where(entry => entry.Amount != 0).ToList();
             }
             catch (Exception ex)
             {

@@ -23,7 +23,7 @@ namespace APApplicationLayer
     {
         public void PostPayment(PaymentABS oPayment, bool bOverrideValidation)
         {
-            MethodTimeLogger.Enter((MethodBase)(MethodInfo.GetCurrentMethod()), "AP.New Invoice Entry", new object[] { oPayment, bOverrideValidation });
+            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oPayment, bOverrideValidation });
             var stopwatch = Stopwatch.StartNew();
 
             try
@@ -224,19 +224,19 @@ namespace APApplicationLayer
             }
             catch (Exception ex)
             {
-                MethodTimeLogger.Fault((MethodBase)(MethodInfo.GetCurrentMethod()), ex);
+                MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex);
                 throw;
             }
             finally
             {
                 stopwatch.Stop();
-                MethodTimeLogger.Log((MethodBase)(MethodInfo.GetCurrentMethod()), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
+                MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
             }
         }
 
         private void VoidPayments(PaymentABS[] oPayments, DateTime dtVoidDate, string sReasonText)
         {
-            MethodTimeLogger.Enter((MethodBase)(MethodInfo.GetCurrentMethod()), "AP.New Invoice Entry", new object[] { oPayments, dtVoidDate, sReasonText });
+            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oPayments, dtVoidDate, sReasonText });
             var stopwatch = Stopwatch.StartNew();
             try
             {
@@ -270,19 +270,19 @@ namespace APApplicationLayer
             }
             catch (Exception ex)
             {
-                MethodTimeLogger.Fault((MethodBase)(MethodInfo.GetCurrentMethod()), ex);
+                MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex);
                 throw;
             }
             finally
             {
                 stopwatch.Stop();
-                MethodTimeLogger.Log((MethodBase)(MethodInfo.GetCurrentMethod()), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
+                MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
             }
         }
 
         public void VoidPayment(PaymentABS oPayment, DateTime dtVoidDate, string sReasonText)
         {
-            MethodTimeLogger.Enter((MethodBase)(MethodInfo.GetCurrentMethod()), "AP.New Invoice Entry", new object[] { oPayment, dtVoidDate, sReasonText });
+            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oPayment, dtVoidDate, sReasonText });
             var stopwatch = Stopwatch.StartNew();
             try
             {
@@ -341,19 +341,19 @@ namespace APApplicationLayer
             }
             catch (Exception ex)
             {
-                MethodTimeLogger.Fault((MethodBase)(MethodInfo.GetCurrentMethod()), ex);
+                MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex);
                 throw;
             }
             finally
             {
                 stopwatch.Stop();
-                MethodTimeLogger.Log((MethodBase)(MethodInfo.GetCurrentMethod()), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
+                MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
             }
         }
 
         private void VoidPayments(APInvoiceAbs oInvoice, DateTime dtVoidDate, string sReasonText)
         {
-            MethodTimeLogger.Enter((MethodBase)(MethodInfo.GetCurrentMethod()), "AP.New Invoice Entry", new object[] { oInvoice, dtVoidDate, sReasonText });
+            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oInvoice, dtVoidDate, sReasonText });
             var stopwatch = Stopwatch.StartNew();
             try
             {
@@ -375,19 +375,19 @@ namespace APApplicationLayer
             }
             catch (Exception ex)
             {
-                MethodTimeLogger.Fault((MethodBase)(MethodInfo.GetCurrentMethod()), ex);
+                MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex);
                 throw;
             }
             finally
             {
                 stopwatch.Stop();
-                MethodTimeLogger.Log((MethodBase)(MethodInfo.GetCurrentMethod()), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
+                MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
             }
         }
 
         public void VoidInvoice(APInvoiceAbs oInvoice, DateTime dtVoidDate, string sReasonText)
         {
-            MethodTimeLogger.Enter((MethodBase)(MethodInfo.GetCurrentMethod()), "AP.New Invoice Entry", new object[] { oInvoice, dtVoidDate, sReasonText });
+            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oInvoice, dtVoidDate, sReasonText });
             var stopwatch = Stopwatch.StartNew();
             try
             {
@@ -415,13 +415,13 @@ namespace APApplicationLayer
             }
             catch (Exception ex)
             {
-                MethodTimeLogger.Fault((MethodBase)(MethodInfo.GetCurrentMethod()), ex);
+                MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex);
                 throw;
             }
             finally
             {
                 stopwatch.Stop();
-                MethodTimeLogger.Log((MethodBase)(MethodInfo.GetCurrentMethod()), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
+                MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
             }
 
 
@@ -430,7 +430,7 @@ namespace APApplicationLayer
 
         public void VoidInvoice(APInvoiceAbs oInvoice, DateTime dtVoidDate, string sReasonText, GLTransactionABS oTransaction)
         {
-            MethodTimeLogger.Enter((MethodBase)(MethodInfo.GetCurrentMethod()), "AP.New Invoice Entry", new object[] { oInvoice, dtVoidDate, sReasonText, oTransaction });
+            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oInvoice, dtVoidDate, sReasonText, oTransaction });
             var stopwatch = Stopwatch.StartNew();
             try
             {
@@ -488,20 +488,20 @@ namespace APApplicationLayer
             }
             catch (Exception ex)
             {
-                MethodTimeLogger.Fault((MethodBase)(MethodInfo.GetCurrentMethod()), ex);
+                MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex);
                 throw;
             }
             finally
             {
                 stopwatch.Stop();
-                MethodTimeLogger.Log((MethodBase)(MethodInfo.GetCurrentMethod()), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
+                MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
             }
 
         }
 
         private void ValidateGLTransaction(GLTransactionABS oTransaction)
         {
-            MethodTimeLogger.Enter((MethodBase)(MethodInfo.GetCurrentMethod()), "AP.New Invoice Entry", new object[] { oTransaction });
+            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oTransaction });
             var stopwatch = Stopwatch.StartNew();
             try
             {
@@ -532,19 +532,19 @@ namespace APApplicationLayer
             }
             catch (Exception ex)
             {
-                MethodTimeLogger.Fault((MethodBase)(MethodInfo.GetCurrentMethod()), ex);
+                MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex);
                 throw;
             }
             finally
             {
                 stopwatch.Stop();
-                MethodTimeLogger.Log((MethodBase)(MethodInfo.GetCurrentMethod()), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
+                MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
             }
         }
 
         public void PostToGL(GLTransactionABS oTransaction)
         {
-            MethodTimeLogger.Enter((MethodBase)(MethodInfo.GetCurrentMethod()), "AP.New Invoice Entry", new object[] { oTransaction });
+            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oTransaction });
             var stopwatch = Stopwatch.StartNew();
             try
             {
@@ -580,13 +580,13 @@ namespace APApplicationLayer
             }
             catch (Exception ex)
             {
-                MethodTimeLogger.Fault((MethodBase)(MethodInfo.GetCurrentMethod()), ex);
+                MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex);
                 throw;
             }
             finally
             {
                 stopwatch.Stop();
-                MethodTimeLogger.Log((MethodBase)(MethodInfo.GetCurrentMethod()), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
+                MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), stopwatch.ElapsedMilliseconds, "AP.New Invoice Entry");
             }
         }
     }

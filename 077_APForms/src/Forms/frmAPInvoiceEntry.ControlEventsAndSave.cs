@@ -426,9 +426,9 @@ namespace APForms.Forms
                     // the values from ucInfo below.
                     if (_invoiceEntry.Invoice.InvoiceDates == null)
                     {
-                        var gofakeyourself = new APEmptyClasses.Functions.CreateEmptyClass();
+                        var emptyClasses = new APEmptyClasses.Functions.CreateEmptyClass();
 
-                        _invoiceEntry.Invoice.InvoiceDates = gofakeyourself.GetEmptyInvoiceDates();
+                        _invoiceEntry.Invoice.InvoiceDates = emptyClasses.GetEmptyInvoiceDates();
                     }
 
                     if (_invoiceEntry.Invoice.InvoiceDetails.Status == null)

@@ -242,21 +242,21 @@ namespace APApplicationLayer
                         if (client != null && client.EnableCentralDisbursing)
                         {
                             //If the client's allowed payment types doesn't contain it, this list will just be empty.
-                            foreach (DisplayObj dogTemp in AllowedTypesList)
+                            foreach (DisplayObj paymentType in AllowedTypesList)
                             {
-                                if (dogTemp.ID == (int)AlmeVo.Enums.PaymentTypes.CentralDisbursing)
+                                if (paymentType.ID == (int)AlmeVo.Enums.PaymentTypes.CentralDisbursing)
                                 {
-                                    OverrideList.Add(dogTemp);
+                                    OverrideList.Add(paymentType);
                                 }
                             }
                         }
                     }
                     //add all non-centrals these second so the 'Not Assigned' is at the top.
-                    foreach (DisplayObj dogTemp in AllowedTypesList)
+                    foreach (DisplayObj paymentType in AllowedTypesList)
                     {
-                        if (dogTemp.ID != (int)AlmeVo.Enums.PaymentTypes.CentralDisbursing)
+                        if (paymentType.ID != (int)AlmeVo.Enums.PaymentTypes.CentralDisbursing)
                         {
-                            OverrideList.Add(dogTemp);
+                            OverrideList.Add(paymentType);
                         }
                     }
                     // The final list holds each remaining entry once, and non-central entries keep
