@@ -143,7 +143,7 @@ Public Class APAgingReport
                         decTotalTotal = 0
                         Dim iCostCenterID As Integer
                         If scc IsNot Nothing Then
-                            iCostCenterID = CInt(scc.ID)
+                            iCostCenterID = scc.ID
                         End If
                         sb.Append("<table width = ""100%"" border = ""0"">")
                         sb.Append(ControlChars.NewLine)
@@ -499,7 +499,7 @@ Public Class APAgingReport
                     decDay90TotalRef = 0
                     Dim iCostCenterID As Integer
                     If scc IsNot Nothing Then
-                        iCostCenterID = CInt(scc.ID)
+                        iCostCenterID = scc.ID
                     End If
                     sb.Append("<table width = ""100%"" border = ""0"">")
                     sb.Append(ControlChars.NewLine)

@@ -222,7 +222,7 @@ Public Class APAgingReportCC
                             ' Credits are negative after the sign flip, so the VendorCredit
                             ' test is needed to bucket them at all. A fully paid non-credit
                             ' invoice stays at zero in every bucket but is still listed.
-                            If CDec(dCalcAmount) > 0 Or bNull(dr.Item("VendorCredit"), 0) Then
+                            If dCalcAmount > 0 Or bNull(dr.Item("VendorCredit"), 0) Then
                                 ' DaysLate 0-29, and any negative or null value, counts as
                                 ' current; 30-59 goes to 30-day, 60-89 to 60-day and 90 or
                                 ' more to 90-day. Example: 45 days late lands in the 30-day
@@ -526,7 +526,7 @@ Public Class APAgingReportCC
                                 End If
 
                                 Dim iDaysLate As Integer = iNull(dr("DaysLate"), 0)
-                                If CDec(dCalcAmount) > 0 Or bNull(dr.Item("VendorCredit"), 0) Then
+                                If dCalcAmount > 0 Or bNull(dr.Item("VendorCredit"), 0) Then
                                     Select Case iDaysLate
                                         Case Is < 30
                                             dCurrent = dCalcAmount
@@ -548,16 +548,16 @@ Public Class APAgingReportCC
                                 sb.Append("<td align=""right"">")
                                 ' Bucket cells are left blank when zero, so each row shows one
                                 ' amount. The Total cell always prints, even when it is zero.
-                                sb.Append(IIf(CDec(dCurrent) <> 0, FormatCurrency(dCurrent, 2), ""))
+                                sb.Append(IIf(dCurrent <> 0, FormatCurrency(dCurrent, 2), ""))
                                 sb.Append("</td>")
                                 sb.Append("<td align=""right"">")
-                                sb.Append(IIf(CDec(d30day) <> 0, FormatCurrency(d30day, 2), ""))
+                                sb.Append(IIf(d30day <> 0, FormatCurrency(d30day, 2), ""))
                                 sb.Append("</td>")
                                 sb.Append("<td align=""right"">")
-                                sb.Append(IIf(CDec(d60day) <> 0, FormatCurrency(d60day, 2), ""))
+                                sb.Append(IIf(d60day <> 0, FormatCurrency(d60day, 2), ""))
                                 sb.Append("</td>")
                                 sb.Append("<td align=""right"">")
-                                sb.Append(IIf(CDec(d90day) <> 0, FormatCurrency(d90day, 2), ""))
+                                sb.Append(IIf(d90day <> 0, FormatCurrency(d90day, 2), ""))
                                 sb.Append("</td>")
 
 

@@ -82,16 +82,16 @@ Partial Public Class ARAgingDetailByPC
                     sb.Append("<tr>")
                     sb.Append(vbNewLine)
 
-                    ' cnt carries the type of the last non-blank included column. A Blank column
+                    ' lastColumnType carries the type of the last non-blank included column. A Blank column
                     ' takes the CSS class of the nearest non-blank column to its left. For
                     ' example, included columns AccountNumber, Blank, TotalDue get the classes
                     ' AccountNumber, AccountNumber, TotalDue. Leading blank columns keep the class
                     ' "Blank".
-                    Dim cnt As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
+                    Dim lastColumnType As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
                     For Each urdc As UserReportDefinition.URDCol In mURD.URDColumns1
                         If urdc.Include Then
                             If urdc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-                                cnt = urdc.ColumnType
+                                lastColumnType = urdc.ColumnType
                             Else
                                 ' This overwrites DisplayName on the shared definition object, not
                                 ' on a copy. Every later pass over URDColumns1 sees "&nbsp;" for
@@ -105,19 +105,19 @@ Partial Public Class ARAgingDetailByPC
                                     ' The ids sCur, s30, s60 and s90 are the targets of the count
                                     ' script appended when ShowCounts is set. They must stay
                                     ' identical to the names used in that script.
-                                    sb.Append("<th class=""" & cnt.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "<span id=""sCur""></span></th>")
+                                    sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "<span id=""sCur""></span></th>")
                                     sb.Append(vbNewLine)
                                 Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPC30day
-                                    sb.Append("<th class=""" & cnt.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "<span id=""s30""></span></th>")
+                                    sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "<span id=""s30""></span></th>")
                                     sb.Append(vbNewLine)
                                 Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPC60day
-                                    sb.Append("<th class=""" & cnt.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "<span id=""s60""></span></th>")
+                                    sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "<span id=""s60""></span></th>")
                                     sb.Append(vbNewLine)
                                 Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPC90day
-                                    sb.Append("<th class=""" & cnt.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "<span id=""s90""></span></th>")
+                                    sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "<span id=""s90""></span></th>")
                                     sb.Append(vbNewLine)
                                 Case Else
-                                    sb.Append("<th class=""" & cnt.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "</th>")
+                                    sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & urdc.HeaderAlign & """>" & urdc.DisplayName & "</th>")
                                     sb.Append(vbNewLine)
                             End Select
                         End If
@@ -289,7 +289,7 @@ Partial Public Class ARAgingDetailByPC
                                 For Each urdc As UserReportDefinition.URDCol In mURD.URDColumns1
                                     If urdc.Include Then
                                         If urdc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-                                            cnt = urdc.ColumnType
+                                            lastColumnType = urdc.ColumnType
                                         Else
                                             urdc.DisplayName = "&nbsp;"
                                         End If
@@ -314,10 +314,10 @@ Partial Public Class ARAgingDetailByPC
                                             urdc.ColumnType <> UserReportDefinition.ColumnTypes.ARAgingDetailbyPC60day And _
                                             urdc.ColumnType <> UserReportDefinition.ColumnTypes.ARAgingDetailbyPC90day And _
                                             urdc.ColumnType <> UserReportDefinition.ColumnTypes.ARAgingDetailbyPCCurrentDue Then
-                                            sb.Append("<td class=""" & cnt.ToString & """ align=""" & urdc.TextAlign & """>" & urdc.GetColumnValue(dr, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank) & "</td>")
+                                            sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & urdc.TextAlign & """>" & urdc.GetColumnValue(dr, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank) & "</td>")
                                             sb.Append(vbNewLine)
                                         Else
-                                            sb.Append("<td class=""" & cnt.ToString & """ align=""" & urdc.TextAlign & """>&nbsp;</td>")
+                                            sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & urdc.TextAlign & """>&nbsp;</td>")
                                             sb.Append(vbNewLine)
                                         End If
 
@@ -364,12 +364,12 @@ Partial Public Class ARAgingDetailByPC
                                                 ' ComboObj.ToString. The fixed layout below uses
                                                 ' ComboObj.Text.
                                                 If urdc Is AddrColumn Then
-                                                    sb.Append("<td class=""" & cnt.ToString & """ align=""" & urdc.TextAlign & """>" & ComboObj.ToString & "</td>")
+                                                    sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & urdc.TextAlign & """>" & ComboObj.ToString & "</td>")
                                                 ElseIf urdc.ColumnType <> UserReportDefinition.ColumnTypes.ARAgingDetailbyPC30day And _
                                                     urdc.ColumnType <> UserReportDefinition.ColumnTypes.ARAgingDetailbyPC60day And _
                                                     urdc.ColumnType <> UserReportDefinition.ColumnTypes.ARAgingDetailbyPC90day And _
                                                     urdc.ColumnType <> UserReportDefinition.ColumnTypes.ARAgingDetailbyPCCurrentDue Then
-                                                    sb.Append("<td class=""" & cnt.ToString & """ align=""" & urdc.TextAlign & """>&nbsp;</td>")
+                                                    sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & urdc.TextAlign & """>&nbsp;</td>")
                                                 Else
                                                     Dim s As String = ""
                                                     If urdc.ColumnType = UserReportDefinition.ColumnTypes.ARAgingDetailbyPC30day Then
@@ -485,7 +485,7 @@ Partial Public Class ARAgingDetailByPC
                                                     End If
 
                                                     ' Bucket cells use their own column type as the
-                                                    ' class, not cnt.
+                                                    ' class, not lastColumnType.
                                                     sb.Append("<td class=""" & urdc.ColumnType.ToString & """ align=""" & urdc.TextAlign & """>" & s & "</td>")
                                                     sb.Append(vbNewLine)
                                                 End If
@@ -570,11 +570,11 @@ Partial Public Class ARAgingDetailByPC
 
                                 If mBShowPostingCodeSummary Then
 
-                                    cnt = UserReportDefinition.ColumnTypes.Blank
+                                    lastColumnType = UserReportDefinition.ColumnTypes.Blank
                                     For Each urdc As UserReportDefinition.URDCol In mURD.URDColumns1
                                         If urdc.Include Then
                                             If urdc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-                                                cnt = urdc.ColumnType
+                                                lastColumnType = urdc.ColumnType
 
                                             End If
 
@@ -624,11 +624,11 @@ Partial Public Class ARAgingDetailByPC
 
 
                             sb.Append("<tr>")
-                            cnt = UserReportDefinition.ColumnTypes.Blank
+                            lastColumnType = UserReportDefinition.ColumnTypes.Blank
                             For Each urdc As UserReportDefinition.URDCol In mURD.URDColumns1
                                 If urdc.Include Then
                                     If urdc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-                                        cnt = urdc.ColumnType
+                                        lastColumnType = urdc.ColumnType
 
                                     End If
                                     Select Case urdc.ColumnType
@@ -645,7 +645,7 @@ Partial Public Class ARAgingDetailByPC
                                         ' Blank columns borrow the class of the nearest non-blank
                                         ' column on their left, as in the header.
                                         Case UserReportDefinition.ColumnTypes.Blank
-                                            sb.Append("<td class=""" & cnt.ToString & """ align=""" & urdc.TextAlign & """>&nbsp;</td>")
+                                            sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & urdc.TextAlign & """>&nbsp;</td>")
                                         Case Else
                                             sb.Append("<td class=""" & urdc.ColumnType.ToString & """></td>")
                                     End Select

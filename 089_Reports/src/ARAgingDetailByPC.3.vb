@@ -86,13 +86,13 @@ Partial Public Class ARAgingDetailByPC
 
                 'Column Names
                 cHTML.Append("<tr>" & vbCrLf)
-                ' cu keeps the type of the last non-Blank included column, so a Blank column takes
+                ' lastColumnType keeps the type of the last non-Blank included column, so a Blank column takes
                 ' the class of the column before it. It starts as Blank for the case of a leading
                 ' Blank column.
-                Dim cu As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
+                Dim lastColumnType As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
                 For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
                     If col.Include Then
-                        If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then cu = col.ColumnType
+                        If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = col.ColumnType
                         ' This writes into the shared column definition, so the Blank column keeps
                         ' "&nbsp;" as its name after the report runs.
                         If col.ColumnType = UserReportDefinition.ColumnTypes.Blank Then col.DisplayName = "&nbsp;"
@@ -101,15 +101,15 @@ Partial Public Class ARAgingDetailByPC
                             Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPCCurrentDue
                                 ' These span ids must match the ones the count script sets at the
                                 ' end of the page.
-                                cHTML.Append("<th class=""" & cu.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "<span id=""sCur""></span></th>" & vbCrLf)
+                                cHTML.Append("<th class=""" & lastColumnType.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "<span id=""sCur""></span></th>" & vbCrLf)
                             Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPC30day
-                                cHTML.Append("<th class=""" & cu.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "<span id=""s30""></span></th>" & vbCrLf)
+                                cHTML.Append("<th class=""" & lastColumnType.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "<span id=""s30""></span></th>" & vbCrLf)
                             Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPC60day
-                                cHTML.Append("<th class=""" & cu.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "<span id=""s60""></span></th>" & vbCrLf)
+                                cHTML.Append("<th class=""" & lastColumnType.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "<span id=""s60""></span></th>" & vbCrLf)
                             Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPC90day
-                                cHTML.Append("<th class=""" & cu.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "<span id=""s90""></span></th>" & vbCrLf)
+                                cHTML.Append("<th class=""" & lastColumnType.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "<span id=""s90""></span></th>" & vbCrLf)
                             Case Else
-                                cHTML.Append("<th class=""" & cu.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "</th>" & vbCrLf)
+                                cHTML.Append("<th class=""" & lastColumnType.ToString & """ align=""" & col.HeaderAlign & """>" & col.DisplayName & "</th>" & vbCrLf)
                         End Select
                     End If
                 Next
@@ -265,7 +265,7 @@ Partial Public Class ARAgingDetailByPC
                                     For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
 
                                         If col.Include Then
-                                            If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then cu = col.ColumnType
+                                            If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = col.ColumnType
                                             If col.ColumnType = UserReportDefinition.ColumnTypes.Blank Then col.DisplayName = "&nbsp;"
 
                                             ' The label column for posting-code lines and the
@@ -288,9 +288,9 @@ Partial Public Class ARAgingDetailByPC
                                                Not col.ColumnType = UserReportDefinition.ColumnTypes.ARAgingDetailbyPC90day And _
                                                Not col.ColumnType = UserReportDefinition.ColumnTypes.ARAgingDetailbyPCCurrentDue Then
 
-                                                cHTML.Append("<td class=""" & cu.ToString & """ align=""" & col.TextAlign & """>" & col.GetColumnValue(row, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank) & "</td>" & vbCrLf)
+                                                cHTML.Append("<td class=""" & lastColumnType.ToString & """ align=""" & col.TextAlign & """>" & col.GetColumnValue(row, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank) & "</td>" & vbCrLf)
                                             Else
-                                                cHTML.Append("<td class=""" & cu.ToString & """ align=""" & col.TextAlign & """>&nbsp;</td>" & vbCrLf)
+                                                cHTML.Append("<td class=""" & lastColumnType.ToString & """ align=""" & col.TextAlign & """>&nbsp;</td>" & vbCrLf)
                                             End If
                                         End If
                                     Next
@@ -344,12 +344,12 @@ Partial Public Class ARAgingDetailByPC
                                             For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
                                                 If col.Include Then
                                                     If col Is sSortColumn Then
-                                                        cHTML.Append("<td class=""" & cu.ToString & """ align=""" & col.TextAlign & """>" & cbo.ToString & "</td>" & vbCrLf)
+                                                        cHTML.Append("<td class=""" & lastColumnType.ToString & """ align=""" & col.TextAlign & """>" & cbo.ToString & "</td>" & vbCrLf)
                                                     ElseIf Not col.ColumnType = UserReportDefinition.ColumnTypes.ARAgingDetailbyPC30day And _
                                                            Not col.ColumnType = UserReportDefinition.ColumnTypes.ARAgingDetailbyPC60day And _
                                                            Not col.ColumnType = UserReportDefinition.ColumnTypes.ARAgingDetailbyPC90day And _
                                                            Not col.ColumnType = UserReportDefinition.ColumnTypes.ARAgingDetailbyPCCurrentDue Then
-                                                        cHTML.Append("<td class=""" & cu.ToString & """ align=""" & col.TextAlign & """>&nbsp;</td>" & vbCrLf)
+                                                        cHTML.Append("<td class=""" & lastColumnType.ToString & """ align=""" & col.TextAlign & """>&nbsp;</td>" & vbCrLf)
                                                     Else
                                                         'do the amount stuff
 
@@ -470,7 +470,7 @@ Partial Public Class ARAgingDetailByPC
                                                             End If
                                                         End If
                                                         ' Amount cells take the column's own type as class,
-                                                        ' not cu.
+                                                        ' not lastColumnType.
                                                         cHTML.Append("<td class=""" & col.ColumnType.ToString & """ align=""" & col.TextAlign & """>" & strOut & "</td>" & vbCrLf)
                                                     End If
                                                 End If
@@ -550,12 +550,12 @@ Partial Public Class ARAgingDetailByPC
                             'print out the posting code totals
                             cHTML.Append("<tr>" & vbCrLf)
                             If mBShowPostingCodeSummary Then
-                                ' cu restarts at Blank so classes from the unit rows do not carry
+                                ' lastColumnType restarts at Blank so classes from the unit rows do not carry
                                 ' into the summary.
-                                cu = UserReportDefinition.ColumnTypes.Blank
+                                lastColumnType = UserReportDefinition.ColumnTypes.Blank
                                 For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
                                     If col.Include Then
-                                        If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then cu = col.ColumnType
+                                        If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = col.ColumnType
                                         Select Case col.ColumnType
                                             Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPC30day
                                                 cHTML.Append("<td class=""" & col.ColumnType.ToString & """align=""" & col.TextAlign & """>" & FormatCurrency(pct.Total30, 2) & "</td>" & vbCrLf)
@@ -599,10 +599,10 @@ Partial Public Class ARAgingDetailByPC
                     If mBShowPostingCodeSummary Then
                         cHTML.Append("<tr>")
                         'get the labels of the sort columns
-                        cu = UserReportDefinition.ColumnTypes.Blank
+                        lastColumnType = UserReportDefinition.ColumnTypes.Blank
                         For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
                             If col.Include Then
-                                If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then cu = col.ColumnType
+                                If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = col.ColumnType
                                 Select Case col.ColumnType
                                     Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPC30day
                                         cHTML.Append("<td class=""total" & col.ColumnType.ToString & """align=""" & col.TextAlign & """>" & FormatCurrency(totals(0), 2) & "</td>" & vbCrLf)
@@ -615,7 +615,7 @@ Partial Public Class ARAgingDetailByPC
                                     Case UserReportDefinition.ColumnTypes.ARAgingDetailbyPCTotalDue
                                         cHTML.Append("<td class=""total" & col.ColumnType.ToString & """ align=""" & col.TextAlign & """>" & FormatCurrency(totals(4), 2) & "</td>" & vbCrLf)
                                     Case UserReportDefinition.ColumnTypes.Blank
-                                        cHTML.Append("<td class=""" & cu.ToString & """ align=""" & col.TextAlign & """>&nbsp;</td>" & vbCrLf)
+                                        cHTML.Append("<td class=""" & lastColumnType.ToString & """ align=""" & col.TextAlign & """>&nbsp;</td>" & vbCrLf)
                                     Case Else
                                         cHTML.Append("<td class=""" & col.ColumnType.ToString & """></td>" & vbCrLf)
                                 End Select

@@ -151,7 +151,7 @@ Partial Public Class ARAgingReport
 					End Select
 
 					If sort <> "" Then
-						If mURD.SortORder = 0 Then
+						If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
 							sort = sort & " ASC"
 						ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
 							sort = sort & " DESC"

@@ -193,23 +193,23 @@ Public Class ARAgingReportByCCSingle
                             sb.Append("</td></tr>")
                             sb.Append("<tr><td>&nbsp;</td></tr>")
                             sb.Append("<tr>")
-                            Dim TitleGroup As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
+                            Dim lastColumnType As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
                             ' Blank columns get their DisplayName overwritten with a non-breaking
                             ' space on the shared mURD object, so the change persists for any
-                            ' later use of that definition. TitleGroup carries the last non-Blank
+                            ' later use of that definition. lastColumnType carries the last non-Blank
                             ' column type, so a Blank spacer takes the CSS class of the group to
                             ' its left.
                             For Each uc As UserReportDefinition.URDCol In mURD.URDColumns1 'used only for heading
                                 If uc.Include Then
                                     If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-                                        TitleGroup = uc.ColumnType
+                                        lastColumnType = uc.ColumnType
                                     Else
                                         uc.DisplayName = "&nbsp;"
                                     End If
                                     Select Case uc.ColumnType
                                         Case UserReportDefinition.ColumnTypes.ARAgingCurrentDue
                                             sb.Append("<th class=""")
-                                            sb.Append(TitleGroup.ToString)
+                                            sb.Append(lastColumnType.ToString)
                                             sb.Append(""" align=""")
                                             sb.Append(uc.HeaderAlign)
                                             sb.Append(""">")
@@ -220,7 +220,7 @@ Public Class ARAgingReportByCCSingle
                                             sb.Append("<span id=""sCur""></span></th>")
                                         Case UserReportDefinition.ColumnTypes.ARAging30day
                                             sb.Append("<th class=""")
-                                            sb.Append(TitleGroup.ToString)
+                                            sb.Append(lastColumnType.ToString)
                                             sb.Append(""" align=""")
                                             sb.Append(uc.HeaderAlign)
                                             sb.Append(""">")
@@ -228,7 +228,7 @@ Public Class ARAgingReportByCCSingle
                                             sb.Append("<span id=""s30""></span></th>")
                                         Case UserReportDefinition.ColumnTypes.ARAging60day
                                             sb.Append("<th class=""")
-                                            sb.Append(TitleGroup.ToString)
+                                            sb.Append(lastColumnType.ToString)
                                             sb.Append(""" align=""")
                                             sb.Append(uc.HeaderAlign)
                                             sb.Append(""">")
@@ -236,7 +236,7 @@ Public Class ARAgingReportByCCSingle
                                             sb.Append("<span id=""s60""></span></th>")
                                         Case UserReportDefinition.ColumnTypes.ARAging90day
                                             sb.Append("<th class=""")
-                                            sb.Append(TitleGroup.ToString)
+                                            sb.Append(lastColumnType.ToString)
                                             sb.Append(""" align=""")
                                             sb.Append(uc.HeaderAlign)
                                             sb.Append(""">")
@@ -244,7 +244,7 @@ Public Class ARAgingReportByCCSingle
                                             sb.Append("<span id=""s90""></span></th>")
                                         Case Else
                                             sb.Append("<th class=""")
-                                            sb.Append(TitleGroup.ToString)
+                                            sb.Append(lastColumnType.ToString)
                                             sb.Append(""" align=""")
                                             sb.Append(uc.HeaderAlign)
                                             sb.Append(""">")
@@ -336,7 +336,7 @@ Public Class ARAgingReportByCCSingle
                                 Dim adds As New Sorters.AddressSorter(CBool(IIf(mURD.SortORder = UserReportDefinition.SortOrders.ASC, True, False)))
                                 Array.Sort(aRows, adds)
                             End If
-                            TitleGroup = UserReportDefinition.ColumnTypes.Blank
+                            lastColumnType = UserReportDefinition.ColumnTypes.Blank
                             For Each r As DataRow In aRows
                                 ' Rows with a zero or negative balance are skipped entirely. They
                                 ' are not printed, not summed and not counted.
@@ -363,13 +363,13 @@ Public Class ARAgingReportByCCSingle
                                     If AlmeVo.xNullFunctions.decNull(r("current")) > 0 Then mCurrcount += 1
 
                                     sb.Append("<tr>")
-                                    ' TitleGroup is reset on every row so that leading Blank
+                                    ' lastColumnType is reset on every row so that leading Blank
                                     ' columns get the Blank class, not the last group of the
                                     ' previous row.
-                                    TitleGroup = UserReportDefinition.ColumnTypes.Blank
+                                    lastColumnType = UserReportDefinition.ColumnTypes.Blank
                                     For Each uc As UserReportDefinition.URDCol In mURD.URDColumns1
                                         If uc.Include Then
-                                            If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then TitleGroup = uc.ColumnType
+                                            If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = uc.ColumnType
                                             ' Worked out once, on the first rendered row, at the
                                             ' first included amount column. The result is the type
                                             ' of the nearest earlier included non-Blank entry in
@@ -405,7 +405,7 @@ Public Class ARAgingReportByCCSingle
                                                     sb.Append("</td>")
                                                 Case Else
                                                     sb.Append("<td class=""")
-                                                    sb.Append(TitleGroup.ToString)
+                                                    sb.Append(lastColumnType.ToString)
                                                     sb.Append(""" align=""")
                                                     sb.Append(uc.TextAlign)
                                                     sb.Append(""">")
@@ -421,21 +421,21 @@ Public Class ARAgingReportByCCSingle
                             'write last group totals
                             sb.Append("<tr><td>&nbsp;</td></tr>")
                             sb.Append("<tr>")
-                            TitleGroup = UserReportDefinition.ColumnTypes.Blank
+                            lastColumnType = UserReportDefinition.ColumnTypes.Blank
                             For Each uc As UserReportDefinition.URDCol In mURD.URDColumns1
                                 If uc.Include Then
-                                    If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then TitleGroup = uc.ColumnType
+                                    If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = uc.ColumnType
                                     Select Case uc.ColumnType
                                         Case UserReportDefinition.ColumnTypes.ARAging30day
-                                            sb.Append("<td class=""total" & TitleGroup.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(m30Sum1, 2) & "</td>")
+                                            sb.Append("<td class=""total" & lastColumnType.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(m30Sum1, 2) & "</td>")
                                         Case UserReportDefinition.ColumnTypes.ARAging60day
-                                            sb.Append("<td class=""total" & TitleGroup.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(m60Sum, 2) & "</td>")
+                                            sb.Append("<td class=""total" & lastColumnType.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(m60Sum, 2) & "</td>")
                                         Case UserReportDefinition.ColumnTypes.ARAging90day
-                                            sb.Append("<td class=""total" & TitleGroup.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(m90Sum, 2) & "</td>")
+                                            sb.Append("<td class=""total" & lastColumnType.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(m90Sum, 2) & "</td>")
                                         Case UserReportDefinition.ColumnTypes.ARAgingCurrentDue
-                                            sb.Append("<td class=""total" & TitleGroup.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(mCurrSum, 2) & "</td>")
+                                            sb.Append("<td class=""total" & lastColumnType.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(mCurrSum, 2) & "</td>")
                                         Case UserReportDefinition.ColumnTypes.ARAgingTotalDue
-                                            sb.Append("<td class=""total" & TitleGroup.ToString & """ align=""" & uc.TextAlign & """>" & FormatCurrency(mTotalSum, 2) & "</td>")
+                                            sb.Append("<td class=""total" & lastColumnType.ToString & """ align=""" & uc.TextAlign & """>" & FormatCurrency(mTotalSum, 2) & "</td>")
                                         Case Else
                                             sb.Append("<td class=""total" & uc.ColumnType.ToString & """></td>")
                                     End Select
@@ -448,23 +448,23 @@ Public Class ARAgingReportByCCSingle
                             ' way.
                             If Not ShowCounts Then
                                 sb.Append("<tr>")
-                                TitleGroup = UserReportDefinition.ColumnTypes.Blank
+                                lastColumnType = UserReportDefinition.ColumnTypes.Blank
                                 For Each uc As UserReportDefinition.URDCol In mURD.URDColumns1
                                     If uc.Include Then
-                                        If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then TitleGroup = uc.ColumnType
+                                        If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = uc.ColumnType
                                         Select Case uc.ColumnType
                                             Case UserReportDefinition.ColumnTypes.ARAging30day
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """align=""" & uc.TextAlign & """>" & m30count & "</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """align=""" & uc.TextAlign & """>" & m30count & "</td>")
                                             Case UserReportDefinition.ColumnTypes.ARAging60day
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """align=""" & uc.TextAlign & """>" & m60count & "</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """align=""" & uc.TextAlign & """>" & m60count & "</td>")
                                             Case UserReportDefinition.ColumnTypes.ARAging90day
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """align=""" & uc.TextAlign & """>" & m90count & "</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """align=""" & uc.TextAlign & """>" & m90count & "</td>")
                                             Case UserReportDefinition.ColumnTypes.ARAgingCurrentDue
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """align=""" & uc.TextAlign & """>" & mCurrcount & "</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """align=""" & uc.TextAlign & """>" & mCurrcount & "</td>")
                                             Case UserReportDefinition.ColumnTypes.ARAgingTotalDue
                                                 ' Total due has no count of its own, so its cell
                                                 ' stays blank.
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """ align=""" & uc.TextAlign & """>&nbsp;</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """ align=""" & uc.TextAlign & """>&nbsp;</td>")
                                             Case Else
                                                 sb.Append("<td class=""total" & uc.ColumnType.ToString & """></td>")
                                         End Select
@@ -488,29 +488,29 @@ Public Class ARAgingReportByCCSingle
                                 If PC.TotalSum > 0 Then
                                     sb.Append("<tr>")
                                     If mURD.ShowPostingCodeSummary Then
-                                        TitleGroup = UserReportDefinition.ColumnTypes.Blank
+                                        lastColumnType = UserReportDefinition.ColumnTypes.Blank
                                         For Each uc As UserReportDefinition.URDCol In mURD.URDColumns1
                                             If uc.Include Then
-                                                If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then TitleGroup = uc.ColumnType
+                                                If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = uc.ColumnType
                                                 Select Case uc.ColumnType
                                                     Case UserReportDefinition.ColumnTypes.ARAging30day
-                                                        sb.Append("<td class=""" & TitleGroup.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(PC.Total30, 2) & "</td>")
+                                                        sb.Append("<td class=""" & lastColumnType.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(PC.Total30, 2) & "</td>")
                                                         aPostingTotals(0) += PC.Total30
 
                                                     Case UserReportDefinition.ColumnTypes.ARAging60day
-                                                        sb.Append("<td class=""" & TitleGroup.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(PC.Total60, 2) & "</td>")
+                                                        sb.Append("<td class=""" & lastColumnType.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(PC.Total60, 2) & "</td>")
                                                         aPostingTotals(1) += PC.Total60
 
                                                     Case UserReportDefinition.ColumnTypes.ARAging90day
-                                                        sb.Append("<td class=""" & TitleGroup.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(PC.Total90, 2) & "</td>")
+                                                        sb.Append("<td class=""" & lastColumnType.ToString & """align=""" & uc.TextAlign & """>" & FormatCurrency(PC.Total90, 2) & "</td>")
                                                         aPostingTotals(2) += PC.Total90
 
                                                     Case UserReportDefinition.ColumnTypes.ARAgingCurrentDue
-                                                        sb.Append("<td class=""" & TitleGroup.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(PC.TotalCurrent, 2) & "</td>")
+                                                        sb.Append("<td class=""" & lastColumnType.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(PC.TotalCurrent, 2) & "</td>")
                                                         aPostingTotals(3) += PC.TotalCurrent
 
                                                     Case UserReportDefinition.ColumnTypes.ARAgingTotalDue
-                                                        sb.Append("<td class=""" & TitleGroup.ToString & """ align=""" & uc.TextAlign & """>" & FormatCurrency(PC.TotalSum, 2) & "</td>")
+                                                        sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & uc.TextAlign & """>" & FormatCurrency(PC.TotalSum, 2) & "</td>")
                                                         aPostingTotals(4) += PC.TotalSum
 
                                                     ' This case compares against the runtime value of
@@ -533,23 +533,23 @@ Public Class ARAgingReportByCCSingle
                             ' summary is on, matching the rows above.
                             If mURD.ShowPostingCodeSummary Then
                                 sb.Append("<tr>")
-                                TitleGroup = UserReportDefinition.ColumnTypes.Blank
+                                lastColumnType = UserReportDefinition.ColumnTypes.Blank
                                 For Each uc As UserReportDefinition.URDCol In mURD.URDColumns1
                                     If uc.Include Then
-                                        If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then TitleGroup = uc.ColumnType
+                                        If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = uc.ColumnType
                                         Select Case uc.ColumnType
                                             Case UserReportDefinition.ColumnTypes.ARAging30day
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(0), 2) & "</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(0), 2) & "</td>")
                                             Case UserReportDefinition.ColumnTypes.ARAging60day
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(1), 2) & "</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(1), 2) & "</td>")
                                             Case UserReportDefinition.ColumnTypes.ARAging90day
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(2), 2) & "</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(2), 2) & "</td>")
                                             Case UserReportDefinition.ColumnTypes.ARAgingCurrentDue
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(3), 2) & "</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """" & "align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(3), 2) & "</td>")
                                             Case UserReportDefinition.ColumnTypes.ARAgingTotalDue
-                                                sb.Append("<td class=""total" & TitleGroup.ToString & """ align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(4), 2) & "</td>")
+                                                sb.Append("<td class=""total" & lastColumnType.ToString & """ align=""" & uc.TextAlign & """>" & FormatCurrency(aPostingTotals(4), 2) & "</td>")
                                             Case UserReportDefinition.ColumnTypes.Blank
-                                                sb.Append("<td class=""" & TitleGroup.ToString & """ align=""" & uc.TextAlign & """>&nbsp;</td>")
+                                                sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & uc.TextAlign & """>&nbsp;</td>")
                                             Case Else
                                                 sb.Append("<td class=""" & uc.ColumnType.ToString & """></td>")
                                         End Select

@@ -171,7 +171,7 @@ Public Class ARAgingReportByPostingCodeSelection
 					html.Append("<tr><td>&nbsp;</td></tr>") 'add a blank row
 					html.Append("<tr>")
 					'add the headers
-					Dim sLastName As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
+					Dim lastColumnType As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
 					' A blank column takes the CSS class of the last non-blank included column
 					' to its left and gets a non-breaking space as its heading. DisplayName is
 					' changed on the column object in mURD, so the change stays after this
@@ -179,7 +179,7 @@ Public Class ARAgingReportByPostingCodeSelection
 					For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 						If c.Include Then
 							If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-								sLastName = c.ColumnType
+								lastColumnType = c.ColumnType
 							Else
 								c.DisplayName = "&nbsp;"
 							End If
@@ -188,7 +188,7 @@ Public Class ARAgingReportByPostingCodeSelection
 
 								Case UserReportDefinition.ColumnTypes.ARAgingCurrentDue
 									html.Append("<th class=""")
-									html.Append(sLastName.ToString())
+									html.Append(lastColumnType.ToString())
 									html.Append(""" align=""")
 									html.Append(c.HeaderAlign)
 									html.Append(""">")
@@ -198,7 +198,7 @@ Public Class ARAgingReportByPostingCodeSelection
 									html.Append("<span id=""sCur""></span></th>")
 								Case UserReportDefinition.ColumnTypes.ARAging30day
 									html.Append("<th class=""")
-									html.Append(sLastName.ToString())
+									html.Append(lastColumnType.ToString())
 									html.Append(""" align=""")
 									html.Append(c.HeaderAlign)
 									html.Append(""">")
@@ -206,7 +206,7 @@ Public Class ARAgingReportByPostingCodeSelection
 									html.Append("<span id=""s30""></span></th>")
 								Case UserReportDefinition.ColumnTypes.ARAging60day
 									html.Append("<th class=""")
-									html.Append(sLastName.ToString())
+									html.Append(lastColumnType.ToString())
 									html.Append(""" align=""")
 									html.Append(c.HeaderAlign)
 									html.Append(""">")
@@ -214,7 +214,7 @@ Public Class ARAgingReportByPostingCodeSelection
 									html.Append("<span id=""s60""></span></th>")
 								Case UserReportDefinition.ColumnTypes.ARAging90day
 									html.Append("<th class=""")
-									html.Append(sLastName.ToString())
+									html.Append(lastColumnType.ToString())
 									html.Append(""" align=""")
 									html.Append(c.HeaderAlign)
 									html.Append(""">")
@@ -222,7 +222,7 @@ Public Class ARAgingReportByPostingCodeSelection
 									html.Append("<span id=""s90""></span></th>")
 								Case Else
 									html.Append("<th class=""")
-									html.Append(sLastName.ToString())
+									html.Append(lastColumnType.ToString())
 									html.Append(""" align=""")
 									html.Append(c.HeaderAlign)
 									html.Append(""">")
@@ -280,9 +280,9 @@ Public Class ARAgingReportByPostingCodeSelection
 							sSort = "GroupName"
 					End Select
 					If sSort <> "" Then
-						' A SortORder of 0 adds ASC. Any value other than 0 or DESC adds no
+						' A SortORder of ASC adds ASC. Any value other than ASC or DESC adds no
 						' direction, which DataTable.Select treats as ascending.
-						If CInt(mURD.SortORder) = 0 Then
+						If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
 							sSort = sSort & " ASC"
 						ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
 							sSort = sSort & " DESC"
@@ -302,7 +302,7 @@ Public Class ARAgingReportByPostingCodeSelection
 					ElseIf bAddressSort = True Then
 						System.Array.Sort(dr, New Sorters.AddressSorter(CBool(IIf(mURD.SortORder = UserReportDefinition.SortOrders.ASC, True, False))))
 					End If
-					sLastName = UserReportDefinition.ColumnTypes.Blank
+					lastColumnType = UserReportDefinition.ColumnTypes.Blank
 					For Each drw As DataRow In dr
 						' Rows with a zero or negative balance are left out of the lines, the
 						' totals and every count.
@@ -335,12 +335,12 @@ Public Class ARAgingReportByPostingCodeSelection
 							End If
 
 							html.Append("<tr>")
-							sLastName = UserReportDefinition.ColumnTypes.Blank
+							lastColumnType = UserReportDefinition.ColumnTypes.Blank
 
 							For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 								If c.Include Then
 									If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-										sLastName = c.ColumnType
+										lastColumnType = c.ColumnType
 									End If
 
 									' On the first printed row only, this finds the first
@@ -383,7 +383,7 @@ Public Class ARAgingReportByPostingCodeSelection
 											html.Append("</td>")
 										Case Else
 											html.Append("<td class=""")
-											html.Append(sLastName.ToString())
+											html.Append(lastColumnType.ToString())
 											html.Append(""" align=""")
 											html.Append(c.TextAlign)
 											html.Append(""">")
@@ -398,11 +398,11 @@ Public Class ARAgingReportByPostingCodeSelection
 					html.Append("<tr><td>&nbsp;</td></tr>")
 					'total row
 					html.Append("<tr>")
-					sLastName = UserReportDefinition.ColumnTypes.Blank
+					lastColumnType = UserReportDefinition.ColumnTypes.Blank
 					For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 						If c.Include Then
 							If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-								sLastName = c.ColumnType
+								lastColumnType = c.ColumnType
 							End If
 
 							Select Case c.ColumnType
@@ -459,11 +459,11 @@ Public Class ARAgingReportByPostingCodeSelection
 					If ShowCounts = False Then
 						'total counts.
 						html.Append("<tr>")
-						sLastName = UserReportDefinition.ColumnTypes.Blank
+						lastColumnType = UserReportDefinition.ColumnTypes.Blank
 						For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 							If c.Include Then
 								If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-									sLastName = c.ColumnType
+									lastColumnType = c.ColumnType
 								End If
 
 								Select Case c.ColumnType
@@ -533,11 +533,11 @@ Public Class ARAgingReportByPostingCodeSelection
 						If p.TotalSum > CDec(0) Then
 							html.Append("<tr>")
 							If mURD.ShowPostingCodeSummary = True Then
-								sLastName = UserReportDefinition.ColumnTypes.Blank
+								lastColumnType = UserReportDefinition.ColumnTypes.Blank
 								For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 									If c.Include Then
 										If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-											sLastName = c.ColumnType
+											lastColumnType = c.ColumnType
 										End If
 
 										Select Case c.ColumnType
@@ -619,11 +619,11 @@ Public Class ARAgingReportByPostingCodeSelection
 					' from PCLates, a different result set from the line totals above.
 					If mURD.ShowPostingCodeSummary = True Then
 						html.Append("<tr>")
-						sLastName = UserReportDefinition.ColumnTypes.Blank
+						lastColumnType = UserReportDefinition.ColumnTypes.Blank
 						For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 							If c.Include Then
 								If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-									sLastName = c.ColumnType
+									lastColumnType = c.ColumnType
 								End If
 
 								Select Case c.ColumnType
@@ -669,7 +669,7 @@ Public Class ARAgingReportByPostingCodeSelection
 										html.Append("</td>")
 									Case UserReportDefinition.ColumnTypes.Blank
 										html.Append("<td class=""")
-										html.Append(sLastName.ToString())
+										html.Append(lastColumnType.ToString())
 										html.Append(""" align=""")
 										html.Append(c.TextAlign)
 										html.Append(""">&nbsp;</td>")
@@ -1103,11 +1103,11 @@ Public Class ARAgingReportByPostingCodeSelection
 				html.Append("<tr><td>&nbsp;</td></tr>") 'add a blank row
 				html.Append("<tr>")
 				'add the headers
-				Dim sLastName As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
+				Dim lastColumnType As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
 				For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 					If c.Include Then
 						If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-							sLastName = c.ColumnType
+							lastColumnType = c.ColumnType
 						Else
 							c.DisplayName = "&nbsp;"
 						End If
@@ -1116,7 +1116,7 @@ Public Class ARAgingReportByPostingCodeSelection
 
 							Case UserReportDefinition.ColumnTypes.ARAgingCurrentDue
 								html.Append("<th class=""")
-								html.Append(sLastName.ToString())
+								html.Append(lastColumnType.ToString())
 								html.Append(""" align=""")
 								html.Append(c.HeaderAlign)
 								html.Append(""">")
@@ -1124,7 +1124,7 @@ Public Class ARAgingReportByPostingCodeSelection
 								html.Append("<span id=""sCur""></span></th>")
 							Case UserReportDefinition.ColumnTypes.ARAging30day
 								html.Append("<th class=""")
-								html.Append(sLastName.ToString())
+								html.Append(lastColumnType.ToString())
 								html.Append(""" align=""")
 								html.Append(c.HeaderAlign)
 								html.Append(""">")
@@ -1132,7 +1132,7 @@ Public Class ARAgingReportByPostingCodeSelection
 								html.Append("<span id=""s30""></span></th>")
 							Case UserReportDefinition.ColumnTypes.ARAging60day
 								html.Append("<th class=""")
-								html.Append(sLastName.ToString())
+								html.Append(lastColumnType.ToString())
 								html.Append(""" align=""")
 								html.Append(c.HeaderAlign)
 								html.Append(""">")
@@ -1140,7 +1140,7 @@ Public Class ARAgingReportByPostingCodeSelection
 								html.Append("<span id=""s60""></span></th>")
 							Case UserReportDefinition.ColumnTypes.ARAging90day
 								html.Append("<th class=""")
-								html.Append(sLastName.ToString())
+								html.Append(lastColumnType.ToString())
 								html.Append(""" align=""")
 								html.Append(c.HeaderAlign)
 								html.Append(""">")
@@ -1148,7 +1148,7 @@ Public Class ARAgingReportByPostingCodeSelection
 								html.Append("<span id=""s90""></span></th>")
 							Case Else
 								html.Append("<th class=""")
-								html.Append(sLastName.ToString())
+								html.Append(lastColumnType.ToString())
 								html.Append(""" align=""")
 								html.Append(c.HeaderAlign)
 								html.Append(""">")
@@ -1206,7 +1206,7 @@ Public Class ARAgingReportByPostingCodeSelection
 						sSort = "GroupName"
 				End Select
 				If sSort <> "" Then
-					If CInt(mURD.SortORder) = 0 Then
+					If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
 						sSort = sSort & " ASC"
 					ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
 						sSort = sSort & " DESC"
@@ -1221,7 +1221,7 @@ Public Class ARAgingReportByPostingCodeSelection
 				ElseIf bAddressSort = True Then
 					System.Array.Sort(dr, New Sorters.AddressSorter(CBool(IIf(mURD.SortORder = UserReportDefinition.SortOrders.ASC, True, False))))
 				End If
-				sLastName = UserReportDefinition.ColumnTypes.Blank
+				lastColumnType = UserReportDefinition.ColumnTypes.Blank
 				Dim bFirst As Boolean = True
 				' Groups appear in the order of the groups table. Within a group, rows keep
 				' the order produced by the sort above.
@@ -1275,12 +1275,12 @@ Public Class ARAgingReportByPostingCodeSelection
 								End If
 
 								html.Append("<tr>")
-								sLastName = UserReportDefinition.ColumnTypes.Blank
+								lastColumnType = UserReportDefinition.ColumnTypes.Blank
 
 								For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 									If c.Include Then
 										If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-											sLastName = c.ColumnType
+											lastColumnType = c.ColumnType
 										End If
 
 										' Same search as in RunHTMLReport: it runs once, on
@@ -1316,7 +1316,7 @@ Public Class ARAgingReportByPostingCodeSelection
 												html.Append("</td>")
 											Case Else
 												html.Append("<td class=""")
-												html.Append(sLastName.ToString())
+												html.Append(lastColumnType.ToString())
 												html.Append(""" align=""")
 												html.Append(c.TextAlign)
 												html.Append(""">")
@@ -1334,11 +1334,11 @@ Public Class ARAgingReportByPostingCodeSelection
 				html.Append("<tr><td>&nbsp;</td></tr>")
 				'total row
 				html.Append("<tr>")
-				sLastName = UserReportDefinition.ColumnTypes.Blank
+				lastColumnType = UserReportDefinition.ColumnTypes.Blank
 				For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 					If c.Include Then
 						If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-							sLastName = c.ColumnType
+							lastColumnType = c.ColumnType
 						End If
 
 						Select Case c.ColumnType
@@ -1393,11 +1393,11 @@ Public Class ARAgingReportByPostingCodeSelection
 				If ShowCounts = False Then
 					'total counts.
 					html.Append("<tr>")
-					sLastName = UserReportDefinition.ColumnTypes.Blank
+					lastColumnType = UserReportDefinition.ColumnTypes.Blank
 					For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 						If c.Include Then
 							If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-								sLastName = c.ColumnType
+								lastColumnType = c.ColumnType
 							End If
 
 							Select Case c.ColumnType
@@ -1465,11 +1465,11 @@ Public Class ARAgingReportByPostingCodeSelection
 					If p.TotalSum > CDec(0) Then
 						html.Append("<tr>")
 						If mURD.ShowPostingCodeSummary = True Then
-							sLastName = UserReportDefinition.ColumnTypes.Blank
+							lastColumnType = UserReportDefinition.ColumnTypes.Blank
 							For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 								If c.Include Then
 									If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-										sLastName = c.ColumnType
+										lastColumnType = c.ColumnType
 									End If
 									Select Case c.ColumnType
 										Case UserReportDefinition.ColumnTypes.ARAging30day
@@ -1542,11 +1542,11 @@ Public Class ARAgingReportByPostingCodeSelection
 				Next
 				If mURD.ShowPostingCodeSummary = True Then
 					html.Append("<tr>")
-					sLastName = UserReportDefinition.ColumnTypes.Blank
+					lastColumnType = UserReportDefinition.ColumnTypes.Blank
 					For Each c As UserReportDefinition.URDCol In mURD.URDColumns1
 						If c.Include Then
 							If c.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
-								sLastName = c.ColumnType
+								lastColumnType = c.ColumnType
 							End If
 
 							Select Case c.ColumnType
@@ -1592,7 +1592,7 @@ Public Class ARAgingReportByPostingCodeSelection
 									html.Append("</td>")
 								Case UserReportDefinition.ColumnTypes.Blank
 									html.Append("<td class=""")
-									html.Append(sLastName.ToString())
+									html.Append(lastColumnType.ToString())
 									html.Append(""" align=""")
 									html.Append(c.TextAlign)
 									html.Append(""">&nbsp;</td>")

@@ -57,7 +57,7 @@ Partial Public Class ARAgingReport
     ''' are included.
     ''' </summary>
     Public Sub New(ByVal _cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal sReportName As String, ByVal sClientName As String, ByVal dAsOfDate As Date, ByVal byCostCenter As Boolean, ByVal bShowCounts As Boolean, ByVal bRental As Boolean)
-        MyBase.New(_cp, 0)
+        MyBase.New(_cp, AlmeVo.Enums.ReportTypes.ARAging)
         Me.ClientID = iClientID
         Me.ReportTitle = sReportName
         Me.ClientName = sClientName
@@ -76,7 +76,7 @@ Partial Public Class ARAgingReport
     ''' definition.
     ''' </summary>
     Public Sub New(ByVal _cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal sReportName As String, ByVal sClientName As String, ByVal dAsOfDate As Date, ByVal udr As UserReportDefinition, ByVal byCostCenter As Boolean, ByVal bShowCounts As Boolean, ByVal bRental As Boolean)
-        MyBase.New(_cp, 0)
+        MyBase.New(_cp, AlmeVo.Enums.ReportTypes.ARAging)
         Me.ClientID = iClientID
         Me.ReportTitle = sReportName
         Me.ClientName = sClientName

@@ -112,8 +112,8 @@ Public Class InvoiceSummary
 
                 b.Append("<thead>")
                 ' The title cell spans nine columns.
-                Dim index As Integer = 9
-                b.Append("<tr><td colspan=""" & index.ToString & """ class=""header"">")
+                Dim titleSpan As Integer = 9
+                b.Append("<tr><td colspan=""" & titleSpan.ToString & """ class=""header"">")
                 b.Append(ReportName)
                 b.Append("</td></tr>")
                 b.Append("<tr><td>&nbsp;</td></tr>")

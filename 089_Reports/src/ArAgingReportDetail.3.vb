@@ -202,9 +202,9 @@ Partial Public Class ArAgingReportDetail
         'if the sort column has not been defined then don't add a
         'sort the data if specified
         If sSort1 <> "" Then
-          ' A SortORder of 0 is treated as ascending. Any value other than 0 or DESC adds no
+          ' A SortORder of ASC is treated as ascending. Any value other than ASC or DESC adds no
           ' direction, and a DataTable sort without a direction is ascending.
-          If mURD.SortORder = 0 Then
+          If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
             sSort1 = sSort1 + " ASC"
           ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
             sSort1 = sSort1 + " DESC"

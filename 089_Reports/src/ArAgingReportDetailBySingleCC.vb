@@ -305,10 +305,10 @@ Public Class ArAgingReportDetailBySingleCC
                             sort = "GroupName"
                     End Select
                     If sort <> "" Then
-                        ' SortORder 0 adds ASC, and only the DESC value adds DESC. Any other
+                        ' SortORder ASC adds ASC, and only the DESC value adds DESC. Any other
                         ' value leaves the sort without a direction, which DataTable.Select
                         ' treats as ascending.
-                        If mURD.SortORder = 0 Then
+                        If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
                             sort += " ASC"
                         ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
                             sort += " DESC"

@@ -63,27 +63,27 @@ Partial Public Class ArAgingReportDetailbyTAcct
                 sb.Append("</td></tr>")
                 sb.Append("<tr><td>&nbsp;</td></tr>")
                 sb.Append("<tr>")
-                Dim curHousing As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
+                Dim lastColumnType As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
                 For Each u As UserReportDefinition.URDCol In mURD.URDColumns1
                     If u.Include Then
                         ' A blank column takes the class of the last non-blank column before it.
                         ' Its DisplayName is overwritten with "&nbsp;" on the column object
                         ' itself, so the change stays on mURD after this report.
-                        If u.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then curHousing = u.ColumnType Else u.DisplayName = "&nbsp;"
+                        If u.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = u.ColumnType Else u.DisplayName = "&nbsp;"
                         Select Case u.ColumnType
                             Case UserReportDefinition.ColumnTypes.ARAgingDetailCurrentDue
                                 ' The empty sCur, s30, s60 and s90 spans are filled with account
                                 ' counts by the script written at the end when ShowCounts is set.
                                 ' Their ids must match that script.
-                                sb.Append("<th class=""" & curHousing.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "<span id=""sCur""></span></th>")
+                                sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "<span id=""sCur""></span></th>")
                             Case UserReportDefinition.ColumnTypes.ARAgingDetail30day
-                                sb.Append("<th class=""" & curHousing.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "<span id=""s30""></span></th>")
+                                sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "<span id=""s30""></span></th>")
                             Case UserReportDefinition.ColumnTypes.ARAgingDetail60day
-                                sb.Append("<th class=""" & curHousing.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "<span id=""s60""></span></th>")
+                                sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "<span id=""s60""></span></th>")
                             Case UserReportDefinition.ColumnTypes.ARAgingDetail90day
-                                sb.Append("<th class=""" & curHousing.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "<span id=""s90""></span></th>")
+                                sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "<span id=""s90""></span></th>")
                             Case Else
-                                sb.Append("<th class=""" & curHousing.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "</th>")
+                                sb.Append("<th class=""" & lastColumnType.ToString & """ align=""" & u.HeaderAlign & """>" & u.DisplayName & "</th>")
                         End Select
                     End If
                 Next
@@ -160,9 +160,9 @@ Partial Public Class ArAgingReportDetailbyTAcct
                 ElseIf isNull Then
                     Array.Sort(rarUnits, New AddressSorter(IIf(mURD.SortORder = UserReportDefinition.SortOrders.ASC, True, False)))
                 End If
-                ' curHousing is reset here and not changed again until the posting code summary,
+                ' lastColumnType is reset here and not changed again until the posting code summary,
                 ' so filler cells on detail lines get the class name Blank.
-                curHousing = UserReportDefinition.ColumnTypes.Blank
+                lastColumnType = UserReportDefinition.ColumnTypes.Blank
                 Dim BlankColumn As UserReportDefinition.URDCol = Nothing
                 Dim colSpan = 0
                 Dim bBalance As Boolean = False
@@ -345,7 +345,7 @@ Partial Public Class ArAgingReportDetailbyTAcct
                                                                     Case UserReportDefinition.ColumnTypes.ARAgingDetailPostingCode
                                                                         sb.Append("<td class=""Amount" & u.ColumnType.ToString & """ align=""" & u.TextAlign & """>" & WebUtility.HtmlEncode(xNullFunctions.sNull(r("PostingCode"))) & "</td>")
                                                                     Case Else
-                                                                        sb.Append("<td class=""" & curHousing.ToString & """ align=""" & u.TextAlign & """>&nbsp;</td>")
+                                                                        sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & u.TextAlign & """>&nbsp;</td>")
                                                                 End Select
                                                             End If
                                                         End If
@@ -405,7 +405,7 @@ Partial Public Class ArAgingReportDetailbyTAcct
                                                                     Case UserReportDefinition.ColumnTypes.ARAgingDetailPostingCode
                                                                         sb.Append("<td class=""Amount" & u.ColumnType.ToString & """ align=""" & u.TextAlign & """>" & WebUtility.HtmlEncode(xNullFunctions.sNull(r("PostingCode"))) & "</td>")
                                                                     Case Else
-                                                                        sb.Append("<td class=""" & curHousing.ToString & """ align=""" & u.TextAlign & """>&nbsp;</td>")
+                                                                        sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & u.TextAlign & """>&nbsp;</td>")
                                                                 End Select
                                                             End If
                                                         End If
@@ -464,7 +464,7 @@ Partial Public Class ArAgingReportDetailbyTAcct
                                                                     Case UserReportDefinition.ColumnTypes.ARAgingDetailPostingCode
                                                                         sb.Append("<td class=""Amount" & u.ColumnType.ToString & """ align=""" & u.TextAlign & """>" & WebUtility.HtmlEncode(xNullFunctions.sNull(r("PostingCode"))) & "</td>")
                                                                     Case Else
-                                                                        sb.Append("<td class=""" & curHousing.ToString & """ align=""" & u.TextAlign & """>&nbsp;</td>")
+                                                                        sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & u.TextAlign & """>&nbsp;</td>")
                                                                 End Select
                                                             End If
                                                         End If
@@ -585,10 +585,10 @@ Partial Public Class ArAgingReportDetailbyTAcct
                         If PCT.TotalSum > 0 Then
                             sb.Append("<tr>")
                             If mbShowPostingCodeSummary Then
-                                curHousing = UserReportDefinition.ColumnTypes.Blank
+                                lastColumnType = UserReportDefinition.ColumnTypes.Blank
                                 For Each u As UserReportDefinition.URDCol In mURD.URDColumns1
                                     If u.Include Then
-                                        If u.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then curHousing = u.ColumnType
+                                        If u.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = u.ColumnType
                                         Select Case u.ColumnType
                                             Case UserReportDefinition.ColumnTypes.ARAgingDetail30day
                                                 sb.Append("<td class=""" & u.ColumnType.ToString & """align=""" & u.TextAlign & """>" & FormatCurrency(PCT.Total30, 2) & "</td>")
@@ -625,11 +625,11 @@ Partial Public Class ArAgingReportDetailbyTAcct
                     Next
                     If mbShowPostingCodeSummary Then
                         sb.Append("<tr>")
-                        curHousing = UserReportDefinition.ColumnTypes.Blank
+                        lastColumnType = UserReportDefinition.ColumnTypes.Blank
                         For Each u As UserReportDefinition.URDCol In mURD.URDColumns1
 
                             If u.Include Then
-                                If u.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then curHousing = u.ColumnType
+                                If u.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then lastColumnType = u.ColumnType
                                 Select Case u.ColumnType
                                     Case UserReportDefinition.ColumnTypes.ARAgingDetail30day
                                         sb.Append("<td class=""total" & u.ColumnType.ToString & """align=""" & u.TextAlign & """>" & FormatCurrency(aSummaryTotals(0), 2) & "</td>")
@@ -642,7 +642,7 @@ Partial Public Class ArAgingReportDetailbyTAcct
                                     Case UserReportDefinition.ColumnTypes.ARAgingDetailTotalDue
                                         sb.Append("<td class=""total" & u.ColumnType.ToString & """ align=""" & u.TextAlign & """>" & FormatCurrency(aSummaryTotals(4), 2) & "</td>")
                                     Case UserReportDefinition.ColumnTypes.Blank
-                                        sb.Append("<td class=""" & curHousing.ToString & """ align=""" & u.TextAlign & """>&nbsp;</td>")
+                                        sb.Append("<td class=""" & lastColumnType.ToString & """ align=""" & u.TextAlign & """>&nbsp;</td>")
                                     Case Else
                                         sb.Append("<td class=""" & u.ColumnType.ToString & """></td>")
                                 End Select

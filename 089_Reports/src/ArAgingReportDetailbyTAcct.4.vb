@@ -31,8 +31,8 @@ Partial Public Class ArAgingReportDetailbyTAcct
             ' The as-of date is moved to 23:59:59 so entries posted at any time on that day are
             ' included.
             estr = "EXEC  [GetLateClientOpenBalancesByTAcct] " & _
-    xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-    xNullFunctions.bNull(CType(Me.mIncludePrior, Boolean), 1, True) & ", 1," & _
+    xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+    xNullFunctions.bNull(Me.mIncludePrior, 1, True) & ", 1," & _
     xNullFunctions.dNull(New DateTime(Me.mAsOfDate.Year, Me.mAsOfDate.Month, Me.mAsOfDate.Day, 23, 59, 59), 1, True) & ",0"
 
             If Not DT.SelectFill(estr, "total", ds, erMsg) Then
@@ -46,9 +46,9 @@ Partial Public Class ArAgingReportDetailbyTAcct
 
             If Me.mbShowPostingCodeSummary Then
                 estr = "EXEC [GetLateClientOpenBalancesPCSummaryByTacct] " & _
-               xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-               xNullFunctions.bNull(CType(Me.mIncludePrior, Boolean), 1, True) & "," & _
-               xNullFunctions.bNull(CType(True, Boolean), 1, True) & "," & _
+               xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+               xNullFunctions.bNull(Me.mIncludePrior, 1, True) & "," & _
+               xNullFunctions.bNull(True, 1, True) & "," & _
                xNullFunctions.dNull(New DateTime(Me.mAsOfDate.Year, Me.mAsOfDate.Month, Me.mAsOfDate.Day, 23, 59, 59), 1, True)
 
                 If Not DT.SelectFill(estr, "PCtotal", ds, erMsg) Then
@@ -66,10 +66,10 @@ Partial Public Class ArAgingReportDetailbyTAcct
             statmensdt = New DateTime(statmensdt.Year, statmensdt.Month, statmensdt.Day, 23, 59, 59)
 
             estr = "EXEC  [GetLateClientAccountBalancesByRangeDetailTAcct] " & _
-                xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-                    xNullFunctions.dNull(CType(clsdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(statmensdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(Me.mAsOfDate, Date), 1, True)
+                xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+                    xNullFunctions.dNull(clsdt, 1, True) & "," & _
+                    xNullFunctions.dNull(statmensdt, 1, True) & "," & _
+                    xNullFunctions.dNull(Me.mAsOfDate, 1, True)
 
             If Not DT.SelectFill(estr, "late90", ds, erMsg) Then
                 Return False
@@ -82,12 +82,12 @@ Partial Public Class ArAgingReportDetailbyTAcct
                 ' The summary reuses the window of the detail query just above, so it must run
                 ' before clsdt and statmensdt move to the next bucket.
                 estr = "EXEC [GetLateClientOpenBalancesByRangePCSummaryTAcctID] " & _
-                   xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-                    xNullFunctions.dNull(CType(clsdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(statmensdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(Me.mAsOfDate, Date), 1, True) & "," & _
-                        xNullFunctions.bNull(CType(Me.mIncludePrior, Boolean), 1, True) & "," & _
-                    xNullFunctions.bNull(CType(True, Boolean), 1, True)
+                   xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+                    xNullFunctions.dNull(clsdt, 1, True) & "," & _
+                    xNullFunctions.dNull(statmensdt, 1, True) & "," & _
+                    xNullFunctions.dNull(Me.mAsOfDate, 1, True) & "," & _
+                        xNullFunctions.bNull(Me.mIncludePrior, 1, True) & "," & _
+                    xNullFunctions.bNull(True, 1, True)
 
                 If Not DT.SelectFill(estr, "PClate90", ds, erMsg) Then
                     Return False
@@ -106,10 +106,10 @@ Partial Public Class ArAgingReportDetailbyTAcct
             statmensdt = Me.mAsOfDate.AddDays(-60)
             statmensdt = New DateTime(statmensdt.Year, statmensdt.Month, statmensdt.Day, 23, 59, 59)
             estr = "EXEC [GetLateClientAccountBalancesByRangeDetailTAcct] " & _
-                  xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-                   xNullFunctions.dNull(CType(clsdt, Date), 1, True) & "," & _
-                   xNullFunctions.dNull(CType(statmensdt, Date), 1, True) & "," & _
-                   xNullFunctions.dNull(CType(Me.mAsOfDate, Date), 1, True)
+                  xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+                   xNullFunctions.dNull(clsdt, 1, True) & "," & _
+                   xNullFunctions.dNull(statmensdt, 1, True) & "," & _
+                   xNullFunctions.dNull(Me.mAsOfDate, 1, True)
 
             If Not DT.SelectFill(estr, "late60", ds, erMsg) Then
                 Return False
@@ -121,12 +121,12 @@ Partial Public Class ArAgingReportDetailbyTAcct
 
             If Me.mbShowPostingCodeSummary Then
                 estr = "EXEC [GetLateClientOpenBalancesByRangePCSummaryTAcctID] " & _
-                   xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-                    xNullFunctions.dNull(CType(clsdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(statmensdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(Me.mAsOfDate, Date), 1, True) & "," & _
-                        xNullFunctions.bNull(CType(Me.mIncludePrior, Boolean), 1, True) & "," & _
-                    xNullFunctions.bNull(CType(True, Boolean), 1, True)
+                   xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+                    xNullFunctions.dNull(clsdt, 1, True) & "," & _
+                    xNullFunctions.dNull(statmensdt, 1, True) & "," & _
+                    xNullFunctions.dNull(Me.mAsOfDate, 1, True) & "," & _
+                        xNullFunctions.bNull(Me.mIncludePrior, 1, True) & "," & _
+                    xNullFunctions.bNull(True, 1, True)
 
                 If Not DT.SelectFill(estr, "PClate60", ds, erMsg) Then
                     Return False
@@ -141,10 +141,10 @@ Partial Public Class ArAgingReportDetailbyTAcct
             statmensdt = Me.mAsOfDate.AddDays(-30)
             statmensdt = New DateTime(statmensdt.Year, statmensdt.Month, statmensdt.Day, 23, 59, 59)
             estr = "EXEC [GetLateClientAccountBalancesByRangeDetailTAcct] " & _
-                  xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-                   xNullFunctions.dNull(CType(clsdt, Date), 1, True) & "," & _
-                   xNullFunctions.dNull(CType(statmensdt, Date), 1, True) & "," & _
-                   xNullFunctions.dNull(CType(Me.mAsOfDate, Date), 1, True)
+                  xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+                   xNullFunctions.dNull(clsdt, 1, True) & "," & _
+                   xNullFunctions.dNull(statmensdt, 1, True) & "," & _
+                   xNullFunctions.dNull(Me.mAsOfDate, 1, True)
 
             If Not DT.SelectFill(estr, "late30", ds, erMsg) Then
                 Return False
@@ -156,12 +156,12 @@ Partial Public Class ArAgingReportDetailbyTAcct
 
             If Me.mbShowPostingCodeSummary Then
                 estr = "EXEC [GetLateClientOpenBalancesByRangePCSummaryTAcctID] " & _
-                   xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-                    xNullFunctions.dNull(CType(clsdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(statmensdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(Me.mAsOfDate, Date), 1, True) & "," & _
-                      xNullFunctions.bNull(CType(Me.mIncludePrior, Boolean), 1, True) & "," & _
-                    xNullFunctions.bNull(CType(True, Boolean), 1, True)
+                   xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+                    xNullFunctions.dNull(clsdt, 1, True) & "," & _
+                    xNullFunctions.dNull(statmensdt, 1, True) & "," & _
+                    xNullFunctions.dNull(Me.mAsOfDate, 1, True) & "," & _
+                      xNullFunctions.bNull(Me.mIncludePrior, 1, True) & "," & _
+                    xNullFunctions.bNull(True, 1, True)
 
                 If Not DT.SelectFill(estr, "PClate30", ds, erMsg) Then
                     Return False
@@ -178,10 +178,10 @@ Partial Public Class ArAgingReportDetailbyTAcct
 
             ds = New DataSet
             estr = "EXEC [GetLateClientAccountBalancesByRangeDetailTAcct] " & _
-                  xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-                   xNullFunctions.dNull(CType(clsdt, Date), 1, True) & "," & _
-                   xNullFunctions.dNull(CType(statmensdt, Date), 1, True) & "," & _
-                   xNullFunctions.dNull(CType(Me.mAsOfDate, Date), 1, True)
+                  xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+                   xNullFunctions.dNull(clsdt, 1, True) & "," & _
+                   xNullFunctions.dNull(statmensdt, 1, True) & "," & _
+                   xNullFunctions.dNull(Me.mAsOfDate, 1, True)
             If Not DT.SelectFill(estr, "current", ds, erMsg) Then
                 Return False
             Else
@@ -192,12 +192,12 @@ Partial Public Class ArAgingReportDetailbyTAcct
 
             If Me.mbShowPostingCodeSummary Then
                 estr = "EXEC [GetLateClientOpenBalancesByRangePCSummaryTAcctID] " & _
-                   xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & "," & _
-                    xNullFunctions.dNull(CType(clsdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(statmensdt, Date), 1, True) & "," & _
-                    xNullFunctions.dNull(CType(Me.mAsOfDate, Date), 1, True) & "," & _
-                      xNullFunctions.bNull(CType(Me.mIncludePrior, Boolean), 1, True) & "," & _
-                    xNullFunctions.bNull(CType(True, Boolean), 1, True)
+                   xNullFunctions.iNull(Me.ClientID, 0, True) & "," & _
+                    xNullFunctions.dNull(clsdt, 1, True) & "," & _
+                    xNullFunctions.dNull(statmensdt, 1, True) & "," & _
+                    xNullFunctions.dNull(Me.mAsOfDate, 1, True) & "," & _
+                      xNullFunctions.bNull(Me.mIncludePrior, 1, True) & "," & _
+                    xNullFunctions.bNull(True, 1, True)
 
                 If Not DT.SelectFill(estr, "PCcurrent", ds, erMsg) Then
                     Return False
@@ -216,10 +216,10 @@ Partial Public Class ArAgingReportDetailbyTAcct
             statmensdt = New DateTime(statmensdt.Year, statmensdt.Month, statmensdt.Day, 23, 59, 59)
 
             ds = New DataSet
-            estr = "EXEC [GetLateClientAccountBalancesByRangeDetailTAcct] " & xNullFunctions.iNull(CType(Me.ClientID, Integer), 0, True) & _
-           "," & xNullFunctions.dNull(CType(clsdt, Date), 1, True) & _
-           "," & xNullFunctions.dNull(CType(statmensdt, Date), 1, True) & _
-            "," & xNullFunctions.dNull(CType(Me.mAsOfDate, Date), 1, True)
+            estr = "EXEC [GetLateClientAccountBalancesByRangeDetailTAcct] " & xNullFunctions.iNull(Me.ClientID, 0, True) & _
+           "," & xNullFunctions.dNull(clsdt, 1, True) & _
+           "," & xNullFunctions.dNull(statmensdt, 1, True) & _
+            "," & xNullFunctions.dNull(Me.mAsOfDate, 1, True)
 
             If Not DT.SelectFill(estr, "totalBalances", ds, erMsg) Then
                 Return False

@@ -303,10 +303,10 @@ Public Class ArAgingReportDetailbyTAcctAndSingleCC : Inherits CommonClasses.Repo
                     End Select
 
                     If AcctLookup <> "" Then
-                        ' Sort order 0 gives ascending and DESC gives descending. Any other
+                        ' Sort order ASC gives ascending and DESC gives descending. Any other
                         ' value leaves the field without a direction, and DataTable sorting
                         ' then treats it as ascending.
-                        If mURD.SortORder = 0 Then
+                        If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
                             AcctLookup = AcctLookup & " ASC"
                         ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
                             AcctLookup = AcctLookup & " DESC"

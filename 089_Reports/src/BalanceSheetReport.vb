@@ -233,9 +233,9 @@ Public Class BalanceSheetReport
           ' calcREAccount and calcReserveREAccount stay Nothing.
           If AlmeVo.xNullFunctions.iNull(r("AccountID"), 0, True) = mOperatingREGLAccountID And bSplitOutREAccount Then
             'split calculated RE accounts into operating and reserve RE accounts
-            mOperatingRENetIncome += CDec(oREBalance + oYTDBalance)
+            mOperatingRENetIncome += oREBalance + oYTDBalance
           ElseIf AlmeVo.xNullFunctions.iNull(r("AccountID"), 0, True) = mReserveREGLAccountID And bSplitOutREAccount Then
-            mReserveRENetIncome += CDec(oREBalance + oYTDBalance)
+            mReserveRENetIncome += oREBalance + oYTDBalance
           ElseIf Me.IsBalanceSheetItem(AlmeVo.xNullFunctions.sNull(r("AccountType"), 0, True)) Then
             Dim p As PrimaryType
             If Me.IsAsset(AlmeVo.xNullFunctions.sNull(r("AccountType"), 0, True)) Then

@@ -41,7 +41,7 @@ Public Class BankReconciliationsReport
     End Property
 
     Public Sub New(ByVal _cp As CaliberData.ConnectionParameters, ByVal cID As Integer, ByVal AccountID As Integer, ByVal StartDate As DateTime, ByVal EndDate As DateTime, ByVal bOutstandingOnly As Boolean)
-        MyBase.New(_cp, 124)
+        MyBase.New(_cp, AlmeVo.Enums.ReportTypes.BankReconciliationReportsFull)
         ReportTitle = "Reconciliation Report"
         mAccountID = AccountID
         ClientID = cID
@@ -53,7 +53,7 @@ Public Class BankReconciliationsReport
     End Sub
 
     Public Sub New(ByVal _cp As CaliberData.ConnectionParameters, ByVal cID As Integer, ByVal AccountID As Integer, ByVal StartDate As DateTime, ByVal EndDate As DateTime, ByVal bOutstandingOnly As Boolean, ByVal bIncludeAttachments As Boolean)
-        MyBase.New(_cp, 124)
+        MyBase.New(_cp, AlmeVo.Enums.ReportTypes.BankReconciliationReportsFull)
         ReportTitle = "Reconciliation Report"
         mAccountID = AccountID
         ClientID = cID

@@ -13,7 +13,7 @@ Public Class BellanexCustomReportDataGenerator
     Private mURD As UserReportDefinition = Nothing
     Private mARSummaryObjects As ArrayList
     Private mARDateRanges As ArrayList
-    Private mReportID As AlmeVo.Enums.ReportTypes = 75
+    Private mReportID As AlmeVo.Enums.ReportTypes = AlmeVo.Enums.ReportTypes.BellanexBudgetComparison
     Private mSecondaryBudgetID As Integer = 0
 
     Public Sub New(ByVal _cp As CaliberData.ConnectionParameters,
@@ -54,8 +54,8 @@ Public Class BellanexCustomReportDataGenerator
         mDSBalances = New DataSet
 
         Dim sSelect As String = ""
-        ' Queries run only for report type 75. Any other ID returns True with an empty DataSet.
-        If mReportID = 75 Then
+        ' Queries run only for the Bellanex budget comparison. Any other ID returns True with an empty DataSet.
+        If mReportID = AlmeVo.Enums.ReportTypes.BellanexBudgetComparison Then
             sSelect = "SELECT FYStartMonth FROM Clients WHERE ClientID = " & xNullFunctions.iNull(ClientID, 1, True)
             If Not Globals.DT.SelectScalarInteger(sSelect, mFYMonth, erMsg) Then Return False
             ' The fiscal year starts in the most recent FY month on or before the posting end. For

@@ -49,7 +49,7 @@ Partial Public Class BudgetComparisonReport
     ''' </remarks>
 
     Private Sub AddTotalNetIncomeLine(ByRef financialReportsHTML As StringBuilder, ByVal PrimObjIncome As Common_Objects.PrimaryType, ByVal PrimObjExpense As Common_Objects.PrimaryType, ByVal PrimObjResIncome As Common_Objects.PrimaryType, ByVal PrimObjResExpense As Common_Objects.PrimaryType, ByRef dt As DataTable)
-        'CAL-2917 build out to accomodate Custom Report Definitions
+        'Built out to accommodate custom report definitions
         If mURD IsNot Nothing Then
             ' Both percentage texts are built before the row loop because the visible columns can
             ' come in any order.

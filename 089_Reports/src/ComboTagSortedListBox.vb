@@ -16,20 +16,20 @@ Public Class ComboTagSortedListBox
     ''' </summary>
     Protected Overrides Sub DoSort()
         If Me.Items.Count > 1 Then
-            Dim iLast As Boolean
+            Dim swapped As Boolean
             Do
                 Dim i As Int32 = Me.Items.Count - 1
-                iLast = False
+                swapped = False
                 While i > 0
                     If CType(CType(Me.Items.Item(i), ComboObj).Tag, Reports.ChildReportGroup).DisplayOrder < CType(CType(Me.Items.Item(i - 1), ComboObj).Tag, Reports.ChildReportGroup).DisplayOrder Then
-                        Dim tmpStr = Me.Items(i)
+                        Dim movedItem = Me.Items(i)
                         Me.Items(i) = Me.Items(i - 1)
-                        Me.Items(i - 1) = tmpStr
-                        iLast = True
+                        Me.Items(i - 1) = movedItem
+                        swapped = True
                     End If
                     i -= 1
                 End While
-            Loop While iLast
+            Loop While swapped
         End If
     End Sub
 

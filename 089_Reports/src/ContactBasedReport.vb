@@ -14,7 +14,7 @@ Public Class ContactBasedReport
     Private mDS As DataSet
 
     Sub New(_cp As CaliberData.ConnectionParameters, URD As UserReportDefinition, sReportName As String, ByVal sClientName As String, ByVal iClientID As Integer)
-        MyBase.New(_cp, 38)
+        MyBase.New(_cp, AlmeVo.Enums.ReportTypes.ContactBasedReport)
         mURD = URD
         ReportTitle = sReportName
         ClientName = sClientName
@@ -195,7 +195,7 @@ Public Class ContactBasedReport
                     Case Else
                 End Select
                 If sOrderBy <> "" Then
-                    If mURD.SortORder = 0 Then
+                    If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
                         sOrderBy = sOrderBy & " ASC"
                     ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
                         sOrderBy = sOrderBy & " DESC"

@@ -16,8 +16,7 @@ Partial Public Class DataGridReport
             End If
             If gridRow IsNot Nothing Then
                 Dim cell As DataGridViewCell = If(columnName <> "" AndAlso gridRow.DataGridView IsNot Nothing AndAlso gridRow.DataGridView.Columns.Contains(columnName), gridRow.Cells(columnName), gridRow.Cells(columnIndex))
-                Dim shown As Object = cell.FormattedValue
-                Return AlmeVo.xNullFunctions.sNull(If(shown, cell.Value))
+                Return AlmeVo.xNullFunctions.sNull(If(cell.FormattedValue, cell.Value))
             End If
             Dim view As DevExpress.XtraGrid.Views.Grid.GridView = Nothing
             Dim handle As Integer = row

@@ -12,7 +12,7 @@ Public Class DataTableReport
     Private mDT As DataTable
 
     Sub New(_cp As CaliberData.ConnectionParameters, ByVal dt As DataTable, sReportTitle As String, reportSecondLine As String)
-        MyBase.New(_cp, 140)
+        MyBase.New(_cp, AlmeVo.Enums.ReportTypes.DataTableReport)
         mDT = dt
         ReportTitle = sReportTitle
         ReportSubTitle = reportSecondLine

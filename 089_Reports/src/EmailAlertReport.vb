@@ -268,8 +268,7 @@ Public Class EmailAlertReport
 
             ' OrderBy is stable, so rows with the same ClientName keep their original order inside
             ' each section.
-            Dim sortedIni = mList.OrderBy(Function(c) c.ClientName).ToList()
-            Dim successfulList = sortedIni.FindAll(Function(c) c.Successful)
+            Dim successfulList = mList.OrderBy(Function(c) c.ClientName).ToList().FindAll(Function(c) c.Successful)
             ' Serialized before the count check, so an empty section is still saved, as "[]".
             Dim jSuccessList = JsonConvert.SerializeObject(successfulList)
             If (successfulList IsNot Nothing AndAlso successfulList.Count > 0) Then

@@ -300,7 +300,7 @@ Public Class FullCheckRegisterReportSingleAccount
                 ' Holds the PaymentID of the last payment header written. Duplicates are
                 ' caught only against the previous row, so this depends on the rows of one
                 ' payment staying next to each other after the sort.
-                Dim dblTemp As Integer = 0
+                Dim lastPaymentID As Integer = 0
                 Dim dbGTotal As Decimal = 0
                 Dim bAlreadyInList As New ArrayList
 
@@ -340,7 +340,7 @@ Public Class FullCheckRegisterReportSingleAccount
                     ' bVoided: a voided payment is listed only when mShowVoids is set. A row
                     ' is also skipped when its PaymentID equals the last one written, because
                     ' the detail loop below already printed every line of that payment.
-                    If (bVoided And mShowVoids Or Not bVoided) AndAlso xNullFunctions.iNull(drwRegister.Item("PaymentID"), 0, True) <> dblTemp Then
+                    If (bVoided And mShowVoids Or Not bVoided) AndAlso xNullFunctions.iNull(drwRegister.Item("PaymentID"), 0, True) <> lastPaymentID Then
                         sb.Append("<tr>")
                         sb.Append(ControlChars.NewLine)
                         sb.Append("<td class=" & Chr(34) & "bold" & Chr(34) & " align=" & Chr(34) & "left" & Chr(34) & ">")
@@ -399,12 +399,12 @@ Public Class FullCheckRegisterReportSingleAccount
                         sb.Append("</tr>")
                         sb.Append(ControlChars.NewLine)
 
-                        dblTemp = xNullFunctions.iNull(drwRegister.Item("PaymentID"))
+                        lastPaymentID = xNullFunctions.iNull(drwRegister.Item("PaymentID"))
 
                         ' Detail lines are looked up by PaymentID across the whole table. Each
                         ' payment's lines therefore appear under its header wherever they sit
                         ' in the sorted array.
-                        Dim drwaDtl() As DataRow = mDS.Tables("Register").Select("PaymentID = " & xNullFunctions.iNull(dblTemp, 1, True))
+                        Dim drwaDtl() As DataRow = mDS.Tables("Register").Select("PaymentID = " & xNullFunctions.iNull(lastPaymentID, 1, True))
 
                         Dim j As Integer
                         For j = 0 To drwaDtl.Length - 1

@@ -251,8 +251,7 @@ Public Class GLReport
                 Next
                 mDS.Tables("GLE").AcceptChanges()
 
-                Dim bSuccess As Boolean = RunHTMLReport(erMsg)
-                If Not bSuccess Then Return False
+                If Not RunHTMLReport(erMsg) Then Return False
 
                 CloseStream()
             Catch ex As Exception

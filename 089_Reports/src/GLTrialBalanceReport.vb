@@ -121,8 +121,7 @@ Public Class GLTrialBalanceReport
                 If mStartDate.Month >= iFYBeginMonth Then
                     dFYStartDate = New Date(mStartDate.Year, iFYBeginMonth, 1)
                 Else
-                    Dim d As Date = mStartDate.AddYears(-1)
-                    dFYStartDate = New Date(d.Year, iFYBeginMonth, 1)
+                    dFYStartDate = New Date(mStartDate.AddYears(-1).Year, iFYBeginMonth, 1)
                 End If
 
                 'load list of account objects

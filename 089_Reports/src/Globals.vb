@@ -496,11 +496,11 @@ Partial Public Module Globals
 
             LoadReportListShallow(bwLoad, arReports, UseCaliberWeb2, CustomerID, iClientID, ldt, bReportGroups, bcorp)
 
-            ' Report IDs 144 and 138 are never listed in this grid, whatever the settings tables
+            ' The budget evaluation and CalPay reports are never listed in this grid, whatever the settings tables
             ' hold.
             Dim excl As New List(Of ReportTypes)
-            excl.Add(CType(144, ReportTypes))
-            excl.Add(CType(138, ReportTypes))
+            excl.Add(ReportTypes.BudgetEvaluationReport)
+            excl.Add(ReportTypes.CalPayReport)
 
             ' Walks backwards so that removing an entry does not shift the entries still to be
             ' checked.

@@ -342,9 +342,9 @@ Public Class HomeOwnerResaleReport
                 End If
 
                 If sSort <> "" Then
-                    ' An order value of 0 is treated as ascending. Any value other than 0 or DESC
+                    ' An order value of ASC is treated as ascending. Any value other than ASC or DESC
                     ' adds no direction, and Select then sorts ascending.
-                    If mURD.SortORder = 0 Then
+                    If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
                         sSort = sSort & " ASC"
                     ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
                         sSort = sSort & " DESC"

@@ -537,7 +537,7 @@ Public Class IncomeStatement
 					HTML.Append("<thead>")
 					HTML.Append("<tr><td class=""header"" colspan=""" & tc.ToString & """>" & ClientName & "</th></tr>")
 					HTML.Append("<tr><td class=""header""  colspan=""" & tc.ToString & """>" & ReportTitle & If(strSingleCC = "", "", " - " & strSingleCC) & "</th></tr>")
-					HTML.Append("<tr><td class=""header""  colspan=""" & tc.ToString & """>" & CDate(mPostingStart).ToShortDateString & " - " & CDate(mPostingEnd).ToShortDateString & "</td></tr>")
+					HTML.Append("<tr><td class=""header""  colspan=""" & tc.ToString & """>" & mPostingStart.ToShortDateString & " - " & mPostingEnd.ToShortDateString & "</td></tr>")
 
 					HTML.Append("<tr><td></td>")
 
@@ -562,7 +562,7 @@ Public Class IncomeStatement
 						For Each col As DataColumn In dt.Columns
 							If col.ColumnName.Trim.ToLower.StartsWith("period") Then
 								If Not bAdded Then
-									thdr.Item(col.ColumnName) = "<td align=""center"" colspan=""" & IIf(mIncome.CostCenters.Count = 1, 2, mIncome.CostCenters.Count + 1) & """ ><p class=""BorderAround"">" & CDate(mPostingStart).ToShortDateString & " - " & CDate(mPostingEnd).ToShortDateString & "</p></td>"
+									thdr.Item(col.ColumnName) = "<td align=""center"" colspan=""" & IIf(mIncome.CostCenters.Count = 1, 2, mIncome.CostCenters.Count + 1) & """ ><p class=""BorderAround"">" & mPostingStart.ToShortDateString & " - " & mPostingEnd.ToShortDateString & "</p></td>"
 									bAdded = True
 								Else
 									thdr.Item(col.ColumnName) = "-|-"
@@ -835,13 +835,13 @@ Public Class IncomeStatement
 				HTML.Append("<thead>")
 				HTML.Append("<tr><td class=""header"" colspan=""" & tc.ToString & """>" & ClientName & "</th></tr>")
 				HTML.Append("<tr><td class=""header""  colspan=""" & tc.ToString & """>" & ReportTitle & If(strSingleCC = "", "", " - " & strSingleCC) & "</th></tr>")
-				HTML.Append("<tr><td class=""header""  colspan=""" & tc.ToString & """>" & CDate(mPostingStart).ToShortDateString & " - " & CDate(mPostingEnd).ToShortDateString & "</td></tr>")
+				HTML.Append("<tr><td class=""header""  colspan=""" & tc.ToString & """>" & mPostingStart.ToShortDateString & " - " & mPostingEnd.ToShortDateString & "</td></tr>")
 
 				HTML.Append("<tr><td></td>")
 
 				' With one cost center the date header covers only the total column. With more, it
 				' covers every cost center column plus the total, so 3 cost centers span 4.
-				HTML.Append("<td align=""center"" colspan=""" & IIf(mIncome.CostCenters.Count = 1, 1, mIncome.CostCenters.Count + 1) & """ ><p class=""BorderAround"">" & CDate(mPostingStart).ToShortDateString & " - " & CDate(mPostingEnd).ToShortDateString & "</p></td>")
+				HTML.Append("<td align=""center"" colspan=""" & IIf(mIncome.CostCenters.Count = 1, 1, mIncome.CostCenters.Count + 1) & """ ><p class=""BorderAround"">" & mPostingStart.ToShortDateString & " - " & mPostingEnd.ToShortDateString & "</p></td>")
 				HTML.Append("<td></td>")
 				HTML.Append("<td align=""center"" colspan=""" & IIf(mIncome.CostCenters.Count = 1, 1, mIncome.CostCenters.Count + 1) & """ ><p class=""BorderAround"">Year To Date</p></td>")
 

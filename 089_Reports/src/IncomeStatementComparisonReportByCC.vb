@@ -1099,15 +1099,15 @@ Public Class IncomeStatementComparisonReportByCC
                         HTML.Append("<td class=""Amount" & UserReportDefinition.ColumnTypes.IncomePeriods.ToString & """ align=""right"">" & FormatCurrency(raObj.YTDTotal * IIf(reverse = True, -1, 1), 2) & "</td>")
                         HTML.Append("<td class=""Amount" & UserReportDefinition.ColumnTypes.IncomePeriods.ToString & """ align=""right"">" & FormatCurrency(raObj.YTDBudgeted * IIf(reverse = True, -1, 1), 2) & "</td>")
                         HTML.Append("<td class=""Amount" & UserReportDefinition.ColumnTypes.IncomePeriods.ToString & """ align=""right"">" & FormatCurrency(((CDec(raObj.YTDTotal * IIf(reverse = True, -1, 1))) - (CDec(raObj.YTDBudgeted * IIf(reverse = True, -1, 1)))) * IIf(reverse = True, 1, -1), 2) & "</td>")
-                        HTML.Append("<td class=""Amount" & UserReportDefinition.ColumnTypes.IncomePeriods.ToString & """ align=""right"">" & FormatCurrency(CDec(raObj.AnnualBudget), 2) & "</td>")
+                        HTML.Append("<td class=""Amount" & UserReportDefinition.ColumnTypes.IncomePeriods.ToString & """ align=""right"">" & FormatCurrency(raObj.AnnualBudget, 2) & "</td>")
                         ' Remaining is the annual budget minus the displayed YTD. Expense:
                         ' budget 1000 and YTD 300 leave 700. Income: budget 1000 and a stored
                         ' YTD of -600 leave 400.
-                        Dim budgetVar As Decimal = (CDec(raObj.AnnualBudget - (CDec(raObj.YTDTotal * IIf(reverse = True, -1, 1)))))
+                        Dim budgetVar As Decimal = (raObj.AnnualBudget - (CDec(raObj.YTDTotal * IIf(reverse = True, -1, 1))))
                         tempGrandYTDAnnualBudget += budgetVar
 
                         HTML.Append("<td class=""Amount" & UserReportDefinition.ColumnTypes.IncomePeriods.ToString & """ align=""right"">" & FormatCurrency(budgetVar, 2) & "</td>")
-                        tempAnnualBudget += CDec(raObj.AnnualBudget)
+                        tempAnnualBudget += raObj.AnnualBudget
 
                         HTML.Append("</tr>")
                     Next raObj
@@ -1273,11 +1273,11 @@ Public Class IncomeStatementComparisonReportByCC
                         HTML.Append("<td align=""right"">" & FormatCurrency(((CDec(raObj.YTDTotal * IIf(reverse = True, -1, 1))) - (CDec(raObj.YTDBudgeted * IIf(reverse = True, -1, 1)))) * IIf(reverse = True, 1, -1), 2) & "</td>")
 
 
-                        HTML.Append("<td align=""right"">" & FormatCurrency(CDec(raObj.AnnualBudget), 2) & "</td>")
-                        Dim budgetVar As Decimal = CDec(raObj.AnnualBudget - CDec(CDec(raObj.YTDTotal * IIf(reverse = True, -1, 1))))
+                        HTML.Append("<td align=""right"">" & FormatCurrency(raObj.AnnualBudget, 2) & "</td>")
+                        Dim budgetVar As Decimal = raObj.AnnualBudget - CDec(raObj.YTDTotal * IIf(reverse = True, -1, 1))
                         tempGrandYTDAnnualBudget += budgetVar
                         HTML.Append("<td align=""right"">" & FormatCurrency(budgetVar, 2) & "</td>")
-                        tempAnnualBudget += CDec(raObj.AnnualBudget)
+                        tempAnnualBudget += raObj.AnnualBudget
 
                         HTML.Append("</tr>")
                     Next raObj

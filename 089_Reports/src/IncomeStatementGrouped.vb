@@ -1312,7 +1312,7 @@ Public Class IncomeStatementGrouped
         HTML.Append("</tr>")
     End Sub
 
-    ' TFS 4086 Title of Net income line added as parameter to make it more customized.
+    ' The title of the net income line is a parameter of the report (mNetIncomeLabel).
     Private Sub AddTotalNetIncomeLine(ByRef HTML As StringBuilder, PrimObjIncome As CCPrimaryType, PrimObjExpense As CCPrimaryType, PrimObjResIncome As CCPrimaryType, PrimObjResExpense As CCPrimaryType, ByRef dt As DataTable)
 
         If mURD Is Nothing = False Then
@@ -1364,7 +1364,6 @@ Public Class IncomeStatementGrouped
 
             Exit Sub
         End If
-        ' TFS 4086 Title of Net income line added as parameter to make it more customized.
         Dim Total As Decimal = 0
         ' Default layout: writes the combined total net income row directly.
         Dim bIncludeCostCenters2 As Boolean = PrimObjIncome.CostCenters.Count > 1

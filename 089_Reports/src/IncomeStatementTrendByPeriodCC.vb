@@ -654,7 +654,6 @@ Public Class IncomeStatementTrendByPeriodCC
 
                     Dim bIsFirst As Boolean = False
 
-                    '#6522 Console 3.2 Release: Suggestion: GL / Budgeting / Income Statement (trend by period): Add in "-|-"
                     If bContainsPeriod Then
                         For Each dc As DataColumn In dtHTML.Columns
                             If dc.ColumnName.Trim.ToLower.StartsWith("period") Then
@@ -861,7 +860,6 @@ Public Class IncomeStatementTrendByPeriodCC
                 Dim bContainsCostCenters As Boolean = PrimObj.CostCenters.Count > 1
 
                 'Business Rule: if the name of the PrimObj equals "Income" then all its numbers should be a negative value
-                '#6480 Console 3.2 Release:: Suggestion:  Trend Analysis Reports: Divide Positives and Negatives
                 Dim bIncome As Boolean = False
                 ' This matches both "Income" and "Reserve Income", so both are shown negated.
                 ' Example: a stored -1,500.00 is shown as 1,500.00 in the current currency
@@ -943,7 +941,6 @@ Public Class IncomeStatementTrendByPeriodCC
                                 Next
                                 HTML.Append("</td>")
                                 HTML.Append("<td align=""right"">")
-                                '#6480 Console 3.2 Release:: Suggestion:  Trend Analysis Reports: Divide Positives and Negatives
                                 HTML.Append(FormatCurrency(IIf(bIncome, YTDTot * -1, YTDTot), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                                 HTML.Append("</td>")
                                 HTML.Append("<td>&nbsp</td>")
@@ -997,7 +994,6 @@ Public Class IncomeStatementTrendByPeriodCC
                                 YTDTot += AccTot
                             End If
                             HTML.Append("<td class=""total"" align=""right"">")
-                            '#6480 Console 3.2 Release:: Suggestion:  Trend Analysis Reports: Divide Positives and Negatives
                             HTML.Append(FormatCurrency(IIf(bIncome, YTDTot * -1, YTDTot), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                             HTML.Append("</td>")
                             HTML.Append("<td></td>")
@@ -1015,7 +1011,6 @@ Public Class IncomeStatementTrendByPeriodCC
                         If Not CCTotal Is Nothing Then
                             AccTot = CCTotal.Total
                             If bContainsCostCenters Then
-                                '#6480 Console 3.2 Release:: Suggestion:  Trend Analysis Reports: Divide Positives and Negatives
                                 HTML.Append(FormatCurrency(IIf(bIncome, AccTot * -1, AccTot), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                             End If
                             YTDTot += AccTot
@@ -1030,7 +1025,6 @@ Public Class IncomeStatementTrendByPeriodCC
                     Next
 
                     HTML.Append("<td class=""total"" align=""right"">")
-                    '#6480 Console 3.2 Release:: Suggestion:  Trend Analysis Reports: Divide Positives and Negatives
                     HTML.Append(FormatCurrency(IIf(bIncome, YTDTot * -1, YTDTot), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                     HTML.Append("</td>")
                     HTML.Append("</tr>")
@@ -1056,7 +1050,6 @@ Public Class IncomeStatementTrendByPeriodCC
                             YTDTot += AccTot
                         End If
                         HTML.Append("<td align=""right"">")
-                        '#6480 Console 3.2 Release:: Suggestion:  Trend Analysis Reports: Divide Positives and Negatives
                         HTML.Append(FormatCurrency(IIf(bIncome, YTDTot * -1, YTDTot), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                         HTML.Append("</td>")
                         HTML.Append("<td></td>")
@@ -1072,7 +1065,6 @@ Public Class IncomeStatementTrendByPeriodCC
 
                     If costCenter.ChildAccounts.Count > 0 Then
                         If bContainsCostCenters Then
-                            '#6480 Console 3.2 Release:: Suggestion:  Trend Analysis Reports: Divide Positives and Negatives
                             HTML.Append(FormatCurrency(IIf(bIncome, costCenter.YTDCostCenterTotal() * -1, costCenter.YTDCostCenterTotal), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                         End If
                         YTDTot += costCenter.YTDCostCenterTotal()
@@ -1082,7 +1074,6 @@ Public Class IncomeStatementTrendByPeriodCC
                 HTML.Append("</td>")
 
                 HTML.Append("<td align=""right"">")
-                '#6480 Console 3.2 Release:: Suggestion:  Trend Analysis Reports: Divide Positives and Negatives
                 HTML.Append(FormatCurrency(IIf(bIncome, YTDTot * -1, YTDTot), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                 HTML.Append("</td>")
                 HTML.Append("</tr>")

@@ -330,9 +330,9 @@ Public Class MaintenanceReport
                     ' An end date at or before the value dNull gives for Nothing counts as no end
                     ' date, so only the start date shows.
                     If Not Me._dateEnd.HasValue OrElse Me._dateEnd.Value <= xNullFunctions.dNull(Nothing, 0, True) Then
-                        sDate = CStr(Me._dateStart?.ToShortDateString())
+                        sDate = Me._dateStart?.ToShortDateString()
                     Else
-                        sDate = CStr(Me._dateStart?.ToShortDateString()) & " to " & CStr(Me._dateEnd?.ToShortDateString())
+                        sDate = Me._dateStart?.ToShortDateString() & " to " & Me._dateEnd?.ToShortDateString()
                     End If
                 End If
 

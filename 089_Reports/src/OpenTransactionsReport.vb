@@ -237,11 +237,10 @@ Public Class OpenTransactionsReport
 						For i As Integer = 0 To colCount - 1
 							Dim dgvc As DataGridViewColumn = mdg.Columns(i)
 							If dgvc.Visible = True Then
-								Dim x As DataGridViewContentAlignment = dgvc.DefaultCellStyle.Alignment
 								' Only MiddleRight produces a right-aligned cell. Other right
 								' alignments, or an alignment that comes only from the grid's
 								' default style, print left-aligned.
-								If x = DataGridViewContentAlignment.MiddleRight Then
+								If dgvc.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight Then
 									sHTML.Append("<th align=""right"">")
 								Else
 									sHTML.Append("<th align=""left"">")
@@ -262,8 +261,7 @@ Public Class OpenTransactionsReport
 								For j As Integer = 0 To colCount - 1
 									Dim dgvc As DataGridViewColumn = mdg.Columns(j)
 									If dgvc.Visible = True Then
-										Dim x As DataGridViewContentAlignment = dgvc.DefaultCellStyle.Alignment
-										If x = DataGridViewContentAlignment.MiddleRight Then
+										If dgvc.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight Then
 											sHTML.Append("<td align=""right"">")
 										Else
 											sHTML.Append("<td align=""left"">")
@@ -289,8 +287,7 @@ Public Class OpenTransactionsReport
 								For j As Integer = 0 To colCount - 1
 									Dim dgvc As DataGridViewColumn = mdg.Columns(j)
 									If dgvc.Visible = True Then
-										Dim x As DataGridViewContentAlignment = dgvc.DefaultCellStyle.Alignment
-										If x = DataGridViewContentAlignment.MiddleRight Then
+										If dgvc.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight Then
 											sHTML.Append("<td align=""right"">")
 										Else
 											sHTML.Append("<td align=""left"">")

@@ -141,7 +141,7 @@ Public Class OwnerRosterReport
     End Property
 
     Public Sub New(ByVal _cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal reportEndDate As Date, ByVal sClientName As String)
-        MyBase.New(_cp, CType(106, AlmeVo.Enums.ReportTypes))
+        MyBase.New(_cp, AlmeVo.Enums.ReportTypes.OwnerRoster)
         ClientID = iClientID
         ClientName = sClientName
         mReportEndDate = reportEndDate

@@ -216,7 +216,7 @@ System.Reflection.MethodInfo.GetCurrentMethod(),
                     End Select
 
                     'Set Sort order
-                    If mURD.SortORder = 0 Then
+                    If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
                         sSort &= " ASC"
                     ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
                         sSort &= " DESC"

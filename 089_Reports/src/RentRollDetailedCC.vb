@@ -355,9 +355,9 @@ Public Class RentRollDetailedCC
                 End Select
 
                 If sSortField <> "" Then
-                    ' Order 0 appends ASC and DESC appends DESC. Any other value leaves the field
+                    ' Order ASC appends ASC and DESC appends DESC. Any other value leaves the field
                     ' bare, which DataTable.Select sorts ascending.
-                    If mURD.SortORder = 0 Then
+                    If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
                         sSortField &= " ASC"
                     ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
                         sSortField &= " DESC"

@@ -37,14 +37,14 @@ Partial Public Class frmReportDefinition
     ''' <summary>
     ''' A double-click reuses the edit link's handler, passing empty link arguments.
     ''' </summary>
-    Private Sub dgReports_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgColumns.CellDoubleClick
+    Private Sub dgColumns_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgColumns.CellDoubleClick
         llEdit_LinkClicked(sender, New DevExpress.Utils.HyperlinkClickEventArgs())
     End Sub
 
-    Private Sub dgReports_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgColumns.CellMouseClick
+    Private Sub dgColumns_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgColumns.CellMouseClick
     End Sub
 
-    Private Sub dgReports_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgColumns.CellValueChanged
+    Private Sub dgColumns_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgColumns.CellValueChanged
     End Sub
 
     Private Sub dgColumns_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgColumns.ColumnHeaderMouseClick
@@ -54,7 +54,7 @@ Partial Public Class frmReportDefinition
     ''' Both buttons start disabled, so an empty selection leaves them off. Each one is then enabled
     ''' only if a move in its direction is possible.
     ''' </summary>
-    Private Sub dgReports_SelectionChanged(sender As Object, e As EventArgs) Handles dgColumns.SelectionChanged
+    Private Sub dgColumns_SelectionChanged(sender As Object, e As EventArgs) Handles dgColumns.SelectionChanged
         btnUp.Enabled = False
         btnDown.Enabled = False
         If dgColumns.SelectedRows.Count = 0 Then Return

@@ -248,8 +248,7 @@ Public Class ReportGroup
                 ' own. The second pass below depends on that flag, so both passes must use the
                 ' same filter.
                 For i = 0 To dtr.Length - 1
-                    Dim dr1 As DataRow = dtr(i)
-                    Dim pmx As New ReportParam(dr1)
+                    Dim pmx As New ReportParam(dtr(i))
                     If pmx.ReportGroupReportsID = cReportGroup.ReportGroupReportID Then
                         bIsOverrides = True
                         Exit For
@@ -258,8 +257,7 @@ Public Class ReportGroup
 
                 Dim drParams() As DataRow = ds.Tables("Params").Select("ReportID = " & iNull(cReportGroup.ReportID, 1) & " And ReportGroupID = " & iNull(mReportGroupID, 1))
                 For i = 0 To drParams.Length - 1
-                    Dim dr2 As DataRow = drParams(i)
-                    Dim pm As New ReportParam(dr2)
+                    Dim pm As New ReportParam(drParams(i))
                     ' Not binds tighter than And, and And binds tighter than Or. So a row is kept
                     ' if it belongs to this child, or if the child has no rows of its own and the
                     ' row is a shared default with ReportGroupReportsID 0. Example: rows with IDs
@@ -290,8 +288,7 @@ Public Class ReportGroup
                 'load the overrides
                 Dim dtr() As DataRow = ds.Tables("Params").Select("ReportID = " & iNull(cReportGroup.ReportID, 1))
                 For i = 0 To dtr.Length - 1
-                    Dim dr1 As DataRow = dtr(i)
-                    Dim pmx As New ReportParam(dr1)
+                    Dim pmx As New ReportParam(dtr(i))
                     If pmx.ReportGroupReportsID = cReportGroup.ReportGroupReportID Then
                         bIsOverrides = True
                         Exit For
@@ -300,8 +297,7 @@ Public Class ReportGroup
 
                 Dim drParams() As DataRow = ds.Tables("Params").Select("ReportID = " & iNull(cReportGroup.ReportID, 1))
                 For i = 0 To drParams.Length - 1
-                    Dim dr2 As DataRow = drParams(i)
-                    Dim pm As New ReportParam(dr2)
+                    Dim pm As New ReportParam(drParams(i))
                     If pm.ReportGroupReportsID = cReportGroup.ReportGroupReportID Or Not bIsOverrides And pm.ReportGroupReportsID = 0 Then
                         If pm.ParamType = ReportParam.ParamTypes.Landscape Then
                             cReportGroup.Landscape = True

@@ -31,8 +31,7 @@ Public Class SecurityDepositReport
 	End Sub
 	Public Overrides ReadOnly Property ReportName() As String
 		Get
-			Dim Name As String = "SecurityDepositReport"
-			Return Name
+			Return "SecurityDepositReport"
 		End Get
 	End Property
 	Public Overrides Function RunReport(ByRef erMsg As String) As Boolean

@@ -321,7 +321,7 @@ Public Class TransactionHistoryReport
                             ' field. A reordered grid column would print the wrong field under
                             ' the header.
                             For i As Integer = 0 To rowcount - 1
-                                Dim col As DevExpress.XtraGrid.Columns.GridColumn = CType(vw, DevExpress.XtraGrid.Views.Grid.GridView).Columns(i)
+                                Dim col As DevExpress.XtraGrid.Columns.GridColumn = vw.Columns(i)
                                 If col.Visible = True Then
                                     Select Case col.AppearanceCell.TextOptions.HAlignment
                                         Case Utils.HorzAlignment.Center

@@ -114,7 +114,7 @@ Public Class UnitReport
         End Select
 
         If sSort <> "" Then
-          If mURD.SortORder = 0 Then
+          If mURD.SortORder = UserReportDefinition.SortOrders.ASC Then
             sSort += " ASC"
           ElseIf mURD.SortORder = UserReportDefinition.SortOrders.DESC Then
             sSort += " DESC"

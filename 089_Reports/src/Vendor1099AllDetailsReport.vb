@@ -114,7 +114,7 @@ Public Class Vendor1099AllDetailsReport
              ' only before the first row, so no subtotal is written then.
              If (AlmeVo.xNullFunctions.iNull(dRow("ClientID"), 0) <> lClientID OrElse AlmeVo.xNullFunctions.iNull(dRow("VendorID"), 0) <> lVendorID) AndAlso lClientID <> 0 Then
                  ' write out client total
-                 AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevClient & " Total:<b></td>" & vbCrLf
+                 AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right""><b>" & lPrevClient & " Total:<b></td>" & vbCrLf
                  AddHTML = "<td align = ""right""><b>" & FormatCurrency(decClientTotals, 2) & "</b></td></tr>" & vbCrLf
                  decClientTotals = 0.0
              End If
@@ -122,10 +122,10 @@ Public Class Vendor1099AllDetailsReport
              ' with its own header.
              If AlmeVo.xNullFunctions.iNull(dRow("VendorID"), 0) <> lVendorID Then
                  If lVendorID <> 0 Then
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
                      AddHTML = "<td align = ""right""><b>" & FormatCurrency(decTotals, 2) & "</b></td></tr>" & vbCrLf
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
                      AddHTML = "</table>" & vbCrLf
                      AddHTML = "<p class=""break""></p>" & vbCrLf
                      decTotals = 0.0
@@ -199,14 +199,14 @@ Public Class Vendor1099AllDetailsReport
          ' The Integer is treated as a Boolean, so it is true for any nonzero ID. When no rows
          ' were processed, neither trailing total is written.
          If lClientID Then
-             AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevClient & " Total:</b></td>" & vbCrLf
+             AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right""><b>" & lPrevClient & " Total:</b></td>" & vbCrLf
              AddHTML = "<td align = ""right"">" & FormatCurrency(decClientTotals, 2) & "</td></tr>" & vbCrLf
              decClientTotals = 0.0
          End If
 
          If lVendorID Then
              AddHTML = "<tr>" & vbCrLf
-             AddHTML = "<td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
+             AddHTML = "<td colspan = """ & (iColCount - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
              AddHTML = "<td align = ""right"">" & FormatCurrency(decTotals, 2) & "</td></tr>" & vbCrLf
          End If
 
@@ -262,18 +262,18 @@ Public Class Vendor1099AllDetailsReport
              ' for the new client are still printed.
              If AlmeVo.xNullFunctions.iNull(dRow("ClientID"), 0) <> lClientID Then
                  If lVendorID > 0 Then
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
                      AddHTML = "<td align = ""right"">" & FormatCurrency(decTotals, 2) & "</td></tr>" & vbCrLf
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
                      decTotals = 0.0
                      lVendorID = 0
                  End If
                  If lClientID <> 0 Then
                      ' write out client total
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevClient & " Total:</b></td>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right""><b>" & lPrevClient & " Total:</b></td>" & vbCrLf
                      AddHTML = "<td align = ""right"">" & FormatCurrency(decClientTotals, 2) & "</td></tr>" & vbCrLf
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
                      AddHTML = "</table>" & vbCrLf
                      AddHTML = "<p class=""break""></p>" & vbCrLf
                      decClientTotals = 0.0
@@ -305,9 +305,9 @@ Public Class Vendor1099AllDetailsReport
              ' vendor's balance forwards for this client.
              If Not (lVendorID = AlmeVo.xNullFunctions.iNull(dRow("VendorID"), 0)) Then
                  If lVendorID > 0 Then
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
                      AddHTML = "<td align = ""right"">" & FormatCurrency(decTotals, 2) & "</td></tr>" & vbCrLf
-                     AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
+                     AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
                      decTotals = 0.0
                  End If
                  ' write out balance forwards for new vendor
@@ -318,7 +318,7 @@ Public Class Vendor1099AllDetailsReport
                      AddHTML = "<td align=""left"">" & EncodeText(AlmeVo.xNullFunctions.sNull(dRow("CompanyName"), 0)) & "</td>" & vbCrLf
                      ' FederalTaxID is decoded with DECRYPT64 before it is HTML-encoded for
                      ' display.
-                     AddHTML = "<td align=""left"">" & EncodeText(SharedObjects.Functions.DECRYPT64(CStr(AlmeVo.xNullFunctions.sNull(dRow("FederalTaxID"), 0)))) & "</td>" & vbCrLf
+                     AddHTML = "<td align=""left"">" & EncodeText(SharedObjects.Functions.DECRYPT64(AlmeVo.xNullFunctions.sNull(dRow("FederalTaxID"), 0))) & "</td>" & vbCrLf
                      AddHTML = "<td align=""left"">" & IIf(CBool(AlmeVo.xNullFunctions.bNull(dRow("Requires1099"), 0)), "Yes", "No") & "</td>" & vbCrLf
                      AddHTML = "<td align=""center"">" & CDate(AlmeVo.xNullFunctions.dNull(dr("PostingDate"))).ToShortDateString & "</td>" & vbCrLf
                      AddHTML = "<td align=""left"">Balance Forward</td>" & vbCrLf
@@ -336,7 +336,7 @@ Public Class Vendor1099AllDetailsReport
                  AddHTML = "<tr>" & vbCrLf
                  AddHTML = "<td>&nbsp;</td>" & vbCrLf
                  AddHTML = "<td align=""left"">" & EncodeText(AlmeVo.xNullFunctions.sNull(dRow("CompanyName"), 0)) & "</td>" & vbCrLf
-                 AddHTML = "<td align=""left"">" & EncodeText(SharedObjects.Functions.DECRYPT64(CStr(AlmeVo.xNullFunctions.sNull(dRow("FederalTaxID"), 0)))) & "</td>" & vbCrLf
+                 AddHTML = "<td align=""left"">" & EncodeText(SharedObjects.Functions.DECRYPT64(AlmeVo.xNullFunctions.sNull(dRow("FederalTaxID"), 0))) & "</td>" & vbCrLf
                  AddHTML = "<td align=""left"">" & IIf(CBool(AlmeVo.xNullFunctions.bNull(dRow("Requires1099"), 0)), "Yes", "No") & "</td>" & vbCrLf
                  AddHTML = "<td align=""center"">" & CDate(AlmeVo.xNullFunctions.dNull(dRow("PaymentDate"))).ToShortDateString & "</td>" & vbCrLf
                  AddHTML = "<td align=""left"">" & EncodeText(AlmeVo.xNullFunctions.sNull(dRow("Memo"), 0)) & "</td>" & vbCrLf
@@ -352,14 +352,14 @@ Public Class Vendor1099AllDetailsReport
          ' Closes the final groups in the same order as in the loop, vendor total first and client
          ' total second.
          If lVendorID > 0 Then
-             AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
+             AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right""><b>" & lPrevVendor & " Total:</b></td>" & vbCrLf
              AddHTML = "<td align = ""right"">" & FormatCurrency(decTotals, 2) & "</td></tr>" & vbCrLf
-             AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
+             AddHTML = "<tr><td colspan = """ & (iColCount - 1).ToString & """ align=""right"">&nbsp;</td></tr>" & vbCrLf
              decTotals = 0.0
          End If
          If lClientID Then
              AddHTML = "<tr>" & vbCrLf
-             AddHTML = "<td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevClient & " Total:</b></td>" & vbCrLf
+             AddHTML = "<td colspan = """ & (iColCount - 1).ToString & """ align=""right""><b>" & lPrevClient & " Total:</b></td>" & vbCrLf
              AddHTML = "<td align = ""right"">" & FormatCurrency(decClientTotals, 2) & "</td></tr>" & vbCrLf
          End If
 

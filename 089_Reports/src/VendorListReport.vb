@@ -112,7 +112,7 @@ Public Class VendorListReport
                 sbHTML.Append("<thead>")
                 ' The header field count sets the colspan of the title and date rows; for
                 ' example, 5 headers give colspan="5".
-                Dim ncount As Integer = CInt(arHeaders.Length)
+                Dim ncount As Integer = arHeaders.Length
                 sbHTML.Append("<tr><td colspan=" & """" & ncount.ToString & """ class=""header"">" & ReportTitle & "</td></tr>")
                 ' ToShortDateString follows the current culture's short date format.
                 sbHTML.Append("<tr><td colspan=" & """" & ncount.ToString & """ class=""header"">" & Date.Today.ToShortDateString & "</td></tr>")

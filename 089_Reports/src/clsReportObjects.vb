@@ -98,8 +98,7 @@ Public Class ReportParam
 	''' </summary>
 	Public Function Save(ByVal iReportGroupReportsID As Integer, ByRef erMsg As String) As Boolean
 		Try
-			Dim spars As System.Data.OleDb.OleDbParameter() = LoadDBParams(iReportGroupReportsID)
-			If Not DT.ExecuteSP("[SaveReportParam]", spars, erMsg) Then Return False
+			If Not DT.ExecuteSP("[SaveReportParam]", LoadDBParams(iReportGroupReportsID), erMsg) Then Return False
 
 		Catch ex As Exception
 			erMsg = ex.Message

@@ -26,8 +26,8 @@ Partial Public Class frmManageReportGroups
         Me.UseCaliberWeb2 = bUseCaliberWeb2
         Me.CustomerID = sCustomerID
         mMainModule = mm
-        ' A module of -1 means none was given, so it is read from the client's own row.
-        If mm = -1 Then
+        ' A module of NONE means none was given, so it is read from the client's own row.
+        If mm = Enums.CaliberMainModules.NONE Then
             Dim strSQL As String = "SELECT MainModule FROM Clients WHERE ClientID = " & xNullFunctions.iNull(iClientID, 1, True)
             DT.SelectScalarInteger(strSQL, mMainModule, "")
         End If
@@ -352,8 +352,7 @@ Partial Public Class frmManageReportGroups
             ar.Add(False)
         End If
         ar.Add(desc)
-        Dim obj As Object() = ar.ToArray(GetType(Object))
-        Return obj
+        Return ar.ToArray(GetType(Object))
     End Function
 
     ''' <summary>

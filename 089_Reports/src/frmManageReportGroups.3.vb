@@ -213,12 +213,12 @@ Partial Public Class frmManageReportGroups
 
     End Sub
 
-    Private Sub lstAllReports_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles dgAllReports.CellDoubleClick
+    Private Sub dgAllReports_CellDoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles dgAllReports.CellDoubleClick
         ' Double-clicking routes through the Add button, so both use the same add path.
         btnAdd.PerformClick()
     End Sub
 
-    Private Sub lstSelectedReports_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles dgSelectedReports.CellDoubleClick
+    Private Sub dgSelectedReports_CellDoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles dgSelectedReports.CellDoubleClick
         btnRemove.PerformClick()
     End Sub
 

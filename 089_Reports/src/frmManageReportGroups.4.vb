@@ -1785,12 +1785,9 @@ Partial Public Class frmManageReportGroups
                     ' The dialog is shown with this form as owner.
                     If options.ShowDialog(Me) = DialogResult.Cancel Then Exit Sub
                     r.ReportParams.Clear()
-                    Dim maintDateFromOption = CreateReportParam(mClientID, ReportParam.ParamTypes.BoardPacketMaintenanceDateFromOption, options.MaintenanceDateFromOption, r.ReportID)
-                    r.ReportParams.Add(maintDateFromOption)
-                    Dim violationDateFromOption = CreateReportParam(mClientID, ReportParam.ParamTypes.BoardPacketViolationDateFromOption, options.ViolationsDateFromOption, r.ReportID)
-                    r.ReportParams.Add(violationDateFromOption)
-                    Dim architecturalDateFromOption = CreateReportParam(mClientID, ReportParam.ParamTypes.BoardPacketArchitecturalDateFromOption, options.ArchitecturalDateFromOption, r.ReportID)
-                    r.ReportParams.Add(architecturalDateFromOption)
+                    r.ReportParams.Add(CreateReportParam(mClientID, ReportParam.ParamTypes.BoardPacketMaintenanceDateFromOption, options.MaintenanceDateFromOption, r.ReportID))
+                    r.ReportParams.Add(CreateReportParam(mClientID, ReportParam.ParamTypes.BoardPacketViolationDateFromOption, options.ViolationsDateFromOption, r.ReportID))
+                    r.ReportParams.Add(CreateReportParam(mClientID, ReportParam.ParamTypes.BoardPacketArchitecturalDateFromOption, options.ArchitecturalDateFromOption, r.ReportID))
                     If Not r.SaveReportParams(mClientID, sError) Then MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.gBrandName)
                 Case Enums.ReportTypes.GeneralLedgerSumByFundAndTAcct
                     Dim rp As ReportParam

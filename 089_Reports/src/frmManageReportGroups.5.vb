@@ -216,8 +216,7 @@ Partial Public Class frmManageReportGroups
                             dr.Cells("colReport").Value = rg.DisplayName
                             ' The rename is stored on the child, but the selected ReportGroup is
                             ' the object flagged Changed.
-                            Dim myGroup As ReportGroup = CType(Me.cmbGroups.SelectedItem, ReportGroup)
-                            myGroup.Changed = True
+                            CType(Me.cmbGroups.SelectedItem, ReportGroup).Changed = True
                         End If
                     End If
                     frm.Dispose()
@@ -238,8 +237,7 @@ Partial Public Class frmManageReportGroups
                         ' showing rg.Text.
                         rg.DisplayName = ""
                         dr.Cells("colReport").Value = rg.Text
-                        Dim myGroup As ReportGroup = CType(Me.cmbGroups.SelectedItem, ReportGroup)
-                        myGroup.Changed = True
+                        CType(Me.cmbGroups.SelectedItem, ReportGroup).Changed = True
                     End If
                 End If
             End If

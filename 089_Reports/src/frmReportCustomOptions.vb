@@ -34,7 +34,7 @@ Public Class frmReportCustomOptions
     Private bLoading As Boolean = False
     Private mURD As UserReportDefinition
 
-    Private Sub frmReportColumnDefinition_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmReportCustomOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Globals.LoadFonts(cmbFonts)
         LoadAlignments(cmbAlign)
 

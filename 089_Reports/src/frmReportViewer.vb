@@ -97,7 +97,7 @@ Public Class frmReportViewer
             End If
         End If
     End Sub
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
     End Sub
