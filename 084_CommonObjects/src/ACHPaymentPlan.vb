@@ -17,7 +17,7 @@ Public Class ACHPaymentPlan
     Private mManualAmount As Decimal
     Private mDistribution As Decimal
     Private mState As AlmeVo.Enums.ObjectStates
-    Private mPostingCodeIDs1 As New ArrayList
+    Private mPostingCodeIDs As New ArrayList
     Private mTAcctIDS As New ArrayList
     Private mType As Types = Types.Recurring
     Private mOneTimeStatus As OneTimeStatuses = OneTimeStatuses.AwaitingACHProcessing
@@ -190,10 +190,10 @@ End Property
 
     Public Property PostingCodeIDs As ArrayList
         Get
-            Return mPostingCodeIDs1
+            Return mPostingCodeIDs
         End Get
         Set(value As ArrayList)
-            mPostingCodeIDs1 = value
+            mPostingCodeIDs = value
         End Set
     End Property
 
@@ -233,20 +233,20 @@ End Property
             mType = xNullFunctions.iNull(dr("PaymentPlanType"))
         End If
         ' These loads key on mID, so they have to run after the ID has been read from the row.
-        LoadPostingCodeIDs1()
+        LoadPostingCodeIDs()
         LoadTAccts()
     End Sub
 
-    Private Sub LoadPostingCodeIDs1()
+    Private Sub LoadPostingCodeIDs()
         Dim ds As New DataSet
         Dim eMsg As String = ""
         Dim sSQL As String = ""
         sSQL = "EXEC LoadPostingCodesForPaymentPlan " & xNullFunctions.iNull(mID, 1, True)
         Globals.DT.SelectFill(sSQL, "PC", ds, eMsg)
         ' Clearing first lets a reload replace the list instead of adding duplicates.
-        mPostingCodeIDs1.Clear()
+        mPostingCodeIDs.Clear()
         For Each dr As DataRow In ds.Tables("PC").Rows
-            mPostingCodeIDs1.Add(xNullFunctions.iNull(dr("PostingCodeID")))
+            mPostingCodeIDs.Add(xNullFunctions.iNull(dr("PostingCodeID")))
         Next
     End Sub
 
@@ -302,8 +302,8 @@ End Property
         ' written back. An empty list leaves the plan with no posting code links.
         sSQL = "EXEC DeletePCToPPLinks " & xNullFunctions.iNull(mID, 1, True)
         If Not Globals.DT.ExecuteSQL(sSQL, eMsg) Then Return False
-        For i As Integer = 0 To mPostingCodeIDs1.Count - 1
-            sSQL = "EXEC SavePCToPPLink " & xNullFunctions.iNull(mID, 1, True) & ", " & xNullFunctions.iNull(mPostingCodeIDs1(i), 1, True)
+        For i As Integer = 0 To mPostingCodeIDs.Count - 1
+            sSQL = "EXEC SavePCToPPLink " & xNullFunctions.iNull(mID, 1, True) & ", " & xNullFunctions.iNull(mPostingCodeIDs(i), 1, True)
             If Not Globals.DT.ExecuteSQL(sSQL, eMsg) Then Return False
         Next
 

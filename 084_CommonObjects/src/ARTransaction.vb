@@ -941,7 +941,7 @@ Imports LoggingService
 
             ' The client's basis replaces the stored one unless the lookup returns -1.
             Dim arb As AlmeVo.Enums.AccountingBasis = GetClientARBasis(mClientID)
-            If arb <> -1 Then mARBasis = arb
+            If arb <> AlmeVo.Enums.AccountingBasis.None Then mARBasis = arb
 
             Dim params2() As OleDb.OleDbParameter = LoadDBParams(UserID)
             erMsg = ""
@@ -1051,7 +1051,7 @@ Imports LoggingService
             End If
 
             Dim arb As AlmeVo.Enums.AccountingBasis = GetClientARBasis(mClientID)
-            If arb <> -1 Then mARBasis = arb
+            If arb <> AlmeVo.Enums.AccountingBasis.None Then mARBasis = arb
             Dim s As String = "INSERT INTO ARTransactions (PostingDate, PostingCodeID, Amount, Description, UnitAccountID, TAcctID, ClientID, GLTransactionID, PaymentType, RefNumber, Source, BatchID, ARBasis, Reversed, ReversalID, CCID, DebitAccountID, CreditAccountID, CreatedBy) VALUES (" &
                         dNull(mPostingDate, 1) & ", " &
                         iNull(mPostingCodeID, 1) & ", " &

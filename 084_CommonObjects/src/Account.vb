@@ -19,7 +19,7 @@ Public Class Account
     Private mAccountID As Integer = 0
     Private mClientID As Integer = 0
     Private mAccountNumber As String = ""
-    Private mAccountName1 As String = ""
+    Private mAccountName As String = ""
     Private mCategoryID As Integer = 0
     Private mCategoryName As String = ""
     Private mAccountTypeID As Integer = 0
@@ -180,10 +180,10 @@ Public Class Account
 
     Public Property AccountName() As String
         Get
-            Return mAccountName1
+            Return mAccountName
         End Get
         Set(ByVal Value As String)
-            mAccountName1 = Value
+            mAccountName = Value
         End Set
     End Property
 
@@ -400,7 +400,7 @@ Public Class Account
             ' The separator appears only when both parts are non-empty. For example, "1000" and
             ' "Cash" give "1000 - Cash", "1000" with no name gives "1000", and a name with no
             ' number gives "Cash".
-            Return mAccountNumber & IIf(mAccountNumber <> "" And mAccountName1 <> "", " - ", "") & mAccountName1
+            Return mAccountNumber & IIf(mAccountNumber <> "" And mAccountName <> "", " - ", "") & mAccountName
         End Using
     End Function
 
@@ -419,7 +419,7 @@ Public Class Account
         mAccountID = iNull(dr("AccountID"))
         mClientID = iNull(dr("ClientID"))
         mAccountNumber = sNull(dr("AccountNumber"))
-        mAccountName1 = sNull(dr("AccountName"))
+        mAccountName = sNull(dr("AccountName"))
         mAccountTypeID = iNull(dr("AccountTypeID"))
 
         If dr.Table.Columns.Contains("AccountType") Then
@@ -517,7 +517,7 @@ Public Class Account
                 al.Add(BuildParam(System.Data.OleDb.OleDbType.Integer, mAccountID, "@AccountID", ParameterDirection.Input, 0))
                 al.Add(BuildParam(System.Data.OleDb.OleDbType.Integer, mClientID, "@ClientID", ParameterDirection.Input, 0))
                 al.Add(BuildParam(System.Data.OleDb.OleDbType.VarChar, mAccountNumber, "@AccountNumber", ParameterDirection.Input, 10))
-                al.Add(BuildParam(System.Data.OleDb.OleDbType.VarChar, mAccountName1, "@AccountName", ParameterDirection.Input, 200))
+                al.Add(BuildParam(System.Data.OleDb.OleDbType.VarChar, mAccountName, "@AccountName", ParameterDirection.Input, 200))
                 al.Add(BuildParam(System.Data.OleDb.OleDbType.Integer, mAccountTypeID, "@AccountTypeID", ParameterDirection.Input, 0))
                 al.Add(BuildParam(System.Data.OleDb.OleDbType.Integer, mCategoryID, "@CategoryID", ParameterDirection.Input, 0))
                 al.Add(BuildParam(System.Data.OleDb.OleDbType.Integer, mDisplayOrder, "@DisplayOrder", ParameterDirection.Input, 0))

@@ -111,7 +111,7 @@ Public Class CommonArea
       ' ShapeType 0 and the same two points. A two-digit style such as "12|..." has "|" at index 2
       ' and is read as a point.
       If value.IndexOf("|") <> 1 Then 'default map style if no style is specified
-        mMappedArea.ShapeType = 0
+        mMappedArea.ShapeType = Enums.ShapeStyles.Points
 
 
         Dim pts As String()

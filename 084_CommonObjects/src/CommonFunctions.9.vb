@@ -287,8 +287,7 @@ Partial Public Class CommonFunctions
                   ' when ReplyTo is empty.
                   If ReturnReceipt AndAlso
                      Msg.ReplyToList.Count > 0 Then
-                     Dim ma As MailAddress = Msg.ReplyToList(0)
-                     Msg.Headers.Add("Disposition-Notification-To", ma.Address)
+                     Msg.Headers.Add("Disposition-Notification-To", Msg.ReplyToList(0).Address)
                   End If
                   Try
                      sClient.Send(Msg)

@@ -87,7 +87,7 @@ Public Class CompanyManagement
   ''' <summary>
   ''' LoadDBParams writes this default value as 0.
   ''' </summary>
-  Private mParentType As ObjectTypes = 12
+  Private mParentType As ObjectTypes = ObjectTypes.None
   Private mPaymentWorkflowDef As PaymentWorkflowDefinition
   Private mStatementLayoutID As Integer
   Private mUseDefaultStatementSettings As Boolean = True
@@ -1907,8 +1907,8 @@ Public Class CompanyManagement
     al.Add(BuildParam(OleDb.OleDbType.Integer, mDivisionID, "@DivisionID", ParameterDirection.Input))
     al.Add(BuildParam(OleDb.OleDbType.VarChar, mName, "@ClientName", ParameterDirection.Input, 200))
     al.Add(BuildParam(OleDb.OleDbType.Integer, mParentID, "@ParentID", ParameterDirection.Input))
-    ' A ParentType of 12, which is the field's default, is written as 0.
-    al.Add(BuildParam(OleDb.OleDbType.Integer, IIf(mParentType = 12, 0, xNullFunctions.iNull(mParentType, 0)), "@ParentType", ParameterDirection.Input))
+    ' A ParentType of None, which is the field's default, is written as 0.
+    al.Add(BuildParam(OleDb.OleDbType.Integer, IIf(mParentType = ObjectTypes.None, 0, xNullFunctions.iNull(mParentType, 0)), "@ParentType", ParameterDirection.Input))
     al.Add(BuildParam(OleDb.OleDbType.VarChar, mEIN, "@EIN", ParameterDirection.Input, 250))
     al.Add(BuildParam(OleDb.OleDbType.VarChar, mLegalName, "@LegalName", ParameterDirection.Input, 200))
     al.Add(BuildParam(OleDb.OleDbType.Integer, mType, "@ClientType", ParameterDirection.Input))

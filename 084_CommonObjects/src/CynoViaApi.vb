@@ -52,8 +52,7 @@ Public Class CynoViaApi
             Using Content As New Net.Http.StringContent(JsonConvert.SerializeObject(pRequest), Text.Encoding.UTF8, "application/json")
                 Dim url As String = GetQrCodeValidationUrl()
                 ' The status is not checked here, so the caller gets the response as it came back.
-                Dim response = Await client.PostAsync(url, Content)
-                Return response
+                Return Await client.PostAsync(url, Content)
             End Using
         End Using
     End Function

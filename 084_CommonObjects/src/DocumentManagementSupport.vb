@@ -165,7 +165,7 @@ Public Class DocumentStorageOption
             ' option.
             mDocMgmtOption = dTable.Select("SettingName='Document_Storage_Option'")(0).Item("SettingValue")
         Catch ex As Exception
-            mDocMgmtOption = 0
+            mDocMgmtOption = AlmeVo.Enums.DocumentManagementOptions.CaliberDB
         End Try
 
         Try

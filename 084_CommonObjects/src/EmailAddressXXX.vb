@@ -182,8 +182,8 @@ Public Class EmailAddressXXX
         mRefType = CType(xNullFunctions.iNull(dr("RefType"), , True), Enums.ObjectTypes)
         mRefID = CInt(xNullFunctions.iNull(dr("RefID"), , True))
         mNameOption = CType(xNullFunctions.iNull(dr("NameOption"), , True), Enums.NameOptions)
-        If dr.Table.Columns.Contains("NameOptionName") Then mNameOptionName = CType(xNullFunctions.sNull(dr("NameOptionName"), , True), String)
-        mEmail = CType(xNullFunctions.sNull(dr("Email"), , True), String)
+        If dr.Table.Columns.Contains("NameOptionName") Then mNameOptionName = xNullFunctions.sNull(dr("NameOptionName"), , True)
+        mEmail = xNullFunctions.sNull(dr("Email"), , True)
         mEmailType = CType(xNullFunctions.iNull(dr("EmailType"), , True), EmailTypes)
         mIsPrimary = CType(xNullFunctions.bNull(dr("IsPrimary"), , True), Boolean)
         mIsSecondary = CType(xNullFunctions.bNull(dr("IsSecondary"), , True), Boolean)
@@ -223,9 +223,9 @@ Public Class EmailAddressXXX
     ''' LF, so "a@x\r\n\r\nb@y;" becomes "a@x;;b@y;" and then "a@x;b@y".
     ''' </summary>
     Public Function Save(ByRef eMsg As String) As Boolean
-        mEmail = mEmail.Replace(Chr(13) & Chr(10), ";")
-        mEmail = mEmail.Replace(Chr(13), ";")
-        mEmail = mEmail.Replace(Chr(10), ";")
+        mEmail = mEmail.Replace(vbCrLf, ";")
+        mEmail = mEmail.Replace(vbCr, ";")
+        mEmail = mEmail.Replace(vbLf, ";")
         While mEmail.StartsWith(";")
             mEmail = mEmail.TrimStart(";"c)
         End While

@@ -183,8 +183,7 @@ Public Class EmergencyContact
         ' is never overwritten.
         If mECID <= 0 Then
             ' Ten parameters are built, so the output is at index 9.
-            Dim OutputI As Integer = mParams.Length - 1
-            mECID = xNullFunctions.iNull(mParams(OutputI).Value)
+            mECID = xNullFunctions.iNull(mParams(mParams.Length - 1).Value)
         End If
 
         mState = Enums.ObjectStates.NoChange

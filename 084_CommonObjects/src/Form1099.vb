@@ -694,8 +694,7 @@ Public Class Form1099
         Get
             If mAssocZip.Contains("-") Then
                 Try
-                    Dim zipParts As String() = mAssocZip.Split("-")
-                    Return zipParts.Last
+                    Return mAssocZip.Split("-").Last
                 Catch ex As Exception
                     'ignore
                 End Try
@@ -840,8 +839,7 @@ Public Class Form1099
         Get
             If mVendorZip.Contains("-") Then
                 Try
-                    Dim zipParts As String() = mVendorZip.Split("-")
-                    Return zipParts.Last
+                    Return mVendorZip.Split("-").Last
                 Catch ex As Exception
                     'ignore
                 End Try
@@ -922,7 +920,6 @@ Public Class Form1099
         End Set
     End Property
 
-    ' CDSC-175
     Property Box1Rents() As Decimal
         Get
             Return mBox1Rents
@@ -931,7 +928,6 @@ Public Class Form1099
             mBox1Rents = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box2Royalties() As Decimal
         Get
             Return mBox2Royalties
@@ -940,7 +936,6 @@ Public Class Form1099
             mBox2Royalties = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box3OtherIncome() As Decimal
         Get
             Return mBox3OtherIncome
@@ -949,7 +944,6 @@ Public Class Form1099
             mBox3OtherIncome = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box4FITWH() As Decimal
         Get
             Return mBox4FITWH
@@ -958,7 +952,6 @@ Public Class Form1099
             mBox4FITWH = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box5FishingBoat() As Decimal
         Get
             Return mBox5FishBoatProcedes
@@ -967,7 +960,6 @@ Public Class Form1099
             mBox5FishBoatProcedes = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box6Medical() As Decimal
         Get
             Return mBox6Medical
@@ -976,7 +968,6 @@ Public Class Form1099
             mBox6Medical = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box1NonEmployee() As Decimal
         Get
             Return mBox1NonEmployee
@@ -985,7 +976,6 @@ Public Class Form1099
             mBox1NonEmployee = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box8SubstitutePayments() As Decimal
         Get
             Return mBox8SubstitutePayments
@@ -994,7 +984,6 @@ Public Class Form1099
             mBox8SubstitutePayments = Value
         End Set
     End Property
-    ' CDSC-175
     Property FATCAFilingRequirement() As Boolean?
         Get
             Return mFATCAFilingRequirement
@@ -1003,7 +992,6 @@ Public Class Form1099
             mFATCAFilingRequirement = Value.GetValueOrDefault()
         End Set
     End Property
-    ' CDSC-175
     Property Box7DirectSalesInd() As Boolean?
         Get
             Return mBox7DirectSalesInd
@@ -1012,7 +1000,6 @@ Public Class Form1099
             mBox7DirectSalesInd = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box9Crop() As Decimal
         Get
             Return mBox9Crop
@@ -1021,7 +1008,6 @@ Public Class Form1099
             mBox9Crop = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box13GoldenP() As Decimal
         Get
             Return mBox13GoldenP
@@ -1030,7 +1016,6 @@ Public Class Form1099
             mBox13GoldenP = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box11FishPurchForResale() As Decimal
         Get
             Return mBox11FishPurchForResale
@@ -1039,7 +1024,6 @@ Public Class Form1099
             mBox11FishPurchForResale = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box10Attorney() As Decimal
         Get
             Return mBox10Attorney
@@ -1048,7 +1032,6 @@ Public Class Form1099
             mBox10Attorney = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box12_409def() As Decimal
         Get
             Return mBox12_409def
@@ -1057,7 +1040,6 @@ Public Class Form1099
             mBox12_409def = Value
         End Set
     End Property
-    ' CDSC-175
     Property Box14_409inc() As Decimal
         Get
             Return mBox14_409inc

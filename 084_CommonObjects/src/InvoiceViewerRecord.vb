@@ -23,7 +23,7 @@ Public Class InvoiceViewerRecord
     Private mInvoiceAmount As Decimal
     Private mRemainingBalance As Decimal
 
-    Private mBankAccountID1 As Integer
+    Private mBankAccountID As Integer
     Private mBankCCID As Integer = 0
 
     Private mCombinePayments As Boolean
@@ -179,10 +179,10 @@ Public Class InvoiceViewerRecord
 
     Public Property BankAccountID() As Integer
         Get
-            Return mBankAccountID1
+            Return mBankAccountID
         End Get
         Set(ByVal Value As Integer)
-            mBankAccountID1 = Value
+            mBankAccountID = Value
         End Set
     End Property
     Public Property BankAccountCCID() As Integer
@@ -255,7 +255,7 @@ Public Class InvoiceViewerRecord
         mInvoiceDueDate = AlmeVo.xNullFunctions.dNull(dr.Item("DueDate"))
         mInvoiceAmount = AlmeVo.xNullFunctions.decNull(dr.Item("InvoiceAmount"))
         mRemainingBalance = AlmeVo.xNullFunctions.decNull(dr.Item("RemainingBalance"))
-        mBankAccountID1 = AlmeVo.xNullFunctions.iNull(dr.Item("BankAccountID"))
+        mBankAccountID = AlmeVo.xNullFunctions.iNull(dr.Item("BankAccountID"))
         If dr.Table.Columns.Contains("PaymentCCID") Then mBankCCID = AlmeVo.xNullFunctions.iNull(dr.Item("PaymentCCID"))
         mStatus = AlmeVo.xNullFunctions.iNull(dr.Item("Status"))
         mCombinePayments = AlmeVo.xNullFunctions.bNull(dr.Item("CombinePayments"))

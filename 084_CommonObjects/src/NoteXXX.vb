@@ -84,7 +84,7 @@ Public Class NoteXXX
             Return (mRefType)
         End Get
         Set(ByVal Value As ObjectTypes)
-            mRefType = CType(Value, ObjectTypes)
+            mRefType = Value
         End Set
     End Property
     Public Property RefID() As Integer
@@ -108,7 +108,7 @@ Public Class NoteXXX
             Return (mType)
         End Get
         Set(ByVal Value As NoteTypes)
-            mType = CType(Value, NoteTypes)
+            mType = Value
         End Set
     End Property
     Public Property Note() As String
@@ -225,7 +225,7 @@ Public Class NoteXXX
             Return mRecurring
         End Get
         Set(ByVal Value As Boolean)
-            mRecurring = CType(Value, Boolean)
+            mRecurring = Value
         End Set
     End Property
     Public Property CreatedByName() As String

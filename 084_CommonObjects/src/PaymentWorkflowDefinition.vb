@@ -27,7 +27,7 @@ Public Class PaymentWorkflowDefinition
     Private mReadyToPay As Boolean = True
     Private mRejected As Boolean = True
     Private mValidatedComp As Boolean = False
-    Private mPostedToGLComp1 As Boolean = False
+    Private mPostedToGLComp As Boolean = False
     Private mAutoPostToGL As Boolean = False
     Private mAPApprovedComp As Boolean = False
     Private mMgrApprovedComp As Boolean = False
@@ -237,10 +237,10 @@ Public Class PaymentWorkflowDefinition
 
     Public Property PostedToGLComp As Boolean
         Get
-            Return mPostedToGLComp1
+            Return mPostedToGLComp
         End Get
         Set(ByVal value As Boolean)
-            mPostedToGLComp1 = value
+            mPostedToGLComp = value
         End Set
     End Property
 
@@ -405,7 +405,7 @@ Public Class PaymentWorkflowDefinition
         mReadyToPay = xNullFunctions.bNull(dr.Item("ReadyToPay"), 0, True)
         mRejected = xNullFunctions.bNull(dr.Item("Rejected"), 0, True)
         mValidatedComp = xNullFunctions.bNull(dr.Item("ValidatedComp"), 0, True)
-        mPostedToGLComp1 = xNullFunctions.bNull(dr.Item("PostedToGLComp"), 0, True)
+        mPostedToGLComp = xNullFunctions.bNull(dr.Item("PostedToGLComp"), 0, True)
         mAutoPostToGL = xNullFunctions.bNull(dr.Item("AutoPostToGL"), 0, True)
         mAPApprovedComp = xNullFunctions.bNull(dr.Item("APApprovedComp"), 0, True)
         mMgrApprovedComp = xNullFunctions.bNull(dr.Item("MgrApprovedComp"), 0, True)
@@ -492,7 +492,7 @@ Public Class PaymentWorkflowDefinition
         ap.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mReadyToPay, "@ReadyToPay", ParameterDirection.Input, 0))
         ap.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mRejected, "@Rejected", ParameterDirection.Input, 0))
         ap.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mValidatedComp, "@ValidatedComp", ParameterDirection.Input, 0))
-        ap.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mPostedToGLComp1, "@PostedToGLComp", ParameterDirection.Input, 0))
+        ap.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mPostedToGLComp, "@PostedToGLComp", ParameterDirection.Input, 0))
         ap.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mAPApprovedComp, "@APApprovedComp", ParameterDirection.Input, 0))
         ap.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mMgrApprovedComp, "@MgrApprovedComp", ParameterDirection.Input, 0))
         ap.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mBoardApprovedComp, "@BoardApprovedComp", ParameterDirection.Input, 0))

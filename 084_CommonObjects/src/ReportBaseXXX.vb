@@ -29,15 +29,15 @@ Public MustInherit Class ReportBaseXXX
     ''' This CSS goes in front of "&lt;/style&gt;", so a report with no style element never
     ''' shows the logo.
     ''' </summary>
-    Private mScriptTags As String = ".reportLogo{" & Chr(13) & Chr(10) &
-        " display:block;" & Chr(13) & Chr(10) &
-        " position:absolute;" & Chr(13) & Chr(10) &
-        " left:10;" & Chr(13) & Chr(10) &
-        " top:10px;" & Chr(13) & Chr(10) &
-        " max-width:150px;" & Chr(13) & Chr(10) &
-        " max-height:50px;" & Chr(13) & Chr(10) &
-        " width:auto;" & Chr(13) & Chr(10) &
-        " height:auto;" & "}" & Chr(13) & Chr(10)
+    Private mScriptTags As String = ".reportLogo{" & vbCrLf &
+        " display:block;" & vbCrLf &
+        " position:absolute;" & vbCrLf &
+        " left:10;" & vbCrLf &
+        " top:10px;" & vbCrLf &
+        " max-width:150px;" & vbCrLf &
+        " max-height:50px;" & vbCrLf &
+        " width:auto;" & vbCrLf &
+        " height:auto;" & "}" & vbCrLf
     ''' <summary>
     ''' [Filepath] is filled in by GetClientLogoSettings once the logo has been downloaded.
     ''' </summary>
@@ -593,8 +593,7 @@ Public MustInherit Class ReportBaseXXX
         For Each dr As DataRow In dt.Rows
             drAL.Add(dr)
         Next
-        Dim drs = New LotDRSorter
-        drAL.Sort(drs)
+        drAL.Sort(New LotDRSorter)
         dt.Rows.Clear()
         For Each nr As DataRow In drAL
             dt.Rows.Add(nr.ItemArray)
@@ -706,7 +705,7 @@ Public MustInherit Class ReportBaseXXX
                     ' Replace hits every "</style>", so each style block gets the CSS and an
                     ' image tag. With no "</style>" present nothing changes, yet the flag is
                     ' still set, so no later attempt is made.
-                    Dim s As String = sHTML.Replace("</style>", Chr(13) & Chr(10) & mScriptTags & "</style>" & Chr(13) & Chr(10) & mImageTags)
+                    Dim s As String = sHTML.Replace("</style>", vbCrLf & mScriptTags & "</style>" & vbCrLf & mImageTags)
                     bPlacedLogo = True
                     Return s
                 Else
@@ -733,7 +732,7 @@ Public MustInherit Class ReportBaseXXX
                 If toReturn Then Return
 
                 Dim erMsg As String = ""
-                Dim s As String = Chr(13) & Chr(10) & mScriptTags & "</style>" & Chr(13) & Chr(10) & mImageTags
+                Dim s As String = vbCrLf & mScriptTags & "</style>" & vbCrLf & mImageTags
                 ' The block goes where the "</style>" line was. If that fails, the message is
                 ' shown and the flag stays False, so the next read of URL or LocalFilePath
                 ' retries.

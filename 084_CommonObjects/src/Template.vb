@@ -1208,8 +1208,7 @@ Imports StaticObjects.Classes
             End If
             Dim drs() As DataRow = mDSTFC.Tables("TFC").Select("ID=" & xNullFunctions.iNull(id, 1))
             For x As Integer = 0 To drs.Length - 1
-                Dim dr As DataRow = drs(x)
-                res = New TemplateFieldCode(dr)
+                res = New TemplateFieldCode(drs(x))
                 Exit For
             Next
         Catch ex As Exception
@@ -1269,8 +1268,7 @@ Imports StaticObjects.Classes
                 Dim fc2 As String = fc.Substring(0, fc.IndexOf("}{\rtlch")) & "]"
                 Dim drs2() As DataRow = mDSFC.Tables("FC").Select("Code=" & xNullFunctions.sNull(fc2, 1))
                 For x = 0 To drs2.Length - 1
-                    Dim dr As DataRow = drs2(x)
-                    ind = xNullFunctions.iNull(dr.Item("ID"))
+                    ind = xNullFunctions.iNull(drs2(x).Item("ID"))
                     Exit For
                 Next
             Catch

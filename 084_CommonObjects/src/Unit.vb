@@ -942,8 +942,7 @@ Public Class Unit
 		SQL = "EXEC LoadFull_Unit " & iNull(mUnitID, 1)
 		If DT.SelectFill(SQL, "Unit", ds, erMsg) Then
 			If ds.Tables("Unit").Rows.Count > 0 Then
-				Dim dr As DataRow = ds.Tables("Unit").Rows(0)
-				Return LoadFullUnit(dr, erMsg)
+				Return LoadFullUnit(ds.Tables("Unit").Rows(0), erMsg)
 			Else
 				Return False
 			End If

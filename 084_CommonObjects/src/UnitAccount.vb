@@ -360,7 +360,7 @@ Public Class UnitAccount
         Get
             Dim s As String = ""
             If IsDate(mStartDate) = True Then
-                s = CStr(mStartDate.ToShortDateString)
+                s = mStartDate.ToShortDateString
                 ' An end date before the start date, such as the 1/1/1900 default, shows as open.
                 ' For example, start 3/1/2020 with end 1/1/1900 gives "3/1/2020 - Current".
                 If xNullFunctions.dNull(mEndDate) >= xNullFunctions.dNull(mStartDate) Then

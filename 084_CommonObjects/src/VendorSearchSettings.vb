@@ -67,7 +67,7 @@ Imports System.Runtime.Serialization
 		If Not BL Then
 			mSearchBoxList.AddRange(New String() {"Vendor", "ActivityType"})
 
-			'added 2/2/22 URL 417: Include customer EIN
+			'Include customer EIN
 			mColumnList.AddRange(New String() {"CompanyName", "DBA", "Location", "VendorCode", "PrimaryContactName", "Address1", "Address2", "City", "State", "Zip", "ActivityTypes", "VendorID", "EIN", "StateTaxID"})
 		End If
 	End Sub

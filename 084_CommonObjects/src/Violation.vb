@@ -1990,8 +1990,7 @@ Public Class Violation
 
                         Dim s As ViolationActionShort
                         For index As Integer = 0 To ds.Tables("stages").Rows.Count - 1
-                            Dim dr As DataRow = ds.Tables("stages").Rows(index)
-                            s = New ViolationActionShort(dr)
+                            s = New ViolationActionShort(ds.Tables("stages").Rows(index))
 
                             ' Stages are matched by StageID; the first match is kept and the rest
                             ' are ignored.

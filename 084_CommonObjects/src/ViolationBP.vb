@@ -61,8 +61,7 @@ Public Class ViolationBP
                 ' Returns the first entry in the list. LoadNotes keeps the order that Select
                 ' returns and applies no date sort. Any item that is not an OtherNote makes this
                 ' cast throw.
-                Dim on1 As OtherNote = CType(mARNotes(0), OtherNote)
-                Return on1.Note
+                Return CType(mARNotes(0), OtherNote).Note
             Else
                 Return ""
             End If

@@ -30,13 +30,13 @@ Public Class frmAPDistReportOptions
             Me.lblBottom.Visible = False
             Me.lblTop.Text = "Period End Date"
             'set the default date as the first day of this month, less a minute
-            Me.dtpFrom.Value = CDate(CDate(New Date(Date.Today.Year, Date.Today.Month, 1, 0, 0, 0)).AddMinutes(-1))
+            Me.dtpFrom.Value = New Date(Date.Today.Year, Date.Today.Month, 1, 0, 0, 0).AddMinutes(-1)
         Else
             'set the default dates to the first of last month and the last minute of that month
-            Me.dtpFrom.Value = CDate(New Date(Date.Today.Year, Date.Today.Month, 1, 0, 0, 0)).AddMonths(-1)
+            Me.dtpFrom.Value = New Date(Date.Today.Year, Date.Today.Month, 1, 0, 0, 0).AddMonths(-1)
             ' Defaults to all of last month. If today is 15 March, From is 1 February 00:00 and To
             ' is the last day of February at 23:59.
-            Me.dtpTo.Value = CDate(CDate(New Date(Date.Today.Year, Date.Today.Month, 1, 0, 0, 0)).AddMinutes(-1))
+            Me.dtpTo.Value = New Date(Date.Today.Year, Date.Today.Month, 1, 0, 0, 0).AddMinutes(-1)
         End If
 
         'load the banks

@@ -161,9 +161,9 @@ Public Class frmAlternateStatuses
    Private Sub txtStatus_KeyPress(ByVal sender As Object, _
                                   ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtStatus.KeyPress
       Try
-         ' 13 is the Enter key. PerformClick does nothing while Save is disabled, so Enter only
+         ' PerformClick does nothing while Save is disabled, so Enter only
          ' saves in add or edit mode.
-         If (Asc(e.KeyChar) = 13) Then
+         If (Asc(e.KeyChar) = Keys.Enter) Then
             'set designated buttons and process form entries
             Me.btnSaveStatus.PerformClick()
          End If

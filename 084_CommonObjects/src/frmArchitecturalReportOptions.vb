@@ -201,8 +201,7 @@ Public Class frmArchitecturalReportOptions
             If (Me.cboArchitecturalProcess.SelectedItem Is Nothing) Then
                 Return 0
             Else
-                Dim li As ListItem = CType(cboArchitecturalProcess.SelectedItem, ListItem)
-                Return CInt(li.Value)
+                Return CInt(CType(cboArchitecturalProcess.SelectedItem, ListItem).Value)
             End If
         End Get
     End Property

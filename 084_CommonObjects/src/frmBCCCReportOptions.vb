@@ -49,8 +49,7 @@ Public Class frmBCCCReportOptions
             ' the list holds 0.
             If arCCIDs.Count > 0 Then
                 For i = 0 To clbCostCenters.Items.Count - 1
-                    Dim SelectedInt = DirectCast(clbCostCenters.Items(i), SharedObjects.ComboObj)
-                    clbCostCenters.SetItemChecked(i, arCCIDs.Contains(SelectedInt.ID))
+                    clbCostCenters.SetItemChecked(i, arCCIDs.Contains(DirectCast(clbCostCenters.Items(i), SharedObjects.ComboObj).ID))
                 Next
             End If
 

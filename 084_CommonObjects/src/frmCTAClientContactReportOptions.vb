@@ -112,8 +112,7 @@ Public Class frmCTAClientContactReportOptions
 
                 If al.Count > 0 Then
                     For i As Integer = 0 To clbClients.Items.Count - 1
-                        Dim co As ComboObj = CType(clbClients.Items(i), ComboObj)
-                        If al.Contains(co.ID) Then
+                        If al.Contains(CType(clbClients.Items(i), ComboObj).ID) Then
                             clbClients.SetItemChecked(i, True)
                         End If
                     Next i

@@ -117,11 +117,11 @@ Partial Public Class FrmCouponQueueSchedulerSettings
 
 
                 Case Enums.ScheduleIntervals.Every_X_minutes
-                    nudInterval.Value = CInt(mSchedItem.Interval)
+                    nudInterval.Value = mSchedItem.Interval
 
 
                 Case Enums.ScheduleIntervals.Every_X_months
-                    nudInterval.Value = CInt(mSchedItem.Interval)
+                    nudInterval.Value = mSchedItem.Interval
 
 
                 Case Enums.ScheduleIntervals.Every_X_month_at_specified_time
@@ -136,7 +136,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                     SetTimePickerTime(mSchedItem.ScheduledTime)
 
                 Case Enums.ScheduleIntervals.Every_X_weeks
-                    nudInterval.Value = CInt(mSchedItem.Interval)
+                    nudInterval.Value = mSchedItem.Interval
 
                 Case Enums.ScheduleIntervals.Every_X_week_at_specified_time
                     ' For the weekly type, Interval holds the day-of-week index. The list runs

@@ -16,9 +16,9 @@ Public Class frmIncomeStatementReportOptions
         mClientID = iClientID
         ' Defaults to the 1st of the previous month, e.g. on the 17th of any month, From is the
         ' 1st of the month before.
-        dtpFrom.Value = CDate(New DateTime(Date.Today.Year, Date.Today.Month, 1)).AddMonths(-1)
+        dtpFrom.Value = New DateTime(Date.Today.Year, Date.Today.Month, 1).AddMonths(-1)
         ' One minute before the 1st of this month is 23:59 on the last day of the previous month.
-        dtpTo.Value = CDate(New DateTime(Date.Today.Year, Date.Today.Month, 1)).AddMinutes(-1)
+        dtpTo.Value = New DateTime(Date.Today.Year, Date.Today.Month, 1).AddMinutes(-1)
         LoadCostCenters(arCCIDS)
 
         If bHideDates Then

@@ -319,7 +319,7 @@ Public Class frmMailingMatrixDefaults
         End If
     End Sub
 
-    Private Sub chkNonOwnerDefaultEmail_CheckedChanged_1(sender As Object, e As EventArgs) Handles chkNonOwnerDefaultEmail.CheckedChanged
+    Private Sub chkNonOwnerDefaultEmail_CheckedChanged(sender As Object, e As EventArgs) Handles chkNonOwnerDefaultEmail.CheckedChanged
         If Not mbLoading Then
             If lstMM.SelectedItem IsNot Nothing Then
                 DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.NonOwner).EmailDefault = chkNonOwnerDefaultEmail.Checked

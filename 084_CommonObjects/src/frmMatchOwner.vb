@@ -103,7 +103,7 @@ Public Class frmMatchOwner
         Me.Height = dgMain.Height + pbMain.Height + Panel1.Height + (Me.Height - Me.ClientRectangle.Height)
     End Sub
 
-    Private Sub btnStub_Click(sender As Object, e As EventArgs) Handles btnBack.Click
+    Private Sub btnBack_Click(sender As Object, e As EventArgs) Handles btnBack.Click
         ' When per-check images are listed, Back and Front flip the current entry. Otherwise they
         ' flip the single pair given to the constructor.
         If listCheckImages.Count > 0 Then

@@ -393,7 +393,7 @@ Public Class frmOutputLedgers
                 For Each c As SharedObjects.ComboObj In cmbClientName.Items
                     ' Matches on ID rather than index. The loop does not exit early, so the last
                     ' match wins, and with no match the name selection is left as it was.
-                    If CType(c, SharedObjects.ComboObj).ID = xNullFunctions.iNull(CType(cmbClientCode.SelectedItem, SharedObjects.ComboObj).ID, 0, True) Then cmbClientName.SelectedItem = c
+                    If c.ID = xNullFunctions.iNull(CType(cmbClientCode.SelectedItem, SharedObjects.ComboObj).ID, 0, True) Then cmbClientName.SelectedItem = c
                 Next
 
                 LoadUnitAccounts()
@@ -419,7 +419,7 @@ Public Class frmOutputLedgers
                 cmbAccountTo.Items.Clear()
             Else
                 For Each c As SharedObjects.ComboObj In cmbClientCode.Items
-                    If CType(c, SharedObjects.ComboObj).ID = xNullFunctions.iNull(CType(cmbClientName.SelectedItem, SharedObjects.ComboObj).ID, 0, True) Then cmbClientCode.SelectedItem = c
+                    If c.ID = xNullFunctions.iNull(CType(cmbClientName.SelectedItem, SharedObjects.ComboObj).ID, 0, True) Then cmbClientCode.SelectedItem = c
                 Next
 
                 ' Transaction accounts are loaded only here. A selection made in the code combo

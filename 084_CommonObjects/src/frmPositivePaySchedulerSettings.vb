@@ -73,11 +73,9 @@ Public Class frmPositivePaySchedulerSettings
         Try
             cmbIntervalType.Items.Add(New ComboObj(5, "Daily at specified time"))
             cmbIntervalType.Items.Add(New ComboObj(2, "Every 'x' day(s)"))
-            'CR45283
             If Not mWebUser Then
                 cmbIntervalType.Items.Add(New ComboObj(3, "Every 'x' hour(s)"))
             End If
-            'CR45283
             If Not mWebUser Then
                 cmbIntervalType.Items.Add(New ComboObj(4, "Every 'x' minute(s)"))
             End If

@@ -76,7 +76,7 @@ Public Class frmReportOptionsCCSingle
             Dim arParms As New ArrayList
             arParms.Add(BuildParam(OleDbType.Integer, xNullFunctions.iNull(mClientID, 1), "@ClientID"))
             If DT.ExecuteSPFill("[LoadCostCenters]", arParms.ToArray(GetType(OleDbParameter)), "CC", ds, sErrorString) = False Then
-                MsgBox(sErrorString, 48 + 0, Globals.gBrandName)
+                MsgBox(sErrorString, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Globals.gBrandName)
                 Exit Sub
             End If
 
@@ -86,7 +86,7 @@ Public Class frmReportOptionsCCSingle
                 cmbCostCenter.Items.Add(co)
             Next
         Catch ex As Exception
-            MsgBox(ex.Message, 48 + 0, Globals.gBrandName)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Globals.gBrandName)
         End Try
     End Sub
 

@@ -87,7 +87,6 @@ Public Class frmTemplateOptions
             Me.clbUsageTypes.Items.Add(New ListItem("Escrow Document", AlmeVo.Enums.TemplateUsageTypes.EscrowDocuments))
         End If
 
-        'IMG-256
         Me.clbUsageTypes.Items.Add(New ListItem("Report Cover Sheet", AlmeVo.Enums.TemplateUsageTypes.ReportCoverSheet))
 
     End Sub

@@ -44,85 +44,82 @@ Public Class frmViolationReportOptions
     '----- Select All is used to determine which values are included or not in the query
     Public ReadOnly Property StatusAwaitingPrinting As Boolean
         Get
-            Return CBool(chkPrint.Checked)
+            Return chkPrint.Checked
         End Get
     End Property
 
     Public ReadOnly Property StatusBypassed As Boolean
         Get
-            Return CBool(chkBypassed.Checked)
+            Return chkBypassed.Checked
         End Get
     End Property
 
     Public ReadOnly Property StatusClosed As Boolean
         Get
-            Return CBool(chkClosed.Checked)
+            Return chkClosed.Checked
         End Get
     End Property
     Public ReadOnly Property StatusMonitored As Boolean
         Get
-            Return CBool(chkMonitoredItems.Checked)
+            Return chkMonitoredItems.Checked
         End Get
     End Property
     Public ReadOnly Property StatusOpen As Boolean
         Get
-            Return CBool(chkOpen.Checked)
+            Return chkOpen.Checked
         End Get
     End Property
     Public ReadOnly Property StatusPastDue As Boolean
         Get
-            Return CBool(chkPastDue.Checked)
+            Return chkPastDue.Checked
         End Get
     End Property
     Public ReadOnly Property ShowRequiredAction As Boolean
         Get
-            Return CBool(chkShowRequired.Checked)
+            Return chkShowRequired.Checked
         End Get
     End Property
     Public ReadOnly Property ShowOnlyLatestAction As Boolean
         Get
-            Return CBool(chkShowLatestAction.Checked)
+            Return chkShowLatestAction.Checked
         End Get
     End Property
     Public ReadOnly Property IncludePictures As Boolean
         Get
-            Return CBool(chkIncludePictures.Checked)
+            Return chkIncludePictures.Checked
         End Get
     End Property
     Public ReadOnly Property ShowNonBoardOK As Boolean
         Get
-            Return CBool(chkShowNonBoardOK.Checked)
+            Return chkShowNonBoardOK.Checked
         End Get
     End Property
     Public ReadOnly Property ShowLastActionPerson As Boolean
         Get
-            Return CBool(chkLastActionPerson.Checked)
+            Return chkLastActionPerson.Checked
         End Get
     End Property
     Public ReadOnly Property ShowLastStatusChangeOrLetter As Boolean
         Get
-            Return CBool(chkLastStatusChangeOrLetter.Checked)
+            Return chkLastStatusChangeOrLetter.Checked
         End Get
     End Property
 
     Public ReadOnly Property CategoryID As Integer
         Get
-            Dim lt As ListItem = TryCast(cboCategories.SelectedItem, ListItem)
-            Return CInt(lt.Value)
+            Return CInt(TryCast(cboCategories.SelectedItem, ListItem).Value)
         End Get
     End Property
 
     Public ReadOnly Property ItemID As Integer
         Get
-            Dim lt As ListItem = TryCast(cboItems.SelectedItem, ListItem)
-            Return CInt(lt.Value)
+            Return CInt(TryCast(cboItems.SelectedItem, ListItem).Value)
         End Get
     End Property
 
     Public ReadOnly Property InspectorID As Integer
         Get
-            Dim lt As ListItem = TryCast(cboInspectors.SelectedItem, ListItem)
-            Return CInt(lt.Value)
+            Return CInt(TryCast(cboInspectors.SelectedItem, ListItem).Value)
         End Get
     End Property
 

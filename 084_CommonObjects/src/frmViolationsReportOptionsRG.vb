@@ -100,8 +100,7 @@ Public Class frmViolationsReportOptionsRG
             ' Cleared first so the new category's items replace the previous list instead of being
             ' added to it.
             cmBoxItem.Items.Clear()
-            Dim cat As ListItem = CType(cmBoxCategories.SelectedItem, ListItem)
-            CategoryID = CInt(cat.Value)
+            CategoryID = CInt(CType(cmBoxCategories.SelectedItem, ListItem).Value)
             LoadItems()
             cmBoxItem.Enabled = True
             ' Assumes the category has at least one item.
@@ -220,10 +219,9 @@ Public Class frmViolationsReportOptionsRG
 
     Public Property InspectorID() As Integer
         Get
-            ' Returns the Value of the selected ListItem. li is Nothing when nothing is selected,
-            ' so read this only after LoadDropDowns.
-            Dim li As ListItem = TryCast(cmBoxInspectors.SelectedItem, ListItem)
-            Return CInt(li.Value)
+            ' Returns the Value of the selected ListItem. The cast gives Nothing when nothing is
+            ' selected, so read this only after LoadDropDowns.
+            Return CInt(TryCast(cmBoxInspectors.SelectedItem, ListItem).Value)
         End Get
         Set(ByVal value As Integer)
             For Each item As ListItem In cmBoxInspectors.Items
@@ -238,8 +236,7 @@ Public Class frmViolationsReportOptionsRG
 
     Public Property CategoryID() As Integer
         Get
-            Dim li As ListItem = TryCast(cmBoxCategories.SelectedItem, ListItem)
-            Return CInt(li.Value)
+            Return CInt(TryCast(cmBoxCategories.SelectedItem, ListItem).Value)
         End Get
         Set(value As Integer)
             For Each item As ListItem In cmBoxCategories.Items
@@ -253,8 +250,7 @@ Public Class frmViolationsReportOptionsRG
 
     Public Property ItemID() As Integer
         Get
-            Dim li As ListItem = TryCast(cmBoxItem.SelectedItem, ListItem)
-            Return CInt(li.Value)
+            Return CInt(TryCast(cmBoxItem.SelectedItem, ListItem).Value)
         End Get
         Set(value As Integer)
             For Each item As ListItem In cmBoxItem.Items

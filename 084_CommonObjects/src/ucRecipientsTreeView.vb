@@ -281,8 +281,7 @@ Public Class ucRecipientsTreeView
                 Else
                     'USERS
                     For Each oNode As TreeListNode In mHomeNode.Nodes
-                        Dim oObj As ComboObj = CType(oNode.Tag, ComboObj)
-                        oNode.Checked = mCheckedIDs.Contains(oObj.ID)
+                        oNode.Checked = mCheckedIDs.Contains(CType(oNode.Tag, ComboObj).ID)
                     Next
                 End If
 

@@ -75,8 +75,7 @@ Namespace Avid
                     If (ppt.ExpiresAt > DateTime.UtcNow.AddMinutes(5)) Then
                         ' The cached value is read as Base64 of UTF-8 text. Bad Base64 falls to
                         ' the Catch and forces a new token.
-                        Dim tokenBytes = Convert.FromBase64String(ppt.Token)
-                        token = Text.Encoding.UTF8.GetString(tokenBytes)
+                        token = Text.Encoding.UTF8.GetString(Convert.FromBase64String(ppt.Token))
                     End If
 
                 Next
