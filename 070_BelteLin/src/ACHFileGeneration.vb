@@ -573,7 +573,7 @@ Public Class ACHFileGeneration
                     Dim alt As New Alerts.Alert
                     alt.AlertDate = Date.Now
                     alt.AlertText = "An ACH file for " & curBank.Name & " has been generated."
-                    alt.AlertEventType = 5
+                    alt.AlertEventType = AlmeVo.Enums.AlertEventTypes.ACHFileGenerated
                     ' The alert is raised only after the file and all its rows are recorded.
                     AlertEngine(cData.ConnectionString, cData.URL, cData.ConnectionType, "").ProcessAlert(alt, False)
                 End If
@@ -889,7 +889,7 @@ Public Class ACHFileGeneration
                     Dim alt As New Alerts.Alert
                     alt.AlertDate = Date.Now
                     alt.AlertText = "An ACH file for " & curBank.Name & " has been generated."
-                    alt.AlertEventType = 5
+                    alt.AlertEventType = AlmeVo.Enums.AlertEventTypes.ACHFileGenerated
                     AlertEngine(cData.ConnectionString, cData.URL, cData.ConnectionType, "").ProcessAlert(alt, False)
                 End If
 
@@ -1518,7 +1518,7 @@ Public Class ACHFileGeneration
                 Dim alt As New Alerts.Alert
                 alt.AlertDate = Date.Now
                 alt.AlertText = "An ACH file for " & curBank.Name & " has been generated."
-                alt.AlertEventType = 5
+                alt.AlertEventType = AlmeVo.Enums.AlertEventTypes.ACHFileGenerated
                 AlertEngine(cData.ConnectionString, cData.URL, cData.ConnectionType, "").ProcessAlert(alt, False)
             End If
         Catch ex As Exception

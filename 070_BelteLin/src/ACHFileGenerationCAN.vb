@@ -229,7 +229,7 @@ Public Class ACHFileGenerationCAN
                                     ' A fixed amount goes out only when it is above zero and
                                     ' either this is a one-time run or today falls between
                                     ' StartDate and the end date, both inclusive.
-                                    If CDec(homeTotal) > 0 And (OneTimeEntries Or (New Date(Date.Today.Year, Date.Today.Month, Date.Today.Day, 0, 0, 0) >= xNullFunctions.dNull(UnPP.Item("StartDate"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True) And New Date(Date.Today.Year, Date.Today.Month, Date.Today.Day, 0, 0, 0) <= startDate)) Then
+                                    If homeTotal > 0 And (OneTimeEntries Or (New Date(Date.Today.Year, Date.Today.Month, Date.Today.Day, 0, 0, 0) >= xNullFunctions.dNull(UnPP.Item("StartDate"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True) And New Date(Date.Today.Year, Date.Today.Month, Date.Today.Day, 0, 0, 0) <= startDate)) Then
                                         'IF THE HOME TOTAL IS > 0, then do a record6 for this units entry.
                                         If rec6 Is Nothing Then
                                             rec6 = New ACHClassesCAN.Record6
@@ -270,7 +270,7 @@ Public Class ACHFileGenerationCAN
                                         ' Fixed-amount records carry no ARTransactionID or posting
                                         ' code. Their account is LinkedTAcctID when set, otherwise
                                         ' the client default.
-                                        lr.Amount = CDec(thisSet)
+                                        lr.Amount = thisSet
 
                                         If xNullFunctions.iNull(UnPP.Item("LinkedTAcctID"), 0, True) > 0 Then
                                             lr.TAcctID = xNullFunctions.iNull(UnPP.Item("LinkedTAcctID"), 0, True)
@@ -290,7 +290,7 @@ Public Class ACHFileGenerationCAN
 
                                     ' homeTotal reaches the file only if rec6 was created above.
                                     ' When the amount or date test fails, rec6 stays Nothing.
-                                    homeTotal = CDec(thisSet)
+                                    homeTotal = thisSet
 
                                 Else
 
@@ -392,7 +392,7 @@ Public Class ACHFileGenerationCAN
                                                     If subAmt > 0 Then
                                                         Dim lr As New SharedObjects.LimboRecord
                                                         lr.AccountingBasis = xNullFunctions.iNull(ClientRW.Item("ARBasis"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True)
-                                                        lr.Amount = CDec(subAmt)
+                                                        lr.Amount = subAmt
                                                         lr.ClientID = xNullFunctions.iNull(drAR.Item("ClientID"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True)
                                                         lr.Committed = False
 
@@ -449,7 +449,7 @@ Public Class ACHFileGenerationCAN
                                 ' rec6 is set only when a fixed amount or a charge qualified, so
                                 ' plan rows with nothing to collect add no entry.
                                 If rec6 IsNot Nothing Then
-                                    rec6.Amount = CDec(homeTotal)
+                                    rec6.Amount = homeTotal
                                     acc.Record6s.Add(rec6)
 
                                     rec6 = Nothing
@@ -937,13 +937,13 @@ Public Class ACHFileGenerationCAN
                 entryRecordCounter += 1
             End If
 
-            Dim x3 = fileHashTotal.ToString
+            Dim hashTotalText = fileHashTotal.ToString
             ' The record 9 hash field is 10 digits wide, so only the rightmost ten digits are
             ' kept. For example, 12345678901 becomes 2345678901, and shorter totals pass through
             ' unchanged.
-            If x3.Length > 10 Then
-                x3 = x3.Substring(x3.Length - 10, 10)
-                fileHashTotal = Long.Parse(x3)
+            If hashTotalText.Length > 10 Then
+                hashTotalText = hashTotalText.Substring(hashTotalText.Length - 10, 10)
+                fileHashTotal = Long.Parse(hashTotalText)
             End If
 
             ' The record 9 is built as 1 + 6 + 6 + 8 + 10 + 12 + 12 + 39 = 94 characters, the same

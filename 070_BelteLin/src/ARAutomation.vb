@@ -371,7 +371,7 @@ Public Class ARAutomation
                             If armine.Count > 0 Then
                                 NewTokenID = 0
                                 AddLog($"[{DateTime.Now}]: Running transactions.")
-                                If Not RunTheseTransactions(armine, CType(thepc, CaliberData.PostingCode), mydesc, mydate, NewTokenID, ccid, ar, bRunPaymentApplications, erMsg) Then
+                                If Not RunTheseTransactions(armine, thepc, mydesc, mydate, NewTokenID, ccid, ar, bRunPaymentApplications, erMsg) Then
                                     AddLog($"[{DateTime.Now}]: Transactions (RunTheseTransactions) failed to post.")
                                     AddLog(erMsg)
                                     ' arused holds the token of every group already posted in this
@@ -2100,8 +2100,7 @@ Public Class ARAutomation
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
             Try
                 Dim dateone As Date = CType(x, Date)
-                Dim datetwo As Date = CType(y, Date)
-                Return Date.Compare(dateone, datetwo)
+                Return Date.Compare(dateone, CType(y, Date))
             Catch
                 If x Is Nothing Then Return -1
                 If y Is Nothing Then Return 1

@@ -388,7 +388,7 @@ Partial Public Class AutomatedBankingIntegration
             End If
         End Using
         Dim rows() As DataRow
-        If integratedBank = 0 Then
+        If integratedBank = Enums.AdvancedIntegrationBanks.None Then
             rows = ds.Tables("banks").Select()
         Else
             rows = ds.Tables("banks").Select("UseAdvancedIntegration = " & CInt(integratedBank))

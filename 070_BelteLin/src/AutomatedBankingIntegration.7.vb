@@ -72,7 +72,7 @@ Partial Public Class AutomatedBankingIntegration
 
         ' The first load adopts the table; later loads merge into it, so the cache grows across
         ' lockbox codes.
-        If CBool(mDSBankIDS Is Nothing) Then
+        If mDSBankIDS Is Nothing Then
             mDSBankIDS = New DataSet
             mDSBankIDS.Tables.Add(ds.Tables("IDS").Copy)
         Else
@@ -98,13 +98,13 @@ Partial Public Class AutomatedBankingIntegration
     ''' <remarks></remarks>
     Private Function FindMatchingAccountELMENIA(ByRef lr As Common_Objects.LockboxRecord, ByVal lboxTrans As ZalnoTia.LockboxDocumentTransaction, ByVal elmeniaAllowPriorAccountNumbers As Boolean, ByVal elmeniaUseSpecifiedPostingDate As Boolean, ByVal elmeniaSpecifiedPostingDate As DateTime, ByVal elmeniaDescription As String, ByRef ldt As CaliberData.Data, ByRef eMsg As String) As Boolean
         Try
-            If CBool(mDSLBExtraData Is Nothing) Then
+            If mDSLBExtraData Is Nothing Then
                 If Not LoadExtraDataDS(xNullFunctions.sNull(lboxTrans.AssociationID), ldt, eMsg) Then
                     Return False
                 End If
             End If
 
-            If CBool(mDSTAccts Is Nothing) Then
+            If mDSTAccts Is Nothing Then
                 If Not LoadTAccts(ldt, eMsg) Then
                     Return False
                 End If
@@ -229,7 +229,7 @@ Partial Public Class AutomatedBankingIntegration
             Return False
         End If
 
-        If CBool(mDSLBExtraData Is Nothing) Then
+        If mDSLBExtraData Is Nothing Then
             mDSLBExtraData = New DataSet
         Else
             mDSLBExtraData.Tables.Clear()
@@ -258,7 +258,7 @@ Partial Public Class AutomatedBankingIntegration
 
         Try
 
-            If CBool(mDSLockboxRecords Is Nothing) Then
+            If mDSLockboxRecords Is Nothing Then
                 If Not LoadRecordsPostedDS(bankbatchid, ldt, erMsg) Then
                     Return False
                 End If
@@ -311,7 +311,7 @@ Partial Public Class AutomatedBankingIntegration
         End If
 
         ' Merged rather than replaced, so rows from earlier bank batches stay cached.
-        If CBool(mDSLockboxRecords Is Nothing) Then
+        If mDSLockboxRecords Is Nothing Then
             mDSLockboxRecords = New DataSet
             mDSLockboxRecords.Tables.Add(ds.Tables("LR").Copy)
         Else
@@ -389,7 +389,7 @@ Partial Public Class AutomatedBankingIntegration
             Return False
         End If
 
-        If CBool(mLockboxRecords Is Nothing) Then
+        If mLockboxRecords Is Nothing Then
             mLockboxRecords = New DataSet
             mLockboxRecords.Tables.Add(ds.Tables("LR").Copy)
         Else

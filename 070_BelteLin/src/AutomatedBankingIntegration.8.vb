@@ -384,7 +384,7 @@ Partial Public Class AutomatedBankingIntegration
     End Function
 
     Private Function RunUnionBankAutoRecFile(ByVal cnString As String, ByVal wsURL As String, ByVal cnType As ConnectionTypes, ByVal filePath As String, ByVal username As String, ByVal pword As String, ByVal processdate As Date, ByVal clientid As Integer, ByRef erMsg As String) As Boolean
-        'UT0261 Automate Smartstreet Acct Rec with Daily Process
+        'Automates the SmartStreet account reconciliation with the daily process
         Dim myDate As String
         Try
             Dim hoadts As BelteLin.com.mysmartstreet.www.HOADTS = New BelteLin.com.mysmartstreet.www.HOADTS

@@ -166,8 +166,7 @@ Public Class BankStatements
         If Not basePath.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()) Then
             basePath &= System.IO.Path.DirectorySeparatorChar.ToString()
         End If
-        Dim fullPath As String = System.IO.Path.GetFullPath(CandidatePath)
-        Return fullPath.StartsWith(basePath, StringComparison.OrdinalIgnoreCase)
+        Return System.IO.Path.GetFullPath(CandidatePath).StartsWith(basePath, StringComparison.OrdinalIgnoreCase)
     End Function
 
     Public Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T

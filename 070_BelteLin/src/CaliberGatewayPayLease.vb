@@ -429,7 +429,7 @@ Public Class CaliberGatewayPayLease
                     ' Builds the gateway history key from UnitID, ContactID and NameOption in that
                     ' order, e.g. unit 14, contact 345, option 1 gives "14|345|1".
                     Dim secID As String = xNullFunctions.iNull(dr("UnitID"), 0, True) & "|" & xNullFunctions.iNull(dr("ContactID"), 0, True) & "|" & xNullFunctions.iNull(dr("NameOption"), 0, True)
-                    Dim transactionID As String = CType(xNullFunctions.sNull(dr("TransactionID"), 0, True), String)
+                    Dim transactionID As String = xNullFunctions.sNull(dr("TransactionID"), 0, True)
                     If _gw.GetResidentTransactionHistory(secID, PLTransactions, eMsg) Then
                         'update the latest status of the transactions
                         For Each tr As PayLeaseAPI.Classes.Response.Transaction In PLTransactions
@@ -503,7 +503,7 @@ Public Class CaliberGatewayPayLease
         Private mResidentID As String
         Public Property ResidentID() As String
             Get
-                Return CType(mResidentID, String)
+                Return mResidentID
             End Get
             Set(ByVal Value As String)
                 mResidentID = Value
@@ -513,7 +513,7 @@ Public Class CaliberGatewayPayLease
         Private mFirstName As String
         Public Property FirstName() As String
             Get
-                Return CType(mFirstName, String)
+                Return mFirstName
             End Get
             Set(ByVal Value As String)
                 mFirstName = Value
@@ -523,7 +523,7 @@ Public Class CaliberGatewayPayLease
         Private mLastName As String
         Public Property LastName() As String
             Get
-                Return CType(mLastName, String)
+                Return mLastName
             End Get
             Set(ByVal Value As String)
                 mLastName = Value
@@ -533,7 +533,7 @@ Public Class CaliberGatewayPayLease
         Private mPhone As String
         Public Property Phone() As String
             Get
-                Return CType(mPhone, String)
+                Return mPhone
             End Get
             Set(ByVal Value As String)
                 mPhone = Value
@@ -543,7 +543,7 @@ Public Class CaliberGatewayPayLease
         Private mStreetAddress As String
         Public Property StreetAddress() As String
             Get
-                Return CType(mStreetAddress, String)
+                Return mStreetAddress
             End Get
             Set(ByVal Value As String)
                 mStreetAddress = Value
@@ -553,7 +553,7 @@ Public Class CaliberGatewayPayLease
         Private mCity As String
         Public Property City() As String
             Get
-                Return CType(mCity, String)
+                Return mCity
             End Get
             Set(ByVal Value As String)
                 mCity = Value
@@ -563,7 +563,7 @@ Public Class CaliberGatewayPayLease
         Private mState As String
         Public Property State() As String
             Get
-                Return CType(mState, String)
+                Return mState
             End Get
             Set(ByVal Value As String)
                 mState = Value
@@ -573,7 +573,7 @@ Public Class CaliberGatewayPayLease
         Private mZipCode As String
         Public Property ZipCode() As String
             Get
-                Return CType(mZipCode, String)
+                Return mZipCode
             End Get
             Set(ByVal Value As String)
                 mZipCode = Value
@@ -583,7 +583,7 @@ Public Class CaliberGatewayPayLease
         Private mAmount As Decimal
         Public Property Amount() As Decimal
             Get
-                Return CType(mAmount, Decimal)
+                Return mAmount
             End Get
             Set(ByVal Value As Decimal)
                 mAmount = Value
@@ -593,7 +593,7 @@ Public Class CaliberGatewayPayLease
         Private mHold As Boolean
         Public Property Hold() As Boolean
             Get
-                Return CType(mHold, Boolean)
+                Return mHold
             End Get
             Set(ByVal Value As Boolean)
                 mHold = Value
@@ -603,7 +603,7 @@ Public Class CaliberGatewayPayLease
         Private mUnitID As Integer
         Public Property UnitID() As Integer
             Get
-                Return CType(mUnitID, Integer)
+                Return mUnitID
             End Get
             Set(ByVal Value As Integer)
                 mUnitID = Value
@@ -643,7 +643,7 @@ Public Class CaliberGatewayPayLease
         Private mSecondaryResidentID As String
         Public Property SecondaryResidentID() As String
             Get
-                Return CType(mSecondaryResidentID, String)
+                Return mSecondaryResidentID
             End Get
             Set(ByVal Value As String)
                 mSecondaryResidentID = Value

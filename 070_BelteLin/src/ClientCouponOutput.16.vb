@@ -326,7 +326,7 @@ Partial Public Class ClientCouponOutput
                                 End If
 
 
-                                'Issue 88379: Coupons should only be printed when the AsOfDate is within the start and end date of the statement.
+                                'Coupons should only be printed when the AsOfDate is within the start and end date of the statement.
                                 If (mPartial AndAlso (couponDate >= mPartialStartDate AndAlso couponDate <= mPartialEndDate)) OrElse
                                         (Not mPartial) Then
 

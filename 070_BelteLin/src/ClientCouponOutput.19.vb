@@ -10,7 +10,7 @@ Partial Public Class ClientCouponOutput
     ''' Returns success, the error message, and the final output path, which some formats rewrite.
     ''' </summary>
     Public Async Function OutputFile(erMsg As String, fileFolder As String, sFileName As String, sw As StreamWriter, IncludeACH As Boolean, CoupDate As Date, bOuputQueuedCoupons As Boolean) As Task(Of (Boolean, String, String))
-        Dim z As String = ""
+        Dim sSQL As String = ""
         Dim sSQLCnt As String
         Dim params() As OleDb.OleDbParameter
         Dim cpParams As ArrayList
@@ -58,9 +58,9 @@ Partial Public Class ClientCouponOutput
                     ' name is looked up only to word the message and falls back to "this Client"
                     ' when empty.
                     If mDS.Tables("CD").Rows.Count = 0 Then
-                        z = "SELECT ClientName FROM Clients WHERE ClientID = " & xNullFunctions.iNull(mClientID, 1, True)
+                        sSQL = "SELECT ClientName FROM Clients WHERE ClientID = " & xNullFunctions.iNull(mClientID, 1, True)
                         Dim cname As String = ""
-                        Common_Objects.Globals.DT.SelectScalarString(z, cname, "")
+                        Common_Objects.Globals.DT.SelectScalarString(sSQL, cname, "")
                         If cname <> "" Then
                             erMsg = "There is no Primary Bank Link configured for '" & cname & "'.  Coupons cannot be created."
                         Else
@@ -72,9 +72,9 @@ Partial Public Class ClientCouponOutput
                         ' file is written.
                         For Each row As DataRow In mDS.Tables("CD").Rows
                             If xNullFunctions.sNull(row.Item("LockboxCode"), 0, True) = "" Then
-                                z = "SELECT ClientName FROM Clients WHERE ClientID = " & xNullFunctions.iNull(mClientID, 1, True)
+                                sSQL = "SELECT ClientName FROM Clients WHERE ClientID = " & xNullFunctions.iNull(mClientID, 1, True)
                                 Dim cname2 As String = ""
-                                Common_Objects.Globals.DT.SelectScalarString(z, cname2, "")
+                                Common_Objects.Globals.DT.SelectScalarString(sSQL, cname2, "")
                                 If cname2 <> "" Then
                                     erMsg = "There is no Posting Code designated as lockbox posting code configured for '" & cname2 & "'.  Coupons cannot be created."
                                 Else
@@ -251,8 +251,8 @@ Partial Public Class ClientCouponOutput
                         For Each row As DataRow In mDS.Tables("CD").Rows
                             For Each br As SharedObjects.ClientBillingRecord In consolidatedBRS
                                 If br.UnitAccountID = xNullFunctions.iNull(row.Item("UnitAccountID"), 0, True) Then
-                                    z = "UPDATE CouponQueue SET Output = 1, LastModified = GetDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE ID = " & xNullFunctions.iNull(row.Item("CouponQueueID"), 1, True)
-                                    Common_Objects.Globals.DT.ExecuteSQL(z, erMsg, Nothing)
+                                    sSQL = "UPDATE CouponQueue SET Output = 1, LastModified = GetDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE ID = " & xNullFunctions.iNull(row.Item("CouponQueueID"), 1, True)
+                                    Common_Objects.Globals.DT.ExecuteSQL(sSQL, erMsg, Nothing)
                                 End If
                             Next
                         Next

@@ -147,44 +147,29 @@ Partial Public Class ClientCouponOutput
 
                             Dim prop As String = TruncateString(xNullFunctions.sNull(row("UnitAddress1"), 0, True) & _
                                                                 IIf(strUnitNumber = "", "", " " & strUnitNumber), 100)
-                            Dim UnitAddr1 As String = ACRemoveChRegEx.Replace(prop, "")
-                            csvline.Add(UnitAddr1)
+                            csvline.Add(ACRemoveChRegEx.Replace(prop, ""))
 
-                            Dim strUserAddr1 As String = TruncateString(Address1, 100)
-                            Dim userAddr1 As String = ACRemoveChRegEx.Replace(strUserAddr1, "")
-                            csvline.Add(userAddr1)
+                            csvline.Add(ACRemoveChRegEx.Replace(TruncateString(Address1, 100), ""))
 
-                            Dim strUserAddr2 As String = TruncateString(Address2, 100)
-                            Dim UserAddr2 As String = ACRemoveChRegEx.Replace(strUserAddr2, "")
-                            csvline.Add(UserAddr2)
+                            csvline.Add(ACRemoveChRegEx.Replace(TruncateString(Address2, 100), ""))
 
-                            Dim strUserCity As String = TruncateString(City, 100)
-                            Dim UserCity As String = ACRemoveChRegEx.Replace(strUserCity, "")
-                            csvline.Add(UserCity)
+                            csvline.Add(ACRemoveChRegEx.Replace(TruncateString(City, 100), ""))
 
-                            Dim strUserState As String = TruncateString(State, 100)
-                            Dim UserState As String = ACRemoveChRegEx.Replace(strUserState, "")
-                            csvline.Add(UserState)
+                            csvline.Add(ACRemoveChRegEx.Replace(TruncateString(State, 100), ""))
 
                             ' The zip is cleaned but not truncated.
-                            Dim strUserZip As String = ACRemoveChRegEx.Replace(ZipCode, "")
-                            csvline.Add(strUserZip)
+                            csvline.Add(ACRemoveChRegEx.Replace(ZipCode, ""))
 
-                            Dim BankName As String = TruncateString(xNullFunctions.sNull(row("RemitAddress1"), 0, True), 100)
-                            csvline.Add(BankName)
+                            csvline.Add(TruncateString(xNullFunctions.sNull(row("RemitAddress1"), 0, True), 100))
 
-                            Dim RemitName As String = TruncateString(xNullFunctions.sNull(row("RemitAddress2"), 0, True), 100)
-                            Dim BankAccount As String = ACRemoveChRegEx.Replace(RemitName, "")
-                            csvline.Add(BankAccount)
+                            csvline.Add(ACRemoveChRegEx.Replace(TruncateString(xNullFunctions.sNull(row("RemitAddress2"), 0, True), 100), ""))
 
                             ' Produces "City, State  Zip" with two spaces before the zip. It stays
                             ' empty when RemitCity is blank, even if state or zip are present.
                             Dim BankCityStateZip As String = CType(IIf(xNullFunctions.sNull(row("RemitCity"), 0, True) <> "", xNullFunctions.sNull(row("RemitCity"), 0, True) & _
                                                                                         ", " & xNullFunctions.sNull(row("RemitState"), 0, True) & _
                                                                                        "  " & xNullFunctions.sNull(row("RemitZip"), 0, True), ""), String)
-                            Dim RemitAddress2 As String = TruncateString(BankCityStateZip, 100)
-                            Dim strBankCityStateZip As String = ACRemoveChRegEx.Replace(RemitAddress2, "")
-                            csvline.Add(strBankCityStateZip)
+                            csvline.Add(ACRemoveChRegEx.Replace(TruncateString(BankCityStateZip, 100), ""))
 
                             Dim billingAmount As Decimal = 0
 

@@ -85,31 +85,31 @@ Partial Public Class ClientCouponOutput
 							logmsg.Add(accountnumber)
 
 							logmsg.Add(iNull(currentBillingRecordRow("ClientID")))
-							Dim temp2 As String = ""
-							Dim temp1 As String = sNull(currentBillingRecordRow("InCareOf"))
+							Dim recipientName As String = ""
+							Dim inCareOfLine As String = sNull(currentBillingRecordRow("InCareOf"))
 							' With double names, the second owner's name fills the InCareOf
 							' slot in place of InCareOf.
 							If bdoubleNames Then
 								If sNull(currentBillingRecordRow("Entity")) <> "" Then
-									temp2 = sNull(currentBillingRecordRow("Entity"))
+									recipientName = sNull(currentBillingRecordRow("Entity"))
 								Else
-									temp2 = sNull(currentBillingRecordRow("FirstName1")) & " " & sNull(currentBillingRecordRow("LastName1"))
+									recipientName = sNull(currentBillingRecordRow("FirstName1")) & " " & sNull(currentBillingRecordRow("LastName1"))
 								End If
-								temp1 = sNull(currentBillingRecordRow("FirstName2")) & " " & sNull(currentBillingRecordRow("LastName2"))
+								inCareOfLine = sNull(currentBillingRecordRow("FirstName2")) & " " & sNull(currentBillingRecordRow("LastName2"))
 							Else
 								If sNull(currentBillingRecordRow("DisplayName")) <> "" Then
-									temp2 = sNull(currentBillingRecordRow("DisplayName"))
+									recipientName = sNull(currentBillingRecordRow("DisplayName"))
 								Else
-									temp2 = sNull(currentBillingRecordRow("FirstName1")) & " " & sNull(currentBillingRecordRow("LastName1"))
+									recipientName = sNull(currentBillingRecordRow("FirstName1")) & " " & sNull(currentBillingRecordRow("LastName1"))
 								End If
-								temp1 = sNull(currentBillingRecordRow("InCareOf"))
+								inCareOfLine = sNull(currentBillingRecordRow("InCareOf"))
 							End If
-							logmsg.Add(temp2)
+							logmsg.Add(recipientName)
 
-							Dim temp3 As String = ""
-							temp3 = sNull(currentBillingRecordRow("UnitUnitNumber"))
-							logmsg.Add("RE: " & sNull(currentBillingRecordRow("UnitAddress1")) & IIf(temp3 = "", "", " " & temp3))
-							logmsg.Add(temp2)
+							Dim unitNumber As String = ""
+							unitNumber = sNull(currentBillingRecordRow("UnitUnitNumber"))
+							logmsg.Add("RE: " & sNull(currentBillingRecordRow("UnitAddress1")) & IIf(unitNumber = "", "", " " & unitNumber))
+							logmsg.Add(recipientName)
 
 							Dim addr1 As String = sNull(currentBillingRecordRow("Address1"))
 							Dim addr2 As String = sNull(currentBillingRecordRow("Address2"))
@@ -133,7 +133,7 @@ Partial Public Class ClientCouponOutput
 							ElseIf sNull(currentBillingRecordRow("UnitNumber")) <> "" Then
 								addr1 = addr1 & " # " & sNull(currentBillingRecordRow("UnitNumber"))
 							End If
-							logmsg.Add(temp1)
+							logmsg.Add(inCareOfLine)
 							logmsg.Add(addr1)
 							logmsg.Add(addr2)
 							logmsg.Add(city & ", " & state & "  " & zip)

@@ -437,13 +437,13 @@ Public Class CouponPrinting
         If DatePart(DateInterval.Day, LastPostDate) <= xNullFunctions.iNull(PostingDay, 0) Then
             If PostingDay > 28 Then
                 Dim xTmpDate As New Date(LastPostDate.Year, LastPostDate.Month, 1)
-                xLastPostDate = CDate(LastPostDate.Month & "/" & Math.Min(PostingDay, CInt(Date.DaysInMonth(xTmpDate.Year, xTmpDate.Month))) & "/" & LastPostDate.Year)
+                xLastPostDate = CDate(LastPostDate.Month & "/" & Math.Min(PostingDay, Date.DaysInMonth(xTmpDate.Year, xTmpDate.Month)) & "/" & LastPostDate.Year)
             Else
                 xLastPostDate = CDate(LastPostDate.Month & "/" & xNullFunctions.iNull(PostingDay, 0) & "/" & LastPostDate.Year)
             End If
         Else
             xDate2 = DateAdd(DateInterval.Month, 1, LastPostDate)
-            xLastPostDate = CDate(xDate2.Month & "/" & Math.Min(xNullFunctions.iNull(PostingDay, 0), CInt(Date.DaysInMonth(xDate2.Year, xDate2.Month))) & "/" & xDate2.Year)
+            xLastPostDate = CDate(xDate2.Month & "/" & Math.Min(xNullFunctions.iNull(PostingDay, 0), Date.DaysInMonth(xDate2.Year, xDate2.Month)) & "/" & xDate2.Year)
         End If
 
         Select Case Freq

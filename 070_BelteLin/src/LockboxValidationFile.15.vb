@@ -97,8 +97,7 @@ Partial Public Class LockboxValidationFile
                         " AND GroupID = " & xNullFunctions.iNull(c("GroupID")))
                     Dim j As Integer = 0
                     While j < GroupRows.Length
-                        Dim g As DataRow = GroupRows(j)
-                        c("LockboxID") = xNullFunctions.sNull(g("LockboxCode"))
+                        c("LockboxID") = xNullFunctions.sNull(GroupRows(j)("LockboxCode"))
                         Exit While
                     End While
                 Next

@@ -162,8 +162,7 @@ Partial Public Class LockboxValidationFile
                                 ' A held account gets today's date in the current culture's short
                                 ' date format. Otherwise the last field is empty.
                                 If xNullFunctions.bNull(drValidationClient("Hold"), 0, True) Then
-                                    Dim d As Date = Date.Today
-                                    sHoldStatus = d.ToShortDateString
+                                    sHoldStatus = Date.Today.ToShortDateString
                                 Else
                                     sHoldStatus = ""
                                 End If

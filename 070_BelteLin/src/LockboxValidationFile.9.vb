@@ -13,7 +13,7 @@ Partial Public Class LockboxValidationFile
 		Dim ldt As CaliberData.Data = Nothing
 		Dim drClient As DataRow
 		Dim drTransAccount As DataRow
-		Dim dr As String
+		Dim accountNumber As String
 		Dim Division As String
 		Dim Balance As Decimal
 		Dim BalanceStr As String
@@ -76,7 +76,7 @@ Partial Public Class LockboxValidationFile
 
 				' client data
 				Division = ""
-				dr = ""
+				accountNumber = ""
 				Balance = Decimal.Zero
 				BalanceStr = ""
 				fileContent = ""
@@ -86,7 +86,6 @@ Partial Public Class LockboxValidationFile
 				FirstName2 = ""
 				LastName2 = ""
 
-				'CV-410
 				If xNullFunctions.sNull(drClient("Entity"), 0, True) <> "" Then
 					LastName1 = xNullFunctions.sNull(drClient("Entity"), 0, True)
 				Else
@@ -109,7 +108,6 @@ Partial Public Class LockboxValidationFile
 
 
 				' Name parsing to sort names correctly on the output
-				'CV-610
 				Do While (bListAgain)
 
 					' write the lines to the file
@@ -118,7 +116,7 @@ Partial Public Class LockboxValidationFile
 
 						fileContent = ""
 
-						dr = xNullFunctions.sNull(drClient("AccountNumber"), 0, True)
+						accountNumber = xNullFunctions.sNull(drClient("AccountNumber"), 0, True)
 						Division = xNullFunctions.sNull(drClient("LockBoxID"), 0, True)
 						If Division = "" AndAlso Not aryClientIds.Contains(xNullFunctions.iNull(drClient("ClientID"), 0, True)) Then
 							aryClientIds.Add(xNullFunctions.iNull(drClient("ClientID"), 0, True))
@@ -132,13 +130,12 @@ Partial Public Class LockboxValidationFile
 							BalanceStr = Balance.ToString()
 						End If
 
-						'CV-525
-						'CV-640   updated to not include the description field
+						'Does not include the description field
 						If bIncludeCurrent And bInclude9Digit Then
-							dr = xNullFunctions.sNull(drClient("AccountNumber"), 0, True)
+							accountNumber = xNullFunctions.sNull(drClient("AccountNumber"), 0, True)
 							Division = xNullFunctions.sNull(drClient("LockBoxID"), 0, True)
 							Division = PadLeft(Division, 6)
-							dr = PadLeft(dr, 16)
+							accountNumber = PadLeft(accountNumber, 16)
 							Balance = xNullFunctions.decNull(drClient("Balance"))
 							If Balance <= 0 Then
 								BalanceStr = "0"
@@ -148,7 +145,7 @@ Partial Public Class LockboxValidationFile
 							fileContent = DQAndTab(mgmtCoID)
 							fileContent &= DQAndTab(outDate)
 							fileContent &= DQAndTab(Division)
-							fileContent &= DQAndTab(dr)
+							fileContent &= DQAndTab(accountNumber)
 							fileContent &= DQAndTab(lastLeftCheck)
 							fileContent &= DQAndTab(lastLeft)
 							fileContent &= DQAndTab(xNullFunctions.sNull(drClient("DisplayName"), 0, True))
@@ -183,8 +180,7 @@ Partial Public Class LockboxValidationFile
 							TACount += 1
 						End If
 
-						'CV-525
-						'CV-640   updated to not include the description field
+						'Does not include the description field
 						If bIncludeCurrent And bInclude10Digit Then
 							' write a line for each transaccount
 							Dim drsTransAccount As DataRow() = dsTransAccounts.Tables("TA").Select("ClientID = " & xNullFunctions.iNull(drClient("ClientID"), 1, True))
@@ -193,9 +189,9 @@ Partial Public Class LockboxValidationFile
 									' With AccountNumbersRun the system trans account ID is
 									' appended directly. Otherwise a dash and a two-digit TAcctID
 									' are used, e.g. "12345" with TAcctID 3 gives "12345-03".
-									dr = xNullFunctions.sNull(drClient("AccountNumber"), 0, True) & xNullFunctions.sNull(drTransAccount("SystemTAcctID"), 0, True)
+									accountNumber = xNullFunctions.sNull(drClient("AccountNumber"), 0, True) & xNullFunctions.sNull(drTransAccount("SystemTAcctID"), 0, True)
 								Else
-									dr = xNullFunctions.sNull(drClient("AccountNumber"), 0, True) & "-" & xNullFunctions.Ensure2Digits(xNullFunctions.iNull(drTransAccount("TAcctID"), 0, True))
+									accountNumber = xNullFunctions.sNull(drClient("AccountNumber"), 0, True) & "-" & xNullFunctions.Ensure2Digits(xNullFunctions.iNull(drTransAccount("TAcctID"), 0, True))
 								End If
 								Division = xNullFunctions.sNull(drClient("LockBoxID"), 0, True)
 								' get the lockboxcode from the PCGT table
@@ -205,7 +201,7 @@ Partial Public Class LockboxValidationFile
 									Division = xNullFunctions.sNull(drPCGT("LockboxCode"), 0, True)
 								Next drPCGT
 								Division = PadLeft(Division, 6)
-								dr = PadLeft(dr, 16)
+								accountNumber = PadLeft(accountNumber, 16)
 								' Trans account lines carry the client's balance, names, addresses
 								' and hold flag, not per-trans-account values.
 								Balance = xNullFunctions.decNull(drClient("Balance"))
@@ -217,7 +213,7 @@ Partial Public Class LockboxValidationFile
 								fileContent = DQAndTab(mgmtCoID)
 								fileContent &= DQAndTab(outDate)
 								fileContent &= DQAndTab(Division)
-								fileContent &= DQAndTab(dr)
+								fileContent &= DQAndTab(accountNumber)
 								fileContent &= DQAndTab(lastLeftCheck)
 								fileContent &= DQAndTab(lastLeft)
 								fileContent &= DQAndTab(xNullFunctions.sNull(drClient("DisplayName"), 0, True))
@@ -252,9 +248,9 @@ Partial Public Class LockboxValidationFile
 					' number, so they are written even when current accounts are excluded.
 					If xNullFunctions.sNull(drClient("PriorAccountNumber"), 0, True) <> "" And bIncludePrior Then
 						Division = xNullFunctions.sNull(drClient("LockBoxID"), 0, True)
-						dr = xNullFunctions.sNull(drClient("PriorAccountNumber"), 0, True)
+						accountNumber = xNullFunctions.sNull(drClient("PriorAccountNumber"), 0, True)
 						Division = PadLeft(Division, 6)
-						dr = PadLeft(dr, 16)
+						accountNumber = PadLeft(accountNumber, 16)
 						Balance = xNullFunctions.decNull(drClient("Balance"))
 						BalanceStr = ""
 						If Balance <= 0 Then
@@ -266,7 +262,7 @@ Partial Public Class LockboxValidationFile
 						fileContent = DQAndTab(mgmtCoID)
 						fileContent &= DQAndTab(outDate)
 						fileContent &= DQAndTab(Division)
-						fileContent &= DQAndTab(dr)
+						fileContent &= DQAndTab(accountNumber)
 						fileContent &= DQAndTab(lastLeftCheck)
 						fileContent &= DQAndTab(lastLeft)
 						fileContent &= DQAndTab(xNullFunctions.sNull(drClient("DisplayName"), 0, True))

@@ -230,7 +230,6 @@ Partial Public Class LockboxValidationFile
                 Next
 
                 'got to get rid of clients that do not belong to bank via their posting code 
-                'see DEV-3034
                 If ds.Tables("Clients").Columns.Contains("BankID") And mBankID > 0 Then
                     ' Removes rows whose BankID is not this bank's. This runs only when the
                     ' column is present and a bank is set.
@@ -316,13 +315,13 @@ Partial Public Class LockboxValidationFile
                         'Published Date: 09/15/2023
                         If Not OutputLockboxPacificPremierBankKLIK(outputPath, ds, dsAccount, IncludePrior, IncludeCurrent, IncludeAccount2, bIncludeTenDigit, bIncludeNineDigit, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
-                        End If 'DEV-13156
+                        End If
                     Case LockboxOutputTypes.PacificPremierAutomated
                         Dim FileName As String = ""
                         ' The name is built from the bank's MgmtCoID. For example, MgmtCoID 12
                         ' gives "Validation12.txt".
                         FileName = "Validation" & BankMgmtCoID.ToString & ".txt"
-                        'See DEV-8516 - Pushing us to keep format while adding custom file name 
+                        'Keeps the format while adding a custom file name
                         If Not OutputLockboxPacificPremierBankAutomated(FileName, outputPath, ds, dsAccount, IncludePrior, IncludeCurrent, IncludeAccount2, bIncludeTenDigit, bIncludeNineDigit, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, BankMgmtCoID, erMsg) Then
                             Return False
                         End If

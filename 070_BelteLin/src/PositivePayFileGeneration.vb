@@ -743,11 +743,11 @@ nextentry:
 			Dim update As New ArrayList
 			For Each dr As DataRow In mDS.Tables("PP").Rows
 				Dim fv As New ArrayList
-				Dim dateStr As Date = Nothing
+				Dim checkDate As Date = Nothing
 				'create the item row
 				fv.Add(Trunc(xNullFunctions.sNull(dr("BankAccountNumber")), 11))	'Account #
-				dateStr = xNullFunctions.dNull(dr("CheckDate"))
-				fv.Add(xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day) & CType(dateStr.Year, String))	'Date
+				checkDate = xNullFunctions.dNull(dr("CheckDate"))
+				fv.Add(xNullFunctions.Ensure2Digits(checkDate.Month) & xNullFunctions.Ensure2Digits(checkDate.Day) & CType(checkDate.Year, String))	'Date
 				fv.Add(Trunc(xNullFunctions.sNull(dr("CheckNumber")), 10))	'Check #
 				fv.Add(PadValueMoney(xNullFunctions.decNull(dr("Amount")), 10))	'Amt
 				fv.Add(PadValue(xNullFunctions.sNull(dr("PayeeName")), 40))	'Name
@@ -788,11 +788,11 @@ nextentry:
 			Dim update As New ArrayList
 			For Each dr As DataRow In mDS.Tables("PP").Rows
 				Dim fv As New ArrayList
-				Dim dateStr As Date = Nothing
+				Dim checkDate As Date = Nothing
 				'create the item row
 				fv.Add(xNullFunctions.dblQNull(Trunc(xNullFunctions.sNull(dr("BankAccountNumber")), 20)))	'Account #
-				dateStr = xNullFunctions.dNull(dr("CheckDate"))
-				fv.Add(xNullFunctions.dblQNull(xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day) & CType(dateStr.Year, String)))	'Date
+				checkDate = xNullFunctions.dNull(dr("CheckDate"))
+				fv.Add(xNullFunctions.dblQNull(xNullFunctions.Ensure2Digits(checkDate.Month) & xNullFunctions.Ensure2Digits(checkDate.Day) & CType(checkDate.Year, String)))	'Date
 				fv.Add(xNullFunctions.dblQNull(Trunc(xNullFunctions.sNull(dr("CheckNumber")), 10)))	'Check #
 				fv.Add(xNullFunctions.dblQNull(PadValueMoney(xNullFunctions.decNull(dr("Amount")), 10)))	'Amt
 				fv.Add(xNullFunctions.dblQNull(PadValue(xNullFunctions.sNull(dr("PayeeName")), 40)))	'Name
@@ -824,11 +824,11 @@ nextentry:
             Dim update As New ArrayList
             For Each dr As DataRow In mDS.Tables("PP").Rows
                 Dim fv As New ArrayList
-                Dim dateStr As Date = Nothing
+                Dim checkDate As Date = Nothing
                 'create the item row
                 fv.Add(xNullFunctions.dblQNull(Trunc(xNullFunctions.sNull(dr("BankAccountNumber")), 20)))	'Account #
-                dateStr = xNullFunctions.dNull(dr("CheckDate"))
-                fv.Add(xNullFunctions.dblQNull(xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day) & CType(dateStr.Year, String)))	'Date
+                checkDate = xNullFunctions.dNull(dr("CheckDate"))
+                fv.Add(xNullFunctions.dblQNull(xNullFunctions.Ensure2Digits(checkDate.Month) & xNullFunctions.Ensure2Digits(checkDate.Day) & CType(checkDate.Year, String)))	'Date
                 fv.Add(xNullFunctions.dblQNull(Trunc(xNullFunctions.sNull(dr("CheckNumber")), 10)))	'Check #
                 fv.Add(xNullFunctions.dblQNull(PadValueMoney(xNullFunctions.decNull(dr("Amount")), 10)))	'Amt
                 fv.Add(xNullFunctions.dblQNull(PadValue(xNullFunctions.sNull(dr("PayeeName")), 128)))	'Name
@@ -860,21 +860,21 @@ nextentry:
 		Try
 			Dim update As New ArrayList
 			For Each dr As DataRow In mDS.Tables("PP").Rows
-				Dim ds As String = ""
-				Dim dateStr As Date
+				Dim rowText As String = ""
+				Dim checkDate As Date
 
 				'create the item row
-				ds = ds & PadValueLeft(xNullFunctions.sNull(dr("BankAccountNumber")), 19)	'Account #
-				dateStr = xNullFunctions.dNull(dr("CheckDate"))
-				ds = ds & xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day) & CType(dateStr.Year, String)	'Date
-				ds = ds & PadValueLeft(xNullFunctions.sNull(dr("CheckNumber")), 10)	'Check #
-				ds = ds & PadValueMoney(xNullFunctions.decNull(dr("Amount")), 10)	'Amt
-				ds = ds & PadValue(xNullFunctions.sNull(dr("PayeeName")), 40)	'Name
-				ds = ds & PadValue("", 20)	'Void Message
-				ds = ds & IIf(xNullFunctions.bNull(dr("Voided")), "V", "R")	'Void
-				ds = ds & "A"	'filler
+				rowText = rowText & PadValueLeft(xNullFunctions.sNull(dr("BankAccountNumber")), 19)	'Account #
+				checkDate = xNullFunctions.dNull(dr("CheckDate"))
+				rowText = rowText & xNullFunctions.Ensure2Digits(checkDate.Month) & xNullFunctions.Ensure2Digits(checkDate.Day) & CType(checkDate.Year, String)	'Date
+				rowText = rowText & PadValueLeft(xNullFunctions.sNull(dr("CheckNumber")), 10)	'Check #
+				rowText = rowText & PadValueMoney(xNullFunctions.decNull(dr("Amount")), 10)	'Amt
+				rowText = rowText & PadValue(xNullFunctions.sNull(dr("PayeeName")), 40)	'Name
+				rowText = rowText & PadValue("", 20)	'Void Message
+				rowText = rowText & IIf(xNullFunctions.bNull(dr("Voided")), "V", "R")	'Void
+				rowText = rowText & "A"	'filler
 
-				sw.WriteLine(ds)
+				sw.WriteLine(rowText)
 
 				'put the flag in the DB that these were archived.
 				update.Add("EXEC SavePosPayItem " & xNullFunctions.iNull(dr("PaymentID")) & "," & xNullFunctions.iNull(mPPFileID, 1))
@@ -901,20 +901,20 @@ nextentry:
 		Try
 			Dim update As New ArrayList
 			For Each dr As DataRow In mDS.Tables("PP").Rows
-				Dim ds As String = ""
-				Dim dateStr As Date = Nothing
+				Dim rowText As String = ""
+				Dim checkDate As Date = Nothing
 
 				'create the item row
-				ds = ds & PadValueLeft(xNullFunctions.sNull(dr("BankAccountNumber")), 11)	'Account #
-				ds = ds & PadValueLeft(xNullFunctions.sNull(dr("CheckNumber")), 10)	'Check #
-				ds = ds & PadValueMoney(xNullFunctions.decNull(dr("Amount")), 11)	'Amt
-				dateStr = xNullFunctions.dNull(dr("CheckDate"))
-				ds = ds & xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day) & CType(dateStr.Year, String)	'Date
-				ds = ds & PadValue(xNullFunctions.sNull(dr("PayeeName")), 20)	'Name
-				ds = ds & IIf(xNullFunctions.bNull(dr("Voided")), "V", " ")	'Void
-				ds = ds & "DR"	'filler
+				rowText = rowText & PadValueLeft(xNullFunctions.sNull(dr("BankAccountNumber")), 11)	'Account #
+				rowText = rowText & PadValueLeft(xNullFunctions.sNull(dr("CheckNumber")), 10)	'Check #
+				rowText = rowText & PadValueMoney(xNullFunctions.decNull(dr("Amount")), 11)	'Amt
+				checkDate = xNullFunctions.dNull(dr("CheckDate"))
+				rowText = rowText & xNullFunctions.Ensure2Digits(checkDate.Month) & xNullFunctions.Ensure2Digits(checkDate.Day) & CType(checkDate.Year, String)	'Date
+				rowText = rowText & PadValue(xNullFunctions.sNull(dr("PayeeName")), 20)	'Name
+				rowText = rowText & IIf(xNullFunctions.bNull(dr("Voided")), "V", " ")	'Void
+				rowText = rowText & "DR"	'filler
 
-				sw.WriteLine(ds)
+				sw.WriteLine(rowText)
 
 				'put the flag in the DB that these were archived.
 				update.Add("EXEC SavePosPayItem " & xNullFunctions.iNull(dr("PaymentID")) & "," & xNullFunctions.iNull(mPPFileID, 1))
@@ -940,32 +940,32 @@ nextentry:
 		Try
 			Dim update As New ArrayList
 			For Each dr As DataRow In mDS.Tables("PP").Rows
-				Dim ds As String = ""
-				Dim dateStr As Date = Nothing
+				Dim rowText As String = ""
+				Dim checkDate As Date = Nothing
 
 				'Record Type.
-				ds = ds & "62,"	'Record Type.
+				rowText = rowText & "62,"	'Record Type.
 
 				'Void Code.
-				ds = ds & IIf(xNullFunctions.bNull(dr("Voided")), "V", "") & ","
+				rowText = rowText & IIf(xNullFunctions.bNull(dr("Voided")), "V", "") & ","
 
 				'Account.
-				ds = ds & xNullFunctions.sNull(dr("BankAccountNumber")) & ","	'Account #
+				rowText = rowText & xNullFunctions.sNull(dr("BankAccountNumber")) & ","	'Account #
 
 				'Check Number.
-				ds = ds & xNullFunctions.sNull(dr("CheckNumber")) & ","	'Check #
+				rowText = rowText & xNullFunctions.sNull(dr("CheckNumber")) & ","	'Check #
 
 				'Check Total.
-				ds = ds & FormatNumber(xNullFunctions.decNull(dr("Amount")), 2, GroupDigits:=TriState.False) & ","	'Amt
+				rowText = rowText & FormatNumber(xNullFunctions.decNull(dr("Amount")), 2, GroupDigits:=TriState.False) & ","	'Amt
 
 				'Check Date.
-				dateStr = xNullFunctions.dNull(dr("CheckDate"))
-				ds = ds & xNullFunctions.Ensure2DigitYear(dateStr.Year) & xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day) & ","	'Date
+				checkDate = xNullFunctions.dNull(dr("CheckDate"))
+				rowText = rowText & xNullFunctions.Ensure2DigitYear(checkDate.Year) & xNullFunctions.Ensure2Digits(checkDate.Month) & xNullFunctions.Ensure2Digits(checkDate.Day) & ","	'Date
 
 				'Check Payee.
-				ds = ds & Trunc(xNullFunctions.sNull(dr("PayeeName")), 256)		'Name
+				rowText = rowText & Trunc(xNullFunctions.sNull(dr("PayeeName")), 256)		'Name
 
-				sw.WriteLine(ds)
+				sw.WriteLine(rowText)
 
 				'put the flag in the DB that these were archived.
 				update.Add("EXEC SavePosPayItem " & xNullFunctions.iNull(dr("PaymentID")) & "," & xNullFunctions.iNull(mPPFileID, 1))
@@ -1010,30 +1010,30 @@ nextentry:
 				lastDate = xNullFunctions.dNull(dr("CheckDate"))
 				CurAccount = xNullFunctions.sNull(dr("BankAccountNumber"))
 				CurBranch = xNullFunctions.sNull(dr("BranchIdentifier"))
-				Dim ds As String = ""
-				Dim dateStr As Date
+				Dim rowText As String = ""
+				Dim checkDate As Date
 
 				'create the item row
-				ds = ds & PadValueLeft(xNullFunctions.sNull(dr("BankAccountNumber")), 10)	'Account #
-				ds = ds & PadValueLeft(xNullFunctions.sNull(dr("CheckNumber")), 10)	'Check #
-				dateStr = xNullFunctions.dNull(dr("CheckDate"))
-				ds = ds & xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day) & xNullFunctions.Ensure2DigitYear(dateStr.Year)	'Date
+				rowText = rowText & PadValueLeft(xNullFunctions.sNull(dr("BankAccountNumber")), 10)	'Account #
+				rowText = rowText & PadValueLeft(xNullFunctions.sNull(dr("CheckNumber")), 10)	'Check #
+				checkDate = xNullFunctions.dNull(dr("CheckDate"))
+				rowText = rowText & xNullFunctions.Ensure2Digits(checkDate.Month) & xNullFunctions.Ensure2Digits(checkDate.Day) & xNullFunctions.Ensure2DigitYear(checkDate.Year)	'Date
 				If xNullFunctions.bNull(dr("Voided")) Then
 					' Voided items are written with a zero amount, "0.00" becoming "000", and do
 					' not count toward the control totals.
-					ds = ds & PadValueLeft(FormatNumber(0, 2).Replace(".", ""), 10)
+					rowText = rowText & PadValueLeft(FormatNumber(0, 2).Replace(".", ""), 10)
 				Else
 					' The amount is written in implied cents: 1234.5 formats as "1,234.50", then
 					' the period and comma are removed to give "123450", padded to 10.
-					ds = ds & PadValueLeft(FormatNumber(xNullFunctions.decNull(dr("Amount")), 2).Replace(".", "").Replace(",", ""), 10)	'Amt
+					rowText = rowText & PadValueLeft(FormatNumber(xNullFunctions.decNull(dr("Amount")), 2).Replace(".", "").Replace(",", ""), 10)	'Amt
 					cTotal = cTotal + xNullFunctions.decNull(dr("Amount"))
 					count = count + 1
 				End If
-				ds = ds & "  "
-				ds = ds & IIf(xNullFunctions.bNull(dr("Voided")), "1", "0")	'Void
-				ds = ds & "T"
+				rowText = rowText & "  "
+				rowText = rowText & IIf(xNullFunctions.bNull(dr("Voided")), "1", "0")	'Void
+				rowText = rowText & "T"
 
-				sw.WriteLine(ds)
+				sw.WriteLine(rowText)
 
 				'put the flag in the DB that these were archived.
 				update.Add("EXEC SavePosPayItem " & xNullFunctions.iNull(dr("PaymentID")) & "," & xNullFunctions.iNull(mPPFileID, 1))
@@ -1057,17 +1057,17 @@ nextentry:
 
 	Private Sub AddUnionControlRecord(ByRef sw As IO.StreamWriter, accountnumber As String, branch As String, totalitems As Integer, totalamount As Decimal)
 		Try
-			Dim ds As String = ""
-			ds = PadValueLeft(accountnumber, 10)
-			ds = ds & PadValueLeft(branch, 4)
-			ds = ds & PadValueLeft(totalitems, 6)
+			Dim rowText As String = ""
+			rowText = PadValueLeft(accountnumber, 10)
+			rowText = rowText & PadValueLeft(branch, 4)
+			rowText = rowText & PadValueLeft(totalitems, 6)
 			' The control record carries today's date, not the check date.
-			Dim dateStr As Date = Date.Today
-			ds = ds & xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day) & xNullFunctions.Ensure2DigitYear(dateStr.Year)	'Date
-			ds = ds & PadValueLeft(FormatNumber(totalamount, 2).Replace(".", "").Replace(",", ""), 10)	'Amt
-			ds = ds & "   "
-			ds = ds & "X"
-			sw.WriteLine(ds)
+			Dim controlDate As Date = Date.Today
+			rowText = rowText & xNullFunctions.Ensure2Digits(controlDate.Month) & xNullFunctions.Ensure2Digits(controlDate.Day) & xNullFunctions.Ensure2DigitYear(controlDate.Year)	'Date
+			rowText = rowText & PadValueLeft(FormatNumber(totalamount, 2).Replace(".", "").Replace(",", ""), 10)	'Amt
+			rowText = rowText & "   "
+			rowText = rowText & "X"
+			sw.WriteLine(rowText)
 		Catch
 			Throw
 		End Try
@@ -1084,27 +1084,27 @@ nextentry:
             'use an array to allow sorting of the data.
             Dim filtered() As DataRow = mDS.Tables("PP").Select("", "BankAccountNumber, CheckDate")
             For Each dr As DataRow In filtered
-                Dim ds As String = ""
-                Dim dateStr As Date
+                Dim rowText As String = ""
+                Dim checkDate As Date
 
                 'create the item row
-                ds = ds & IIf(xNullFunctions.bNull(dr("Voided")), "V", "C")
-                ds = ds & PadValueRight(xNullFunctions.sNull(dr("BankAccountNumber")), 13)
-                ds = ds & PadValueRight(xNullFunctions.sNull(dr("CheckNumber")), 10)
+                rowText = rowText & IIf(xNullFunctions.bNull(dr("Voided")), "V", "C")
+                rowText = rowText & PadValueRight(xNullFunctions.sNull(dr("BankAccountNumber")), 13)
+                rowText = rowText & PadValueRight(xNullFunctions.sNull(dr("CheckNumber")), 10)
                 If xNullFunctions.bNull(dr("Voided")) Then
-                    ds = ds & PadValueLeft(FormatNumber(0, 2).Replace(".", ""), 10)
+                    rowText = rowText & PadValueLeft(FormatNumber(0, 2).Replace(".", ""), 10)
                 Else
-                    ds = ds & PadValueLeft(FormatNumber(xNullFunctions.decNull(dr("Amount")), 2).Replace(".", "").Replace(",", ""), 10)
+                    rowText = rowText & PadValueLeft(FormatNumber(xNullFunctions.decNull(dr("Amount")), 2).Replace(".", "").Replace(",", ""), 10)
                     cTotal = cTotal + xNullFunctions.decNull(dr("Amount"))
                     count = count + 1
                 End If
-                dateStr = xNullFunctions.dNull(dr("CheckDate"))
-                ds = ds & xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day) & xNullFunctions.Ensure2DigitYear(dateStr.Year)	'Date
+                checkDate = xNullFunctions.dNull(dr("CheckDate"))
+                rowText = rowText & xNullFunctions.Ensure2Digits(checkDate.Month) & xNullFunctions.Ensure2Digits(checkDate.Day) & xNullFunctions.Ensure2DigitYear(checkDate.Year)	'Date
                 ' The payee field is added only when a name exists, so rows without one are
                 ' shorter.
-                ds = ds & IIf(xNullFunctions.sNull(dr("PayeeName")) <> "", PadValueLeft(xNullFunctions.sNull(dr("PayeeName")), 80), "")
+                rowText = rowText & IIf(xNullFunctions.sNull(dr("PayeeName")) <> "", PadValueLeft(xNullFunctions.sNull(dr("PayeeName")), 80), "")
 
-                sw.WriteLine(ds)
+                sw.WriteLine(rowText)
 
                 'put the flag in the DB that these were archived.
                 update.Add("EXEC SavePosPayItem " & xNullFunctions.iNull(dr("PaymentID")) & "," & xNullFunctions.iNull(mPPFileID, 1))
@@ -1133,30 +1133,30 @@ nextentry:
             'use an array to allow sorting of the data.
             Dim filtered() As DataRow = mDS.Tables("PP").Select("", "BankAccountNumber, CheckDate")
             For Each dr As DataRow In filtered
-                Dim ds As String = ""
-                Dim dateStr As Date
+                Dim rowText As String = ""
+                Dim checkDate As Date
 
                 'create the item row
-                ds = ds & "62"
-                ds = ds & IIf(xNullFunctions.bNull(dr("Voided")), "V", " ")
-                ds = ds & PadValue("", 19)
-                ds = ds & PadValueLeft(xNullFunctions.sNull(dr("BankAccountNumber")), 10)
-                ds = ds & PadValueLeft(xNullFunctions.sNull(dr("CheckNumber")), 15)
+                rowText = rowText & "62"
+                rowText = rowText & IIf(xNullFunctions.bNull(dr("Voided")), "V", " ")
+                rowText = rowText & PadValue("", 19)
+                rowText = rowText & PadValueLeft(xNullFunctions.sNull(dr("BankAccountNumber")), 10)
+                rowText = rowText & PadValueLeft(xNullFunctions.sNull(dr("CheckNumber")), 15)
                 If xNullFunctions.bNull(dr("Voided")) Then
-                    ds = ds & PadValueLeft("0", 13)
+                    rowText = rowText & PadValueLeft("0", 13)
                 Else
                     ' Multiplying by 100 and formatting with F0 gives whole cents, for example
                     ' 1234.56 becomes "123456".
                     Dim tmp As Decimal = xNullFunctions.decNull(dr("Amount")) * 100
-                    ds = ds & PadValueLeft(tmp.ToString("F0"), 13)
+                    rowText = rowText & PadValueLeft(tmp.ToString("F0"), 13)
                     cTotal = cTotal + xNullFunctions.decNull(dr("Amount"))
                     count = count + 1
                 End If
-                dateStr = xNullFunctions.dNull(dr("CheckDate"))
-                ds = ds & xNullFunctions.Ensure2DigitYear(dateStr.Year) & xNullFunctions.Ensure2Digits(dateStr.Month) & xNullFunctions.Ensure2Digits(dateStr.Day)	'Date
-                ds = ds & PadValue(xNullFunctions.sNull(dr("PayeeName")), 80)
+                checkDate = xNullFunctions.dNull(dr("CheckDate"))
+                rowText = rowText & xNullFunctions.Ensure2DigitYear(checkDate.Year) & xNullFunctions.Ensure2Digits(checkDate.Month) & xNullFunctions.Ensure2Digits(checkDate.Day)	'Date
+                rowText = rowText & PadValue(xNullFunctions.sNull(dr("PayeeName")), 80)
 
-                sw.WriteLine(ds)
+                sw.WriteLine(rowText)
 
                 'put the flag in the DB that these were archived.
                 update.Add("EXEC SavePosPayItem " & xNullFunctions.iNull(dr("PaymentID")) & "," & xNullFunctions.iNull(mPPFileID, 1))

@@ -392,8 +392,8 @@ Namespace ACHClasses
                     'Total Credits = Sum of al Amounts in 6 records where transaction code = '22' or '32'
                     'Compnay ID = Same number as field # 4
                     'Message Authentication Code = Blank
-                    Dim aDebitTotal As Decimal = 0
-                    Dim bDebitTotal As Decimal = 0
+                    Dim batchDebitTotal As Decimal = 0
+                    Dim batchCreditTotal As Decimal = 0
                     Dim TotalBatchRoutingNumber As Long = 0
                     Dim r6 As Record6
                     'Process each 6 record
@@ -412,10 +412,10 @@ Namespace ACHClasses
                         ' Codes 27 and 37 count as debits. Every other code, not only 22 and 32,
                         ' is added to the credit total.
                         If r6.TransactionCodeField = "27" Or r6.TransactionCodeField = "37" Then
-                            aDebitTotal += r6.DecimalAmount
+                            batchDebitTotal += r6.DecimalAmount
 
                         Else
-                            bDebitTotal = bDebitTotal + r6.DecimalAmount
+                            batchCreditTotal = batchCreditTotal + r6.DecimalAmount
                         End If
                         ' Counts entries only. Addenda lines are reflected in totalLineCount
                         ' instead.
@@ -428,8 +428,8 @@ Namespace ACHClasses
 
                     TotalRoutingNumber += TotalBatchRoutingNumber
                     Dim lTotalRtNumLen As Integer = TotalRoutingNumber.ToString.Length
-                    FileDebitAmountTotal += aDebitTotal
-                    FileCreditAmountTotal += bDebitTotal
+                    FileDebitAmountTotal += batchDebitTotal
+                    FileCreditAmountTotal += batchCreditTotal
 
                     ' The file total above received this batch hash before it is cut to 10 digits.
                     ' The file-level hash needs its own trimming.
@@ -453,9 +453,9 @@ Namespace ACHClasses
                     'Entry Hash Total
                     stringValue2.Append(Functions.PadValueLeft(TotalBatchRoutingNumber, 10))
                     'Total Debit Entry
-                    stringValue2.Append(Functions.PadValueMoney(aDebitTotal, 12))
+                    stringValue2.Append(Functions.PadValueMoney(batchDebitTotal, 12))
                     'Total Credit Entery
-                    stringValue2.Append(Functions.PadValueMoney(bDebitTotal, 12))
+                    stringValue2.Append(Functions.PadValueMoney(batchCreditTotal, 12))
                     'Company ID Number "Field 4"
                     stringValue2.Append(Functions.PadValue(mr5CompanyIDField1, 10))
                     'Message Authentication code = Blank

@@ -197,7 +197,7 @@ Namespace ACHClassesCAN
                 ' The sequence number sits in a 7-character left-padded slot after the trace
                 ' prefix. An 8-character prefix therefore fills the 15-character trace field
                 ' exactly.
-                stringValue.Append(Functions.PadValue(CStr(mTraceNumberField) & Functions.PadValueLeft(CStr(mSeqNum), 7), 15))
+                stringValue.Append(Functions.PadValue(mTraceNumberField & Functions.PadValueLeft(CStr(mSeqNum), 7), 15))
                 totalLineCount += 1
                 nachaSB.AppendLine(stringValue.ToString)
                 For Each r7 As Record7 In Record7s
