@@ -101,7 +101,7 @@ Partial Class frmInvoiceEntry
                     _logger.ForContext("MethodName", MethodBase.GetCurrentMethod().Name).Warning(ex, ex.Message)
                 End Try
                 If bShow = True Then
-                    '05.28.12 #1593 - added the vendor address to the combobox 
+                    'added the vendor address to the combobox 
                     Dim vName = AlmeVo.xNullFunctions.sNull(drI("VendorName"), , True) &
                         IIf(mFS.ShowVendorAddress,
                             IIf(AlmeVo.xNullFunctions.sNull(drI("Address1"), , True) = "", "", " (" & AlmeVo.xNullFunctions.sNull(drI("Address1"), , True) & ")"),
@@ -193,7 +193,7 @@ Partial Class frmInvoiceEntry
             Dim ds As New DataSet
             Dim sSQL As String = ""
 
-            '8/12/2015 #505721 add proper class support for employee with Div
+            'proper class support for employee with Div
             sSQL = "EXEC LoadEmployees"
             ' Both tables go into one DataSet because each Employee is built from its row together
             ' with the division assignments in "Divs". The list is not limited to the selected
@@ -331,10 +331,9 @@ Partial Class frmInvoiceEntry
             ' A NULL CombinePayments column reads as True, so payments are combined by default.
             sSql = "SELECT ISNULL(CombinePayments, 1) AS CombinePayments FROM Vendors WHERE VendorID = " & AlmeVo.xNullFunctions.iNull(vID, 1, True)
 
-            '1/7/08 #1491
             Globals.DT.SelectScalarObject(sSql, b, "b", sMsg)
 
-            Return CBool(b)
+            Return b
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -356,10 +355,9 @@ Partial Class frmInvoiceEntry
 
             sSql = "SELECT Requires1099 FROM Vendors WHERE VendorID = " & AlmeVo.xNullFunctions.iNull(vID, 1, True)
 
-            '1/7/08 #1491
             Globals.DT.SelectScalarObject(sSql, b, "b", sMsg)
 
-            Return CBool(b)
+            Return b
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -383,7 +381,6 @@ Partial Class frmInvoiceEntry
                 Dim sSQL As String = ""
                 sSQL = "SELECT CASE WHEN TrackVendorInsurance = 1 THEN dbo.GetInsuranceStatusForVendor(" & AlmeVo.xNullFunctions.iNull(vID, 1, True) & ") ELSE 1 END FROM MgmtCoSettings"
 
-                '1/23/08 #1491
                 Globals.DT.SelectScalarObject(sSQL, ins, "i", sMsg)
 
                 ' Only status 0 or 2 counts as expired. When TrackVendorInsurance is not 1 the

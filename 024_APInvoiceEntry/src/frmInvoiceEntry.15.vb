@@ -245,7 +245,7 @@ Partial Public Class frmInvoiceEntry
                         End If
                     Next
                     'Get client payment workflow
-                    If cmbClient.PaymentWorkflowDef.APApprovedComp OrElse .APBasis = 1 Then
+                    If cmbClient.PaymentWorkflowDef.APApprovedComp OrElse .APBasis = Enums.AccountingBasis.Accrual Then
                         If cmbClient.PaymentWorkflowDef.APApproved = True AndAlso cmbClient.PaymentWorkflowDef.APApprovedNum > 1 AndAlso GetCheckBoxValue_THREADSAFE(chkPostToGL) = False Then
                             sql = "UPDATE APApprovals SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE ApproverType = 0 AND InvoiceID = " & xNullFunctions.iNull(.InvoiceID, 1, True)
                             DT.Update(sql, erMsg)
@@ -296,7 +296,7 @@ Partial Public Class frmInvoiceEntry
                             ' When APBasis is 1 and the invoice is not posted, a Post action is
                             ' added and the invoice is saved again with the picker's posting date.
                             ' This happens before the payment is loaded.
-                            If Me.curInvoice.APPosted = False And Me.curInvoice.APBasis = 1 Then
+                            If Me.curInvoice.APPosted = False And Me.curInvoice.APBasis = Enums.AccountingBasis.Accrual Then
                                 Me.curInvoice.NewWorkFlowActions.Add(Enums.WorkFlowActionTypes.Post)
                                 Me.curInvoice.PostingDate = GetDTPValue_THREADSAFE(dtpPostingDate)
                                 If Not Me.curInvoice.Save(erMsg) Then Return False

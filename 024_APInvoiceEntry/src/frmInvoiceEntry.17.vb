@@ -163,10 +163,10 @@ Partial Public Class frmInvoiceEntry
             If Not bIsLoading Then mBChanged = True
             If GetInvoiceEntryComboBoxSelectedItemTHREADSAFE(cboClients) Is Nothing Then Exit Sub
             Dim vend As InvoiceClient = CType(GetInvoiceEntryComboBoxSelectedItemTHREADSAFE(cboClients), InvoiceClient)
-            Dim nextChk As TGCheckBox = GetNextCheckbox(chk, CType(vend, InvoiceClient).PaymentWorkflowDef)
+            Dim nextChk As TGCheckBox = GetNextCheckbox(chk, vend.PaymentWorkflowDef)
             ' And binds tighter than Or here, so chkBoardApproved drives the next step only when
             ' board approval is required. Every other checkbox always drives its next step.
-            If chk Is chkBoardApproved And RequiresBoardApproval(CType(vend, InvoiceClient).PaymentWorkflowDef) Or chk IsNot chkBoardApproved Then
+            If chk Is chkBoardApproved And RequiresBoardApproval(vend.PaymentWorkflowDef) Or chk IsNot chkBoardApproved Then
                 Select Case nextChk.Name
                     Case "chkAPApproved"
                         ' The next step is enabled only while chk is checked and its Num is below

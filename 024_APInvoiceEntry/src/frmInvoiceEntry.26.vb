@@ -153,7 +153,7 @@ Partial Public Class frmInvoiceEntry
             ' The open-period check applies only to an invoice that is not fully paid, has APBasis
             ' 0, and uses payment method -1 or -2. Answering No in the closed-period prompt
             ' cancels the save and returns focus to the payment date.
-            If Not curInvoice.IsFullyPaid() And curInvoice.APBasis = 0 Then
+            If Not curInvoice.IsFullyPaid() And curInvoice.APBasis = AlmeVo.Enums.AccountingBasis.Cash Then
                 If CType(cboPaymentMethods.SelectedItem, ListItem).Value = -1 Or CType(cboPaymentMethods.SelectedItem, ListItem).Value = -2 Then 'AP or CC
                     If Not CCSettings.AllowPostingToThisPeriod(curClientID, AlmeVo.Enums.ClosingTypes.PayableClosing, dtpPaymentDate.Value) Then
                         If Not ClosedPeriodMsgBox(Me, gUsr, False, "") Then
@@ -164,7 +164,7 @@ Partial Public Class frmInvoiceEntry
                 End If
             End If
 
-            Dim bValidateAndPostToGL As Boolean = curInvoice.APBasis = 0 And chkPostToGL.Checked
+            Dim bValidateAndPostToGL As Boolean = curInvoice.APBasis = AlmeVo.Enums.AccountingBasis.Cash And chkPostToGL.Checked
 
             ' The worker is started before the status form opens. ShowDialog blocks this handler
             ' until that form is closed, so LoadDocuments below runs only after that.

@@ -115,7 +115,7 @@ Partial Public Class frmInvoiceEntry
                         Dim sWhere As String = ""
                         ' Payment type -3 is the Central Disbursing case named in the message
                         ' below. Any count above zero from the stored procedure blocks the void.
-                        If curInvoice.PaymentTypeID = -3 Then
+                        If curInvoice.PaymentTypeID = Enums.PaymentTypes.CentralDisbursing Then
                             'prevent voiding Central Disbursing Invoices that have had payments made upon them
                             sWhere = "EXEC [CheckForCDPayments] " & xNullFunctions.iNull(curInvoice.InvoiceID, 1, True)
                             Dim uiCount As Integer = 0
@@ -151,8 +151,8 @@ Partial Public Class frmInvoiceEntry
                             'Void logic
 
                             If reason.ShowDialog = Windows.Forms.DialogResult.OK = True Then
-                                'EXT-38 prevent voiding of Avid payments to data file that has been submitted over 1 day from arbitrary number. (3pm EST)
-                                If curInvoice.PaymentTypeID = -10 Then
+                                'prevent voiding of Avid payments to data file that has been submitted over 1 day from arbitrary number. (3pm EST)
+                                If curInvoice.PaymentTypeID = Enums.PaymentTypes.Avid Then
                                     If curInvoice.Payments.ToArray.Any(Function(p As APClasses.Payment) p.AvidSubmissionStatus <> "PENDING" AndAlso p.AvidSubmissionStatus <> "ERRORED" AndAlso p.AvidSubmissionStatus <> "") Then
                                         ' This Windows zone ID also follows daylight saving time,
                                         ' so the 3pm cut-off is Eastern local time all year.
@@ -331,7 +331,6 @@ Partial Public Class frmInvoiceEntry
                 lblInsuranceExpired.Visible = False
             End If
 
-            'MCB-321
             pbVendorSwitch.Visible = rVendor.Checked
             pbViewVendor.Visible = rVendor.Checked
             pbViewEmployee.Visible = rEmployee.Checked And cboEmployees.SelectedItem IsNot Nothing

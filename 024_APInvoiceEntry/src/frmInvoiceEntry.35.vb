@@ -136,15 +136,13 @@ Partial Public Class frmInvoiceEntry
                 If SaveInvoice(mInvoiceSaveErMsg, mReloadINvoice) Then
                     mbInvoiceSaved = True
                 Else
-                    Dim resulter As Dictionary(Of String, String) = PackageBWError(mInvoiceSaveErMsg)
-                    e.Result = resulter
+                    e.Result = PackageBWError(mInvoiceSaveErMsg)
                     FsThemeFix()
                     Exit Sub
                 End If
             Catch ex As Exception
                 mbInvoiceSaved = False
-                Dim resulter As Dictionary(Of String, String) = PackageBWError(ex.Message)
-                e.Result = resulter
+                e.Result = PackageBWError(ex.Message)
                 _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod.Name).Error(ex, ex.Message)
                 Exit Sub
             End Try

@@ -108,8 +108,8 @@ Partial Public Class frmInvoiceEntry
 
 #Region "Company Search Combobox"
     Private Sub cb_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles cb.KeyDown
-        ' Down arrow (key value 40) opens the closed list, and the key is not processed further.
-        If e.KeyValue = 40 And Not cb.DroppedDown Then
+        ' Down arrow opens the closed list, and the key is not processed further.
+        If e.KeyValue = Keys.Down And Not cb.DroppedDown Then
             cb.DroppedDown = True
             e.Handled = True
         End If

@@ -178,7 +178,7 @@ Partial Public Class frmInvoiceEntry
                         SetControlEnable_THREADSAFE(chkReceived, False)
                         SetControlEnable_THREADSAFE(chkValidated, False)
                         SetControlEnable_THREADSAFE(chkPostToGL, False)
-                        SetControlEnable_THREADSAFE(chkRejected, False) 'GB 7570
+                        SetControlEnable_THREADSAFE(chkRejected, False)
 
                         ' Central Disbursing is added only for clients flagged CentralDisbursing.
                         ' The cast expects a client to be selected in cboClients.
@@ -226,7 +226,6 @@ Partial Public Class frmInvoiceEntry
             SetMLTextBoxText_THREADSAFE(txtVendorNotes, curInvoice.VendorNotes)
             SetTextBoxText_THREADSAFE(txtPONumber, curInvoice.PONumber)
 
-            'GB-7411
             For Each payterm As ListItem In cboPaymentTerms.Items
                 ' With AcctTermID 0, the first term whose Tag reads as True through bNull is
                 ' picked instead of matching by value.
@@ -253,8 +252,8 @@ Partial Public Class frmInvoiceEntry
                     Exit For
                 End If
             Next
-            'Only add if it doesn 't exist in the list of Payment Types (for GBII-739)
-            If Not PayTypeExists AndAlso curInvoice.PaymentTypeID <> -8 Then
+            'Only add if it doesn 't exist in the list of Payment Types
+            If Not PayTypeExists AndAlso curInvoice.PaymentTypeID <> Enums.PaymentTypes.TBD Then
                 ' Add the Payment Type to the Combobox that is removed/disabled and selected
                 Dim sPayType As String = Enums.GetNameFromEnum([Enum].GetName(GetType(Enums.PaymentTypes), curInvoice.PaymentTypeID))
                 Dim thePayType As New ListItem(sPayType, curInvoice.PaymentTypeID)
@@ -447,7 +446,7 @@ Partial Public Class frmInvoiceEntry
                         SetDTPValue_THREADSAFE(dtpRejected, curInvoice.RejectedDate)
                         If curInvoice.RejectedBy < 0 Then
                             SetComboSelectedIndex_THREADSAFE(cboRejectedBy, 2)
-                        ElseIf CStr(curInvoice.RejectedByName) <> "" Then
+                        ElseIf curInvoice.RejectedByName <> "" Then
                             AddAndSelectComboItem_THREADSAFE(cboRejectedBy, curInvoice.RejectedByName)
                         Else
                             ' RejectedBy is used directly as a list position here, so its values
@@ -494,18 +493,16 @@ Partial Public Class frmInvoiceEntry
             ' finished.
             bIsLoading = False
 
-            ''added for GBR7546   then tweaked for ESCBUG-44
             If GetComboSelectedItemTHREADSAFE(cboPaymentMethods) IsNot Nothing AndAlso
                Not curInvoice.IsFullyPaid AndAlso
-               Not GetCheckBoxValue_THREADSAFE(chkReadyToPay) Then ''new condition added for ESCBUG-44
+               Not GetCheckBoxValue_THREADSAFE(chkReadyToPay) Then
                 ' Re-runs the payment-method handler after loading. This happens only when a
                 ' method is selected and the invoice is neither fully paid nor marked ready to
                 ' pay.
                 cboPaymentMethods_SelectedIndexChanged(Me, EventArgs.Empty)
             End If
 
-            ''GBR-11335
-            If Not curInvoice.IsFullyPaid AndAlso (CType(curInvoice.PaymentTypeID, Integer) = -2 Or CType(curInvoice.PaymentTypeID, Integer) = -1) Then
+            If Not curInvoice.IsFullyPaid AndAlso (curInvoice.PaymentTypeID = Enums.PaymentTypes.Online Or curInvoice.PaymentTypeID = Enums.PaymentTypes.ManualCheck) Then
                 ' Opened for unpaid invoices with payment type -1 or -2. Nothing in this method
                 ' sets the column back to read-only.
                 SetDGColumnReadOnly_THREADSAFE(dgILIS, colExtendedPrice, False)

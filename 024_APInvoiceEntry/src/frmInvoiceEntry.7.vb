@@ -170,11 +170,11 @@ Partial Public Class frmInvoiceEntry
                                 ' several rows match, the last one wins.
                                 If Not theGrid Is Nothing AndAlso theGrid.SelectedItem IsNot Nothing Then
                                     Dim SelectedClientID As Integer = 0
-                                    Dim selgrialclient As InvoiceClient = theGrid.SelectedItem
-                                    If selgrialclient.DefaultPaymentGLAccountID <> 0 Then
-                                        SelectedClientID = selgrialclient.DefaultPaymentGLAccountID
+                                    Dim selectedGridClient As InvoiceClient = theGrid.SelectedItem
+                                    If selectedGridClient.DefaultPaymentGLAccountID <> 0 Then
+                                        SelectedClientID = selectedGridClient.DefaultPaymentGLAccountID
                                     Else
-                                        SelectedClientID = selgrialclient.LastPaymentGLAccountID1
+                                        SelectedClientID = selectedGridClient.LastPaymentGLAccountID1
                                     End If
                                     If BankItem.Value = SelectedClientID Then selBank = BankItem
 

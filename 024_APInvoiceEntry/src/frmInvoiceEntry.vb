@@ -64,8 +64,6 @@ Partial Public Class frmInvoiceEntry
 
     Private mFS As InvoiceFormSettings
 
-    ' DB 1000
-    ' DB 1072
 #End Region
 
 #Region " Employee Payees "
@@ -100,10 +98,7 @@ Partial Public Class frmInvoiceEntry
 
 #End Region
 
-#Region "SF-195"
-#End Region
-
-#Region "DB 8127"
+#Region " Rental Owners "
     Private mArRentalOwners As ArrayList
 #End Region
     Private mARPostingCodes As ArrayList

@@ -68,7 +68,7 @@ Public Class frmMultiApproval
 
 #Region "Methods"
 
-        '15330 add activated ev to overcome datagrid autosize issue
+        'activated event added to overcome datagrid autosize issue
         Private Sub frmMultiApproval_Activated(sender As Object, e As EventArgs) Handles Me.Activated
             LoggingService.MethodTimeLogger.Enter(Reflection.MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", New Object() {sender, e}, False)
             Dim sw = Stopwatch.StartNew()
@@ -152,7 +152,7 @@ Public Class frmMultiApproval
                         End If
                     End If
                 Next
-                '15330 resize columns after loading approvers
+                'resize columns after loading approvers
                 dgMain.ClearSelection()
                 dgMain.AutoResizeColumns()
 

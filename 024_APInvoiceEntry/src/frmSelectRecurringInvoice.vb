@@ -62,7 +62,7 @@ Public Class frmSelectRecurringInvoice
         ' handler's real signature. If the handler is renamed or its parameters change, these
         ' strings and arrays must change too.
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Activated", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch8995 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
 
@@ -76,13 +76,13 @@ Public Class frmSelectRecurringInvoice
             ' block still records the elapsed time.
             Throw
         Finally
-            perfStopwatch8995.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Activated", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch8995.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Activated", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
     Private Sub frmSelectRecurringInvoice_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Load", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch9765 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
 
@@ -109,14 +109,14 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Load", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch9765.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Load", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch9765.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Load", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
 
     Private Sub btnSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect.Click
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("btnSelect_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch3432 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
 
@@ -136,13 +136,13 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("btnSelect_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch3432.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("btnSelect_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch3432.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("btnSelect_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("btnCancel_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch9197 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
 
@@ -153,8 +153,8 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("btnCancel_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch9197.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("btnCancel_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch9197.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("btnCancel_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
 
@@ -163,7 +163,7 @@ Public Class frmSelectRecurringInvoice
     ''' </summary>
     Private Sub SelectToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectToolStripMenuItem.Click, dgMain.DoubleClick
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("SelectToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch2651 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
             ' Going through btnSelect keeps the selection check and the DialogResult rules in one
@@ -173,14 +173,14 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("SelectToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch2651.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("SelectToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch2651.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("SelectToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
 
     Private Sub ViewLineItemsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewLineItemsToolStripMenuItem.Click
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("ViewLineItemsToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch9798 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
             Dim SQL As String = ""
@@ -265,8 +265,8 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("ViewLineItemsToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch9798.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("ViewLineItemsToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch9798.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("ViewLineItemsToolStripMenuItem_Click", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
     ''' <summary>
@@ -276,7 +276,7 @@ Public Class frmSelectRecurringInvoice
     ''' </summary>
     Private Sub LoadCell(ByRef dg As DataGridView, ByVal colName As String, ByVal value As Object)
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("LoadCell", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(DataGridView).MakeByRefType(), GetType(String), GetType(Object)}, Nothing), "AP.New Invoice Entry", New Object() {dg, colName, value}, False)
-        Dim perfStopwatch3905 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
 
@@ -316,14 +316,14 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("LoadCell", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(DataGridView).MakeByRefType(), GetType(String), GetType(Object)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch3905.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("LoadCell", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(DataGridView).MakeByRefType(), GetType(String), GetType(Object)}, Nothing), perfStopwatch3905.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("LoadCell", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(DataGridView).MakeByRefType(), GetType(String), GetType(Object)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
 
     Private Sub dgMain_KeyDown(sender As Object, e As KeyEventArgs) Handles dgMain.KeyDown
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_KeyDown", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.KeyEventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch3653 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
             ' By default the grid moves the selection down one row on Enter. Suppressing that
@@ -335,14 +335,14 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_KeyDown", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.KeyEventArgs)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch3653.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_KeyDown", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.KeyEventArgs)}, Nothing), perfStopwatch3653.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_KeyDown", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.KeyEventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
 
     Private Sub dgMain_KeyPress(sender As Object, e As KeyPressEventArgs) Handles dgMain.KeyPress
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_KeyPress", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.KeyPressEventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch0601 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
             ' Chr(Keys.Enter) is the carriage return character, Chr(13). Enter selects through the
@@ -355,14 +355,14 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_KeyPress", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.KeyPressEventArgs)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch0601.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_KeyPress", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.KeyPressEventArgs)}, Nothing), perfStopwatch0601.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_KeyPress", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.KeyPressEventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
 
     Private Sub frmSelectRecurringInvoice_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Paint", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.PaintEventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch9892 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
             ' Panel1 has a transparent background, so this gradient also shows behind the header
@@ -372,14 +372,14 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Paint", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.PaintEventArgs)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch9892.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Paint", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.PaintEventArgs)}, Nothing), perfStopwatch9892.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("frmSelectRecurringInvoice_Paint", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.Windows.Forms.PaintEventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
 
     Private Sub dgMain_SelectionChanged(sender As Object, e As EventArgs) Handles dgMain.SelectionChanged
         LoggingService.MethodTimeLogger.Enter(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_SelectionChanged", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), "AP.New Invoice Entry", New Object() {sender, e}, False)
-        Dim perfStopwatch2011 = Stopwatch.StartNew()
+        Dim perfStopwatch = Stopwatch.StartNew()
 
         Try
 
@@ -387,8 +387,8 @@ Public Class frmSelectRecurringInvoice
             LoggingService.MethodTimeLogger.Fault(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_SelectionChanged", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), ex)
             Throw
         Finally
-            perfStopwatch2011.Stop()
-            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_SelectionChanged", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch2011.ElapsedMilliseconds, "AP.New Invoice Entry")
+            perfStopwatch.Stop()
+            LoggingService.MethodTimeLogger.Log(GetType(frmSelectRecurringInvoice).GetMethod("dgMain_SelectionChanged", System.Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(System.EventArgs)}, Nothing), perfStopwatch.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
 End Class

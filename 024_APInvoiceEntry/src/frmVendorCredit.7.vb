@@ -352,7 +352,7 @@ Partial Public Class frmVendorCredit
         Try
             ' The dropdown is opened only when it is closed. Marking the key handled stops the
             ' default down-arrow behaviour.
-            If e.KeyValue = 40 And cb.DroppedDown = False Then ' down arrow
+            If e.KeyValue = Keys.Down And cb.DroppedDown = False Then ' down arrow
                 cb.DroppedDown = True
                 e.Handled = True
             End If
