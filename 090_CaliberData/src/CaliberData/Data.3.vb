@@ -206,7 +206,7 @@ Partial Public Class Data
                 End With
                 If gUsr.Password <> "" Then
                     If String.Compare(gUsr.Password, psw) = 0 Then
-                        If gUsr.UserType <> 0 Then 'only employees can use this module for now
+                        If gUsr.UserType <> AlmeVo.Enums.UserTypes.Employee Then 'only employees can use this module for now
                             eMsg = "Not an employee, user cannot log into this system."
                             Return False
                         End If
@@ -245,7 +245,7 @@ Partial Public Class Data
 
                     If gUsr.Password <> "" Then
                         If String.Compare(gUsr.Password, psw) = 0 Then
-                            If gUsr.UserType <> 0 Then 'only employees can use this module for now
+                            If gUsr.UserType <> AlmeVo.Enums.UserTypes.Employee Then 'only employees can use this module for now
                                 eMsg = "Not an employee"
                                 Return False
                             End If
@@ -303,7 +303,7 @@ Partial Public Class Data
             Ser = Nothing
             If gUsr.Password <> "" Then
                 If String.Compare(gUsr.Password, psw) = 0 Then
-                    If gUsr.UserType <> 0 Then 'only employees can use this module for now
+                    If gUsr.UserType <> AlmeVo.Enums.UserTypes.Employee Then 'only employees can use this module for now
                         eMsg = "Not an employee"
                         Return False
                     End If
@@ -338,9 +338,9 @@ Partial Public Class Data
         MethodTimeLogger.Enter(GetType(Data).GetMethod("PostGLEntries", New Type() {GetType(ArrayList).MakeByRefType(), GetType(String).MakeByRefType()}), "GL.Posting", New Object() {arGLEntries, eMsg}, True)
         Dim sw = Stopwatch.StartNew()
         Try
-            Dim gotJ As Boolean = False
+            Dim UseWebService As Boolean = False
             If mSettings.ConnectionType = Enums.ConnectionTypes.WebServiceOnly Then
-                gotJ = True
+                UseWebService = True
             End If
             'Direct connection
             If mSettings.ConnectionType = Enums.ConnectionTypes.DirectSQL Or
@@ -398,7 +398,7 @@ Partial Public Class Data
 
                 Else
                     If mSettings.ConnectionType = Enums.ConnectionTypes.DirectLog Then
-                        gotJ = True
+                        UseWebService = True
                     Else
                         eMsg = "Direct connection failed for the following reason:  Unable to open connection."
                         Return False
@@ -453,7 +453,7 @@ Partial Public Class Data
                     _logger.ForContext("Data Access Exception", System.Reflection.MethodBase.GetCurrentMethod().Name, False).Error("Binary service connection unavailable ({BinaryServer}:{BinaryServerPort})", Me.mSettings.BinaryServer, Me.mSettings.BinaryServerPort)
 
                     If mSettings.ConnectionType = Enums.ConnectionTypes.BinaryLog Then
-                        gotJ = True
+                        UseWebService = True
                     Else
                         eMsg = "Remote connection failed for the following reason:  Binary service connection unavailable."
                         Return False
@@ -461,7 +461,7 @@ Partial Public Class Data
                 End If
             End If
             'Webservice connection
-            If gotJ Then
+            If UseWebService Then
                 Try
                     Dim dst As New DataSet
                     Dim cnt As Integer = 0

@@ -122,7 +122,7 @@ Public Class SQLData
             mCMD.CommandType = CommandType.StoredProcedure
             Dim result As Object = Nothing
             result = mCMD.ExecuteScalar
-            scalarObject = CType(result, Object)
+            scalarObject = result
         Catch ex As SqlException
             erMsg = ex.ToString
             Return False

@@ -410,13 +410,13 @@ Public Class frmDXConnectionSettings
             Dim connectionSettings As frmDXMultipleConnections = New frmDXMultipleConnections(o)
             If connectionSettings.ShowDialog() = DialogResult.OK AndAlso connectionSettings.HasSelection Then
                 mSettings = connectionSettings.SelectedCS
-                Dim junk As String = ""
+                Dim saveError As String = ""
                 ' The chosen settings are saved right away and a failed save is reported.
                 ' Reloading the fields then fires the change handlers, which reset the test flags
                 ' and enable Save.
-                Dim bSaved As Boolean = mSettings.Save(junk)
+                Dim bSaved As Boolean = mSettings.Save(saveError)
                 If Not bSaved Then
-                    MsgBox("An error occurred while attempting to save these settings.  The error was:  " & junk, MsgBoxStyle.Exclamation, "Save Settings Error")
+                    MsgBox("An error occurred while attempting to save these settings.  The error was:  " & saveError, MsgBoxStyle.Exclamation, "Save Settings Error")
                 End If
 
                 LoadConnectionSetting()
