@@ -756,7 +756,7 @@ Public Class Column
                     If mComboTableDataField = "LockBoxCode" Then
                         'Specific for LockBox Code
                         'Start with the number provided, then strip leading spaces and zeros
-                        Dim moreone As Boolean = True
+                        Dim keepTrying As Boolean = True
                         Dim orgVal As String = dataoutput
 
                         ' Adds ClientID to the combo table itself when it is absent. Every
@@ -780,7 +780,7 @@ Public Class Column
                         ' or when one character is left: "0042" tries "0042", "042" and "42".
                         ' This branch has no early return, so a hit falls through to the final
                         ' Trim and a miss ends as "0".
-                        While moreone
+                        While keepTrying
                             Dim search As String = mComboTableDataField & "=" & sNull(orgVal)
                             Dim r As DataRow() = mComboTable.Select(search)
                             For Each myRow As DataRow In r
@@ -799,17 +799,17 @@ Public Class Column
                             Next
 
                             If getTAcct Then
-                                moreone = False
+                                keepTrying = False
                             Else
                                 If orgVal.Length > 1 Then
                                     Dim c As Char = orgVal.Substring(0, 1)
                                     If c = " " Or c = "0" Then
                                         orgVal = orgVal.Substring(1)
                                     Else
-                                        moreone = False
+                                        keepTrying = False
                                     End If
                                 Else
-                                    moreone = False
+                                    keepTrying = False
                                 End If
                             End If
                         End While

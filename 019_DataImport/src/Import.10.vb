@@ -98,7 +98,7 @@ Partial Public Class Import
                 mDTErrors = dr.Table.Clone
             End If
             ' The row is added before ErrorMsg exists, so ItemArray fills only the source columns.
-            mDTErrors.Rows.Add(CType(dr, DataRow).ItemArray)
+            mDTErrors.Rows.Add(dr.ItemArray)
             If Not mDTErrors.Columns.Contains("ErrorMsg") Then
                 mDTErrors.Columns.Add("ErrorMsg")
             End If

@@ -58,14 +58,14 @@ Partial Public Class Import
                 cnt.MailingMatrices.Add(setting)
             Next
             For Each setting As MailingMatrixSetting In cnt.MailingMatrices
-                Dim statmm = 0
+                Dim defaultMatrixID = 0
                 cMailingMatrixDefault = Nothing
                 Dim cMailMatrixDefaultByType As MailMatrixDefaultByType = Nothing
-                ' Only the first matching default row is used. If none matches, statmm stays 0 and
+                ' Only the first matching default row is used. If none matches, defaultMatrixID stays 0 and
                 ' that value goes into the type lookup below.
                 For Each dsr As DataRow In mmMDS.Tables("MMDefault").Select("Correspondence = " & xNullFunctions.sNull(setting.Correspondence, 1, True))
                     cMailingMatrixDefault = New MailingMatrixDefault(dsr)
-                    statmm = AlmeVo.xNullFunctions.iNull(dsr("MailingMatrixID"), 0, True)
+                    defaultMatrixID = AlmeVo.xNullFunctions.iNull(dsr("MailingMatrixID"), 0, True)
                     Exit For
                 Next
                 ' Only the contact type passed in is looked up. If several rows match, the last
@@ -74,19 +74,19 @@ Partial Public Class Import
                     Case AlmeVo.Enums.MMContactDefaultTypes.Engineer
                         For Each mmdsr As DataRow In mmMDS.Tables("MM").Select("ContactType = " _
                         & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.MMContactDefaultTypes.Engineer, 1, True) _
-                        & " AND CorrespondenceTypeID = " & AlmeVo.xNullFunctions.iNull(statmm, 1, True))
+                        & " AND CorrespondenceTypeID = " & AlmeVo.xNullFunctions.iNull(defaultMatrixID, 1, True))
                             cMailMatrixDefaultByType = New MailMatrixDefaultByType(mmdsr)
                         Next
                     Case AlmeVo.Enums.MMContactDefaultTypes.Everyone
                         For Each mmdsr As DataRow In mmMDS.Tables("MM").Select("ContactType = " _
                         & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.MMContactDefaultTypes.Everyone, 1, True) _
-                        & " AND CorrespondenceTypeID = " & AlmeVo.xNullFunctions.iNull(statmm, 1, True))
+                        & " AND CorrespondenceTypeID = " & AlmeVo.xNullFunctions.iNull(defaultMatrixID, 1, True))
                             cMailMatrixDefaultByType = New MailMatrixDefaultByType(mmdsr)
                         Next
                     Case AlmeVo.Enums.MMContactDefaultTypes.Occupant
                         For Each mmdsr As DataRow In mmMDS.Tables("MM").Select("ContactType = " _
                         & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.MMContactDefaultTypes.Occupant, 1, True) _
-                        & " AND CorrespondenceTypeID = " & AlmeVo.xNullFunctions.iNull(statmm, 1, True))
+                        & " AND CorrespondenceTypeID = " & AlmeVo.xNullFunctions.iNull(defaultMatrixID, 1, True))
                             cMailMatrixDefaultByType = New MailMatrixDefaultByType(mmdsr)
                         Next
                 End Select

@@ -5,10 +5,8 @@ Imports CommonClasses
 
 Partial Public Class Import
 
-    ' CHG0031738
     Private Function MSIUSEONLY__WriteUnitContactRowWithGroup(ByRef dr As DataRow, ByVal AccountNumberSetting As AlmeVo.Enums.AccountNumberSettings, ByVal arBasis As Integer, ByVal iClientID As Integer, ByRef dsUnits As DataSet, ByRef erMsg As String) As Boolean
 
-        'BUG19609 - Add iClientID below
         Try
 
             Dim bTemp, bAccountIsNew, bCanSave As Boolean
@@ -124,7 +122,7 @@ Partial Public Class Import
             myUnit.GroupID = iGroupID
             If dr.Table.Columns.Contains("Block") Then myUnit.Block = xNullFunctions.sNull(dr("Block"), 0, True)
             If dr.Table.Columns.Contains("FilingNumber") Then myUnit.FilingNumber = xNullFunctions.sNull(dr("FilingNumber"), 0, True)
-            'BUG19487  trap for Builder 
+            'trap for Builder 
             If xNullFunctions.sNull(dr("OccFirstName1"), 0, True).ToString.Trim.ToUpper = "BLDR" Then
                 myUnit.Vacant = True
                 dr("OccFirstName1") = ""
@@ -305,7 +303,6 @@ Partial Public Class Import
                 Next
             End If
 
-            'BUG22380
             bAccountIsNew = False
 
             'we may have matched the unit but not the unit account.  if the account has been created, try to find the occupant.
@@ -415,7 +412,6 @@ Partial Public Class Import
                 End If
             Next
 
-            'BUG23262
             If myOccDataContact.DisplayName = "" Then
                 myOccDataContact.DisplayName = xNullFunctions.sNull(dr("OccDisplayName"), 0, True)
             End If
@@ -484,7 +480,6 @@ Partial Public Class Import
                 bTemp = True
             End If
 
-            'BUG20622
             'if all fields are equivilant to owner, don't import occ.
             If myOccDataContact.Address1 = myDataContact.Address1 And myOccDataContact.Address2 = myDataContact.Address2 And myOccDataContact.City = myDataContact.City And myOccDataContact.State = myDataContact.State And myOccDataContact.ZipCode = myDataContact.ZipCode And myOccDataContact.FirstName1 = myDataContact.FirstName1 And myOccDataContact.LastName1 = myDataContact.LastName1 And myOccDataContact.LastName2 = myDataContact.LastName2 Then
                 bTemp = False
@@ -568,12 +563,11 @@ Partial Public Class Import
             newUnitAccountContact.UnitAccountContactID = iOwnerContactID
             Dim bOwnerLinkCreation As Boolean
             bOwnerLinkCreation = True
-            'BUG19270 
             Dim dra1() As DataRow = dsUnits.Tables("ExistingLinkContactToUnitAccount").Select("UnitAccountID = " & xNullFunctions.iNull(myUnitAccount.ID, 1, True) & " AND ContactID = " & xNullFunctions.iNull(myDataContact.ContactID, 1, True))
             For iPos = 0 To dra1.Length - 1
                 Dim dre As DataRow = dra1(iPos)
-                'BUG17055 dont create occ if occ can not occupy.
-                'BUG17337-if the unit account is found do not recreate the contact record.
+                'dont create occ if occ can not occupy.
+                'if the unit account is found do not recreate the contact record.
                 bOwnerLinkCreation = False
                 If bTemp Then
                     newUnitAccountContact.IsOccupant = False
@@ -597,7 +591,6 @@ Partial Public Class Import
             If bTemp Then
                 If bCanSave Then
 
-                    'BUG19270
                     Dim bOccupantLinkCreation As Boolean
                     bOccupantLinkCreation = True
 

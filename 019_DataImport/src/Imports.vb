@@ -167,7 +167,7 @@ Partial Public Class Import
 					coContact.Address1 = AlmeVo.xNullFunctions.sNull(dr("Address1"))
 					coContact.Address2 = AlmeVo.xNullFunctions.sNull(dr("Address2"))
 					coContact.InCareOf = AlmeVo.xNullFunctions.sNull(dr("OwnerInCareOf"))
-					'2024-07-05 [CPRT-7451]: Issue in Import ( owner and occupant contact ) with SameAsUnit data.
+					'Import ( owner and occupant contact ) with SameAsUnit data takes the unit's number.
 					coContact.UnitNumber = auUnit.UnitNumber
 					coContact.City = AlmeVo.xNullFunctions.sNull(dr("City"))
 					coContact.State = AlmeVo.xNullFunctions.sNull(dr("State"))
@@ -450,7 +450,7 @@ Partial Public Class Import
 					'-----------------------
 					If bSave Or bSaveEmail Then
 						For Each em As CommonClasses.EmailAddress In coContact.EmailAddresses
-							'09/06/2023 [CPRT-4367] Checking if ContactID is 0. It's new contact.
+							'Checking if ContactID is 0. It's new contact.
 							If coContact.ContactID <> 0 Then
 								' RefID is set again because the addresses were built with the
 								' ContactID from before the save, which is 0 for a new
@@ -600,8 +600,8 @@ Partial Public Class Import
 								End If
 							End If
 						End If
-						'2023-06-19 [CPRT-6156]: Unit Billing Parameters not saved using the Import module spreadsheet in AR app-module section.
-						'2023-07-12 [CPRT-6156]: BillingParameter Import issue get null parameter Value and fixing the if block.
+						'Unit Billing Parameters are saved from the Import module spreadsheet in AR app-module section.
+						'A BillingParameter with a null parameter Value is not imported.
 						If dc.ColumnName.StartsWith("UBP__") AndAlso AlmeVo.xNullFunctions.sNull(dr(dc.ColumnName), 0, True) <> "" Then
 							' A non-numeric suffix throws here. The outer Catch then returns
 							' False with the exception message.

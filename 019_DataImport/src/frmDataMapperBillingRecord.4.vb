@@ -563,9 +563,9 @@ Partial Public Class frmDataMapperBillingRecord
             col.SourceCols.Clear()
             For Each sourceRow As DataGridViewRow In dgExcelSource.Rows
                 tmpSourceCol = sourceRow.Tag
-                If tmpSourceCol.DestinationCols.Contains(CType(col, Column)) AndAlso _
-                Not col.SourceCols.Contains(CType(tmpSourceCol, Column)) Then
-                    col.SourceCols.Add(CType(tmpSourceCol, Column))
+                If tmpSourceCol.DestinationCols.Contains(col) AndAlso _
+                Not col.SourceCols.Contains(tmpSourceCol) Then
+                    col.SourceCols.Add(tmpSourceCol)
                 End If
             Next
         Next

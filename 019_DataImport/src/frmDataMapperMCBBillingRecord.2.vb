@@ -98,10 +98,10 @@ Partial Public Class frmDataMapperMCBBillingRecord
         '------------------------------------------
         For Each dr As DataRow In dT.Rows
             ' One ImportDefinition is added per row, in query order, holding only the name and ID.
-            Dim importdef_Renamed As New ImportDefinition()
-            importdef_Renamed.ImportDefinitionName = AlmeVo.xNullFunctions.sNull(dr("DefinitionName"), 0, True)
-            importdef_Renamed.ImportDefinitionID = CInt(AlmeVo.xNullFunctions.iNull(dr("ImportDefinitionID"), 0, True))
-            Me.mArImportDefinitions.Add(importdef_Renamed)
+            Dim definition As New ImportDefinition()
+            definition.ImportDefinitionName = AlmeVo.xNullFunctions.sNull(dr("DefinitionName"), 0, True)
+            definition.ImportDefinitionID = CInt(AlmeVo.xNullFunctions.iNull(dr("ImportDefinitionID"), 0, True))
+            Me.mArImportDefinitions.Add(definition)
         Next dr
 
 
@@ -137,15 +137,15 @@ Partial Public Class frmDataMapperMCBBillingRecord
 
         '----------------------
         'add them to the combo
-        Dim drxx As DataRow
+        Dim typeRow As DataRow
         ' An empty filter keeps every row, and the sort puts the combo items in ImportTypeName
         ' order, not database order.
-        For Each drxx In mDTType.Select("", "ImportTypeName")
+        For Each typeRow In mDTType.Select("", "ImportTypeName")
             ' The stored ImportTypeEnum integer is cast back to Globals.ImportTypes so each combo
             ' item carries its typed import kind.
-            Dim itempx As New ImportTypeObject(AlmeVo.xNullFunctions.sNull(drxx("ImportTypeName"), 0, True), CInt(AlmeVo.xNullFunctions.iNull(drxx("ImportTypeID"), 0, True)), AlmeVo.xNullFunctions.sNull(drxx("TableName"), 0, True), AlmeVo.xNullFunctions.sNull(drxx("IdentityField"), 0, True), CType(CInt(AlmeVo.xNullFunctions.iNull(drxx("ImportTypeEnum"), 0, True)), Globals.ImportTypes))
-            cmbImporttype.Items.Add(itempx)
-        Next drxx
+            Dim typeItem As New ImportTypeObject(AlmeVo.xNullFunctions.sNull(typeRow("ImportTypeName"), 0, True), CInt(AlmeVo.xNullFunctions.iNull(typeRow("ImportTypeID"), 0, True)), AlmeVo.xNullFunctions.sNull(typeRow("TableName"), 0, True), AlmeVo.xNullFunctions.sNull(typeRow("IdentityField"), 0, True), CType(CInt(AlmeVo.xNullFunctions.iNull(typeRow("ImportTypeEnum"), 0, True)), Globals.ImportTypes))
+            cmbImporttype.Items.Add(typeItem)
+        Next typeRow
 
 
     End Sub

@@ -200,10 +200,10 @@ Partial Public Class frmDataMapperMCBBillingRecord
             ' Clone copies only the structure, so the destination starts with no rows; Copy gives
             ' the source its own rows. The header and first-data-row options were applied to the
             ' sheet when it was evaluated, so the copy is passed on as it is.
-            Dim destTata As DataTable = mDS.Tables(0).Clone
+            Dim destData As DataTable = mDS.Tables(0).Clone
             Dim srcData As DataTable = mExDS.Tables(0).Copy
 
-            If Not mImport.TestImport(mImportProcess.DestinationCols, destTata, srcData, erMsg, mImportProcess,
+            If Not mImport.TestImport(mImportProcess.DestinationCols, destData, srcData, erMsg, mImportProcess,
                                       False, 0) Then
                 erMsg = "Test Failed: " & erMsg
                 mImport = Nothing
