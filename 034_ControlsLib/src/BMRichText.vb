@@ -262,7 +262,7 @@ Public Class BMRichText
 
 	Private Sub ddFontSize_KeyDown(sender As Object, e As KeyEventArgs)
 
-		If e.KeyValue = 13 Then
+		If e.KeyValue = Keys.Enter Then
 			Dim newVal As Single
 			If Single.TryParse(ddFont.Text, newVal) = False Then
 				newVal = 8.0

@@ -58,6 +58,6 @@ Public Class BMTreeViewNode
         ' Created with id 0 and no owner collection; the string goes into cell 0, not into the
         ' Text property.
         MyBase.New(0, Nothing)
-        Me.SetValue(0, CObj(nodeSTR))
+        Me.SetValue(0, nodeSTR)
     End Sub
 End Class

@@ -161,7 +161,7 @@ Partial Public Class DJDataGridView
 
     Public Property RowTemplate As Size
         Get
-            Return mrt
+            Return mRowTemplate
         End Get
         Set(value As Size)
 

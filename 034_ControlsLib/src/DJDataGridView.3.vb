@@ -31,7 +31,7 @@ Partial Public Class DJDataGridView
     Dim mOrderSentence As String = String.Empty
     Dim mLoadInBatchSizes As Boolean = False
     Dim mScrollToLastRow As Boolean = True
-    Dim mrt As New System.Drawing.Size(0, 0)
+    Dim mRowTemplate As New System.Drawing.Size(0, 0)
     ' Find: Set Headers PV & PM
     ' NOTE: In the GridBy29 version this code handling filtering, indexing, sorting was much simpler.
 
@@ -135,7 +135,7 @@ Partial Public Class DJDataGridView
     ''' comma; with none, parameters(1) does not exist and the call throws.
     ''' </summary>
     Public Function HandleLikeOperator(filter As String, operation As String) As String
-        ' Step 1: Identify `StartsWith(` in the string
+        ' Identify `StartsWith(` in the string
         Dim searchString As String = operation & "("
 
         Dim currentIndex As Integer = 0
@@ -166,7 +166,7 @@ Partial Public Class DJDataGridView
             ' comma, so commas inside it are kept.
             Dim searchValue As String = parameters(1).Trim().Trim("'"c)
 
-            ' Step 4: Convert to a wildcard query and advance current char to end of search query
+            ' Convert to a wildcard query and advance current char to end of search query
             Dim replacement As String = ""
             Select Case operation
                 Case "StartsWith"
@@ -191,7 +191,7 @@ Partial Public Class DJDataGridView
                 filter = filter.Substring(0, currentIndex) & $"{searchParam1} LIKE " & replacement & filter.Substring(endIndex + 1)
             End If
 
-            ' Step 5 Move the search index to the end of the replacement
+            ' Move the search index to the end of the replacement
             currentIndex += replacement.Length
         End While
 

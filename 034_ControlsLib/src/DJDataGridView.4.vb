@@ -570,10 +570,7 @@ Partial Public Class DJDataGridView
 
     Public Property RowHeadersVisible() As Boolean
         Get
-            Dim rhw As Boolean
-
-            rhw = False
-            Return rhw
+            Return False
         End Get
         Set(ByVal value As Boolean)
         End Set

@@ -104,8 +104,7 @@ Partial Public Class DecimalTextBox
     Public ReadOnly Property DecimalText() As Decimal
         Get
             ' Trimmed because the key filter can let spaces into the text.
-            Dim tStr As String = Me.Text.Trim
-            Return xNullFunctions.decNull(tStr)
+            Return xNullFunctions.decNull(Me.Text.Trim)
         End Get
     End Property
 End Class

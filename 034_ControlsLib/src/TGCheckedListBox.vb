@@ -73,8 +73,8 @@ Public Class TGCheckedListBox
         Dim listItems = MyBase.Items
         For Each cbi As CheckedListBoxItem In listItems
             ' An item whose Value is Nothing makes GetType throw.
-            Dim itemType As Type = DirectCast(cbi.Value, Object).[GetType]()
-            ar.Add(CTypeDynamic(DirectCast(cbi.Value, Object), itemType))
+            Dim itemType As Type = cbi.Value.[GetType]()
+            ar.Add(CTypeDynamic(cbi.Value, itemType))
         Next
         Return ar
     End Function
@@ -274,12 +274,12 @@ Public Class ObservableCLBRangeCollection(Of T)
         ' item twice.
         MyBase.Items.Add(obj)
         Me.mChecked.Add([checked])
-        RaiseEvent ItemAdded(DirectCast(obj, Object), [checked])
+        RaiseEvent ItemAdded(obj, [checked])
     End Sub
     Public Overloads Sub Add(ByVal obj As T)
         MyBase.Items.Add(obj)
         Me.mChecked.Add(False)
-        RaiseEvent ItemAdded(DirectCast(obj, Object), False)
+        RaiseEvent ItemAdded(obj, False)
     End Sub
 
     ' adds a list of items to the collection
@@ -288,7 +288,7 @@ Public Class ObservableCLBRangeCollection(Of T)
         For Each i As T In collection
             MyBase.Items.Add(i)
             Me.mChecked.Add(False)
-            RaiseEvent ItemAdded(CType(i, Object), False)
+            RaiseEvent ItemAdded(i, False)
         Next
     End Sub
     Public Overloads Sub RemoveAt(ByVal i As Integer)
@@ -307,12 +307,12 @@ Public Class ObservableCLBRangeCollection(Of T)
     Public Overloads Sub Insert(ByVal iIndex As Integer, ByVal obj As T)
         MyBase.Items.Insert(iIndex, obj)
         Me.mChecked.Insert(iIndex, False)
-        RaiseEvent ItemInserted(iIndex, DirectCast(obj, Object), False)
+        RaiseEvent ItemInserted(iIndex, obj, False)
     End Sub
     Public Overloads Sub Insert(ByVal iIndex As Integer, ByVal obj As T, ByVal bChecked As Boolean)
         MyBase.Items.Insert(iIndex, obj)
         Me.mChecked.Insert(iIndex, bChecked)
-        RaiseEvent ItemInserted(iIndex, DirectCast(obj, Object), bChecked)
+        RaiseEvent ItemInserted(iIndex, obj, bChecked)
     End Sub
     Public Event ItemAdded(obj As Object, checked As Boolean)
     Public Event ItemChecked(i As Integer, checked As Boolean)

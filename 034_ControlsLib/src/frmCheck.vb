@@ -55,7 +55,7 @@ Public Class frmCheck
         Me.Height = pbMain.Height + Panel1.Height + (Me.Height - Me.ClientRectangle.Height)
     End Sub
 
-    Private Sub btnStub_Click(sender As Object, e As EventArgs) Handles btnBack.Click
+    Private Sub btnBack_Click(sender As Object, e As EventArgs) Handles btnBack.Click
         If listCheckImages.Count > 0 Then
             ' The button text doubles as state. " Back" means the front is showing, and it must
             ' match the designer text, leading space included.
