@@ -658,7 +658,7 @@ Public Class DelinquencyUnitItems
         Dim tFeeAmount As Decimal = 0D
         Try
 
-            Dim arFeeTypeIDS As New ArrayList     ' fix defect #6165
+            Dim arFeeTypeIDS As New ArrayList
             If mArFeesToPost Is Nothing Then
                 mAROriginalFees = New ArrayList
 
@@ -1961,7 +1961,7 @@ Public Class DelinquencyUnitItems
                 Return du.SendStatement
             End If
         Else
-            ' New Phase. Never send statements for optional stages even if it is
+            ' Never send statements for optional stages even if it is
             ' the one that sets the delinquent stage
             Return (Not du.SendStatementOptional) AndAlso du.SendStatement
         End If
@@ -2013,7 +2013,6 @@ Public Class DelinquencyUnitItems
     ''' the highest compare order; new items against the reference order only.
     ''' </summary>
     Public Function CalculateSendLetter() As Boolean
-        Dim bSend As Boolean
         mTemplateIDs = New ArrayList
         For Each edItem As ExistingDelinquencyUnitItem In ExistingDelinquencyItems
             If edItem.ProcessCBValue AndAlso edItem.SendLetterProperty Then
@@ -2034,8 +2033,7 @@ Public Class DelinquencyUnitItems
                 End If
             End If
         Next
-        bSend = mTemplateIDs.Count > 0
-        Return bSend
+        Return mTemplateIDs.Count > 0
     End Function
 
     ''' <summary>

@@ -186,7 +186,7 @@ Public Class frmConfigureInterestProcess
     ''' Only digits, a single "." and Backspace get through. Text can still arrive by other means,
     ''' which is why save checks IsNumeric again.
     ''' </summary>
-    Private Sub txtFeeCharge_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPercent.KeyPress
+    Private Sub txtPercent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPercent.KeyPress
         If Not IsNumeric(e.KeyChar) Then
             If e.KeyChar = "." Then
                 If sender.Text.Contains(CChar(".")) Then e.Handled = True

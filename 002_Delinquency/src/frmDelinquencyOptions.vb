@@ -164,7 +164,7 @@ Public Class frmDelinquencyOptions
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
         If chkAssessFees.Checked Then
-            '2006.01.05 MR00000306 Cant set the fees to 0 and save
+            'Cant set the fees to 0 and save
             Dim idr As DataRow
             ' Only included rows are checked; an amount of 0 or less stops the close, and the
             ' dialog stays open because DialogResult is not set.

@@ -460,12 +460,10 @@ Public Class frmDelinquencyProcess
         Dim t1 As New Stopwatch()
         t1.Start()
         Try
-            Dim xRet As TreeListNode
             Dim parNode As TreeListNode
             parNode = tvMain.AppendNode("DUMMYNODE", parID)
             parNode.SetValue(0, "DUMMYNODE")
-            xRet = parNode
-            Return xRet
+            Return parNode
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)

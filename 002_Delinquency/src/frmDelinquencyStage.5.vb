@@ -20,7 +20,7 @@ Partial Public Class frmDelinquencyStage
         Me.chkNoAdvanceIfNextDuesAmount.Enabled = chkNoActionIf.Checked
     End Sub
 
-    Private Sub RadButton1_Click(sender As System.Object, e As System.EventArgs) Handles btnClientOverrides.Click
+    Private Sub btnClientOverrides_Click(sender As System.Object, e As System.EventArgs) Handles btnClientOverrides.Click
         ' Opens modally, so this form waits until the overrides dialog closes.
         Dim f As New frmConfigDelinquencyStageOverride(mDS, AlmeVo.Enums.DelinquencyEditModes.DirectEditing, -1, mProcessName,
                                                        False)
@@ -99,7 +99,7 @@ Partial Public Class frmDelinquencyStage
 
     End Sub
 
-    Private Sub PictureBox2_Click(sender As System.Object, e As System.EventArgs) Handles pbNextDues.Click
+    Private Sub pbNextDues_Click(sender As System.Object, e As System.EventArgs) Handles pbNextDues.Click
         ToolTips.ToolTipFunctions.GetNaviToolTip(sender)
     End Sub
 

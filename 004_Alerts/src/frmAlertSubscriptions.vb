@@ -355,7 +355,7 @@ Public Class frmAlertSubscriptions
     ''' to True raises it once more, which changes nothing because every row is already checked. The
     ''' box therefore stays checked and acts as a button.
     ''' </summary>
-    Private Sub cbCheckAll_CheckedChanged_1(sender As Object, e As EventArgs) Handles cbCheckAll.CheckedChanged
+    Private Sub cbCheckAll_CheckedChanged(sender As Object, e As EventArgs) Handles cbCheckAll.CheckedChanged
         SetChecked(True)
         cbCheckAll.Checked = True
     End Sub

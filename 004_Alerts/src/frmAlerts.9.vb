@@ -37,7 +37,7 @@ Partial Public Class frmAlerts
             Try
 
                 Select Case iRefType
-                    Case 1 ' Client
+                    Case AlmeVo.Enums.ObjectTypes.Client
                         Dim oResult As Object = Nothing
                         Dim sClientName As String = ""
 
@@ -59,7 +59,7 @@ Partial Public Class frmAlerts
                         Else
                             sMessage = defaultMsg
                         End If
-                    Case 3 ' Unit
+                    Case AlmeVo.Enums.ObjectTypes.Unit
                         Dim rAddressCount As New DataSet
                         Dim alParams As New ArrayList
                         alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@UnitID", ParameterDirection.Input, 0))
@@ -89,7 +89,7 @@ Partial Public Class frmAlerts
                                 sMessage = defaultMsg
                             End If
                         End If
-                    Case 5 ' Violation
+                    Case AlmeVo.Enums.ObjectTypes.Violation
                         Dim oResult As Object = Nothing
                         Dim sViolationNumber As String = ""
 
@@ -108,7 +108,7 @@ Partial Public Class frmAlerts
                         Else
                             sMessage = defaultMsg
                         End If
-                    Case 6 ' Work Order
+                    Case AlmeVo.Enums.ObjectTypes.Maintenance ' Work Order
                         Dim oResult As Object = Nothing
                         Dim sWorkOrderName As String = ""
 
@@ -128,7 +128,7 @@ Partial Public Class frmAlerts
                         Else
                             sMessage = defaultMsg
                         End If
-                    Case 13 ' Unit Account
+                    Case AlmeVo.Enums.ObjectTypes.UnitAccount
                         Dim oResult As Object = Nothing
                         Dim sAccountNumber As String = ""
 
@@ -148,7 +148,7 @@ Partial Public Class frmAlerts
                         Else
                             sMessage = defaultMsg
                         End If
-                    Case 14 ' Vendor
+                    Case AlmeVo.Enums.ObjectTypes.Vendor
                         Dim oResult As Object = Nothing
                         Dim sVendorName As String = ""
 
@@ -168,7 +168,7 @@ Partial Public Class frmAlerts
                         Else
                             sMessage = defaultMsg
                         End If
-                    Case 18 ' Invoice
+                    Case AlmeVo.Enums.ObjectTypes.Invoice
                         Dim oResult As Object = Nothing
                         Dim sInvoiceNumber As String = ""
 
@@ -188,7 +188,7 @@ Partial Public Class frmAlerts
                         Else
                             sMessage = defaultMsg
                         End If
-                    Case 25 ' Client Contact
+                    Case AlmeVo.Enums.ObjectTypes.ClientContact
                         Dim oResult As Object = Nothing
                         Dim sContactName As String = ""
 
@@ -209,7 +209,7 @@ Partial Public Class frmAlerts
                         End If
                     ' The text is labelled as a delinquency but shows the account number that the
                     ' delinquency belongs to.
-                    Case 47 ' Delinquency - Note: Redirects to Account
+                    Case AlmeVo.Enums.ObjectTypes.Delinquency ' Delinquency - Note: Redirects to Account
                         Dim oResult As Object = Nothing
                         Dim sAccountNumber As String = ""
 
@@ -229,7 +229,7 @@ Partial Public Class frmAlerts
                         Else
                             sMessage = defaultMsg
                         End If
-                    Case 53 ' Architectural
+                    Case AlmeVo.Enums.ObjectTypes.Architectural
                         Dim rContactCount As New DataSet
                         Dim alParams As New ArrayList
                         alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@ArchitecturalID", ParameterDirection.Input, 0))

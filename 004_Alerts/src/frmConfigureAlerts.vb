@@ -471,82 +471,79 @@ Public Class frmConfigureAlerts
         residenceBusinessStable.Name = GetNameBasedOnType(residenceBusinessStable.AlertType)
         mARStaticAlertTypes.Add(residenceBusinessStable)
 
-        ' #26063
         Dim paychangeFound As New StaticAlertType
         paychangeFound.AlertType = AlertEventTypes.ChangeOfPayFound
         paychangeFound.Name = GetNameBasedOnType(paychangeFound.AlertType)
         mARStaticAlertTypes.Add(paychangeFound)
 
-        ' #26976
         Dim bankNotSupported As New StaticAlertType
         bankNotSupported.AlertType = AlertEventTypes.BankNotSupported
         bankNotSupported.Name = GetNameBasedOnType(bankNotSupported.AlertType)
         mARStaticAlertTypes.Add(bankNotSupported)
 
 
-        ' #29672 - renamed for #28043
         Dim KYCDocumentauthentication As New StaticAlertType
         KYCDocumentauthentication.AlertType = AlertEventTypes.KYCDocumentAuthentication
         KYCDocumentauthentication.Name = GetNameBasedOnType(KYCDocumentauthentication.AlertType)
         mARStaticAlertTypes.Add(KYCDocumentauthentication)
 
-        Dim alertType45 As New StaticAlertType
-        alertType45.AlertType = CType(45, AlertEventTypes)
-        alertType45.Name = GetNameBasedOnType(alertType45.AlertType)
-        mARStaticAlertTypes.Add(alertType45)
+        Dim paymentGatewayTransactionPosted As New StaticAlertType
+        paymentGatewayTransactionPosted.AlertType = AlertEventTypes.PaymentGateway_TransactionPosted
+        paymentGatewayTransactionPosted.Name = GetNameBasedOnType(paymentGatewayTransactionPosted.AlertType)
+        mARStaticAlertTypes.Add(paymentGatewayTransactionPosted)
 
-        Dim alertType46 As New StaticAlertType
-        alertType46.AlertType = CType(46, AlertEventTypes)
-        alertType46.Name = GetNameBasedOnType(alertType46.AlertType)
-        mARStaticAlertTypes.Add(alertType46)
+        Dim paymentGatewayTransactionSettled As New StaticAlertType
+        paymentGatewayTransactionSettled.AlertType = AlertEventTypes.PaymentGateway_TransactionSettled
+        paymentGatewayTransactionSettled.Name = GetNameBasedOnType(paymentGatewayTransactionSettled.AlertType)
+        mARStaticAlertTypes.Add(paymentGatewayTransactionSettled)
 
-        Dim alertType47 As New StaticAlertType
-        alertType47.AlertType = CType(47, AlertEventTypes)
-        alertType47.Name = GetNameBasedOnType(alertType47.AlertType)
-        mARStaticAlertTypes.Add(alertType47)
+        Dim paymentGatewayTransactionRejected As New StaticAlertType
+        paymentGatewayTransactionRejected.AlertType = AlertEventTypes.PaymentGateway_TransactionRejected
+        paymentGatewayTransactionRejected.Name = GetNameBasedOnType(paymentGatewayTransactionRejected.AlertType)
+        mARStaticAlertTypes.Add(paymentGatewayTransactionRejected)
 
-        Dim alertType48 As New StaticAlertType
-        alertType48.AlertType = CType(48, AlertEventTypes)
-        alertType48.Name = GetNameBasedOnType(alertType48.AlertType)
-        mARStaticAlertTypes.Add(alertType48)
+        Dim paymentGatewayAddPropertySuccessful As New StaticAlertType
+        paymentGatewayAddPropertySuccessful.AlertType = AlertEventTypes.PaymentGateway_AddPropertySuccessful
+        paymentGatewayAddPropertySuccessful.Name = GetNameBasedOnType(paymentGatewayAddPropertySuccessful.AlertType)
+        mARStaticAlertTypes.Add(paymentGatewayAddPropertySuccessful)
 
-        Dim alertType49 As New StaticAlertType
-        alertType49.AlertType = CType(49, AlertEventTypes)
-        alertType49.Name = GetNameBasedOnType(alertType49.AlertType)
-        mARStaticAlertTypes.Add(alertType49)
+        Dim paymentGatewayAddPropertyFailed As New StaticAlertType
+        paymentGatewayAddPropertyFailed.AlertType = AlertEventTypes.PaymentGateway_AddPropertyFailed
+        paymentGatewayAddPropertyFailed.Name = GetNameBasedOnType(paymentGatewayAddPropertyFailed.AlertType)
+        mARStaticAlertTypes.Add(paymentGatewayAddPropertyFailed)
 
-        Dim alertType50 As New StaticAlertType
-        alertType50.AlertType = CType(50, AlertEventTypes)
-        alertType50.Name = GetNameBasedOnType(alertType50.AlertType)
-        mARStaticAlertTypes.Add(alertType50)
+        Dim paymentGatewayRemoveProperty As New StaticAlertType
+        paymentGatewayRemoveProperty.AlertType = AlertEventTypes.PaymentGateway_RemoveProperty
+        paymentGatewayRemoveProperty.Name = GetNameBasedOnType(paymentGatewayRemoveProperty.AlertType)
+        mARStaticAlertTypes.Add(paymentGatewayRemoveProperty)
 
-        Dim alertType51 As New StaticAlertType
-        alertType51.AlertType = CType(51, AlertEventTypes)
-        alertType51.Name = GetNameBasedOnType(alertType51.AlertType)
-        mARStaticAlertTypes.Add(alertType51)
+        Dim escrowDocsRequested As New StaticAlertType
+        escrowDocsRequested.AlertType = AlertEventTypes.EscrowDocsRequested
+        escrowDocsRequested.Name = GetNameBasedOnType(escrowDocsRequested.AlertType)
+        mARStaticAlertTypes.Add(escrowDocsRequested)
 
-        Dim alertType53 As New StaticAlertType
-        alertType53.AlertType = CType(53, AlertEventTypes)
-        alertType53.Name = GetNameBasedOnType(alertType53.AlertType)
-        mARStaticAlertTypes.Add(alertType53)
+        Dim managementCompanyArchitectural As New StaticAlertType
+        managementCompanyArchitectural.AlertType = AlertEventTypes.ManagementCompanyArchitectural
+        managementCompanyArchitectural.Name = GetNameBasedOnType(managementCompanyArchitectural.AlertType)
+        mARStaticAlertTypes.Add(managementCompanyArchitectural)
 
-        Dim alertType54 As New StaticAlertType With {.AlertType = CType(54, AlertEventTypes), .Name = GetNameBasedOnType(CType(54, AlertEventTypes))}
-        mARStaticAlertTypes.Add(alertType54)
+        Dim chargebackPosted As New StaticAlertType With {.AlertType = AlertEventTypes.ChargebackPosted, .Name = GetNameBasedOnType(AlertEventTypes.ChargebackPosted)}
+        mARStaticAlertTypes.Add(chargebackPosted)
 
-        Dim alertType57 As New StaticAlertType With {.AlertType = CType(57, AlertEventTypes), .Name = GetNameBasedOnType(CType(57, AlertEventTypes))}
-        mARStaticAlertTypes.Add(alertType57)
+        Dim veltalixBatchSubmissionSuccess As New StaticAlertType With {.AlertType = AlertEventTypes.VeltalixBatchSubmissionSuccess, .Name = GetNameBasedOnType(AlertEventTypes.VeltalixBatchSubmissionSuccess)}
+        mARStaticAlertTypes.Add(veltalixBatchSubmissionSuccess)
 
-        Dim alertType58 As New StaticAlertType With {.AlertType = CType(58, AlertEventTypes), .Name = GetNameBasedOnType(CType(58, AlertEventTypes))}
-        mARStaticAlertTypes.Add(alertType58)
+        Dim veltalixBatchSubmissionFailure As New StaticAlertType With {.AlertType = AlertEventTypes.VeltalixBatchSubmissionFailure, .Name = GetNameBasedOnType(AlertEventTypes.VeltalixBatchSubmissionFailure)}
+        mARStaticAlertTypes.Add(veltalixBatchSubmissionFailure)
 
-        Dim alertType59 As New StaticAlertType With {.AlertType = CType(59, AlertEventTypes), .Name = GetNameBasedOnType(CType(59, AlertEventTypes))}
-        mARStaticAlertTypes.Add(alertType59)
+        Dim avidBatchSubmissionSuccess As New StaticAlertType With {.AlertType = AlertEventTypes.AvidBatchSubmissionSuccess, .Name = GetNameBasedOnType(AlertEventTypes.AvidBatchSubmissionSuccess)}
+        mARStaticAlertTypes.Add(avidBatchSubmissionSuccess)
 
-        Dim alertType60 As New StaticAlertType With {.AlertType = CType(60, AlertEventTypes), .Name = GetNameBasedOnType(CType(60, AlertEventTypes))}
-        mARStaticAlertTypes.Add(alertType60)
+        Dim avidBatchSubmissionFailure As New StaticAlertType With {.AlertType = AlertEventTypes.AvidBatchSubmissionFailure, .Name = GetNameBasedOnType(AlertEventTypes.AvidBatchSubmissionFailure)}
+        mARStaticAlertTypes.Add(avidBatchSubmissionFailure)
 
-        Dim alertType61 As New StaticAlertType With {.AlertType = CType(61, AlertEventTypes), .Name = GetNameBasedOnType(CType(61, AlertEventTypes))}
-        mARStaticAlertTypes.Add(alertType61)
+        Dim invoicePostedClosedPeriod As New StaticAlertType With {.AlertType = AlertEventTypes.InvoicePostedClosedPeriod, .Name = GetNameBasedOnType(AlertEventTypes.InvoicePostedClosedPeriod)}
+        mARStaticAlertTypes.Add(invoicePostedClosedPeriod)
 
     End Sub
 #End Region

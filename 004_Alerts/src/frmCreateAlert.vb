@@ -336,7 +336,7 @@ Partial Public Class frmCreateAlert
             ' The selected item is a ComboObj whose ID holds an AlertEventTypes value. Each Case
             ' must list the same types as the matching Case in btnSave_Click, or a type would be
             ' shown with one panel and saved with another.
-            Select Case DirectCast(DirectCast(cmbAlertTypes.SelectedItem, Object), ComboObj).ID
+            Select Case DirectCast(cmbAlertTypes.SelectedItem, ComboObj).ID
                 Case AlertEventTypes.AccountBalanceThreshold
                     pnlAccountBalance.Visible = True
                     Dim c As ComboObj = Nothing

@@ -103,8 +103,7 @@ namespace ToolTips
             catch (Exception exc)
             {
                 ProjectData.SetProjectError(exc);
-                Exception ex = exc;
-                Interaction.MsgBox(ex.ToString(), MsgBoxStyle.Exclamation, null);
+                Interaction.MsgBox(exc.ToString(), MsgBoxStyle.Exclamation, null);
                 ProjectData.ClearProjectError();
             }
         }

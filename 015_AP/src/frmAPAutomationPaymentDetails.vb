@@ -398,11 +398,11 @@ Public Class frmAPAutomationPaymentDetails
     ''' Loads Avid payment history for the specific payment
     ''' </summary>
     Private Sub LoadAvidPaymentHistory()
-        ' Step 1: Prepare the paymentIds list for the SP call
+        ' Prepare the paymentIds list for the SP call
         Dim paymentIds As New List(Of Integer) From {_paymentId}
         ' One-item list, the same as the payment list above. The procedure filters on both.
         Dim batchIds As New List(Of Integer) From {_batchId}
-        ' Step 2: Create the dataset and add the SP result to the dataset
+        ' Create the dataset and add the SP result to the dataset
         Dim ds As New DataSet()
 
         Dim storeProcedure As String = "[AP_GetAvidPaymentsHistory_APAutomation]"
@@ -411,10 +411,10 @@ Public Class frmAPAutomationPaymentDetails
         ' Fill the dataset with the data (passing the lists of paymentIds and batchIds)
         ds = FillDataSetForPayments(ds, storeProcedure, tableName, paymentIds, batchIds)
 
-        ' Step 3: Create a list to store the mapped payment history data
+        ' Create a list to store the mapped payment history data
         Dim paymentHistories As New List(Of AvidBatchPaymentsHistory)
 
-        ' Step 4: Iterate through the dataset and map data to AvidBatchPaymentsHistory model
+        ' Iterate through the dataset and map data to AvidBatchPaymentsHistory model
         If ds.Tables.Contains("AvidBatchPaymentsHistory") Then
             For Each row As DataRow In ds.Tables("AvidBatchPaymentsHistory").Rows
                 ' Map each row of data to an AvidBatchPaymentsHistory object
@@ -433,10 +433,10 @@ Public Class frmAPAutomationPaymentDetails
             Next
         End If
 
-        ' Step 5: Bind the list of AvidBatchPaymentsHistory objects to the grid
+        ' Bind the list of AvidBatchPaymentsHistory objects to the grid
         gridControlPaymentHistory.DataSource = paymentHistories
 
-        ' Step 6: Populate columns and set properties
+        ' Populate columns and set properties
         gridControlPaymentHistory.MainView.PopulateColumns()
 
         ' Column names must match the properties of AvidBatchPaymentsHistory. Setup is skipped
@@ -632,7 +632,7 @@ Public Class frmAPAutomationPaymentDetails
                 Dim batchIds As New List(Of Integer) From {_batchId}
 
 
-                ' Step 2: Create the dataset and add the SP result to the dataset
+                ' Create the dataset and add the SP result to the dataset
                 Dim ds As New DataSet()
 
                 ' Takes the same one-payment, one-batch ID lists as the history and invoice
@@ -642,10 +642,10 @@ Public Class frmAPAutomationPaymentDetails
                 ' Fill the dataset with the data (passing the lists of paymentIds and batchIds)
                 ds = FillDataSetForPayments(ds, storeProcedure, tableName, paymentIds, batchIds)
 
-                ' Step 3: Create a list to store the mapped Child Payments data
+                ' Create a list to store the mapped Child Payments data
                 Dim childPayments As New List(Of AvidChildPayments)
 
-                ' Step 4: Iterate through the dataset and map data to AvidChildPayments model
+                ' Iterate through the dataset and map data to AvidChildPayments model
                 If ds.Tables.Contains("AvidChildPayments") Then
                     For Each row As DataRow In ds.Tables("AvidChildPayments").Rows
                         ' Map each row of data to an AvidChildPayments object

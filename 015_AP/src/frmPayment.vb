@@ -442,7 +442,7 @@ Public Class frmPayment
 
                 ' Payee type 14 uses the remit address when RemitAddress1 is not empty. UnitNumber
                 ' keeps the main address value.
-                If .PayeeType = 14 Then
+                If .PayeeType = AlmeVo.Enums.ObjectTypes.Vendor Then
                     If sNull(dr("RemitAddress1"), 0, True) <> "" Then
                         .Address.Address1 = sNull(dr("RemitAddress1"), 0, True)
                         .Address.Address2 = sNull(dr("RemitAddress2"), 0, True)
@@ -471,7 +471,7 @@ Public Class frmPayment
 
         dgMain.Rows.Clear()
         For Each LI As InvoiceLineItem In curInvoice.LineItems
-            If LI.State <> 3 Then
+            If LI.State <> AlmeVo.Enums.ObjectStates.Deleted Then
                 Dim DGRow As New DataGridViewRow
                 Dim ExpAcct As String = ""
                 Dim CC As String = ""

@@ -27,7 +27,6 @@ Public Class TypeConverter
     ''' CentralDisbursementPayment.
     ''' </summary>
     Public Shared Function ConvertedPayment(oPayment As APCentralDisbursementPaymentABS, iUserID As Integer, sPassword As String) As APClasses.Payment
-        Dim oReturn As Payment
         Dim oUserConnection As UserConnectionABS = New UserConnection(Globals.DT.ConnectionString, Globals.DT.URL, iUserID, sPassword)
         Dim oConvertedPayment As New Payment(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, iUserID, False, AlmeVo.Enums.PaymentTypes.CentralDisbursing)
         Dim oLFB As New LoadFunctionsBusiness(oUserConnection)
@@ -43,8 +42,7 @@ Public Class TypeConverter
         ' Amount
         oConvertedPayment.Amount = oPayment.Amount
 
-        oReturn = oConvertedPayment
-        Return oReturn
+        Return oConvertedPayment
     End Function
 
     ''' <summary>

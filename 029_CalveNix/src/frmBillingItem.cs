@@ -78,7 +78,7 @@ namespace CalveNix
             SetViewForCorporateAccountingClient();
         }
 
-        public frmBillingItem(MCBClasses.MCBBillingItem mmmcb, int iclientid, CaliberData.Data dt, SharedObjects.Usr usr,
+        public frmBillingItem(MCBClasses.MCBBillingItem billingItem, int iclientid, CaliberData.Data dt, SharedObjects.Usr usr,
             Common_Objects.Client corporateAccountingClient)
         {
             mlocaldt = new CaliberData.Data(dt.ConnectionString, dt.URL, dt.ConnectionType,
@@ -86,7 +86,7 @@ namespace CalveNix
             musr = usr;
             // mcb must be assigned before SetViewForCorporateAccountingClient runs, because that
             // method reads it to decide whether Propagate is shown.
-            mcb = mmmcb;
+            mcb = billingItem;
             mclientid = iclientid;
             InitializeComponent();
             this.Icon = SharedObjects.Globals.Favicon;
@@ -221,7 +221,7 @@ namespace CalveNix
                     this.cmbTypes.EditValue = this.mcb.BillingTypeID;
                     // The enum is stored as int because the combo keys are ints. A boxed enum
                     // would not match any row.
-                    this.cmbCalcType.EditValue = (int)this.mcb.BillingCalcType;
+                    this.cmbCalcType.EditValue = this.mcb.BillingCalcType;
                     this.txtDescription.Text = this.mcb.Description;
                     this.txtFixedAmount.Text = this.mcb.FixedAmount.ToString();
                     this.txtAmountPer.Text = this.mcb.AmountPer.ToString();

@@ -307,7 +307,7 @@ public partial class frmMCBCreateCharge : DevExpress.XtraEditors.XtraForm
         // the panels and fields as they were.
         int viewMode = row["CalcType"] != DBNull.Value ? Convert.ToInt32(row["CalcType"]) : 0;
 
-        if (viewMode == 0)
+        if (viewMode == (int)MCBBillingCalcType.Fixed)
         {
             pnlAmountFixed.Visible = true;
             pnlAmountPer.Visible = false;
@@ -318,7 +318,7 @@ public partial class frmMCBCreateCharge : DevExpress.XtraEditors.XtraForm
             txtItemCount.Text = "0";
             txtFixedAmount.Text = row["FixedAmount"] != DBNull.Value ? row["FixedAmount"].ToString() : "0.00";
         }
-        else if (viewMode == 1)
+        else if (viewMode == (int)MCBBillingCalcType.AmountPer)
         {
             pnlAmountFixed.Visible = false;
             pnlAmountPer.Visible = true;

@@ -26,7 +26,7 @@ Public Class ArchitecturalProcess
 
     Public Sub New(dr As DataRow, ArcItemID As Integer, iClientID As Integer)
         mProcessID = CInt(xNullFunctions.iNull(dr("ProcessID"), 0))
-        mProcessName = CStr(xNullFunctions.sNull(dr("ProcessName")))
+        mProcessName = xNullFunctions.sNull(dr("ProcessName"))
         mProcessType = CType(xNullFunctions.iNull(dr("ProcessType")), NotificationProcessTypes)
         mTAcctID = CInt(xNullFunctions.iNull(dr("TAcctID")))
         mClientID = CInt(xNullFunctions.iNull(dr("ClientID")))

@@ -1331,7 +1331,7 @@ Public Class APTransaction
                 ' transactions, mTrans stays Nothing and its first use below throws.
                 ' GetPaymentTokens must therefore run first.
                 For Each oCCTrans As CostCenterTransaction In arCCTransactions
-                    If mTrans Is Nothing Then mTrans = CType(oCCTrans, CostCenterTransaction)
+                    If mTrans Is Nothing Then mTrans = oCCTrans
                     Dim tGLEntry As New GeneralLedgerEntry
 
                     iTokenID = oCCTrans.TokenID

@@ -1829,7 +1829,7 @@ lExit:
 
         '--PULL UP ANY AR INVOICES CREATED AND VOID THAT DATA ALSO
         '--will only be one since refunds are single
-        '--Also include autocredit here per list item ILS-955
+        '--Also include autocredit here
         If mRefund = True Or Me.RentalRemit = True Then
 
             sSQL = "EXEC [LoadRefundARTransaction] " & xNullFunctions.iNull(mInvoiceID, 1)
@@ -2029,7 +2029,7 @@ lExit:
         Dim tmpTotal As Decimal = 0
         Dim p As Payment
 
-        '--Added For TFS 2809 - These were not accounted for and should be
+        '--These were not accounted for and should be
         For Each p In mPayments
             ' Adds every loaded payment.
             tmpTotal = tmpTotal + p.Amount

@@ -83,7 +83,7 @@ Partial Public Class Payee
         mPayeeID = xNullFunctions.iNull(dr("PayeeID"), , True)
         ' Every row loads with type 99, whatever the row holds. AllowDelete filters invoices
         ' on the same value.
-        mPayeeType = 99
+        mPayeeType = Enums.ObjectTypes.Other
         mPayeeName = xNullFunctions.sNull(dr("PayeeName"), , True)
         mClientID = xNullFunctions.iNull(dr("ClientID"), , True)
         ' UnitNumber is optional and becomes an empty string when the column is missing. The
@@ -94,7 +94,7 @@ Partial Public Class Payee
             mAddress = New Address("", xNullFunctions.sNull(dr("Address1"), , True), xNullFunctions.sNull(dr("Address2"), , True), xNullFunctions.sNull(dr("City"), , True), xNullFunctions.sNull(dr("State"), , True), xNullFunctions.sNull(dr("Zip"), , True), xNullFunctions.sNull(dr("Country"), , True))
         End If
 
-        If mPayeeType = 14 Then
+        If mPayeeType = Enums.ObjectTypes.Vendor Then
             mAddress = New Address("", xNullFunctions.sNull(dr("Address1"), , True), xNullFunctions.sNull(dr("Address2"), , True), xNullFunctions.sNull(dr("City"), , True), xNullFunctions.sNull(dr("State"), , True), xNullFunctions.sNull(dr("Zip"), , True), xNullFunctions.sNull(dr("Country"), , True))
         End If
 

@@ -90,7 +90,7 @@ Partial Public Class VendorNoteXXX
         lDT = New CaliberData.Data(cnString, wsURLStr, cnType)
         mUserID = UserID
         ' New notes start in State 1, while notes loaded from a row start in State 0.
-        State = 1
+        State = Enums.ObjectStates.[New]
     End Sub
     Public Sub New(ByVal dr As DataRow, ByVal cnString As String, ByVal wsURLStr As String, ByVal cnType As Enums.ConnectionTypes, ByVal UserID As Integer)
         lDT = New CaliberData.Data(cnString, wsURLStr, cnType)
@@ -99,7 +99,7 @@ Partial Public Class VendorNoteXXX
         ' procedure.
         NoteID = iNull(dr.Item("VendorNoteID"), 0)
         mVendorID = iNull(dr.Item("VendorID"))
-        RefType = 14
+        RefType = Enums.ObjectTypes.Vendor
         ' RefID mirrors the vendor so the base note points at this vendor.
         RefID = mVendorID
         CategoryID = iNull(dr.Item("CategoryID"))

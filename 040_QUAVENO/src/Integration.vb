@@ -95,7 +95,7 @@ Public Class Integration
             mHasException = False
             mExceptionMessage = ""
 
-            listTranCodes = trancodes.List()  'gtr # 99535 8/7/2020 Added
+            listTranCodes = trancodes.List()
             If listTranCodes.HasException Then
                 mHasException = True
                 mExceptionMessage = "Loading Tran Codes: " + listTranCodes.ExceptionMessage
@@ -106,7 +106,6 @@ Public Class Integration
                 End If
             End If
 
-            'gtr 99523
         Catch ex As Exception
             mHasException = True
             mExceptionMessage = "Loading Tran Codes: " + ex.Message
@@ -166,7 +165,7 @@ Public Class Integration
                 ' either side do not matter. args(1) is matched against CheckNumber. Only a check
                 ' with a retrievable front image counts as available.
                 If CDbl(CStr(c.AccountNumber)) = acctnum And c.CheckNumber = amt Then
-                    Dim i As ResourceFileResult(Of Check) = r.File(c.CheckID, CheckSide.Front)  'gtr # 99524 5/16/2020
+                    Dim i As ResourceFileResult(Of Check) = r.File(c.CheckID, CheckSide.Front)
                     If i.Succeeded AndAlso IsNothing(i.File) = False Then
                         Return True
                     End If
@@ -397,15 +396,15 @@ Public Class Integration
             ' Searches the four days up to BalanceAsOf, e.g. a BalanceAsOf of the 10th covers the
             ' 6th to the 10th, so a balance is still found over weekends. CDec throws on a
             ' non-numeric account number, and the Catch turns that into eMsg.
-            l = r.Find(CDec(AccountNumber), DateAdd(DateInterval.Day, -4, BalanceAsOf), BalanceAsOf, Nothing)  'gtr 99685
+            l = r.Find(CDec(AccountNumber), DateAdd(DateInterval.Day, -4, BalanceAsOf), BalanceAsOf, Nothing)
             If l.HasData Then
                 ' Only the last record in the list is used, and its date is written back through
                 ' BalanceAsOf.
                 For a As Integer = l.Data.Count - 1 To 0 Step -1
                     bFound = True
 
-                    Balance = l.Data(a).CurrentBalance  'available balance 7/14/2020 'gtr 99686 11/25/2020
-                    BalanceAsOf = l.Data(a).BalanceAsOfDate 'gtr 99686 11/25/2020
+                    Balance = l.Data(a).CurrentBalance  'available balance 7/14/2020
+                    BalanceAsOf = l.Data(a).BalanceAsOfDate
                     Exit For
                 Next
             Else
@@ -625,7 +624,7 @@ Public Class Integration
         Do
             l = r.Find(dt)
 
-            If l.HasData Then   '20210317 Gtr #90351
+            If l.HasData Then
                 For Each lc As LockboxCheck In l.Data
                     If lc.AttributeData <> "" Then
                         Dim ad As Common_Objects.QUAVENOAttributeData = New Common_Objects.QUAVENOAttributeData(lc.AttributeData)
@@ -673,7 +672,7 @@ Public Class Integration
     ''' row gets the empty or zero defaults for AccountNumber, Description, PostingCode, GroupID,
     ''' ClientID, Client and TAcctID, so the caller's table must already have all of these columns.
     ''' </summary>
-    Public Function GetLockboxRecordsForDate(ByVal batchDate As Date, ByRef dt As DataTable, ByRef eMsg As String) As Boolean   'gtr 99679 8/26/2020
+    Public Function GetLockboxRecordsForDate(ByVal batchDate As Date, ByRef dt As DataTable, ByRef eMsg As String) As Boolean
         eMsg = ""
 
         Try
@@ -682,19 +681,19 @@ Public Class Integration
             If rList.HasData Then
 
                 For Each rLb As LockboxCheck In rList.Data
-                    If rLb.AttributeData = "" Then  'gtr 99962 11/6/2020 no attribute data
-                        Dim row As DataRow = dt.NewRow  'gtr 99962 11/6/2020
-                        row("CreditAmount") = (xNullFunctions.decNull(rLb.CheckAmount))   'gtr 99962 11/6/2020
+                    If rLb.AttributeData = "" Then  'no attribute data
+                        Dim row As DataRow = dt.NewRow
+                        row("CreditAmount") = (xNullFunctions.decNull(rLb.CheckAmount))
                         ' Without a check number, the TransactionID serves as the reference
                         ' number.
-                        row("RefNumber") = IIf((xNullFunctions.sNull(rLb.CheckNumber)) = "", xNullFunctions.iNull(rLb.TransactionID), xNullFunctions.sNull(rLb.CheckNumber))     'Gtr # 90729 20210316
-                        row("Unit Account Number") = "" 'gtr 99962 11/6/2020
-                        row("DisplayName") = "" 'gtr 99962 11/6/2020
-                        row("AttributeData") = ""   'gtr 99962 11/6/2020
+                        row("RefNumber") = IIf((xNullFunctions.sNull(rLb.CheckNumber)) = "", xNullFunctions.iNull(rLb.TransactionID), xNullFunctions.sNull(rLb.CheckNumber))
+                        row("Unit Account Number") = ""
+                        row("DisplayName") = ""
+                        row("AttributeData") = ""
 
-                        row("PostingDate") = xNullFunctions.dNull(rLb.CheckEffectiveDate)   'gtr 99962 11/6/2020
-                        row("Posting Code ID") = xNullFunctions.sNull(rLb.AccountNumber)    'gtr 99962 11/6/2020
-                        row("LockboxCheckID") = xNullFunctions.iNull(rLb.LockboxCheckID)    'gtr 99962 11/6/2020
+                        row("PostingDate") = xNullFunctions.dNull(rLb.CheckEffectiveDate)
+                        row("Posting Code ID") = xNullFunctions.sNull(rLb.AccountNumber)
+                        row("LockboxCheckID") = xNullFunctions.iNull(rLb.LockboxCheckID)
 
                         row("AccountNumber") = ""
                         row("Description") = ""
@@ -704,7 +703,7 @@ Public Class Integration
                         row("Client") = 0
                         row("TAcctID") = 0
                         row("Grouped") = False
-                        dt.Rows.Add(row)    'gtr 99962 11/6/2020
+                        dt.Rows.Add(row)
                     Else
                         Dim tokens() As String = rLb.AttributeData.Split("~")
                         Dim bGrouped As Boolean = tokens.Length > 1
@@ -734,9 +733,9 @@ Public Class Integration
                         ' whole check amount and the first token's name. Grouped stays False even
                         ' when several tokens were present.
                         If bOnlyOne = True Then
-                            Dim row As DataRow = dt.NewRow  'gtr 99662 8/26/2020 if different attributes have the same accaunt number
+                            Dim row As DataRow = dt.NewRow  'if different attributes have the same accaunt number
                             row("CreditAmount") = (xNullFunctions.decNull(rLb.CheckAmount))
-                            row("RefNumber") = IIf((xNullFunctions.sNull(rLb.CheckNumber)) = "", xNullFunctions.iNull(rLb.TransactionID), xNullFunctions.sNull(rLb.CheckNumber))     'Gtr # 90729 20210316
+                            row("RefNumber") = IIf((xNullFunctions.sNull(rLb.CheckNumber)) = "", xNullFunctions.iNull(rLb.TransactionID), xNullFunctions.sNull(rLb.CheckNumber))
 
                             If tokens.Length > 0 Then
                                 Dim ad As New Common_Objects.QUAVENOAttributeData(tokens(0))
@@ -764,39 +763,38 @@ Public Class Integration
                             row("Client") = 0
                             row("TAcctID") = 0
 
-                            dt.Rows.Add(row)    'gtr 99962 11/6/2020
+                            dt.Rows.Add(row)
 
                         Else
                             ' Entries name different accounts, so each token becomes its own row
                             ' with its own Amount. Grouped is True when the attribute data held
                             ' more than one token.
                             For i As Integer = 0 To tokens.Length - 1
-                                Dim row As DataRow = dt.NewRow  'gtr 99662 8/26/2020 if different attributes have the same accaunt number
+                                Dim row As DataRow = dt.NewRow  'if different attributes have the same accaunt number
                                 Dim ad As Common_Objects.QUAVENOAttributeData = Nothing
                                 If tokens(i) <> "" Then
                                     ad = New Common_Objects.QUAVENOAttributeData(tokens(i))
                                     CleanUpAttributeData(ad)
 
-                                    'gtr 99662 8/26/2020 this is for lockboxcheck Ids with differnt account numbers in their attributes fields
+                                    'this is for lockboxcheck Ids with differnt account numbers in their attributes fields
                                     row("CreditAmount") = (xNullFunctions.decNull(ad.Amount))
                                     ' Reference number priority: the entry's check number, then
                                     ' the lockbox check number, then the TransactionID.
-                                    row("RefNumber") = IIf(ad.CheckNumber <> "", ad.CheckNumber, IIf(xNullFunctions.sNull(rLb.CheckNumber) <> "", xNullFunctions.sNull(rLb.CheckNumber), xNullFunctions.iNull(rLb.TransactionID)))     'Gtr # 90729 20210316
+                                    row("RefNumber") = IIf(ad.CheckNumber <> "", ad.CheckNumber, IIf(xNullFunctions.sNull(rLb.CheckNumber) <> "", xNullFunctions.sNull(rLb.CheckNumber), xNullFunctions.iNull(rLb.TransactionID)))
                                     row("Unit Account Number") = ad.AccountNumber
                                     row("DisplayName") = ad.Name
                                     row("AttributeData") = tokens(i)
                                 Else
-                                    'gtr 99962 11/6/2020
                                     row("CreditAmount") = (xNullFunctions.decNull(rLb.CheckAmount))
-                                    row("RefNumber") = IIf((xNullFunctions.sNull(rLb.CheckNumber)) <> "", xNullFunctions.sNull(rLb.CheckNumber), xNullFunctions.iNull(rLb.TransactionID))     'Gtr # 90729 20210316
-                                    row("Unit Account Number") = "" 'gtr 99962 11/6/2020
+                                    row("RefNumber") = IIf((xNullFunctions.sNull(rLb.CheckNumber)) <> "", xNullFunctions.sNull(rLb.CheckNumber), xNullFunctions.iNull(rLb.TransactionID))
+                                    row("Unit Account Number") = ""
                                     row("DisplayName") = ""
-                                    row("AttributeData") = xNullFunctions.sNull(rLb.AttributeData)   'gtr 99962 11/6/2020
+                                    row("AttributeData") = xNullFunctions.sNull(rLb.AttributeData)
                                 End If
 
-                                row("PostingDate") = xNullFunctions.dNull(rLb.CheckEffectiveDate)   'gtr 99962 11/6/2020
-                                row("Posting Code ID") = xNullFunctions.sNull(rLb.AccountNumber)    'gtr 99962 11/6/2020
-                                row("LockboxCheckID") = xNullFunctions.iNull(rLb.LockboxCheckID)    'gtr 99962 11/6/2020
+                                row("PostingDate") = xNullFunctions.dNull(rLb.CheckEffectiveDate)
+                                row("Posting Code ID") = xNullFunctions.sNull(rLb.AccountNumber)
+                                row("LockboxCheckID") = xNullFunctions.iNull(rLb.LockboxCheckID)
 
                                 row("Grouped") = bGrouped
 
@@ -807,12 +805,12 @@ Public Class Integration
                                 row("ClientID") = 0
                                 row("Client") = 0
                                 row("TAcctID") = 0
-                                dt.Rows.Add(row)    'gtr 99962 11/6/2020
+                                dt.Rows.Add(row)
                             Next
 
                         End If
 
-                        'gtr 99662 8/26/2020  this is for lockboxcheck Ids with differnt account numbers in their attributes fields
+                        'this is for lockboxcheck Ids with differnt account numbers in their attributes fields
 
                     End If
                 Next
@@ -1070,7 +1068,6 @@ Public Class Integration
 
                     Dim lCount As Integer = 0
 
-                    'gtr # 99455 modified 4/20/2020
                     Select Case resourceName
                         Case "AttributeData"
                             lCount = b.AttributeDataCount

@@ -189,7 +189,7 @@ Public Class frmMatchOwner
     ''' The button text doubles as the toggle state, so it must match the designer text exactly,
     ''' leading space included.
     ''' </summary>
-    Private Sub btnStub_Click(sender As Object, e As EventArgs) Handles btnBack.Click
+    Private Sub btnBack_Click(sender As Object, e As EventArgs) Handles btnBack.Click
         If listCheckImages.Count > 0 Then
             If btnBack.Text = " Back" Then
                 pbMain.Image = listCheckImages(index).Back
@@ -411,7 +411,7 @@ Public Class frmMatchOwner
         End If
     End Sub
 
-    Private Sub TextBox_TextChanged(sender As Object, e As EventArgs) Handles txtSearch.TextChanged
+    Private Sub txtSearch_TextChanged(sender As Object, e As EventArgs) Handles txtSearch.TextChanged
         ' This is suppressed while ClearSearch empties the box, so the filter is rebuilt once
         ' instead of on every change.
         If bIsClearing = False Then

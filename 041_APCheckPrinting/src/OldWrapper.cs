@@ -58,7 +58,7 @@ namespace APCheckPrinting
             _WSURL = oInvoiceEntry.APConn.WebServiceUrl;
             // The connection type goes through int so that one enum type can be converted into the
             // other by its numeric value.
-            _ConnType = (AlmeVo.Enums.ConnectionTypes)(int)oInvoiceEntry.APConn.ConnectionType;
+            _ConnType = (AlmeVo.Enums.ConnectionTypes)oInvoiceEntry.APConn.ConnectionType;
             _Username = oInvoiceEntry.APConn.Username;
             _Password = oInvoiceEntry.APConn.Password;
             _UserID = oInvoiceEntry.APConn.UserID;

@@ -697,8 +697,7 @@ Public Class frmNote
         ' Enum.GetValues returns members in value order, which here is declaration order 0, 1, 2,
         ' so each item's index equals its enum value.
         For Each nv As NoteVisibility In [Enum].GetValues(GetType(NoteVisibility))
-            Dim nDesc As String = GetEnumDescription(nv)
-            cboVisibleTo.Items.Add(New Common_Objects.ListItem(nDesc, nv))
+            cboVisibleTo.Items.Add(New Common_Objects.ListItem(GetEnumDescription(nv), nv))
         Next
         If mNoteType = Enums.NoteTypes.ClientDialer Then
             cboVisibleTo.SelectedIndex = CInt(NoteVisibility.Everyone)

@@ -25,8 +25,7 @@ Public Class FrmSelectFromDropDown1
     End Sub
     Public ReadOnly Property SelectedObject As ComboObj
         Get
-            Dim obj As ComboObj = CType(cmbItems.SelectedItem, ComboObj)
-            Return obj
+            Return CType(cmbItems.SelectedItem, ComboObj)
         End Get
     End Property
     Public ReadOnly Property SelectedID As Integer

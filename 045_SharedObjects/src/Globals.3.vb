@@ -31,10 +31,9 @@ Partial Public Module Globals
             Return My.Resources.CaliberIcon
         End Get
     End Property
-    ' CALIBER-2437: Calculate a safe, per-domain user data folder for every WebView2 Environment
+    ' Calculate a safe, per-domain user data folder for every WebView2 Environment
     Public Function WebView2UserDataFolder() As String
         Dim safeUser As String
-        ' CALIBER-2437: Calculate a safe, per-domain user data folder for every WebView2 Environment
         safeUser = Environment.UserName
         ' The domain prefix keeps the same user name from different domains in separate folders.
         ' Any failure to read the domain falls back to the bare user name.
@@ -49,7 +48,6 @@ Partial Public Module Globals
         ' Replacing invalid file-name characters with "_" keeps the user part a single folder
         ' name. For example, domain "DOM" and user "user1" give "DOM_1_user1".
         Dim invalid As Char() = Path.GetInvalidFileNameChars()
-        ' CALIBER-2437: Calculate a safe, per-domain user data folder for every WebView2 Environment
         For Each inv As Char In invalid
             safeUser = safeUser.Replace(inv, "_"c)
         Next
@@ -58,7 +56,6 @@ Partial Public Module Globals
         If String.IsNullOrWhiteSpace(baseDir) Then
             baseDir = Path.GetTempPath()
         End If
-        ' CALIBER-2437: Calculate a safe, per-domain user data folder for every WebView2 Environment
         Dim dataDir As String = Path.Combine(baseDir, "Caliber", "WebView2", safeUser)
         Try
             Directory.CreateDirectory(dataDir)
@@ -354,7 +351,7 @@ Partial Public Module Globals
         End If
 
 
-        ' CALIBER-1933: Adding User Defined Report Selection to all Report Selection Drodown
+        ' Adding User Defined Report Selection to all Report Selection Drodown
         For Each dr As DataRow In dsr.Tables("UDR").Rows
             ' A user-defined report uses its stored ID and is shown as "Name (Description)". The
             ' parentheses are left out when the description is empty. The DataSet must hold a
@@ -364,9 +361,8 @@ Partial Public Module Globals
 
             Dim allowed As Boolean = True
 
-            ' CALIBER-1933: Adding User Defined Report Selection to all Report Selection Drodown
             Select Case CType(AlmeVo.xNullFunctions.iNull(dr.Item("BaseType"), , True), AlmeVo.Enums.ReportTypes)
-                ' CALIBER-1933: Leaving out some reports as they might not have data and return errors
+                ' Leaving out some reports as they might not have data and return errors
                 Case AlmeVo.Enums.ReportTypes.AROldDetailWDParams
                     allowed = False
                 Case AlmeVo.Enums.ReportTypes.AROldAgingWDParams

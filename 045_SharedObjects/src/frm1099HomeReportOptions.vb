@@ -148,7 +148,7 @@ Public Class frm1099HomeReportOptions
         PrepareCalendars()
     End Sub
 
-    Private Sub chkUncheck_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllClients.CheckedChanged
+    Private Sub chkAllClients_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllClients.CheckedChanged
         Dim erMsg As String = ""
 
         If Not CheckUncheckAllClients(Me.chkAllClients.Checked, erMsg) Then

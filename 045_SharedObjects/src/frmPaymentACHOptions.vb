@@ -24,7 +24,7 @@ Public Class frmPaymentACHOptions
     End Sub
 
 
-    Private Sub rEndDate_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOnlyPaymentsAfter.CheckedChanged
+    Private Sub chkOnlyPaymentsAfter_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOnlyPaymentsAfter.CheckedChanged
         If chkOnlyPaymentsAfter.Checked Then
             dtpACHEndDate.Enabled = True
         Else

@@ -37,7 +37,7 @@ Public Class kwCombobox
     Private Sub cb_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' Key code 40 is the Down arrow. It opens the list instead of moving to the next item, and
         ' the key is consumed.
-        If e.KeyValue = 40 And Not DroppedDown Then
+        If e.KeyValue = Keys.Down And Not DroppedDown Then
             DroppedDown = True
             e.Handled = True
         End If

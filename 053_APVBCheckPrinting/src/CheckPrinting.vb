@@ -1028,7 +1028,7 @@ Public Class CheckPrinting
         ' right. If curBank is Nothing, MICR stays empty and nothing visible is drawn.
         curX = CInt(curPage.Check.Image.Width - 94 - (MICR.Length * 38))
 
-        g.DrawString(MICR, micrFont, Brushes.Black, CInt(curX), CInt(curY))
+        g.DrawString(MICR, micrFont, Brushes.Black, curX, curY)
 
         ' The second pass is offset by one unit in both directions to thicken the glyphs.
         If ckSet.DoubleStrikeMICR = True Then
@@ -1394,18 +1394,18 @@ Public Class CheckPrinting
 
                 For i As Integer = 0 To clstColumns.Items.Count - 1
                     If clstColumns.GetItemChecked(i) = True Then
-                        Dim f0_1 As Font
+                        Dim fntColumnHeader As Font
 
-                        f0_1 = New Font(fntRows, FontStyle.Underline)
+                        fntColumnHeader = New Font(fntRows, FontStyle.Underline)
                         ' A column is at least as wide as its underlined title.
-                        arCellWidths(i) = CInt(Math.Max(arCellWidths(i), g.MeasureString(clstColumns.Items(i).ToString, f0_1, 0).Width))
+                        arCellWidths(i) = CInt(Math.Max(arCellWidths(i), g.MeasureString(clstColumns.Items(i).ToString, fntColumnHeader, 0).Width))
 
                         ' Amount columns are right-aligned within their width. All other columns
                         ' are left-aligned. Column gaps are 10 units.
                         If clstColumns.Items(i).ToString = "Invoice Amt" Or clstColumns.Items(i).ToString = "Amt Paid" Then
-                            g.DrawString(clstColumns.Items(i).ToString, f0_1, Brushes.Black, (curX + arCellWidths(i)) - g.MeasureString(clstColumns.Items(i).ToString, f0_1, 0).Width, curY)
+                            g.DrawString(clstColumns.Items(i).ToString, fntColumnHeader, Brushes.Black, (curX + arCellWidths(i)) - g.MeasureString(clstColumns.Items(i).ToString, fntColumnHeader, 0).Width, curY)
                         Else
-                            g.DrawString(clstColumns.Items(i).ToString, f0_1, Brushes.Black, curX, curY)
+                            g.DrawString(clstColumns.Items(i).ToString, fntColumnHeader, Brushes.Black, curX, curY)
                         End If
 
                         curX = curX + (arCellWidths(i) + 10)
@@ -1858,8 +1858,8 @@ Public Class CheckPrinting
     ''' </summary>
     Private Function GetRowData(inv As APClasses.Invoice, ili As APClasses.InvoiceLineItem, str As String) As String
         Dim retval As String = ""
-        Dim vo As String = ""
-        Dim vv As String = ""
+        Dim sScalarError As String = ""
+        Dim sScalarValue As String = ""
         Dim sSQL As String = ""
 
         Select Case str
@@ -1875,16 +1875,16 @@ Public Class CheckPrinting
                 retval = ili.LongDescription
             Case "Account #", "GL Account #"
                 sSQL = "EXEC GetAccountInfo " & AlmeVo.xNullFunctions.iNull(ili.ExpenseGLAccountID, 1, True) & ", 0"
-                lDT.SelectScalarString(sSQL, vv, vo)
-                retval = vv
+                lDT.SelectScalarString(sSQL, sScalarValue, sScalarError)
+                retval = sScalarValue
             Case "Account Name", "GL Account Name"
                 sSQL = "EXEC GetAccountInfo " & AlmeVo.xNullFunctions.iNull(ili.ExpenseGLAccountID, 1, True) & ", 1"
-                lDT.SelectScalarString(sSQL, vv, vo)
-                retval = vv
+                lDT.SelectScalarString(sSQL, sScalarValue, sScalarError)
+                retval = sScalarValue
             Case "Cost Center"
                 sSQL = "EXEC GetCostCenterName " & AlmeVo.xNullFunctions.iNull(ili.CostCenterID, 1, True)
-                lDT.SelectScalarString(sSQL, vv, vo)
-                retval = vv
+                lDT.SelectScalarString(sSQL, sScalarValue, sScalarError)
+                retval = sScalarValue
             Case "Invoice Amt"
                 ' Vendor credits show as negative amounts.
                 retval = FormatCurrency(ili.Amount * IIf(ili.VendorCredit = True, -1, 1))

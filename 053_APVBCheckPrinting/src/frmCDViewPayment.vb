@@ -712,8 +712,8 @@ Public Class frmCDViewPayment
 
             Dim bWire As Boolean = False
             ' Payment types -3 and 7 pass bWire = True to PrintCheck.
-            If p.PaymentType1 = -3 Then bWire = True
-            If p.PaymentType1 = 7 Then bWire = True
+            If p.PaymentType1 = AlmeVo.Enums.PaymentTypes.CentralDisbursing Then bWire = True
+            If p.PaymentType1 = AlmeVo.Enums.PaymentTypes.ACH Then bWire = True
 
             'Print and Save the Check
             If cp.PrintCheck(p, pa, pc, bWire, pErrstring, Nothing) Then

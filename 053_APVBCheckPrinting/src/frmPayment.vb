@@ -479,7 +479,7 @@ Public Class frmPayment
             Next
 
             If ckSet IsNot Nothing Then
-                With CType(ckSet, Common_Objects.CheckSetting)
+                With ckSet
 
                     fntClientName = New Font(.ClientNameFontName, .ClientNameFontSize, CType(.ClientNameFontStyle, FontStyle))
                     fntClientPhone = New Font(.ClientPhoneFontName, .ClientPhoneFontSize, CType(.ClientPhoneFontStyle, FontStyle))

@@ -363,9 +363,7 @@ Public Class frmTiffViewer
                     tsOptionsDeselectAll.Enabled = AnySelected()
 
 
-                    Dim filename As String = Pages(currentPage).Filename
-
-                    NavigateToDocument(filename)
+                    NavigateToDocument(Pages(currentPage).Filename)
 
 
             End Select

@@ -683,7 +683,7 @@ namespace CommonClasses
                     bytes = ms.ToArray();
                 }
                 else {
-                    Array.Resize(ref bytes, (int)0);
+                    Array.Resize(ref bytes, 0);
                 }
                 // The result of this upload is not checked, so a failed photo write does not stop
                 // the save; only eMsg may carry the error.
@@ -703,7 +703,7 @@ namespace CommonClasses
                     bytes = ms2.ToArray();
                 }
                 else {
-                    Array.Resize(ref bytes, (int)0);
+                    Array.Resize(ref bytes, 0);
                 }
                 d.UploadObject(bytes, "Contacts", "ContactID", "Photo2", ref objRefID, ref eMsg);
                 ms2.Close();

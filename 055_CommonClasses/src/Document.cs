@@ -228,7 +228,7 @@ namespace CommonClasses
                 BuildParam.BuildParam(OleDbType.Integer, DocBlobID.HasValue ? (object)DocBlobID.Value : DBNull.Value, "@DocBlobID"),
                 BuildParam.BuildParam(OleDbType.Integer, 0, "@NewID", ParameterDirection.Output) 
             };
-            return ((OleDbParameter[])PReturn.ToArray());
+            return PReturn.ToArray();
         }
 
         private OleDbParameter[] LoadTemplateParameters()
@@ -238,7 +238,7 @@ namespace CommonClasses
                 BuildParam.BuildParam(OleDbType.Integer, ID, "@DocumentID"),
                 BuildParam.BuildParam(OleDbType.Integer, TemplateID, "@TemplateID")
             };
-            return (OleDbParameter[])PReturn.ToArray();
+            return PReturn.ToArray();
         }
 
         /// <summary>

@@ -48,7 +48,7 @@ namespace CommonClasses
                     {
                         DataContractSerializer serializer = new DataContractSerializer(fSettings.GetType());
 
-                        fSettings = (object)serializer.ReadObject(fileStream);
+                        fSettings = serializer.ReadObject(fileStream);
                     }
                 }
             }

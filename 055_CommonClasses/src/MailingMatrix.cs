@@ -191,8 +191,7 @@ namespace CommonClasses
 			{
 				OleDbParameter[] _params = this.LoadDBParameters();
 
-				bool _b = odata.ExecuteSP("SaveMailingMatrixSetting", ref _params, ref eMsg);
-				return _b;
+				return odata.ExecuteSP("SaveMailingMatrixSetting", ref _params, ref eMsg);
 			}
 			catch (Exception ex)
 			{

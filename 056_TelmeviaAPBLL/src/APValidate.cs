@@ -45,7 +45,7 @@ namespace Telmevia.AP.BLL
                 {
                     throw new APInvoiceLastModifiedException();
                 }
-                throw new APInvoiceLastModifiedException((DateTime?)LastModified, ModifiedBy);
+                throw new APInvoiceLastModifiedException(LastModified, ModifiedBy);
             }
         }
 

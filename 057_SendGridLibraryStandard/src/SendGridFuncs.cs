@@ -76,8 +76,7 @@ namespace SendGridLibraryStandard
 
             var client = GetClient();
             var msg = GetSendGridMessage(message, attachments, embeddedImages, customerId);
-            var response = await client.SendEmailAsync(msg).ConfigureAwait(false);
-            return response;
+            return await client.SendEmailAsync(msg).ConfigureAwait(false);
         }
 
         public SendGrid.Response Send(System.Net.Mail.MailMessage message, List<AttachmentHelper> attachments, List<string> embeddedImages, int customerId)

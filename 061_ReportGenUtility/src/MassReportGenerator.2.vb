@@ -110,7 +110,7 @@ Partial Public Class MassReportGenerator
                     End If
 
                     'Create Cover Sheet
-                    'Step 1: Set the File name
+                    'Set the File name
                     Dim sFileName As String = InputDirectory.Trim & "\" & sMonthYear & "\" & sClientName & "\" & cmro.ClientID & "_" & Date.Today.Year & xNullFunctions.Ensure2Digits(Date.Today.Month) & xNullFunctions.Ensure2Digits(Date.Today.Day) & xNullFunctions.Ensure2Digits(Date.Now.Hour) & xNullFunctions.Ensure2Digits(Date.Now.Minute) & xNullFunctions.Ensure2Digits(Date.Now.Second) & ".pdf"
                     ' An override's cover sheet replaces the template even when it is zero, which
                     ' suppresses the cover sheet for that client.

@@ -392,7 +392,7 @@ Public Class frmSuperReportViewer
         btnExporttoExcel.Enabled = True
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
 
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()

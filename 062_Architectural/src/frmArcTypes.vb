@@ -83,11 +83,11 @@ Public Class frmArcTypes
             lstStatusTypes.Items.Remove(arType)
         End If
     End Sub
-    Private Sub AddFeeTypeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mniAddType.Click
+    Private Sub mniAddType_Click(sender As Object, e As EventArgs) Handles mniAddType.Click
         AddStatus()
     End Sub
 
-    Private Sub EditFeeTypeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mniEditType.Click
+    Private Sub mniEditType_Click(sender As Object, e As EventArgs) Handles mniEditType.Click
         EditStatus()
     End Sub
 

@@ -613,7 +613,7 @@ Public Class frmProcesses
     ''' empty selection. Otherwise the change is copied into curProcess.SubmissionTypes and Save is
     ''' enabled. The Contains tests keep each ID in the list at most once.
     ''' </summary>
-    Private Sub tvSubmissionTypes_NodeCheckedChanged(sender As Object, e As NodeEventArgs) Handles tvMain.AfterCheckNode
+    Private Sub tvMain_AfterCheckNode(sender As Object, e As NodeEventArgs) Handles tvMain.AfterCheckNode
 
         If Not bBadNodeCheck Then
             If curProcess Is Nothing Then
@@ -646,7 +646,7 @@ Public Class frmProcesses
 
     End Sub
 
-    Private Sub tvSubmissionTypes_SelectedNodeChanged(sender As Object, e As FocusedNodeChangedEventArgs) Handles tvMain.FocusedNodeChanged
+    Private Sub tvMain_FocusedNodeChanged(sender As Object, e As FocusedNodeChangedEventArgs) Handles tvMain.FocusedNodeChanged
 
         Me.tsbEditSubmissionTypeDX.Enabled = Me.tvMain.SelectedNode IsNot Nothing
         Me.tsbDeleteSubmissionTypeDX.Enabled = Me.tvMain.SelectedNode IsNot Nothing

@@ -386,8 +386,7 @@ Partial Public Class frmStage
             ' Nothing is opened when no template row was returned or its RTF could not be loaded.
             If Not t Is Nothing Then
                 If t.LoadRTFDocument(errMsg) Then
-                    Dim RTF As String = t.RTF.Replace("\v0 ]", "\v0]")
-                    OpenRTFDocumentAsPDF(RTF)
+                    OpenRTFDocumentAsPDF(t.RTF.Replace("\v0 ]", "\v0]"))
                 End If
             End If
         End If

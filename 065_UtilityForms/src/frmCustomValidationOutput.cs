@@ -181,7 +181,7 @@ namespace UtilityForms
                     {
                         if (stop.CustomFileID == mCF.ChildFileID)
                         {
-                            cmbStopFiles.SelectedItem = (CustomFile)stop;
+                            cmbStopFiles.SelectedItem = stop;
                             break;
                         }
                     }
@@ -570,13 +570,13 @@ namespace UtilityForms
                     // at newIndex + 1. For example, with 5 rows and the row at index 2: up puts it
                     // at 1; down removes it, leaving 4 rows, and inserts at 3, after the row that
                     // was at index 3.
-                    int o2 = -1;
+                    int offset = -1;
                     if (!up)
                     {
-                        o2 = 1;
+                        offset = 1;
                     }
                     //insert item at the new index
-                    mdest.Rows.InsertAt(sR, newIndex + o2);
+                    mdest.Rows.InsertAt(sR, newIndex + offset);
 
                     copy.Dispose();
                     copy = null;
@@ -584,8 +584,7 @@ namespace UtilityForms
                     // The row handle is looked up from the new table index so that focus follows
                     // the moved row.
                     loc = mdest.Rows.IndexOf(sR);
-                    var rowHandle = gvDest.GetRowHandle(loc);
-                    gvDest.FocusedRowHandle = rowHandle;
+                    gvDest.FocusedRowHandle = gvDest.GetRowHandle(loc);
                 }
             }
             catch (Exception ex)

@@ -86,12 +86,11 @@ namespace MibeNo
             }
             // Both strings are base64 images according to CheckImageResponse. A decode failure in
             // ConvertToBitmap propagates to the caller.
-            var checkImage = new CheckImage
+            return new CheckImage
             {
                 FrontOfCheck = CheckImage.ConvertToBitmap(response.FrontImage),
                 BackOfCheck = CheckImage.ConvertToBitmap(response.BackImage)
             };
-            return checkImage;
         }
 
         /// <summary>

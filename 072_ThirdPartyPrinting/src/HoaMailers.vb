@@ -205,8 +205,7 @@ Public Class HoaMailers
         Dim formatter As New BinaryFormatter()
         stream.Write(bin, 0, bin.Length)
         stream.Position = 0
-        Dim obj As Object = formatter.Deserialize(stream)
-        Dim reconstructed As Order = CType(obj, Order)
+        Dim reconstructed As Order = CType(formatter.Deserialize(stream), Order)
         reconstructed.Files = New MemoryStream()
         If Not IsNothing(reconstructed.Data) Then
             Dim fileByteArray As Byte() = System.Convert.FromBase64String(reconstructed.Data)
@@ -510,8 +509,7 @@ Public Class HoaMailers
                 Dim response = Await client.PutAsync(url, content)
                 If response.IsSuccessStatusCode Then
                     Dim result = Await response.Content.ReadAsStringAsync
-                    Dim retResult As ImportResult = JsonConvert.DeserializeObject(Of ImportResult)(result)
-                    Return retResult
+                    Return JsonConvert.DeserializeObject(Of ImportResult)(result)
 
                 Else
                     'Seems like we got a failure.

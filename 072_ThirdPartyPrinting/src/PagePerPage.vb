@@ -792,8 +792,8 @@ Public Class PagePerPage
 
                 Dim po_order As [Order] = po.Order
 
-                Dim jsonboi As JavaScriptSerializer = New JavaScriptSerializer
-                Dim JSONStr As String = jsonboi.Serialize(request)
+                Dim serializer As JavaScriptSerializer = New JavaScriptSerializer
+                Dim JSONStr As String = serializer.Serialize(request)
 
 
                 Using client = New HttpClient()
@@ -873,8 +873,7 @@ Public Class PagePerPage
                             ' The untyped token is round-tripped through a string so
                             ' Newtonsoft.Json can map keys such as "Order Number" onto
                             ' OrderPostResponse through its JsonProperty names.
-                            Dim k = JsonConvert.SerializeObject(dataObject("Orders"))
-                            po_order.Orders = JsonConvert.DeserializeObject(Of List(Of PagePerPage.OrderPostResponse))(k)
+                            po_order.Orders = JsonConvert.DeserializeObject(Of List(Of PagePerPage.OrderPostResponse))(JsonConvert.SerializeObject(dataObject("Orders")))
                         End If
                         ' The service's Request ID becomes the print order number. The numbers
                         ' of the individual orders stay in po_order.Orders.

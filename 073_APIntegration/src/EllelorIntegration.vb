@@ -49,8 +49,7 @@ Public Class EllelorIntegration
             ' DocumentElement is still Nothing here, so InsertBefore adds the declaration at the
             ' end of the empty document. That puts it ahead of the root added below.
             DeclarationNode.Encoding = "UTF-8"
-            Dim DocumentEl = xmlDoc.DocumentElement
-            xmlDoc.InsertBefore(DeclarationNode, DocumentEl)
+            xmlDoc.InsertBefore(DeclarationNode, xmlDoc.DocumentElement)
             Dim at As Xml.XmlAttribute
             ' Only the root uses the gwx prefix. Every child element is created without a
             ' namespace.

@@ -402,12 +402,12 @@ Partial Public Class PrintEngine
                                                 Case AlmeVo.Enums.CustomFieldTypes.cbInteger
                                                     sFormattedFieldCodeData = xNullFunctions.iNull(pMiscellaneousDataRow(pColumnName), 0, True).ToString
                                                 Case AlmeVo.Enums.CustomFieldTypes.cbString
-                                                    sFormattedFieldCodeData = CType(xNullFunctions.sNull(pMiscellaneousDataRow(pColumnName), 0, True), String).ToString
+                                                    sFormattedFieldCodeData = xNullFunctions.sNull(pMiscellaneousDataRow(pColumnName), 0, True).ToString
                                                 Case AlmeVo.Enums.CustomFieldTypes.cbTime
                                                     Dim pTime As Date = CType(xNullFunctions.dNull(pMiscellaneousDataRow(pColumnName), 0, True), Date)
                                                     sFormattedFieldCodeData = pTime.ToShortTimeString
                                                 Case Else
-                                                    sFormattedFieldCodeData = CType(xNullFunctions.sNull(pMiscellaneousDataRow(pColumnName), 0, True), String).ToString
+                                                    sFormattedFieldCodeData = xNullFunctions.sNull(pMiscellaneousDataRow(pColumnName), 0, True).ToString
                                             End Select
 
 

@@ -274,7 +274,6 @@ Partial Public Class PrintEngine
                     ' The fixed en-US culture always writes the full month name, the day without a
                     ' leading zero and a four-digit year, whatever the machine's culture.
                     data = dateValue.ToString("MMMM d, yyyy", System.Globalization.CultureInfo.GetCultureInfo("en-US"))
-                    'VI-1230 Fixed Month Issue
             End Select
             For idx As Integer = 0 To charList.Length - 1
                 data = data.Replace(charList(idx), "\" & charList(idx))

@@ -91,7 +91,7 @@ Partial Public Class PrintEngine
             Dim OcrLine As String = ""
             ' Both date arguments are today, matching the "Upon Receipt" due text.
             OcrLine = SharedObjects.Functions.BuildOCRLine(ManagementCompanyID, ClientCode, LockboxCode, AccountNumber, lName, fName,
-                                                          OwnerName, CDec(AmountDue), 0, Date.Today, Date.Today, PrintBank.ScanLineType)
+                                                          OwnerName, AmountDue, 0, Date.Today, Date.Today, PrintBank.ScanLineType)
 
             'create coupon
             Dim cs As New CouponSetting(CouponSettingDr, True)

@@ -36,7 +36,7 @@ Partial Public Class PrintEngine
 
             'GetData
             Try
-                sSQL = "EXEC GetEscrowDocsPrintInfoFromUnitAccountID " & iNull(UnitAccountID, 1) & ", " & dNull(ClosingDate, 1) 'BUG BASH
+                sSQL = "EXEC GetEscrowDocsPrintInfoFromUnitAccountID " & iNull(UnitAccountID, 1) & ", " & dNull(ClosingDate, 1)
 
                 If DT.SelectFill(sSQL, "Data", DataSet, eMsg) Then
                     If DataSet.Tables("Data") IsNot Nothing AndAlso DataSet.Tables("Data").Rows.Count > 0 Then
@@ -250,7 +250,7 @@ Partial Public Class PrintEngine
                                     strFormatEnd = "} "
                                 End If
 
-                                'Bid # 43115 if a picture has a large resolution
+                                'if a picture has a large resolution
                                 'the System.OutOfMemoryException is thrown during dispose.
                                 Picture.Image.Dispose()
                                 ' The image was needed only for its size. The embedded data comes

@@ -217,7 +217,7 @@ Partial Public Class ucVendorInfo
                             XtraMessageBox.Show($"Error getting check image for check number {inv.LastPaymentCheckNumber}.", "Error Downloading Check Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
                     ElseIf acct.Bank.IsBankIntegrationV2() Then 'Bank Integration V2
-                        'AP-459  View Check
+                        'View Check
                         Dim bankAcctProvider As Caliber.BankingIntegration.Clients.IBankAccountProvider = CommonFunctions.GetBankAccountProvider(acct.Bank.BankID, DT, False)
                         Dim sLockbox = CommonFunctions.GetLockbox(acct.ClientID, acct.Bank.BankID)
                         Dim integrationPartner = CommonFunctions.GetBankIntegrationPartner(acct.Bank.BankID)

@@ -363,15 +363,15 @@ Partial Public Class ucVendorInfo
                 ' negative codes rather than their list IDs, so the names here must match the enum
                 ' names exactly, ignoring case.
                 If MPaymentType.Trim().ToLower = "mutualpay" Then
-                    iPaymentType = -7
+                    iPaymentType = PaymentTypes.MutualPay
                 ElseIf (MPaymentType.Trim().ToLower = "thirdpartyvendor") Then
-                    iPaymentType = -6
+                    iPaymentType = PaymentTypes.ThirdPartyVendor
                 ElseIf (MPaymentType.Trim().ToLower = "api") Then
-                    iPaymentType = -5
+                    iPaymentType = PaymentTypes.API
                 ElseIf (MPaymentType.Trim().ToLower() = "Veltalix".ToLower()) Then
-                    iPaymentType = -9
+                    iPaymentType = PaymentTypes.Veltalix
                 ElseIf (MPaymentType.Trim().ToLower = "Avid".ToLower()) Then
-                    iPaymentType = -10
+                    iPaymentType = PaymentTypes.Avid
                 End If
 
                 ' Each box is set both ways so checks left from the previously shown vendor are

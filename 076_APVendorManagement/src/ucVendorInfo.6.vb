@@ -276,7 +276,7 @@ Partial Public Class ucVendorInfo
                     ' none is set, and this vendor's own ID means it already holds the role.
                     ' Otherwise the box is unchecked and nothing is saved.
                     If iCorpPayeeID <> 0 AndAlso iCorpPayeeID <> curVendor.VendorID Then
-                        MsgBox("There is a corporate accounting payee already.", 48, "Unable to proceed")
+                        MsgBox("There is a corporate accounting payee already.", MsgBoxStyle.Exclamation, "Unable to proceed")
                         chkCorporateAccPayee.Checked = False
                         Me.Cursor = Cursors.Default
                         Exit Sub

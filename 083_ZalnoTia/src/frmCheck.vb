@@ -68,7 +68,7 @@ Public Class frmCheck
         Me.Height = pbMain.Height + Panel1.Height - Me.ClientRectangle.Height + Me.Height
     End Sub
 
-    Private Sub btnStub_Click(sender As Object, e As EventArgs) Handles btnBack.Click
+    Private Sub btnBack_Click(sender As Object, e As EventArgs) Handles btnBack.Click
         ' A non-empty list selects list mode; otherwise the constructor bitmaps are toggled.
         If listCheckImages.Count > 0 Then
             ' The caption holds the toggle state, so it must match the designer text exactly,

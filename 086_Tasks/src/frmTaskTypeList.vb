@@ -199,7 +199,7 @@ Public Class frmTaskTypeList
         Dim erMsg As String = ""
         If LoadTaskTypes(erMsg) = False Then
             ' A style of 48 shows the message with an exclamation icon.
-            MsgBox(erMsg, 48, mBrandName)
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, mBrandName)
             Exit Sub
         End If
 
@@ -218,7 +218,7 @@ Public Class frmTaskTypeList
     Private Sub shared_Add(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmMainAdd.Click, tsbAdd.Click
         Dim erMsg As String = ""
         If AddTaskType(erMsg) = False Then
-            MsgBox(erMsg, 48, mBrandName)
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, mBrandName)
             Exit Sub
         End If
     End Sub
@@ -226,7 +226,7 @@ Public Class frmTaskTypeList
     Private Sub shared_Edit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbEdit.Click, cmMainEdit.Click
         Dim erMsg As String = ""
         If EditTaskType(erMsg) = False Then
-            MsgBox(erMsg, 48, mBrandName)
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, mBrandName)
             Exit Sub
         End If
     End Sub
@@ -234,7 +234,7 @@ Public Class frmTaskTypeList
     Private Sub shared_Delete(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbDelete.Click, cmMainDelete.Click
         Dim erMsg As String = ""
         If DeleteTaskType(erMsg) = False Then
-            MsgBox(erMsg, 48, mBrandName)
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, mBrandName)
             Exit Sub
         End If
     End Sub
@@ -291,7 +291,7 @@ Public Class frmTaskTypeList
     Private Sub cmMainSetDefault_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmMainSetDefault.Click
         Dim erMsg As String = ""
         If SetDefault(erMsg) = False Then
-            MsgBox(erMsg, 48, mBrandName)
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, mBrandName)
             Exit Sub
         End If
     End Sub
@@ -305,7 +305,7 @@ Public Class frmTaskTypeList
             If dForm.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim erMsg As String = ""
                 If LoadTaskTypes(erMsg, iCode.TypeID) = False Then
-                    MsgBox(erMsg, 48, mBrandName)
+                    MsgBox(erMsg, MsgBoxStyle.Exclamation, mBrandName)
                     Exit Sub
                 End If
             End If

@@ -1051,13 +1051,11 @@ namespace APFunctions
                     // cost centers at all.
                     if (iCostCenterID == -1)
                     {
-                        CostCenterDisplayObj oPCC = new CostCenterDisplayObj(iCostCenterID, "Use Line Item Cost Centers", (int)dr["ClientID"]);
-                        return oPCC;
+                        return new CostCenterDisplayObj(iCostCenterID, "Use Line Item Cost Centers", (int)dr["ClientID"]);
                     }
                     else if (dr["CostCenterID"] != DBNull.Value && (int)dr["CostCenterID"] == iCostCenterID)
                     {
-                        CostCenterDisplayObj oPCC = new CostCenterDisplayObj((int)dr["CostCenterID"], (string)dr["CostCenterName"], (int)dr["ClientID"]);
-                        return oPCC;
+                        return new CostCenterDisplayObj((int)dr["CostCenterID"], (string)dr["CostCenterName"], (int)dr["ClientID"]);
                     }
 
                 }
@@ -1622,7 +1620,7 @@ namespace APFunctions
                 item.PaymentAmount = record.Amount;
                 // This lookup assumes the invoice and the line item of every applied payment are
                 // already in oPayment.Invoices.
-                if (oPayment.Invoices.FirstOrDefault(i => i.InvoiceID == record.InvoiceID).LineItems.FirstOrDefault(li => li.LineItemID == (int)record.LineItemID).VendorCredit == true)
+                if (oPayment.Invoices.FirstOrDefault(i => i.InvoiceID == record.InvoiceID).LineItems.FirstOrDefault(li => li.LineItemID == record.LineItemID).VendorCredit == true)
                 {
                     //We don't want the amount to show up as a negative in the post RTP lockdown.
                     //And after void, the amount from the Vendor CR will be negative

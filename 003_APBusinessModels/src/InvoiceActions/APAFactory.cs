@@ -22,7 +22,7 @@ namespace APBusiness.Models.InvoiceActions
             switch (eActionType)
             {
                 case APEnums.WorkFlowActionTypes.DEFAULT:
-                    var a = new APAGeneric
+                    return new APAGeneric
                     {
                         ActionTakenDate = dtRelevantDate,
                         ActionType = eActionType,
@@ -31,7 +31,6 @@ namespace APBusiness.Models.InvoiceActions
                         StageID = 0,
                         InvoiceID = iInvoiceID
                     };
-                    return a;
                 // The non-FUTURE member of each pair gets the "performed by" wording. The
                 // FUTURE_*_RECEIVED member gets "cleared by".
                 case APEnums.WorkFlowActionTypes.APROVED_PROCESS:
@@ -55,7 +54,7 @@ namespace APBusiness.Models.InvoiceActions
                     return CreateApprovalAction(eActionType, iUserID, sUserDisplayName, oStage, iInvoiceID, bApproved, dtRelevantDate);
                 
                 case APEnums.WorkFlowActionTypes.INVOICE_LINE_ITEM_DELETED:
-                    var d = new APALineItemRemoved
+                    return new APALineItemRemoved
                     {
                         ActionTakenDate = dtRelevantDate,
                         ActionType = eActionType,
@@ -65,7 +64,6 @@ namespace APBusiness.Models.InvoiceActions
                         ActionText = "'" + oStage.StageName + "' - Line Item Removed By: "
                                      + sUserDisplayName
                     };
-                    return d;
 
                 case APEnums.WorkFlowActionTypes.HOLD_ON:
                 case APEnums.WorkFlowActionTypes.FUTURE_HOLD_ON_RECEIVED:
@@ -151,10 +149,9 @@ namespace APBusiness.Models.InvoiceActions
                     m.ActionText = "'" + oStage.StageName + sActionText + sUserDisplayName;
                     return m;
                 case APEnums.WorkFlowActionTypes.EMAIL_SENT:
-                    var n = new APAGeneric {
+                    return new APAGeneric {
                         ActionTakenDate = dtRelevantDate,ActionType = eActionType,
                         ActionText = "Email Sent to Payee",TakenBy = iUserID,StageID = 0, InvoiceID = iInvoiceID};
-                    return n;
                 case APEnums.WorkFlowActionTypes.CALIBER_DEV_SUPPORT:
                     var p = new APACaliberSupport {ActionTakenDate = dtRelevantDate,
                         ActionType = eActionType, TakenBy = iUserID,
@@ -183,14 +180,12 @@ namespace APBusiness.Models.InvoiceActions
 
         public APInvoiceActionListABS CreateInvoiceActionList()
         {
-            APInvoiceActionListABS o = new Models.InvoiceActions.APInvoiceActionList();
-            return o;
+            return new Models.InvoiceActions.APInvoiceActionList();
         }
 
         public APInvoiceActionListABS CreateInvoiceActionList(IEnumerable<APInvoiceActionABS> actions)
         {
-            APInvoiceActionListABS o = new Models.InvoiceActions.APInvoiceActionList(actions);
-            return o;
+            return new Models.InvoiceActions.APInvoiceActionList(actions);
         }
 
         /// <summary>

@@ -26,7 +26,7 @@ namespace APBusiness.Models.InvoiceActions
                 return;
             }
 
-            var o2 = new SaveFunctionsBusiness(userConnObj.ConnectionString, userConnObj.ConnectionType, userConnObj.DisplayName, userConnObj.Password, userConnObj.UserID, userConnObj.Username, userConnObj.WebServiceUrl);
+            var saveFunctions = new SaveFunctionsBusiness(userConnObj.ConnectionString, userConnObj.ConnectionType, userConnObj.DisplayName, userConnObj.Password, userConnObj.UserID, userConnObj.Username, userConnObj.WebServiceUrl);
             string sMessage = "";
             foreach (GLTransactionABS oTransaction in o.GLTransactions)
             {
@@ -40,7 +40,7 @@ namespace APBusiness.Models.InvoiceActions
                 }
 
                 int iTransactionID = 0;
-                if (!o2.GetNewTransactionID(ref iTransactionID, ref sMessage))
+                if (!saveFunctions.GetNewTransactionID(ref iTransactionID, ref sMessage))
                 {
                     throw new Exception(sMessage);
                 }
@@ -52,7 +52,7 @@ namespace APBusiness.Models.InvoiceActions
                 {
                     oRecord.TransactionID = iTransactionID;
                     int iGLRecordID = 0;
-                    if (!o2.SaveGLRecord(oRecord.GLID, oRecord.ClientID, iTransactionID, oRecord.Account.AccountID, oRecord.PostingDate, oRecord.Source, oRecord.Debit, oRecord.Amount,
+                    if (!saveFunctions.SaveGLRecord(oRecord.GLID, oRecord.ClientID, iTransactionID, oRecord.Account.AccountID, oRecord.PostingDate, oRecord.Source, oRecord.Debit, oRecord.Amount,
                         oRecord.CostCenterDisplay == null ? 0 : oRecord.CostCenterDisplay.CostCenterID, oRecord.Description, oRecord.Reconciled, oRecord.ReconcileID, oRecord.LongDescription,
                         false, ref iGLRecordID, ref sMessage))
                     {
@@ -60,7 +60,7 @@ namespace APBusiness.Models.InvoiceActions
                     }
                     oRecord.GLID = iGLRecordID;
                 }
-                o2.LinkGLTransactionToInvoice(oTransaction, o.InvoiceDates.PostingDate);
+                saveFunctions.LinkGLTransactionToInvoice(oTransaction, o.InvoiceDates.PostingDate);
             }
         }
 
@@ -83,8 +83,8 @@ namespace APBusiness.Models.InvoiceActions
                 throw new Exception("Original invoice action GLTransactionID not set.");
             }
 
-            var o1 = new LoadFunctionsBusiness(userConnObj.ConnectionString, userConnObj.WebServiceUrl, userConnObj.ConnectionType, userConnObj.UserID, userConnObj.Username, userConnObj.Password, userConnObj.DisplayName);
-            GLTransactionABS oGLTransaction = o1.GetGLTransactionFromTransactionIDFull(orgAction.GLTransactionID, helper);
+            var loadFunctions = new LoadFunctionsBusiness(userConnObj.ConnectionString, userConnObj.WebServiceUrl, userConnObj.ConnectionType, userConnObj.UserID, userConnObj.Username, userConnObj.Password, userConnObj.DisplayName);
+            GLTransactionABS oGLTransaction = loadFunctions.GetGLTransactionFromTransactionIDFull(orgAction.GLTransactionID, helper);
 
             // A null record list returns silently without setting helper, while an empty list is
             // reported as an error.
@@ -103,9 +103,9 @@ namespace APBusiness.Models.InvoiceActions
 
             int iTransactionID = 0;
 
-            var o2 = new SaveFunctionsBusiness(userConnObj.ConnectionString, userConnObj.ConnectionType, userConnObj.DisplayName, userConnObj.Password, userConnObj.UserID, userConnObj.Username, userConnObj.WebServiceUrl);
+            var saveFunctions = new SaveFunctionsBusiness(userConnObj.ConnectionString, userConnObj.ConnectionType, userConnObj.DisplayName, userConnObj.Password, userConnObj.UserID, userConnObj.Username, userConnObj.WebServiceUrl);
 
-            if (!o2.GetNewTransactionID(ref iTransactionID, ref sMessage))
+            if (!saveFunctions.GetNewTransactionID(ref iTransactionID, ref sMessage))
             {
                 helper.SomethingWrong = true;
                 helper.Message = sMessage;
@@ -136,7 +136,7 @@ namespace APBusiness.Models.InvoiceActions
                 oRecord.Description = "[REVERSAL] - " + oRecord.Description;
                 int iGLRecordID = 0;
 
-                if (!o2.SaveGLRecord(oRecord.GLID,
+                if (!saveFunctions.SaveGLRecord(oRecord.GLID,
                     oRecord.ClientID,
                     oRecord.TransactionID,
                     oRecord.Account.AccountID,

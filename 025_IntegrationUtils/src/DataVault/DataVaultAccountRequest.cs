@@ -368,8 +368,7 @@ namespace IntegrationUtils.DataVault
         {
 
             FileResource resource = new FileResource(apiConfig);
-            var result = resource.Find(null, null, null, null, referenceID, null, null);
-            return result;
+            return resource.Find(null, null, null, null, referenceID, null, null);
         }
 
         /// <summary>
@@ -512,8 +511,7 @@ namespace IntegrationUtils.DataVault
                 FileData = sData.XmlB64
             };
 
-            var result = resource.UploadNewAccount(newAccountRequest);
-            return result;
+            return resource.UploadNewAccount(newAccountRequest);
 
         }
 

@@ -132,8 +132,7 @@ namespace Caliber.Desktop.Controls.DX
 
             // The list is rebuilt by PopulateGridView, so the new action's data source index is
             // mapped to its current row handle before focusing it.
-            int iHandle = gvActions.GetRowHandle(((System.Collections.IEnumerable)gcActions.DataSource).Cast<Abstracts.AP.APInvoiceActionABS>().ToList().IndexOf(action));
-            gvActions.FocusedRowHandle = iHandle;
+            gvActions.FocusedRowHandle = gvActions.GetRowHandle(((System.Collections.IEnumerable)gcActions.DataSource).Cast<Abstracts.AP.APInvoiceActionABS>().ToList().IndexOf(action));
         }
 
         /// <summary>

@@ -154,8 +154,7 @@ namespace BinaryClient
                     // The connection goes back to the pool before the JSON result is parsed, so a
                     // parse failure does not leak the connection.
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = Newtonsoft.Json.JsonConvert.DeserializeObject<BinarySerializer.SSOLoginResult>((string)tempResult.Item1);
-                    return returnData;
+                    return Newtonsoft.Json.JsonConvert.DeserializeObject<BinarySerializer.SSOLoginResult>((string)tempResult.Item1);
                 }
                 catch (IOException ex)
                 {
@@ -187,8 +186,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = Newtonsoft.Json.JsonConvert.DeserializeObject<BinarySerializer.Usr>((string)tempResult.Item1);
-                    return returnData;
+                    return Newtonsoft.Json.JsonConvert.DeserializeObject<BinarySerializer.Usr>((string)tempResult.Item1);
                 }
                 catch (IOException ex)
                 {
@@ -219,8 +217,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -251,8 +248,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = Newtonsoft.Json.JsonConvert.DeserializeObject<BinarySerializer.Usr>((string)tempResult.Item1);
-                    return returnData;
+                    return Newtonsoft.Json.JsonConvert.DeserializeObject<BinarySerializer.Usr>((string)tempResult.Item1);
                 }
                 catch (IOException ex)
                 {
@@ -287,8 +283,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -415,8 +410,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -498,8 +492,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -538,8 +531,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -618,8 +610,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -699,8 +690,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -739,8 +729,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -779,8 +768,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = tempResult.Item1;
-                    return returnData;
+                    return tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -1421,8 +1409,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -1912,8 +1899,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -1993,8 +1979,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -2292,8 +2277,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -2337,8 +2321,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {
@@ -2380,8 +2363,7 @@ namespace BinaryClient
 
                     var tempResult = DeserializeServerResponse(response);
                     SslConnectionPool.Return(tcpClient);
-                    var returnData = (bool)tempResult.Item1;
-                    return returnData;
+                    return (bool)tempResult.Item1;
                 }
                 catch (IOException ex)
                 {

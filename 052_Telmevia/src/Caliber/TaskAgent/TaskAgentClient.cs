@@ -117,8 +117,7 @@ namespace Caliber.TaskAgent
                             // result after the using blocks.
                             if (response.IsSuccessStatusCode && response.Content != null)
                             {
-                                var result = JsonConvert.DeserializeObject<IDictionary<long, string>>(await response.Content.ReadAsStringAsync());
-                                return result;
+                                return JsonConvert.DeserializeObject<IDictionary<long, string>>(await response.Content.ReadAsStringAsync());
                             }
                             else if (!response.IsSuccessStatusCode)
                             {
@@ -170,8 +169,7 @@ namespace Caliber.TaskAgent
                             HttpResponseMessage response = await client.PostAsync(endpointUrl, content);
                             if (response.IsSuccessStatusCode && response.Content != null)
                             {
-                                var result = JsonConvert.DeserializeObject<IEnumerable<LockboxTransaction>>(await response.Content.ReadAsStringAsync());
-                                return result;
+                                return JsonConvert.DeserializeObject<IEnumerable<LockboxTransaction>>(await response.Content.ReadAsStringAsync());
                             }
                             else if (!response.IsSuccessStatusCode)
                             {
@@ -416,8 +414,7 @@ namespace Caliber.TaskAgent
 
                     if (response.Content != null)
                     {
-                        var newScheduledJob = JsonConvert.DeserializeObject<ScheduledJob>(await response.Content.ReadAsStringAsync());
-                        return newScheduledJob;
+                        return JsonConvert.DeserializeObject<ScheduledJob>(await response.Content.ReadAsStringAsync());
                     }
                 }
             }
@@ -567,8 +564,7 @@ namespace Caliber.TaskAgent
                 {
                     throw new Exception("The credentials that were returned are empty.");
                 }
-                var credential = JsonConvert.DeserializeObject<ThirdPartyCredential>(await response.Content.ReadAsStringAsync());
-                return credential;
+                return JsonConvert.DeserializeObject<ThirdPartyCredential>(await response.Content.ReadAsStringAsync());
             }
         }
 
@@ -595,8 +591,7 @@ namespace Caliber.TaskAgent
                 {
                     throw new Exception("The credentials that were returned are empty.");
                 }
-                var credential = JsonConvert.DeserializeObject<ThirdPartyCredential>(await response.Content.ReadAsStringAsync());
-                return credential;
+                return JsonConvert.DeserializeObject<ThirdPartyCredential>(await response.Content.ReadAsStringAsync());
             }
         }
 
@@ -639,8 +634,7 @@ namespace Caliber.TaskAgent
                     {
                         throw new Exception("Credentials were not returned after they were updated.");
                     }
-                    var newCredential = JsonConvert.DeserializeObject<ThirdPartyCredential>(await response.Content.ReadAsStringAsync());
-                    return newCredential;
+                    return JsonConvert.DeserializeObject<ThirdPartyCredential>(await response.Content.ReadAsStringAsync());
                 }
             }
         }

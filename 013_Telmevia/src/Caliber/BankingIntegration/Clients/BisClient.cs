@@ -450,8 +450,7 @@ namespace Caliber.BankingIntegration.Clients
                 // The single returned page is wrapped in a one-element sequence to fit the
                 // interface. The result is never empty, and it holds null if the body deserializes
                 // to null.
-                var transactions = new[] { response };
-                return transactions;
+                return new[] { response };
             }
             catch (Exception exception)
             {

@@ -1505,7 +1505,7 @@ Public Class PELRAVELBudgetComparisonByCC
             'Now add all the categories for the primary object
             Dim cT1 As Decimal = 0.0
             Dim cT2 As Decimal = 0.0
-            Dim cT222 As Decimal = 0.0
+            Dim monthAmount As Decimal = 0.0
 
             Dim gT1 As Decimal = 0.0
             Dim gT2 As Decimal = 0.0
@@ -1575,7 +1575,7 @@ Public Class PELRAVELBudgetComparisonByCC
                 gT2 = 0.0
                 gT3 = 0.0
                 gT1 = 0.0
-                cT222 = 0.0
+                monthAmount = 0.0
                 HTML.Append("<tr><td class=""lrCategory"" colspan=""1""><b>")
                 HTML.Append(rc.CategoryName)
                 HTML.Append("</b></td>")   'Fill the first cell of the row
@@ -1606,7 +1606,7 @@ Public Class PELRAVELBudgetComparisonByCC
                         Dim accountName As String
 
                         For Each dr1 As DateRangeObject In cCenter.ARDateRanges
-                            cT222 = 0.0
+                            monthAmount = 0.0
                             For Each ca As PELRAVELAccount In ccObj.ChildAccounts
                                 If ca.AccountID = at.AccountID Then
                                     Dim PeriodAmt As PELRAVELPeriodAmounts = ca.GetPeriodAmount(cCenter.ARDateRanges.IndexOf(dr1))
@@ -1614,7 +1614,7 @@ Public Class PELRAVELBudgetComparisonByCC
                                     ' cell at 0. Only the first account with this AccountID is
                                     ' used.
                                     If PeriodAmt Is Nothing Then Exit For
-                                    cT222 += PeriodAmt.BudgetTotal
+                                    monthAmount += PeriodAmt.BudgetTotal
                                     ' cT2 and cT1 hold the year-to-date budget and actual for
                                     ' months ending by the posting end. eT2 holds the full-year
                                     ' budget.
@@ -1627,34 +1627,34 @@ Public Class PELRAVELBudgetComparisonByCC
                                 End If
                             Next
                             HTML.Append("<td align=""right"">")
-                            HTML.Append(FormatCurrency(cT222, 2))
+                            HTML.Append(FormatCurrency(monthAmount, 2))
                             HTML.Append("</td>")
                             HTML.Append("<td>&nbsp</td>")
                             Select Case q
                                 Case 0
-                                    j1 += cT222
+                                    j1 += monthAmount
                                 Case 1
-                                    j2 += cT222
+                                    j2 += monthAmount
                                 Case 2
-                                    j3 += cT222
+                                    j3 += monthAmount
                                 Case 3
-                                    j4 += cT222
+                                    j4 += monthAmount
                                 Case 4
-                                    j5 += cT222
+                                    j5 += monthAmount
                                 Case 5
-                                    j6 += cT222
+                                    j6 += monthAmount
                                 Case 6
-                                    j7 += cT222
+                                    j7 += monthAmount
                                 Case 7
-                                    j8 += cT222
+                                    j8 += monthAmount
                                 Case 8
-                                    j9 += cT222
+                                    j9 += monthAmount
                                 Case 9
-                                    j10 += cT222
+                                    j10 += monthAmount
                                 Case 10
-                                    j11 += cT222
+                                    j11 += monthAmount
                                 Case 11
-                                    j12 += cT222
+                                    j12 += monthAmount
                             End Select
                             q += 1
                         Next
@@ -1705,45 +1705,45 @@ Public Class PELRAVELBudgetComparisonByCC
                         HTML.Append("</td>")
                         q = 0
                         For Each dr1 As DateRangeObject In cCenter.ARDateRanges
-                            cT222 = 0.0
+                            monthAmount = 0.0
                             For Each ca As PELRAVELAccount In ccObj.ChildAccounts
                                 If ca.AccountID = at.AccountID Then
                                     Dim PeriodAmt As PELRAVELPeriodAmounts = ca.GetPeriodAmount(cCenter.ARDateRanges.IndexOf(dr1))
                                     If PeriodAmt Is Nothing Then Exit For
-                                    cT222 += PeriodAmt.Total
+                                    monthAmount += PeriodAmt.Total
                                     Exit For
                                 End If
                             Next
                             HTML.Append("</td>")
                             HTML.Append("<td align=""right"">")
-                            HTML.Append(FormatCurrency(IIf(bReverseSign, cT222 * -1, cT222), 2))
+                            HTML.Append(FormatCurrency(IIf(bReverseSign, monthAmount * -1, monthAmount), 2))
                             HTML.Append("</td>")
                             HTML.Append("<td>&nbsp</td>")
                             Select Case q
                                 Case 0
-                                    r1 += cT222
+                                    r1 += monthAmount
                                 Case 1
-                                    r2 += cT222
+                                    r2 += monthAmount
                                 Case 2
-                                    r3 += cT222
+                                    r3 += monthAmount
                                 Case 3
-                                    r4 += cT222
+                                    r4 += monthAmount
                                 Case 4
-                                    r5 += cT222
+                                    r5 += monthAmount
                                 Case 5
-                                    r6 += cT222
+                                    r6 += monthAmount
                                 Case 6
-                                    r7 += cT222
+                                    r7 += monthAmount
                                 Case 7
-                                    r8 += cT222
+                                    r8 += monthAmount
                                 Case 8
-                                    r9 += cT222
+                                    r9 += monthAmount
                                 Case 9
-                                    r10 += cT222
+                                    r10 += monthAmount
                                 Case 10
-                                    r11 += cT222
+                                    r11 += monthAmount
                                 Case 11
-                                    r12 += cT222
+                                    r12 += monthAmount
                             End Select
                             q += 1
                         Next
@@ -1955,20 +1955,20 @@ Public Class PELRAVELBudgetComparisonByCC
 
                 HTML.Append("<td>&nbsp</td>")
                 HTML.Append(vbCrLf)
-                Dim aoeGT3 As Decimal = 0
+                Dim overUnderPct As Decimal = 0
                 ' Decimal division by zero throws, so a category with no year-to-date budget shows
                 ' 0%. For example, an over/under of 150 against a budget of 500 shows 30%.
                 Try
-                    aoeGT3 = gT2 / eT1
+                    overUnderPct = gT2 / eT1
                 Catch ex As Exception
-                    aoeGT3 = Nothing
+                    overUnderPct = Nothing
                 End Try
                 HTML.Append("<td class=""lrBordersbtext"">")
                 HTML.Append(FormatCurrency(eT3, -1))
                 HTML.Append("</td>")
                 HTML.Append(vbCrLf)
                 HTML.Append("<td class=""lrBordersbtext"">")
-                HTML.Append(FormatPercent(aoeGT3, 2))
+                HTML.Append(FormatPercent(overUnderPct, 2))
                 HTML.Append("</td> ")
                 HTML.Append(vbCrLf)
                 HTML.Append("<td class=""endlrBordersbtext"">&nbsp;</td>")

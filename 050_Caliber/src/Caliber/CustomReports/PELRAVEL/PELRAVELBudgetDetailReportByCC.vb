@@ -55,7 +55,7 @@ Public Class PELRAVELBudgetDetailReportByCC
 
         'need to get cost centers
         mCostCenters = New List(Of ComboObj)
-        Dim iaao As New List(Of Integer)
+        Dim addedCostCenterIDs As New List(Of Integer)
 
         ' Cost center ID 0 is always the first section. It is the one AddTheadSection labels
         ' "None", whatever its name.
@@ -67,8 +67,8 @@ Public Class PELRAVELBudgetDetailReportByCC
             Dim CCname As String = sNull(dr("CostCenterName"),, True)
             Dim obj As ComboObj = New ComboObj(CCID, CCname)
             ' Duplicate cost center IDs are dropped, and the first name read for an ID is kept.
-            If Not iaao.Contains(obj.ID) Then
-                iaao.Add(obj.ID)
+            If Not addedCostCenterIDs.Contains(obj.ID) Then
+                addedCostCenterIDs.Add(obj.ID)
                 mCostCenters.Add(obj)
             End If
         Next
@@ -705,7 +705,7 @@ Public Class PELRAVELBudgetDetailReportByCC
             Dim dBudgetCurrent As Decimal = 0
 
             Dim bNeg As Boolean = True
-            Dim dave As Decimal = 0
+            Dim dExpenseActual As Decimal = 0
             Dim dGainLoss As Decimal = 0
 
             For Each da As DateRangeObject In cCenter.ARDateRanges
@@ -806,12 +806,12 @@ Public Class PELRAVELBudgetDetailReportByCC
 
             bNeg = False
 
-            dave = 0
+            dExpenseActual = 0
 
             'Expense
             For Each da As DateRangeObject In cCenter.ARDateRanges
                 Dim sumOBJ As SummaryObject = cCenter.ARSummaryObjects(cCenter.ARDateRanges.IndexOf(da))
-                dave += sumOBJ.ExpenseActual
+                dExpenseActual += sumOBJ.ExpenseActual
             Next
 
             HTML.Append("<tr>")
@@ -832,10 +832,10 @@ Public Class PELRAVELBudgetDetailReportByCC
 
             Next
             Dim TotGL As Decimal = 0
-            TotGL = (dBudgetCurrent + dave) - IIf(bNeg, (dave * -1), dave)
+            TotGL = (dBudgetCurrent + dExpenseActual) - IIf(bNeg, (dExpenseActual * -1), dExpenseActual)
             ' With bNeg False, TotGL is the budgeted expense total minus the actual expense total.
             ' For example, 900 budgeted and 950 actual gives -50, which is shown unchanged.
-            TotGL = (dBudgetCurrent) - IIf(bNeg, (dave * -1), dave)
+            TotGL = (dBudgetCurrent) - IIf(bNeg, (dExpenseActual * -1), dExpenseActual)
             Dim GLPercent As Decimal = 0
             If dBudgetCurrent > 0 Then GLPercent = TotGL / dBudgetCurrent
 
@@ -867,7 +867,7 @@ Public Class PELRAVELBudgetDetailReportByCC
 
             bNeg = False
 
-            dave = 0
+            dExpenseActual = 0
 
             'Net
 
@@ -908,7 +908,7 @@ Public Class PELRAVELBudgetDetailReportByCC
 
             bNeg = False
 
-            dave = 0
+            dExpenseActual = 0
 
             Dim TotIncomeExpense As Decimal = 0
             HTML.Append("<tr>")
@@ -955,7 +955,7 @@ Public Class PELRAVELBudgetDetailReportByCC
 
             bNeg = False
 
-            dave = 0
+            dExpenseActual = 0
 
             TotIncomeExpense = 0
 
