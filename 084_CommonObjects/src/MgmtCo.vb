@@ -1153,7 +1153,7 @@ Public Class MgmtCo
     Public Function UpdateAcceptedPaymentTypes(newAcceptedPaymentTypes As Integer) As Boolean
         ' With no WHERE clause, this statement writes AcceptedPaymentTypes on every row of
         ' MgmtCoSettings, not only the row for mMgmtCoID.
-        Dim SQL As String = "UPDATE MgmtCoSettings SET AcceptedPaymentTypes = @AcceptedPaymentTypes"
+        Dim SQL As String = "UPDATE MgmtCoSettings SET AcceptedPaymentTypes = ?"
         Dim Params As New List(Of OleDb.OleDbParameter) From {
             New OleDb.OleDbParameter("@AcceptedPaymentTypes", newAcceptedPaymentTypes)
         }

@@ -17,7 +17,7 @@ Public Class DirectDataTests
     Public Sub ParameterisedInsert_IsReadBackByScalarAndFill()
         Dim er As String = ""
         Dim pars As New List(Of OleDbParameter) From {BuildParam.BuildParam(OleDbType.Integer, 7, "@id"), BuildParam.BuildParam(OleDbType.VarChar, "Lot 7", "@name")}
-        Assert.True(mData.ExecuteSQL("INSERT INTO test_units (id, name) VALUES (@id, '@name')", er, pars), er)
+        Assert.True(mData.ExecuteSQL("INSERT INTO test_units (id, name) VALUES (?, ?)", er, pars), er)
 
         Dim id As Long
         Assert.True(mData.SelectScalarInteger("SELECT id FROM test_units WHERE name = 'Lot 7'", id, er), er)

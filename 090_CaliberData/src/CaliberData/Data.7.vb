@@ -225,13 +225,6 @@ Partial Public Class Data : Implements IDisposable
 				Try
 					Dim TryWebService As Boolean = (mSettings.ConnectionType = Enums.ConnectionTypes.WebServiceOnly)
 
-
-					If Not parameters Is Nothing Then
-						For Each par As OleDbParameter In parameters
-							SQL = SQL.Replace(par.ParameterName, par.Value.ToString)
-						Next
-					End If
-
 					If ((mSettings.ConnectionType = Enums.ConnectionTypes.DirectOnly) Or (mSettings.ConnectionType = Enums.ConnectionTypes.DirectServiceBackup)) Then
 						Dim cn As New OleDbConnection(ConnectionString)
 						Dim cmd As New OleDbCommand("", cn)
