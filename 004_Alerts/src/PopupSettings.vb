@@ -149,6 +149,19 @@ Imports AlmeVo.Globals
         Return True
     End Function
 
+    ''' <summary>
+    ''' The binder for reading a settings file: the file holds these settings alone, so any other
+    ''' type named in it ends the read with an exception.
+    ''' </summary>
+    Friend Class FileBinder
+        Inherits SerializationBinder
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            If typeName = GetType(PopupSettings).FullName Then Return GetType(PopupSettings)
+            Throw New SerializationException("Unexpected type in alert settings file: " & typeName)
+        End Function
+    End Class
+
 #End Region
 
 End Class

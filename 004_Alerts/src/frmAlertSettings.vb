@@ -21,7 +21,7 @@ Public Class frmAlertSettings
     Private Sub LoadSettings()
 
         If IO.File.Exists(mPopupSettingsPath) Then
-            Dim _formatter As New BinaryFormatter
+            Dim _formatter As New BinaryFormatter With {.Binder = New PopupSettings.FileBinder}
             Try
                 Using _stream As New FileStream(mPopupSettingsPath, FileMode.Open)
                     mPopupSettings = _formatter.Deserialize(_stream)

@@ -86,7 +86,7 @@ Partial Public Class frmAlerts
 	Private Sub LoadSettings()
 		Try
 			If System.IO.File.Exists(mPopupSettingsPath) Then
-				Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+				Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter With {.Binder = New PopupSettings.FileBinder}
 				Using fs As New System.IO.FileStream(mPopupSettingsPath, System.IO.FileMode.Open)
 
 					mPopupSettings = CType(bf.Deserialize(fs), PopupSettings)
