@@ -191,7 +191,7 @@ Public Class PrintJobFormSettings
             ' This instance is replaced by the deserialized one.
             Dim sm As New PrintJobFormSettings(False)
             Dim fs As System.IO.FileStream = New System.IO.FileStream(file, System.IO.FileMode.Open)
-            Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter With {.Binder = New FileBinder}
 
             Try
                 sm = CType(bf.Deserialize(fs), PrintJobFormSettings)
@@ -255,5 +255,20 @@ Public Class PrintJobFormSettings
         bf.Serialize(fs, Me)
         fs.Close()
     End Sub
+
+    ''' <summary>
+    ''' The binder for reading the settings file: it admits these settings and the types of their
+    ''' fields alone, so any other type named in the file ends the read with an exception.
+    ''' </summary>
+    Private Class FileBinder
+        Inherits System.Runtime.Serialization.SerializationBinder
+
+        Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+            For Each t As Type In {GetType(PrintJobFormSettings), GetType(List(Of String)), GetType(List(Of Integer)), GetType(DateRangeTypes)}
+                If typeName = t.FullName Then Return t
+            Next
+            Throw New System.Runtime.Serialization.SerializationException("Unexpected type in print job settings file: " & typeName)
+        End Function
+    End Class
 
 End Class
