@@ -184,12 +184,12 @@ Partial Public Class DelinquencyProcessing
                                                                 appsum = appsum - xNullFunctions.decNull(ap1.Item("Amount"))
                                                             Else
                                                                 ' The segment from ed to this payment accrues on the
-                                                                ' balance after this payment is subtracted. For
+                                                                ' balance owed before this payment is subtracted. For
                                                                 ' example, with 1000 charged and 400 paid on day 10,
-                                                                ' days 0–10 accrue on 600.
+                                                                ' days 0–10 accrue on 1000.
                                                                 aDays = CInt(DateDiff(DateInterval.Day, ed, CDate(xNullFunctions.dNull(ap1.Item("PaymentDate")))))
-                                                                appsum = appsum - xNullFunctions.decNull(ap1.Item("Amount"))
                                                                 inter = inter + ((appsum * Divisor) * aDays)
+                                                                appsum = appsum - xNullFunctions.decNull(ap1.Item("Amount"))
                                                                 ed = CDate(xNullFunctions.dNull(ap1.Item("PaymentDate")))
                                                             End If
                                                         End If

@@ -115,7 +115,7 @@ Public Class PaymentsJobTests
         Dim ds As New DataSet
         Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunInterestProcess(New ArrayList From {loaded}, ds, New Date(2026, 3, 2), True, New Date(2000, 1, 1),
                                                                                                     True, False, Nothing, New List(Of Integer) From {1}, er), er)
-        Assert.Equal({"WCH-0001|4.43|2", "WCH-0002|1.47|2", "WCH-0003|4.43|2"},
+        Assert.Equal({"WCH-0001|4.43|2", "WCH-0002|2.16|2", "WCH-0003|4.43|2"},
                      ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) r("AccountNumber") & "|" & CDec(r("Amount")).ToString("0.00") & "|" & r("PostingCodeID")).OrderBy(Function(x) x).ToArray())
     End Sub
 
