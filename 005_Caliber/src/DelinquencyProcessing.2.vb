@@ -603,13 +603,19 @@ Partial Public Class DelinquencyProcessing
                                                                 Dim addRowForNewFee As Boolean = True
                                                                 For Each fee As PostableDelinquencyFee In prevRow.GetDelinquencyFees
                                                                     ' A fee with the same posting code, fee type and
-                                                                    ' amount already on the group is not added again;
-                                                                    ' only its cost center is refreshed. Fees are
-                                                                    ' recomputed for every charge, so this check is what
-                                                                    ' keeps a flat fee from being added once per charge.
-                                                                    If dlf.PostingCodeID = fee.PostingCodeID And dlf.FeeTypeID = fee.FeeTypeID And dlf.FeeAmount = fee.FeeAmount Then
+                                                                    ' amount, or from the same fee definition, already on
+                                                                    ' the group is not added again; only its cost center
+                                                                    ' is refreshed, and the same definition's amount and
+                                                                    ' base follow the running total. Fees are recomputed
+                                                                    ' for every charge, so this check is what keeps a fee
+                                                                    ' from being added once per charge.
+                                                                    If dlf.PostingCodeID = fee.PostingCodeID And dlf.FeeTypeID = fee.FeeTypeID And (dlf.FeeAmount = fee.FeeAmount Or dlf.DefinitionFeeID = fee.DefinitionFeeID) Then
                                                                         addRowForNewFee = False
                                                                         fee.CostCenterID = costCenterID
+                                                                        If dlf.DefinitionFeeID = fee.DefinitionFeeID Then
+                                                                            fee.FeeAmount = dlf.FeeAmount
+                                                                            fee.SetFeeDefinition(df.FeeID, cPAmount, cPercentage, cPercentageAmount, prevRow.ChargesTotal)
+                                                                        End If
                                                                     End If
                                                                 Next
                                                                 If addRowForNewFee Then
