@@ -568,7 +568,7 @@ Partial Public Class DelinquencyProcessing
                                     Dim da As DelinquencyAction = New DelinquencyAction(DI.DelinquencyID, BatchID)
                                     da.Action = "Ready to send 'Account Statement'."
                                     da.ActionDate = DI.DelinquencyDate
-                                    da.ActionType = cMaxDelinquencyParallelism
+                                    da.ActionType = DelinquencyActions.ReadyToSendStatement
                                     da.SendLetter = DI.SendLetter
                                     da.OverrideMailMatrix = DI.OverrideMailMatrix
                                     da.SendStatement = DI.SendStatement
