@@ -169,6 +169,7 @@ Partial Public Class FrmDelinquencyEntry
                 Next
 
                 'load up stage and process
+                cSettings.DelinquencyProcesses.Clear()
                 Dim rDel() As System.Data.DataRow = mDSDel.Tables("DP").Select("ClientID = " & xNullFunctions.iNull(CType(arClients(idx), Common_Objects.Client).ClientID, 1))
                 For Each rDR As System.Data.DataRow In rDel
                     Dim p As New ListItem(xNullFunctions.sNull(rDR("ProcessName")), (xNullFunctions.iNull(rDR("ProcessID"))))
