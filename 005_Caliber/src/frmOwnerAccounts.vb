@@ -137,10 +137,11 @@ Public Class frmOwnerAccounts
             End If
 
             Try
-                ' The wizard is enabled only while the global current account is a current one.
+                ' The wizard is enabled only while the global current account is a current one
+                ' and the user is not read-only.
                 bbiNewOwnerWiz.Enabled = False
                 If Not gCore.CurrentUnitAccount Is Nothing Then
-                    If gCore.CurrentUnitAccount.IsCurrent Then bbiNewOwnerWiz.Enabled = True
+                    If gCore.CurrentUnitAccount.IsCurrent And Not bReadOnly Then bbiNewOwnerWiz.Enabled = True
                 End If
             Catch ex As Exception
 
