@@ -4289,6 +4289,7 @@ CREATE TABLE IF NOT EXISTS WebDocs (
   CategoryID integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+ALTER TABLE WebDocs ADD COLUMN IF NOT EXISTS LastModified timestamp, ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 
 -- The payment provider a client's web site uses (frmCaliberWebClientWizard, frmCaliberWebMaster).
 CREATE TABLE IF NOT EXISTS ClientCaliberWebProviders (
@@ -4362,6 +4363,7 @@ CREATE TABLE IF NOT EXISTS Documents (
   DocBLOB bytea
 );
 ALTER TABLE Documents ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE Documents ADD COLUMN IF NOT EXISTS LastModified timestamp, ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 
 -- The order an association's reports list the account categories in (frmCategoryOrder).
 CREATE TABLE IF NOT EXISTS ClientAccountCategoryReportOrder (

@@ -93,11 +93,11 @@ Partial Public Class frmCaliberWebClient
                 qry = "UPDATE WebDocs SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & iNull(gUsr.RefID, True) & " WHERE DocID = " & iNull(doc.ID, True) & " AND ClientID = " & iNull(curClient.ClientID, True)
 
                 If DT.Update(qry, errMsg) Then
-                    'Update Documents table DisplayOnWeb = 0 (effectively removes it from the web client)
-                    qry = "UPDATE Documents SET DisplayOnWeb = 0, LastModified = GETDATE(), ModifiedBy = " & iNull(gUsr.RefID, True) & " WHERE DocumentID = " & iNull(doc.ID, True)
+                    'Update Documents table DisplayOnWeb = 0 (effectively removes it from the web client) once no other client lists it
+                    qry = "UPDATE Documents SET DisplayOnWeb = 0, LastModified = GETDATE(), ModifiedBy = " & iNull(gUsr.RefID, True) & " WHERE DocumentID = " & iNull(doc.ID, True) & " AND NOT EXISTS (SELECT 1 FROM WebDocs WHERE WebDocs.DocID = Documents.DocumentID AND WebDocs.IsDeleted = 0)"
                     DT.Update(qry, errMsg)
-                    ' Keeps the in-memory client document list in step with the database, so later
-                    ' screens built from it no longer treat the document as shown on the web.
+                    ' Marks the document in the in-memory client document list, so later screens
+                    ' built from it no longer treat the document as shown on this client's web site.
                     For Each cdoc As CommonClasses.Document In gCore.CurrentClient.Documents
                         If cdoc.ID = doc.ID Then
                             cdoc.DisplayOnWeb = False

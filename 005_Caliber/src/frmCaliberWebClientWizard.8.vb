@@ -355,15 +355,16 @@ Partial Public Class frmCaliberWebClientWizard
                     Dim mDoc As New Document(mDR)
                     Dim sTmp As String = ""
                     ' Removal from this client's portal marks the WebDocs row for this client as
-                    ' deleted. The Documents record stays and only has DisplayOnWeb cleared.
+                    ' deleted. The Documents record stays and has DisplayOnWeb cleared once no other
+                    ' client lists it.
                     Dim sSql As String = "UPDATE WebDocs SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE DocID = " & xNullFunctions.iNull(mDoc.ID, 1, True) & " AND ClientID = " & xNullFunctions.iNull(mCurClient.ClientID, 1, True)
 
                     If Globals.DT.Update(sSql, sTmp) Then
-                        sSql = "UPDATE Documents SET DisplayOnWeb = 0, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE DocumentID = " & xNullFunctions.iNull(mDoc.ID, 1, True)
+                        sSql = "UPDATE Documents SET DisplayOnWeb = 0, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & " WHERE DocumentID = " & xNullFunctions.iNull(mDoc.ID, 1, True) & " AND NOT EXISTS (SELECT 1 FROM WebDocs WHERE WebDocs.DocID = Documents.DocumentID AND WebDocs.IsDeleted = 0)"
                         Globals.DT.Update(sSql, sTmp)
 
-                        ' Keeps the cached client documents in step with the DisplayOnWeb change
-                        ' just written.
+                        ' Marks the document in the cached client documents as no longer shown on
+                        ' this client's web site.
                         For Each oD As Document In gCore.CurrentClient.Documents
                             If oD.ID = mDoc.ID Then
                                 oD.DisplayOnWeb = False

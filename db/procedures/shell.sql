@@ -1183,13 +1183,16 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- frmCaliberWebClient / Wizard / Master: "EXEC CaliberWeb_LoadDocs <ClientID>, <CategoryID>" -> the documents filed in the folder
--- for the client (0: the master documents): DocTitle, DocType, DocSize, UploadDate, AddedBy, Web, Resale and the filing.
+-- for the client (0: the master documents): the Document's columns (Document(DataRow) reads them) and the filing, in the
+-- order the forms' Add fills a new row of the grid's table (ItemArray).
+DROP FUNCTION IF EXISTS CaliberWeb_LoadDocs(integer, integer);
 CREATE OR REPLACE FUNCTION CaliberWeb_LoadDocs(ClientID integer, CategoryID integer)
-RETURNS TABLE (WebDocID integer, DocID integer, ClientID integer, CategoryID integer, DocTitle varchar, DocType integer, DocSize integer,
-  UploadDate timestamp, AddedBy varchar, Web boolean, Resale boolean, AuthType integer, DisplayOrder integer)
+RETURNS TABLE (DocumentID integer, ItemType integer, ItemID integer, DocTitle varchar, Extension varchar, DocPath text, AddedBy varchar,
+  UploadDate timestamp, DocType integer, DisplayOrder integer, DisplayOnWeb boolean, UniqueName varchar, CreatedBy integer, DocSize integer,
+  WebDocID integer, Web boolean, Resale boolean)
 LANGUAGE sql STABLE AS $$
-  SELECT w.WebDocID, w.DocID, w.ClientID, w.CategoryID, d.DocTitle::varchar, d.DocType, COALESCE(length(d.DocBLOB), 0), d.UploadDate, d.AddedBy::varchar,
-    w.Web, w.Resale, w.AuthType, w.DisplayOrder
+  SELECT d.DocumentID, d.ItemType, d.ItemID, d.DocTitle::varchar, d.Extension::varchar, d.DocPath, d.AddedBy::varchar, d.UploadDate, d.DocType,
+    w.DisplayOrder, d.DisplayOnWeb, d.UniqueName::varchar, d.CreatedBy, COALESCE(length(d.DocBLOB), 0), w.WebDocID, w.Web, w.Resale
   FROM WebDocs w JOIN Documents d ON d.DocumentID = w.DocID AND NOT d.IsDeleted
   WHERE COALESCE(w.ClientID, 0) = $1 AND w.CategoryID = $2 AND NOT w.IsDeleted
   ORDER BY w.DisplayOrder, d.DocTitle
