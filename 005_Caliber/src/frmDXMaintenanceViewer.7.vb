@@ -392,7 +392,9 @@ Partial Public Class frmDXMaintenanceViewer
                                             End If
                                         End If
                                     End If
-                                    If bs.PrintLabels Then
+                                    ' The vendors' labels gathered above are made by the background pass below,
+                                    ' so the labels are asked for here only when none were gathered.
+                                    If bs.PrintLabels And arAddLabels.Count = 0 Then
                                         Dim fSimpleLabelOptions As New frmSimpleLabelOptions
                                         'job completed, now generate lables
                                         If fSimpleLabelOptions.ShowDialog() = DialogResult.OK Then
