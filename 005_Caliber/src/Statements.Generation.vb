@@ -204,7 +204,7 @@ Partial Public Class Statements
                 xmlFileItems.RecipientCity = sNull(row("r_City"))
                 xmlFileItems.RecipientState = sNull(row("r_State"))
                 xmlFileItems.RecipientZip = sNull(row("r_ZipCode"))
-                xmlFileItems.RecipientZip = sNull(row("r_Country"))
+                xmlFileItems.RecipientCountry = sNull(row("r_Country"))
 
                 xmlFileItems.Interval = "M"
                 xmlFileItems.FirstPaymentNumber = "1"
