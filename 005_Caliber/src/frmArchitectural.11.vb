@@ -351,15 +351,17 @@ Partial Public Class frmArchitectural
                     End If
 
                     ' The account transaction is reversed before the fee record is deleted. If the
-                    ' reversal fails, the fee record and the grid stay unchanged.
+                    ' reversal fails, the fee record is deleted only when the user chooses to continue.
                     If Not ReverseFee(mFee.ARTransactionID) Then
-                        MsgBox("Unable to reverse the fee.  If you continue, you will have to manually reverse the fine from the owner's account." & vbCrLf & vbCrLf & "Do you wish to continue anyway?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Fine Reversal Failed")
-                        Exit Sub
+                        If MsgBox("Unable to reverse the fee.  If you continue, you will have to manually reverse the fine from the owner's account." & vbCrLf & vbCrLf & "Do you wish to continue anyway?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Fine Reversal Failed") = MsgBoxResult.No Then
+                            Exit Sub
+                        End If
                     End If
 
                     Dim ss As String = ""
 
-                    ' The fee record is deleted only after its transaction has been reversed.
+                    ' The fee record is deleted after its transaction has been reversed, or after the
+                    ' user chose to continue without the reversal.
                     If Not mFee.Delete(ss) Then
                         MsgBox(ss, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                         Exit Sub
