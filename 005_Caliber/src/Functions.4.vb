@@ -579,7 +579,7 @@ Partial Module Functions
                 Catch
                     'Unable to save Plat file for some reason, so suppress and move on
                 End Try
-                If InsertPictureAtBookmark(doc, bkRange, FileName, platImg.Width, platImg.Height, ClientID) = False Then
+                If InsertPictureAtBookmark(doc, bkRange, FileName, imgTrimmed.Width, imgTrimmed.Height, ClientID) = False Then
                     Return False
                 End If
             End If

@@ -42,6 +42,8 @@ namespace Microsoft.Office.Interop.Word
         public void SaveAs(object FileName, object FileFormat = null) { SaveAs2(FileName, FileFormat); Saved = true; }
         public Tables Tables { get; } = new Tables();
         public InlineShapes InlineShapes => new InlineShapes(this);
+        /// <summary>The pictures placed in the document, in the order they were added.</summary>
+        internal readonly List<InlineShape> Pictures = new List<InlineShape>();
         /// <summary>Printing in the background or not: either way the document is printed as PrintOut() does.</summary>
         public void PrintOut(object Background) => PrintOut();
     }
@@ -120,16 +122,22 @@ namespace Microsoft.Office.Interop.Word
     {
         private readonly Document doc;
         internal InlineShapes(Document doc) { this.doc = doc; }
-        /// <summary>Places the picture at the range; its size in points comes from the image file.</summary>
+        /// <summary>Places the picture at the range; its size in points comes from the image file. A picture that
+        /// System.Drawing saved (it keeps a backslash in the name as it stands) is read back the same way.</summary>
         public InlineShape AddPicture(string FileName, object LinkToFile = null, object SaveWithDocument = null, object Range = null)
         {
-            using (var img = System.Drawing.Image.FromFile(FileName))
+            using (var img = File.Exists(FileName) ? System.Drawing.Image.FromFile(FileName) : new System.Drawing.Bitmap(FileName))
             {
                 var at = Range as Range ?? doc.Content;
                 doc.Saved = false;
-                return new InlineShape(at, img.Width * 72f / img.HorizontalResolution, img.Height * 72f / img.VerticalResolution);
+                var shape = new InlineShape(at, img.Width * 72f / img.HorizontalResolution, img.Height * 72f / img.VerticalResolution);
+                doc.Pictures.Add(shape);
+                return shape;
             }
         }
+        public int Count => doc.Pictures.Count;
+        /// <summary>One-based, as in Word.</summary>
+        public InlineShape this[int Index] => doc.Pictures[Index - 1];
     }
 
     public class InlineShape
