@@ -92,9 +92,9 @@ Partial Public Class frmBatchViewer
 
                 Dim errorMessage As String = ""
                 Dim batchReversalErrors As Dictionary(Of Integer, String) = Nothing
-                ' If a chunk call fails as a whole, the method returns here. Nothing collected so
-                ' far is posted, including earlier chunks and payments, and no rows are
-                ' unselected.
+                ' If a chunk call fails as a whole, no later chunk is sent. The entries collected
+                ' from the earlier chunks are still posted below, and the failed chunk's rows stay
+                ' selected.
                 If ARTransaction.GetReverseEntryARTBatch(arBatch, pd, transactionsToPost, batchReversalErrors, errorMessage) Then
                     For Each detail In arBatchDetailBatch
                         Dim ar As ARTransaction = CType(detail.Tag, ARTransaction)
@@ -139,7 +139,7 @@ Partial Public Class frmBatchViewer
                     Next
                 Else
                     MsgBox("The batch reversal call failed: " + errorMessage, MsgBoxStyle.Exclamation, gBrandName)
-                    Return
+                    Exit While
                 End If
 
                 batchPosition += range
