@@ -81,9 +81,7 @@ Public Class frmApplicants
         Dim sw As Stopwatch = Stopwatch.StartNew
 
         Try
-            ' This requires a current client. With none, reading ClientID throws, and the
-            ' exception is logged and rethrown.
-            Dim f As New frmRentalApplication(1, gCore.CurrentClient.ClientID)
+            Dim f As New frmRentalApplication(0, 0)
 
             If f.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Call LoadForm()

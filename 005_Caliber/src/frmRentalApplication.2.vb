@@ -16,12 +16,13 @@ Partial Public Class frmRentalApplication
 
         Me.Icon = SharedObjects.Globals.Favicon
 
-        ' For an ID of zero or less, curApplicant stays Nothing, so the Applicant property returns
-        ' Nothing.
+        ' For an ID of zero or less, curApplicant is a new, blank applicant.
         If iApplicationID > 0 Then
             Me.curApplicant = LoadApplicant(iApplicationID)
             ' The status passed in overrides whatever status the loaded record carried.
             Me.curApplicant.StatusID = iStatusID
+        Else
+            Me.curApplicant = New Common_Objects.Applicant
         End If
 
     End Sub
