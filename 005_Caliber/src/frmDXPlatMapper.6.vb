@@ -252,6 +252,8 @@ Partial Public Class frmDXPlatMapper
                 g = Graphics.FromImage(dpic)
                 g.FillRectangle(Brushes.White, 0, 0, dpic.Width, dpic.Height)
             End If
+            ' The view as drawn on screen (plat, mappings and text) is copied onto it.
+            If Not pbMain.Image Is Nothing Then g.DrawImage(pbMain.Image, 0, 0, dpic.Width, dpic.Height)
 
             ' Always written as JPEG, whatever extension the user types.
             dpic.Save(sfd1.FileName, ImageFormat.Jpeg)

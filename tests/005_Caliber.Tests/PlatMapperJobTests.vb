@@ -75,4 +75,28 @@ Public Class PlatMapperJobTests
         Assert.Equal({"1:0|10,10|60,10|60,60|10,60", "2:0|110,10|160,10|160,60|110,60"},
                      saved.Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString() & ":" & r(1).ToString()).ToArray())
     End Sub
+
+    ' View > Save Current View as Image with a stored shape on the map: the saved picture shows the shape.
+    <Fact>
+    Public Sub PlatMapper_CurrentViewSavedAsImage_HoldsTheShapes()
+        Exec("DELETE FROM PlatMappings; INSERT INTO PlatMappings (GroupID, ItemType, RefID, PolyData) VALUES (1, 0, 0, '10,10|60,10|60,60|10,60')")
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".jpg")
+        Sta.Run(Sub()
+                    SelectGroup()
+                    Using mapper As New Caliber.frmDXPlatMapper(), user = Answer(Sub(d)
+                                                                                      If d.GetType().Name <> "DialogForm" OrElse d.Tag IsNot Nothing Then Return
+                                                                                      d.Tag = "answered"
+                                                                                      Dim dialog = Member(d, "owner")
+                                                                                      Field(Of Control)(dialog, "fileNameComboBox").Text = file
+                                                                                      GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Any).Invoke(dialog, {dialog, EventArgs.Empty})
+                                                                                  End Sub)
+                        mapper.Show()
+                        Click(mapper, "mnuViewSaveCurrentViewAsImage")
+                    End Using
+                End Sub)
+        Using saved As New Bitmap(file)
+            Assert.True(saved.GetPixel(35, 35).G < 200, saved.GetPixel(35, 35).ToString())
+        End Using
+        IO.File.Delete(file)
+    End Sub
 End Class
