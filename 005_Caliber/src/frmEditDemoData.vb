@@ -89,7 +89,8 @@ Public Class frmEditDemoData
         Else
             Dim sText As String = dgMain.GetCellValue(xRow, 1)
             Dim sNewText As String = InputBox("New Data:", "New Test Data", sText)
-            If sNewText <> sText Then 'Need to set the cell value
+            ' Cancel returns an empty string and leaves the data as it was; a value is cleared in the grid's cell.
+            If sNewText <> "" AndAlso sNewText <> sText Then 'Need to set the cell value
                 dgMain.SetCellValue(xRow, 1, sNewText)
             End If
         End If

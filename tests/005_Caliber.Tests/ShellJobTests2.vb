@@ -48,6 +48,22 @@ Public Class ShellJobTests2
                 End Sub)
     End Sub
 
+    ' Demo data: a field code's value double-clicked, its New Data box closed with Cancel, then Save:
+    ' the value stays as it was.
+    <Fact>
+    Public Sub DemoData_NewDataBoxCancelled_KeepsTheValue()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmEditDemoData(), user = Answer(Sub(d) d.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Cancel")?.PerformClick())
+                        f.Show()
+                        Dim grid As Object = Member(f, "dgMain")
+                        grid.SelectRow(CType(grid.AllRows, IEnumerable).Cast(Of DataGridViewRow).Single(Function(r) CStr(grid.GetCellValue(r, 0)) = "[AccountNumber]"))
+                        GetType(Control).GetMethod("OnDoubleClick", Any).Invoke(CType(grid, Control).Controls.OfType(Of DataGridView)().Single(), {EventArgs.Empty})
+                        Click(f, "btnSave")
+                    End Using
+                End Sub)
+        Assert.Equal("WCH-0001", mDB.Read("SELECT DemoData FROM FieldCodes WHERE Code = '[AccountNumber]'").Rows(0)(0).ToString())
+    End Sub
+
     ' Posting codes: a new code saved with the payment gateway set is read back by its ID, as the
     ' billing and architectural jobs load it.
     <Fact>
