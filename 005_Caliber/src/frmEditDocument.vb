@@ -115,6 +115,8 @@ Public Class frmEditDocument
             ' Runs the Save handler first so the title and portal flag on screen are copied onto
             ' curDoc before it is uploaded.
             btnSave.PerformClick()
+            ' A save refused by its check leaves DialogResult unset, and nothing is uploaded then.
+            If Me.DialogResult <> DialogResult.OK Then Exit Sub
             If curDoc.UploadFile(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), ofd.FileName, sError, True) Then
                MsgBox("Document was successfully uploaded.", vbInformation + vbOKOnly, "Upload Complete")
                Me.DialogResult = DialogResult.OK
