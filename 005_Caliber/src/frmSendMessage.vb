@@ -69,6 +69,10 @@ Public Class frmSendMessage
             MsgBox("You must type a message.")
             Return False
         End If
+        If mSendList.Count = 0 Then
+            MsgBox("You must select at least one recipient.")
+            Return False
+        End If
         Return True
     End Function
 
@@ -108,7 +112,7 @@ Public Class frmSendMessage
             If Not alrt.SaveAlert(Globals.DT, erMsg) Then
                 Return False
             End If
-            ' With no recipients checked, the alert is still saved but nobody is subscribed.
+            ' Validation refuses a send with no recipients checked, so the list is not empty here.
             If mSendList.Count > 0 Then
                 For Each pid In mSendList
                     ' Immediate messages pass NULL for the display date. Scheduled ones pass it as

@@ -41,4 +41,18 @@ Public Class SendMessageTests
         Dim alert As New Alerts.Alert(ds.Tables("A").Rows.Cast(Of DataRow).Last(Function(r) CStr(r("AlertText")).EndsWith("Gate code changes Monday")))
         Assert.Equal("Message", alert.MessageSubject)
     End Sub
+
+    ' Send with no recipient ticked is refused: the form stays open and no message is saved.
+    <Fact>
+    Public Sub SendWithNoRecipientTicked_IsRefused()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmSendMessage(), t = Answer(Sub(d) d.Close())
+                        f.Show()
+                        CType(Member(f, "txtMessage"), Control).Text = "Pool opens in June"
+                        Click(f, "btnSend")
+                        Assert.NotEqual(DialogResult.OK, f.DialogResult)
+                    End Using
+                End Sub)
+        Assert.Equal(0, mDB.Read("SELECT AlertID FROM Alerts WHERE AlertText LIKE ?", "%Pool opens in June").Rows.Count)
+    End Sub
 End Class
