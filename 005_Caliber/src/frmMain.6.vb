@@ -84,12 +84,13 @@ Partial Class frmMain
         Catch ex As Exception
         End Try
         Try
-            ' Any non-empty value, including "false" or "0", sets gisCloudHosted to True. The flag
-            ' is never set back to False in this method.
+            ' As for the task agent, "True" (any case) or "1" sets gisCloudHosted, and any other
+            ' value, such as "False" or "0", clears it. A missing row or an empty value leaves it
+            ' unchanged.
             Dim isCloudHosted As String = Settings.Select("SettingName='isCloudHosted'")(0).Item("SettingValue")
 
             If Not String.IsNullOrEmpty(isCloudHosted) Then
-                gisCloudHosted = True
+                gisCloudHosted = (Boolean.TryParse(isCloudHosted, BooleanValue) AndAlso BooleanValue) OrElse isCloudHosted = "1"
             End If
         Catch ex As Exception
 
