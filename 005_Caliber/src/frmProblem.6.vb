@@ -348,9 +348,9 @@ Partial Public Class frmProblem
 
                 'only generate an entry if the status has actually changed:
 
-                If GetStatusText(curProblem.ProblemStatusID, curProblem.BaseStatus) <> GetStatusText(iStatID, CType(cmbProblemStatus.SelectedItem, ProblemStatus).BaseType) Then
+                If GetStatusText(curProblem.ProblemStatusID, curProblem.BaseStatus) <> GetStatusText(iStatID, If(cmbProblemStatus.SelectedItem Is Nothing, cboStatus.SelectedIndex, CType(cmbProblemStatus.SelectedItem, ProblemStatus).BaseType)) Then
 
-                    note.Action = String.Format("Status was changed from {0} to {1}.", GetStatusText(curProblem.ProblemStatusID, curProblem.BaseStatus), GetStatusText(iStatID, CType(cmbProblemStatus.SelectedItem, ProblemStatus).BaseType))
+                    note.Action = String.Format("Status was changed from {0} to {1}.", GetStatusText(curProblem.ProblemStatusID, curProblem.BaseStatus), GetStatusText(iStatID, If(cmbProblemStatus.SelectedItem Is Nothing, cboStatus.SelectedIndex, CType(cmbProblemStatus.SelectedItem, ProblemStatus).BaseType)))
                     note.ActionDate = Now
                     note.ActionType = Enums.MaintenanceActions.StatusChanged
                     note.Author = gUsr.DisplayFL
