@@ -335,7 +335,7 @@ Public Class frmInvoicePaymentsNewAP
                                 Dim sInvoice As String = ""
                                 ' capj is shared by every item in its group, so switching it to -4
                                 ' also affects later items. ptUser holds the group's own type so
-                                ' it can be put back after printing.
+                                ' it can be put back after printing, or once the payment is collected.
                                 If capj.Amount = 0 Then capj.PaymentTypeID = -4
                                 pj.PaymentGLAccountID1 = apcj.AccountID1
                                 pj.PaymentCCID = apcj.PaymentCCID
@@ -446,6 +446,7 @@ Public Class frmInvoicePaymentsNewAP
                                     ' payment is collected first so the whole run is validated
                                     ' before any of them is posted.
                                     aggregatedPaymentList.Add(New AggregatedPayment(capj, apcj, pmt, pj))
+                                    capj.PaymentTypeID = ptUser
                                 Else
 
 
