@@ -199,7 +199,7 @@ Public Class ucHome
                 For Each dpanel As DockPanel In Me.dockman.Panels
                     ' Panels are matched by the start of ucCharts' name against the panel caption.
                     If Me.ucCharts.Name.Trim.ToLower.StartsWith(dpanel.Text.Trim.ToLower) Then
-                        If dpanel.Visibility = DockVisibility.Hidden Then
+                        If dpanel.Visibility <> DockVisibility.Hidden Then
                             Me.ucCharts.LoadCharts()
                         Else
                             Exit For

@@ -186,4 +186,27 @@ Public Class MainWindowTests
         Return dock.Controls.OfType(Of ToolStrip)().Single()
     End Function
 
+    ' A user whose saved home layout shows the Charts toolbox logs in: the home dashboard's load
+    ' (ucHome's dashboard worker) fills the charts shown, the violations chart with its series.
+    <Fact>
+    Public Sub HomeDashboard_WithTheChartsShown_LoadsThem()
+        LogIn()
+        Dim saved As String = Caliber.Globals.gUserSettingsPath
+        Caliber.Globals.gUserSettingsPath = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "home-" & Guid.NewGuid().ToString("N"))).FullName & IO.Path.DirectorySeparatorChar
+        IO.File.WriteAllText(Caliber.Globals.gUserSettingsPath & "DEhome.xml", "<DockLayout><Panel Text=""Charts"" Dock=""Right"" Visibility=""Visible"" Width=""450"" Height=""450"" /></DockLayout>")
+        Try
+            Sta.Run(Sub()
+                        Dim main As Caliber.frmMain = ShowMainWindowLoggedIn()
+                        Try
+                            Dim home = CType(Caliber.Globals.gCore.CurrentDashboard, Caliber.ucHome)
+                            Assert.NotEmpty(CType(Member(home.Charts, "chartViolations"), DevExpress.XtraCharts.ChartControl).Series)
+                        Finally
+                            main.Close()
+                        End Try
+                    End Sub)
+        Finally
+            Caliber.Globals.gUserSettingsPath = saved
+        End Try
+    End Sub
+
 End Class
