@@ -56,11 +56,11 @@ Partial Public Class frmSendLetter2
                             al.Add("Vendor")
                     End Select
                 ElseIf columnName = colUnitAddress.Name Then
-                    If lr.UnitAddress IsNot Nothing Then al.Add(lr.UnitAddress.OneLine)
+                    If lr.UnitAddress IsNot Nothing Then al.Add(lr.UnitAddress.OneLine) Else al.Add("")
                 ElseIf columnName = colLotNumber.Name Then
                     al.Add(lr.LotNumber)
                 ElseIf columnName = colUnitNumber.Name Then
-                    If lr.UnitAddress IsNot Nothing Then al.Add(lr.UnitAddress.UnitNumber)
+                    If lr.UnitAddress IsNot Nothing Then al.Add(lr.UnitAddress.UnitNumber) Else al.Add("")
                 ElseIf columnName = colClient.Name Then
                     al.Add(lr.ClientName)
                 ElseIf columnName = colBalance.Name Then

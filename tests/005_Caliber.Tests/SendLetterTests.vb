@@ -73,4 +73,20 @@ Public Class SendLetterTests
             Assert.True(mDB.Data.ExecuteSQL("DELETE FROM EmployeeAssignments WHERE RefType = 1 AND RefID = 2 AND EmployeeID = 3", er), er)
         End Try
     End Sub
+
+    ' Send Letter's recipient list (frmSendLetter2.GetDGVRArray, the cells LoadRecipients gives each row) for a
+    ' recipient made with no unit address: every column gets its cell, so the association and the account number
+    ' stay under their own columns.
+    <Fact>
+    Public Sub SendLetter_RecipientWithNoUnitAddress_KeepsEachCellUnderItsColumn()
+        Sta.Run(Sub()
+                    Dim r As New Common_Objects.SendLetterRecipient With {.RefType = AlmeVo.Enums.ObjectTypes.Contact, .DisplayName = "Ana Silva", .ClientName = "Willow Creek HOA", .AccountNumber = "WCH-0002", .MailingAddress = New CommonClasses.Address}
+                    Using f As New frmSendLetter2(New List(Of Common_Objects.SendLetterRecipient) From {r}, 1, Nothing)
+                        Dim grid = CType(f.GetType().GetProperty("dgMain", Any).GetValue(f), DataGridView)
+                        Dim cells = CType(f.GetType().GetMethod("GetDGVRArray", Any).Invoke(f, {r}), Object())
+                        Assert.Equal(grid.Columns.Count, cells.Length)
+                        Assert.Equal({"Willow Creek HOA", "WCH-0002"}, {cells(grid.Columns("colClient").Index), cells(grid.Columns("colAccountNumber").Index)})
+                    End Using
+                End Sub)
+    End Sub
 End Class
