@@ -228,6 +228,9 @@ Public Class frmCDAccount
 
         For Each dr As DataRow In dsAT.Tables("AT").Rows
             liAT = New ListItem
+            liAT.Text = sNull(dr("AccountType"))
+            liAT.Value = iNull(dr("AccountTypeID"))
+            mARAccountTypes.Add(liAT)
         Next
     End Sub
 

@@ -61,6 +61,20 @@ Public Class PayablesCentralDisbursingTests
         Assert.Equal(DialogResult.None, result)
     End Sub
 
+    ' The account dialog as Edit opens it on an account of the chart: its type is shown by name.
+    <Fact>
+    Public Sub AnAccountOpenedForEdit_ShowsItsTypeByName()
+        Dim shown As String = ""
+        RunOnSta(Sub()
+                     Using f As New APVBCentralDispersing.frmCDAccount(False)
+                         f.CurrentAccount = New Common_Objects.Account("", "", AlmeVo.Enums.ConnectionTypes.Direct) With {.AccountNumber = "1000", .AccountName = "Operating Cash", .AccountTypeID = 3}
+                         f.Show()
+                         shown = CType(GetType(APVBCentralDispersing.frmCDAccount).GetProperty("lblAccountType", Any).GetValue(f), Control).Text
+                     End Using
+                 End Sub)
+        Assert.Equal("Bank", shown)
+    End Sub
+
     Private Shared Sub RunOnSta(work As Action)
         Dim failure As Exception = Nothing
         Dim t As New Threading.Thread(Sub()
