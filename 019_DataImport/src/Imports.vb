@@ -18,7 +18,7 @@ Partial Public Class Import
 
 			iGroupID = AlmeVo.xNullFunctions.iNull(dr("GroupID"))
 
-			If AlmeVo.xNullFunctions.sNull(dr("Group Code")) = "" Then
+			If AlmeVo.xNullFunctions.sNull(dr("Group Code")) <> "" Then
 				tempSQL = "SELECT GroupID FROM Groups WHERE GroupCode = " & AlmeVo.xNullFunctions.sNull(dr("Group Code"), 1)
 				temp = 0
 				If Not Globals.DT.SelectScalarInteger(tempSQL, temp, erMsg) Then Return False
