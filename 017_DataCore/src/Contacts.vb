@@ -34,9 +34,9 @@ Public Class Contacts
 		End Set
 	End Property
 
-	Default Public ReadOnly Property Item(ByVal Index As Integer) As UnitAccount
+	Default Public ReadOnly Property Item(ByVal Index As Integer) As Contact
 		Get
-			Return CType(List(Index), UnitAccount)
+			Return CType(List(Index), Contact)
 		End Get
 	End Property
 

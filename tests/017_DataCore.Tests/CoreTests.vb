@@ -113,4 +113,12 @@ Public Class CoreTests
             (Units.Sorter.SortColumns.DisplayName, Units.Sorter.SortDirections.ASC), (Units.Sorter.SortColumns.LotNumber, Units.Sorter.SortDirections.ASC)}))
         Assert.Equal({"1", "2", "3", "4"}, rows.Select(Function(r) CStr(r("LotNumber"))))
     End Sub
+
+    <Fact>
+    Public Sub AContactInTheContacts_IsReadBackByItsIndex()
+        Dim contacts As New Contacts
+        Dim c As New CommonClasses.Contact(New CaliberData.ConnectionParameters("", "", ConnectionTypes.Direct, Nothing)) With {.ContactID = 7}
+        contacts.Add(c)
+        Assert.Same(c, contacts(0))
+    End Sub
 End Class
