@@ -102,7 +102,7 @@ Partial Public Class frmInvoiceEntry
                 AddObjectToComboBox_THREADSAFE(cboPaymentMethods, mp)
                 ' Mutual Pay is added first and preselected when the bank's Tag2 marks it as a
                 ' DalviTec account. In the vendor branch this selection is replaced,
-                ' because that branch sets SelectedIndex whenever any item exists.
+                ' because that branch sets the selection whenever any item exists.
                 cboPaymentMethods.SelectedItem = mp
             End If
 
@@ -249,7 +249,7 @@ Partial Public Class frmInvoiceEntry
                     Next
 
                     If whichToSelect >= 0 Then
-                        cboPaymentMethods.SelectedIndex = whichToSelect
+                        cboPaymentMethods.SelectedItem = AllAvoidFlagsTBD(whichToSelect)
                     ElseIf cboPaymentMethods.Items.Count > 0 Then
                         cboPaymentMethods.SelectedIndex = 0
                     End If

@@ -28,6 +28,7 @@ Partial Public Class frmInvoiceEntry
             ' path, including the early Returns.
             _Saving = True
 
+            If curInvoice Is Nothing Then curInvoice = New Invoice(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
             ' This runs before any field is copied. An exception raised here is caught below,
             ' logged, and passed back through erMsg.
             Call New Telmevia.AP.BLL.APValidate(DT).ValidateAPInvoiceModifiedBy(Me.curInvoice.InvoiceID,
@@ -45,7 +46,6 @@ Partial Public Class frmInvoiceEntry
             End If
 
             If IsValidated(erMsg) Then
-                If curInvoice Is Nothing Then curInvoice = New Invoice(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
                 curInvoice.Comments = comments
                 ' The list values -1 and -2 ask for an immediate payment. -1 is a manual payment
                 ' that uses txtCheckNumber, and -2 is paid with the check number "On-Line".

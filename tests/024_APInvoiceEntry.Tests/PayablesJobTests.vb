@@ -509,3 +509,56 @@ Public Class PayablesInvoiceEntrySettingsTests
         Assert.False(CBool(settingsType.GetProperty("ShowVendorAddress").GetValue(back)))
     End Sub
 End Class
+
+' The invoice entry form's payment methods and save, on the form as frmMain builds it.
+Public Class PayablesInvoiceEntryJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Shared ReadOnly Any As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public
+    Private Shared ReadOnly Entry As Type = GetType(AP___Invoice_Entry.frmInvoiceEntry)
+
+    Public Sub New(db As LocalDatabase)
+        Common_Objects.Globals.DT = db.Data
+        Entry.Assembly.GetType("AP___Invoice_Entry.Globals").GetProperty("DT").SetValue(Nothing, db.Data)
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    ' A vendor who takes money orders only, with third-party payments on: the list leads with the third-party item, and
+    ' the vendor's own method is the one picked.
+    <Fact>
+    Public Sub AVendorsMethod_IsPickedBehindTheLeadingItems()
+        Dim picked As String = ""
+        SharedObjects.Globals.MgmtCoAllowedAPAccounts = 2 + 4
+        PayablesInvoiceEntryFormTests.RunOnSta(Sub()
+                                                   Using f As New AP___Invoice_Entry.frmInvoiceEntry(0, 0, 0, SharedObjects.Globals.gUsr, False, Nothing)
+                                                       Entry.GetField("mEnableThirdPartyVendorPayments", Any).SetValue(f, True)
+                                                       Dim vendors = CType(Entry.GetProperty("cboVendors", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                                                       vendors.Items = New List(Of Object) From {New APClasses.InvoiceEntry.Vendor With {.Id = 1, .Name = "Greenway Landscaping", .Code = "GREEN", .PaymentTypesTerms = "4:30"}}
+                                                       vendors.EditValue = 1
+                                                       Entry.GetMethod("LoadPaymentMethodsForSelectedVendor", Any).Invoke(f, Nothing)
+                                                       picked = CType(Entry.GetProperty("cboPaymentMethods", Any).GetValue(f), ControlsLib.BMComboBox).SelectedItem.ToString()
+                                                   End Using
+                                               End Sub)
+        Assert.Equal("Money Order", picked)
+    End Sub
+
+    ' A window whose next invoice of a batch is not found (taken away meanwhile) holds none: saving checks the form as a
+    ' new invoice and says what it lacks.
+    <Fact>
+    Public Sub SavingAWindowThatHoldsNoInvoice_ChecksItAsANewOne()
+        Dim shown As New List(Of String)
+        PayablesInvoiceEntryFormTests.RunOnSta(Sub()
+                                                   Using f As New AP___Invoice_Entry.frmInvoiceEntry(0, 0, 0, SharedObjects.Globals.gUsr, False, Nothing), closer As New Timer With {.Interval = 200}
+                                                       Entry.GetField("curInvoice", Any).SetValue(f, Nothing)
+                                                       AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Modal).ToList().ForEach(
+                                                           Sub(m)
+                                                               shown.Add(CStr(m.GetType().GetField("msgbox_text", Any)?.GetValue(m)))
+                                                               m.Close()
+                                                           End Sub)
+                                                       closer.Start()
+                                                       Entry.GetMethod("SaveInvoice", Any).Invoke(f, {"", False})
+                                                   End Using
+                                               End Sub)
+        Assert.Equal({"You must first select a Client Name or Client Code.  Please try again."}, shown)
+    End Sub
+End Class
