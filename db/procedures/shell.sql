@@ -958,12 +958,30 @@ CREATE OR REPLACE FUNCTION LoadEmailAlertRecipients2(GroupID integer, ClientID i
 RETURNS SETOF shell_RecipientRows
 LANGUAGE sql STABLE AS $$ SELECT * FROM LoadEmailAlertRecipients($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18) $$;
 
--- "EXEC LoadSendLetterRecipients ..." (the same arguments) -> the recipients of a letter.
-CREATE OR REPLACE FUNCTION LoadSendLetterRecipients(GroupID integer, ClientID integer, DivisionID integer, Owners boolean, AllOwners boolean,
+-- "EXEC LoadSendLetterRecipients ..." (the same arguments) -> the recipients of a letter, in the same order, as SendLetterRecipient
+-- reads them: homeowners as contacts (RefType 24), each with its whole mailing address, its mailing matrix choices
+-- (GetMailMatrixSettingsForID) and, for a homeowner, its account's number and balance.
+DROP FUNCTION IF EXISTS LoadSendLetterRecipients(integer, integer, integer, boolean, boolean, boolean, boolean, boolean, integer, varchar, boolean,
+  boolean, boolean, integer, integer, varchar, integer, boolean);
+CREATE OR REPLACE FUNCTION LoadSendLetterRecipients(p_GroupID integer, p_ClientID integer, p_DivisionID integer, Owners boolean, AllOwners boolean,
   Occupants boolean, ClientContacts boolean, AllClientContacts boolean, ClientContactGroupID integer, ClientContactGroupName varchar, Vendors boolean,
   ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
-RETURNS SETOF shell_RecipientRows
-LANGUAGE sql STABLE AS $$ SELECT * FROM LoadEmailAlertRecipients($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18) $$;
+RETURNS TABLE (RefType integer, RefID integer, DisplayName text, FirstName varchar, LastName varchar, InCareOf varchar, ClientID integer,
+  ClientName varchar, LotNumber varchar, UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar,
+  UnitUnitNumber varchar, UnitCountry varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar,
+  MailingZipCode varchar, MailingUnitNumber varchar, MailingCountry varchar, Emails text, IsOwner boolean, IsOccupant boolean, IsRenter boolean,
+  Is3rdParty boolean, MailingMatrix text, CurrentBalance numeric, AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT CASE r.RefType WHEN 0 THEN 24 ELSE r.RefType END, r.RefID, r.DisplayName, r.FirstName, r.LastName, r.InCareOf, r.ClientID, r.ClientName,
+    r.LotNumber, r.UnitAddress1, r.UnitAddress2, r.UnitCity, r.UnitState, r.UnitZipCode, r.UnitUnitNumber, r.UnitCountry,
+    r.MailingAddress1, r.MailingAddress2, r.MailingCity, r.MailingState, CASE WHEN c.ContactID IS NULL OR c.SameAsUnit THEN r.ZipCode ELSE c.ZipCode END,
+    CASE WHEN c.ContactID IS NULL OR c.SameAsUnit THEN r.UnitNumber ELSE c.UnitNumber END, CASE WHEN c.ContactID IS NULL OR c.SameAsUnit THEN r.Country ELSE c.Country END,
+    r.Emails, r.IsOwner, r.IsOccupant, r.IsRenter, r.Is3rdParty, GetMailMatrixSettingsForID(r.RefID, CASE r.RefType WHEN 0 THEN 24 ELSE r.RefType END),
+    CASE WHEN a.UnitAccountID IS NOT NULL THEN ua_balance(a.UnitAccountID) END, a.AccountNumber
+  FROM LoadEmailAlertRecipients($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18) WITH ORDINALITY r
+    LEFT JOIN Contacts c ON r.RefType = 0 AND c.ContactID = r.RefID LEFT JOIN UnitAccounts a ON r.RefType = 0 AND a.UnitAccountID = r.UnitAccountID
+  ORDER BY r.ordinality
+$$;
 
 -- ===== Web portal settings (frmCaliberWebClientWizard, CaliberWebSettingsWizardHelper) =====
 

@@ -89,4 +89,22 @@ Public Class SendLetterTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Data Hierarchy > Send Letter on Willow Creek HOA, owners (frmDXMainTreeView.LoadSendLetterRecipients): each owner comes
+    ' as a contact with the whole mailing address of her home, her account's number and its balance.
+    <Fact>
+    Public Sub TreeSendLetter_GivesEachOwnerAsAContactWithHerMailingAddress()
+        Sta.Run(Sub()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
+                    Using tv As New Caliber.frmDXMainTreeView()
+                        Dim list = CType(GetType(Caliber.frmDXMainTreeView).GetMethod("LoadSendLetterRecipients", Any).Invoke(tv,
+                            {New ArrayList, New ArrayList, True, False, False, False, False, 0, "", False, False, False, 30, AlmeVo.Enums.ACHFilterOptions.All, New DataSet, "", False}), List(Of Common_Objects.SendLetterRecipient))
+                        Assert.Equal({"James Carter", "Ana Silva", "Tom Baker"}, list.Select(Function(r) r.DisplayName).ToArray())
+                        Dim ana = list(1)
+                        Assert.Equal(AlmeVo.Enums.ObjectTypes.Contact, ana.RefType)
+                        Assert.Equal({"14 Willow Ln", "Springfield", "OR", "97477", "USA", "WCH-0002"}, {ana.MailingAddress.Address1, ana.MailingAddress.City, ana.MailingAddress.State, ana.MailingAddress.Zip, ana.MailingAddress.Country, ana.AccountNumber})
+                        Assert.Equal(50D, ana.CurrentBalance)
+                    End Using
+                End Sub)
+    End Sub
 End Class
