@@ -115,7 +115,10 @@ Public Class CheckPrinting
             Dim _x As Integer = 1
             ' Also registers the font with GDI for this process. AddMemoryFont alone only adds it
             ' to this collection.
-            AddFontMemResourceEx(fontPtr, fontData.Length, 0, _x)
+            Try ' GDI's own call: where gdi32 lacks it (Mono), the font stays in the private collection alone
+                AddFontMemResourceEx(fontPtr, fontData.Length, 0, _x)
+            Catch ex As TypeLoadException
+            End Try
             ' The collection reads this memory while it is in use, so it is freed in Dispose.
             mFontMemory.Add(fontPtr)
         Next
