@@ -346,11 +346,14 @@ Partial Public Class frmProblem
 
                 note = New ProblemAction
 
+                ' With no detailed status picked, the plain status's index is the base, as the save takes it.
+                Dim iNewBase As Integer = If(cmbProblemStatus.SelectedItem Is Nothing, cboStatus.SelectedIndex, CType(cmbProblemStatus.SelectedItem, ProblemStatus).BaseType)
+
                 'only generate an entry if the status has actually changed:
 
-                If GetStatusText(curProblem.ProblemStatusID, curProblem.BaseStatus) <> GetStatusText(iStatID, If(cmbProblemStatus.SelectedItem Is Nothing, cboStatus.SelectedIndex, CType(cmbProblemStatus.SelectedItem, ProblemStatus).BaseType)) Then
+                If GetStatusText(curProblem.ProblemStatusID, curProblem.BaseStatus) <> GetStatusText(iStatID, iNewBase) Then
 
-                    note.Action = String.Format("Status was changed from {0} to {1}.", GetStatusText(curProblem.ProblemStatusID, curProblem.BaseStatus), GetStatusText(iStatID, If(cmbProblemStatus.SelectedItem Is Nothing, cboStatus.SelectedIndex, CType(cmbProblemStatus.SelectedItem, ProblemStatus).BaseType)))
+                    note.Action = String.Format("Status was changed from {0} to {1}.", GetStatusText(curProblem.ProblemStatusID, curProblem.BaseStatus), GetStatusText(iStatID, iNewBase))
                     note.ActionDate = Now
                     note.ActionType = Enums.MaintenanceActions.StatusChanged
                     note.Author = gUsr.DisplayFL
