@@ -190,7 +190,7 @@ namespace CommonClasses
             }
             if (dr.Table.Columns.Contains("DocBlobID"))
             {
-                if (dr["DocBlobID"] != null)
+                if (dr["DocBlobID"] != DBNull.Value)
                 {
                     DocBlobID = (int)xNullFunctions.iNull(dr["DocBlobID"]);
                 }
