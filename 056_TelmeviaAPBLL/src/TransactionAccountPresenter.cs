@@ -47,9 +47,9 @@ namespace Telmevia.AP.BLL
                 .OrderBy(x => x["AccountNumber"].ToString())
                 .OrderByDescending(x => x["IsDefault"].ToString());
 
+            var tranId = _transactionAccountView.CurUnitTransactionAccountId;
             _transactionAccountView.ReplaceUnitAccountList(rows);
 
-            var tranId = _transactionAccountView.CurUnitTransactionAccountId;
             if (reloadTransactionAccountBox)
                 _transactionAccountView.LoadTransactionAccountsBox();
 
