@@ -63,6 +63,12 @@ public class MelriBexTests
     }
 
     [Fact]
+    public void Query_string_skips_zero_and_false()
+    {
+        Assert.Equal("?page=2", new HttpHelper().BuildQueryString(new { count = 0, page = 2, hold = false }));
+    }
+
+    [Fact]
     public void Query_string_escapes_values_and_extends_a_query_already_in_the_url()
     {
         var url = new StringBuilder("http://localhost/ap/checkimage?page=2");

@@ -330,7 +330,8 @@ namespace MibeNo.Helpers
                     return true;
                 }
             }
-            return value.Equals(default(T));
+            // Other boxed values compare with their own type's default, so 0 and false count too.
+            return value.Equals(value.GetType().IsValueType ? Activator.CreateInstance(value.GetType()) : default(T));
         }
 
         /// <summary>
