@@ -2059,6 +2059,7 @@ CREATE TABLE IF NOT EXISTS BankStatements (
   AccountID integer,
   ClientID integer,
   StatementDate timestamp,
+  StatementBLOB bytea,
   IsDeleted boolean NOT NULL DEFAULT false
 );
 

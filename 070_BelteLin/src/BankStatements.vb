@@ -55,10 +55,15 @@ Public Class BankStatements
                                 Return False
                             End If
                             Dim mMerchDir As New IO.DirectoryInfo(mDirectoryPath)
-                            ' Scans every PDF in the folder, not only those unpacked from this
-                            ' zip. Each one is saved with this zip's statement date.
+                            Dim zipEntries As New List(Of String)
+                            Using mZip As New ICSharpCode.SharpZipLib.Zip.ZipFile(mFile.FullName)
+                                For Each ze As ICSharpCode.SharpZipLib.Zip.ZipEntry In mZip : zipEntries.Add(ze.Name.ToLower) : Next
+                            End Using
+                            ' Scans only the PDFs unpacked from this zip, so a statement of an
+                            ' earlier zip is not saved again. Each one is saved with this zip's
+                            ' statement date.
                             For Each mStatement As IO.FileInfo In mMerchDir.GetFiles
-                                If mStatement.Extension.Trim.ToLower = ".pdf" Then
+                                If mStatement.Extension.Trim.ToLower = ".pdf" AndAlso zipEntries.Contains(mStatement.Name.ToLower) Then
                                     Dim fileName As String = mStatement.Name
                                     Dim bankAccountNumber As String = fileName.Substring(fileName.LastIndexOf("-") + 2) 'Added two to get past the hyphen and space
                                     bankAccountNumber = bankAccountNumber.Substring(0, bankAccountNumber.LastIndexOf("."))
