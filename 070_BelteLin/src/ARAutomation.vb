@@ -624,6 +624,9 @@ Public Class ARAutomation
                     End If
 
                     sql = "EXEC RollbackGLTransactions " & xNullFunctions.iNull(i, 1, True)
+                    If Not LocalDT.ExecuteSQL(sql, ermsg, Nothing) Then
+                        MsgBox(ermsg, MsgBoxStyle.Exclamation, gBrandName)
+                    End If
                 Next
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
