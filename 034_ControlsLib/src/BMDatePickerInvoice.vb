@@ -116,9 +116,10 @@ Public Class BMDatePickerInvoice
                 If Me.Enabled Then
                     ' entirely new way of showing invalid date
                     If mShowButton Then
-                        ' With the toggle shown, any real date switches it on. Only 2000-01-01 and
-                        ' 1900-01-01 leave it unchanged, and nothing here switches it off.
-                        If CDate(value) <> New Date(2000, 1, 1) And CDate(value) <> New Date(1900, 1, 1) Then
+                        ' With the toggle shown, any real date switches it on. Only 2000-01-01,
+                        ' 1900-01-01 and the current NullDate leave it unchanged, and nothing here
+                        ' switches it off.
+                        If CDate(value) <> New Date(2000, 1, 1) And CDate(value) <> New Date(1900, 1, 1) And CDate(value) <> CDate(Properties.NullDate) Then
                             Me.SetChecked_THREADSAFE(True)
                         End If
                     Else
@@ -335,7 +336,7 @@ Public Class BMDatePickerInvoice
             Else
                 SetChecked_THREADSAFE(True)
                 ' Default to Today if setting and no value
-                If Me.EditValue Is Nothing Or CDate(Me.EditValue) = Date.MinValue Or CDate(Me.EditValue) = New Date(2000, 1, 1) Then
+                If Me.EditValue Is Nothing Or CDate(Me.EditValue) = Date.MinValue Or CDate(Me.EditValue) = New Date(2000, 1, 1) Or CDate(Me.EditValue) = CDate(Properties.NullDate) Then
                     Me.EditValue = Date.Today
                 End If
             End If

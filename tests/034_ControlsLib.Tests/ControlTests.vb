@@ -139,4 +139,17 @@ Public Class ControlTests
         b.Visible = True
         Assert.True(bar.Items(0).Available)
     End Sub
+
+    <Fact>
+    Public Sub InvoiceDatePicker_ToggleOffAfterPickingADate_StaysOffAndOnAgainShowsToday()
+        Dim dp As New BMDatePickerInvoice()
+        dp.ShowCheckBox = True
+        dp.PerformClick(dp.Properties.Buttons(1))
+        dp.ShowPopup()
+        dp.ClosePopup()
+        dp.PerformClick(dp.Properties.Buttons(1))
+        Assert.False(dp.Checked)
+        dp.PerformClick(dp.Properties.Buttons(1))
+        Assert.Equal(Date.Today, dp.Value)
+    End Sub
 End Class
