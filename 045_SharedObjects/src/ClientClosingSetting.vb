@@ -86,11 +86,11 @@ Public Class ClientClosingSetting
         End Set
     End Property
 
-    Public Property AppliedPaymentSortType() As AlmeVo.Enums.ObjectTypes
+    Public Property AppliedPaymentSortType() As AlmeVo.Enums.AppliedPaymentSorting
         Get
             Return mAppliedPaymentSortType
         End Get
-        Set(ByVal Value As AlmeVo.Enums.ObjectTypes)
+        Set(ByVal Value As AlmeVo.Enums.AppliedPaymentSorting)
             mAppliedPaymentSortType = Value
         End Set
     End Property
