@@ -79,12 +79,17 @@ Public Class Zip
       Try
         ' Only the first entry is extracted.
         Do While size < entry.Size
-          Buff = zis.Read(data, 0, Buff)
+          Buff = zis.Read(data, 0, 2048)
+          ' An archive that ends before the entry's declared size fails instead of reading nothing forever.
+          If Buff = 0 Then Throw New EndOfStreamException("The archive ends before the end of " & entry.Name)
           Fo.Write(data, 0, Buff)
           size = size + Buff
         Loop
       Catch ex As Exception
-
+        ' A broken or cut-off archive is reported, after the files are released, not shown as extracted.
+        Fo.Close()
+        zis.Close()
+        Throw
       End Try
 
       Fo.Flush()

@@ -45,6 +45,30 @@ Public Class UpgradePackagerTests
         Assert.False(z.DeCompressZIP(erMsg, Path.Combine(mDir, "none.zip"), Path.Combine(mDir, "c.txt")))
     End Sub
 
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub Zip_DecompressOfACutOffArchive_EndsAndReportsFailure(stored As Boolean)
+        Dim source As String = Path.Combine(mDir, "a.txt")
+        Dim bytes(4999) As Byte
+        Call New Random(1).NextBytes(bytes)
+        File.WriteAllBytes(source, bytes)
+        Dim erMsg As String = ""
+        If stored Then
+            Using zf = ICSharpCode.SharpZipLib.Zip.ZipFile.Create(source & ".zip")
+                zf.BeginUpdate()
+                zf.Add(source, ICSharpCode.SharpZipLib.Zip.CompressionMethod.Stored)
+                zf.CommitUpdate()
+            End Using
+        Else
+            Assert.True(New Zip().CompressZip(erMsg, source, source & ".zip"), erMsg)
+        End If
+        File.WriteAllBytes(source & ".zip", File.ReadAllBytes(source & ".zip").Take(3000).ToArray())
+        Dim run = Task.Run(Function() New Zip().DeCompressZIP(erMsg, source & ".zip", Path.Combine(mDir, "b.txt")))
+        Assert.True(run.Wait(10000))
+        Assert.False(run.Result)
+    End Sub
+
     <Fact>
     Public Sub BZip_CompressThenDecompress_GivesSameBytes()
         Dim source As String = Path.Combine(mDir, "a.txt")
