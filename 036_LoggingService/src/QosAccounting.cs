@@ -51,8 +51,9 @@ namespace LoggingService {
         /// <summary>
         /// Folds one completed child into its direct parent's counters. A direct Data child is a
         /// database unit; a direct Shared child is an external delivery time. The child's own
-        /// rollups are added on top, except that a Shared child's inner delivery time is not
-        /// counted again. Every child's overhead is preserved for the bounded scope heartbeat.
+        /// rollups are added on top, except that a Data child's inner database time and a Shared
+        /// child's inner delivery time are not counted again. Every child's overhead is preserved
+        /// for the bounded scope heartbeat.
         /// </summary>
         internal static void AccumulateChild(
             QosCounters parent, QosCounters child, string childArea, long childMs, string childDisplayName) {
@@ -66,7 +67,8 @@ namespace LoggingService {
             parent.ChildCount += 1 + (child == null ? 0 : child.ChildCount);
             if (IsUnderArea(childArea, DataAreaPrefix)) {
                 // A Data child counts as one call of its own duration; its own nested Data
-                // descendants are added below, so nested Data scopes count each level.
+                // descendants are added below, so nested Data scopes count a call at each level,
+                // while their time is already inside this child's duration.
                 parent.DbCalls += 1;
                 parent.DbMs += childMs;
                 // Ties go to the later child, so among equal-duration calls the most recently
@@ -81,7 +83,10 @@ namespace LoggingService {
 
             if (child != null) {
                 parent.DbCalls += child.DbCalls;
-                parent.DbMs += child.DbMs;
+                // A Data child's own duration already covers its inner database time.
+                if (!IsUnderArea(childArea, DataAreaPrefix)) {
+                    parent.DbMs += child.DbMs;
+                }
                 if (child.DbMaxMs > parent.DbMaxMs) {
                     parent.DbMaxMs = child.DbMaxMs;
                     parent.DbSlowest = child.DbSlowest;

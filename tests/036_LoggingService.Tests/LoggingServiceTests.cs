@@ -77,4 +77,38 @@ namespace LoggingService.Tests
             Assert.Equal(expected ? password : null, settings.Password);
         }
     }
+
+    public class QosRollupTests
+    {
+        private sealed class Capture : System.Diagnostics.TraceListener
+        {
+            public readonly System.Text.StringBuilder Text = new System.Text.StringBuilder();
+            public override void Write(string message) { Text.Append(message); }
+            public override void WriteLine(string message) { Text.AppendLine(message); }
+        }
+
+        private static void Query() { }
+        private static void Execute() { }
+
+        [Fact]
+        public void NestedDataScopes_CountTheirDatabaseTimeOnceInTheRoot()
+        {
+            Environment.SetEnvironmentVariable("CALIBER_QOS", "1");
+            var capture = new Capture();
+            System.Diagnostics.Trace.Listeners.Add(capture);
+            LogService.InitSerilog("tests", k => null);
+            var root = System.Reflection.MethodBase.GetCurrentMethod();
+            var query = typeof(QosRollupTests).GetMethod(nameof(Query), System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static);
+            var execute = typeof(QosRollupTests).GetMethod(nameof(Execute), System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static);
+            MethodTimeLogger.Enter(root, "Ui", false);
+            MethodTimeLogger.Enter(query, "Data", false);
+            MethodTimeLogger.Enter(execute, "Data", false);
+            MethodTimeLogger.Log(execute, 80, "Data");
+            MethodTimeLogger.Log(query, 100, "Data");
+            MethodTimeLogger.Log(root, 150, "Ui");
+            System.Diagnostics.Trace.Listeners.Remove(capture);
+            Assert.Contains("\"DurationMs\":150,", capture.Text.ToString());
+            Assert.Contains("\"QosDbMs\":100,", capture.Text.ToString());
+        }
+    }
 }
