@@ -2262,6 +2262,7 @@ CREATE TABLE IF NOT EXISTS DepositSlipSettings (
   ID serial PRIMARY KEY,
   Name varchar,
   IsDefault boolean,
+  MICRAmount boolean,
   IsDeleted boolean NOT NULL DEFAULT false,
   DepositSlipSettingID serial
 );

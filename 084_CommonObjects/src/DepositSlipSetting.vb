@@ -57,13 +57,14 @@ Public Class DepositSlipSetting
     End Sub
 
     ''' <summary>
-    ''' Reads only the ID, Name and IsDefault from the row, so MICRAmount keeps its False default.
+    ''' Reads the ID, Name, IsDefault and MICRAmount from the row.
     ''' </summary>
     Public Sub New(ByVal dr As DataRow, ByRef mdt As CaliberData.Data)
         DT = mdt
         mDepositSlipSettingID = xNullFunctions.iNull(dr("DepositSlipSettingID"), 0, True)
         mName = xNullFunctions.sNull(dr("Name"), 0, True)
         mIsDefault = xNullFunctions.bNull(dr("IsDefault"), 0, True)
+        mMICRAmount = xNullFunctions.bNull(dr("MICRAmount"), 0, True)
     End Sub
 
     Private Function LoadDBParameters() As OleDb.OleDbParameter()
@@ -73,6 +74,7 @@ Public Class DepositSlipSetting
             BuildParam.BuildParam(OleDb.OleDbType.Integer, mDepositSlipSettingID, "@ID", ParameterDirection.Input, 0),
             BuildParam.BuildParam(OleDb.OleDbType.VarChar, mName, "@Name", ParameterDirection.Input, 100),
             BuildParam.BuildParam(OleDb.OleDbType.Boolean, mIsDefault, "@IsDefault", ParameterDirection.Input, 0),
+            BuildParam.BuildParam(OleDb.OleDbType.Boolean, mMICRAmount, "@MICRAmount", ParameterDirection.Input, 0),
             BuildParam.BuildParam(OleDb.OleDbType.Integer, gUsr.RefID, "@UserID", ParameterDirection.Input, 0),
             BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@NewID", ParameterDirection.Output, 0)
         }
@@ -99,7 +101,7 @@ Public Class DepositSlipSetting
 
     Public Function Delete(ByRef DT As CaliberData.Data, ByRef eMsg As String) As Boolean
         ' Arguments are passed in this order: object type, record ID, user ID.
-        Dim sql As String = "EXEC DeleteObject " & CType(20, AlmeVo.Enums.ObjectTypes) & ", " & xNullFunctions.iNull(mDepositSlipSettingID, 1, True) & ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
+        Dim sql As String = "EXEC DeleteObject " & CInt(AlmeVo.Enums.ObjectTypes.DepositSlipSetting) & ", " & xNullFunctions.iNull(mDepositSlipSettingID, 1, True) & ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
         Return DT.ExecuteSQL(sql, eMsg, Nothing)
     End Function
 

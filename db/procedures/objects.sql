@@ -1019,15 +1019,16 @@ BEGIN
 END $$;
 
 -- DepositSlipSetting: "savedepositslipsetting" (@NewID out) adds or changes a row of DepositSlipSettings.
-CREATE OR REPLACE FUNCTION savedepositslipsetting(p_id integer, p_name varchar, p_isdefault boolean, p_userid integer, OUT NewID integer)
+DROP FUNCTION IF EXISTS savedepositslipsetting(integer, varchar, boolean, integer);
+CREATE OR REPLACE FUNCTION savedepositslipsetting(p_id integer, p_name varchar, p_isdefault boolean, p_micramount boolean, p_userid integer, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_id, 0) > 0 THEN
-    UPDATE DepositSlipSettings SET Name = p_name, IsDefault = p_isdefault WHERE ID = p_id;
+    UPDATE DepositSlipSettings SET Name = p_name, IsDefault = p_isdefault, MICRAmount = p_micramount WHERE ID = p_id;
     NewID := p_id;
   ELSE
-    INSERT INTO DepositSlipSettings (Name, IsDefault)
-    VALUES (p_name, p_isdefault) RETURNING ID INTO NewID;
+    INSERT INTO DepositSlipSettings (Name, IsDefault, MICRAmount)
+    VALUES (p_name, p_isdefault, p_micramount) RETURNING ID INTO NewID;
   END IF;
 END $$;
 
