@@ -354,7 +354,7 @@ Public Class MgmtCo
         End Set
     End Property
     Private Sub LoadAPGLSettings()
-
+        mAPGLSettings = New CashAPGLPostSettings
     End Sub
 
     Public Property Logo() As Bitmap
@@ -1061,7 +1061,7 @@ Public Class MgmtCo
         params.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mUseCaliberWeb2, "@UseCaliberWeb2"))
         ' UseResaleDocs is fixed at True in this class, so True is always saved.
         params.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, True, "@UseResaleDocs"))
-        params.Add(BuildParam.BuildParam(OleDb.OleDbType.VarChar, mAPGLSettings.GetDBValueString, "@APGLSettingID"))
+        params.Add(BuildParam.BuildParam(OleDb.OleDbType.VarChar, CashAPGLDescriptionSetting.GetDBValueString, "@APGLSettingID"))
 
         params.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mEnableThirdPartyVendorPayments1, "@EnableThirdPartyVendorPayments"))
         params.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mEnableDelinquencyInterest, "@EnableDelinquencyInterest"))
