@@ -375,10 +375,10 @@ Public Class NoteXXX
         If dr.Table.Columns.Contains("ModifiedByName") Then
             mModifiedByName = xNullFunctions.sNull(dr("ModifiedByName"))
         End If
-        If dr.Table.Columns.Contains("CreatedByName") Then
+        If dr.Table.Columns.Contains("Category") Then
             mCategory = xNullFunctions.sNull(dr("Category"))
         End If
-        If dr.Table.Columns.Contains("CreatedByName") Then
+        If dr.Table.Columns.Contains("DateCreated") Then
             mCreateDate = xNullFunctions.dNull(dr("DateCreated"))
         End If
         If dr.Table.Columns.Contains("Recurring") Then
