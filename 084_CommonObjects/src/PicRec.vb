@@ -488,8 +488,8 @@ Public Class PicRec
 
 	''' <summary>
 	''' The first line for Filename decides the result. It is True only when that line's version
-	''' parses to exactly Version. A missing PicRecs.ini gives False. A matching line must have a
-	''' version after the "|".
+	''' parses to Version cut to whole seconds, as the file keeps it. A missing PicRecs.ini gives
+	''' False. A matching line must have a version after the "|".
 	''' </summary>
 	Public Function PicRecVersionIsCurrent(ByVal Filename As String, ByVal Version As DateTime) As Boolean
 		Dim strTempDir As String = gUnifiedUserSettingsPath
@@ -505,7 +505,7 @@ Public Class PicRec
 						'Read file to see if file and version match those of incoming file
 						If arrSplit(0).Trim = Filename.Trim Then
 							'Before comparing check listed date with that of incoming file
-							If CType(arrSplit(1), DateTime) = Version Then
+							If CType(arrSplit(1), DateTime) = Version.AddTicks(-(Version.Ticks Mod TimeSpan.TicksPerSecond)) Then
 								inStr.Close()
 								Return True
 							Else
