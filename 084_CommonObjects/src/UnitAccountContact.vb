@@ -200,9 +200,12 @@ Public Class UnitAccountContact
 
     Public Function Delete(ByRef eMsg As String) As Boolean
         Dim sSQL As String = ""
-        sSQL = CStr("EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.Email, 1, True) & ", " & xNullFunctions.iNull(mContact.ContactID, 1, True) & ", " & xNullFunctions.iNull(mUserRefID, 1, True))
+        ' Flags this link deleted by its own ID; the contact and its e-mails stay.
+        sSQL = "UPDATE LinkContactToUnitAccount SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = ? WHERE UnitAccountContactID = ?"
         eMsg = ""
-        DT.ExecuteSQL(sSQL, eMsg, Nothing)
+        DT.ExecuteSQL(sSQL, eMsg, New List(Of OleDb.OleDbParameter) From {
+            BuildParam.BuildParam(OleDb.OleDbType.Integer, mUserRefID, "@UserID"),
+            BuildParam.BuildParam(OleDb.OleDbType.Integer, mUnitAccountContactID, "@UnitAccountContactID")})
         Return String.IsNullOrEmpty(eMsg)
     End Function
 

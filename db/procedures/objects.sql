@@ -542,12 +542,12 @@ LANGUAGE sql AS $$
 $$;
 
 -- UnitAccount.LoadContacts: "EXEC LoadUnitAccountContacts <UnitAccountID>" -> the account's contacts
--- with their link flags.
+-- with their link flags; a link flagged deleted is left out.
 DROP VIEW IF EXISTS UnitAccountContactDetail CASCADE;
 CREATE VIEW UnitAccountContactDetail AS
   SELECT ct.*, l.UnitAccountContactID, l.UnitAccountID AS LinkUnitAccountID, l.IsOwner, l.IsPrimary, l.IsOccupant, l.IsPrimaryOccupant,
          l.Is3rdParty, l.IsRenter, l.ACH
-  FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID;
+  FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE NOT COALESCE(l.IsDeleted, false);
 
 CREATE OR REPLACE FUNCTION LoadUnitAccountContacts(p_UnitAccountID integer) RETURNS SETOF UnitAccountContactDetail
 LANGUAGE sql STABLE AS $$
