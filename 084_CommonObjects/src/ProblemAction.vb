@@ -239,7 +239,7 @@ Public Class ProblemAction
     End Function
     Public Function Delete(ByRef eMsg As String) As Boolean
         Dim strSQL As String = ""
-        ' Removes the record as a PrintedDocumentActions object, passing the current user. gUsr
+        ' Removes the record as a ProblemAction object, passing the current user. gUsr
         ' must be set.
         strSQL = String.Format("EXEC DeleteObject {0}, {1}, {2}", iNull(Enums.ObjectTypes.ProblemAction, 1), iNull(mID, 1), iNull(gUsr.RefID, 1))
 
