@@ -316,9 +316,8 @@ Public Class ClientWebSetting
             If mCommunications And mComms.Count > 0 Then
                 For Each oWebComm As WebComm In mComms
                     If oWebComm.State = Enums.ObjectStates.New Or oWebComm.State = Enums.ObjectStates.Modified Then
-                        oWebComm.Save(eMsg)
-                        ' Marked as viewed so a later Save skips it until it is edited again.
-                        oWebComm.State = Enums.ObjectStates.NoChange
+                        ' Marked as viewed once saved, so a later Save skips it until it is edited again.
+                        If oWebComm.Save(eMsg) Then oWebComm.State = Enums.ObjectStates.NoChange
                     ElseIf oWebComm.State = Enums.ObjectStates.Deleted Then
                         ' Collected for removal after the loop, for the same reason as the
                         ' documents.
