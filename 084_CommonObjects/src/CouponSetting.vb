@@ -570,7 +570,7 @@ Public Class CouponSetting
             ' of the drawn coupon.
             Dim resizedImage = New Bitmap(mSmallWithStubSize.Width, mSmallWithStubSize.Height)
             Dim coupG = Graphics.FromImage(resizedImage)
-            coupG.FillRectangle(Brushes.White, New Rectangle(0, 0, newImage.Width, newImage.Height))
+            coupG.FillRectangle(Brushes.White, New Rectangle(0, 0, resizedImage.Width, resizedImage.Height))
             ' Places the 1818-pixel coupon (2550 - 1818) / 2 + 30 = 396 pixels from the left.
             ' Source and destination rectangles are the same size, so nothing is scaled.
             coupG.DrawImage(newImage, New Rectangle(((resizedImage.Width - newImage.Width) / 2) + 30, 0, newImage.Width, newImage.Height), New Rectangle(0, 0, newImage.Width, newImage.Height), GraphicsUnit.Pixel)
