@@ -158,9 +158,11 @@ Partial Public Class frmDXMain
                 iCount += 1
             End While
 
-            ' Rows left over are requested as another page. The closing rule below is drawn only
-            ' once every row has been printed.
+            ' Rows left over are requested as another page, and put back in streamToPrint behind the
+            ' title and header, which head that page too. The closing rule below is drawn only once
+            ' every row has been printed.
             If iCount < ar.Count Then
+                streamToPrint = New StreamReader(New MemoryStream(System.Text.Encoding.UTF8.GetBytes(String.Join(vbCrLf, ar.GetRange(0, 2).ToArray().Concat(ar.GetRange(iCount, ar.Count - iCount).ToArray())))))
                 ev.HasMorePages = True
                 Return
             End If
