@@ -2331,16 +2331,18 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- ClientClosingSettings (AutoFines, LoadFunctionsData): "LoadClientClosings" -> each client's closing dates
--- (the last AR, AP and GL closings) and the settings the closings check.
+-- (the last AR, AP and GL closings) and the settings the closings check, the cost-center flags as the numbers 0 and
+-- 1 that ClientClosingSetting reads (dropped first, as a return type can't be replaced).
+DROP FUNCTION IF EXISTS LoadClientClosings();
 CREATE OR REPLACE FUNCTION LoadClientClosings() RETURNS TABLE (ClientID integer, ARClosingDate timestamp, APClosingDate timestamp, GLClosingDate timestamp,
-  CostCenters boolean, ForceBudgetedGL integer, AppliedPaymentSortType integer, RunAutoApplicationThroughToday boolean, UsesCostCenters boolean)
+  CostCenters integer, ForceBudgetedGL integer, AppliedPaymentSortType integer, RunAutoApplicationThroughToday boolean, UsesCostCenters integer)
 LANGUAGE sql STABLE AS $$
   SELECT c.ClientID,
          (SELECT max(cc.ClosingDate) FROM ClientClosings cc WHERE cc.ClientID = c.ClientID AND cc.ClosingType = 0 AND NOT cc.IsDeleted),
          (SELECT max(cc.ClosingDate) FROM ClientClosings cc WHERE cc.ClientID = c.ClientID AND cc.ClosingType = 1 AND NOT cc.IsDeleted),
          (SELECT max(cc.ClosingDate) FROM ClientClosings cc WHERE cc.ClientID = c.ClientID AND cc.ClosingType = 2 AND NOT cc.IsDeleted),
-         c.CostCenters, c.ForceBudgetedGL, c.AppliedPaymentSortType, c.RunAutoApplicationThroughToday,
-         EXISTS (SELECT 1 FROM CostCenters x WHERE x.ClientID = c.ClientID AND NOT x.IsDeleted)
+         c.CostCenters::int, c.ForceBudgetedGL, c.AppliedPaymentSortType, c.RunAutoApplicationThroughToday,
+         EXISTS (SELECT 1 FROM CostCenters x WHERE x.ClientID = c.ClientID AND NOT x.IsDeleted)::int
   FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientID
 $$;
 
