@@ -264,10 +264,10 @@ namespace APApplicationLayer
                         invoicesOnPayment = invoicesOnPayment + payment.Invoices.Count();
 
                         // Already voided payments were covered by the void-date loop above. Only
-                        // live payments go through the payment void rules, so voiding the invoice
-                        // is held to the same rules as voiding each of them directly.
+                        // live payments go through the payment void rules, as voided with their
+                        // invoice, so manual and API-imported ones don't block it.
                         if ( !payment.Voided )
-                            errorList.AddRange( ValidationErrors( payment, dtVoidDate, eMinSeverity ));
+                            errorList.AddRange( ValidationErrors( payment, dtVoidDate, eMinSeverity, true ));
                     }
 
                     if ( invoicesOnPayment > TinyConstants.Zero )
@@ -357,10 +357,11 @@ namespace APApplicationLayer
         /// <param name="oPayment"></param>
         /// <param name="dtVoidDate">The date that the payment is to be voided under.</param>
         /// <param name="eMinSeverity"></param>
+        /// <param name="bWithInvoice">True where the payment is voided with its whole invoice, as manual and API-imported payments must be.</param>
         /// <returns>An array of validation errors an empty array is returned if there are no errors.</returns>
-        public ValidationError[] ValidationErrors( PaymentABS oPayment, DateTime dtVoidDate, ValidationErrorSeverity eMinSeverity )
+        public ValidationError[] ValidationErrors( PaymentABS oPayment, DateTime dtVoidDate, ValidationErrorSeverity eMinSeverity, bool bWithInvoice = false )
         {
-            LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oPayment, dtVoidDate, eMinSeverity }, false);
+            LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oPayment, dtVoidDate, eMinSeverity, bWithInvoice }, false);
             var stopwatch = Stopwatch.StartNew();
 
             try
@@ -380,12 +381,12 @@ namespace APApplicationLayer
                         // it.
                         return errorList.ToArray();
                     }
-                    if ( oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.ManualCheck )
+                    if ( oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.ManualCheck && !bWithInvoice )
                     {
                         errorList.Add(new ValidationError("A manual or on-line payment cannot be voided directly, the entire invoice must be voided.", ValidationErrorSeverity.Critical ));
                     }
 
-                    if ( oPayment.FromAPI )
+                    if ( oPayment.FromAPI && !bWithInvoice )
                     {
                         errorList.Add(new ValidationError("A payment imported via the Zentrix API cannot be voided directly, the entire invoice must be voided.", ValidationErrorSeverity.Critical ));
                     }

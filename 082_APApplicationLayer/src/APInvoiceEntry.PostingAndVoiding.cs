@@ -244,7 +244,7 @@ namespace APApplicationLayer
                 {
                     // Every payment is validated before any is voided. One bad payment rejects the
                     // whole batch, so a partial void does not happen from validation.
-                    ValidationError ve = this.ValidationErrors(p, dtVoidDate, ValidationErrorSeverity.Info).FirstOrDefault();
+                    ValidationError ve = this.ValidationErrors(p, dtVoidDate, ValidationErrorSeverity.Info, true).FirstOrDefault();
                     if (ve != null)
                     {
                         throw new InvalidPaymentException(ve.Message);
@@ -259,7 +259,7 @@ namespace APApplicationLayer
                         // not post a second reversal.
                         if (!p.Voided)
                         {
-                            this.VoidPayment(p, dtVoidDate, sReasonText);
+                            this.VoidPayment(p, dtVoidDate, sReasonText, true);
                         }
                     }
                 }
@@ -280,13 +280,13 @@ namespace APApplicationLayer
             }
         }
 
-        public void VoidPayment(PaymentABS oPayment, DateTime dtVoidDate, string sReasonText)
+        public void VoidPayment(PaymentABS oPayment, DateTime dtVoidDate, string sReasonText, bool bWithInvoice = false)
         {
-            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oPayment, dtVoidDate, sReasonText });
+            MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "AP.New Invoice Entry", new object[] { oPayment, dtVoidDate, sReasonText, bWithInvoice });
             var stopwatch = Stopwatch.StartNew();
             try
             {
-                ValidationError ve = this.ValidationErrors(oPayment, dtVoidDate, ValidationErrorSeverity.Info).FirstOrDefault();
+                ValidationError ve = this.ValidationErrors(oPayment, dtVoidDate, ValidationErrorSeverity.Info, bWithInvoice).FirstOrDefault();
                 if (ve != null)
                 {
                     throw new InvalidPaymentException(ve.Message);
