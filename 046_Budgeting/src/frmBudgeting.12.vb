@@ -28,9 +28,9 @@ Partial Public Class frmBudgeting
 
                 End If
 
-                ' GetDataRow gives Nothing for handles that are not data rows, and those rows are
-                ' always left visible.
-                Dim rowView As System.Data.DataRow = Me.gvBudget.GetDataRow(e.ListSourceRow)
+                ' ListSourceRow is the row's index in the view's data source (the budget table's
+                ' DataView), not a row handle, so the row is read from that view.
+                Dim rowView As System.Data.DataRow = CType(Me.gvBudget.DataSource, DataView)(e.ListSourceRow).Row
                 If rowView IsNot Nothing Then
                     If xNullFunctions.bNull(rowView("Visible"), 0, True) = False Then
                         e.Visible = False

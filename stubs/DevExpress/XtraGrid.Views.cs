@@ -58,8 +58,9 @@ namespace DevExpress.XtraGrid.Views.Base
         protected void RaiseKeyPress(KeyPressEventArgs e) => KeyPress?.Invoke(this, e);
         protected void RaiseAsyncCompleted() => AsyncCompleted?.Invoke(this, EventArgs.Empty);
         protected void RaiseFocus(bool got) { if (got) GotFocus?.Invoke(this, EventArgs.Empty); else LostFocus?.Invoke(this, EventArgs.Empty); }
-        /// <summary>The grid's data source (or the view's own, for detail views).</summary>
-        public object DataSource => GridControl?.DataSource;
+        /// <summary>The grid's data source (or the view's own, for detail views); for a DataTable, the DataView whose rows
+        /// the view lists, so a list source index reads its row.</summary>
+        public object DataSource => GridControl?.DataSource is DataTable t ? t.DefaultView : GridControl?.DataSource;
         internal virtual void AttachTo(GridControl grid) { GridControl = grid; }
         internal virtual void Detach() { }
         internal virtual void OnDataSourceChanged() { RaiseDataSourceChanged(); }

@@ -84,6 +84,22 @@ Public Class BudgetCalculationTests
     End Sub
 
     <Fact>
+    Public Sub BudgetGrid_HidesTheRowsMarkedNotVisible()
+        Dim table As New DataTable
+        table.Columns.Add("AccountID", GetType(Integer))
+        table.Columns.Add("Visible", GetType(Boolean))
+        table.Rows.Add(1, True)
+        table.Rows.Add(2, False)
+        table.Rows.Add(3, True)
+        Using f = NewForm()
+            Dim grid = CType(CType(Member(f, "dgBudget"), PropertyInfo).GetValue(f), DevExpress.XtraGrid.GridControl)
+            grid.DataSource = table
+            Dim view = CType(grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+            Assert.Equal({1, 3}, Enumerable.Range(0, view.RowCount).Select(Function(h) CInt(view.GetDataRow(h)("AccountID"))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PercentChange_TakesADecrease()
         Using a As New frmBudgetFromActuals(New ArrayList, 0), b As New frmBudgetIncreaseDecrease
             Dim spins = {a, b}.Select(Function(frm) CType(frm.Controls.Find("nudChange", True)(0), DevExpress.XtraEditors.SpinEdit)).ToList()
