@@ -49,8 +49,7 @@ namespace Abstracts.AP
         public RentalOwnerAPAbs RentalOwner { get; set; } = null;
         public bool IsDeleted { get; set; } = false;
         /// <summary>
-        /// tempindex takes no part in Equals but is folded into GetHashCode. Two line items that
-        /// are equal but carry different tempindex values can therefore hash differently.
+        /// tempindex takes no part in Equals or GetHashCode.
         /// </summary>
         public int tempindex { get; set; }//done to set the account number from the Converter into the ExpenseGLAccount
 
@@ -144,12 +143,12 @@ namespace Abstracts.AP
             && this.IsDeleted == oItem.IsDeleted;
         }
         /// <summary>
-        /// Amount is hashed with its sign, while Equals ignores the sign. An item and its negated
-        /// reversal are equal but usually hash differently, so hashed lookups can miss the match.
+        /// Hashes the fields that Equals compares, Amount by its absolute value as Equals does, so
+        /// an item and its negated reversal hash alike.
         /// </summary>
         public override int GetHashCode()
         {
-            return ((((((((((((((((((((((((unchecked(475507597 * -1521134295 + LineItemID.GetHashCode()) * -1521134295 + InvoiceID.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(ShortDesc)) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(LongDesc)) * -1521134295 + System.Collections.Generic.EqualityComparer<AccountDisplayObjABS>.Default.GetHashCode(ExpenseGLAccount)) * -1521134295 + IsBudgetedItem.GetHashCode()) * -1521134295 + Amount.GetHashCode()) * -1521134295 + CostCenterID.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<CostCenterDisplayObjABS>.Default.GetHashCode(CostCenter)) * -1521134295 + Quantity.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(UnitOfMeasure)) * -1521134295 + Is1099Item.GetHashCode()) * -1521134295 + Adjustment.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(WorkOrderNumber)) * -1521134295 + VendorCredit.GetHashCode()) * -1521134295 + PostingDate.GetHashCode()) * -1521134295 + VendorCodeID.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(VendorLICode)) * -1521134295 + UnitPrice.GetHashCode()) * -1521134295 + GLTransactionID.GetHashCode()) * -1521134295 + ObjectState.GetHashCode()) * -1521134295 + RecNextAmount.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<RentalInvoicePostingCodeAbs>.Default.GetHashCode(RentalPostingCode)) * -1521134295 + System.Collections.Generic.EqualityComparer<RentalOwnerAPAbs>.Default.GetHashCode(RentalOwner)) * -1521134295 + IsDeleted.GetHashCode()) * -1521134295 + tempindex.GetHashCode();
+            return (((((((((((((((((((((((unchecked(475507597 * -1521134295 + LineItemID.GetHashCode()) * -1521134295 + InvoiceID.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(ShortDesc)) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(LongDesc)) * -1521134295 + System.Collections.Generic.EqualityComparer<AccountDisplayObjABS>.Default.GetHashCode(ExpenseGLAccount)) * -1521134295 + IsBudgetedItem.GetHashCode()) * -1521134295 + System.Math.Abs(Amount).GetHashCode()) * -1521134295 + CostCenterID.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<CostCenterDisplayObjABS>.Default.GetHashCode(CostCenter)) * -1521134295 + Quantity.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(UnitOfMeasure)) * -1521134295 + Is1099Item.GetHashCode()) * -1521134295 + Adjustment.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(WorkOrderNumber)) * -1521134295 + VendorCredit.GetHashCode()) * -1521134295 + PostingDate.GetHashCode()) * -1521134295 + VendorCodeID.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(VendorLICode)) * -1521134295 + UnitPrice.GetHashCode()) * -1521134295 + GLTransactionID.GetHashCode()) * -1521134295 + ObjectState.GetHashCode()) * -1521134295 + RecNextAmount.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<RentalInvoicePostingCodeAbs>.Default.GetHashCode(RentalPostingCode)) * -1521134295 + System.Collections.Generic.EqualityComparer<RentalOwnerAPAbs>.Default.GetHashCode(RentalOwner)) * -1521134295 + IsDeleted.GetHashCode();
         }
         #endregion
 
