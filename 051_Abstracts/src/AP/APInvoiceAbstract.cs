@@ -535,10 +535,9 @@ namespace Abstracts.AP {
 
 		/// <summary>List Of Changes</summary>
 		public IEnumerable<APInvoiceActionABS> Changes() {
-			// oNewList is this same list, not a copy, so every original action found here is
-			// removed from the invoice's own action list. Calling Changes, or AdditionsAndChanges,
-			// changes the list and its Count for every later caller.
-			var oNewList = this;
+			// oNewList is a copy, so the original actions are dropped from the result only and the
+			// invoice's own action list keeps them.
+			var oNewList = new List<APInvoiceActionABS>(this);
 			for (var i = 0; i < _originalActions.Count; i++) {
 				if (Contains(_originalActions[i]))
 					oNewList.Remove(_originalActions[i]);
