@@ -605,8 +605,9 @@ Public Class frmCDViewPayment
                 Next
 
 
-                ' The reversing entries are posted before VoidCDPayment runs, so if that call
-                ' returns False the entries stay posted.
+                ' The reversing entries are posted before VoidCDPayment runs; if that call
+                ' returns False they are rolled back by the token, so the ledger matches the
+                ' payment that stays active.
                 If Not Common_Objects.Globals.DT.PostGLEntries(arGL, ErrString) Then Return False
 
                 thePayParms = New ArrayList
@@ -616,6 +617,8 @@ Public Class frmCDViewPayment
                 p = thePayParms.ToArray(GetType(OleDb.OleDbParameter))
 
                 If Not Common_Objects.Globals.DT.ExecuteSP("[VoidCDPayment]", p, ErrString) Then
+                    p = {BuildParam.BuildParam(OleDb.OleDbType.Integer, mTokenID, "@TransactionID", ParameterDirection.Input, 0)}
+                    Common_Objects.Globals.DT.ExecuteSP("[RollbackGLTransactions]", p, "")
                     Return False
                 End If
 
