@@ -73,7 +73,6 @@ Public Class Zip
       Dim Fo As New FileStream(DestFileName, FileMode.Create)
 
       Dim entry As ICSharpCode.SharpZipLib.Zip.ZipEntry
-      Buff = 2048
       entry = zis.GetNextEntry()
 
       Try
