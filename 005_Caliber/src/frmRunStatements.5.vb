@@ -1012,6 +1012,9 @@ Partial Public Class frmRunStatements
                                         End If
                                     End If
                                 Next
+                                ' The statement already covers every selected account type, so
+                                ' one pass prints, files and e-mails it for the whole account.
+                                Exit For
                             Next
                         Case Enums.PrintingProviders.Alliance
                             ' This provider has no single-selection fallback. An account whose

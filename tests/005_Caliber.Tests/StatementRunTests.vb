@@ -202,6 +202,38 @@ Public Class StatementRunTests
         Assert.True(New Caliber.Statements().ReconstitueIndividualStatement(990, 47, file, New Date(2026, 1, 15), er), er)
     End Sub
 
+    ' Statements by the direct print vendor (frmRunStatements, automated output): a home with lines in both ticked
+    ' transaction accounts (WCH-0002: Assessments and Fees) whose owner takes mail is filed for mailing once.
+    <Fact>
+    Public Sub DirectVendorStatement_IsFiledOnceForAHomeWithTwoAccounts()
+        Dim ds As New System.Data.DataSet, accounts As New System.Data.DataSet, er As String = ""
+        Assert.True(Caliber.StatementDataLoader.LoadTransactionData(1, #1/5/2026#, #2/28/2026#, ds, er), er)
+        Dim t = ds.Tables("TransactionData")
+        t.ImportRow(t.Select("UnitAccountID = 2").First()) : t.Rows(t.Rows.Count - 1)("TAcctID") = 2
+        For Each r In t.Select("UnitAccountID = 2") : r("MailStatement") = True : Next
+        Assert.True(mDB.Data.SelectFill("EXEC LoadUnitAccountsForStatementsFromClientByBank 1, 1, 1, 1, 1", "List", accounts, er), er)
+        Dim home = accounts.Tables("List").Select("UnitAccountID = 2").Single(), folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(folder)
+        Dim m = GetType(Caliber.frmRunStatements).GetMethod("ProcessGroup", Any), ps = m.GetParameters()
+        Dim args = ps.Select(Function(p) If(p.ParameterType.GetElementType(), p.ParameterType)).Select(Function(pt) If(pt Is GetType(String), "", If(pt.IsValueType, Activator.CreateInstance(pt), Nothing))).ToArray()
+        Dim given As New Dictionary(Of String, Object) From {{"pdfQueue", New Caliber.SparseVector(Of List(Of iTextSharp.text.pdf.PdfReader))}, {"bIgnoreHold", True},
+            {"pa", New ThirdPartyPrinting.Assignment With {.Provider = New ThirdPartyPrinting.LetterStream()}}, {"stadj", New Common_Objects.StatementAdjustments}, {"arFiles", New ArrayList},
+            {"arSelectedTAccts", New ArrayList From {1, 2}}, {"stmtStartDate", #1/5/2026#}, {"stmtEndDate", #2/28/2026#}, {"stmtDueDate", #3/15/2026#}, {"stments", New Caliber.Statements},
+            {"curBank", New Common_Objects.Bank}, {"filePath", folder}, {"arErrors", New ArrayList}, {"masterSendList", New List(Of EmailLibrary.Classes.EmailAlertHelper)},
+            {"sendList", New List(Of EmailLibrary.Classes.EmailAlertHelper)}, {"arIncludedGroups", New ArrayList From {home("GroupID")}}, {"ds", New System.Data.DataSet},
+            {"dsTransactionData", ds}, {"dr", home}, {"pQRRequests", New List(Of Common_Objects.QRRequest)}}
+        For Each g In given : args(Array.FindIndex(ps, Function(p) p.Name = g.Key)) = g.Value : Next
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmRunStatements()
+                        Member(f, "_rdoPDF").Checked = False
+                        Member(f, "_rdoAutomatedOutput").Checked = True
+                        m.Invoke(f, args)
+                    End Using
+                End Sub)
+        Assert.Single(CType(args(Array.FindIndex(ps, Function(p) p.Name = "lClientFiles")), IList))
+        Assert.Single(IO.Directory.GetFiles(folder, "Statement_*.pdf"))
+    End Sub
+
     ' Statements in the Optimal advanced format (frmRunStatements, file output): a row has as many
     ' fields as the header has columns, with no comma after the last (two fields, one transaction slot
     ' of five: seven fields).
