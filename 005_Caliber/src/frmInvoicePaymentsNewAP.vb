@@ -322,6 +322,8 @@ Public Class frmInvoicePaymentsNewAP
                     Dim bPrintCheck As Boolean = False
 
                     Dim aggregatedPaymentList As New List(Of AggregatedPayment)
+                    ' Each collected payment's print mode, at the same index as in aggregatedPaymentList.
+                    Dim aggregatedPrintCheck As New List(Of Boolean)
 
                     ' One batch ID covers every payment in this run. The preview HTML is passed
                     ' along with it.
@@ -446,6 +448,7 @@ Public Class frmInvoicePaymentsNewAP
                                     ' payment is collected first so the whole run is validated
                                     ' before any of them is posted.
                                     aggregatedPaymentList.Add(New AggregatedPayment(capj, apcj, pmt, pj))
+                                    aggregatedPrintCheck.Add(bPrintCheck)
                                     capj.PaymentTypeID = ptUser
                                 Else
 
@@ -572,6 +575,7 @@ Public Class frmInvoicePaymentsNewAP
                                 aggPay.LegacyPayment.PostedCheckNumber = aggPay.Payment.PostedCheckNumber
                                 aggPay.LegacyPayment.PaymentID = aggPay.Payment.PaymentID
                                 aggPay.LegacyPayment.Memo = aggPay.Payment.Memo
+                                bPrintCheck = aggregatedPrintCheck(aggregatedPaymentList.IndexOf(aggPay))
 
                                 If aggPay.ClientAccountCollection.PaymentTypeID <> -2 Then
                                     If bPrintCheck Then
