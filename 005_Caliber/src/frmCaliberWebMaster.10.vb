@@ -135,7 +135,7 @@ Partial Public Class frmCaliberWebMaster
         ElseIf cbo.Name.StartsWith("cboCOrderBy") Then
             cbo.Items.Clear()
             cbo.Items.Add("[nothing]")
-            If chkDLCCName.Checked Then
+            If chkDLCName.Checked Then
                 cbo.Items.Add("firstname")
                 cbo.Items.Add("lastname")
             End If

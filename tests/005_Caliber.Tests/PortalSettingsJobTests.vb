@@ -57,4 +57,21 @@ Public Class PortalSettingsJobTests
                 End Sub)
     End Sub
 
+    ' The contacts' sort choices follow the contacts' own Name box: first and last name are offered
+    ' while it is checked, whatever the client contacts' Name box shows.
+    <Fact>
+    Public Sub ContactSortChoices_FollowTheContactsNameBox()
+        Dim offered As String() = Nothing
+        Sta.Run(Sub()
+                    Using closer As Timer = Answer(Sub(d) d.Close()), f As New Caliber.frmCaliberWebMaster()
+                        f.Show()
+                        Member(f, "chkDLCCName").Checked = False
+                        Member(f, "chkDLCName").Checked = True
+                        Invoke(f, "LoadOrderOptions", Member(f, "cboCOrderBy1"), "")
+                        offered = CType(Member(f, "cboCOrderBy1").Properties.Items, IEnumerable).Cast(Of Object)().Select(Function(o) CStr(o)).ToArray()
+                    End Using
+                End Sub)
+        Assert.Contains("lastname", offered)
+    End Sub
+
 End Class
