@@ -39,8 +39,8 @@ Public Class frmFilterReports
             sfd.Filter = "TelleVan CM Report files|*.rpd"
         ElseIf Me.mMode = AlmeVo.Enums.PlatMapModes.Architecture Then
             txtTitle.Text = "Architectural Report"
-            ofd.Filter = "TelleVan CM Report files|*.rpd"
-            sfd.Filter = "TelleVan CM Report files|*.rpd"
+            ofd.Filter = "TelleVan CM Report files|*.rpa"
+            sfd.Filter = "TelleVan CM Report files|*.rpa"
         End If
     End Sub
 
