@@ -177,22 +177,23 @@ Public Class frmMgmtClientListing
     End Sub
 
     ''' <summary>
-    ''' Adds a client, then its sub-clients (ParentType 1) recursively. The row passed in is added
-    ''' whatever its Inactive value.
+    ''' Adds a client, then its sub-clients (ParentType 1) recursively. An inactive client, and
+    ''' everything beneath it, is added only while inactive clients are shown.
     ''' </summary>
     Private Sub LoadClientNode(ByRef pn As DevExpress.XtraTreeList.Nodes.TreeListNode, ByVal drc As DataRow, ByVal ds As DataSet)
         LoggingService.MethodTimeLogger.Enter(Reflection.MethodBase.GetCurrentMethod, Me.ToolboxGroupName, pn, drc, ds)
         Dim sw = Stopwatch.StartNew
         Try
+            If Not mShowInactiveNodes AndAlso AlmeVo.xNullFunctions.bNull(drc.Item("Inactive")) Then Exit Sub
             Dim nd As DevExpress.XtraTreeList.Nodes.TreeListNode
             nd = AppendNode(AlmeVo.xNullFunctions.sNull(drc.Item("ClientName")), pn.Id)
             nd.Tag = New Common_Objects.DataItemObject(drc, Common_Objects.DataItemObject.DataItemTypes.Client)
 
             For Each drcChild As DataRow In ds.Tables("Clients").Select("ParentType = 1 AND ParentID = " & AlmeVo.xNullFunctions.iNull(drc.Item("ClientID"), 1), "")
 
-                ' Sub-clients marked Inactive are skipped, and so is everything beneath them. This
-                ' check does not read the show/hide toggle.
-                If Not AlmeVo.xNullFunctions.bNull(drcChild.Item("Inactive")) Then
+                ' Sub-clients marked Inactive are skipped, and so is everything beneath them, unless
+                ' inactive clients are shown.
+                If mShowInactiveNodes OrElse Not AlmeVo.xNullFunctions.bNull(drcChild.Item("Inactive")) Then
                     LoadClientNode(nd, drcChild, ds)
                 End If
             Next
@@ -309,6 +310,8 @@ Public Class frmMgmtClientListing
                 tsbShowHide.Caption = "Hide Inactive Clients"
                 tsbShowHide.ImageUri = New DevExpress.Utils.DxImageUri("Show")
             End If
+            ' The flag must be set before LoadList, which reads it to leave out inactive clients.
+            mShowInactiveNodes = tsbShowHide.Checked
             LoadList()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(Reflection.MethodBase.GetCurrentMethod, ex)
