@@ -29,7 +29,7 @@ Partial Public Class frmReportDefinition
 			l.Add(New ComboObj(0, "Accounts Receivable Aging Report"))
 			l.Add(New ComboObj(152, "Accounts Receivable Aging Report By Single CC"))
 			l.Add(New ComboObj(1, "AR Aging Report - Detailed"))
-			l.Add(New ComboObj(1, "AR Aging Report - Detailed By Single CC"))
+			l.Add(New ComboObj(153, "AR Aging Report - Detailed By Single CC"))
 			l.Add(New ComboObj(73, "AR Aging Report - Detailed by TAcct"))
 			l.Add(New ComboObj(154, "AR Aging Report - Detailed by TAcct And Single CC"))
 			l.Add(New ComboObj(20, "AR Aging Report - Detailed by Posting Code"))

@@ -272,7 +272,7 @@ Partial Public Class frmReportDefinition
                 ' The detail variants number their fixed columns 0 to 12 directly and then
                 ' continue the counter from 12. That gives PostingCode 13, GroupCode 14 and
                 ' GroupName 15.
-                Case Enums.ReportTypes.ARAgingDetail
+                Case Enums.ReportTypes.ARAgingDetail, Enums.ReportTypes.ARAgingDetailBySingleCC
                     Me.pnlStandardOptions.Visible = True
                     Me.pnlPriorOwner.Visible = True
                     bPriorOwners = True

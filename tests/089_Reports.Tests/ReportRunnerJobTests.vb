@@ -36,6 +36,20 @@ Public Class ReportRunnerJobTests
         Assert.Contains(list.Cast(Of Reports.ReportObj)(), Function(r) r.ReportID = -urd.ID AndAlso r.Name = "Owners by lot")
     End Sub
 
+    ' Define reports (frmReportDefinition): a definition of the detailed aging by single cost center reopens as
+    ' that report type, not as the plain detailed aging.
+    <Fact>
+    Public Sub ADetailedAgingBySingleCCDefinition_ReopensAsThatType()
+        Dim urd As New Reports.UserReportDefinition() With {.ReportName = "Aging, one CC", .BaseType = AlmeVo.Enums.ReportTypes.ARAgingDetailBySingleCC}
+        Dim shown As Object = Nothing
+        RunSta(Sub()
+                   Using f As New Reports.frmReportDefinition(urd)
+                       shown = Control(f, "cmbBaseType").SelectedItem
+                   End Using
+               End Sub)
+        Assert.Equal("AR Aging Report - Detailed By Single CC", CStr(If(shown Is Nothing, "", shown.ToString())))
+    End Sub
+
     ' Report groups (frmManageReportGroups): a saved master group with a report is listed again, with that
     ' report, when the form opens.
     <Fact>
