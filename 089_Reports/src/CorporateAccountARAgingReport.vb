@@ -408,6 +408,12 @@ Public Class CorporateAccountARAgingReport
         Try
             Try
                 Dim sSQL As String = String.Empty
+                If mByCostCenter Then
+                    mARCC = New ARAgingReportByCC(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), ClientID, ReportTitle, ClientName, mASOfDate, ShowCounts)
+                    Dim bResult As Boolean = mARCC.RunReport(erMsg)
+                    mHTML = mARCC.ReportHTML
+                    Return bResult
+                End If
                 ' Moves the as-of date to 23:59:59 so that everything on the chosen day is
                 ' included. This overwrites the field, so the page heading shows the same
                 ' calendar date.

@@ -41,4 +41,13 @@ Public Class CorporateAccountARAgingJobTests
         Assert.True(report.RunReport(er), er)
         Assert.Equal(first, report.mHTML)
     End Sub
+
+    ' "Split report by cost center": the aging is run by cost center.
+    <Fact>
+    Public Sub CorporateAging_ByCostCenterRuns()
+        Dim er As String = ""
+        Dim report As New Reports.CorporateAccountARAgingReport(mCP, 1, "Corporate Accounts Receivable Aging Report", "Willow Creek HOA", #3/31/2026#, True, False, False)
+        Assert.True(report.RunReport(er), er)
+        Assert.Contains("Operating", report.mHTML)
+    End Sub
 End Class
