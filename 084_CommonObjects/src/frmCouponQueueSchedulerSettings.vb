@@ -416,6 +416,10 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                     hasOutPutFileDirectory = True
                     sp.ParamValue = AlmeVo.xNullFunctions.sNull(txtOutputFileDirectory.Text.Trim, 0, True)
                     sp.IsDeleted = False
+                Case Enums.SchedulerParamTypes.ExportLetterFileValue
+                    hasTypeSet = True
+                    sp.ParamValue = AlmeVo.xNullFunctions.iNull(CType(cmbOutputType.SelectedItem, ComboObj).ID, 0, True)
+                    sp.IsDeleted = False
                 Case Enums.SchedulerParamTypes.Email
                 Case Enums.SchedulerParamTypes.LockboxDataFormatType
             End Select
