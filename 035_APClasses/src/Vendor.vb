@@ -1386,7 +1386,7 @@ Public Class Vendor
 
             Dim myDBParams As OleDb.OleDbParameter() = LoadDBParams()
 
-            ' Only the SaveVendor result decides the return value. Contacts, documents, notes,
+            ' Only the SaveVendor and contact results decide the return value. Documents, notes,
             ' activity types, assignments, mailing settings and 1099s report into the same eMsg,
             ' and each later call may overwrite what an earlier one wrote.
             If Not lDT.ExecuteSP("SaveVendor", myDBParams, eMsg) Then
@@ -1406,9 +1406,11 @@ Public Class Vendor
                 End If
 
                 Dim contactsToBeDeleted As New ArrayList
+                Dim contactsSaved As Boolean = True
 
                 Dim myContact As VendorContact
                 For Each myContact In mContacts
+                    Dim contactSaved As Boolean = True
                     Select Case myContact.ObjectState
                         Case AlmeVo.Enums.ObjectStates.AddedNew, AlmeVo.Enums.ObjectStates.Modified
 
@@ -1416,18 +1418,19 @@ Public Class Vendor
                                 myContact.VendorID = mVendorID
                             End If
 
-                            Call myContact.Save(eMsg)
+                            contactSaved = myContact.Save(eMsg)
 
                         Case AlmeVo.Enums.ObjectStates.Deleted
-                            Call myContact.Delete(eMsg)
-                            contactsToBeDeleted.Add(myContact)
+                            contactSaved = myContact.Delete(eMsg)
+                            If contactSaved Then contactsToBeDeleted.Add(myContact)
 
                         Case AlmeVo.Enums.ObjectStates.Unchanged
 
                     End Select
-                    ' Every contact ends the loop as Unchanged, whatever it was before and
-                    ' whatever its Save or Delete reported.
-                    myContact.ObjectState = AlmeVo.Enums.ObjectStates.Unchanged
+                    ' A contact whose Save or Delete failed keeps its state and stays in the list,
+                    ' so the next save tries it again, and this save returns False. Every other
+                    ' contact ends as Unchanged.
+                    If contactSaved Then myContact.ObjectState = AlmeVo.Enums.ObjectStates.Unchanged Else contactsSaved = False
                 Next
 
                 ' Deleted contacts are removed only after the loop. Removing from a list inside
@@ -1548,7 +1551,7 @@ Public Class Vendor
                 ' Listeners are notified only after the vendor and all child collections have been
                 ' processed.
                 EventFactory.Factory.RaiseVendorChangesSavedEvent()
-                Return True
+                Return contactsSaved
 
             End If
 
