@@ -76,6 +76,24 @@ Public Class ConnectionTests
         End Try
     End Sub
 
+    ' The list of connections opened on a setting named as a stored entry whose server has since changed:
+    ' Select gives the stored entry that the list shows focused.
+    <Fact>
+    Public Sub ConnectionList_OpenedOnAStoredName_SelectGivesTheStoredEntry()
+        Dim oldPath As String = AlmeVo.Globals.gUserSettingsPath
+        AlmeVo.Globals.gUserSettingsPath = mHome
+        Try
+            Call New ConnectionSettingsCollection().Add(New ConnectionSettings With {.DisplayName = "Main", .ConnectionString = "Provider=SQLOLEDB;Server=db2;Database=hoa;UID=sa;PWD=pw"})
+            Using f As New frmDXMultipleConnections(New ConnectionSettings With {.DisplayName = "Main", .ConnectionString = "Provider=SQLOLEDB;Server=db1;Database=hoa;UID=sa;PWD=pw"})
+                f.Show()
+                CType(f.Controls.Find("btnSelect", True).Single(), Button).PerformClick()
+                Assert.Equal("Provider=SQLOLEDB;Server=db2;Database=hoa;UID=sa;PWD=pw", f.SelectedCS.ConnectionString)
+            End Using
+        Finally
+            AlmeVo.Globals.gUserSettingsPath = oldPath
+        End Try
+    End Sub
+
     ' The form's list index is the enum value: the saved type selects its item and enables the
     ' settings that type uses.
     <Theory>

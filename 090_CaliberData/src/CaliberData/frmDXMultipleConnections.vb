@@ -87,6 +87,8 @@ Public Class frmDXMultipleConnections
                     cs.BinaryServer = curCS.BinaryServer And _
                     cs.BinaryServerPort = curCS.BinaryServerPort)) Then
                     gvMain.FocusedRowHandle = iRow
+                    ' The matched row is the selection, as if the user had focused it.
+                    Me.curCS = cs
 
                     bFoundMatch = True
                     Exit For
