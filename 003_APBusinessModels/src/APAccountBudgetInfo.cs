@@ -5,9 +5,9 @@ using System.Data;
 namespace APBusiness.Models
 {
     /// <summary>
-    /// This class is not marked Serializable, so the IsSerializable check in Clone is false for
-    /// this type and Clone returns null.
+    /// Marked serializable so Clone can deep copy it through BinaryFormatter.
     /// </summary>
+    [System.Serializable]
     public class APAccountBudgetInfo : APAccountBudgetInfoABS
     {
         public APAccountBudgetInfo() { }
