@@ -402,8 +402,8 @@ Public Class GeneralLedgerEntry
                     MsgBox(eMsg, MsgBoxStyle.Exclamation, "Save Error")
                     Return False
                 End If
-                ' Only an entry with no ID yet takes the generated ID. An existing entry keeps its
-                ' GLID, and the same procedure call updates it.
+                ' The procedure always writes a new row; callers post entries with GLID 0 (a
+                ' reversal resets it), and only an entry with no ID yet takes the generated ID.
                 If mGLID <= 0 Then
                     ' This relies on @NewID being the last parameter built by LoadDBParameters.
                     mGLID = iNull(Params(Params.Length - 1).Value)
