@@ -168,13 +168,13 @@ Public Class frmACHDefinitions
                 ' and one-time amount. This assumes a current unit account is set.
                 fFrm.LoadForm(Nothing, gCore.CurrentUnitAccount.ID, gCore.CurrentUnitAccount.ClientID, fNew.SelectedButton, fNew.OneTimeAmount, True)
                 If fFrm.ShowDialog = DialogResult.OK Then
-                    ' The grid reloads only after an OK result, then the account dashboard is
-                    ' asked to reload.
+                    ' The grid reloads only after an OK result, then the dashboard it sits on
+                    ' is asked to reload.
                     LoadACHDefinitions()
                     ' mbRentalGroup holds the value from the last SelectUnitAccount call.
                     If mbRentalGroup Then
                         'Make an RLS call to the admin form to reload dashboard upon save
-                        If Not Globals.fMain.uAdmin.uRentalGroup Is Nothing Then Globals.fMain.uAdmin.uAcct.fC.SelectUnitAccount()
+                        If Not Globals.fMain.uAdmin.uRentalGroup Is Nothing Then Globals.fMain.uAdmin.uRentalGroup.fC.SelectUnitAccount()
                     Else
                         'Make an RLS call to the admin form to reload dashboard upon save
                         If Not Globals.fMain.uAdmin.uAcct.fC Is Nothing Then Globals.fMain.uAdmin.uAcct.fC.SelectUnitAccount()
@@ -229,7 +229,7 @@ Public Class frmACHDefinitions
                     LoadACHDefinitions()
                     If mbRentalGroup Then
                         'Make an RLS call to the admin form to reload dashboard upon save
-                        If Not Globals.fMain.uAdmin.uRentalGroup Is Nothing Then Globals.fMain.uAdmin.uAcct.fC.SelectUnitAccount()
+                        If Not Globals.fMain.uAdmin.uRentalGroup Is Nothing Then Globals.fMain.uAdmin.uRentalGroup.fC.SelectUnitAccount()
                     Else
                         'Make an RLS call to the admin form to reload dashboard upon save
                         If Not Globals.fMain.uAdmin.uAcct.fC Is Nothing Then Globals.fMain.uAdmin.uAcct.fC.SelectUnitAccount()

@@ -36,4 +36,31 @@ Public Class AchDefinitionTests
         Assert.Equal("123000848", saved.RoutingNumber)
         Assert.Equal("000333444", saved.AccountNumber)
     End Sub
+
+    ' A rental group's dashboard (Harbor View, account HVR-0102), with no account dashboard opened: ACH Definitions > New >
+    ' Recurring, then Save on the new definition reloads that dashboard's Contacts, Owen Reed's.
+    <Fact>
+    Public Sub NewDefinition_OnARentalGroupDashboard_ReloadsItsContacts()
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+                    Caliber.Globals.gCore.CurrentUnitAccount = New Common_Objects.UnitAccount() With {.ID = 5, .ClientID = 2, .GroupID = 2}
+                    Using rg As New Caliber.ucRentalGrp(), answer As New Timer With {.Interval = 300, .Enabled = True}
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).SetValue(Caliber.Globals.fMain, New Caliber.ucAdmin() With {.uRentalGroup = rg})
+                        AddHandler answer.Tick, Sub()
+                                                    For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+                                                        If TypeOf d Is Caliber.frmNewACHOption Then Click(d, "btnRecurring")
+                                                        If TypeOf d Is Caliber.frmACH Then
+                                                            d.Controls.Find("txtRoutingNumber", True)(0).Text = "123000848"
+                                                            d.Controls.Find("txtAccountingNumber", True)(0).Text = "000555666"
+                                                            Click(d, "btnSave")
+                                                        End If
+                                                    Next
+                                                End Sub
+                        rg.fACH.SelectUnitAccount(True)
+                        rg.fACH.tsbNew.PerformClick()
+                        Assert.Equal("Owen Reed", CStr(rg.fC.dgMain.GetCellValue(rg.fC.dgMain.AllRows(0), 0)))
+                    End Using
+                End Sub)
+    End Sub
 End Class
