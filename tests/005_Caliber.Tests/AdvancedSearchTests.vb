@@ -110,4 +110,20 @@ Public Class AdvancedSearchTests
                 End Sub)
     End Sub
 
+    ' Configure, a results column ticked on the Account tab, then Close: the search keeps the settings it had.
+    <Fact>
+    Public Sub Configure_Close_KeepsTheSettingsAsTheyWere()
+        Sta.Run(Sub()
+                    Dim settings As New Common_Objects.AdvSearchSettings()
+                    Using f As New Telmevia.frmAdvSearchConfiguration(settings)
+                        f.Show()
+                        f.clstTabs.SelectedIndex = 0
+                        f.clstResultsColumns.SetItemChecked(f.clstResultsColumns.Items.IndexOf("SecurityCode"), True)
+                        Assert.Contains("SecurityCode", f.Settings.GetTabByName("Account").ResultsColumns)
+                        f.btnClose.PerformClick()
+                    End Using
+                    Assert.DoesNotContain("SecurityCode", settings.GetTabByName("Account").ResultsColumns)
+                End Sub)
+    End Sub
+
 End Class

@@ -21,7 +21,14 @@ Public Class frmAdvSearchConfiguration
         ' This comes after InitializeComponent so it replaces the icon the designer set.
         Me.Icon = SharedObjects.Globals.Favicon
         ' Add any initialization after the InitializeComponent() call.
-        mSettings = advSS
+        ' The dialog edits a copy, so Close leaves the caller's settings as they were.
+        If advSS IsNot Nothing Then
+            Dim ms As New IO.MemoryStream
+            Dim sf As New System.Runtime.Serialization.DataContractSerializer(GetType(Common_Objects.AdvSearchSettings))
+            sf.WriteObject(ms, advSS)
+            ms.Position = 0
+            mSettings = DirectCast(sf.ReadObject(ms), Common_Objects.AdvSearchSettings)
+        End If
     End Sub
 
     Private Sub frmAdvSearchConfiguration_Load(sender As Object, e As EventArgs) Handles Me.Load
