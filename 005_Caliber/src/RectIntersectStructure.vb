@@ -265,7 +265,7 @@ Public Class RectIntersectStructure
     ''' <summary>
     ''' Vertical counterpart of CheckForIntersectX. NewY is written only when a snap occurs.
     ''' </summary>
-    Public Function CheckForIntersectY(ByVal FloatingForm As RectIntersectStructure, ByRef NewY As Integer, ByVal LS As LockingSide) As Boolean
+    Public Function CheckForIntersectY(ByVal FloatingForm As RectIntersectStructure, ByRef NewY As Integer, ByRef LS As LockingSide) As Boolean
 
         Dim Locked = False
 
