@@ -115,12 +115,15 @@ Public Class AdvancedSearchTests
     Public Sub Configure_Close_KeepsTheSettingsAsTheyWere()
         Sta.Run(Sub()
                     Dim settings As New Common_Objects.AdvSearchSettings()
-                    Using f As New Telmevia.frmAdvSearchConfiguration(settings)
-                        f.Show()
-                        f.clstTabs.SelectedIndex = 0
-                        f.clstResultsColumns.SetItemChecked(f.clstResultsColumns.Items.IndexOf("SecurityCode"), True)
+                    Using f As New Telmevia.frmAdvSearchConfiguration(settings), user As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler user.Tick, Sub()
+                                                  user.Stop()
+                                                  f.clstTabs.SelectedIndex = 0
+                                                  f.clstResultsColumns.SetItemChecked(f.clstResultsColumns.Items.IndexOf("SecurityCode"), True)
+                                                  f.btnClose.PerformClick()
+                                              End Sub
+                        Assert.Equal(DialogResult.Cancel, f.ShowDialog())
                         Assert.Contains("SecurityCode", f.Settings.GetTabByName("Account").ResultsColumns)
-                        f.btnClose.PerformClick()
                     End Using
                     Assert.DoesNotContain("SecurityCode", settings.GetTabByName("Account").ResultsColumns)
                 End Sub)
